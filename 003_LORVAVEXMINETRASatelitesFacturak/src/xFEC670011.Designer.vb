@@ -1,0 +1,50 @@
+Partial Class xFEC670011
+    Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
+
+    Friend WithEvents S As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents T As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents U As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents V As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents W As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents X As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents Y As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents Z As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents aa As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ba As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents ca As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents da As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents ea As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents fa As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents ga As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents ha As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ia As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents ja As DevExpress.XtraEditors.LookUpEdit
+    Friend WithEvents ka As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents la As DevExpress.XtraLayout.SimpleLabelItem
+    Friend WithEvents ma As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents na As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents oa As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents pa As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents qa As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ra As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents sa As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents ta As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents ua As DevExpress.XtraLayout.SimpleLabelItem
+    Friend WithEvents va As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents wa As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents xa As DevExpress.XtraLayout.SimpleLabelItem
+    Friend WithEvents ya As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents za As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents Aa2 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents Ba2 As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents Ca2 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents Da2 As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents Ea2 As DevExpress.XtraLayout.SimpleLabelItem
+    Friend WithEvents Fa2 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents Ga2 As DevExpress.XtraLayout.EmptySpaceItem
+    Friend WithEvents Ha2 As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents Ia2 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents Ja2 As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents Ka2 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents La2 As DevExpress.XtraEditors.TextEdit
+End Class

@@ -1,0 +1,31 @@
+Imports LORVAVEX.MINETRA.WinForms
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak
+
+Partial Public Class xFEC790010
+    Inherits eBookGeneralRibbonForm
+
+    Private eBOOKTipoComprobante As CLS_TipoComprobanteBAL
+    Private eBOOKGeneralConfig As CLS_GeneralConfigInfo
+    Private eBOOKGeneralConfigBAL As CLS_GeneralConfigBAL
+    Dim oDT As DataTable
+
+#Region " Variables "
+
+    Dim flgTimbrado As Boolean = False
+    Dim flgTipoComprobanteCargado As Boolean = False
+
+    Dim xCLS_Serie As CLS_SerieInfo
+    Dim flgNuevaSerie As Boolean
+
+#End Region
+
+    ''' <summary>
+    ''' InitializeComponent must run before any other setup here, because the wizard pages, grids
+    ''' and editors declared in the designer file are only created there.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+End Class

@@ -1,0 +1,48 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+
+Namespace BusinessLayer
+Public Class CLS_FacturasFijasBAL
+    Public Const BookName As String = "eFact_FacturasFijas"
+
+    ''' <summary>
+    ''' Does nothing if the book already exists. Otherwise it copies the template of the first
+    ''' Ingreso-type series into a new book. Nothing is created when there are no series or none of
+    ''' them is Ingreso.
+    ''' </summary>
+    Public Function VerifyFacturasFijas() As Boolean
+        Dim m_BookBAL As New CLS_Book
+        Dim m_CustomBookID As Integer
+        If m_BookBAL.ChkifBookExists(BookName) = False Then
+            Dim m_SerieBAL As New CLS_SerieBAL
+            Dim m_Series As List(Of CLS_SerieInfo)
+            m_Series = m_SerieBAL.GetSeries()
+            If Not m_Series Is Nothing AndAlso m_Series.Count > 0 Then
+
+                Dim m_Serie As CLS_SerieInfo = Nothing
+                For Each item As CLS_SerieInfo In m_Series
+                    ' Null entries are skipped. Only the first match is used.
+                    If item IsNot Nothing AndAlso (New CLS_TipoComprobanteBAL).GetTipoComprobante(item.OperationType).TipoCfd = TypeCFD.Ingreso Then
+                        m_Serie = item
+                        Exit For
+                    End If
+                Next
+
+                If m_Serie IsNot Nothing Then
+
+                    Dim m_Book As CLS_BookInfo = m_BookBAL.GetBook(m_Serie.BookId)
+                    Dim m_Template As New CLS_Template(m_Book.TemplateId)
+
+                    m_CustomBookID = CreateBook(BookName, "Pre-Facturas Fijas", True, m_Template, False, Procnasa.GLOBAL.CONFIG.SystemConnectionString)
+
+                    ' CheckFields runs only when CreateBook returns a positive ID.
+                    If m_CustomBookID > 0 Then
+                        Dim m_DAO As New CLS_OperacionDAO
+                        m_DAO.CheckFields(BookName)
+                    End If
+                End If
+            End If
+        End If
+    End Function
+End Class
+End Namespace
