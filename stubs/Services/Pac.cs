@@ -3,6 +3,7 @@
 // TimbreFiscalDigital 1.1 with a new UUID, sealed with this stand-in's own key; Cancelar, Consultar, Pendientes and
 // Responder work on the CFDIs it stamped (shared with the SAT status stand-in).
 using System;
+using System.Collections.Generic;
 using System.Globalization;
 using System.IO;
 using System.Linq;
@@ -63,15 +64,30 @@ namespace FacturakServices
             }
         }
 
-        /// <summary>Anexo 20's original string, as the SAT's transform gives it for the attributes written in its order:
-        /// every attribute of every element in document order, Sello and Certificado aside, the stamp and the addenda left out.</summary>
+        /// <summary>Anexo 20's original string, as the SAT's transform gives it for the attributes written in its order: every
+        /// attribute of every element in document order (Sello and Certificado aside, the stamp and the addenda left out), except
+        /// the comprobante's Impuestos, whose totals follow their own lists.</summary>
         public static string CadenaOriginal(XElement comprobante)
         {
-            var values = comprobante.DescendantsAndSelf()
-                .Where(e => e.Name != Tfd + "TimbreFiscalDigital" && !e.AncestorsAndSelf().Any(a => a.Name == Cfdi + "Addenda" || a.Name == Tfd + "TimbreFiscalDigital"))
-                .SelectMany(e => e.Attributes().Where(a => !a.IsNamespaceDeclaration && a.Name.Namespace == XNamespace.None
-                    && !(e.Name == Cfdi + "Comprobante" && (a.Name == "Sello" || a.Name == "Certificado"))))
-                .Select(a => Regex.Replace(a.Value.Trim(), @"\s+", " "));
+            var values = new List<string>();
+            void Attrs(XElement e) => values.AddRange(e.Attributes()
+                .Where(a => !a.IsNamespaceDeclaration && a.Name.Namespace == XNamespace.None && !(e.Name == Cfdi + "Comprobante" && (a.Name == "Sello" || a.Name == "Certificado")))
+                .Select(a => Regex.Replace(a.Value.Trim(), @"\s+", " ")));
+            void Emit(XElement e)
+            {
+                if (e.Name == Cfdi + "Addenda" || e.Name == Tfd + "TimbreFiscalDigital") return;
+                if (e.Name == Cfdi + "Impuestos" && e.Parent?.Name == Cfdi + "Comprobante")
+                {
+                    foreach (var r in e.Elements(Cfdi + "Retenciones").Elements()) Attrs(r);
+                    if (e.Attribute("TotalImpuestosRetenidos") != null) values.Add(e.Attribute("TotalImpuestosRetenidos").Value.Trim());
+                    foreach (var t in e.Elements(Cfdi + "Traslados").Elements()) Attrs(t);
+                    if (e.Attribute("TotalImpuestosTrasladados") != null) values.Add(e.Attribute("TotalImpuestosTrasladados").Value.Trim());
+                    return;
+                }
+                Attrs(e);
+                foreach (var c in e.Elements()) Emit(c);
+            }
+            Emit(comprobante);
             return "||" + string.Join("|", values) + "||";
         }
 
