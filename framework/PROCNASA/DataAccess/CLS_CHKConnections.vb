@@ -11,6 +11,7 @@ Namespace LORVAVEX.PROCNASA.DataAccess
 
         Private m_EbookConnectionString As String
         Private m_EstuderConnectionString As String
+        Private m_Closed As Boolean
 
         Public Property TransactionEbook As DbTransaction
         Public Property TransactionEstuder As DbTransaction
@@ -42,9 +43,10 @@ Namespace LORVAVEX.PROCNASA.DataAccess
         ''' The open transaction on the database of the connection string (same server and database), or Nothing.
         ''' </summary>
         Friend Function TransactionFor(ByVal ConnectionString As String) As DbTransaction
+            If m_Closed Then Return Nothing
             Dim Key As String = DatabaseKey(ConnectionString)
-            If TransactionEbook IsNot Nothing AndAlso TransactionEbook.Connection IsNot Nothing AndAlso Key = DatabaseKey(m_EbookConnectionString) Then Return TransactionEbook
-            If TransactionEstuder IsNot Nothing AndAlso TransactionEstuder.Connection IsNot Nothing AndAlso Key = DatabaseKey(m_EstuderConnectionString) Then Return TransactionEstuder
+            If TransactionEbook IsNot Nothing AndAlso Key = DatabaseKey(m_EbookConnectionString) Then Return TransactionEbook
+            If TransactionEstuder IsNot Nothing AndAlso Key = DatabaseKey(m_EstuderConnectionString) Then Return TransactionEstuder
             Return Nothing
         End Function
 
@@ -67,6 +69,8 @@ Namespace LORVAVEX.PROCNASA.DataAccess
 
         Private Sub Close(ByVal Commit As Boolean)
             If SqlHelper.CHKConnections Is Me Then SqlHelper.CHKConnections = Nothing
+            If m_Closed Then Return
+            m_Closed = True
             For Each Transaction As DbTransaction In {TransactionEbook, TransactionEstuder}
                 If Transaction Is Nothing OrElse Transaction.Connection Is Nothing Then Continue For
                 Dim Connection As DbConnection = Transaction.Connection

@@ -11,6 +11,7 @@ Namespace LORVAVEX.PROCNASA.DataAccess
 
         Private ReadOnly Connection As DbConnection
         Private ReadOnly Transaction As DbTransaction
+        Private m_Ended As Boolean
 
         Public Sub New(ByVal ConnectionString As String)
             Connection = SqlHelper.CreateConnection(ConnectionString)
@@ -41,11 +42,15 @@ Namespace LORVAVEX.PROCNASA.DataAccess
         End Function
 
         Public Sub CommitTransaction()
-            If Transaction.Connection IsNot Nothing Then Transaction.Commit()
+            If m_Ended Then Return
+            m_Ended = True
+            Transaction.Commit()
         End Sub
 
         Public Sub RollBackTransaction()
-            If Transaction.Connection IsNot Nothing Then Transaction.Rollback()
+            If m_Ended Then Return
+            m_Ended = True
+            Transaction.Rollback()
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
