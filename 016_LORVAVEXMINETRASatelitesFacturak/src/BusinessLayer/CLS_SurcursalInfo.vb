@@ -1,0 +1,23 @@
+Namespace BusinessLayer
+
+    ''' <summary>Sucursal (lugar de expedición) de la compañía.</summary>
+    Public Class CLS_SurcursalInfo
+
+        Public Property Id As Integer
+        Public Property Nombre As String
+        Public Property Rfc As String
+        Public Property Calle As String
+        Public Property NoExterior As String
+        Public Property NoInterior As String
+        Public Property Colonia As String
+        Public Property Localidad As String
+        Public Property Referencia As String
+        Public Property Municipio As String
+        Public Property Estado As String
+        Public Property Pais As String
+        Public Property CodigoPostal As String
+        Public Property Serie As String
+
+    End Class
+
+End Namespace
