@@ -1,5 +1,7 @@
 ' LORVAVEX.EVRERA is the other name under which the files reach the framework of LORVAVEX.PROCNASA: each type here
-' is the PROCNASA one (inherited), and each module member hands on to the PROCNASA one.
+' is the PROCNASA one (inherited), and each module member hands on to the PROCNASA one. The types stand in modules,
+' so that a file that imports an EVRERA namespace beside another one holding a type of the same name gets that
+' other type without ambiguity, and the EVRERA one where it is alone.
 
 Namespace LORVAVEX.EVRERA
 
@@ -41,94 +43,109 @@ End Namespace
 
 Namespace LORVAVEX.EVRERA.DataAccess
 
-    Public Class SqlHelper
-        Inherits PROCNASA.DataAccess.SqlHelper
-    End Class
+    Public Module DataAccessTypes
 
-    Public Class CLS_SqlCommandWithTransaction
-        Inherits PROCNASA.DataAccess.CLS_SqlCommandWithTransaction
+        Public Class SqlHelper
+            Inherits PROCNASA.DataAccess.SqlHelper
+        End Class
 
-        Public Sub New(ByVal ConnectionString As String)
-            MyBase.New(ConnectionString)
-        End Sub
-    End Class
+        Public Class CLS_SqlCommandWithTransaction
+            Inherits PROCNASA.DataAccess.CLS_SqlCommandWithTransaction
+
+            Public Sub New(ByVal ConnectionString As String)
+                MyBase.New(ConnectionString)
+            End Sub
+        End Class
+    End Module
 
 End Namespace
 
 Namespace LORVAVEX.EVRERA.BusinessLayer
 
-    Public Class CLS_FileAccess
-        Inherits PROCNASA.BusinessLayer.CLS_FileAccess
-    End Class
+    Public Module BusinessLayerTypes
 
-    Public Class CLS_EventLog
-        Inherits PROCNASA.BusinessLayer.CLS_EventLog
-    End Class
+        Public Class CLS_FileAccess
+            Inherits PROCNASA.BusinessLayer.CLS_FileAccess
+        End Class
 
-    Public Class CLS_Email
-        Inherits PROCNASA.BusinessLayer.CLS_Email
-    End Class
+        Public Class CLS_EventLog
+            Inherits PROCNASA.BusinessLayer.CLS_EventLog
+        End Class
 
-    Public Class CLS_Encryption
-        Inherits PROCNASA.BusinessLayer.CLS_Encryption
-    End Class
+        Public Class CLS_Email
+            Inherits PROCNASA.BusinessLayer.CLS_Email
+        End Class
 
-    Public Class CLS_DateTime
-        Inherits PROCNASA.BusinessLayer.CLS_DateTime
-    End Class
+        Public Class CLS_Encryption
+            Inherits PROCNASA.BusinessLayer.CLS_Encryption
+        End Class
+
+        Public Class CLS_DateTime
+            Inherits PROCNASA.BusinessLayer.CLS_DateTime
+        End Class
+    End Module
 
 End Namespace
 
 Namespace LORVAVEX.EVRERA.Classes
 
-    ''' <summary>
-    ''' The permissions of the user signed in; a PROCNASA CLS_PERMISOS too, so that one object serves both names.
-    ''' </summary>
-    Public Class CLS_PERMISOS
-        Inherits PROCNASA.Classes.CLS_PERMISOS
-    End Class
+    Public Module ClassesTypes
+
+        ''' <summary>
+        ''' The permissions of the user signed in; a PROCNASA CLS_PERMISOS too, so that one object serves both names.
+        ''' </summary>
+        Public Class CLS_PERMISOS
+            Inherits PROCNASA.Classes.CLS_PERMISOS
+        End Class
+    End Module
 
 End Namespace
 
 Namespace LORVAVEX.EVRERA.BackgroundTask
 
-    Public Class CLS_BackgroundResponseInfo
-        Inherits PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo
-    End Class
+    Public Module BackgroundTaskTypes
 
-    Public Class CLS_BackgroundResponse
-        Inherits PROCNASA.BackgroundTask.CLS_BackgroundResponse
+        Public Class CLS_BackgroundResponseInfo
+            Inherits PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo
+        End Class
 
-        Public Sub New(ByVal Response As PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo)
-            MyBase.New(Response)
-        End Sub
-    End Class
+        Public Class CLS_BackgroundResponse
+            Inherits PROCNASA.BackgroundTask.CLS_BackgroundResponse
 
-    ''' <summary>
-    ''' Raises GralCallBack with an EVRERA CLS_BackgroundResponse, which handlers of either name accept.
-    ''' </summary>
-    Public Class CLS_BackgroundCallBack
-        Inherits PROCNASA.BackgroundTask.CLS_BackgroundCallBack
+            Public Sub New(ByVal Response As PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo)
+                MyBase.New(Response)
+            End Sub
+        End Class
 
-        Protected Overrides Function CreateResponse(ByVal Response As PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo) As PROCNASA.BackgroundTask.CLS_BackgroundResponse
-            Return New CLS_BackgroundResponse(Response)
-        End Function
-    End Class
+        ''' <summary>
+        ''' Raises GralCallBack with an EVRERA CLS_BackgroundResponse, which handlers of either name accept.
+        ''' </summary>
+        Public Class CLS_BackgroundCallBack
+            Inherits PROCNASA.BackgroundTask.CLS_BackgroundCallBack
+
+            Protected Overrides Function CreateResponse(ByVal Response As PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo) As PROCNASA.BackgroundTask.CLS_BackgroundResponse
+                Return New CLS_BackgroundResponse(Response)
+            End Function
+        End Class
+    End Module
 
 End Namespace
 
 Namespace LORVAVEX.EVRERA.Controls
 
-    Public Class CTRL_LoadingSplash
-        Inherits PROCNASA.Controls.CTRL_LoadingSplash
+    Public Module ControlsTypes
 
-        Public Sub New(ByVal Owner As Form)
-            MyBase.New(Owner)
-        End Sub
+        Public Class CTRL_LoadingSplash
+            Inherits PROCNASA.Controls.CTRL_LoadingSplash
 
-        Public Sub New(ByVal Owner As Form, ByVal LoadingType As eLoadingType, ByVal Alignment As DevExpress.Utils.HorzAlignment)
-            MyBase.New(Owner, LoadingType, Alignment)
-        End Sub
-    End Class
+            Public Sub New(ByVal Owner As Form)
+                MyBase.New(Owner)
+            End Sub
+
+            Public Sub New(ByVal Owner As Form, ByVal LoadingType As eLoadingType, ByVal Alignment As DevExpress.Utils.HorzAlignment)
+                MyBase.New(Owner, LoadingType, Alignment)
+            End Sub
+        End Class
+    End Module
 
 End Namespace
