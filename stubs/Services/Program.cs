@@ -94,7 +94,7 @@ namespace FacturakServices
         {
             try
             {
-                Write(ctx, new XElement(Env + "Fault", new XElement("faultcode", "s:Server"), new XElement("faultstring", message)), 500);
+                Write(ctx, new XElement(Env + "Fault", new XElement("faultcode", "s:Server"), new XElement("faultstring", message), new XElement("detail")), 500);
             }
             catch { }
         }

@@ -5,7 +5,7 @@ cd "$(dirname "$0")"
 state=state; mkdir -p "$state"
 if [ -f "$state/services.pid" ] && kill -0 "$(cat "$state/services.pid")" 2>/dev/null; then exit 0; fi
 exe=bin/Debug/FacturakServices.exe
-if [ ! -f "$exe" ]; then dotnet build Services.csproj -nologo -v:q >/dev/null; fi
+dotnet build Services.csproj -nologo -v:q >/dev/null
 nohup mono "$exe" "$state" 8081 8082 8083 8084 2525 >"$state/services.log" 2>&1 &
 echo $! >"$state/services.pid"
 for i in $(seq 1 100); do

@@ -1,3 +1,4 @@
+using System;
 using System.Configuration;
 using System.Web.Services;
 using System.Web.Services.Description;
@@ -14,8 +15,11 @@ namespace ExternalWebReference_Cancelas
 
         public PacService(bool produccion)
         {
-            var s = ConfigurationManager.AppSettings;
-            Url = (produccion ? null : s["PacServiceUrlPruebas"]) ?? s["PacServiceUrl"]
+            // Read from the file itself: under Mono a web service client replaces the configuration system that
+            // ConfigurationManager.AppSettings reads.
+            var s = ConfigurationManager.OpenMappedExeConfiguration(new ExeConfigurationFileMap { ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile },
+                ConfigurationUserLevel.None).AppSettings.Settings;
+            Url = (produccion ? null : s["PacServiceUrlPruebas"]?.Value) ?? s["PacServiceUrl"]?.Value
                 ?? throw new ConfigurationErrorsException("Falta la dirección del servicio de timbrado (PacServiceUrl) en la configuración.");
         }
 
