@@ -268,10 +268,10 @@ namespace SqlServerStandIn
                     break;
                 case "DATEADD":
                     dateParts.Add(f.Parameters[0]);
-                    Rule(f, () => "DATE_ADD(" + Emit(f.Parameters[2]) + ", INTERVAL " + Emit(f.Parameters[1]) + " " + DatePart(f.Parameters[0]) + ")"); break;
+                    Rule(f, () => "DATE_ADD(" + DateArgument(f.Parameters[2]) + ", INTERVAL " + Emit(f.Parameters[1]) + " " + DatePart(f.Parameters[0]) + ")"); break;
                 case "DATEDIFF":
                     dateParts.Add(f.Parameters[0]);
-                    Rule(f, () => "TIMESTAMPDIFF(" + DatePart(f.Parameters[0]) + ", " + Emit(f.Parameters[1]) + ", " + Emit(f.Parameters[2]) + ")"); break;
+                    Rule(f, () => "TIMESTAMPDIFF(" + DatePart(f.Parameters[0]) + ", " + DateArgument(f.Parameters[1]) + ", " + DateArgument(f.Parameters[2]) + ")"); break;
                 case "DATEPART":
                     Rule(f, () => "EXTRACT(" + DatePart(f.Parameters[0]) + " FROM " + Emit(f.Parameters[1]) + ")"); break;
                 case "OBJECT_ID":
@@ -281,6 +281,14 @@ namespace SqlServerStandIn
                     if (dbo) Rule(f, () => f.FunctionName.Value + "(" + Args() + ")");
                     break;
             }
+        }
+
+        // 012 CLS_RecepcionPagosDAO.vb: "dateadd(dd, datediff(dd, 0, FechaPago), 0)": a number stands for days since 1900-01-01.
+        private string DateArgument(ScalarExpression e)
+        {
+            if (e is IntegerLiteral i)
+                return i.Value == "0" ? "CAST('1900-01-01' AS DATETIME)" : "DATE_ADD(CAST('1900-01-01' AS DATETIME), INTERVAL " + i.Value + " DAY)";
+            return Emit(e);
         }
 
         private string DatePart(ScalarExpression e)

@@ -64,5 +64,93 @@ namespace SqlServer.Tests
             Assert.Equal("-2", Scalar("SELECT CAST(NUM_DOC AS varchar) FROM dbENC914"));
             Assert.Equal("-3,5", string.Join(",", Table("SELECT NUM_DOC FROM dbENC915 ORDER BY ABS(NUM_DOC)").Rows.Cast<DataRow>().Select(r => r[0])));
         }
+
+        [Fact]
+        public void CursorTempTableAndDynamicSqlListPayments()
+        {
+            NonQuery("CREATE TABLE DBCONF_BLOQ (CVE_BLOQ int, DES_BLOQ nvarchar(100)); INSERT INTO DBCONF_BLOQ VALUES (20, 'eFact_OperType'), (21, 'eFact_ReceivedCFD'); " +
+                     "CREATE TABLE dbENC20 (NUM_DOC int, TypeDescription nvarchar(50)); INSERT INTO dbENC20 VALUES (3, 'PAGOS'), (1, 'FACTURA'); " +
+                     "CREATE TABLE dbENC22 (NUM_DOC int, operationType int); INSERT INTO dbENC22 VALUES (1, 3), (2, 1); " +
+                     "CREATE TABLE dbENC23 (NUM_DOC int, ComprobanteBookId int, ComprobanteId int, FechaPago datetime); " +
+                     "INSERT INTO dbENC23 VALUES (1, 30, 1, '2026-03-05 10:00'), (2, 30, 2, '2026-03-06'), (3, 21, 1, '2026-03-05'), (4, 31, 1, '2026-05-01'); " +
+                     "CREATE TABLE dbENC30 (NUM_DOC int, FolioSeries nvarchar(50), FolioNumber nvarchar(50), CertificateSerialNumber nvarchar(50), FHA_ALTA datetime, FechaTimbrado datetime, " +
+                     "OperationBookId int, OperationId int, ReceptorRFC nvarchar(20), ReceptorName nvarchar(500), UUID nvarchar(50), OperationType int, IsCancelled bit); " +
+                     "INSERT INTO dbENC30 VALUES (1, 'P', '1', '0001', '2026-03-05', '2026-03-05', 0, 0, 'XAXX010101000', 'Público', 'U-1', 3, 0), " +
+                     "(2, 'A', '7', '0001', '2026-03-05', NULL, 0, 0, 'XAXX010101000', 'Público', 'U-2', 1, 0), (3, 'P', '2', '0001', '2026-03-06', NULL, 0, 0, 'XAXX010101000', 'Público', 'U-3', 3, 1)");
+            // 012 CLS_RecepcionPagosDAO.vb GetComprobantesPagoByFechas (HorderTableName dbENC23, HookOperTableName dbENC22, 2026-03-01 to 2026-03-31)
+            string sql = string.Join("\r\n",
+                "DECLARE @OPERTYPE NVARCHAR(50)", "DECLARE @BOOKOPERTYPE NVARCHAR(50)", "DECLARE @queryOT NVARCHAR(1000)", "DECLARE @BookIdPago INT", "DECLARE @QUERY NVARCHAR(MAX)", "DECLARE @BookIdRec int",
+                "CREATE TABLE #PAGO (NUM_DOC INT,FolioSeries NVARCHAR(50),FolioNumber NVARCHAR(50),CertificateSerialNumber NVARCHAR(200),InvoiceDate DATETIME,FechaTimbrado DATETIME ,OperationBookId INT,OperationId INT ,ReceptorRFC NVARCHAR(50),ReceptorName NVARCHAR(4000),UUID NVARCHAR(100), Valido BIT,BookId int)",
+                "SELECT @BOOKOPERTYPE = CVE_BLOQ FROM DBCONF_BLOQ WHERE DES_BLOQ = 'eFact_OperType'",
+                "SELECT @BookIdRec = CVE_BLOQ FROM DBCONF_BLOQ WHERE DES_BLOQ = 'eFact_ReceivedCFD'",
+                string.Format("SET @queryOT = 'SELECT @OPERTYPEOUT = operationType FROM {0} where operationType = (Select NUM_DOC from dbENC' + @BOOKOPERTYPE + ' WHERE TypeDescription = ''PAGOS'')' ", "dbENC22"),
+                "EXECUTE SP_EXECUTESQL @queryOT,N'@OPERTYPEOUT nvarchar(50) output',@OPERTYPEOUT = @OPERTYPE output",
+                "SET @BookIdPago=0",
+                "DECLARE #SeriesPagos CURSOR LOCAL  ",
+                string.Format("FOR SELECT distinct COMPROBANTEBOOKID FROM {0} WHERE ComprobanteBookId <> @BookIdRec and dateadd(dd, datediff(dd, 0, FechaPago), 0) BETWEEN dateadd(dd, datediff(dd, 0,'{1}'), 0) and dateadd(dd, datediff(dd, 0, '{2}'), 0) AND COMPROBANTEID IS NOT NULL AND COMPROBANTEBOOKID IS NOT NULL", "dbENC23", "2026-03-01", "2026-03-31"),
+                "OPEN #SeriesPagos ", "FETCH #SeriesPagos INTO @BookIdPago", "WHILE @@FETCH_STATUS=0  ", "BEGIN",
+                "     SET @QUERY=N'INSERT INTO #PAGO SELECT NUM_DOC,FolioSeries,FolioNumber,CertificateSerialNumber,FHA_ALTA,FechaTimbrado,OperationBookId,OperationId,ReceptorRFC, ReceptorName,UUID,cast((1)as bit) as Valido, '+ CAST(@BookIdPago AS NVARCHAR(10)) +'  FROM DBENC'+ CAST(@BookIdPago AS NVARCHAR(10)) + ' WHERE  OperationType='+ @OPERTYPE + ' and num_doc>0 and IsCancelled =0 and isnull(UUID,'''')<>''''' ",
+                "     EXECUTE SP_EXECUTESQL @QUERY", "     FETCH #SeriesPagos INTO @BookIdPago", "END", "CLOSE #SeriesPagos", "DEALLOCATE #SeriesPagos  ",
+                "SELECT * from #PAGO", "DROP TABLE #PAGO");
+            var table = Table(sql);
+            Assert.Equal(1, table.Rows.Count);
+            Assert.Equal("U-1", table.Rows[0]["UUID"]);
+            Assert.Equal(30, Convert.ToInt32(table.Rows[0]["BookId"]));
+            Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM sysobjects WHERE name = '#PAGO'")));
+        }
+
+        [Fact]
+        public void StringConcatenationAndDayMonthYearDates()
+        {
+            NonQuery("CREATE TABLE contactos (Nombre nvarchar(50), Apellido nvarchar(50)); INSERT INTO contactos VALUES ('Ana', 'Ruiz'); " +
+                     "CREATE TABLE dbENC940 (NUM_DOC int, ProcDate datetime); INSERT INTO dbENC940 VALUES (1, '2026-01-31'), (2, '2026-02-01'), (3, '2026-03-02')");
+            // 016 CLS_TacticaDAO.vb QueryEncabezado
+            var row = Table("select contactos.Nombre + ' ' + contactos.Apellido as EntregarANombre, getdate() as Fecha from contactos").Rows[0];
+            Assert.Equal("Ana Ruiz", row["EntregarANombre"]);
+            Assert.Equal(DateTime.Today, ((DateTime)row["Fecha"]).Date);
+            // 003 xRALVONEX.4.vb: SetDate gives dd/MM/yyyy.
+            var rows = Table(string.Format("SELECT * FROM {0} where ProcDate >= cast('{1}' as datetime) and ProcDate <= cast('{2}' as datetime)", "dbENC940", "01/02/2026", "02/03/2026"));
+            Assert.Equal(new[] { 2, 3 }, rows.Rows.Cast<DataRow>().Select(r => Convert.ToInt32(r["NUM_DOC"])).OrderBy(n => n));
+        }
+
+        [Fact]
+        public void InsertThenIdentityInOneBatch()
+        {
+            NonQuery("CREATE TABLE FacturaEncabezado (Id int IDENTITY(1,1) NOT NULL, TipoDocumento nvarchar(5), Serie nvarchar(10))");
+            // 016 CLS_SAPB1DAO.vb: the header insert and "SELECT @@identity as Id;" run in one batch.
+            Assert.Equal(1, Convert.ToInt32(Db.Scalar("INSERT INTO [FacturaEncabezado] ([TipoDocumento],[Serie]) VALUES ('F','A');SELECT @@identity as Id;", Cs)));
+            Assert.Equal(2, Convert.ToInt32(Db.Scalar("INSERT INTO [FacturaEncabezado] ([TipoDocumento],[Serie]) VALUES ('CR','A');SELECT @@identity as Id;", Cs)));
+        }
+
+        [Fact]
+        public void SilentConversionsFailWithTheStatement()
+        {
+            NonQuery("CREATE TABLE dbENC950 (NUM_DOC int, IsSent bit, Total float)");
+            // 016 CLS_ComprobanteDAO.vb: a bit column compared with 'False' matches the rows that hold 0.
+            NonQuery("INSERT INTO dbENC950 VALUES (1, 0, 10), (2, 1, 20)");
+            Assert.Equal(1L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM dbENC950 WHERE IsSent='False'")));
+            // A value that SQL Server can't convert fails here too, with the statement in the message.
+            var ex = Assert.ThrowsAny<Exception>(() => NonQuery("UPDATE dbENC950 SET Total = 'abc' WHERE NUM_DOC = 1"));
+            Assert.Contains("UPDATE dbENC950 SET Total = 'abc'", ex.Message);
+            // A construct the stand-in doesn't rewrite fails loudly as well.
+            ex = Assert.ThrowsAny<Exception>(() => Table("SELECT TOP 10 PERCENT * FROM dbENC950"));
+            Assert.Contains("SELECT TOP 10 PERCENT", ex.Message);
+        }
+
+        [Fact]
+        public void TransactionRollsBackItsRows()
+        {
+            NonQuery("CREATE TABLE dbENC960 (NUM_DOC int)");
+            using (var connection = Db.Open(Cs))
+            {
+                var transaction = connection.BeginTransaction();
+                var command = connection.CreateCommand();
+                command.Transaction = transaction;
+                command.CommandText = "INSERT INTO dbENC960 VALUES (1)";
+                command.ExecuteNonQuery();
+                transaction.Rollback();
+            }
+            Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM dbENC960")));
+        }
     }
 }
