@@ -22,7 +22,7 @@ Namespace LORVAVEX.PROCNASA.BusinessLayer
             Me.ApplicationName = ApplicationName
         End Sub
 
-        Public Property ApplicationName As String
+        Private ReadOnly ApplicationName As String
 
         Public Property Server As String = String.Empty
         Public Property Username As String = String.Empty

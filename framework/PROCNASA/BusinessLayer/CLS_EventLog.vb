@@ -5,7 +5,7 @@ Namespace LORVAVEX.PROCNASA.BusinessLayer
     ''' </summary>
     Public Class CLS_EventLog
 
-        Public Shared ReadOnly Property LogFileName As String
+        Private Shared ReadOnly Property LogFileName As String
             Get
                 Dim Program As System.Reflection.Assembly = If(System.Reflection.Assembly.GetEntryAssembly(), System.Reflection.Assembly.GetExecutingAssembly())
                 Return IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, Program.GetName().Name & ".log")

@@ -23,7 +23,7 @@ Namespace LORVAVEX.PROCNASA.DataAccess
         ''' <summary>
         ''' The provider factory named by the setting SqlProvider.
         ''' </summary>
-        Public Shared ReadOnly Property Factory As DbProviderFactory
+        Private Shared ReadOnly Property Factory As DbProviderFactory
             Get
                 If m_Factory Is Nothing Then
                     Dim ProviderName As String = ConfigurationManager.AppSettings("SqlProvider")
@@ -42,7 +42,7 @@ Namespace LORVAVEX.PROCNASA.DataAccess
         ''' <summary>
         ''' A new, closed connection to the connection string given.
         ''' </summary>
-        Public Shared Function CreateConnection(ByVal ConnectionString As String) As DbConnection
+        Friend Shared Function CreateConnection(ByVal ConnectionString As String) As DbConnection
             Dim Connection As DbConnection = Factory.CreateConnection()
             Connection.ConnectionString = ConnectionString
             Return Connection
