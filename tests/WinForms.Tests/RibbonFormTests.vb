@@ -1,0 +1,46 @@
+Imports DevExpress.XtraBars
+
+''' <summary>
+''' The ribbon base form through a first-commit screen (xFEP170010's designer): its controls land
+''' in the base's client panel and ribbon, and the status bar shows its name and the program message.
+''' </summary>
+Public Class RibbonFormTests
+
+    <Fact>
+    Public Sub ScreenLoadsIntoTheBaseFormAndShowsItsMessage()
+        Using Screen As New xFEP170010()
+            Screen.Show()
+            Application.DoEvents()
+            Assert.True(Screen.Controls.OfType(Of DevExpress.XtraBars.Ribbon.RibbonControl)().Single().Pages.Count > 0)
+            Assert.True(Screen.Controls("ClientPanel").Controls.Count > 0)
+            Assert.Equal("xFEP170010", StatusCaption(Screen, "FormNameBarStaticItem"))
+            Screen.SetProgramMessage("Validando Recepción ... Espere por favor.")
+            Assert.Equal("Validando Recepción ... Espere por favor.", StatusCaption(Screen, "ProgramMessageBarStaticItem"))
+            Screen.SetProgramMessage(String.Empty)
+            Assert.Equal(String.Empty, StatusCaption(Screen, "ProgramMessageBarStaticItem"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WaitFormShowsTheDescriptionUntilClosed()
+        Using Screen As New xFEP170010()
+            Screen.Show()
+            Screen.ShowWaitForm()
+            Screen.SetWaitFormDescription("Consultando documento..")
+            Application.DoEvents()
+            Assert.True(Screen.IsSplashFormVisible)
+            Dim Wait = Application.OpenForms.OfType(Of LORVAVEX.MINETRA.WinForms.WaitForm1)().Single()
+            Assert.Equal("Consultando documento..", Wait.Controls.OfType(Of DevExpress.XtraWaitForm.ProgressPanel)().Single().Description)
+            Screen.CloseWaitForm()
+            Application.DoEvents()
+            Assert.False(Screen.IsSplashFormVisible)
+            Assert.Empty(Application.OpenForms.OfType(Of LORVAVEX.MINETRA.WinForms.WaitForm1)())
+        End Using
+    End Sub
+
+    Private Shared Function StatusCaption(ByVal Screen As Form, ByVal Item As String) As String
+        Dim Field = GetType(LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm).GetField("_" & Item, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Return DirectCast(Field.GetValue(Screen), BarStaticItem).Caption
+    End Function
+
+End Class
