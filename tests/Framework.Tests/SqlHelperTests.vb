@@ -18,6 +18,8 @@ Public Class SqlHelperTests
 
     <Fact>
     Public Sub StatementsRunAndTheirRowsReadBack()
+        ' CLS_ComprobanteDAO's probe of the server version, on the system database.
+        Assert.Matches("^[0-9]+\.", CStr(SqlHelper.ExecuteScalar("select CAST(SERVERPROPERTY('productversion') AS VARCHAR)", CONFIG.SystemConnectionString, 999)))
         Dim Login As String = "o'prueba" & Guid.NewGuid().ToString("N").Substring(0, 6)
         Dim Inserted As Integer = SqlHelper.ExecuteNonQuery(String.Format("INSERT INTO dbUSUARIOS (Login, Password, Nombre) VALUES ('{0}', 'x', 'Prueba')", Funciones.sqlEscape(Login)), CONFIG.PassConnectionString, 60)
         Try
@@ -26,6 +28,19 @@ Public Class SqlHelperTests
             Assert.Equal(Login, Rows.Rows.Cast(Of DataRow).Single()("Login"))
         Finally
             SqlHelper.ExecuteNonQuery(String.Format("DELETE FROM dbUSUARIOS WHERE Login = '{0}'", Funciones.sqlEscape(Login)), CONFIG.PassConnectionString)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExecuteStoredProcedureHandsBackItsOutputParameters()
+        ' As the internal validations call their procedure ("EXECUTE name", inputs, outputs).
+        SqlHelper.ExecuteNonQuery("CREATE PROCEDURE fw1_Doble @Entrada INT, @Salida INT OUTPUT AS BEGIN SET @Salida = @Entrada * 2 END", CONFIG.PassConnectionString)
+        Try
+            Dim Salidas As New Hashtable From {{"@Salida", 0}}
+            SqlHelper.ExecuteStoredProcedure("EXECUTE fw1_Doble", New Hashtable From {{"@Entrada", 21}}, Salidas, CONFIG.PassConnectionString, 0)
+            Assert.Equal(42, CInt(Salidas("@Salida")))
+        Finally
+            SqlHelper.ExecuteNonQuery("DROP PROCEDURE fw1_Doble", CONFIG.PassConnectionString)
         End Try
     End Sub
 
