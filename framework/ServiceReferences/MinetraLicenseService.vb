@@ -1,0 +1,40 @@
+'------------------------------------------------------------------------------
+' Client of the licence web service (SOAP 1.1 with the AuthSoapHd header).
+' The address is the appSettings key "MinetraLicenseService" of the program's .config.
+'------------------------------------------------------------------------------
+Imports System.Configuration
+Imports System.Web.Services
+Imports System.Web.Services.Description
+Imports System.Web.Services.Protocols
+Imports System.Xml.Serialization
+
+Namespace LORVAVEX.MINETRA.CoreFoundation.MinetraLicenseService
+
+    <XmlRoot([Namespace]:="http://tempuri.org/", IsNullable:=False)>
+    Public Class AuthSoapHd
+        Inherits SoapHeader
+        Public UserName As String
+        Public Password As String
+    End Class
+
+    <WebServiceBinding(Name:="ServiceSoap", [Namespace]:="http://tempuri.org/")>
+    Partial Public Class Service
+        Inherits SoapHttpClientProtocol
+
+        Public AuthSoapHdValue As AuthSoapHd
+
+        Public Sub New()
+            ' Read from the file itself: under Mono a web service client replaces the configuration system.
+            Dim setting = ConfigurationManager.OpenMappedExeConfiguration(New ExeConfigurationFileMap With {.ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile}, ConfigurationUserLevel.None).AppSettings.Settings("MinetraLicenseService")
+            If setting Is Nothing Then Throw New ConfigurationErrorsException("Falta la dirección del servicio de licencias (MinetraLicenseService) en la configuración.")
+            Me.Url = setting.Value
+        End Sub
+
+        <SoapHeader("AuthSoapHdValue")>
+        <SoapDocumentMethod("http://tempuri.org/SaveInfoCambioCFDI33", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)>
+        Public Function SaveInfoCambioCFDI33(ByVal datos As String) As Integer
+            Return CType(Me.Invoke("SaveInfoCambioCFDI33", New Object() {datos})(0), Integer)
+        End Function
+    End Class
+
+End Namespace
