@@ -15,7 +15,6 @@ Namespace LORVAVEX.MINETRA.WinForms
         Public Property ProgramadorAutor As String = String.Empty
         Public Property FechaCreacionFormulario As Date
         Public Property DescripcionFormulario As String = String.Empty
-        Public Property UrlDocumentation As String = String.Empty
 
         Public Sub New()
             InitializeComponent()
