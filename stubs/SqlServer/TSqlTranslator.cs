@@ -52,6 +52,7 @@ namespace SqlServerStandIn
             var sb = new StringBuilder();
             for (int i = first; i <= last; i++)
             {
+                if (skipped.Contains(i)) continue;
                 if (rulesByStart.TryGetValue(i, out var list))
                 {
                     var f = list.Where(x => !active.Contains(x) && x.LastTokenIndex <= last).OrderByDescending(x => x.LastTokenIndex).FirstOrDefault();

@@ -6,7 +6,8 @@ using Xunit;
 namespace SqlServer.Tests
 {
     /// <summary>The suite's own T-SQL, each statement quoted from the file named, run through the provider on the stand-in.</summary>
-    public class StatementTests : IClassFixture<TestDatabase>
+    [Collection("database")]
+    public class StatementTests
     {
         private static readonly string Cs = TestDatabase.ConnectionString;
         private static DataTable Table(string sql) => Db.Table(sql, Cs);

@@ -1,9 +1,13 @@
 using System;
 using System.IO;
 using MySqlConnector;
+using Xunit;
 
 namespace SqlServer.Tests
 {
+    [CollectionDefinition("database")]
+    public sealed class DatabaseCollection : ICollectionFixture<TestDatabase> { }
+
     /// <summary>A database of its own for the statements under test: created afresh with the stand-in's catalog shims.</summary>
     public sealed class TestDatabase : IDisposable
     {
