@@ -84,6 +84,34 @@ Namespace LORVAVEX.MINETRA.WinForms
             End Set
         End Property
 
+        ''' <summary>The same value, maximum and message under the names other screens bind.</summary>
+        Public Property ActualProgress As Integer
+            Get
+                Return Me.Value
+            End Get
+            Set(value As Integer)
+                Me.Value = value
+            End Set
+        End Property
+
+        Public Property MaxProgress As Integer
+            Get
+                Return Me.MaxValue
+            End Get
+            Set(value As Integer)
+                Me.MaxValue = value
+            End Set
+        End Property
+
+        Public Property ProcessDescription As String
+            Get
+                Return Me.Message
+            End Get
+            Set(value As String)
+                Me.Message = value
+            End Set
+        End Property
+
         ''' <summary>Puts the bar back at MinValue.</summary>
         Public Sub Reset()
             Me.Bar.Value = Me.Bar.Minimum
