@@ -81,6 +81,76 @@ Namespace LORVAVEX.PROCNASA
         End Function
 
         ''' <summary>
+        ''' The F4 help: shows the rows of the table (those holding Filter, when given) under the title given and
+        ''' returns the row chosen, or Nothing when cancelled. The texts after the title name columns and their
+        ''' captions: a text that names a column takes the next one as its caption.
+        ''' </summary>
+        Public Function ayudaF4x_(ByVal Table As DataTable, Optional ByVal Filter As String = "", Optional ByVal Title As String = "",
+                                  Optional ByVal Caption1 As String = "", Optional ByVal Caption2 As String = "", Optional ByVal Caption3 As String = "", Optional ByVal Caption4 As String = "",
+                                  Optional ByVal Caption5 As String = "", Optional ByVal Caption6 As String = "", Optional ByVal Caption7 As String = "", Optional ByVal Caption8 As String = "") As DataRow
+            Return LookupForm.Choose(Table, Filter, Title, {Caption1, Caption2, Caption3, Caption4, Caption5, Caption6, Caption7, Caption8})
+        End Function
+
+        ''' <summary>
+        ''' The F4 help of the receivables screens: as ayudaF4x_, with (column, caption) pairs after MultiSelect,
+        ''' which these screens leave off.
+        ''' </summary>
+        Public Function ayudaF4x__CxC(ByVal Table As DataTable, ByVal Filter As String, ByVal Title As String, ByVal MultiSelect As Boolean, ParamArray Captions() As String) As DataRow
+            Return LookupForm.Choose(Table, Filter, Title, Captions)
+        End Function
+
+        Private Class LookupForm
+            Inherits Form
+
+            Private ReadOnly FilterTextBox As New TextBox() With {.Dock = DockStyle.Top}
+            Private ReadOnly Grid As New DataGridView() With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = False}
+            Private ReadOnly Rows As DataView
+
+            Public Shared Function Choose(ByVal Table As DataTable, ByVal Filter As String, ByVal Title As String, ByVal Captions() As String) As DataRow
+                If Table Is Nothing Then Return Nothing
+                Using Form As New LookupForm(Table, Title)
+                    For Position As Integer = 0 To Captions.Length - 2
+                        If Not String.IsNullOrEmpty(Captions(Position)) AndAlso Form.Grid.Columns.Contains(Captions(Position)) AndAlso Not String.IsNullOrEmpty(Captions(Position + 1)) Then
+                            Form.Grid.Columns(Captions(Position)).HeaderText = Captions(Position + 1)
+                        End If
+                    Next
+                    Form.FilterTextBox.Text = If(Filter, String.Empty)
+                    If Form.ShowDialog() <> DialogResult.OK OrElse Form.Grid.CurrentRow Is Nothing Then Return Nothing
+                    Return CType(Form.Grid.CurrentRow.DataBoundItem, DataRowView).Row
+                End Using
+            End Function
+
+            Private Sub New(ByVal Table As DataTable, ByVal Title As String)
+                Text = If(String.IsNullOrEmpty(Title), "Ayuda", Title)
+                StartPosition = FormStartPosition.CenterParent
+                ClientSize = New Drawing.Size(640, 420)
+                Rows = New DataView(Table)
+                Grid.DataSource = Rows
+                Dim Buttons As New FlowLayoutPanel() With {.Dock = DockStyle.Bottom, .Height = 34, .FlowDirection = FlowDirection.RightToLeft}
+                Dim Cancelar As New Button() With {.Text = "Cancelar", .DialogResult = DialogResult.Cancel}
+                Dim Aceptar As New Button() With {.Text = "Aceptar", .DialogResult = DialogResult.OK}
+                Buttons.Controls.AddRange({Cancelar, Aceptar})
+                Controls.AddRange({Grid, FilterTextBox, Buttons})
+                AcceptButton = Aceptar
+                CancelButton = Cancelar
+                AddHandler FilterTextBox.TextChanged, Sub() ApplyFilter()
+                AddHandler Grid.CellDoubleClick, Sub(sender, e)
+                                                     If e.RowIndex >= 0 Then DialogResult = DialogResult.OK
+                                                 End Sub
+            End Sub
+
+            ''' <summary>
+            ''' Keeps the rows that hold the text in any of their columns.
+            ''' </summary>
+            Private Sub ApplyFilter()
+                Dim Value As String = FilterTextBox.Text.Replace("'", "''").Replace("[", "[[]").Replace("%", "[%]").Replace("*", "[*]")
+                Rows.RowFilter = If(Value = String.Empty, String.Empty,
+                    String.Join(" OR ", Rows.Table.Columns.Cast(Of DataColumn).Select(Function(Column) String.Format("CONVERT([{0}], 'System.String') LIKE '%{1}%'", Column.ColumnName.Replace("]", "\]"), Value))))
+            End Sub
+
+        End Class
+
+        ''' <summary>
         ''' The dialog that asks for login and password.
         ''' </summary>
         Private Class LoginForm
