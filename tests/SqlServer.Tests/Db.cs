@@ -2,10 +2,11 @@ using System;
 using System.Configuration;
 using System.Data;
 using System.Data.Common;
+using LORVAVEX.PROCNASA.DataAccess;
 
 namespace SqlServer.Tests
 {
-    /// <summary>Opens connections as the suite's SqlHelper does: through the provider named by the SqlProvider setting.</summary>
+    /// <summary>The suite's SqlHelper, and connections opened as it opens them: through the provider named by the SqlProvider setting.</summary>
     internal static class Db
     {
         public const string Ebook = "Data Source=127.0.0.1,33306;Initial Catalog=efact_ebook;User ID=sa;Password=Facturak.2026";
@@ -21,28 +22,9 @@ namespace SqlServer.Tests
             return connection;
         }
 
-        public static DataTable Table(string sql, string connectionString = Ebook)
-        {
-            using (var connection = Open(connectionString))
-            {
-                var command = connection.CreateCommand();
-                command.CommandText = sql;
-                var adapter = Factory.CreateDataAdapter();
-                adapter.SelectCommand = command;
-                var table = new DataTable();
-                adapter.Fill(table);
-                return table;
-            }
-        }
-
-        public static object Scalar(string sql, string connectionString = Ebook)
-        {
-            using (var connection = Open(connectionString)) { var c = connection.CreateCommand(); c.CommandText = sql; return c.ExecuteScalar(); }
-        }
-
-        public static int NonQuery(string sql, string connectionString = Ebook)
-        {
-            using (var connection = Open(connectionString)) { var c = connection.CreateCommand(); c.CommandText = sql; return c.ExecuteNonQuery(); }
-        }
+        // The statements run as the suite runs them: through SqlHelper.
+        public static DataTable Table(string sql, string connectionString = Ebook) => SqlHelper.ExecuteDatatable(sql, connectionString);
+        public static object Scalar(string sql, string connectionString = Ebook) => SqlHelper.ExecuteScalar(sql, connectionString);
+        public static int NonQuery(string sql, string connectionString = Ebook) => SqlHelper.ExecuteNonQuery(sql, connectionString);
     }
 }
