@@ -180,6 +180,12 @@ namespace SqlServerStandIn
                 case FunctionCall f:
                     FunctionRule(f);
                     break;
+                case ValuesInsertSource v:
+                    // 010 CLS_InterfazMsDynamicsGPDAO.vb, 016 CLS_TacticaDAO.vb: dates go into the interface tables as 'MM/dd/yyyy',
+                    // which SQL Server reads month first in its default language.
+                    foreach (var value in v.RowValues.SelectMany(r => r.ColumnValues).OfType<StringLiteral>().Where(l => Regex.IsMatch(l.Value, @"^\d{2}/\d{2}/\d{4}$")))
+                        Rule(value, () => "STR_TO_DATE('" + value.Value + "', '%m/%d/%Y')");
+                    break;
                 case BooleanComparisonExpression c:
                     // 016 CLS_ComprobanteDAO.vb: "SendToHub='False'" compares a bit with a string.
                     foreach (var side in new[] { c.FirstExpression, c.SecondExpression })

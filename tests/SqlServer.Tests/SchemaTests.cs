@@ -77,5 +77,20 @@ namespace SqlServer.Tests
             Assert.Equal(15m, Convert.ToDecimal(rows[0]["NoControl1"]));
             Assert.Equal(0, Convert.ToInt32(rows[1]["HasAttachment"]));
         }
+
+        [Fact]
+        public void InterfaceRowsTakeMonthFirstDatesAndHandBackTheirIdentity()
+        {
+            Db.NonQuery(File.ReadAllText(Path.Combine(database.Root, "database", "interface", "10_tablas_interfaz.sql")), Cs);
+            // 010 CLS_InterfazMsDynamicsGPDAO.vb: values by position, both dates as MM/dd/yyyy.
+            Db.NonQuery("INSERT INTO IBC_CE_CLIENTES_TEMP VALUES ('','','15','A','A15','03/04/2026','U-15','AAA010101AAA','Emisor','XAXX010101000','Público','116.00','MXN','PUE','01','12/14/2026')", Cs);
+            var row = Db.Table("SELECT * FROM IBC_CE_CLIENTES_TEMP", Cs).Rows[0];
+            Assert.Equal(new DateTime(2026, 3, 4), row["FechaTimbrado"]);
+            Assert.Equal(116.0, row["Total"]);
+            Assert.Equal(new DateTime(2026, 12, 14), row["FechaRegistro"]);
+            // 016 CLS_SAPB1DAO.vb: the header insert and "SELECT @@identity as Id;" run in one batch.
+            Assert.Equal(1, Convert.ToInt32(Db.Scalar("INSERT INTO [FacturaEncabezado] ([TipoDocumento],[Serie],[Fecha]) VALUES ('F','A','03/04/2026');SELECT @@identity as Id;", Cs)));
+            Assert.Equal(2, Convert.ToInt32(Db.Scalar("INSERT INTO [FacturaEncabezado] ([TipoDocumento],[Serie],[Fecha]) VALUES ('CR','A','03/05/2026');SELECT @@identity as Id;", Cs)));
+        }
     }
 }

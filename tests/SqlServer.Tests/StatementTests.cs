@@ -115,15 +115,6 @@ namespace SqlServer.Tests
         }
 
         [Fact]
-        public void InsertThenIdentityInOneBatch()
-        {
-            NonQuery("CREATE TABLE FacturaEncabezado (Id int IDENTITY(1,1) NOT NULL, TipoDocumento nvarchar(5), Serie nvarchar(10))");
-            // 016 CLS_SAPB1DAO.vb: the header insert and "SELECT @@identity as Id;" run in one batch.
-            Assert.Equal(1, Convert.ToInt32(Db.Scalar("INSERT INTO [FacturaEncabezado] ([TipoDocumento],[Serie]) VALUES ('F','A');SELECT @@identity as Id;", Cs)));
-            Assert.Equal(2, Convert.ToInt32(Db.Scalar("INSERT INTO [FacturaEncabezado] ([TipoDocumento],[Serie]) VALUES ('CR','A');SELECT @@identity as Id;", Cs)));
-        }
-
-        [Fact]
         public void SilentConversionsFailWithTheStatement()
         {
             NonQuery("CREATE TABLE dbENC950 (NUM_DOC int, IsSent bit, Total float)");
