@@ -72,7 +72,7 @@ namespace CFDLib.Tests
             var uuid = Uuid(xml);
             Assert.Equal("Vigente", h.InvoiceOneConsultaCFDI(false, Usuario, Clave, uuid, "EKU9003173C9", "URE180429TM6", 530m).Estado);
 
-            var acuse = h.InvoiceOneCancelaCFDI(false, Usuario, Clave, "EKU9003173C9", uuid, "02", null, Emisor.Cer, Emisor.Key, Csd.Password);
+            var acuse = h.InvoiceOneCancelaCFDI(false, Usuario, Clave, "EKU9003173C9", uuid, "02", null, Emisor.Key, Csd.Password);
             Assert.Contains("<EstatusUUID>201</EstatusUUID>", acuse.AcuseXml);
             var estatus = h.InvoiceOneConsultaCFDI(false, Usuario, Clave, uuid, "EKU9003173C9", "URE180429TM6", 530m);
             Assert.Equal("Cancelado", estatus.Estado);
@@ -93,10 +93,10 @@ namespace CFDLib.Tests
             var h = new FacturaHandler();
             var uuid = Uuid(Timbra(Factura(500m)));
             // Motive 01 names the CFDI that replaces the cancelled one.
-            Assert.Throws<SoapException>(() => h.InvoiceOneCancelaCFDI(false, Usuario, Clave, "EKU9003173C9", uuid, "01", null, Emisor.Cer, Emisor.Key, Csd.Password));
+            Assert.Throws<SoapException>(() => h.InvoiceOneCancelaCFDI(false, Usuario, Clave, "EKU9003173C9", uuid, "01", null, Emisor.Key, Csd.Password));
             // A request signed with another issuer's key is refused, and the CFDI stays in force.
             var otro = new Csd("EKU9003173C9");
-            Assert.Contains("<EstatusUUID>203</EstatusUUID>", h.InvoiceOneCancelaCFDI(false, Usuario, Clave, "EKU9003173C9", uuid, "02", null, otro.Cer, otro.Key, Csd.Password).AcuseXml);
+            Assert.Contains("<EstatusUUID>203</EstatusUUID>", h.InvoiceOneCancelaCFDI(false, Usuario, Clave, "EKU9003173C9", uuid, "02", null, otro.Key, Csd.Password).AcuseXml);
             Assert.Equal("Vigente", h.InvoiceOneConsultaCFDI(false, Usuario, Clave, uuid, null, null, 0).Estado);
         }
 
@@ -108,7 +108,7 @@ namespace CFDLib.Tests
             var acepta = Uuid(Timbra(Factura(5000m, receptor)));
             var rechaza = Uuid(Timbra(Factura(5000m, receptor)));
             foreach (var u in new[] { acepta, rechaza })
-                h.InvoiceOneCancelaCFDI(false, Usuario, Clave, "EKU9003173C9", u, "02", null, Emisor.Cer, Emisor.Key, Csd.Password);
+                h.InvoiceOneCancelaCFDI(false, Usuario, Clave, "EKU9003173C9", u, "02", null, Emisor.Key, Csd.Password);
             Assert.Equal("Vigente", h.InvoiceOneConsultaCFDI(false, Usuario, Clave, acepta, null, null, 0).Estado);
             Assert.Equal(new[] { acepta, rechaza }.OrderBy(x => x), h.InvoiceOneCancelacionesPendientesPorResponder(false, Usuario, Clave, receptor).OrderBy(x => x));
 

@@ -36,7 +36,7 @@ Public Class ServicesTests
         Dim uuid = New FacturaHandler().GetTimbreFiscalDigital(Timbrado(250D)).UUID
         Assert.Equal("Vigente", EstadoSAT(uuid, 250D))
         Assert.Equal("No Encontrado", EstadoSAT(uuid, 251D))
-        Call New FacturaHandler().InvoiceOneCancelaCFDI(False, "demo", "demo", "EKU9003173C9", uuid, "02", Nothing, Emisor.Cer, Emisor.Key, Csd.Password)
+        Call New FacturaHandler().InvoiceOneCancelaCFDI(False, "demo", "demo", "EKU9003173C9", uuid, "02", Nothing, Emisor.Key, Csd.Password)
         Assert.Equal("Cancelado", EstadoSAT(uuid, 250D))
     End Sub
 

@@ -67,9 +67,9 @@ namespace CFDLib.Bussines
         }
 
         /// <summary>Asks the PAC to cancel a CFDI (motivo 01-04; 01 names the CFDI that replaces it). The request is signed with
-        /// the issuer's CSD (.cer and .key bytes, key password). AcuseXml holds the PAC's acknowledgment.</summary>
+        /// the issuer's CSD key (.key bytes and its password). AcuseXml holds the PAC's acknowledgment.</summary>
         public CfdiStatusInfo InvoiceOneCancelaCFDI(bool produccion, string usuario, string password, string rfcEmisor, string uuid,
-            string motivo, string folioSustitucion, byte[] certificado, byte[] llave, string llavePassword)
+            string motivo, string folioSustitucion, byte[] llave, string llavePassword)
         {
             return Cancela(produccion, usuario, password, rfcEmisor, uuid, motivo, folioSustitucion, llave, llavePassword, "SW");
         }
