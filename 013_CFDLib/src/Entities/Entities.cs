@@ -144,3 +144,9 @@ namespace CFDLib.Entities.Retenciones
         public bool IsCancelledSAT { get; set; }
     }
 }
+
+namespace CFDLib
+{
+    /// <summary>Kind of document the library issues, valued as the operation types' CFDType (1 = CFDI de venta, ingreso).</summary>
+    public enum TypeCFD { CFDIVenta = 1 }
+}
