@@ -2,6 +2,7 @@
 # Stand-in for SQL Server: starts a private MariaDB server on 127.0.0.1:33306 (data in $FACTURAK_SQLSERVER_DIR,
 # /tmp/facturak-sqlserver by default), creates the suite's databases and loads database/ and the seed through the
 # stand-in provider. Already running: does nothing. --reload: drops the databases, re-creates and reloads them.
+# Each database gets shims.mariadb.sql, then database/<db>/*.sql, then seed/<db>/*.sql, in name order.
 set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd); root=$(cd "$here/../.." && pwd)
 DIR=${FACTURAK_SQLSERVER_DIR:-/tmp/facturak-sqlserver}; PORT=${FACTURAK_SQLSERVER_PORT:-33306}
@@ -15,7 +16,7 @@ fi
 client() { mariadb --defaults-file="$DIR/my.cnf" -uroot "$@"; }
 
 running=0
-if [ -f "$DIR/run/mysqld.pid" ] && kill -0 "$(cat "$DIR/run/mysqld.pid")" 2>/dev/null; then running=1; fi
+if [ -f "$DIR/run/mysqld.pid" ] && [ "$(cat "/proc/$(cat "$DIR/run/mysqld.pid")/comm" 2>/dev/null)" = mariadbd ]; then running=1; fi
 if [ $running = 1 ] && [ $reload = 0 ]; then exit 0; fi
 
 if [ $running = 0 ]; then
@@ -39,17 +40,15 @@ collation-server=utf8mb4_general_ci
 innodb_flush_log_at_trx_commit=0
 log-error=$DIR/mysqld.log
 CNF
-  fresh=0
   if [ ! -d "$DIR/data/mysql" ]; then
     mariadb-install-db --defaults-file="$DIR/my.cnf" --auth-root-authentication-method=normal >"$DIR/install.log" 2>&1
-    fresh=1
   fi
   setsid /usr/sbin/mariadbd --defaults-file="$DIR/my.cnf" </dev/null >/dev/null 2>&1 &
   for _ in $(seq 1 100); do mariadb-admin --defaults-file="$DIR/my.cnf" -uroot ping >/dev/null 2>&1 && break; sleep 0.2; done
   mariadb-admin --defaults-file="$DIR/my.cnf" -uroot ping >/dev/null
   client -e "CREATE USER IF NOT EXISTS '$USER_'@'127.0.0.1' IDENTIFIED BY '$PASS'; CREATE USER IF NOT EXISTS '$USER_'@'localhost' IDENTIFIED BY '$PASS';
              GRANT ALL PRIVILEGES ON *.* TO '$USER_'@'127.0.0.1' WITH GRANT OPTION; GRANT ALL PRIVILEGES ON *.* TO '$USER_'@'localhost' WITH GRANT OPTION;"
-  [ $fresh = 1 ] || [ "$(client -N -e "SHOW DATABASES LIKE 'efact_ebook'")" = "" ] && reload=1
+  reload=1   # a server that starts loads the schema and the seed of this checkout afresh
 fi
 [ $reload = 1 ] || exit 0
 
