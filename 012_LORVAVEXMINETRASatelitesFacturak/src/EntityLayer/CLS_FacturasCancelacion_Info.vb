@@ -7,6 +7,24 @@ Namespace EntityLayer
     ''' </summary>
     Public Class CLS_FacturasCancelacion_Info
 
+        ''' <summary>Lado de la cancelación: la que se pide a un cliente o la que un proveedor pide.</summary>
+        Public Enum eTipoCancelacion
+            Cliente = 0
+            RespuestaPendienteDeCliente = 0
+            Proveedor = 1
+            RespuestaPendienteAProveedor = 1
+        End Enum
+
+        ''' <summary>Una consulta de estatus hecha para la solicitud.</summary>
+        Public Class DetailsInfo
+            Public Property FechaConsulta_ As Date
+            Public Property Usuario_ As String
+            Public Property UUID_ As String
+            Public Property FolioSerie_ As String
+            Public Property FolioNumber_ As Long
+            Public Property PSECFDI_ As Integer
+        End Class
+
         Public Property Id As Integer
         Public Property Tipo As Integer
         Public Property RFCEmisor As String
@@ -23,7 +41,18 @@ Namespace EntityLayer
         ''' </summary>
         Public Property FechaEmision As Date
         Public Property Total As Double
-        Public Property EstatusCancelacion As String
+        Public Property EstatusCancelacion As BusinessLayer.CLS_ComprobanteInfo.eEstatusCancelacion
+        Public Property EsCancelable As BusinessLayer.CLS_ComprobanteInfo.eEsCancelable
+        Public Property Estatus As String
+        Public Property MotivoCancelacion As String
+        Public Property EmisorRazonSocial As String
+        Public Property ReceptorRazonSocial As String
+        Public Property UsuarioEstatus As String
+        Public Property ComprobanteId As Integer
+        Public Property ComprobanteBookId As Integer
+        Public Property OperacionId As Integer
+        Public Property OperacionBookId As Integer
+        Public Property Details As List(Of DetailsInfo)
         Public Property FechaCancelacion As Date
         Public Property FechaSolicitud As Date
 

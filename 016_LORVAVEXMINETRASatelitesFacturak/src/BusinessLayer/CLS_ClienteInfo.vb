@@ -7,7 +7,7 @@ Namespace BusinessLayer
         Public Property Rfc As String
         Public Property RazonSocial As String
         Public Property NombreComercial As String
-        Public Property DomicilioFical As String
+        Public Property DomicilioFical As New CLS_DomicilioInfo
         Public Property CodigoPostal As String
         Public Property Email As String
         Public Property RegimenFiscalReceptor As String
@@ -17,6 +17,20 @@ Namespace BusinessLayer
         Public Property ClaveCliente As String
         Public Property CopiasFactura As Integer
 
+    End Class
+
+    ''' <summary>Domicilio fiscal de un cliente.</summary>
+    Public Class CLS_DomicilioInfo
+        Public Property Calle As String
+        Public Property noExterior As String
+        Public Property noInterior As String
+        Public Property Referencia As String
+        Public Property Colonia As String
+        Public Property Localidad As String
+        Public Property Municipio As String
+        Public Property Estado As String
+        Public Property Pais As String
+        Public Property CodigoPostal As String
     End Class
 
     ''' <summary>Impuesto trasladado de una operación.</summary>

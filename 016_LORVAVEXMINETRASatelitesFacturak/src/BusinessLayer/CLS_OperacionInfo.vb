@@ -23,7 +23,7 @@ Namespace BusinessLayer
         Public Property DescuentoImporte As Decimal
         Public Property DescuentoPorciento As Decimal
         Public Property Detalle As New List(Of EntityObjects.CLS_OperacionDetalleInfo)
-        Public Property EntregarA As String
+        Public Property EntregarA As CLS_ClienteInfo
         Public Property ExpedidoEn As CLS_SurcursalInfo
         Public Property ExportacionSAT As String
         Public Property ExtraNumerico1 As Decimal

@@ -20,7 +20,7 @@ Namespace BusinessLayer.Interfase
         ''' </summary>
         Private m_InterfaseDAO As CLS_InterfaseDAO
 
-        Public Sub ProcessFacturas()
+        Public Sub ProcessFacturas() Implements IFacturakFilesInterfase.ProcessFacturas
 
             Try
                 ' This is set on the current thread only. Format and Convert.ToDecimal read the
@@ -212,7 +212,7 @@ Namespace BusinessLayer.Interfase
             End Try
         End Function
 
-        Public Sub GetInfoHeaderFromFile(ByVal FileInfo As CLS_FileInfo)
+        Public Sub GetInfoHeaderFromFile(ByVal FileInfo As CLS_FileInfo) Implements IFacturakFilesInterfase.GetInfoHeaderFromFile
             Dim mStreamReader As StreamReader = Nothing
             Try
                 ' Encoding.Default is the system ANSI code page.
@@ -370,7 +370,7 @@ Namespace BusinessLayer.Interfase
             End Try
         End Sub
 
-        Public Sub GetInfoDetailsFromFile(ByVal FileInfo As CLS_FileInfo)
+        Public Sub GetInfoDetailsFromFile(ByVal FileInfo As CLS_FileInfo) Implements IFacturakFilesInterfase.GetInfoDetailsFromFile
             Dim mStreamReader As StreamReader
             Dim item As String
             Dim aData() As String
@@ -435,7 +435,7 @@ Namespace BusinessLayer.Interfase
             End Try
         End Sub
 
-        Public Sub GetInfoCCEFromFile(ByVal FileInfo As CLS_FileInfo)
+        Public Sub GetInfoCCEFromFile(ByVal FileInfo As CLS_FileInfo) Implements IFacturakFilesInterfase.GetInfoCCEFromFile
             Dim mStreamReader As StreamReader
             Dim item As String
             Dim aData() As String
@@ -546,7 +546,7 @@ Namespace BusinessLayer.Interfase
             End Try
         End Sub
 
-        Public Sub RelocateErrorFilesTo(ByVal FileInfo As CLS_FileInfo)
+        Public Sub RelocateErrorFilesTo(ByVal FileInfo As CLS_FileInfo) Implements IFacturakFilesInterfase.RelocateErrorFilesTo
             Try
                 Dim sSourceFileName, sTargetFileName, sSourceDetFileName, sTargetDetFileName, sSourceCCEFileName, sTargetCCEFileName As String
                 Dim sBackUpFileName As String
@@ -622,7 +622,7 @@ Namespace BusinessLayer.Interfase
         ''' There is no Try here, so a failed move goes to the caller's handler, which then sends
         ''' the files to the error folder.
         ''' </summary>
-        Public Sub RelocateSourceFilesTo(ByVal FileInfo As CLS_FileInfo)
+        Public Sub RelocateSourceFilesTo(ByVal FileInfo As CLS_FileInfo) Implements IFacturakFilesInterfase.RelocateSourceFilesTo
             Dim sSourceFileName, sTargetFileName, sSourceDetFileName, sTargetDetFileName, sSourceCCEFileName, sTargetCCEFileName As String
             Dim sBackUpFileName As String
             Dim sTargetPath As String

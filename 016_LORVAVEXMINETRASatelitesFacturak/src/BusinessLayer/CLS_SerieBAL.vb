@@ -1,0 +1,132 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.Satelites.Facturak.DataLayer
+
+Namespace BusinessLayer
+
+    ''' <summary>
+    ''' Series de folios y su control: cada serie tiene un libro de operaciones (eFact_S&lt;serie&gt;09), un tipo de
+    ''' comprobante y un rango de folios del que se toma el siguiente al generar un comprobante.
+    ''' </summary>
+    Public Class CLS_SerieBAL
+
+        Private ReadOnly m_DAO As New CLS_SerieDAO
+
+        Public Property ConnectionString As String
+            Get
+                Return m_DAO.ConnectionString
+            End Get
+            Set(ByVal value As String)
+                m_DAO.ConnectionString = value
+            End Set
+        End Property
+
+        Public Function GetSeries() As List(Of CLS_SerieInfo)
+            Return m_DAO.GetSeriesComprobantes()
+        End Function
+
+        Public Function GetSeriesComprobantes() As List(Of CLS_SerieInfo)
+            Return m_DAO.GetSeriesComprobantes()
+        End Function
+
+        Public Function GetSeriesTable() As DataTable
+            Return m_DAO.GetSeriesTable("")
+        End Function
+
+        Public Function GetSerie(ByVal SerieId As Integer) As CLS_SerieInfo
+            Dim table As DataTable = m_DAO.GetSeriesTable("f.NUM_DOC = @p0", SerieId)
+            Return If(table.Rows.Count > 0, m_DAO.GetEntityObject(table.Rows(0)), Nothing)
+        End Function
+
+        Public Function GetSeriesBySerie(ByVal Serie As String) As CLS_SerieInfo
+            Dim table As DataTable = m_DAO.GetSeriesTable("f.Series = @p0", If(Serie, "").Trim())
+            Return If(table.Rows.Count > 0, m_DAO.GetEntityObject(table.Rows(0)), Nothing)
+        End Function
+
+        ''' <summary>La serie con el folio dado, o con su siguiente folio cuando Folio es 0; Nothing si no existe la serie.</summary>
+        Public Function GetSerieFolio(ByVal Serie As String, ByVal Folio As Long, ByVal OnlyActive As Boolean) As CLS_SerieInfo
+            Dim info As CLS_SerieInfo = GetSeriesBySerie(Serie)
+            If info Is Nothing OrElse (OnlyActive AndAlso Not info.Active) Then Return Nothing
+            If Folio > 0 Then info.NextFolio = Folio
+            Return info
+        End Function
+
+        ''' <summary>Series de los comprobantes de pago (tipo de comprobante PAGOS): Id, Serie y BookId.</summary>
+        Public Function GetSeriesPAG() As DataTable
+            Dim operType As String = New CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA With {.ConnectionString = ConnectionString}.GetHeaderTableName(CLS_TipoComprobanteBAL.BookName)
+            If String.IsNullOrEmpty(operType) Then Return m_DAO.GetSeriesTable("1 = 0")
+            Return m_DAO.GetSeriesTable(String.Format("f.OperationType in (select NUM_DOC from {0} where TypeDescription = 'PAGOS' or CFDType = @p0)", operType), CInt(TypeCFD.Pago))
+        End Function
+
+        ''' <summary>La serie activa de un tipo de operación para el cliente de clave dada (su RFC o la primera sin RFC).</summary>
+        Public Function GetSerieByCodeClient(ByVal ClaveCliente As String, ByVal TypeOperacion As TypeCFD, ByVal FolioNumber As Decimal) As CLS_SerieInfo
+            Dim tipos As List(Of CLS_TipoComprobanteInfo) = New CLS_TipoComprobanteBAL With {.ConnectionString = ConnectionString}.GetTiposComprobante()
+            Dim tiposIds As List(Of Integer) = tipos.Where(Function(t) t.TipoCfd = TypeOperacion).Select(Function(t) t.Id).ToList()
+            Dim candidates As List(Of CLS_SerieInfo) = GetSeries().Where(Function(s) s.Active AndAlso tiposIds.Contains(s.OperationType)).ToList()
+            Dim serie As CLS_SerieInfo = candidates.FirstOrDefault(Function(s) String.Equals(If(s.Rfc, "").Trim(), If(ClaveCliente, "").Trim(), StringComparison.OrdinalIgnoreCase))
+            If serie Is Nothing Then serie = candidates.FirstOrDefault(Function(s) String.IsNullOrWhiteSpace(s.Rfc))
+            If serie Is Nothing Then Throw New Exception(String.Format("No hay una serie activa para el cliente {0} y el tipo de operación {1}.", ClaveCliente, TypeOperacion))
+            If FolioNumber > 0 Then serie.NextFolio = CLng(FolioNumber)
+            Return serie
+        End Function
+
+        ''' <summary>
+        ''' Da de alta o actualiza la serie. Con CreateBook, la serie nueva toma el libro de operaciones
+        ''' eFact_S&lt;serie&gt;09 cuando ya existe. Devuelve el Id de la serie.
+        ''' </summary>
+        Public Function Save(ByVal SerieInfo As CLS_SerieInfo, ByVal CreateBook As Boolean) As Integer
+            If SerieInfo Is Nothing OrElse String.IsNullOrWhiteSpace(SerieInfo.Serie) Then Throw New Exception("La serie no tiene nombre.")
+            If SerieInfo.LastFolio < SerieInfo.FirstFolio Then Throw New Exception(String.Format("El rango de folios de la serie {0} no es válido.", SerieInfo.Serie))
+            If SerieInfo.Folios IsNot Nothing AndAlso SerieInfo.Folios.Count > 0 AndAlso String.IsNullOrEmpty(SerieInfo.XmlFolios) Then
+                SerieInfo.XmlFolios = String.Join(";", SerieInfo.Folios.Select(Function(f) String.Format("{0}-{1}-{2}-{3}", f.ApprovalNumber, f.ApprovalYear, f.FirstFolio, f.LastFolio)))
+            End If
+            Dim existing As CLS_SerieInfo = GetSeriesBySerie(SerieInfo.Serie)
+            If existing IsNot Nothing AndAlso SerieInfo.Id <= 0 Then
+                SerieInfo.Id = existing.Id
+                If SerieInfo.NextFolio <= 0 Then SerieInfo.NextFolio = existing.NextFolio
+            End If
+            If SerieInfo.BookId <= 0 AndAlso CreateBook Then
+                SerieInfo.BookId = New CLS_Book With {.ConnectionString = ConnectionString}.GetId(String.Format("eFact_S{0}09", SerieInfo.Serie))
+            End If
+            Return m_DAO.Save(SerieInfo)
+        End Function
+
+        ''' <summary>
+        ''' Consume el folio SerieInfo.NextFolio: el siguiente folio de la serie avanza uno. Falla si la serie ya no tiene
+        ''' folios o si el folio ya lo tomó otro proceso. Devuelve el nuevo siguiente folio.
+        ''' </summary>
+        Public Function SetNextFolio(ByVal SerieInfo As CLS_SerieInfo) As Long
+            Dim current As CLS_SerieInfo = GetSerie(SerieInfo.Id)
+            If current Is Nothing Then Throw New Exception(String.Format("No existe la serie {0}.", SerieInfo.Serie))
+            If current.NextFolio > current.LastFolio Then Throw New Exception(String.Format("La serie {0} ya no tiene folios disponibles.", current.Serie))
+            If m_DAO.AdvanceFolio(current.Id, current.NextFolio) = 0 Then Throw New Exception(String.Format("El folio {0} de la serie {1} ya fue utilizado.", current.NextFolio, current.Serie))
+            SerieInfo.NextFolio = current.NextFolio + 1
+            Return SerieInfo.NextFolio
+        End Function
+
+        ''' <summary>Estructura del libro de series (efact_Folios).</summary>
+        Public Function GetSeriesBookStructure(ByVal AssemblyName As String) As CLS_BookStructure
+            Return New CLS_EntityBook(Of CLS_SerieRow)(CLS_SerieDAO.BookName).GetStructure(AssemblyName, "Series y control de folios")
+        End Function
+
+        ''' <summary>Campos del libro de series, con los nombres de sus columnas.</summary>
+        Private Class CLS_SerieRow
+            Public Property Series As String
+            Public Property OperationType As Integer
+            Public Property RFC As String
+            Public Property BookId As Integer
+            Public Property Active As Integer
+            Public Property ApprovalNumber As Integer
+            Public Property ApprovalYear As Integer
+            Public Property FirstFolio As Integer
+            Public Property LastFolio As Integer
+            Public Property NextFolio As Integer
+            Public Property SerialKey As String
+            Public Property XmlFolios As String
+            Public Property OmitirFactura As Integer
+            Public Property IsRetencion As Integer
+            Public Property TimbraFactura As String
+        End Class
+
+    End Class
+
+End Namespace

@@ -1,0 +1,85 @@
+Imports System.Data.Common
+Imports LORVAVEX.PROCNASA.DataAccess
+
+Namespace DataLayer
+
+    ''' <summary>
+    ''' Sentencias con parámetros (@p0, @p1…) para las consultas nuevas del núcleo, sobre el proveedor que nombra
+    ''' la opción SqlProvider del .config (como SqlHelper) y dentro de la transacción de instalación cuando hay una
+    ''' abierta sobre la misma base.
+    ''' </summary>
+    Friend Module CLS_CoreSql
+
+        Private m_Factory As DbProviderFactory
+
+        Private ReadOnly Property Factory As DbProviderFactory
+            Get
+                If m_Factory Is Nothing Then
+                    Dim name As String = System.Configuration.ConfigurationManager.AppSettings("SqlProvider")
+                    If String.IsNullOrWhiteSpace(name) Then name = "System.Data.SqlClient"
+                    Dim factoryType As Type = If(name.Contains(","), Type.GetType(name, False), Nothing)
+                    m_Factory = If(factoryType IsNot Nothing, CType(factoryType.GetField("Instance").GetValue(Nothing), DbProviderFactory), DbProviderFactories.GetFactory(name))
+                End If
+                Return m_Factory
+            End Get
+        End Property
+
+        Private Function DatabaseOf(ByVal ConnectionString As String) As String
+            Dim builder As New DbConnectionStringBuilder With {.ConnectionString = ConnectionString}
+            For Each key As String In {"Initial Catalog", "Database"}
+                If builder.ContainsKey(key) Then Return CStr(builder(key))
+            Next
+            Return String.Empty
+        End Function
+
+        Private Function CreateCommand(ByVal Connection As DbConnection, ByVal Sql As String, ByVal Values As Object()) As DbCommand
+            Dim command As DbCommand = Connection.CreateCommand()
+            command.CommandText = Sql
+            For i As Integer = 0 To Values.Length - 1
+                Dim parameter As DbParameter = command.CreateParameter()
+                parameter.ParameterName = "@p" & i
+                parameter.Value = If(Values(i), DBNull.Value)
+                command.Parameters.Add(parameter)
+            Next
+            Return command
+        End Function
+
+        Private Function Run(Of T)(ByVal ConnectionString As String, ByVal Sql As String, ByVal Values As Object(), ByVal Action As Func(Of DbCommand, T)) As T
+            Dim transaction As DbTransaction = If(SqlHelper.CHKConnections Is Nothing, Nothing, SqlHelper.CHKConnections.TransactionEbook)
+            If transaction IsNot Nothing AndAlso transaction.Connection IsNot Nothing AndAlso
+               String.Equals(transaction.Connection.Database, DatabaseOf(ConnectionString), StringComparison.OrdinalIgnoreCase) Then
+                Using command As DbCommand = CreateCommand(transaction.Connection, Sql, Values)
+                    command.Transaction = transaction
+                    Return Action(command)
+                End Using
+            End If
+            Using connection As DbConnection = Factory.CreateConnection()
+                connection.ConnectionString = ConnectionString
+                connection.Open()
+                Using command As DbCommand = CreateCommand(connection, Sql, Values)
+                    Return Action(command)
+                End Using
+            End Using
+        End Function
+
+        Public Function QueryTable(ByVal ConnectionString As String, ByVal Sql As String, ByVal ParamArray Values As Object()) As DataTable
+            Return Run(ConnectionString, Sql, Values, Function(command)
+                                                          Dim table As New DataTable()
+                                                          Using reader As DbDataReader = command.ExecuteReader()
+                                                              table.Load(reader)
+                                                          End Using
+                                                          Return table
+                                                      End Function)
+        End Function
+
+        Public Function Execute(ByVal ConnectionString As String, ByVal Sql As String, ByVal ParamArray Values As Object()) As Integer
+            Return Run(ConnectionString, Sql, Values, Function(command) command.ExecuteNonQuery())
+        End Function
+
+        Public Function Scalar(ByVal ConnectionString As String, ByVal Sql As String, ByVal ParamArray Values As Object()) As Object
+            Return Run(ConnectionString, Sql, Values, Function(command) command.ExecuteScalar())
+        End Function
+
+    End Module
+
+End Namespace
