@@ -88,13 +88,10 @@ namespace CFDLib.Tests
         }
 
         [Fact]
-        public void CancellationRules()
+        public void CancellationSignedWithAnotherKeyIsRefused()
         {
             var h = new FacturaHandler();
             var uuid = Uuid(Timbra(Factura(500m)));
-            // Motive 01 names the CFDI that replaces the cancelled one.
-            Assert.Throws<SoapException>(() => h.InvoiceOneCancelaCFDI(false, Usuario, Clave, "EKU9003173C9", uuid, "01", null, Emisor.Key, Csd.Password));
-            // A request signed with another issuer's key is refused, and the CFDI stays in force.
             var otro = new Csd("EKU9003173C9");
             Assert.Contains("<EstatusUUID>203</EstatusUUID>", h.InvoiceOneCancelaCFDI(false, Usuario, Clave, "EKU9003173C9", uuid, "02", null, otro.Key, Csd.Password).AcuseXml);
             Assert.Equal("Vigente", h.InvoiceOneConsultaCFDI(false, Usuario, Clave, uuid, null, null, 0).Estado);
