@@ -39,9 +39,9 @@ namespace SqlServerStandIn
             public override void Visit(DeclareVariableStatement node) { foreach (var d in node.Declarations) found(d); }
         }
 
-        private string Expression(TSqlFragment e) => new TSqlTranslator(tokens, n => types.TryGetValue(n.TrimStart('@'), out var t) ? t : null, true).Translate(e);
+        private string Expression(TSqlFragment e) => new TSqlTranslator(tokens, n => types.TryGetValue(n.TrimStart('@'), out var t) ? t : null, null, true).Translate(e);
 
-        private string Expression(TSqlFragment e, int first, int last) => new TSqlTranslator(tokens, n => types.TryGetValue(n.TrimStart('@'), out var t) ? t : null, true).Translate(e, first, last);
+        private string Expression(TSqlFragment e, int first, int last) => new TSqlTranslator(tokens, n => types.TryGetValue(n.TrimStart('@'), out var t) ? t : null, null, true).Translate(e, first, last);
 
         private string Statement(TSqlStatement s)
         {

@@ -29,6 +29,7 @@ namespace SqlServerStandIn
                 CharacterSet = "utf8mb4",
                 SslMode = MySqlSslMode.None,
                 AllowPublicKeyRetrieval = true,
+                NoBackslashEscapes = true,   // the server runs with NO_BACKSLASH_ESCAPES, as SQL Server reads a backslash
                 Port = 3306,
             };
             bool integrated = false;

@@ -196,27 +196,27 @@ namespace SqlServerStandIn
                 case DropProcedureStatement d:
                     foreach (var o in d.Objects)
                     {
-                        int n = Server("DELETE FROM standin_procedures WHERE name = @__name", null, new Dictionary<string, object> { ["__name"] = o.BaseIdentifier.Value }, out _);
+                        int n = Server("DELETE FROM standin_procedures WHERE name = " + Literal(o.BaseIdentifier.Value), null, out _);
                         if (n == 0 && !d.IsIfExists) throw new StandInException("Cannot drop the procedure '" + o.BaseIdentifier.Value + "', because it does not exist.");
                     }
                     return Flow.Normal;
                 case CreateFunctionStatement f:
                     // database/ebook: "CREATE FUNCTION dbo.fGetNumericValueString(...)" runs in the server: its body is compiled to MariaDB's.
-                    Server("DROP FUNCTION IF EXISTS " + TSqlTranslator.Quote(f.Name.BaseIdentifier.Value), Text(f, tokens), null, out _);
-                    Server(new FunctionCompiler(tokens).Compile(f), Text(f, tokens), null, out _);
+                    Server("DROP FUNCTION IF EXISTS " + TSqlTranslator.Quote(f.Name.BaseIdentifier.Value), Text(f, tokens), out _);
+                    Server(new FunctionCompiler(tokens).Compile(f), Text(f, tokens), out _);
                     return Flow.Normal;
                 case SelectStatement s when s.QueryExpression is QuerySpecification q && q.SelectElements.Any(e => e is SelectSetVariable):
                     {
                         // 012 CLS_RecepcionPagosDAO.vb: "SELECT @UUID_P=ISNULL(UUID,''),... FROM #TEMP WHERE ..." assigns from the last row.
                         var assignments = q.SelectElements.Cast<SelectSetVariable>().ToList();
-                        var translator = new TSqlTranslator(tokens, n => TypeOfVariable(scope, n));
+                        var translator = Translator(tokens, scope);
                         string sql = translator.Translate(s);
                         foreach (var a in assignments)
                         {
                             string from = translator.Emit(a), to = translator.Emit(a.Expression);
                             sql = ReplaceFirst(sql, from, to);
                         }
-                        var table = Query(sql, Text(s, tokens), scope);
+                        var table = Query(sql, Text(s, tokens));
                         if (table.Rows.Count > 0)
                         {
                             var row = table.Rows[table.Rows.Count - 1];
@@ -260,6 +260,30 @@ namespace SqlServerStandIn
             throw new StandInException("Must declare the scalar variable \"" + name + "\".");
         }
 
+        private TSqlTranslator Translator(IList<TSqlParserToken> tokens, Scope scope)
+            => new TSqlTranslator(tokens, n => TypeOfVariable(scope, n), n =>
+                n == "@@fetch_status" ? Literal(fetchStatus) : n == "@@rowcount" ? Literal(rowCount)
+                : scope.Variables.TryGetValue(n, out var v) ? Literal(v.Value) : null);
+
+        /// <summary>A value as a MariaDB literal (the server runs with NO_BACKSLASH_ESCAPES: only quotes are doubled).</summary>
+        internal static string Literal(object value)
+        {
+            var c = CultureInfo.InvariantCulture;
+            switch (value)
+            {
+                case null: case DBNull _: return "NULL";
+                case string s: return "'" + s.Replace("'", "''") + "'";
+                case bool b: return b ? "1" : "0";
+                case DateTime d: return "'" + d.ToString("yyyy-MM-dd HH:mm:ss.fff", c) + "'";
+                case double d: return d.ToString("R", c);
+                case float f: return f.ToString("R", c);
+                case Guid g: return "'" + g + "'";
+                case byte[] bytes: return bytes.Length == 0 ? "''" : "0x" + string.Concat(bytes.Select(x => x.ToString("X2")));
+                case IFormattable f: return f.ToString(null, c);
+                default: return Literal(value.ToString());
+            }
+        }
+
         private static DataTypeReference TypeOfVariable(Scope scope, string name)
             => scope.Variables.TryGetValue(name.TrimStart('@'), out var v) ? v.Type : null;
 
@@ -273,8 +297,8 @@ namespace SqlServerStandIn
 
         private bool Predicate(BooleanExpression predicate, int first, int last, IList<TSqlParserToken> tokens, Scope scope)
         {
-            string sql = "SELECT CASE WHEN " + new TSqlTranslator(tokens, n => TypeOfVariable(scope, n)).Translate(predicate, first, last) + " THEN 1 ELSE 0 END";
-            return Convert.ToInt32(Query(sql, string.Concat(Enumerable.Range(first, last - first + 1).Select(k => tokens[k].Text)), scope).Rows[0][0]) == 1;
+            string sql = "SELECT CASE WHEN " + Translator(tokens, scope).Translate(predicate, first, last) + " THEN 1 ELSE 0 END";
+            return Convert.ToInt32(Query(sql, string.Concat(Enumerable.Range(first, last - first + 1).Select(k => tokens[k].Text))).Rows[0][0]) == 1;
         }
 
         private object Evaluate(ScalarExpression expression, IList<TSqlParserToken> tokens, Scope scope)
@@ -286,8 +310,8 @@ namespace SqlServerStandIn
                 case NullLiteral _: return null;
                 case VariableReference v: return Lookup(scope, v.Name).Value;
             }
-            string sql = "SELECT " + new TSqlTranslator(tokens, n => TypeOfVariable(scope, n)).Translate(expression);
-            var value = Query(sql, Text(expression, tokens), scope).Rows[0][0];
+            string sql = "SELECT " + Translator(tokens, scope).Translate(expression);
+            var value = Query(sql, Text(expression, tokens)).Rows[0][0];
             return value is DBNull ? null : value;
         }
 
@@ -394,7 +418,7 @@ namespace SqlServerStandIn
             finally
             {
                 foreach (var t in inner.TempTables)
-                    Server("DROP TEMPORARY TABLE IF EXISTS " + TSqlTranslator.Quote(t), null, null, out _);
+                    Server("DROP TEMPORARY TABLE IF EXISTS " + TSqlTranslator.Quote(t), null, out _);
             }
         }
 
@@ -403,17 +427,16 @@ namespace SqlServerStandIn
             // Procedures are kept as T-SQL in the table standin_procedures of each database and run here when called.
             string name = p.ProcedureReference.Name.BaseIdentifier.Value;
             string definition = Text(p, tokens);
-            Server("CREATE TABLE IF NOT EXISTS standin_procedures (name VARCHAR(128) PRIMARY KEY, definition LONGTEXT NOT NULL, created DATETIME NOT NULL)", null, null, out _);
-            bool exists = Query("SELECT COUNT(*) FROM standin_procedures WHERE name = @__name", null, null, new Dictionary<string, object> { ["__name"] = name }).Rows[0][0] is var n && Convert.ToInt32(n) > 0;
+            Server("CREATE TABLE IF NOT EXISTS standin_procedures (name VARCHAR(128) PRIMARY KEY, definition LONGTEXT NOT NULL, created DATETIME NOT NULL)", null, out _);
+            bool exists = Convert.ToInt32(Query("SELECT COUNT(*) FROM standin_procedures WHERE name = " + Literal(name), null).Rows[0][0]) > 0;
             if (p is CreateProcedureStatement && exists) throw new StandInException("There is already an object named '" + name + "' in the database.");
             if (p is AlterProcedureStatement && !exists) throw new StandInException("Could not find stored procedure '" + name + "'.");
-            Server("REPLACE INTO standin_procedures (name, definition, created) VALUES (@__name, @__definition, NOW())", null,
-                new Dictionary<string, object> { ["__name"] = name, ["__definition"] = definition }, out _);
+            Server("REPLACE INTO standin_procedures (name, definition, created) VALUES (" + Literal(name) + ", " + Literal(definition) + ", NOW())", null, out _);
         }
 
         private object CallProcedure(string name, List<Argument> args)
         {
-            var table = Query("SELECT definition FROM standin_procedures WHERE name = @__name", null, null, new Dictionary<string, object> { ["__name"] = name.Trim('[', ']') }, missingTableIsEmpty: true);
+            var table = Query("SELECT definition FROM standin_procedures WHERE name = " + Literal(name.Trim('[', ']')), null, missingTableIsEmpty: true);
             if (table.Rows.Count == 0) throw new StandInException("Could not find stored procedure '" + name + "'.");
             var script = Parse(Convert.ToString(table.Rows[0][0]));
             var body = (ProcedureStatementBody)script.Batches[0].Statements[0];
@@ -434,7 +457,7 @@ namespace SqlServerStandIn
             }
             finally
             {
-                foreach (var t in inner.TempTables) Server("DROP TEMPORARY TABLE IF EXISTS " + TSqlTranslator.Quote(t), null, null, out _);
+                foreach (var t in inner.TempTables) Server("DROP TEMPORARY TABLE IF EXISTS " + TSqlTranslator.Quote(t), null, out _);
             }
             foreach (var a in args.Where(a => a.Output && a.Name != null)) a.Value = inner.Variables[a.Name].Value;
             return inner.ReturnValue ?? 0;
@@ -444,29 +467,21 @@ namespace SqlServerStandIn
 
         private DataTable Send(TSqlStatement statement, IList<TSqlParserToken> tokens, Scope scope, bool collect)
         {
-            string sql = new TSqlTranslator(tokens, n => TypeOfVariable(scope, n)).Translate(statement);
+            string sql = Translator(tokens, scope).Translate(statement);
             if (statement is CreateTableStatement c && TSqlTranslator.IsTemp(c.SchemaObjectName)) scope.TempTables.Add(c.SchemaObjectName.BaseIdentifier.Value);
             if (statement is SelectStatement s && s.Into != null && TSqlTranslator.IsTemp(s.Into)) scope.TempTables.Add(s.Into.BaseIdentifier.Value);
-            var table = Run(sql, Text(statement, tokens), Values(scope), out int affected);
+            var table = Run(sql, Text(statement, tokens), out int affected);
             if (affected >= 0) result.RowsAffected = (result.RowsAffected < 0 ? 0 : result.RowsAffected) + affected;
             rowCount = table != null ? table.Rows.Count : Math.Max(affected, 0);
             if (collect && table != null) result.Tables.Add(table);
             return table;
         }
 
-        private Dictionary<string, object> Values(Scope scope)
-        {
-            var values = scope.Variables.ToDictionary(v => v.Key.ToLowerInvariant(), v => v.Value.Value);
-            values["__fetch_status"] = fetchStatus;
-            values["__rowcount"] = rowCount;
-            return values;
-        }
-
-        private DataTable Query(string sql, string original, Scope scope, Dictionary<string, object> values = null, bool missingTableIsEmpty = false)
+        private DataTable Query(string sql, string original, bool missingTableIsEmpty = false)
         {
             try
             {
-                return Run(sql, original, values ?? Values(scope), out _) ?? new DataTable();
+                return Run(sql, original, out _) ?? new DataTable();
             }
             catch (StandInException e) when (missingTableIsEmpty && e.InnerException is MySqlException m && m.ErrorCode == MySqlErrorCode.NoSuchTable)
             {
@@ -474,18 +489,16 @@ namespace SqlServerStandIn
             }
         }
 
-        private int Server(string sql, string original, Dictionary<string, object> values, out DataTable table)
+        private int Server(string sql, string original, out DataTable table)
         {
-            table = Run(sql, original, values, out int affected);
+            table = Run(sql, original, out int affected);
             return affected;
         }
 
-        private DataTable Run(string sql, string original, Dictionary<string, object> values, out int affected)
+        private DataTable Run(string sql, string original, out int affected)
         {
             using (var command = new MySqlCommand(sql, connection, transaction) { CommandTimeout = timeout })
             {
-                if (values != null)
-                    foreach (var v in values) command.Parameters.AddWithValue("@" + v.Key, v.Value ?? DBNull.Value);
                 DataTable table = null;
                 try
                 {

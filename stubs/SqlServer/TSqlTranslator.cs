@@ -14,6 +14,7 @@ namespace SqlServerStandIn
         private readonly IList<TSqlParserToken> tokens;
         private readonly Func<string, DataTypeReference> variableType;
         private readonly bool serverVariables;   // inside a function body: @x becomes the local v_x
+        private readonly Func<string, string> variableValue;   // elsewhere: @x becomes its value, as a literal
         private readonly Dictionary<int, List<TSqlFragment>> rulesByStart = new Dictionary<int, List<TSqlFragment>>();
         private readonly Dictionary<TSqlFragment, Func<string>> rules = new Dictionary<TSqlFragment, Func<string>>();
         private readonly HashSet<TSqlFragment> active = new HashSet<TSqlFragment>();
@@ -22,10 +23,11 @@ namespace SqlServerStandIn
         private readonly HashSet<DataTypeReference> columnTypes = new HashSet<DataTypeReference>();
         private readonly HashSet<ScalarExpression> dateParts = new HashSet<ScalarExpression>();
 
-        public TSqlTranslator(IList<TSqlParserToken> tokens, Func<string, DataTypeReference> variableType, bool serverVariables = false)
+        public TSqlTranslator(IList<TSqlParserToken> tokens, Func<string, DataTypeReference> variableType, Func<string, string> variableValue, bool serverVariables = false)
         {
             this.tokens = tokens;
             this.variableType = variableType ?? (_ => null);
+            this.variableValue = variableValue;
             this.serverVariables = serverVariables;
         }
 
@@ -101,14 +103,14 @@ namespace SqlServerStandIn
             {
                 switch (text.ToLowerInvariant())
                 {
-                    case "@@fetch_status": return "@__fetch_status";
-                    case "@@rowcount": return "@__rowcount";
+                    case "@@fetch_status": case "@@rowcount": return variableValue(text.ToLowerInvariant());
                     case "@@identity": return "LAST_INSERT_ID()";
                     case "@@version": return "VERSION()";
                     default: return text;
                 }
             }
-            return serverVariables ? "v_" + text.Substring(1) : "@" + text.Substring(1).ToLowerInvariant();
+            if (serverVariables) return "v_" + text.Substring(1);
+            return variableValue?.Invoke(text.Substring(1)) ?? throw new StandInException("Must declare the scalar variable \"" + text + "\".");
         }
 
         internal static string Quote(string name) => "`" + name.Replace("`", "``") + "`";

@@ -103,11 +103,11 @@ namespace SqlServer.Tests
         [Fact]
         public void StringConcatenationAndDayMonthYearDates()
         {
-            NonQuery("CREATE TABLE contactos (Nombre nvarchar(50), Apellido nvarchar(50)); INSERT INTO contactos VALUES ('Ana', 'Ruiz'); " +
+            NonQuery("CREATE TABLE contactos (Nombre nvarchar(50), Apellido nvarchar(50)); INSERT INTO contactos VALUES ('Ana', 'O''Ruiz\\'); " +
                      "CREATE TABLE dbENC940 (NUM_DOC int, ProcDate datetime); INSERT INTO dbENC940 VALUES (1, '2026-01-31'), (2, '2026-02-01'), (3, '2026-03-02')");
             // 016 CLS_TacticaDAO.vb QueryEncabezado
             var row = Table("select contactos.Nombre + ' ' + contactos.Apellido as EntregarANombre, getdate() as Fecha from contactos").Rows[0];
-            Assert.Equal("Ana Ruiz", row["EntregarANombre"]);
+            Assert.Equal("Ana O'Ruiz\\", row["EntregarANombre"]);   // a backslash is a plain character, as in SQL Server
             Assert.Equal(DateTime.Today, ((DateTime)row["Fecha"]).Date);
             // 003 xRALVONEX.4.vb: SetDate gives dd/MM/yyyy.
             var rows = Table(string.Format("SELECT * FROM {0} where ProcDate >= cast('{1}' as datetime) and ProcDate <= cast('{2}' as datetime)", "dbENC940", "01/02/2026", "02/03/2026"));
