@@ -532,7 +532,7 @@ namespace DevExpress.XtraBars
     }
 
     /// <summary>Context menu: a ContextMenuStrip made of the links when shown.</summary>
-    public class PopupMenu : Component
+    public class PopupMenu : Component, ISupportInitialize
     {
         readonly ContextMenuStrip strip = new ContextMenuStrip();
         public PopupMenu() { ItemLinks = new BarItemLinkCollection(null); }
@@ -561,6 +561,8 @@ namespace DevExpress.XtraBars
         }
         public void ShowPopup(BarManager manager, Point screenPoint) { Manager = manager; ShowPopup(screenPoint); }
         public void HidePopup() => strip.Close();
+        public void BeginInit() { }
+        public void EndInit() { }
         void OnClosed(object s, ToolStripDropDownClosedEventArgs e) => CloseUp?.Invoke(this, EventArgs.Empty);
         protected override void Dispose(bool disposing) { if (disposing) strip.Dispose(); base.Dispose(disposing); }
     }

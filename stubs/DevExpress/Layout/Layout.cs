@@ -53,7 +53,7 @@ namespace DevExpress.XtraLayout
         public TextAlignModeGroup TextAlignMode { get; set; }
     }
 
-    public class BaseLayoutItem : Component
+    public class BaseLayoutItem : Component, ISupportInitialize
     {
         string text = ""; LayoutVisibility visibility; bool textVisible = true; Point location; Size size;
         public BaseLayoutItem() { AppearanceItemCaption.Changed += (s, e) => Changed(); }
@@ -89,6 +89,8 @@ namespace DevExpress.XtraLayout
         protected void Changed() => Owner?.RequestArrange();
         public void HideToCustomization() => Visibility = LayoutVisibility.Never;
         public void RestoreFromCustomization() => Visibility = LayoutVisibility.Always;
+        public virtual void BeginInit() { }
+        public virtual void EndInit() { Changed(); }
     }
 
     public class LayoutControlItem : BaseLayoutItem
@@ -139,7 +141,7 @@ namespace DevExpress.XtraLayout
         public LayoutGroupItemCollection Items { get; }
     }
 
-    public class LayoutControlGroup : LayoutGroup, ISupportInitialize
+    public class LayoutControlGroup : LayoutGroup
     {
         internal LayoutControl ownerControl;
         public override LayoutControl Owner => ownerControl ?? base.Owner;
@@ -154,8 +156,6 @@ namespace DevExpress.XtraLayout
         public LayoutControlItem AddItem(string text, Control control) { var i = new LayoutControlItem { Text = text, Control = control }; Items.Add(i); return i; }
         public LayoutControlItem AddItem() { var i = new LayoutControlItem(); Items.Add(i); return i; }
         public LayoutControlGroup AddGroup(string text) { var g = new LayoutControlGroup { Text = text }; Items.Add(g); return g; }
-        public void BeginInit() { }
-        public void EndInit() { Owner?.RequestArrange(); }
         public void BeginUpdate() { }
         public void EndUpdate() => Owner?.RequestArrange();
         /// <summary>Offset of the items inside the group from its top-left corner.</summary>

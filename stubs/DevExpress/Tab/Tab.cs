@@ -20,7 +20,7 @@ namespace DevExpress.XtraTab
         internal XtraTabControl owner; internal int order;
         public XtraTabPage() { Appearance.PageClient.Changed += (s, e) => Appearance.PageClient.ApplyTo(this); }
         public XtraTabPage(string text) : this() { Text = text; }
-        public new PageAppearance Appearance { get; } = new PageAppearance();
+        public PageAppearance Appearance { get; } = new PageAppearance();
         public string Tooltip { get => ToolTipText; set => ToolTipText = value; }
         public bool PageEnabled { get => Enabled; set => Enabled = value; }
         /// <summary>A hidden page leaves the tab strip and comes back at its place.</summary>

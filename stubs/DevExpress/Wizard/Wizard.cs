@@ -57,7 +57,7 @@ namespace DevExpress.XtraWizard
         public bool AllowBack { get => allowBack; set { allowBack = value; Owner?.UpdateButtons(); } }
         public bool AllowCancel { get => allowCancel; set { allowCancel = value; Owner?.UpdateButtons(); } }
         public bool AllowFinish { get => allowFinish; set { allowFinish = value; Owner?.UpdateButtons(); } }
-        public override string Text { get => base.Text; set { base.Text = value; Owner?.UpdateHeader(); } }
+        public override string Text { get => base.Text; set { base.Text = value; Invalidate(); Owner?.UpdateHeader(); } }
         public event WizardPageValidatingEventHandler PageValidating;
         public event EventHandler PageCommit;
         public event EventHandler PageRollback;
@@ -78,16 +78,35 @@ namespace DevExpress.XtraWizard
         public string DescriptionText { get => description; set { description = value ?? ""; Owner?.UpdateHeader(); } }
     }
 
-    public class WelcomeWizardPage : BaseWizardPage
+    /// <summary>Exterior page (welcome or completion): its title, body text and proceed text are painted on the page.</summary>
+    public abstract class ExteriorWizardPage : BaseWizardPage
     {
-        public string IntroductionText { get; set; } = "";
-        public string ProceedText { get; set; } = "";
+        string proceed = "";
+        protected ExteriorWizardPage() { SetStyle(ControlStyles.ResizeRedraw, true); }
+        public string ProceedText { get => proceed; set { proceed = value ?? ""; Invalidate(); } }
+        protected abstract string BodyText { get; }
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            using (var title = new Font(Font.FontFamily, Font.Size * 1.6f, FontStyle.Bold))
+                TextRenderer.DrawText(e.Graphics, Text, title, new Rectangle(16, 12, Width - 32, 40), ForeColor, TextFormatFlags.WordBreak);
+            TextRenderer.DrawText(e.Graphics, BodyText, Font, new Rectangle(16, 60, Width - 32, Height - 100), ForeColor, TextFormatFlags.WordBreak);
+            TextRenderer.DrawText(e.Graphics, proceed, Font, new Rectangle(16, Height - 30, Width - 32, 24), ForeColor, TextFormatFlags.WordBreak);
+        }
     }
 
-    public class CompletionWizardPage : BaseWizardPage
+    public class WelcomeWizardPage : ExteriorWizardPage
     {
-        public string FinishText { get; set; } = "";
-        public string ProceedText { get; set; } = "";
+        string intro = "";
+        public string IntroductionText { get => intro; set { intro = value ?? ""; Invalidate(); } }
+        protected override string BodyText => intro;
+    }
+
+    public class CompletionWizardPage : ExteriorWizardPage
+    {
+        string finish = "";
+        public string FinishText { get => finish; set { finish = value ?? ""; Invalidate(); } }
+        protected override string BodyText => finish;
     }
 
     public class WizardPageCollection : CollectionBase
@@ -108,15 +127,15 @@ namespace DevExpress.XtraWizard
         readonly Label title = new Label { Location = new Point(12, 8), AutoSize = true, Font = new Font(SystemFonts.DefaultFont, FontStyle.Bold) };
         readonly Label description = new Label { Location = new Point(24, 28), AutoSize = true };
         readonly Panel footer = new Panel { Dock = DockStyle.Bottom, Height = 44 };
-        readonly Button back = new Button { Size = new Size(80, 24) }, next = new Button { Size = new Size(80, 24) }, cancel = new Button { Size = new Size(80, 24) }, help = new Button { Size = new Size(80, 24), Visible = false };
+        readonly Button back = NewButton(), next = NewButton(), cancel = NewButton(), help = NewButton();
         readonly Panel body = new Panel { Dock = DockStyle.Fill };
-        BaseWizardPage selected; string nextText = "&Siguiente >", finishText = "&Finalizar", previousText = "< &Atrás", cancelText = "Cancelar";
+        BaseWizardPage selected; bool useCancel = true, useHelp; string nextText = "&Siguiente >", finishText = "&Finalizar", previousText = "< &Atrás", cancelText = "Cancelar";
 
         public WizardControl()
         {
             Pages = new WizardPageCollection(this);
             header.Controls.Add(title); header.Controls.Add(description);
-            footer.Controls.AddRange(new Control[] { back, next, cancel, help });
+            footer.Controls.AddRange(new Control[] { back, next, cancel, help }); help.Visible = false;
             footer.Resize += (s, e) => PlaceButtons();
             base.Controls.Add(body); base.Controls.Add(footer); base.Controls.Add(header);
             back.Click += (s, e) => Navigate(Direction.Backward);
@@ -125,6 +144,8 @@ namespace DevExpress.XtraWizard
             help.Click += (s, e) => HelpClick?.Invoke(this, new WizardCommandButtonClickEventArgs(selected));
             Dock = DockStyle.Fill; UpdateButtons();
         }
+        static Button NewButton() => new Button { AutoSize = true, MinimumSize = new Size(80, 24), Height = 24 };
+        protected override void OnLayout(LayoutEventArgs e) { base.OnLayout(e); PlaceButtons(); }
         public WizardPageCollection Pages { get; }
         /// <summary>Pages added through Controls (as designers do) join Pages; other controls go to the page area.</summary>
         public new ControlCollection Controls => base.Controls;
@@ -136,10 +157,10 @@ namespace DevExpress.XtraWizard
         public string NextText { get => nextText; set { nextText = value; UpdateButtons(); } }
         public string FinishText { get => finishText; set { finishText = value; UpdateButtons(); } }
         public string PreviousText { get => previousText; set { previousText = value; back.Text = value; } }
-        public string CancelText { get => cancelText; set { cancelText = value; cancel.Text = value; } }
+        public string CancelText { get => cancelText; set { cancelText = value; cancel.Text = value; PlaceButtons(); } }
         public string HelpText { get => help.Text; set => help.Text = value; }
-        public bool UseCancelButton { get => cancel.Visible; set => cancel.Visible = value; }
-        public bool UseHelpButton { get => help.Visible; set => help.Visible = value; }
+        public bool UseCancelButton { get => useCancel; set { useCancel = value; cancel.Visible = value; PlaceButtons(); } }
+        public bool UseHelpButton { get => useHelp; set { useHelp = value; help.Visible = value; PlaceButtons(); } }
         public WizardStyle WizardStyle { get; set; }
         public Image Image { get; set; }
         public ImageLayout ImageLayout { get; set; }
@@ -167,7 +188,7 @@ namespace DevExpress.XtraWizard
             for (int i = Pages.IndexOf(from) + step; i >= 0 && i < Pages.Count; i += step) if (Pages[i].Visible) return Pages[i];
             return null;
         }
-        bool IsLast(BaseWizardPage p) => p is CompletionWizardPage || p != null && Neighbour(p, 1) == null;
+        bool IsLast(BaseWizardPage p) => p != null && Neighbour(p, 1) == null;
 
         void Navigate(Direction d)
         {
@@ -222,7 +243,7 @@ namespace DevExpress.XtraWizard
         void PlaceButtons()
         {
             int x = footer.Width - 12;
-            foreach (var b in new[] { help, cancel, next, back }) { if (!b.Visible && b != back) continue; x -= b.Width + 6; b.Location = new Point(x, 10); }
+            foreach (var b in new[] { help, cancel, next, back }) { if (b == help && !useHelp || b == cancel && !useCancel) continue; x -= b.PreferredSize.Width + 6; b.Location = new Point(x, 10); }
         }
         public void BeginInit() { }
         public void EndInit() { EnsureSelected(); UpdateHeader(); UpdateButtons(); }
