@@ -1,5 +1,4 @@
 Imports System.Security.Cryptography.X509Certificates
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Facturak.DataLayer
 Imports LORVAVEX.PROCNASA.BusinessLayer
 Imports Org.BouncyCastle.Crypto
@@ -29,7 +28,7 @@ Namespace BusinessLayer
     End Class
 
     ''' <summary>Certificados de sello digital guardados en el libro eFact_Certificados.</summary>
-    Public Class CLS_CertificadoBAL
+    Partial Public Class CLS_CertificadoBAL
 
         Public Const BookName As String = "eFact_Certificados"
 
@@ -164,17 +163,6 @@ Namespace BusinessLayer
             Return Not String.IsNullOrEmpty(m_Book.TableName())
         End Function
 
-        ''' <summary>Crea el libro de certificados desde su estructura.</summary>
-        Public Sub CreateBook()
-            Dim exists As Boolean
-            Call New CLS_Book With {.ConnectionString = ConnectionString}.VerifyBookStruct(GetCertificateBookStructure(My.Application.Info.AssemblyName), exists)
-        End Sub
-
-        ''' <summary>Agrega al libro los campos que le falten.</summary>
-        Public Sub CheckFields()
-            CreateBook()
-        End Sub
-
         ''' <summary>Las columnas de datos largos (certificado y llave) sin límite de tamaño.</summary>
         Public Sub AlterTableCertificateTable()
             Dim table As String = m_Book.TableName()
@@ -187,10 +175,6 @@ Namespace BusinessLayer
         ''' <summary>Si existe la tabla de certificados del SAT (sellos).</summary>
         Public Function SatCertificateTableExists() As Boolean
             Return CInt(Scalar(ConnectionString, "select count(*) from INFORMATION_SCHEMA.TABLES where TABLE_NAME = @p0", "SATsellos")) > 0
-        End Function
-
-        Public Function GetCertificateBookStructure(ByVal AssemblyName As String) As CLS_BookStructure
-            Return m_Book.GetStructure(AssemblyName, "Certificados de sello digital")
         End Function
 
     End Class

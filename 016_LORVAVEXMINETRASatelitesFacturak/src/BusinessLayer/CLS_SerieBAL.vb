@@ -1,4 +1,3 @@
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Facturak.DataLayer
 
 Namespace BusinessLayer
@@ -7,7 +6,7 @@ Namespace BusinessLayer
     ''' Series de folios y su control: cada serie tiene un libro de operaciones (eFact_S&lt;serie&gt;09), un tipo de
     ''' comprobante y un rango de folios del que se toma el siguiente al generar un comprobante.
     ''' </summary>
-    Public Class CLS_SerieBAL
+    Partial Public Class CLS_SerieBAL
 
         Private ReadOnly m_DAO As New CLS_SerieDAO
 
@@ -52,7 +51,7 @@ Namespace BusinessLayer
 
         ''' <summary>Series de los comprobantes de pago (tipo de comprobante PAGOS): Id, Serie y BookId.</summary>
         Public Function GetSeriesPAG() As DataTable
-            Dim operType As String = New CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA With {.ConnectionString = ConnectionString}.GetHeaderTableName(CLS_TipoComprobanteBAL.BookName)
+            Dim operType As String = HeaderTableName(ConnectionString, CLS_TipoComprobanteBAL.BookName)
             If String.IsNullOrEmpty(operType) Then Return m_DAO.GetSeriesTable("1 = 0")
             Return m_DAO.GetSeriesTable(String.Format("f.OperationType in (select NUM_DOC from {0} where TypeDescription = 'PAGOS' or CFDType = @p0)", operType), CInt(TypeCFD.Pago))
         End Function
@@ -85,7 +84,7 @@ Namespace BusinessLayer
                 If SerieInfo.NextFolio <= 0 Then SerieInfo.NextFolio = existing.NextFolio
             End If
             If SerieInfo.BookId <= 0 AndAlso CreateBook Then
-                SerieInfo.BookId = New CLS_Book With {.ConnectionString = ConnectionString}.GetId(String.Format("eFact_S{0}09", SerieInfo.Serie))
+                SerieInfo.BookId = DataLayer.BookId(ConnectionString, String.Format("eFact_S{0}09", SerieInfo.Serie))
             End If
             Return m_DAO.Save(SerieInfo)
         End Function
@@ -102,30 +101,6 @@ Namespace BusinessLayer
             SerieInfo.NextFolio = current.NextFolio + 1
             Return SerieInfo.NextFolio
         End Function
-
-        ''' <summary>Estructura del libro de series (efact_Folios).</summary>
-        Public Function GetSeriesBookStructure(ByVal AssemblyName As String) As CLS_BookStructure
-            Return New CLS_EntityBook(Of CLS_SerieRow)(CLS_SerieDAO.BookName).GetStructure(AssemblyName, "Series y control de folios")
-        End Function
-
-        ''' <summary>Campos del libro de series, con los nombres de sus columnas.</summary>
-        Private Class CLS_SerieRow
-            Public Property Series As String
-            Public Property OperationType As Integer
-            Public Property RFC As String
-            Public Property BookId As Integer
-            Public Property Active As Integer
-            Public Property ApprovalNumber As Integer
-            Public Property ApprovalYear As Integer
-            Public Property FirstFolio As Integer
-            Public Property LastFolio As Integer
-            Public Property NextFolio As Integer
-            Public Property SerialKey As String
-            Public Property XmlFolios As String
-            Public Property OmitirFactura As Integer
-            Public Property IsRetencion As Integer
-            Public Property TimbraFactura As String
-        End Class
 
     End Class
 

@@ -1,10 +1,9 @@
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Facturak.DataLayer
 
 Namespace BusinessLayer
 
     ''' <summary>Tipos de comprobante (libro eFact_OperType): descripción, tipo de CFD, clase de operación y sentido.</summary>
-    Public Class CLS_TipoComprobanteBAL
+    Partial Public Class CLS_TipoComprobanteBAL
 
         Public Const BookName As String = "eFact_OperType"
 
@@ -70,10 +69,6 @@ Namespace BusinessLayer
                 m_DAO.Save(New CLS_TipoComprobanteInfo With {.Descripcion = def.D, .TipoCfd = def.T, .TipoOperacion = def.O, .CFDDirection = def.C})
             Next
         End Sub
-
-        Public Function GetTipoOperacionBookStructure() As CLS_BookStructure
-            Return m_DAO.Book.GetStructure(My.Application.Info.AssemblyName, "Tipos de comprobante")
-        End Function
 
     End Class
 

@@ -80,6 +80,18 @@ Namespace DataLayer
             Return Run(ConnectionString, Sql, Values, Function(command) command.ExecuteScalar())
         End Function
 
+        ''' <summary>La tabla de encabezado del libro activo de nombre dado (registro dbCONF_BLOQ/dbMAESTRA), o vacío.</summary>
+        Public Function HeaderTableName(ByVal ConnectionString As String, ByVal BookName As String) As String
+            Dim table As DataTable = QueryTable(ConnectionString, "select m.tab_enc from dbconf_bloq b inner join dbmaestra m on b.cve_bloq = m.cve_bloq where b.des_bloq = @p0 and b.estatus = 'A' order by b.cve_bloq desc", BookName)
+            Return If(table.Rows.Count > 0, table.Rows(0)(0).ToString().Trim(), String.Empty)
+        End Function
+
+        ''' <summary>La clave (CVE_BLOQ) del libro activo de nombre dado, o 0.</summary>
+        Public Function BookId(ByVal ConnectionString As String, ByVal BookName As String) As Integer
+            Dim value As Object = Scalar(ConnectionString, "select max(cve_bloq) from dbconf_bloq where des_bloq = @p0 and estatus = 'A'", BookName)
+            Return If(value Is Nothing OrElse IsDBNull(value), 0, CInt(value))
+        End Function
+
     End Module
 
 End Namespace

@@ -1,8 +1,5 @@
 Imports System.Reflection
 Imports LORVAVEX.PROCNASA.DataAccess
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
-Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 
 Namespace DataLayer
 
@@ -10,7 +7,7 @@ Namespace DataLayer
     ''' Libro de eBook cuyos campos de encabezado son las propiedades simples de una entidad: da su estructura
     ''' (plantilla para crear el libro), lee sus renglones y los graba. Id se guarda como NUM_DOC.
     ''' </summary>
-    Friend Class CLS_EntityBook(Of T As New)
+    Partial Friend Class CLS_EntityBook(Of T As New)
 
         Public ReadOnly Property BookName As String
         Public Property ConnectionString As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
@@ -32,23 +29,7 @@ Namespace DataLayer
         End Property
 
         Public Function TableName() As String
-            Return New CLS_MAESTRA With {.ConnectionString = ConnectionString}.GetHeaderTableName(BookName)
-        End Function
-
-        ''' <summary>Estructura del libro: un campo de encabezado por propiedad (TEXTO, NUMERO o FECHA).</summary>
-        Public Function GetStructure(ByVal AssemblyName As String, ByVal Description As String) As CLS_BookStructure
-            Dim book As New CLS_BookInfo With {.Name = BookName, .Description = Description, .Status = 0}
-            Dim fieldList As New CLS_Template_Field_Collection
-            Dim y As Integer = 5
-            For Each p As PropertyInfo In Fields
-                Dim t As Type = If(Nullable.GetUnderlyingType(p.PropertyType), p.PropertyType)
-                Dim kind As String = If(t Is GetType(String), "TEXTO", If(t Is GetType(Date), "FECHA", "NUMERO"))
-                fieldList.Add(New CLS_Template_Fields With {.SectionType = "E"c, .FieldType = kind, .FieldName = p.Name, .Description = p.Name,
-                                                            .Coord_X = 5, .Coord_Y = y, .Width = 112, .TabIndex = fieldList.Count * 4})
-                y += 21
-            Next
-            Dim template As New CLS_Template With {.Version = "1.0.0.0", .Description = BookName, .Fields = fieldList}
-            Return New CLS_BookStructure(AssemblyName, book, Description, template)
+            Return HeaderTableName(ConnectionString, BookName)
         End Function
 
         Public Function Read(ByVal Row As DataRow) As T

@@ -1,5 +1,4 @@
 Imports LORVAVEX.PROCNASA.DataAccess
-Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 
 Namespace DataLayer
 
@@ -14,7 +13,7 @@ Namespace DataLayer
         Public Property ConnectionString As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
 
         Public Function GetHeaderTableName() As String
-            Return New CLS_MAESTRA With {.ConnectionString = ConnectionString}.GetHeaderTableName(BookName)
+            Return DataLayer.HeaderTableName(ConnectionString, BookName)
         End Function
 
         ''' <summary>Series activas; Filter es una condición adicional sobre la serie (f) o su asignación a usuarios (us).</summary>
@@ -24,7 +23,7 @@ Namespace DataLayer
             If String.IsNullOrEmpty(table) Then Return result
             Dim sql As String = String.Format("select distinct f.* from {0} f", table)
             If Not String.IsNullOrEmpty(Filter) Then
-                Dim userSerie As String = New CLS_MAESTRA With {.ConnectionString = ConnectionString}.GetHeaderTableName("eFact_UserSerie")
+                Dim userSerie As String = HeaderTableName(ConnectionString, "eFact_UserSerie")
                 If Not String.IsNullOrEmpty(userSerie) Then sql &= String.Format(" left outer join {0} us on us.Serie = f.Series", userSerie)
                 sql &= " where f.NUM_DOC > 0 and " & Filter
             Else
