@@ -537,16 +537,21 @@ namespace DevExpress.XtraEditors
         public CheckEdit()
         {
             editValue = false;
-            Box.CheckStateChanged += (s, e) =>
-            {
-                InnerChanged(Properties.GetValue(Box.CheckState));
-                CheckedChanged?.Invoke(this, EventArgs.Empty); CheckStateChanged?.Invoke(this, EventArgs.Empty);
-                Properties.RaiseCheckedChanged(this);
-            };
+            Box.CheckStateChanged += (s, e) => OnBoxChanged();
+            Box.CheckedChanged += (s, e) => OnBoxChanged();
         }
         protected override Control CreateInner() => new CheckBox { AutoSize = false, UseVisualStyleBackColor = true };
         public new RepositoryItemCheckEdit Properties => (RepositoryItemCheckEdit)base.Properties;
         CheckBox Box => (CheckBox)Inner;
+        CheckState shownState;
+        void OnBoxChanged()
+        {
+            if (Box.CheckState == shownState) return;
+            shownState = Box.CheckState;
+            InnerChanged(Properties.GetValue(Box.CheckState));
+            CheckedChanged?.Invoke(this, EventArgs.Empty); CheckStateChanged?.Invoke(this, EventArgs.Empty);
+            Properties.RaiseCheckedChanged(this);
+        }
         public event EventHandler CheckedChanged;
         public event EventHandler CheckStateChanged;
         public bool Checked { get => Box.Checked; set => Box.Checked = value; }
