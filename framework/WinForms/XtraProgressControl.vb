@@ -118,9 +118,9 @@ Namespace LORVAVEX.MINETRA.WinForms
             UpdatePercentage()
         End Sub
 
-        ''' <summary>Advances the bar by Step, never past MaxValue.</summary>
+        ''' <summary>Advances the bar by Step (one row when Step is 0, as the screens' designers leave it), never past MaxValue.</summary>
         Public Sub PerformStep()
-            Me.Bar.PerformStep()
+            Me.Bar.Value = Math.Min(Me.Bar.Maximum, Me.Bar.Value + If(Me.Bar.Step > 0, Me.Bar.Step, 1))
             UpdatePercentage()
             Me.Refresh()
         End Sub
