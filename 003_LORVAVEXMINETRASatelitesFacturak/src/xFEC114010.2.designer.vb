@@ -817,5 +817,57 @@ Partial Class xFEC114010
         Me.ResumeLayout(False)
 
     End Sub
-
+    Friend WithEvents WizardControl1 As DevExpress.XtraWizard.WizardControl
+    Friend WithEvents WelcomeWizardPage1 As DevExpress.XtraWizard.WelcomeWizardPage
+    Friend WithEvents WizardPage1 As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents GroupControl8 As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents LabelControl1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txt_ContractCode As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents LabelControl2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txt_ClientName As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents GroupControl2 As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents LabelControl5 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl6 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl7 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl8 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtPassword As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtUser As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtDatabaseName As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txtDataBaseServer As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents GroupControl5 As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents lbl_ID As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lbl_ID_Per As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txt_ID_Per As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents txt_ID As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents CompletionWizardPage1 As DevExpress.XtraWizard.CompletionWizardPage
+    Friend WithEvents PanelControl4 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents CheckEdit1 As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents WizardPage2 As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents WizardPage4 As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents GroupControl3 As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents Que_CO_RDGR_CUB_VTA_FEC As DevExpress.XtraGrid.GridControl
+    Friend WithEvents GridView3 As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents GridColumn11 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn15 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn16 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn18 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents PanelControl3 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents btnSerieLote2 As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents lbl_SerieLote2 As System.Windows.Forms.Label
+    Friend WithEvents txtSerieLote2 As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents WizardPage5 As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents GroupControl6 As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents Que_CO_AVANZA_RET_CLI_PEND_ACT As DevExpress.XtraGrid.GridControl
+    Friend WithEvents GridView2 As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents GridColumn6 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn7 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn8 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents PanelControl2 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents btnSerieLote1 As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents lbl_SerieLote1 As System.Windows.Forms.Label
+    Friend WithEvents txtSerieLote1 As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents WizardPage6 As DevExpress.XtraWizard.WizardPage
+    Friend WithEvents GroupControl1 As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents Que_CO_PBG_CUB_MES As System.Windows.Forms.Label
+    Friend WithEvents CachedRpt_Fctrk_Retencion1 As CachedRpt_Fctrk_Retencion
 End Class

@@ -726,5 +726,52 @@ Partial Class xFEC501010
         Me.PerformLayout()
 
     End Sub
-
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents RpMinetraSoftware As DevExpress.XtraBars.Ribbon.RibbonPage
+    Friend WithEvents RgOpcionesCFDI As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents XtraToolBar As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents XtraExcel As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents XtraPrintExcel As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RgConfiguracion As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents XtraConfiguraciones As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarCancel As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents barPDFConverter As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barImpresoraMatricial As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barEfectosFormas As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barImpresorasTermicas As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarDiseñoFormato As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barFormatoCertificados As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barSettingsEdi As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barSettingsSMTP As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BtnCertificadoCredencialImport As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RgSoporte As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents RgPDFConversor As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RgVentana As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents rgCertificados As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RgEditorXml As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RgPDFXML As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarActualizarCatalogo As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonImages As DevExpress.Utils.ImageCollection
+    Friend WithEvents GridControl As DevExpress.XtraGrid.GridControl
+    Friend WithEvents GridView As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents MontoColumn1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents DescripcionColumn1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents FechaComprobanteColumn1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents EstatusRecudroId As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents FechaProcesoGridColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents ProveedorColumn1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents IdentificacionColumn1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents TotalColumn1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents TotalComercial1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents TotalImpuesto1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents BarButtonItem4_Column1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents btnModificarColumn1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents IdComprobanteColumn1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents ColumnBarra As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents ColumnStatusQR As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents NavBarGroupControlContainer As DevExpress.XtraNavBar.NavBarGroupControlContainer
+    Friend WithEvents txtRFC As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents CheckedComboBoxEdit3 As DevExpress.XtraEditors.CheckedComboBoxEdit
+    Friend WithEvents XtraProgressControl As LORVAVEX.MINETRA.WinForms.XtraProgressControl
+    Friend WithEvents SplashScreenManager1 As DevExpress.XtraSplashScreen.SplashScreenManager
 End Class

@@ -1066,5 +1066,57 @@ Partial Class xFEC540111
         Me.PerformLayout()
 
     End Sub
-
+    Friend WithEvents gvwPADRE As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents GridColumn24 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn36 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn31 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn25 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn29 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn28 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colProductosApoyo As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn65 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents grdEncabezado As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvwProductosExistencias As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents SpinColumn As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colFamilia As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colProductosKardex As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colProductosSucursales As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn19 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn20 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn21 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn22 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colSucursales As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colProductosProveedor As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn23 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colExistencia As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn18 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn38 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colFecha As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colUnidades As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents RepositoryItemCheckEdit4 As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents GridColumn26 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn27 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GridColumn30 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents RepositoryItemCheckEdit5 As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents PanelControl4 As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents cboAnos As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents xLabel9 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents spnNumero As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents xLabel7 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents cmdProductosExistenciasFiltro As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents RibbonPageGroup3 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents stiGeneralPreveiw As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents stiGeneralPrint As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents stiGeneralEXCEL As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents stiGeneralTXT As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents stiGeneralXML As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents stiGeneralPDF As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonPageGroup5 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents stiGeneralChart_ShowHideFieldList As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents stiGeneralChart_ShowHideLegend As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents stiGeneralChart_Options As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents stiGeneralFormatCondicional As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents stiGeneralAutoFilterGrupoFiltro As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents stiGeneralAgrupamiento As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents stiGeneralRestaurarDiseño As DevExpress.XtraBars.BarButtonItem
 End Class

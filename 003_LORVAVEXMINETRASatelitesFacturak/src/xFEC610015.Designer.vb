@@ -598,4 +598,33 @@ Partial Class xFEC610015
         Me.ResumeLayout(False)
 
     End Sub
+    Friend WithEvents CollectionImages32 As DevExpress.Utils.ImageCollection
+    Friend WithEvents Primario As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents xBarButtonItem20 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents xBarButtonItem21 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents Regenerar As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents ForzarRegeneracion As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents VerLog As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents Eliminar As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents Cerrar As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents Refrescar As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents DiagramaDeFlujo As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents Adjuntar As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents Timbrar As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents xBarButtonItem22 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents tipoCFDIExt As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents necesitaActualizarTextBoxExt1 As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents LayoutControlGroup2 As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents LayoutControlItem7 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem8 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem9 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem10 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents CachedRpt_Fctrk_CFDsListado1 As CachedRpt_Fctrk_CFDsListado
+    Friend WithEvents CachedRpt_Fctrk_CFDsListado2 As CachedRpt_Fctrk_CFDsListado
+    Friend WithEvents CachedRpt_Fctrk_CFDsListado3 As CachedRpt_Fctrk_CFDsListado
+    Friend WithEvents CachedRpt_Fctrk_CFDsListado4 As CachedRpt_Fctrk_CFDsListado
+    Friend WithEvents CachedRpt_Fctrk_CFDsListado5 As CachedRpt_Fctrk_CFDsListado
+    Friend WithEvents CachedRpt_Fctrk_CFDsListado6 As CachedRpt_Fctrk_CFDsListado
+    Friend WithEvents CachedRpt_Fctrk_CFDsListado7 As CachedRpt_Fctrk_CFDsListado
+    Friend WithEvents xtraProgressBar As LORVAVEX.MINETRA.WinForms.XtraProgressControl
 End Class

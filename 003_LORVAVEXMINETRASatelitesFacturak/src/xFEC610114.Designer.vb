@@ -598,5 +598,38 @@ Partial Class xFEC610114
 	Me.PerformLayout
 
 End Sub
-
+    Friend WithEvents LargeImageCollection As DevExpress.Utils.ImageCollection
+    Friend WithEvents DefaultLookAndFeel1 As DevExpress.LookAndFeel.DefaultLookAndFeel
+    Friend WithEvents RibbonPageGroup1 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents PrintListBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonPageGroup2 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents SearchBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents ImportBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonPageGroup3 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents SendTestMailBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents SendMailBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents CloneTaxFormatBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents ReprintFormatBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents ImportFECBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents CompleteInvoicesBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents ReceiveInvoiceBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents ReBuildBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents ReportValidationsBarButtonItem As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents SearchCFDsButtonEdit As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents FiltersComboBoxEdit As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents Label2 As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents SourceLayoutControlItem As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents ImportDirectionLayoutControlItem As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents RecordSourceLayoutControlItem As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents SimpleLabelItem1 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents ImportCFDGrid1 As XtraImportCFDGrid
+    Friend WithEvents CachedRpt_Fctrk_CFDsListado1 As CachedRpt_Fctrk_CFDsListado
+    Friend WithEvents CachedRpt_Fctrk_CFDsListado2 As CachedRpt_Fctrk_CFDsListado
+    Friend WithEvents CachedRpt_Fctrk_CFDsListado3 As CachedRpt_Fctrk_CFDsListado
+    Friend WithEvents CachedRpt_Fctrk_CFDsListado4 As CachedRpt_Fctrk_CFDsListado
+    Friend WithEvents CachedRpt_Fctrk_CFDsListado5 As CachedRpt_Fctrk_CFDsListado
+    Friend WithEvents CachedRpt_Fctrk_CFDsListado6 As CachedRpt_Fctrk_CFDsListado
+    Friend WithEvents CachedRpt_Fctrk_CFDsListado7 As CachedRpt_Fctrk_CFDsListado
+    Friend WithEvents SplashScreenManager1 As DevExpress.XtraSplashScreen.SplashScreenManager
+    Friend WithEvents XtraProgressBar1 As LORVAVEX.MINETRA.WinForms.XtraProgressControl
 End Class

@@ -1549,5 +1549,50 @@ Partial Class xFEC640110
         Me.PerformLayout()
 
     End Sub
-
+    Friend WithEvents ImageCollection2 As DevExpress.Utils.ImageCollection
+    Friend WithEvents DefaultLookAndFeel As DevExpress.LookAndFeel.DefaultLookAndFeel
+    Friend WithEvents RibbonPageGroup1Lote As DevExpress.XtraBars.Ribbon.RibbonPage
+    Friend WithEvents RibbonPageGroup2LoteEjecucion As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents BarButton As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents xtpGeneral As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents chkSaltarLineas As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkFacturasManuales As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkTotalPagado As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents txtTipoCambio As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents chkTipoCambio As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents cbMoneda As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents chkMoneda As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkCuenta As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents CTRLMontoBaseLeyenda As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents CTRLNumeroOrden As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents CTRLNumeroOrdenTC As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents CTRLBancoBaseLeyenda As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents chkBanco As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents CTRLDirectorioSalidaFIEL As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents CTRLDirectorioSalida As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkAnioMes As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents CTRLAnioBase As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents CTRLMesBase As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents CTRLDirectorioSalidaTimbresFiscales As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents chkMontoBase As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents chkSubCuenta As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkNumeroOrden As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents chkSaltarCeros As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents LayoutControlItem14 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem15 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem13 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem17 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem16 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem12 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents GridControl1 As System.Windows.Forms.DataGridView
+    Friend WithEvents LayoutControl2 As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents CTRLSQLDatabaseConnectionXtraUserControl As LORVAVEX.MINETRA.WinForms.CTRL_SQLDatabaseConnectionXtraUserControl
+    Friend WithEvents CTRLCustomPassword As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents CTRLCustomUserName As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents SimpleButton4 As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents SimpleButton5 As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents LayoutControlItem41 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem42 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents RootLayout1 As DevExpress.XtraLayout.LayoutControl
 End Class

@@ -11,6 +11,8 @@ Imports LORVAVEX.MINETRA.WinForms.Common
 Imports CFDI_Lib
 Imports BlobStorage
 
+Namespace Forms
+
 Partial Class xRALVONEX
     Inherits eBookGeneralRibbonForm
 
@@ -123,3 +125,5 @@ Partial Class xRALVONEX
     End Sub
 
 End Class
+
+End Namespace
