@@ -319,7 +319,7 @@ namespace DevExpress.XtraEditors
         }
         public override string Text
         {
-            get => Combo.Text;
+            get => Combo.SelectedIndex < 0 && Combo.DropDownStyle == ComboBoxStyle.DropDownList && !IsNull(editValue) ? base.Properties.GetDisplayText(editValue) : Combo.Text;
             set { if (Combo.DropDownStyle == ComboBoxStyle.DropDownList) { int i = Combo.FindStringExact(value); Combo.SelectedIndex = i; if (i < 0) InnerChanged(value); } else Combo.Text = value; }
         }
     }
@@ -394,6 +394,7 @@ namespace DevExpress.XtraEditors
         public DateEdit()
         {
             Picker.ValueChanged += (s, e) => { if (lockUpdate == 0) { ApplyFormat(false); InnerChanged(HasTime ? Picker.Value : Picker.Value.Date); } };
+            Picker.CloseUp += (s, e) => { if (IsNull(editValue)) { ApplyFormat(false); InnerChanged(HasTime ? Picker.Value : Picker.Value.Date); } };
             Picker.KeyDown += (s, e) => { if ((e.KeyCode == Keys.Delete || e.KeyCode == Keys.Back) && !Properties.ReadOnly) EditValue = null; };
         }
         protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemDateEdit();
