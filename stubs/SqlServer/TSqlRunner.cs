@@ -467,7 +467,9 @@ namespace SqlServerStandIn
 
         private DataTable Send(TSqlStatement statement, IList<TSqlParserToken> tokens, Scope scope, bool collect)
         {
-            string sql = Translator(tokens, scope).Translate(statement);
+            var translator = Translator(tokens, scope);
+            TargetColumns(statement, translator.LiteralTargets);
+            string sql = translator.Translate(statement);
             if (statement is CreateTableStatement c && TSqlTranslator.IsTemp(c.SchemaObjectName)) scope.TempTables.Add(c.SchemaObjectName.BaseIdentifier.Value);
             if (statement is SelectStatement s && s.Into != null && TSqlTranslator.IsTemp(s.Into)) scope.TempTables.Add(s.Into.BaseIdentifier.Value);
             var table = Run(sql, Text(statement, tokens), out int affected);
@@ -475,6 +477,47 @@ namespace SqlServerStandIn
             rowCount = table != null ? table.Rows.Count : Math.Max(affected, 0);
             if (collect && table != null) result.Tables.Add(table);
             return table;
+        }
+
+        // The column types of the string literals that an INSERT ... VALUES or an UPDATE ... SET stores into a table.
+        private void TargetColumns(TSqlStatement statement, Dictionary<StringLiteral, string> targets)
+        {
+            NamedTableReference table = null;
+            var pairs = new List<KeyValuePair<string, ScalarExpression>>();
+            if (statement is InsertStatement i && i.InsertSpecification.Target is NamedTableReference it && i.InsertSpecification.InsertSource is ValuesInsertSource values)
+            {
+                table = it;
+                var columns = i.InsertSpecification.Columns.Select(c => c.MultiPartIdentifier.Identifiers.Last().Value).ToList();
+                if (columns.Count == 0) columns = null;
+                foreach (var row in values.RowValues)
+                    for (int k = 0; k < row.ColumnValues.Count; k++)
+                        pairs.Add(new KeyValuePair<string, ScalarExpression>(columns == null ? "#" + k : k < columns.Count ? columns[k] : null, row.ColumnValues[k]));
+            }
+            else if (statement is UpdateStatement u && u.UpdateSpecification.Target is NamedTableReference ut)
+            {
+                table = ut;
+                string alias = ut.SchemaObject.BaseIdentifier.Value;
+                u.UpdateSpecification.FromClause?.Accept(new NamedTables(n => { if (alias.Equals(n.Alias?.Value, StringComparison.OrdinalIgnoreCase)) table = n; }));
+                foreach (var a in u.UpdateSpecification.SetClauses.OfType<AssignmentSetClause>().Where(a => a.Column != null))
+                    pairs.Add(new KeyValuePair<string, ScalarExpression>(a.Column.MultiPartIdentifier.Identifiers.Last().Value, a.NewValue));
+            }
+            if (table == null || TSqlTranslator.IsTemp(table.SchemaObject) || !pairs.Any(p => p.Value is StringLiteral)) return;
+            var types = Query("SELECT COLUMN_NAME, DATA_TYPE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = " +
+                              (table.SchemaObject.DatabaseIdentifier != null ? Literal(table.SchemaObject.DatabaseIdentifier.Value) : "DATABASE()") +
+                              " AND TABLE_NAME = " + Literal(table.SchemaObject.BaseIdentifier.Value) + " ORDER BY ORDINAL_POSITION", null).Rows.Cast<DataRow>().ToList();
+            foreach (var p in pairs.Where(p => p.Key != null && p.Value is StringLiteral))
+            {
+                var row = p.Key.StartsWith("#") ? types.ElementAtOrDefault(int.Parse(p.Key.Substring(1)))
+                    : types.FirstOrDefault(r => p.Key.Equals((string)r[0], StringComparison.OrdinalIgnoreCase));
+                if (row != null) targets[(StringLiteral)p.Value] = ((string)row[1]).ToLowerInvariant();
+            }
+        }
+
+        private sealed class NamedTables : TSqlFragmentVisitor
+        {
+            private readonly Action<NamedTableReference> found;
+            public NamedTables(Action<NamedTableReference> found) { this.found = found; }
+            public override void Visit(NamedTableReference node) => found(node);
         }
 
         private DataTable Query(string sql, string original, bool missingTableIsEmpty = false)

@@ -182,11 +182,11 @@ namespace SqlServerStandIn
                 case FunctionCall f:
                     FunctionRule(f);
                     break;
-                case ValuesInsertSource v:
-                    // 010 CLS_InterfazMsDynamicsGPDAO.vb, 016 CLS_TacticaDAO.vb: dates go into the interface tables as 'MM/dd/yyyy',
-                    // which SQL Server reads month first in its default language.
-                    foreach (var value in v.RowValues.SelectMany(r => r.ColumnValues).OfType<StringLiteral>().Where(l => Regex.IsMatch(l.Value, @"^\d{2}/\d{2}/\d{4}$")))
-                        Rule(value, () => "STR_TO_DATE('" + value.Value + "', '%m/%d/%Y')");
+                case StringLiteral l when LiteralTargets.TryGetValue(l, out string type):
+                    // A text stored into a column of another type is converted as SQL Server converts it (016 CLS_SAPB1DAO.vb and
+                    // 010 CLS_InterfazMsDynamicsGPDAO.vb quote every value; their dates are 'MM/dd/yyyy', read month first).
+                    string converted = ConvertLiteral(l.Value, type);
+                    if (converted != null) Rule(l, () => converted);
                     break;
                 case BooleanComparisonExpression c:
                     // 016 CLS_ComprobanteDAO.vb: "SendToHub='False'" compares a bit with a string.
@@ -246,6 +246,27 @@ namespace SqlServerStandIn
                     break;
             }
             base.Visit(node);
+        }
+
+        /// <summary>The string literals that a statement stores into columns, with the MariaDB data type of each column.</summary>
+        public Dictionary<StringLiteral, string> LiteralTargets { get; } = new Dictionary<StringLiteral, string>();
+
+        private static string ConvertLiteral(string value, string type)
+        {
+            switch (type)
+            {
+                case "int": case "bigint": case "smallint": case "mediumint": case "tinyint": case "double": case "float":
+                    if (value.Trim() == "") return "0";
+                    if (type == "tinyint" && value.Trim().Equals("true", StringComparison.OrdinalIgnoreCase)) return "1";
+                    if (type == "tinyint" && value.Trim().Equals("false", StringComparison.OrdinalIgnoreCase)) return "0";
+                    return null;
+                case "datetime": case "date": case "timestamp":
+                    if (value.Trim() == "") return "'1900-01-01'";
+                    var m = Regex.Match(value, @"^\s*\d{1,2}/\d{1,2}/\d{4}(\s+\d{1,2}:\d{2}(:\d{2})?)?\s*$");
+                    if (m.Success) return "STR_TO_DATE('" + value.Trim() + "', '%m/%d/%Y" + (m.Groups[1].Success ? (m.Groups[2].Success ? " %H:%i:%s" : " %H:%i") : "") + "')";
+                    return null;
+                default: return null;
+            }
         }
 
         private void FunctionRule(FunctionCall f)

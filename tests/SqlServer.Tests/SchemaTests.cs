@@ -89,8 +89,14 @@ namespace SqlServer.Tests
             Assert.Equal(116.0, row["Total"]);
             Assert.Equal(new DateTime(2026, 12, 14), row["FechaRegistro"]);
             // 016 CLS_SAPB1DAO.vb: the header insert and "SELECT @@identity as Id;" run in one batch.
-            Assert.Equal(1, Convert.ToInt32(Db.Scalar("INSERT INTO [FacturaEncabezado] ([TipoDocumento],[Serie],[Fecha]) VALUES ('F','A','03/04/2026');SELECT @@identity as Id;", Cs)));
+            // Every value goes quoted; an empty one (a null field of the ERP) stores 0 in a number column.
+            Assert.Equal(1, Convert.ToInt32(Db.Scalar("INSERT INTO [FacturaEncabezado] ([TipoDocumento],[Serie],[Fecha],[ExtraNumerico1]) VALUES ('F','A','03/04/2026','');SELECT @@identity as Id;", Cs)));
             Assert.Equal(2, Convert.ToInt32(Db.Scalar("INSERT INTO [FacturaEncabezado] ([TipoDocumento],[Serie],[Fecha]) VALUES ('CR','A','03/05/2026');SELECT @@identity as Id;", Cs)));
+            Db.NonQuery(string.Format("update FacturaEncabezado set IvaPorcentaje = '{0}' where id = {1};", "", 1), Cs);
+            row = Db.Table("SELECT * FROM FacturaEncabezado WHERE Id = 1", Cs).Rows[0];
+            Assert.Equal(new DateTime(2026, 3, 4), row["Fecha"]);
+            Assert.Equal(0.0, row["ExtraNumerico1"]);
+            Assert.Equal(0.0, row["IvaPorcentaje"]);
         }
     }
 }
