@@ -124,7 +124,7 @@ namespace DevExpress.XtraNavBar
         readonly Dictionary<NavBarGroup, Button> headers = new Dictionary<NavBarGroup, Button>();
         readonly Dictionary<NavBarGroup, FlowLayoutPanel> linkPanels = new Dictionary<NavBarGroup, FlowLayoutPanel>();
         int initCount; NavBarGroup active;
-        public NavBarControl() { AutoScroll = true; Groups = new NavGroupCollection(this); Items = new NavItemCollection(this); }
+        public NavBarControl() { Groups = new NavGroupCollection(this); Items = new NavItemCollection(this); AutoScroll = true; }
         public NavGroupCollection Groups { get; }
         public NavItemCollection Items { get; }
         public OptionsNavPane OptionsNavPane { get; } = new OptionsNavPane();
