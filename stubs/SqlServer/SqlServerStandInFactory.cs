@@ -159,7 +159,8 @@ namespace SqlServerStandIn
         {
             var result = Run();
             if ((behavior & CommandBehavior.CloseConnection) != 0) connection.Close();
-            return new DataTableReader(result.Tables.ToArray());
+            // A batch without a result set still gives a reader, with no columns.
+            return new DataTableReader(result.Tables.Count > 0 ? result.Tables.ToArray() : new[] { new DataTable() });
         }
     }
 
