@@ -58,6 +58,7 @@ namespace DevExpress.XtraEditors
         {
             properties = CreateRepositoryItem();
             HookProperties();
+            SetStyle(ControlStyles.Selectable, false);
             Inner = CreateInner();
             if (Inner != null)
             {
@@ -131,6 +132,8 @@ namespace DevExpress.XtraEditors
         }
         protected override void OnCreateControl() { base.OnCreateControl(); ApplyProperties(); UpdateInner(); }
         protected override void OnGotFocus(EventArgs e) { base.OnGotFocus(e); if (Inner != null && Inner.CanFocus) Inner.Focus(); }
+        /// <summary>Focus goes to the hosted control (the editor itself is not a tab stop, so Tab and Shift+Tab pass through it).</summary>
+        public new bool Focus() => Inner != null && Inner.CanFocus ? Inner.Focus() : base.Focus();
         protected override void OnValidating(CancelEventArgs e) { base.OnValidating(e); properties.RaiseValidating(this, e); }
         public virtual void SelectAll() { if (Inner is TextBoxBase t) t.SelectAll(); else if (Inner is ComboBox c) c.SelectAll(); }
         public bool DoValidate() { var e = new CancelEventArgs(); OnValidating(e); if (!e.Cancel) OnValidated(EventArgs.Empty); return !e.Cancel; }
