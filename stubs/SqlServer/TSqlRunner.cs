@@ -473,7 +473,9 @@ namespace SqlServerStandIn
             if (statement is CreateTableStatement c && TSqlTranslator.IsTemp(c.SchemaObjectName)) scope.TempTables.Add(c.SchemaObjectName.BaseIdentifier.Value);
             if (statement is SelectStatement s && s.Into != null && TSqlTranslator.IsTemp(s.Into)) scope.TempTables.Add(s.Into.BaseIdentifier.Value);
             var table = Run(sql, Text(statement, tokens), out int affected);
-            if (affected >= 0) result.RowsAffected = (result.RowsAffected < 0 ? 0 : result.RowsAffected) + affected;
+            // As SqlClient: the rows of INSERT, UPDATE, DELETE and SELECT INTO count; DDL gives no count.
+            bool counts = statement is InsertStatement || statement is UpdateStatement || statement is DeleteStatement || (statement is SelectStatement si && si.Into != null);
+            if (counts && affected >= 0) result.RowsAffected = (result.RowsAffected < 0 ? 0 : result.RowsAffected) + affected;
             rowCount = table != null ? table.Rows.Count : Math.Max(affected, 0);
             if (collect && table != null) result.Tables.Add(table);
             return table;
