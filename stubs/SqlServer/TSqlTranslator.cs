@@ -105,7 +105,6 @@ namespace SqlServerStandIn
                 {
                     case "@@fetch_status": case "@@rowcount": return variableValue(text.ToLowerInvariant());
                     case "@@identity": return "LAST_INSERT_ID()";
-                    case "@@version": return "VERSION()";
                     default: return text;
                 }
             }
@@ -175,9 +174,6 @@ namespace SqlServerStandIn
                 case ConvertCall c:
                     // 016 CLS_ComprobanteDAO.vb: "CONVERT(nvarchar(50), ...)" -> CAST(... AS CHAR)
                     Rule(c, () => Cast(c.Parameter, c.DataType, c.Style));
-                    break;
-                case IIfCall i:
-                    Rule(i, () => "IF(" + Emit(i.Predicate) + ", " + Emit(i.ThenExpression) + ", " + Emit(i.ElseExpression) + ")");
                     break;
                 case FunctionCall f:
                     FunctionRule(f);
@@ -279,12 +275,7 @@ namespace SqlServerStandIn
             {
                 case "ISNULL": Rule(f, () => "IFNULL(" + Args() + ")"); break;        // 002 xFEC500210.5.vb
                 case "GETDATE": Rule(f, () => "NOW(3)"); break;                         // 016 CLS_TacticaDAO.vb
-                case "GETUTCDATE": Rule(f, () => "UTC_TIMESTAMP(3)"); break;
                 case "LEN": Rule(f, () => "CHAR_LENGTH(RTRIM(" + Args() + "))"); break;
-                case "CHARINDEX": Rule(f, () => "LOCATE(" + Args() + ")"); break;
-                case "NEWID": Rule(f, () => "UUID()"); break;
-                case "DB_NAME": Rule(f, () => "DATABASE()"); break;
-                case "REPLICATE": Rule(f, () => "REPEAT(" + Args() + ")"); break;
                 case "SERVERPROPERTY":
                     // 016 CLS_ComprobanteDAO.5.vb: "SELECT CAST(SERVERPROPERTY('productversion') AS VARCHAR)": the stand-in speaks SQL Server 2022's dialect.
                     Rule(f, () => "'16.0.1000.6'"); break;
@@ -302,10 +293,6 @@ namespace SqlServerStandIn
                 case "DATEDIFF":
                     dateParts.Add(f.Parameters[0]);
                     Rule(f, () => "TIMESTAMPDIFF(" + DatePart(f.Parameters[0]) + ", " + DateArgument(f.Parameters[1]) + ", " + DateArgument(f.Parameters[2]) + ")"); break;
-                case "DATEPART":
-                    Rule(f, () => "EXTRACT(" + DatePart(f.Parameters[0]) + " FROM " + Emit(f.Parameters[1]) + ")"); break;
-                case "OBJECT_ID":
-                    Rule(f, () => "(SELECT id FROM sysobjects WHERE name = " + Args() + " LIMIT 1)"); break;
                 default:
                     // 016 CLS_ComprobanteDAO.7.vb: "dbo.fGetNumericValueString(...)"
                     if (dbo) Rule(f, () => f.FunctionName.Value + "(" + Args() + ")");
@@ -439,24 +426,12 @@ namespace SqlServerStandIn
             }
         }
 
-        private static readonly Dictionary<int, string> DateStyles = new Dictionary<int, string>
-        {
-            [1] = "%m/%d/%y", [101] = "%m/%d/%Y", [102] = "%Y.%m.%d", [3] = "%d/%m/%y", [103] = "%d/%m/%Y", [104] = "%d.%m.%Y", [105] = "%d-%m-%Y",
-            [106] = "%d %b %Y", [108] = "%H:%i:%s", [110] = "%m-%d-%Y", [111] = "%Y/%m/%d", [112] = "%Y%m%d", [20] = "%Y-%m-%d %H:%i:%s",
-            [120] = "%Y-%m-%d %H:%i:%s", [21] = "%Y-%m-%d %H:%i:%s.%f", [121] = "%Y-%m-%d %H:%i:%s.%f", [23] = "%Y-%m-%d", [126] = "%Y-%m-%dT%H:%i:%s",
-        };
-
         private string Cast(ScalarExpression value, DataTypeReference type, ScalarExpression style)
         {
             var s = type as SqlDataTypeReference;
             var option = s?.SqlDataTypeOption;
-            bool text = option == SqlDataTypeOption.Char || option == SqlDataTypeOption.NChar || option == SqlDataTypeOption.VarChar
-                        || option == SqlDataTypeOption.NVarChar || option == SqlDataTypeOption.Text || option == SqlDataTypeOption.NText;
             bool date = option == SqlDataTypeOption.DateTime || option == SqlDataTypeOption.SmallDateTime || option == SqlDataTypeOption.DateTime2 || option == SqlDataTypeOption.Date;
-            string format = null;
-            if (style is IntegerLiteral i) DateStyles.TryGetValue(int.Parse(i.Value), out format);
-            if (format != null && text && !(value is StringLiteral)) return "DATE_FORMAT(" + Emit(value) + ", '" + format + "')";
-            if (format != null && date) return "STR_TO_DATE(" + Emit(value) + ", '" + format + "')";
+            if (style != null) throw Unsupported("CONVERT with a style");
             // 003 xRALVONEX.4.vb: "cast('31/03/2024' as datetime)" relies on the server's day-month-year format.
             if (date && value is StringLiteral l)
             {
