@@ -206,8 +206,6 @@ namespace SqlServerStandIn
                         bool key = c.Constraints.OfType<UniqueConstraintDefinition>().Any(u => u.IsPrimaryKey);
                         Rule(c.IdentityOptions, () => key ? "AUTO_INCREMENT" : "AUTO_INCREMENT UNIQUE");
                     }
-                    if (c.DefaultConstraint?.ConstraintIdentifier != null)
-                        Skip(c.DefaultConstraint.FirstTokenIndex, c.DefaultConstraint.ConstraintIdentifier.LastTokenIndex);
                     break;
                 case DataTypeReference d when columnTypes.Contains(d):
                     Rule(d, () => ColumnType(d));

@@ -23,6 +23,24 @@ namespace SqlServer.Tests
             string sql = "select top(1) isnull(Descripcion,'') from {0} where clave = '{1}' and ayuda = 1";
             Assert.Equal("Tornillo", Scalar(string.Format(sql, "dbENC901", "P2")));
             Assert.Equal("", Scalar(string.Format(sql, "dbENC901", "P1")));
+            // 016 CLS_ComprobanteDAO.3.vb: the operation books of several months, each TOP inside a UNION.
+            string books = " select NUM_DOC from dbENC901 where clave is not null group by NUM_DOC ";
+            books = string.Format(" {0} union select top 1 NUM_DOC from {1} where clave is not null ", books, "dbENC901");
+            Assert.Equal(3, Table(books).Rows.Count);
+        }
+
+        [Fact]
+        public void PreInvoiceLinksGoBackInOneBatch()
+        {
+            NonQuery("CREATE TABLE dbENC902 (NUM_DOC int, nocontrol nvarchar(50), nodeorden nvarchar(50), extranumerico7 float); " +
+                     "CREATE TABLE dbDET902 (NUM_DOC int, extranumericodet10 float, extranumericodet7 float); " +
+                     "INSERT INTO dbENC902 VALUES (1, 'X1', 'Y1', 5), (0, 'X0', 'Y0', 5); INSERT INTO dbDET902 VALUES (1, 12345, 5)");
+            // 002 xFEC500210.3.vb: STR(12345) is right-justified in 10 characters, so the digits from position 3 are "345".
+            NonQuery(string.Format("update {0} set extranumericodet10 = substring(rtrim(ltrim(str(extranumericodet10))),3,50) where extranumericodet7 = {1} ", "dbDET902", 5));
+            Assert.Equal(345.0, Scalar("SELECT extranumericodet10 FROM dbDET902"));
+            // Two UPDATEs with no separator between them.
+            Assert.Equal(2, NonQuery(string.Format("Update {0} set extranumerico7 = 0 where extranumerico7 = {2} and num_doc > 0 update {1} set extranumericodet7 = 0 where extranumericodet7 = {2} and num_doc > 0", "dbENC902", "dbDET902", 5)));
+            Assert.Equal(5.0, Scalar("SELECT extranumerico7 FROM dbENC902 WHERE NUM_DOC = 0"));
         }
 
         [Fact]
