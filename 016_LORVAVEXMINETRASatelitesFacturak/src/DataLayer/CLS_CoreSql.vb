@@ -86,6 +86,34 @@ Namespace DataLayer
             Return If(table.Rows.Count > 0, table.Rows(0)(0).ToString().Trim(), String.Empty)
         End Function
 
+        ''' <summary>La tabla de detalle del libro activo de nombre dado, o vacío.</summary>
+        Public Function DetailTableName(ByVal ConnectionString As String, ByVal BookName As String) As String
+            Dim table As DataTable = QueryTable(ConnectionString, "select m.tab_det from dbconf_bloq b inner join dbmaestra m on b.cve_bloq = m.cve_bloq where b.des_bloq = @p0 and b.estatus = 'A' order by b.cve_bloq desc", BookName)
+            Return If(table.Rows.Count > 0, table.Rows(0)(0).ToString().Trim(), String.Empty)
+        End Function
+
+        ''' <summary>El primer documento (NUM_DOC) del libro de configuración dado, o 0.</summary>
+        Public Function FirstDocument(ByVal ConnectionString As String, ByVal BookName As String) As Integer
+            Dim table As String = HeaderTableName(ConnectionString, BookName)
+            If String.IsNullOrEmpty(table) Then Return 0
+            Dim value As Object = Scalar(ConnectionString, String.Format("select min(NUM_DOC) from {0} where NUM_DOC > 0", table))
+            Return If(value Is Nothing OrElse IsDBNull(value), 0, CInt(value))
+        End Function
+
+        ''' <summary>El renglón del primer documento del libro de configuración dado, o Nothing.</summary>
+        Public Function FirstDocumentRow(ByVal ConnectionString As String, ByVal BookName As String) As DataRow
+            Dim id As Integer = FirstDocument(ConnectionString, BookName)
+            If id = 0 Then Return Nothing
+            Dim table As DataTable = QueryTable(ConnectionString, String.Format("select * from {0} where NUM_DOC = @p0", HeaderTableName(ConnectionString, BookName)), id)
+            Return If(table.Rows.Count > 0, table.Rows(0), Nothing)
+        End Function
+
+        ''' <summary>El valor de la columna dada del renglón, o Nothing si no la tiene o es nula.</summary>
+        Public Function Column(ByVal Row As DataRow, ByVal Name As String) As Object
+            If Row Is Nothing OrElse Not Row.Table.Columns.Contains(Name) OrElse IsDBNull(Row(Name)) Then Return Nothing
+            Return Row(Name)
+        End Function
+
         ''' <summary>La clave (CVE_BLOQ) del libro activo de nombre dado, o 0.</summary>
         Public Function BookId(ByVal ConnectionString As String, ByVal BookName As String) As Integer
             Dim value As Object = Scalar(ConnectionString, "select max(cve_bloq) from dbconf_bloq where des_bloq = @p0 and estatus = 'A'", BookName)
