@@ -20,7 +20,6 @@ namespace DevExpress.XtraBars
     public enum BarItemLinkAlignment { Default, Left, Right, Far }
     public enum BarItemPaintStyle { Standard, Caption, CaptionInMenu, CaptionGlyph }
     public enum BarStaticItemSize { None, Content, Spring }
-    public enum BarButtonStyle { Default, Check, DropDown, CheckDropDown }
     /// <summary>Where a link is shown; decides the kind of ToolStripItem.</summary>
     public enum LinkHost { Toolbar, Menu, Status, Ribbon }
 
@@ -49,9 +48,6 @@ namespace DevExpress.XtraBars
     public class BarItemAppearance
     {
         public AppearanceObject Normal { get; } = new AppearanceObject();
-        public AppearanceObject Hovered { get; } = new AppearanceObject();
-        public AppearanceObject Pressed { get; } = new AppearanceObject();
-        public AppearanceObject Disabled { get; } = new AppearanceObject();
     }
 
     public class BarManagerCategory
@@ -76,12 +72,11 @@ namespace DevExpress.XtraBars
     /// <summary>A command of a bar, menu or ribbon. Every link creates a ToolStripItem that follows Caption, Enabled and Visibility.</summary>
     public class BarItem : Component
     {
-        string caption = "", description = "", hint = ""; bool enabled = true; BarItemVisibility visibility; SuperToolTip superTip;
+        string caption = "", description = ""; bool enabled = true; BarItemVisibility visibility; SuperToolTip superTip;
         readonly List<ToolStripItem> shown = new List<ToolStripItem>();
         public BarItem() { ImageOptions = new BarItemImageOptions(this); }
         public BarItemImageOptions ImageOptions { get; }
         public BarItemAppearance ItemAppearance { get; } = new BarItemAppearance();
-        public BarItemAppearance ItemInMenuAppearance { get; } = new BarItemAppearance();
         public string Name { get; set; } = "";
         public int Id { get; set; }
         public object Tag { get; set; }
@@ -90,13 +85,10 @@ namespace DevExpress.XtraBars
         public BarItemLinkAlignment Alignment { get; set; }
         public BarItemPaintStyle PaintStyle { get; set; }
         public global::DevExpress.XtraBars.Ribbon.RibbonItemStyles RibbonStyle { get; set; }
-        public Shortcut ItemShortcut { get; set; }
         public BarManager Manager { get; set; }
         public global::DevExpress.XtraBars.Ribbon.RibbonControl Ribbon { get; set; }
-        public BarItemLinkCollection Links { get; } = new BarItemLinkCollection(null);
         public virtual string Caption { get => caption; set { caption = value ?? ""; Update(); } }
         public string Description { get => description; set { description = value ?? ""; Update(); } }
-        public string Hint { get => hint; set { hint = value ?? ""; Update(); } }
         public bool Enabled { get => enabled; set { enabled = value; Update(); } }
         public BarItemVisibility Visibility { get => visibility; set { visibility = value; Update(); } }
         public SuperToolTip SuperTip { get => superTip; set { superTip = value; Update(); } }
@@ -110,14 +102,12 @@ namespace DevExpress.XtraBars
 
         public event ItemClickEventHandler ItemClick;
         public event ItemClickEventHandler ItemDoubleClick;
-        public event ItemClickEventHandler ItemPress;
         public virtual void PerformClick() => OnClick(null);
         public virtual void PerformClick(BarItemLink link) => OnClick(link);
         protected internal virtual void OnClick(BarItemLink link)
         {
             if (!enabled) return;
             var e = new ItemClickEventArgs(this, link);
-            ItemPress?.Invoke(this, e);
             ItemClick?.Invoke(this, e);
             Manager?.RaiseItemClick(e);
             Ribbon?.RaiseItemClick(e);
@@ -163,7 +153,7 @@ namespace DevExpress.XtraBars
             var paint = link != null && link.UserPaintStyle != BarItemPaintStyle.Standard ? link.UserPaintStyle : PaintStyle;
             if (!(t is ToolStripControlHost))
                 t.DisplayStyle = paint == BarItemPaintStyle.Caption || img == null ? ToolStripItemDisplayStyle.Text : paint == BarItemPaintStyle.Standard && t.Owner is ToolStrip && !(t.Owner is MenuStrip) && !(t is ToolStripMenuItem) && string.IsNullOrEmpty(t.Text) ? ToolStripItemDisplayStyle.Image : ToolStripItemDisplayStyle.ImageAndText;
-            var tip = superTip != null ? superTip.ToString() : !string.IsNullOrEmpty(hint) ? hint : description;
+            var tip = superTip != null ? superTip.ToString() : description;
             t.ToolTipText = string.IsNullOrEmpty(tip) ? t.Text : tip;
             var a = ItemAppearance.Normal;
             if (a.Font != null) t.Font = a.Font;
@@ -173,41 +163,12 @@ namespace DevExpress.XtraBars
 
     public class BarButtonItem : BarItem
     {
-        bool down;
         public BarButtonItem() { }
         public BarButtonItem(BarManager manager, string caption) { Manager = manager; Caption = caption; manager?.Items.Add(this); }
-        public BarButtonStyle ButtonStyle { get; set; }
-        public bool Down { get => down; set { down = value; Update(); } }
-        public bool AllowAllUp { get; set; }
-        public int GroupIndex { get; set; }
-        public PopupMenu DropDownControl { get; set; }
-        public bool ActAsDropDown { get; set; }
-        public event ItemClickEventHandler DownChanged;
-        protected internal override void OnClick(BarItemLink link)
-        {
-            if (ButtonStyle == BarButtonStyle.Check || ButtonStyle == BarButtonStyle.CheckDropDown) { Down = !down; DownChanged?.Invoke(this, new ItemClickEventArgs(this, link)); }
-            if (ActAsDropDown && DropDownControl != null) { DropDownControl.ShowPopup(Control.MousePosition); return; }
-            base.OnClick(link);
-        }
-        protected override void UpdateToolStripItem(ToolStripItem t)
-        {
-            base.UpdateToolStripItem(t);
-            if (t is ToolStripButton b) b.Checked = down; else if (t is ToolStripMenuItem m) m.Checked = down;
-        }
     }
 
     public class BarLargeButtonItem : BarButtonItem
     {
-        public int CaptionAlignment { get; set; }
-        public bool AllowDrawArrow { get; set; }
-    }
-
-    public class BarCheckItem : BarItem
-    {
-        bool isChecked;
-        public bool Checked { get => isChecked; set { isChecked = value; Update(); CheckedChanged?.Invoke(this, new ItemClickEventArgs(this, null)); } }
-        public event ItemClickEventHandler CheckedChanged;
-        protected internal override void OnClick(BarItemLink link) { Checked = !isChecked; base.OnClick(link); }
     }
 
     public class BarStaticItem : BarItem
@@ -216,9 +177,6 @@ namespace DevExpress.XtraBars
         public BarStaticItemSize AutoSize { get; set; } = BarStaticItemSize.Content;
         public int Width { get; set; }
         public Size Size { get; set; }
-        public bool Border { get; set; }
-        public bool AllowHtmlText { get; set; }
-        public bool ShowImageInToolbar { get; set; } = true;
         public override string Caption { get => base.Caption; set => base.Caption = value; }
         protected internal override ToolStripItem CreateToolStripItem(BarItemLink link, LinkHost host)
         {
@@ -237,7 +195,6 @@ namespace DevExpress.XtraBars
         public BarSubItem(BarManager manager, string caption) : this() { Manager = manager; Caption = caption; manager?.Items.Add(this); }
         public BarItemLinkCollection ItemLinks { get; }
         public LinksInfo LinksPersistInfo { get; }
-        public bool AllowDrawArrow { get; set; } = true;
         public event EventHandler Popup;
         public BarItemLink AddItem(BarItem item) => ItemLinks.Add(item);
         public void AddItems(BarItem[] items) { foreach (var i in items) ItemLinks.Add(i); }
@@ -263,9 +220,7 @@ namespace DevExpress.XtraBars
         public RepositoryItem Edit { get => edit; set { edit = value; Update(); } }
         public int Width { get; set; }
         public int EditWidth { get; set; }
-        public int EditHeight { get; set; }
         public event EventHandler EditValueChanged;
-        public event EventHandler ShownEditor;
         public object EditValue
         {
             get => editValue;
@@ -285,7 +240,6 @@ namespace DevExpress.XtraBars
             ed.EditValueChanged += (s, e) => EditValue = ((BaseEdit)s).EditValue;
             editors.Add(ed); ed.Disposed += (s, e) => editors.Remove((BaseEdit)s);
             var host2 = new ToolStripControlHost(ed) { AutoSize = false, Width = w };
-            ShownEditor?.Invoke(this, EventArgs.Empty);
             return host2;
         }
         protected override void UpdateToolStripItem(ToolStripItem t)
@@ -306,7 +260,6 @@ namespace DevExpress.XtraBars
         public BarItemPaintStyle UserPaintStyle { get; set; }
         public int Width { get; set; }
         public string Caption => !string.IsNullOrEmpty(UserCaption) ? UserCaption : Item.Caption;
-        public void Focus() { }
     }
 
     /// <summary>Links of a bar, sub-menu, popup menu, ribbon group or status bar; a change asks the owner to rebuild.</summary>
@@ -377,11 +330,6 @@ namespace DevExpress.XtraBars
         public bool DrawDragBorder { get; set; } = true;
         public bool MultiLine { get; set; }
         public bool UseWholeRow { get; set; }
-        public bool DrawSizeGrip { get; set; }
-        public bool AllowRename { get; set; }
-        public bool DisableClose { get; set; }
-        public bool DisableCustomization { get; set; }
-        public bool AutoPopupMode { get; set; }
     }
 
     public class Bar : Component
@@ -400,7 +348,6 @@ namespace DevExpress.XtraBars
         public int DockRow { get; set; }
         public BarDockStyle DockStyle { get; set; } = BarDockStyle.Top;
         public BarCanDockStyle CanDockStyle { get; set; } = BarCanDockStyle.All;
-        public Point FloatLocation { get; set; }
         public bool Visible { get; set; } = true;
         public bool IsMainMenu => Manager != null && Manager.MainMenu == this;
         public bool IsStatusBar => Manager != null && Manager.StatusBar == this;
@@ -438,7 +385,6 @@ namespace DevExpress.XtraBars
         public void AddRange(BarItem[] items) { foreach (var i in items) Add(i); }
         public void Remove(BarItem item) => List.Remove(item);
         public bool Contains(BarItem item) => List.Contains(item);
-        public BarItem FindById(int id) { foreach (BarItem i in List) if (i.Id == id) return i; return null; }
     }
 
     public class BarDockControls : CollectionBase
@@ -489,17 +435,13 @@ namespace DevExpress.XtraBars
         public Bar MainMenu { get; set; }
         public Bar StatusBar { get; set; }
         public int MaxItemId { get; set; }
-        public bool AllowCustomization { get; set; } = true;
         public bool AllowQuickCustomization { get; set; } = true;
-        public bool AllowShowToolbarsPopup { get; set; } = true;
-        public bool ShowFullMenus { get; set; }
         public event ItemClickEventHandler ItemClick;
         internal void RaiseItemClick(ItemClickEventArgs e) => ItemClick?.Invoke(this, e);
         public void BeginInit() { initCount++; }
         public void EndInit() { if (initCount > 0) initCount--; if (initCount == 0) Build(); }
         public void BeginUpdate() => BeginInit();
         public void EndUpdate() => EndInit();
-        public void ForceInitialize() => Build();
         internal void RequestBuild()
         {
             if (initCount > 0 || form == null || pending) return;
@@ -543,27 +485,19 @@ namespace DevExpress.XtraBars
         public BarManager Manager { get; set; }
         public global::DevExpress.XtraBars.Ribbon.RibbonControl Ribbon { get; set; }
         public string Name { get; set; } = "";
-        public bool Visible => strip.Visible;
-        public event CancelEventHandler BeforePopup;
         public event EventHandler Popup;
-        public event EventHandler CloseUp;
         public BarItemLink AddItem(BarItem item) => ItemLinks.Add(item);
         public void AddItems(BarItem[] items) { foreach (var i in items) ItemLinks.Add(i); }
-        public void ClearLinks() => ItemLinks.Clear();
         public void ShowPopup(Point screenPoint)
         {
-            var e = new CancelEventArgs(); BeforePopup?.Invoke(this, e); if (e.Cancel) return;
             strip.Items.Clear();
             BarItemLinkCollection.Fill(strip.Items, ItemLinks, LinkHost.Menu);
-            strip.Closed -= OnClosed; strip.Closed += OnClosed;
             Popup?.Invoke(this, EventArgs.Empty);
             strip.Show(screenPoint);
         }
         public void ShowPopup(BarManager manager, Point screenPoint) { Manager = manager; ShowPopup(screenPoint); }
-        public void HidePopup() => strip.Close();
         public void BeginInit() { }
         public void EndInit() { }
-        void OnClosed(object s, ToolStripDropDownClosedEventArgs e) => CloseUp?.Invoke(this, EventArgs.Empty);
         protected override void Dispose(bool disposing) { if (disposing) strip.Dispose(); base.Dispose(disposing); }
     }
 }

@@ -14,7 +14,6 @@ namespace DevExpress.XtraBars.Ribbon
 {
     [Flags] public enum RibbonItemStyles { Default = 0, Large = 1, SmallWithText = 2, SmallWithoutText = 4, All = 7 }
     public enum RibbonControlStyle { Default, Office2007, Office2010, Office2013, Office2019, MacOffice, OfficeUniversal, TabletOffice }
-    public enum ShowPageHeadersMode { Default, Show, Hide, ShowOnMultiplePages }
 
     public class RibbonPageCategory : Component
     {
@@ -43,7 +42,6 @@ namespace DevExpress.XtraBars.Ribbon
         public string Text { get => text; set { text = value ?? ""; Page?.Ribbon?.RequestBuild(); } }
         public bool Visible { get => visible; set { visible = value; Page?.Ribbon?.RequestBuild(); } }
         public bool ShowCaptionButton { get; set; } = true;
-        public bool AllowTextClipping { get; set; } = true;
         public object Tag { get; set; }
         public BarItemLink AddItem(BarItem item) => ItemLinks.Add(item);
     }
@@ -139,24 +137,14 @@ namespace DevExpress.XtraBars.Ribbon
         public ApplicationButtonImageOptions ApplicationButtonImageOptions { get; } = new ApplicationButtonImageOptions();
         public object ApplicationButtonDropDownControl { get; set; }
         public Image ApplicationIcon { get; set; }
-        public string ApplicationButtonText { get; set; } = "";
         public object Images { get; set; }
         public object LargeImages { get; set; }
         public int MaxItemId { get; set; }
         public RibbonControlStyle RibbonStyle { get; set; }
-        public DefaultBoolean ShowApplicationButton { get; set; }
-        public ShowPageHeadersMode ShowPageHeadersMode { get; set; }
-        public bool ShowToolbarCustomizeItem { get; set; } = true;
-        public bool ShowExpandCollapseButton { get; set; }
-        public bool AllowMinimizeRibbon { get; set; } = true;
         public bool Minimized { get; set; }
-        public DefaultBoolean ShowSearchItem { get; set; }
-        public DefaultBoolean ShowQatLocationSelector { get; set; }
         public RibbonStatusBar StatusBar { get => statusBar; set { statusBar = value; if (value != null && value.Ribbon != this) value.Ribbon = this; } }
         public BarManager Manager => null;
         public event ItemClickEventHandler ItemClick;
-        public event EventHandler SelectedPageChanged;
-        public event RibbonPageChangingEventHandler SelectedPageChanging;
         internal void RaiseItemClick(ItemClickEventArgs e) => ItemClick?.Invoke(this, e);
 
         public RibbonPage SelectedPage
@@ -165,15 +153,13 @@ namespace DevExpress.XtraBars.Ribbon
             set
             {
                 if (value == selectedPage) return;
-                var e = new RibbonPageChangingEventArgs(value); SelectedPageChanging?.Invoke(this, e); if (e.Cancel) return;
-                selectedPage = value; RequestBuild(); SelectedPageChanged?.Invoke(this, EventArgs.Empty);
+                selectedPage = value; RequestBuild();
             }
         }
         public void BeginInit() { initCount++; }
         public void EndInit() { if (initCount > 0) initCount--; if (initCount == 0) Build(); }
         public void BeginUpdate() => BeginInit();
         public void EndUpdate() => EndInit();
-        public void ForceInitialize() => Build();
         internal void RequestBuild()
         {
             dirty = true;
@@ -211,16 +197,8 @@ namespace DevExpress.XtraBars.Ribbon
             pageStrip.ResumeLayout(); groupStrip.ResumeLayout();
         }
         static void Clear(ToolStrip s) { var old = new ToolStripItem[s.Items.Count]; s.Items.CopyTo(old, 0); s.Items.Clear(); foreach (var i in old) if (!(i is ToolStripControlHost)) i.Dispose(); }
-        public RibbonPage GetPageByText(string text) => Pages[text];
-        public void ShowCustomizationForm() { }
     }
 
-    public class RibbonPageChangingEventArgs : CancelEventArgs
-    {
-        public RibbonPageChangingEventArgs(RibbonPage page) { Page = page; }
-        public RibbonPage Page { get; }
-    }
-    public delegate void RibbonPageChangingEventHandler(object sender, RibbonPageChangingEventArgs e);
 
     /// <summary>Status bar of a ribbon form: a StatusStrip made from ItemLinks.</summary>
     public class RibbonStatusBar : StatusStrip
@@ -250,7 +228,5 @@ namespace DevExpress.XtraBars.Ribbon
         RibbonControl ribbon;
         public RibbonControl Ribbon { get => ribbon; set => ribbon = value; }
         public RibbonStatusBar StatusBar { get; set; }
-        public bool AllowFormGlass { get; set; }
-        public DefaultBoolean RibbonVisibility { get; set; }
     }
 }

@@ -18,7 +18,6 @@ namespace DevExpress.XtraEditors
     public enum ImageLocation { Default, TopCenter, TopLeft, TopRight, MiddleCenter, MiddleLeft, MiddleRight, BottomCenter, BottomLeft, BottomRight }
     public enum ImageAlignToText { None, LeftTop, LeftCenter, LeftBottom, RightTop, RightCenter, RightBottom, TopLeft, TopCenter, TopRight, BottomLeft, BottomCenter, BottomRight }
     public enum SplitCollapsePanel { None, Panel1, Panel2 }
-    public enum SplitPanelVisibility { Both, Panel1, Panel2 }
     public enum FormatCondition { None, Equal, NotEqual, Between, NotBetween, Less, Greater, GreaterOrEqual, LessOrEqual, Expression }
 
     internal static class Tips
@@ -37,7 +36,6 @@ namespace DevExpress.XtraEditors
         public bool LineVisible { get; set; }
         public LineLocation LineLocation { get; set; }
         public DashStyle LineStyle { get; set; }
-        public Color LineColor { get; set; }
         public IStyleController StyleController { get; set; }
         public UserLookAndFeel LookAndFeel { get; } = new UserLookAndFeel();
         public ToolTipIconType ToolTipIconType { get; set; }
@@ -63,7 +61,7 @@ namespace DevExpress.XtraEditors
         {
             base.OnPaint(e);
             if (!LineVisible) return;
-            using (var pen = new Pen(LineColor.IsEmpty ? SystemColors.ControlDark : LineColor) { DashStyle = LineStyle })
+            using (var pen = new Pen(SystemColors.ControlDark) { DashStyle = LineStyle })
             {
                 int y = LineLocation == LineLocation.Top ? 0 : LineLocation == LineLocation.Bottom ? Height - 1 : Height / 2;
                 e.Graphics.DrawLine(pen, 0, y, Width, y);
@@ -88,8 +86,6 @@ namespace DevExpress.XtraEditors
             public int ImageIndex { get => index; set { index = value; owner.ImageIndex = value; } }
             public ImageLocation Location { get => location; set { location = value; owner.ImageLocation = value; } }
             public ImageAlignToText ImageToTextAlignment { get => align; set { align = value; owner.TextImageRelation = value >= ImageAlignToText.TopLeft && value <= ImageAlignToText.TopRight ? TextImageRelation.ImageAboveText : value == ImageAlignToText.None ? TextImageRelation.Overlay : TextImageRelation.ImageBeforeText; } }
-            public int ImageToTextIndent { get; set; }
-            public object SvgImage { get; set; }
         }
         public SimpleButton() { ImageOptions = new ButtonImageOptions(this); Appearance.Changed += (s, e) => { Appearance.ApplyTo(this); if (Appearance.Image != null) Image = Appearance.Image; }; UseVisualStyleBackColor = true; }
         public ButtonImageOptions ImageOptions { get; }
@@ -115,7 +111,6 @@ namespace DevExpress.XtraEditors
         public new BorderStyles BorderStyle { get => borderStyle; set { borderStyle = value; base.BorderStyle = value == BorderStyles.NoBorder ? System.Windows.Forms.BorderStyle.None : value == BorderStyles.Style3D ? System.Windows.Forms.BorderStyle.Fixed3D : System.Windows.Forms.BorderStyle.FixedSingle; } }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public UserLookAndFeel LookAndFeel { get; } = new UserLookAndFeel();
-        public bool ContentImageAlignment { get; set; }
         public void BeginInit() { }
         public void EndInit() { }
     }
@@ -127,7 +122,6 @@ namespace DevExpress.XtraEditors
         public GroupControl() { base.BorderStyle = BorderStyles.NoBorder; Padding = new Padding(2, 22, 2, 2); SetStyle(ControlStyles.ResizeRedraw, true); AppearanceCaption.Changed += (s, e) => Invalidate(); }
         public AppearanceObject AppearanceCaption { get; } = new AppearanceObject();
         public bool ShowCaption { get => showCaption; set { showCaption = value; Padding = new Padding(2, value ? 22 : 2, 2, 2); Invalidate(); } }
-        public Locations CaptionLocation { get; set; }
         public override string Text { get => base.Text; set { base.Text = value; Invalidate(); } }
         protected override void OnPaint(PaintEventArgs e)
         {
@@ -156,7 +150,6 @@ namespace DevExpress.XtraEditors
         public bool ShowIcon { get => showIcon; set { showIcon = value; owner.ShowIcon = value; } }
         public Image Image { get; set; }
         public Image LargeImage { get; set; }
-        public object SvgImage { get; set; }
     }
 
     public class XtraForm : Form
@@ -165,8 +158,6 @@ namespace DevExpress.XtraEditors
         public FormIconOptions IconOptions { get; }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public UserLookAndFeel LookAndFeel { get; } = new UserLookAndFeel();
-        public bool AllowFormSkin { get; set; }
-        public bool ShowMdiChildCaptionInParentTitle { get; set; }
     }
 
     public class XtraUserControl : UserControl
@@ -187,7 +178,6 @@ namespace DevExpress.XtraEditors
         public SplitCollapsePanel CollapsePanel { get => collapsePanel; set { collapsePanel = value; ApplyCollapse(); } }
         public bool Collapsed { get => collapsed; set { collapsed = value; ApplyCollapse(); } }
         public bool IsPanelCollapsed => collapsed && collapsePanel != SplitCollapsePanel.None;
-        public SplitPanelVisibility PanelVisibility { get => Panel1Collapsed ? SplitPanelVisibility.Panel2 : Panel2Collapsed ? SplitPanelVisibility.Panel1 : SplitPanelVisibility.Both; set { Panel1Collapsed = value == SplitPanelVisibility.Panel2; Panel2Collapsed = value == SplitPanelVisibility.Panel1; } }
         public int SplitterPosition { get => SplitterDistance; set { position = value; ApplyPosition(); } }
         void ApplyCollapse()
         {
@@ -256,7 +246,6 @@ namespace DevExpress.XtraEditors
         public Icon Icon { get; set; }
         public int DefaultButtonIndex { get; set; }
         public DefaultBoolean AllowHtmlText { get; set; }
-        public int AutoCloseOptionsDelay { get; set; }
         public event EventHandler<XtraMessageShowingArgs> Showing;
         internal void RaiseShowing(XtraMessageShowingArgs e) => Showing?.Invoke(this, e);
     }
@@ -296,8 +285,6 @@ namespace DevExpress.XtraEditors
 
     public static class XtraMessageBox
     {
-        public static bool AllowCustomLookAndFeel { get; set; }
-        public static DefaultBoolean AllowHtmlText { get; set; }
         public static DialogResult Show(string text) => MessageBox.Show(text);
         public static DialogResult Show(string text, string caption) => MessageBox.Show(text, caption);
         public static DialogResult Show(string text, string caption, MessageBoxButtons buttons) => MessageBox.Show(text, caption, buttons);
@@ -357,8 +344,6 @@ namespace DevExpress.XtraEditors
         public FormatCondition Condition { get; set; }
         public string Expression { get; set; } = "";
         public string PredefinedName { get; set; } = "";
-        public object Value1 { get; set; }
-        public object Value2 { get; set; }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
     }
 }

@@ -64,11 +64,11 @@ namespace DevExpress.XtraEditors
             {
                 Inner.Dock = DockStyle.Fill;
                 Controls.Add(Inner);
-                Inner.KeyDown += (s, e) => { OnKeyDown(e); properties.RaiseKeyDown(this, e); };
+                Inner.KeyDown += (s, e) => OnKeyDown(e);
                 Inner.KeyUp += (s, e) => OnKeyUp(e);
-                Inner.KeyPress += (s, e) => { OnKeyPress(e); properties.RaiseKeyPress(this, e); };
+                Inner.KeyPress += (s, e) => OnKeyPress(e);
                 Inner.Click += (s, e) => { OnClick(e); properties.RaiseClick(this); };
-                Inner.DoubleClick += (s, e) => { OnDoubleClick(e); properties.RaiseDoubleClick(this); };
+                Inner.DoubleClick += (s, e) => OnDoubleClick(e);
                 Inner.MouseDown += (s, e) => OnMouseDown(e);
                 Inner.MouseUp += (s, e) => OnMouseUp(e);
                 Inner.MouseEnter += (s, e) => OnMouseEnter(e);
@@ -89,25 +89,16 @@ namespace DevExpress.XtraEditors
             properties.PropertiesChanged -= OnPropertiesChanged;
             properties = item; HookProperties(); ApplyProperties();
         }
-        public virtual string EditorTypeName => properties.EditorTypeName;
-        public IDisposable MenuManagerHolder => null;
         public DevExpress.Utils.Menu.IDXMenuManager MenuManager { get; set; }
-        public bool IsModified { get; set; }
-        public object OldEditValue { get; private set; }
-        public string ErrorText { get; set; } = "";
         public bool ReadOnly { get => properties.ReadOnly; set => properties.ReadOnly = value; }
 
         public event EventHandler EditValueChanged;
-        public event ChangingEventHandler EditValueChanging;
 
         public virtual object EditValue { get => editValue; set => SetEditValue(value, true); }
         protected void SetEditValue(object value, bool updateInner)
         {
             if (Equals(editValue, value)) { if (updateInner) UpdateInner(); return; }
-            var ce = new ChangingEventArgs(editValue, value);
-            EditValueChanging?.Invoke(this, ce);
-            if (ce.Cancel || !properties.RaiseEditValueChanging(this, editValue, value)) { UpdateInner(); return; }
-            OldEditValue = editValue; editValue = ce.NewValue; IsModified = true;
+            editValue = value;
             if (updateInner) UpdateInner();
             OnEditValueChanged();
         }
@@ -134,10 +125,7 @@ namespace DevExpress.XtraEditors
         protected override void OnGotFocus(EventArgs e) { base.OnGotFocus(e); if (Inner != null && Inner.CanFocus) Inner.Focus(); }
         /// <summary>Focus goes to the hosted control (the editor itself is not a tab stop, so Tab and Shift+Tab pass through it).</summary>
         public new bool Focus() => Inner != null && Inner.CanFocus ? Inner.Focus() : base.Focus();
-        protected override void OnValidating(CancelEventArgs e) { base.OnValidating(e); properties.RaiseValidating(this, e); }
         public virtual void SelectAll() { if (Inner is TextBoxBase t) t.SelectAll(); else if (Inner is ComboBox c) c.SelectAll(); }
-        public bool DoValidate() { var e = new CancelEventArgs(); OnValidating(e); if (!e.Cancel) OnValidated(EventArgs.Empty); return !e.Cancel; }
-        public void Reset() => EditValue = null;
         public virtual void RefreshEditValue() => UpdateInner();
         public static bool IsNull(object v) => v == null || v is DBNull;
     }
@@ -163,7 +151,7 @@ namespace DevExpress.XtraEditors
             if (m.MaskType == MaskType.Numeric && decimal.TryParse(text, NumberStyles.Any, CultureInfo.CurrentCulture, out var d)) return d;
             if (m.MaskType == MaskType.Numeric && text.Trim() == "") return null;
             if ((m.MaskType == MaskType.DateTime || m.MaskType == MaskType.DateTimeAdvancingCaret) && DateTime.TryParse(text, out var dt)) return dt;
-            return Properties.RaiseParseEditValue(this, text);
+            return text;
         }
         protected override void UpdateInnerFromValue()
         {
@@ -179,20 +167,11 @@ namespace DevExpress.XtraEditors
             Box.MaxLength = p.MaxLength > 0 ? p.MaxLength : 32767;
             Box.PasswordChar = p.PasswordChar;
             Box.UseSystemPasswordChar = p.UseSystemPasswordChar;
-            Box.CharacterCasing = p.CharacterCasing;
             Box.ReadOnly = p.ReadOnly || p.TextEditStyle == TextEditStyles.DisableTextEditor;
             Box.Visible = p.TextEditStyle != TextEditStyles.HideTextEditor;
             var h = p.Appearance.TextOptions.HAlignment;
             Box.TextAlign = h == HorzAlignment.Far ? HorizontalAlignment.Right : h == HorzAlignment.Center ? HorizontalAlignment.Center : HorizontalAlignment.Left;
         }
-        public int SelectionStart { get => Box?.SelectionStart ?? 0; set { if (Box != null) Box.SelectionStart = value; } }
-        public int SelectionLength { get => Box?.SelectionLength ?? 0; set { if (Box != null) Box.SelectionLength = value; } }
-        public string SelectedText { get => Box?.SelectedText ?? ""; set { if (Box != null) Box.SelectedText = value; } }
-        public void Select(int start, int length) => Box?.Select(start, length);
-        public void DeselectAll() => Box?.DeselectAll();
-        public void Paste() => Box?.Paste();
-        public void Copy() => Box?.Copy();
-        public void Cut() => Box?.Cut();
     }
 
     public class ButtonEdit : TextEdit
@@ -201,7 +180,6 @@ namespace DevExpress.XtraEditors
         protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemButtonEdit();
         public new RepositoryItemButtonEdit Properties => (RepositoryItemButtonEdit)base.Properties;
         public event ButtonPressedEventHandler ButtonClick;
-        public event ButtonPressedEventHandler ButtonPressed;
         protected virtual bool ShowsButtons => Inner is TextBox;
         protected override void ApplyProperties()
         {
@@ -213,21 +191,18 @@ namespace DevExpress.XtraEditors
             {
                 var eb = Properties.Buttons[i];
                 if (!eb.Visible) continue;
-                var b = new Button { Text = eb.DisplayText, Image = eb.Image, Width = eb.Width > 0 ? eb.Width : Math.Max(18, Height), Dock = eb.IsLeft ? DockStyle.Left : DockStyle.Right,
+                var b = new Button { Text = eb.DisplayText, Image = eb.Image, Width = eb.Width > 0 ? eb.Width : Math.Max(18, Height), Dock = DockStyle.Right,
                     Enabled = eb.Enabled, FlatStyle = FlatStyle.Flat, TabStop = false, Tag = eb, Margin = Padding.Empty, Padding = Padding.Empty };
                 b.FlatAppearance.BorderSize = 0;
                 b.Click += (s, e) => { if (!Properties.ReadOnly || Properties.TextEditStyle != TextEditStyles.Standard) PerformClick((EditorButton)((Button)s).Tag); };
                 buttons.Add(b); Controls.Add(b);
-                if (!string.IsNullOrEmpty(eb.ToolTip)) ToolTipHelper.Set(b, "", eb.ToolTip);
             }
             Inner.BringToFront();
         }
         public void PerformClick(EditorButton button) => OnClickButton(button);
         protected virtual void OnClickButton(EditorButton button)
         {
-            var e = new ButtonPressedEventArgs(button);
-            ButtonPressed?.Invoke(this, e);
-            ButtonClick?.Invoke(this, e);
+            ButtonClick?.Invoke(this, new ButtonPressedEventArgs(button));
             Properties.RaiseButtonClick(this, button);
         }
     }
@@ -240,8 +215,6 @@ namespace DevExpress.XtraEditors
         public new RepositoryItemPopupBase Properties => (RepositoryItemPopupBase)base.Properties;
         public event EventHandler Popup;
         public event EventHandler Closed;
-        public event CancelEventHandler QueryPopUp;
-        public bool IsPopupOpen => popup != null && popup.Visible || Inner is ComboBox c && c.DroppedDown;
         protected virtual Control GetPopupControl() => null;
         protected override void OnClickButton(EditorButton button)
         {
@@ -249,7 +222,7 @@ namespace DevExpress.XtraEditors
         }
         public virtual void ShowPopup()
         {
-            var q = new CancelEventArgs(); QueryPopUp?.Invoke(this, q); if (q.Cancel || Properties.ReadOnly) return;
+            if (Properties.ReadOnly) return;
             var content = GetPopupControl();
             if (content == null) { if (Inner is ComboBox cb) cb.DroppedDown = true; return; }
             popup?.Close();
@@ -262,7 +235,6 @@ namespace DevExpress.XtraEditors
             popup.Show(this, new Point(0, Height));
         }
         public virtual void ClosePopup() { if (popup != null && popup.Visible) popup.Close(); else if (Inner is ComboBox cb) cb.DroppedDown = false; }
-        public void CancelPopup() => ClosePopup();
         protected virtual void OnPopupClosed() { Closed?.Invoke(this, EventArgs.Empty); Properties.RaiseClosed(this); }
     }
 
@@ -284,8 +256,7 @@ namespace DevExpress.XtraEditors
         protected virtual void OnDropDown() { }
         protected virtual IList ListItems => loadedItems;
         public event EventHandler SelectedIndexChanged;
-        public event EventHandler SelectedValueChanged;
-        protected virtual void OnSelectedIndexChanged() { SelectedIndexChanged?.Invoke(this, EventArgs.Empty); SelectedValueChanged?.Invoke(this, EventArgs.Empty); }
+        protected virtual void OnSelectedIndexChanged() => SelectedIndexChanged?.Invoke(this, EventArgs.Empty);
         protected void LoadItems()
         {
             var items = ListItems;
@@ -526,9 +497,8 @@ namespace DevExpress.XtraEditors
         protected override void ApplyProperties()
         {
             base.ApplyProperties();
-            var b = (TextBox)Inner; b.ScrollBars = Properties.ScrollBars; b.WordWrap = Properties.WordWrap; b.AcceptsTab = Properties.AcceptsTab;
+            var b = (TextBox)Inner; b.ScrollBars = Properties.ScrollBars; b.WordWrap = Properties.WordWrap;
         }
-        public string[] Lines { get => ((TextBox)Inner).Lines; set => Text = string.Join(Environment.NewLine, value); }
     }
 
     public class BaseCheckEdit : BaseEdit
@@ -553,22 +523,20 @@ namespace DevExpress.XtraEditors
             if (Box.CheckState == shownState) return;
             shownState = Box.CheckState;
             InnerChanged(Properties.GetValue(Box.CheckState));
-            CheckedChanged?.Invoke(this, EventArgs.Empty); CheckStateChanged?.Invoke(this, EventArgs.Empty);
+            CheckedChanged?.Invoke(this, EventArgs.Empty);
             Properties.RaiseCheckedChanged(this);
         }
         public event EventHandler CheckedChanged;
-        public event EventHandler CheckStateChanged;
         public bool Checked { get => Box.Checked; set => Box.Checked = value; }
         public CheckState CheckState { get => Box.CheckState; set => Box.CheckState = value; }
         public override string Text { get => Properties.Caption; set => Properties.Caption = value; }
         protected override void ApplyProperties()
         {
             base.ApplyProperties();
-            Box.Text = Properties.Caption; Box.AutoCheck = !Properties.ReadOnly; Box.ThreeState = Properties.AllowGrayed;
+            Box.Text = Properties.Caption; Box.AutoCheck = !Properties.ReadOnly;
             if (Properties.CheckStyle == CheckStyles.Radio) Box.Appearance = System.Windows.Forms.Appearance.Normal;
         }
         protected override void UpdateInnerFromValue() => Box.CheckState = Properties.GetCheckState(editValue);
-        public void Toggle() => Checked = !Checked;
     }
 
     public class PopupContainerEdit : PopupBaseEdit
@@ -629,7 +597,6 @@ namespace DevExpress.XtraEditors
             foreach (var i in Items()) if (checkedValues.Contains(Convert.ToString(i.Value ?? i.Description).Trim())) shown.Add(i.ToString());
             Inner.Text = string.Join(Properties.SeparatorChar + " ", shown);
         }
-        public void SetEditValue(object value) => EditValue = value;
         public void CheckAll() => EditValue = string.Join(Properties.SeparatorChar + " ", ValuesOf(true));
         public void UnCheckAll() => EditValue = "";
         List<string> ValuesOf(bool all) { var v = new List<string>(); foreach (var i in Items()) if (all || i.CheckState == CheckState.Checked) v.Add(Convert.ToString(i.Value ?? i.Description)); return v; }
@@ -703,7 +670,6 @@ namespace DevExpress.XtraEditors
         public int Position { get => Bar.Value; set => EditValue = value; }
         public void PerformStep() => Position = Math.Min(Bar.Maximum, Position + Properties.Step);
         public void Increment(int value) => Position = Math.Min(Bar.Maximum, Position + value);
-        public void Decrement(int value) => Position = Math.Max(Bar.Minimum, Position - value);
     }
 
     public class MarqueeProgressBarControl : BaseProgressBarControl
@@ -711,7 +677,6 @@ namespace DevExpress.XtraEditors
         protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemMarqueeProgressBar();
         protected override Control CreateInner() => new ProgressBar { Style = ProgressBarStyle.Marquee, MarqueeAnimationSpeed = 100 };
         public new RepositoryItemMarqueeProgressBar Properties => (RepositoryItemMarqueeProgressBar)base.Properties;
-        protected override void ApplyProperties() { base.ApplyProperties(); ((ProgressBar)Inner).MarqueeAnimationSpeed = Properties.Stopped ? 0 : Math.Max(1, Properties.MarqueeAnimationSpeed); }
         public override string Text { get => base.Text; set => base.Text = value; }
     }
 }

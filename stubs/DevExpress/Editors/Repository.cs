@@ -19,12 +19,6 @@ namespace DevExpress.XtraEditors.Mask
         public MaskType MaskType { get; set; }
         public string EditMask { get; set; } = "";
         public bool UseMaskAsDisplayFormat { get; set; }
-        public bool SaveLiteral { get; set; } = true;
-        public bool ShowPlaceHolders { get; set; } = true;
-        public char PlaceHolder { get; set; } = '_';
-        public bool IgnoreMaskBlank { get; set; } = true;
-        public bool BeepOnError { get; set; }
-        public System.Globalization.CultureInfo Culture { get; set; }
     }
 }
 
@@ -39,7 +33,6 @@ namespace DevExpress.XtraEditors.Controls
     public enum StyleIndeterminate { Grayed, Unchecked, Inactive }
     public enum ProgressViewStyle { Broken, Solid }
     public enum ResizeMode { Default, FrameResize, LiveResize }
-    public enum PictureSizeMode { Clip, Stretch, Zoom, Squeeze, StretchHorizontal, StretchVertical }
 
     public class EditorButton
     {
@@ -48,14 +41,10 @@ namespace DevExpress.XtraEditors.Controls
         public EditorButton(ButtonPredefines kind, string caption) : this(kind) { Caption = caption; }
         public ButtonPredefines Kind { get; set; }
         public string Caption { get; set; } = "";
-        public object Tag { get; set; }
         public bool Visible { get; set; } = true;
         public bool Enabled { get; set; } = true;
-        public bool IsLeft { get; set; }
         public int Width { get; set; } = -1;
-        public string ToolTip { get; set; } = "";
         public Image Image { get; set; }
-        public int Index { get; internal set; }
         public string DisplayText => !string.IsNullOrEmpty(Caption) ? Caption
             : Kind == ButtonPredefines.Combo || Kind == ButtonPredefines.DropDown || Kind == ButtonPredefines.Down ? "▾"
             : Kind == ButtonPredefines.Plus ? "+" : Kind == ButtonPredefines.Minus ? "-" : Kind == ButtonPredefines.Delete || Kind == ButtonPredefines.Close || Kind == ButtonPredefines.Clear ? "×"
@@ -82,7 +71,7 @@ namespace DevExpress.XtraEditors.Controls
     public class EditorButtonCollection : NotifyingCollection
     {
         public EditorButton this[int index] => (EditorButton)List[index];
-        public int Add(EditorButton button) { button.Index = Count; return List.Add(button); }
+        public int Add(EditorButton button) => List.Add(button);
         public void AddRange(EditorButton[] buttons) { BeginUpdate(); foreach (var b in buttons) Add(b); EndUpdate(); }
         public void Insert(int index, EditorButton button) => List.Insert(index, button);
         public void Remove(EditorButton button) => List.Remove(button);
@@ -111,7 +100,6 @@ namespace DevExpress.XtraEditors.Controls
         public string Description { get; set; }
         public CheckState CheckState { get; set; }
         public bool Enabled { get; set; } = true;
-        public object Tag { get; set; }
         public override string ToString() => !string.IsNullOrEmpty(Description) ? Description : Convert.ToString(Value);
     }
 
@@ -135,7 +123,6 @@ namespace DevExpress.XtraEditors.Controls
         public object Value { get; set; }
         public string Description { get; set; } = "";
         public bool Enabled { get; set; } = true;
-        public object Tag { get; set; }
     }
 
     public class RadioGroupItemCollection : NotifyingCollection
@@ -212,13 +199,6 @@ namespace DevExpress.XtraEditors.Controls
     }
     public delegate void ConvertEditValueEventHandler(object sender, ConvertEditValueEventArgs e);
 
-    public class ChangingEventArgs : CancelEventArgs
-    {
-        public ChangingEventArgs(object oldValue, object newValue) { OldValue = oldValue; NewValue = newValue; }
-        public object OldValue { get; }
-        public object NewValue { get; set; }
-    }
-    public delegate void ChangingEventHandler(object sender, ChangingEventArgs e);
 }
 
 namespace DevExpress.XtraEditors.Repository
@@ -237,7 +217,7 @@ namespace DevExpress.XtraEditors.Repository
         public RepositoryItem()
         {
             DisplayFormat = new FormatInfo(); EditFormat = new FormatInfo();
-            foreach (var a in new[] { Appearance, AppearanceFocused, AppearanceDisabled, AppearanceReadOnly }) a.Changed += (s, e) => OnPropertiesChanged();
+            foreach (var a in new[] { Appearance, AppearanceFocused }) a.Changed += (s, e) => OnPropertiesChanged();
         }
         public string Name { get; set; } = "";
         public bool AutoHeight { get; set; } = true;
@@ -247,34 +227,16 @@ namespace DevExpress.XtraEditors.Repository
         public BorderStyles BorderStyle { get; set; }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public AppearanceObject AppearanceFocused { get; } = new AppearanceObject();
-        public AppearanceObject AppearanceDisabled { get; } = new AppearanceObject();
-        public AppearanceObject AppearanceReadOnly { get; } = new AppearanceObject();
         public UserLookAndFeel LookAndFeel { get; } = new UserLookAndFeel();
         public FormatInfo DisplayFormat { get; }
         public FormatInfo EditFormat { get; }
-        public object Tag { get; set; }
         public BaseEdit OwnerEdit { get; internal set; }
-        public virtual string EditorTypeName => "TextEdit";
 
         public event EventHandler EditValueChanged;
-        public event ChangingEventHandler EditValueChanging;
         public event ConvertEditValueEventHandler FormatEditValue;
-        public event ConvertEditValueEventHandler ParseEditValue;
         public event EventHandler Click;
-        public event EventHandler DoubleClick;
-        public event KeyEventHandler KeyDown;
-        public event KeyPressEventHandler KeyPress;
-        public event CancelEventHandler Validating;
         protected internal virtual void RaiseEditValueChanged(object sender) => EditValueChanged?.Invoke(sender, EventArgs.Empty);
-        protected internal virtual bool RaiseEditValueChanging(object sender, object oldValue, object newValue)
-        { var e = new ChangingEventArgs(oldValue, newValue); EditValueChanging?.Invoke(sender, e); return !e.Cancel; }
         protected internal void RaiseClick(object sender) => Click?.Invoke(sender, EventArgs.Empty);
-        protected internal void RaiseDoubleClick(object sender) => DoubleClick?.Invoke(sender, EventArgs.Empty);
-        protected internal void RaiseKeyDown(object sender, KeyEventArgs e) => KeyDown?.Invoke(sender, e);
-        protected internal void RaiseKeyPress(object sender, KeyPressEventArgs e) => KeyPress?.Invoke(sender, e);
-        protected internal void RaiseValidating(object sender, CancelEventArgs e) => Validating?.Invoke(sender, e);
-        public object RaiseParseEditValue(object sender, object value)
-        { var e = new ConvertEditValueEventArgs(value); ParseEditValue?.Invoke(sender, e); return e.Value; }
 
         /// <summary>Text shown for a value, after FormatEditValue and DisplayFormat.</summary>
         public virtual string GetDisplayText(object editValue) => GetDisplayText(DisplayFormat, editValue);
@@ -308,12 +270,9 @@ namespace DevExpress.XtraEditors.Repository
         public int MaxLength { get => Get(nameof(MaxLength), 0); set => Set(nameof(MaxLength), value); }
         public char PasswordChar { get => Get(nameof(PasswordChar), '\0'); set => Set(nameof(PasswordChar), value); }
         public bool UseSystemPasswordChar { get => Get(nameof(UseSystemPasswordChar), false); set => Set(nameof(UseSystemPasswordChar), value); }
-        public CharacterCasing CharacterCasing { get => Get(nameof(CharacterCasing), CharacterCasing.Normal); set => Set(nameof(CharacterCasing), value); }
         public string NullValuePrompt { get; set; } = "";
         public bool NullValuePromptShowForEmptyValue { get; set; }
         public bool ValidateOnEnterKey { get; set; }
-        public bool AllowNullInput { get; set; } = true;
-        public HorzAlignment HorizontalAlignment { get; set; }
         public TextEditStyles TextEditStyle { get => Get(nameof(TextEditStyle), TextEditStyles.Standard); set => Set(nameof(TextEditStyle), value); }
         public override BaseEdit CreateEditor() => new TextEdit();
         public override string GetDisplayText(object editValue)
@@ -329,8 +288,7 @@ namespace DevExpress.XtraEditors.Repository
         public RepositoryItemButtonEdit() { Buttons.Changed += (s, e) => OnPropertiesChanged(); }
         public EditorButtonCollection Buttons { get; } = new EditorButtonCollection();
         public event ButtonPressedEventHandler ButtonClick;
-        public event ButtonPressedEventHandler ButtonPressed;
-        protected internal void RaiseButtonClick(object sender, EditorButton b) { ButtonPressed?.Invoke(sender, new ButtonPressedEventArgs(b)); ButtonClick?.Invoke(sender, new ButtonPressedEventArgs(b)); }
+        protected internal void RaiseButtonClick(object sender, EditorButton b) { ButtonClick?.Invoke(sender, new ButtonPressedEventArgs(b)); }
         public override BaseEdit CreateEditor() => new ButtonEdit();
     }
 
@@ -338,8 +296,6 @@ namespace DevExpress.XtraEditors.Repository
     {
         public bool PopupSizeable { get; set; } = true;
         public ResizeMode PopupResizeMode { get; set; }
-        public Size PopupFormSize { get; set; }
-        public bool ShowDropDown { get; set; } = true;
         public event EventHandler Popup;
         public event EventHandler Closed;
         protected internal void RaisePopup(object s) => Popup?.Invoke(s, EventArgs.Empty);
@@ -353,8 +309,6 @@ namespace DevExpress.XtraEditors.Repository
         public RepositoryItemComboBox() { Items.Changed += (s, e) => OnPropertiesChanged(); }
         public ComboBoxItemCollection Items { get; } = new ComboBoxItemCollection();
         public int DropDownRows { get; set; } = 7;
-        public bool Sorted { get; set; }
-        public bool AutoComplete { get; set; } = true;
         public event EventHandler SelectedIndexChanged;
         protected internal void RaiseSelectedIndexChanged(object s) => SelectedIndexChanged?.Invoke(s, EventArgs.Empty);
         public override BaseEdit CreateEditor() => new ComboBoxEdit();
@@ -362,7 +316,6 @@ namespace DevExpress.XtraEditors.Repository
 
     public class RepositoryItemMRUEdit : RepositoryItemComboBox
     {
-        public int MaxItemCount { get; set; } = 10;
         public override BaseEdit CreateEditor() => new MRUEdit();
     }
 
@@ -371,7 +324,6 @@ namespace DevExpress.XtraEditors.Repository
         public object DataSource { get => Get<object>(nameof(DataSource)); set => Set(nameof(DataSource), value); }
         public string DisplayMember { get => Get(nameof(DisplayMember), ""); set => Set(nameof(DisplayMember), value); }
         public string ValueMember { get => Get(nameof(ValueMember), ""); set => Set(nameof(ValueMember), value); }
-        public int PopupWidth { get; set; }
         /// <summary>Value of a member of a list item (DataRowView, DataRow or object).</summary>
         public static object GetMember(object item, string member)
         {
@@ -400,7 +352,6 @@ namespace DevExpress.XtraEditors.Repository
             foreach (var r in GetRows()) if (ValuesEqual(GetMember(r, ValueMember), keyValue)) return r;
             return null;
         }
-        public object GetDataSourceValue(string fieldName, int rowIndex) { var rows = GetRows(); return rowIndex >= 0 && rowIndex < rows.Count ? GetMember(rows[rowIndex], fieldName) : null; }
         public object GetKeyValueByDisplayText(string text)
         {
             foreach (var r in GetRows()) if (Convert.ToString(GetMember(r, DisplayMember)) == text) return GetMember(r, ValueMember);
@@ -421,16 +372,7 @@ namespace DevExpress.XtraEditors.Repository
         public int DropDownRows { get; set; } = 7;
         public SearchMode SearchMode { get; set; }
         public int AutoSearchColumnIndex { get; set; }
-        public bool ShowHeader { get; set; } = true;
-        public bool ShowFooter { get; set; } = true;
-        public bool ShowLines { get; set; } = true;
-        public bool AllowDropDownWhenReadOnly { get; set; }
         public void BestFit() { }
-        public void PopulateColumns()
-        {
-            var rows = GetRows(); Columns.Clear();
-            if (rows is ITypedList tl) foreach (PropertyDescriptor p in tl.GetItemProperties(null)) Columns.Add(new LookUpColumnInfo(p.Name, p.Name));
-        }
         public override BaseEdit CreateEditor() => new LookUpEdit();
     }
 
@@ -440,10 +382,6 @@ namespace DevExpress.XtraEditors.Repository
         public RepositoryItemTimeEdit VistaTimeProperties { get; } = new RepositoryItemTimeEdit();
         public DateTime MinValue { get => Get(nameof(MinValue), DateTime.MinValue); set => Set(nameof(MinValue), value); }
         public DateTime MaxValue { get => Get(nameof(MaxValue), DateTime.MinValue); set => Set(nameof(MaxValue), value); }
-        public DefaultBoolean VistaDisplayMode { get; set; }
-        public DefaultBoolean VistaEditTime { get; set; }
-        public bool ShowClear { get; set; } = true;
-        public bool ShowToday { get; set; } = true;
         public string DateFormat => !DisplayFormat.IsEmpty ? DisplayFormat.FormatString : !string.IsNullOrEmpty(Mask.EditMask) ? Mask.EditMask : EditFormat.IsEmpty ? "d" : EditFormat.FormatString;
         public override BaseEdit CreateEditor() => new DateEdit();
     }
@@ -483,9 +421,6 @@ namespace DevExpress.XtraEditors.Repository
     {
         public ScrollBars ScrollBars { get => Get(nameof(ScrollBars), ScrollBars.Vertical); set => Set(nameof(ScrollBars), value); }
         public bool WordWrap { get => Get(nameof(WordWrap), true); set => Set(nameof(WordWrap), value); }
-        public bool AcceptsTab { get; set; }
-        public bool AcceptsReturn { get; set; } = true;
-        public int LinesCount { get; set; }
         public override BaseEdit CreateEditor() => new MemoEdit();
     }
 
@@ -493,7 +428,6 @@ namespace DevExpress.XtraEditors.Repository
     {
         public ScrollBars ScrollBars { get; set; } = ScrollBars.Vertical;
         public bool WordWrap { get; set; } = true;
-        public bool ShowIcon { get; set; } = true;
         public override BaseEdit CreateEditor() => new MemoEdit();
     }
 
@@ -505,31 +439,27 @@ namespace DevExpress.XtraEditors.Repository
         public bool AutoWidth { get; set; }
         public CheckStyles CheckStyle { get; set; }
         public StyleIndeterminate NullStyle { get; set; }
-        public bool AllowGrayed { get => Get(nameof(AllowGrayed), false); set => Set(nameof(AllowGrayed), value); }
         public object ValueChecked { get; set; } = true;
         public object ValueUnchecked { get; set; } = false;
-        public object ValueGrayed { get; set; }
         public string DisplayValueChecked { get; set; } = "";
         public string DisplayValueUnchecked { get; set; } = "";
         public string DisplayValueGrayed { get; set; } = "";
         public Image PictureChecked { get; set; }
         public Image PictureUnchecked { get; set; }
         public Image PictureGrayed { get; set; }
-        public HorzAlignment GlyphAlignment { get; set; }
         public event EventHandler CheckedChanged;
-        public event EventHandler CheckStateChanged;
-        protected internal void RaiseCheckedChanged(object s) { CheckedChanged?.Invoke(s, EventArgs.Empty); CheckStateChanged?.Invoke(s, EventArgs.Empty); }
+        protected internal void RaiseCheckedChanged(object s) => CheckedChanged?.Invoke(s, EventArgs.Empty);
         /// <summary>Check state that a value stands for: ValueChecked, ValueUnchecked, else a Boolean reading of it.</summary>
         public CheckState GetCheckState(object value)
         {
             if (RepositoryItemLookUpEditBase.ValuesEqual(value, ValueChecked)) return CheckState.Checked;
             if (RepositoryItemLookUpEditBase.ValuesEqual(value, ValueUnchecked)) return CheckState.Unchecked;
-            if (value == null || value is DBNull) return NullStyle == StyleIndeterminate.Unchecked || !AllowGrayed ? CheckState.Unchecked : CheckState.Indeterminate;
+            if (value == null || value is DBNull) return NullStyle == StyleIndeterminate.Unchecked ? CheckState.Unchecked : CheckState.Indeterminate;
             if (value is bool b) return b ? CheckState.Checked : CheckState.Unchecked;
             if (value is string s) { if (bool.TryParse(s, out var sb)) return sb ? CheckState.Checked : CheckState.Unchecked; if (s == "1" || s == "S") return CheckState.Checked; return CheckState.Unchecked; }
             try { return Convert.ToDecimal(value) != 0 ? CheckState.Checked : CheckState.Unchecked; } catch (Exception) { return CheckState.Unchecked; }
         }
-        public object GetValue(CheckState state) => state == CheckState.Checked ? ValueChecked : state == CheckState.Unchecked ? ValueUnchecked : ValueGrayed;
+        public object GetValue(CheckState state) => state == CheckState.Checked ? ValueChecked : ValueUnchecked;
         public override string GetDisplayText(object editValue)
         {
             var st = GetCheckState(editValue);
@@ -552,8 +482,6 @@ namespace DevExpress.XtraEditors.Repository
     {
         public bool ShowTitle { get => Get(nameof(ShowTitle), false); set => Set(nameof(ShowTitle), value); }
         public ProgressViewStyle ProgressViewStyle { get; set; }
-        public Color StartColor { get; set; }
-        public Color EndColor { get; set; }
     }
 
     public class RepositoryItemProgressBar : RepositoryItemBaseProgressBar
@@ -561,25 +489,18 @@ namespace DevExpress.XtraEditors.Repository
         public int Minimum { get => Get(nameof(Minimum), 0); set => Set(nameof(Minimum), value); }
         public int Maximum { get => Get(nameof(Maximum), 100); set => Set(nameof(Maximum), value); }
         public int Step { get => Get(nameof(Step), 10); set => Set(nameof(Step), value); }
-        public bool PercentView { get; set; } = true;
         public override BaseEdit CreateEditor() => new ProgressBarControl();
     }
 
     public class RepositoryItemMarqueeProgressBar : RepositoryItemBaseProgressBar
     {
         public DevExpress.Utils.Drawing.ProgressAnimationMode ProgressAnimationMode { get; set; }
-        public int MarqueeAnimationSpeed { get; set; } = 100;
-        public bool Stopped { get; set; }
         public override BaseEdit CreateEditor() => new MarqueeProgressBarControl();
     }
 
     public class RepositoryItemPopupContainerEdit : RepositoryItemPopupBase
     {
         public PopupContainerControl PopupControl { get; set; }
-        public bool ShowPopupCloseButton { get; set; } = true;
-        public bool CloseOnOuterMouseClick { get; set; } = true;
-        public event EventHandler QueryResultValue;
-        public event ConvertEditValueEventHandler QueryDisplayText;
         public override BaseEdit CreateEditor() => new PopupContainerEdit();
     }
 
@@ -591,7 +512,6 @@ namespace DevExpress.XtraEditors.Repository
         public object DataSource { get => Get<object>(nameof(DataSource)); set => Set(nameof(DataSource), value); }
         public string DisplayMember { get; set; } = "";
         public string ValueMember { get; set; } = "";
-        public bool SelectAllItemVisible { get; set; } = true;
         public override BaseEdit CreateEditor() => new CheckedComboBoxEdit();
     }
 
@@ -599,16 +519,11 @@ namespace DevExpress.XtraEditors.Repository
     {
         public bool SingleClick { get; set; }
         public string Caption { get; set; } = "";
-        public Color LinkColor { get; set; }
-        public event EventHandler OpenLink;
-        protected internal void RaiseOpenLink(object s) => OpenLink?.Invoke(s, EventArgs.Empty);
         public override string GetDisplayText(object editValue) => string.IsNullOrEmpty(Caption) ? base.GetDisplayText(editValue) : Caption;
     }
 
     public class RepositoryItemPictureEdit : RepositoryItem
     {
-        public PictureSizeMode SizeMode { get; set; }
-        public bool ShowMenu { get; set; } = true;
         public override string GetDisplayText(object editValue) => "";
     }
 
@@ -629,11 +544,4 @@ namespace DevExpress.XtraEditors.Repository
         public bool Contains(RepositoryItem item) => List.Contains(item);
     }
 
-    /// <summary>Holder of repository items that several controls share (PersistentRepository).</summary>
-    public class PersistentRepository : Component
-    {
-        public PersistentRepository() { }
-        public PersistentRepository(IContainer container) { container?.Add(this); }
-        public RepositoryItemCollection Items { get; } = new RepositoryItemCollection();
-    }
 }

@@ -42,9 +42,7 @@ namespace DevExpress.XtraLayout
         public string ToolTip { get; set; } = "";
         public string ToolTipTitle { get; set; } = "";
         public ToolTipIconType ToolTipIconType { get; set; }
-        public string IconToolTip { get; set; } = "";
         public string IconToolTipTitle { get; set; } = "";
-        public bool IconImmediateToolTip { get; set; }
     }
 
     public class OptionsItemText
@@ -79,7 +77,6 @@ namespace DevExpress.XtraLayout
         public AppearanceObject AppearanceItemCaption { get; } = new AppearanceObject();
         public OptionsToolTip OptionsToolTip { get; } = new OptionsToolTip();
         public bool AllowHotTrack { get; set; } = true;
-        public bool ShowInCustomizationForm { get; set; } = true;
         public object Tag { get; set; }
         public Image Image { get; set; }
         public LayoutControlGroup Parent { get; internal set; }
@@ -87,8 +84,6 @@ namespace DevExpress.XtraLayout
         public bool IsHidden => visibility == LayoutVisibility.Never || visibility == LayoutVisibility.OnlyInCustomization;
         public bool Visible => !IsHidden && (Parent == null || Parent.Visible);
         protected void Changed() => Owner?.RequestArrange();
-        public void HideToCustomization() => Visibility = LayoutVisibility.Never;
-        public void RestoreFromCustomization() => Visibility = LayoutVisibility.Always;
         public virtual void BeginInit() { }
         public virtual void EndInit() { Changed(); }
     }
@@ -100,8 +95,6 @@ namespace DevExpress.XtraLayout
         public LayoutControlItem(LayoutControl layout, Control control) { Control = control; layout?.Root.Items.Add(this); }
         public Control Control { get => control; set { control = value; Changed(); } }
         public ContentAlignment ControlAlignment { get; set; } = ContentAlignment.MiddleLeft;
-        public bool FillControlToClientArea { get; set; } = true;
-        public int ControlMaxSize { get; set; }
     }
 
     public class EmptySpaceItem : BaseLayoutItem { public EmptySpaceItem() { TextVisible = false; } }
@@ -150,12 +143,8 @@ namespace DevExpress.XtraLayout
         public OptionsItemText OptionsItemText { get; } = new OptionsItemText();
         public AppearanceObject AppearanceGroup { get; } = new AppearanceObject();
         public bool Expanded { get; set; } = true;
-        public bool ExpandButtonVisible { get; set; }
-        public LayoutType DefaultLayoutType { get; set; }
-        public bool AllowDrawBackground { get; set; } = true;
         public LayoutControlItem AddItem(string text, Control control) { var i = new LayoutControlItem { Text = text, Control = control }; Items.Add(i); return i; }
         public LayoutControlItem AddItem() { var i = new LayoutControlItem(); Items.Add(i); return i; }
-        public LayoutControlGroup AddGroup(string text) { var g = new LayoutControlGroup { Text = text }; Items.Add(g); return g; }
         public void BeginUpdate() { }
         public void EndUpdate() => Owner?.RequestArrange();
         /// <summary>Offset of the items inside the group from its top-left corner.</summary>
@@ -172,15 +161,11 @@ namespace DevExpress.XtraLayout
     {
         public bool UseDefaultDragAndDropRendering { get; set; } = true;
         public bool AllowHotTrack { get; set; }
-        public bool HighlightFocusedItem { get; set; }
-        public bool DrawItemBorders { get; set; }
     }
 
     public class OptionsCustomizationForm
     {
         public Rectangle DesignTimeCustomizationFormPositionAndSize { get; set; }
-        public bool ShowLoadButton { get; set; } = true;
-        public bool ShowSaveButton { get; set; } = true;
     }
 
     public class LayoutControl : Panel, ISupportInitialize, IStyleController
@@ -196,20 +181,11 @@ namespace DevExpress.XtraLayout
         public OptionsCustomizationForm OptionsCustomizationForm { get; } = new OptionsCustomizationForm();
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new DevExpress.LookAndFeel.UserLookAndFeel();
-        public bool AllowCustomizationMenu { get; set; } = true;
-        public List<BaseLayoutItem> HiddenItems { get; } = new List<BaseLayoutItem>();
         public void BeginInit() { initCount++; }
         public void EndInit() { if (initCount > 0) initCount--; RequestArrange(); }
         public void BeginUpdate() => BeginInit();
         public void EndUpdate() => EndInit();
         public void BestFit() => RequestArrange();
-        public LayoutControlItem GetItemByControl(Control control) => Find(root, control);
-        static LayoutControlItem Find(LayoutControlGroup g, Control c)
-        {
-            if (g == null) return null;
-            foreach (BaseLayoutItem i in g.Items) { if (i is LayoutControlItem li && li.Control == c) return li; if (i is LayoutControlGroup sg) { var r = Find(sg, c); if (r != null) return r; } }
-            return null;
-        }
         internal void RequestArrange() { if (initCount == 0 && !arranging) PerformLayout(); }
         protected override void OnLayout(LayoutEventArgs e) { base.OnLayout(e); if (initCount == 0) Arrange(); }
 

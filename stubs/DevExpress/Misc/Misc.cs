@@ -13,9 +13,6 @@ namespace DevExpress.LookAndFeel
         public string SkinName { get; set; } = "";
         public LookAndFeelStyle Style { get; set; } = LookAndFeelStyle.Skin;
         public bool UseDefaultLookAndFeel { get; set; } = true;
-        public bool UseWindowsXPTheme { get; set; }
-        public void SetSkinStyle(string skinName) { SkinName = skinName; }
-        public void SetFlatStyle() { Style = LookAndFeelStyle.Flat; }
     }
 
     public class DefaultLookAndFeel : Component

@@ -17,12 +17,6 @@ namespace DevExpress.XtraNavBar
         public NavBarItemLink Link { get; }
     }
     public delegate void NavBarLinkEventHandler(object sender, NavBarLinkEventArgs e);
-    public class NavBarGroupEventArgs : EventArgs
-    {
-        public NavBarGroupEventArgs(NavBarGroup group) { Group = group; }
-        public NavBarGroup Group { get; }
-    }
-    public delegate void NavBarGroupEventHandler(object sender, NavBarGroupEventArgs e);
 
     public class NavBarItem : Component
     {
@@ -30,16 +24,13 @@ namespace DevExpress.XtraNavBar
         public NavBarItem(string caption) { Caption = caption; }
         public string Caption { get; set; } = "";
         public string Name { get; set; } = "";
-        public string Hint { get; set; } = "";
         public bool Visible { get; set; } = true;
         public bool Enabled { get; set; } = true;
         public object Tag { get; set; }
-        public int SmallImageIndex { get; set; } = -1;
         public int LargeImageIndex { get; set; } = -1;
         public NavBarControl NavBar { get; internal set; }
         public event NavBarLinkEventHandler LinkClicked;
-        public event NavBarLinkEventHandler LinkPressed;
-        internal void Raise(NavBarItemLink link) { var e = new NavBarLinkEventArgs(link); LinkPressed?.Invoke(this, e); LinkClicked?.Invoke(this, e); }
+        internal void Raise(NavBarItemLink link) => LinkClicked?.Invoke(this, new NavBarLinkEventArgs(link));
     }
 
     public class NavBarItemLink
@@ -76,7 +67,6 @@ namespace DevExpress.XtraNavBar
         public NavLinkCollection ItemLinks { get; }
         public string Caption { get => caption; set { caption = value ?? ""; NavBar?.Rebuild(); } }
         public string Name { get; set; } = "";
-        public string Hint { get; set; } = "";
         public bool Expanded { get => expanded; set { if (expanded == value) return; expanded = value; NavBar?.OnGroupExpanded(this); } }
         public int GroupClientHeight { get; set; } = 100;
         public NavBarGroupStyle GroupStyle { get; set; }
@@ -113,10 +103,6 @@ namespace DevExpress.XtraNavBar
     public class OptionsNavPane
     {
         public int ExpandedWidth { get; set; }
-        public bool ShowOverflowPanel { get; set; } = true;
-        public bool ShowExpandButton { get; set; } = true;
-        public bool ShowGroupImageInHeader { get; set; }
-        public int NavPaneState { get; set; }
     }
 
     public class NavBarControl : Panel, ISupportInitialize
@@ -132,17 +118,13 @@ namespace DevExpress.XtraNavBar
         public string ContentButtonHint { get; set; } = "";
         public object SmallImages { get; set; }
         public object LargeImages { get; set; }
-        public bool ExplorerBarShowGroupButtons { get; set; } = true;
         public event NavBarLinkEventHandler LinkClicked;
-        public event NavBarGroupEventHandler GroupExpanded;
-        public event NavBarGroupEventHandler GroupCollapsed;
-        public event EventHandler ActiveGroupChanged;
         public NavBarGroup ActiveGroup
         {
             get => active ?? (Groups.Count > 0 ? Groups[0] : null);
-            set { active = value; if (value != null) value.Expanded = true; ActiveGroupChanged?.Invoke(this, EventArgs.Empty); Rebuild(); }
+            set { active = value; if (value != null) value.Expanded = true; Rebuild(); }
         }
-        internal void OnGroupExpanded(NavBarGroup g) { (g.Expanded ? GroupExpanded : GroupCollapsed)?.Invoke(this, new NavBarGroupEventArgs(g)); Rebuild(); }
+        internal void OnGroupExpanded(NavBarGroup g) => Rebuild();
         public void BeginInit() { initCount++; }
         public void EndInit() { if (initCount > 0) initCount--; Rebuild(); }
         public void BeginUpdate() => BeginInit();

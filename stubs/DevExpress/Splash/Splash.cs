@@ -9,7 +9,6 @@ using DevExpress.XtraEditors;
 
 namespace DevExpress.XtraWaitForm
 {
-    public enum WaitAnimationType { Default, Bar, Ring, Line }
 
     /// <summary>Caption, description and a marquee bar.</summary>
     public class ProgressPanel : Control
@@ -30,13 +29,9 @@ namespace DevExpress.XtraWaitForm
         public string Description { get => description.Text; set { description.Text = value; Refresh(); } }
         public override string Text { get => Caption; set => Caption = value; }
         public bool ShowCaption { get => caption.Visible; set => caption.Visible = value; }
-        public bool ShowDescription { get => description.Visible; set => description.Visible = value; }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public AppearanceObject AppearanceCaption { get; } = new AppearanceObject();
         public AppearanceObject AppearanceDescription { get; } = new AppearanceObject();
-        public WaitAnimationType WaitAnimationType { get; set; }
-        public int AnimationToTextDistance { get; set; }
-        public int BarAnimationElementThickness { get; set; }
         public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new DevExpress.LookAndFeel.UserLookAndFeel();
         protected override void OnLayout(LayoutEventArgs e)
         {
@@ -51,15 +46,11 @@ namespace DevExpress.XtraWaitForm
         public WaitForm() { FormBorderStyle = FormBorderStyle.FixedSingle; ControlBox = false; ShowInTaskbar = false; StartPosition = FormStartPosition.Manual; TopMost = true; }
         public virtual void SetCaption(string caption) { }
         public virtual void SetDescription(string description) { }
-        public virtual void ProcessCommand(Enum cmd, object arg) { }
-        public bool ShowOnTopMode { get; set; }
     }
 }
 
 namespace DevExpress.XtraSplashScreen
 {
-    public enum SplashFormStartPosition { Default, Manual }
-    public enum ParentFormState { Locked, Unlocked }
 
     /// <summary>Shows, updates and closes a wait form of the given type over its parent form.</summary>
     public class SplashScreenManager : Component
@@ -72,10 +63,7 @@ namespace DevExpress.XtraSplashScreen
         public SplashScreenManager(Form parentForm, Type splashFormType, bool useFadeIn, bool useFadeOut, int closingDelay) : this(parentForm, splashFormType, useFadeIn, useFadeOut) { ClosingDelay = closingDelay; }
         public static SplashScreenManager Default { get; private set; }
         public int ClosingDelay { get; set; }
-        public SplashFormStartPosition SplashFormStartPosition { get; set; }
-        public Point SplashFormLocation { get; set; }
         public bool IsSplashFormVisible => form != null && !form.IsDisposed && form.Visible;
-        public Form ActiveForm => form;
 
         public void ShowWaitForm()
         {
@@ -85,7 +73,7 @@ namespace DevExpress.XtraSplashScreen
             var owner = parent != null && !parent.IsDisposed && parent.Visible ? parent : null;
             var area = owner != null ? owner.Bounds : Screen.PrimaryScreen.WorkingArea;
             form.StartPosition = FormStartPosition.Manual;
-            form.Location = SplashFormStartPosition == SplashFormStartPosition.Manual ? SplashFormLocation : new Point(area.X + (area.Width - form.Width) / 2, area.Y + (area.Height - form.Height) / 2);
+            form.Location = new Point(area.X + (area.Width - form.Width) / 2, area.Y + (area.Height - form.Height) / 2);
             if (owner != null) form.Show(owner); else form.Show();
             form.Refresh();
             Default = this;
@@ -106,7 +94,6 @@ namespace DevExpress.XtraSplashScreen
             foreach (Control c in form.Controls) if (c is XtraWaitForm.ProgressPanel p) { if (caption != null) p.Caption = caption; if (description != null) p.Description = description; }
             form.Refresh();
         }
-        public void SendCommand(Enum cmd, object arg) { if (form is XtraWaitForm.WaitForm w) w.ProcessCommand(cmd, arg); }
 
         public static void ShowForm(Type type) => ShowForm(null, type, true, true, false);
         public static void ShowForm(Form parentForm, Type type, bool useFadeIn, bool useFadeOut, bool throwExceptionIfAlreadyOpened)

@@ -11,7 +11,6 @@ namespace DevExpress.XtraTab
     {
         public AppearanceObject PageClient { get; } = new AppearanceObject();
         public AppearanceObject Header { get; } = new AppearanceObject();
-        public AppearanceObject HeaderActive { get; } = new AppearanceObject();
     }
 
     public class XtraTabPage : TabPage
@@ -28,31 +27,14 @@ namespace DevExpress.XtraTab
         public object ImageOptions { get; set; }
     }
 
-    public class TabPageChangedEventArgs : EventArgs
-    {
-        public TabPageChangedEventArgs(XtraTabPage prevPage, XtraTabPage page) { PrevPage = prevPage; Page = page; }
-        public XtraTabPage Page { get; }
-        public XtraTabPage PrevPage { get; }
-    }
-    public delegate void TabPageChangedEventHandler(object sender, TabPageChangedEventArgs e);
-    public class TabPageChangingEventArgs : TabPageChangedEventArgs
-    {
-        public TabPageChangingEventArgs(XtraTabPage prevPage, XtraTabPage page) : base(prevPage, page) { }
-        public bool Cancel { get; set; }
-    }
-    public delegate void TabPageChangingEventHandler(object sender, TabPageChangingEventArgs e);
-
     public class XtraTabControl : TabControl, ISupportInitialize
     {
         readonly List<XtraTabPage> all = new List<XtraTabPage>();
-        XtraTabPage current; bool showTabHeader = true;
+        bool showTabHeader = true;
         public XtraTabControl() { Appearance.Changed += (s, e) => Appearance.ApplyTo(this); }
         public new AppearanceObject Appearance { get; } = new AppearanceObject();
         public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new DevExpress.LookAndFeel.UserLookAndFeel();
-        public event TabPageChangedEventHandler SelectedPageChanged;
-        public event TabPageChangingEventHandler SelectedPageChanging;
         public XtraTabPage SelectedTabPage { get => SelectedTab as XtraTabPage; set { if (value != null && TabPages.Contains(value)) SelectedTab = value; } }
-        public int SelectedTabPageIndex { get => SelectedIndex; set => SelectedIndex = value; }
         /// <summary>Without headers the tab strip is shrunk away and only the pages' area shows.</summary>
         public DefaultBoolean ShowTabHeader
         {
@@ -77,17 +59,9 @@ namespace DevExpress.XtraTab
         protected override void OnSelecting(TabControlCancelEventArgs e)
         {
             base.OnSelecting(e);
-            var next = e.TabPage as XtraTabPage;
-            if (next != null && !next.PageEnabled) { e.Cancel = true; return; }
-            var a = new TabPageChangingEventArgs(current, next); SelectedPageChanging?.Invoke(this, a); e.Cancel = a.Cancel;
-        }
-        protected override void OnSelectedIndexChanged(EventArgs e)
-        {
-            base.OnSelectedIndexChanged(e);
-            var prev = current; current = SelectedTabPage;
-            SelectedPageChanged?.Invoke(this, new TabPageChangedEventArgs(prev, current));
+            if (e.TabPage is XtraTabPage next && !next.PageEnabled) e.Cancel = true;
         }
         void ISupportInitialize.BeginInit() { }
-        void ISupportInitialize.EndInit() { current = SelectedTabPage; }
+        void ISupportInitialize.EndInit() { }
     }
 }

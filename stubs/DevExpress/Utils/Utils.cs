@@ -169,9 +169,7 @@ namespace DevExpress.Utils
     {
         public BaseToolTipItem this[int index] => (BaseToolTipItem)List[index];
         public int Add(BaseToolTipItem item) => List.Add(item);
-        public ToolTipTitleItem AddTitle(string text) { var t = new ToolTipTitleItem { Text = text }; Add(t); return t; }
         public ToolTipItem Add(string text) { var t = new ToolTipItem { Text = text }; Add(t); return t; }
-        public void AddSeparator() => Add(new ToolTipSeparatorItem());
     }
 
     /// <summary>Rich tooltip; shown as plain tooltip text (title, then items).</summary>
@@ -186,14 +184,12 @@ namespace DevExpress.Utils
             foreach (BaseToolTipItem i in Items) if (i is ToolTipItem t && !string.IsNullOrEmpty(t.Text)) parts.Add(t.Text);
             return string.Join(Environment.NewLine, parts);
         }
-        public static string TextOf(SuperToolTip tip) => tip?.ToString() ?? "";
     }
 
     public class HyperlinkClickEventArgs : EventArgs
     {
         public string Link { get; set; }
         public string Text { get; set; }
-        public MouseEventArgs MouseArgs { get; set; }
     }
     public delegate void HyperlinkClickEventHandler(object sender, HyperlinkClickEventArgs e);
 

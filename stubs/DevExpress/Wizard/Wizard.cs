@@ -17,7 +17,6 @@ namespace DevExpress.XtraWizard
         public Direction Direction { get; }
         public bool Valid { get; set; } = true;
         public string ErrorText { get; set; } = "";
-        public ToolTipIcon ErrorIconType { get; set; }
     }
     public delegate void WizardPageValidatingEventHandler(object sender, WizardPageValidatingEventArgs e);
 
@@ -38,13 +37,6 @@ namespace DevExpress.XtraWizard
     }
     public delegate void WizardPageChangingEventHandler(object sender, WizardPageChangingEventArgs e);
 
-    public class WizardCommandButtonClickEventArgs : EventArgs
-    {
-        public WizardCommandButtonClickEventArgs(BaseWizardPage page) { Page = page; }
-        public BaseWizardPage Page { get; }
-        public bool Handled { get; set; }
-    }
-    public delegate void WizardCommandButtonClickEventHandler(object sender, WizardCommandButtonClickEventArgs e);
 
     public class BaseWizardPage : Panel
     {
@@ -60,15 +52,11 @@ namespace DevExpress.XtraWizard
         public override string Text { get => base.Text; set { base.Text = value; Invalidate(); Owner?.UpdateHeader(); } }
         public event WizardPageValidatingEventHandler PageValidating;
         public event EventHandler PageCommit;
-        public event EventHandler PageRollback;
-        public event EventHandler PageInit;
         internal bool Validate(Direction d, out string error)
         {
             var e = new WizardPageValidatingEventArgs(d); PageValidating?.Invoke(this, e); error = e.ErrorText; return e.Valid;
         }
         internal void Commit() => PageCommit?.Invoke(this, EventArgs.Empty);
-        internal void Rollback() => PageRollback?.Invoke(this, EventArgs.Empty);
-        internal void Init() => PageInit?.Invoke(this, EventArgs.Empty);
         internal void Show(bool on) => base.Visible = on;
     }
 
@@ -127,21 +115,20 @@ namespace DevExpress.XtraWizard
         readonly Label title = new Label { Location = new Point(12, 8), AutoSize = true, Font = new Font(SystemFonts.DefaultFont, FontStyle.Bold) };
         readonly Label description = new Label { Location = new Point(24, 28), AutoSize = true };
         readonly Panel footer = new Panel { Dock = DockStyle.Bottom, Height = 44 };
-        readonly Button back = NewButton(), next = NewButton(), cancel = NewButton(), help = NewButton();
+        readonly Button back = NewButton(), next = NewButton(), cancel = NewButton();
         readonly Panel body = new Panel { Dock = DockStyle.Fill };
-        BaseWizardPage selected; bool useCancel = true, useHelp; string nextText = "&Siguiente >", finishText = "&Finalizar", previousText = "< &Atrás", cancelText = "Cancelar";
+        BaseWizardPage selected; bool useCancel = true; string nextText = "&Siguiente >", finishText = "&Finalizar", previousText = "< &Atrás", cancelText = "Cancelar";
 
         public WizardControl()
         {
             Pages = new WizardPageCollection(this);
             header.Controls.Add(title); header.Controls.Add(description);
-            footer.Controls.AddRange(new Control[] { back, next, cancel, help }); help.Visible = false;
+            footer.Controls.AddRange(new Control[] { back, next, cancel });
             footer.Resize += (s, e) => PlaceButtons();
             base.Controls.Add(body); base.Controls.Add(footer); base.Controls.Add(header);
             back.Click += (s, e) => Navigate(Direction.Backward);
             next.Click += (s, e) => { if (IsLast(selected)) Finish(); else Navigate(Direction.Forward); };
             cancel.Click += (s, e) => Close(CancelClick);
-            help.Click += (s, e) => HelpClick?.Invoke(this, new WizardCommandButtonClickEventArgs(selected));
             Dock = DockStyle.Fill; UpdateButtons();
         }
         static Button NewButton() => new Button { AutoSize = true, MinimumSize = new Size(80, 24), Height = 24 };
@@ -158,20 +145,15 @@ namespace DevExpress.XtraWizard
         public string FinishText { get => finishText; set { finishText = value; UpdateButtons(); } }
         public string PreviousText { get => previousText; set { previousText = value; back.Text = value; } }
         public string CancelText { get => cancelText; set { cancelText = value; cancel.Text = value; PlaceButtons(); } }
-        public string HelpText { get => help.Text; set => help.Text = value; }
+        public string HelpText { get; set; } = "";
         public bool UseCancelButton { get => useCancel; set { useCancel = value; cancel.Visible = value; PlaceButtons(); } }
-        public bool UseHelpButton { get => useHelp; set { useHelp = value; help.Visible = value; PlaceButtons(); } }
         public WizardStyle WizardStyle { get; set; }
         public Image Image { get; set; }
         public ImageLayout ImageLayout { get; set; }
-        public Image HeaderImage { get; set; }
         public event WizardPageChangingEventHandler SelectedPageChanging;
         public event WizardPageChangedEventHandler SelectedPageChanged;
         public event CancelEventHandler CancelClick;
         public event CancelEventHandler FinishClick;
-        public event WizardCommandButtonClickEventHandler NextClick;
-        public event WizardCommandButtonClickEventHandler PrevClick;
-        public event WizardCommandButtonClickEventHandler HelpClick;
 
         public BaseWizardPage SelectedPage
         {
@@ -180,7 +162,6 @@ namespace DevExpress.XtraWizard
         }
         public int SelectedPageIndex { get => selected == null ? -1 : Pages.IndexOf(selected); set { if (value >= 0 && value < Pages.Count) SelectedPage = Pages[value]; } }
         public bool SetNextPage() { int before = SelectedPageIndex; Navigate(Direction.Forward); return SelectedPageIndex != before; }
-        public bool SetPreviousPage() { int before = SelectedPageIndex; Navigate(Direction.Backward); return SelectedPageIndex != before; }
         internal void EnsureSelected() { if (selected == null && Pages.Count > 0) Show(Pages[0]); }
 
         BaseWizardPage Neighbour(BaseWizardPage from, int step)
@@ -193,15 +174,11 @@ namespace DevExpress.XtraWizard
         void Navigate(Direction d)
         {
             if (selected == null) return;
-            var a = new WizardCommandButtonClickEventArgs(selected);
-            (d == Direction.Forward ? NextClick : PrevClick)?.Invoke(this, a);
-            if (a.Handled) return;
             if (d == Direction.Forward)
             {
                 if (!selected.Validate(d, out var error)) { if (!string.IsNullOrEmpty(error)) MessageBox.Show(FindForm(), error, Text); return; }
                 selected.Commit();
             }
-            else selected.Rollback();
             var target = Neighbour(selected, d == Direction.Forward ? 1 : -1);
             if (target != null) ChangeTo(target, d);
         }
@@ -217,7 +194,7 @@ namespace DevExpress.XtraWizard
         void Show(BaseWizardPage page)
         {
             if (selected != null) selected.Show(false);
-            selected = page; page.Init(); page.Show(true); page.BringToFront();
+            selected = page; page.Show(true); page.BringToFront();
             UpdateHeader(); UpdateButtons();
         }
         void Finish() { if (selected != null && !selected.Validate(Direction.Forward, out var error)) { if (!string.IsNullOrEmpty(error)) MessageBox.Show(FindForm(), error, Text); return; } selected?.Commit(); Close(FinishClick); }
@@ -243,7 +220,7 @@ namespace DevExpress.XtraWizard
         void PlaceButtons()
         {
             int x = footer.Width - 12;
-            foreach (var b in new[] { help, cancel, next, back }) { if (b == help && !useHelp || b == cancel && !useCancel) continue; x -= b.PreferredSize.Width + 6; b.Location = new Point(x, 10); }
+            foreach (var b in new[] { cancel, next, back }) { if (b == cancel && !useCancel) continue; x -= b.PreferredSize.Width + 6; b.Location = new Point(x, 10); }
         }
         public void BeginInit() { }
         public void EndInit() { EnsureSelected(); UpdateHeader(); UpdateButtons(); }
