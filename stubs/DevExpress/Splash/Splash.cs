@@ -86,6 +86,8 @@ namespace DevExpress.XtraSplashScreen
             if (Default == this) Default = null;
             if (parent != null && !parent.IsDisposed && parent.Visible) parent.Activate();
         }
+        /// <summary>Called by one screen after it drops a row; a wait form shows no data, so there is nothing to refresh.</summary>
+        public void RefreshDataSource() { }
         public void SetWaitFormCaption(string caption) { if (form is XtraWaitForm.WaitForm w) { w.SetCaption(caption); w.Refresh(); } else SetPanel(caption, null); }
         public void SetWaitFormDescription(string description) { if (form is XtraWaitForm.WaitForm w) { w.SetDescription(description); w.Refresh(); } else SetPanel(null, description); }
         void SetPanel(string caption, string description)
