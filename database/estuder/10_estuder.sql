@@ -1,0 +1,48 @@
+-- Tables of the Estuder database that the suite reads: the menu (dbdbfile01: folders Tipo01 = 0, options Tipo01 = 1
+-- that start "<ARCHIVO01> <PARAM01>"), the ribbon (dbRibbonConfiguration: pages ItemType 0, groups 1, options 2),
+-- the mail settings of the client (dbCONFIGURACION) and the log (dbBITACORA).
+CREATE TABLE dbdbfile01 (
+    Id INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    PADRE01 INT NOT NULL DEFAULT (0),
+    Tipo01 INT NOT NULL DEFAULT (0),
+    OPCION01 NVARCHAR(100) NOT NULL,
+    DESCR01 NVARCHAR(250) NULL,
+    TIPOOPC01 NVARCHAR(10) NULL,
+    ARCHIVO01 NVARCHAR(250) NULL,
+    PARAM01 NVARCHAR(250) NULL,
+    IDOPC01 INT NOT NULL DEFAULT (0),
+    ICONO01 VARBINARY(MAX) NULL,
+    URLDOC01 NVARCHAR(250) NULL,
+    ProgramCode NVARCHAR(50) NULL,
+    EXTRA01 NVARCHAR(250) NULL
+)
+GO
+CREATE TABLE dbRibbonConfiguration (
+    Id INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    ParentId INT NOT NULL DEFAULT (0),
+    Description NVARCHAR(100) NOT NULL,
+    ItemType INT NOT NULL DEFAULT (0),
+    [Order] INT NOT NULL DEFAULT (0),
+    ProgramCode NVARCHAR(50) NULL,
+    MenuOptionId INT NOT NULL DEFAULT (0)
+)
+GO
+CREATE TABLE dbCONFIGURACION (
+    Id INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    SmtpServer NVARCHAR(100) NULL,
+    SmtpPort INT NOT NULL DEFAULT (25),
+    SmtpLogin NVARCHAR(100) NULL,
+    SmtpPass NVARCHAR(100) NULL,
+    SmtpSSL BIT NOT NULL DEFAULT (0),
+    AdministratorEmail NVARCHAR(150) NULL
+)
+GO
+CREATE TABLE dbBITACORA (
+    Id INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    Fecha DATETIME NOT NULL,
+    Usuario NVARCHAR(50) NULL,
+    Evento NVARCHAR(150) NULL,
+    Descripcion NVARCHAR(1000) NULL,
+    Programa NVARCHAR(100) NULL
+)
+GO
