@@ -16,7 +16,7 @@ Public Class CertificadoTests
     Private Shared ReadOnly Random As New SecureRandom()
 
     ''' <summary>Un CSD de prueba: certificado DER y llave cifrada con la contraseña dada.</summary>
-    Private Shared Function NewCsd(ByVal Password As String, ByRef Certificate As X509Certificate) As Byte()
+    Friend Shared Function NewCsd(ByVal Password As String, ByRef Certificate As X509Certificate) As Byte()
         Dim generator As New RsaKeyPairGenerator()
         generator.Init(New KeyGenerationParameters(Random, 2048))
         Dim pair As AsymmetricCipherKeyPair = generator.GenerateKeyPair()

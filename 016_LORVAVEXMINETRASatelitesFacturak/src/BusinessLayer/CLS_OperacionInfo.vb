@@ -23,8 +23,8 @@ Namespace BusinessLayer
         Public Property DescuentoImporte As Decimal
         Public Property DescuentoPorciento As Decimal
         Public Property Detalle As New List(Of EntityObjects.CLS_OperacionDetalleInfo)
-        Public Property EntregarA As CLS_ClienteInfo
-        Public Property ExpedidoEn As CLS_SurcursalInfo
+        Public Property EntregarA As New CLS_ClienteInfo
+        Public Property ExpedidoEn As New CLS_SurcursalInfo
         Public Property ExportacionSAT As String
         Public Property ExtraNumerico1 As Decimal
         Public Property ExtraNumerico10 As Decimal
@@ -92,7 +92,7 @@ Namespace BusinessLayer
         Public Property Paridad As Decimal
         Public Property PeriodicidadSAT As String
         Public Property Propina As Decimal
-        Public Property Receptor As CLS_ClienteInfo
+        Public Property Receptor As New CLS_ClienteInfo
         Public Property ResidenciaFiscal As String
         Public Property Ruta As String
         Public Property Serie As CLS_SerieInfo
