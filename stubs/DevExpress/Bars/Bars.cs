@@ -270,7 +270,7 @@ namespace DevExpress.XtraBars
         public BarItemLink this[int index] => (BarItemLink)List[index];
         public BarItemLink Add(BarItem item) => Add(item, false);
         public BarItemLink Add(BarItem item, bool beginGroup) { var l = new BarItemLink(item, beginGroup); List.Add(l); return l; }
-        public BarItemLink Add(BarItem item, bool beginGroup, string keyTip) => Add(item, beginGroup);
+        public BarItemLink Add(BarItem item, string keyTip) => Add(item, false);
         public void AddRange(BarItem[] items) { foreach (var i in items) Add(i); }
         public BarItemLink Insert(int index, BarItem item) { var l = new BarItemLink(item, false); List.Insert(index, l); return l; }
         public void Remove(BarItemLink link) => List.Remove(link);

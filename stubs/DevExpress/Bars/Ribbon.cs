@@ -175,6 +175,12 @@ namespace DevExpress.XtraBars.Ribbon
             if (selectedPage == null || !Pages.Contains(selectedPage) || !selectedPage.Visible) { selectedPage = null; foreach (RibbonPage p in Pages) if (p.Visible) { selectedPage = p; break; } }
             pageStrip.SuspendLayout(); groupStrip.SuspendLayout();
             Clear(pageStrip); Clear(groupStrip);
+            if (ApplicationButtonDropDownControl is PopupMenu menu)
+            {
+                var app = new ToolStripButton("☰") { Image = ApplicationButtonImageOptions.Image ?? ApplicationIcon, ToolTipText = Text };
+                app.Click += (s, e) => menu.ShowPopup(pageStrip.PointToScreen(new Point(app.Bounds.Left, app.Bounds.Bottom)));
+                pageStrip.Items.Add(app);
+            }
             BarItemLinkCollection.Fill(pageStrip.Items, Toolbar.ItemLinks, LinkHost.Toolbar);
             if (pageStrip.Items.Count > 0) pageStrip.Items.Add(new ToolStripSeparator());
             foreach (RibbonPage p in Pages)

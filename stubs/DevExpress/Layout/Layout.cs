@@ -109,7 +109,7 @@ namespace DevExpress.XtraLayout
     {
         public SplitterItem() { TextVisible = false; }
         public bool IsCollapsed { get; set; }
-        public bool IsCollapsible { get; set; }
+        public DefaultBoolean IsCollapsible { get; set; }
         public bool Inverted { get; set; }
         public int SplitterWidth { get; set; } = 5;
         public event EventHandler Click;
@@ -165,7 +165,7 @@ namespace DevExpress.XtraLayout
 
     public class OptionsCustomizationForm
     {
-        public Rectangle DesignTimeCustomizationFormPositionAndSize { get; set; }
+        public Rectangle? DesignTimeCustomizationFormPositionAndSize { get; set; }
     }
 
     public class LayoutControl : Panel, ISupportInitialize, IStyleController
