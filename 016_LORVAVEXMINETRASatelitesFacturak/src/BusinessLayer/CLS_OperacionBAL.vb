@@ -1,0 +1,69 @@
+Namespace BusinessLayer
+
+    ''' <summary>
+    ''' Operaciones (prefacturas) de las series: su lectura y grabación en el libro de la serie, y la generación de su
+    ''' CFDI: armado, sello con el certificado activo, timbrado con el PAC, registro del comprobante y consumo del folio.
+    ''' </summary>
+    Partial Public Class CLS_OperacionBAL
+
+        Protected m_OperacionDAO As CLS_OperacionDAO = New CLS_OperacionDAO
+
+        ''' <summary>Lo marca la generación cuando la operación pasa de los límites de su serie.</summary>
+        Public m_ErrorLimites As Boolean
+
+        Public Property ConnectionString As String
+            Get
+                Return m_OperacionDAO.ConnectionString
+            End Get
+            Set(ByVal value As String)
+                m_OperacionDAO.ConnectionString = value
+            End Set
+        End Property
+
+        Public Overridable Function Save(ByVal SerieInfo As CLS_SerieInfo, ByVal OperacionInfo As CLS_OperacionInfo) As Integer
+            OperacionInfo.BookId = SerieInfo.BookId
+            Return m_OperacionDAO.Save(SerieInfo, OperacionInfo)
+        End Function
+
+        Public Function Save(ByVal OperacionInfo As CLS_OperacionInfo) As Integer
+            Return Save(OperacionInfo.Serie, OperacionInfo)
+        End Function
+
+        Public Function GetOperacion(ByVal SerieInfo As CLS_SerieInfo, ByVal NumDoc As Integer) As CLS_OperacionInfo
+            Return m_OperacionDAO.GetOperacion(SerieInfo, NumDoc)
+        End Function
+
+        ''' <summary>La operación que generó un comprobante: la NumDoc del libro de operaciones BookId.</summary>
+        Public Function GetOperacionByComprobante(ByVal SerieInfo As CLS_SerieInfo, ByVal BookId As Integer, ByVal NumDoc As Integer) As CLS_OperacionInfo
+            Dim serie As CLS_SerieInfo = If(SerieInfo IsNot Nothing AndAlso SerieInfo.BookId = BookId, SerieInfo, New CLS_SerieInfo With {.BookId = BookId, .Serie = SerieInfo?.Serie})
+            Return m_OperacionDAO.GetOperacion(serie, NumDoc)
+        End Function
+
+        Public Function GetOperacionByFolioNumber(ByVal SerieInfo As CLS_SerieInfo, ByVal FolioNumber As String) As CLS_OperacionInfo
+            Return m_OperacionDAO.GetOperacionByField(SerieInfo, "FolioNumber", FolioNumber)
+        End Function
+
+        Public Function GetOperacionByNumeroControl(ByVal SerieInfo As CLS_SerieInfo, ByVal OperacionInfo As CLS_OperacionInfo) As CLS_OperacionInfo
+            Return m_OperacionDAO.GetOperacionByField(SerieInfo, "NoControl", OperacionInfo.NumeroControl)
+        End Function
+
+        Public Function Delete(ByVal BookId As Integer, ByVal NumDoc As Integer) As Integer
+            Return m_OperacionDAO.Delete(BookId, NumDoc)
+        End Function
+
+        Public Function UpdateStatusGenerado(ByVal OperacionInfo As CLS_OperacionInfo) As Integer
+            Return m_OperacionDAO.UpdateStatusGenerado(OperacionInfo, OperacionInfo.UUID)
+        End Function
+
+        Public Function GetOperacionesPendientesTable(ByVal CamposExtra As String, ByVal SkipSeriesId As List(Of Integer)) As DataTable
+            Return m_OperacionDAO.GetOperacionesTable(False, If(CamposExtra, ""), SkipSeriesId)
+        End Function
+
+        ''' <summary>Las operaciones pendientes de las series y sucursales del usuario.</summary>
+        Public Function GetOperacionesPendientesTablePorUsuario() As DataTable
+            Return m_OperacionDAO.GetOperacionesTable(False)
+        End Function
+
+    End Class
+
+End Namespace

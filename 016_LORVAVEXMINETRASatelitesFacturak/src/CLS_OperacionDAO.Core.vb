@@ -1,0 +1,166 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
+Imports LORVAVEX.MINETRA.Satelites.Facturak.DataLayer
+
+''' <summary>
+''' Lectura y grabación de una operación en el libro de operaciones de su serie: el encabezado con los datos del
+''' receptor, del lugar de expedición y los importes; una partida por renglón de detalle.
+''' </summary>
+Partial Public Class CLS_OperacionDAO
+
+    Private Shared Function Text(ByVal Row As DataRow, ByVal Name As String) As String
+        Return If(Column(Row, Name), "").ToString()
+    End Function
+
+    Private Shared Function Number(ByVal Row As DataRow, ByVal Name As String) As Decimal
+        Dim value As Object = Column(Row, Name)
+        Return If(value Is Nothing, 0D, CDec(Val(value.ToString())))
+    End Function
+
+    ''' <summary>La operación NumDoc del libro de operaciones de la serie, con su detalle; Nothing si no existe.</summary>
+    Public Function GetOperacion(ByVal SerieInfo As CLS_SerieInfo, ByVal NumDoc As Integer) As CLS_OperacionInfo
+        Dim maestra As New CLS_MAESTRA With {.ConnectionString = Me.ConnectionString}
+        Dim header As String = maestra.GetHeaderTableName(SerieInfo.BookId)
+        If String.IsNullOrEmpty(header) Then Return Nothing
+        Dim rows As DataTable = QueryTable(Me.ConnectionString, String.Format("select * from {0} where NUM_DOC = @p0", header), NumDoc)
+        If rows.Rows.Count = 0 Then Return Nothing
+        Dim info As CLS_OperacionInfo = ReadOperacion(rows.Rows(0))
+        info.BookId = SerieInfo.BookId
+        info.Serie = SerieInfo
+        info.FolioSerie = SerieInfo.Serie
+        Dim detail As String = maestra.GetDetailTableName(SerieInfo.BookId)
+        If Not String.IsNullOrEmpty(detail) Then
+            For Each row As DataRow In QueryTable(Me.ConnectionString, String.Format("select * from {0} where NUM_DOC = @p0", detail), NumDoc).Rows
+                info.Detalle.Add(New EntityObjects.CLS_OperacionDetalleInfo With {
+                    .Identificacion = Text(row, "ClaveProducto"), .Cantidad = Number(row, "Cantidad"), .Unidades = Text(row, "Medida"),
+                    .Descripcion = Text(row, "Descripcion"), .ValorUnitario = Number(row, "ValorUnitario"), .Importe = Number(row, "Importe"),
+                    .IvaPorciento = Number(row, "IVA"), .DescuentoImporte = Number(row, "Descuento"), .ClaveProdServ = Text(row, "ClaveProdServ"),
+                    .ClaveUnidad = Text(row, "ClaveUnidad"), .ObjetoImp = Text(row, "ObjetoImp"), .Codigo = Text(row, "Codigo")})
+            Next
+        End If
+        Return info
+    End Function
+
+    ''' <summary>La primera operación de la serie cuyo campo de encabezado tiene el valor dado; Nothing si no hay.</summary>
+    Public Function GetOperacionByField(ByVal SerieInfo As CLS_SerieInfo, ByVal Field As String, ByVal Value As Object) As CLS_OperacionInfo
+        Dim header As String = New CLS_MAESTRA With {.ConnectionString = Me.ConnectionString}.GetHeaderTableName(SerieInfo.BookId)
+        If String.IsNullOrEmpty(header) Then Return Nothing
+        Dim id As Object = Scalar(Me.ConnectionString, String.Format("select min(NUM_DOC) from {0} where NUM_DOC > 0 and {1} = @p0", header, Field), Value)
+        If id Is Nothing OrElse IsDBNull(id) Then Return Nothing
+        Return GetOperacion(SerieInfo, CInt(id))
+    End Function
+
+    Private Shared Function ReadOperacion(ByVal Row As DataRow) As CLS_OperacionInfo
+        Dim info As New CLS_OperacionInfo
+        With info
+            .Id = CInt(Row("NUM_DOC"))
+            If Column(Row, "FHA_ALTA") IsNot Nothing Then .FechaFactura = CDate(Row("FHA_ALTA"))
+            .InvoiceDate = .FechaFactura
+            .FormaPago = Text(Row, "FormaDePago") : .CondicionesPago = Text(Row, "CondicionesPago") : .MetodoPago = Text(Row, "MetodoDePago")
+            .MotivoDescuento = Text(Row, "MotivoDescuento") : .Moneda = Text(Row, "Moneda") : .Paridad = Number(Row, "Paridad")
+            .NumeroControl = Text(Row, "NoControl") : .NumeroOrden = Text(Row, "NodeOrden") : .UsoCFDI = Text(Row, "UsoCFDI")
+            .ExpedidoEn.Nombre = Text(Row, "ExpedidoEn") : .ExpedidoEn.Calle = Text(Row, "ExpCalle") : .ExpedidoEn.NoExterior = Text(Row, "ExpNoExterior")
+            .ExpedidoEn.NoInterior = Text(Row, "ExpNoInterior") : .ExpedidoEn.Referencia = Text(Row, "ExpReferencia") : .ExpedidoEn.Colonia = Text(Row, "ExpColonia")
+            .ExpedidoEn.Localidad = Text(Row, "ExpLocalidad") : .ExpedidoEn.Municipio = Text(Row, "ExpMunicipio") : .ExpedidoEn.Estado = Text(Row, "ExpEstado")
+            .ExpedidoEn.Pais = Text(Row, "ExpPais") : .ExpedidoEn.CodigoPostal = Text(Row, "ExpCodigoPostal")
+            .Receptor.ClaveCliente = Text(Row, "ClaveCliente") : .Receptor.Rfc = Text(Row, "RFC") : .Receptor.NombreComercial = Text(Row, "NombreComercial")
+            .Receptor.RazonSocial = Text(Row, "RazonSocial") : .Receptor.Email = Text(Row, "Email").Trim()
+            .Receptor.DomicilioFical.Calle = Text(Row, "Calle") : .Receptor.DomicilioFical.noExterior = Text(Row, "noExterior")
+            .Receptor.DomicilioFical.noInterior = Text(Row, "noInterior") : .Receptor.DomicilioFical.Referencia = Text(Row, "Referencia")
+            .Receptor.DomicilioFical.Colonia = Text(Row, "Colonia") : .Receptor.DomicilioFical.Localidad = Text(Row, "Localidad")
+            .Receptor.DomicilioFical.Municipio = Text(Row, "Municipio") : .Receptor.DomicilioFical.Estado = Text(Row, "Estado")
+            .Receptor.DomicilioFical.Pais = Text(Row, "Pais") : .Receptor.DomicilioFical.CodigoPostal = Text(Row, "CodigoPostal")
+            .Receptor.CodigoPostal = .Receptor.DomicilioFical.CodigoPostal
+            .Receptor.RegimenFiscalReceptor = Text(Row, "RegimenFiscalReceptor")
+            .Subtotal = Number(Row, "TOT_Importe") : .DescuentoImporte = Number(Row, "Descuento") : .TasaIva = Number(Row, "numIVA")
+            .TotalIva = Number(Row, "IVACalculado") : .TotalImporte = Number(Row, "TotalaPagar")
+            .Observaciones1 = Text(Row, "Observaciones") : .Observaciones2 = Text(Row, "Observaciones2") : .Observaciones3 = Text(Row, "Observaciones3")
+            .Observaciones4 = Text(Row, "Observaciones4")
+            .IsGenerated = Number(Row, "IsGenerated") <> 0 OrElse String.Equals(Text(Row, "IsGenerated"), "True", StringComparison.OrdinalIgnoreCase)
+            .UUID = Text(Row, "UUID")
+        End With
+        Return info
+    End Function
+
+    Private Shared Function HeaderValues(ByVal OperacionInfo As CLS_OperacionInfo) As List(Of CLS_FieldValues)
+        Dim n As FieldType = FieldType.decimal_data
+        With OperacionInfo
+            Return New List(Of CLS_FieldValues) From {
+                New CLS_FieldValues("ExpedidoEn", .ExpedidoEn.Nombre), New CLS_FieldValues("ExpCalle", .ExpedidoEn.Calle), New CLS_FieldValues("ExpNoExterior", .ExpedidoEn.NoExterior),
+                New CLS_FieldValues("ExpNoInterior", .ExpedidoEn.NoInterior), New CLS_FieldValues("ExpReferencia", .ExpedidoEn.Referencia), New CLS_FieldValues("ExpColonia", .ExpedidoEn.Colonia),
+                New CLS_FieldValues("ExpLocalidad", .ExpedidoEn.Localidad), New CLS_FieldValues("ExpMunicipio", .ExpedidoEn.Municipio), New CLS_FieldValues("ExpEstado", .ExpedidoEn.Estado),
+                New CLS_FieldValues("ExpPais", .ExpedidoEn.Pais), New CLS_FieldValues("ExpCodigoPostal", .ExpedidoEn.CodigoPostal),
+                New CLS_FieldValues("ClaveCliente", .Receptor.ClaveCliente), New CLS_FieldValues("RFC", .Receptor.Rfc), New CLS_FieldValues("NombreComercial", .Receptor.NombreComercial),
+                New CLS_FieldValues("RazonSocial", .Receptor.RazonSocial), New CLS_FieldValues("Calle", .Receptor.DomicilioFical.Calle), New CLS_FieldValues("NoExterior", .Receptor.DomicilioFical.noExterior),
+                New CLS_FieldValues("NoInterior", .Receptor.DomicilioFical.noInterior), New CLS_FieldValues("Referencia", .Receptor.DomicilioFical.Referencia),
+                New CLS_FieldValues("Colonia", .Receptor.DomicilioFical.Colonia), New CLS_FieldValues("Localidad", .Receptor.DomicilioFical.Localidad),
+                New CLS_FieldValues("Municipio", .Receptor.DomicilioFical.Municipio), New CLS_FieldValues("Estado", .Receptor.DomicilioFical.Estado),
+                New CLS_FieldValues("Pais", .Receptor.DomicilioFical.Pais), New CLS_FieldValues("CodigoPostal", If(String.IsNullOrEmpty(.Receptor.CodigoPostal), .Receptor.DomicilioFical.CodigoPostal, .Receptor.CodigoPostal)),
+                New CLS_FieldValues("Email", .Receptor.Email), New CLS_FieldValues("CondicionesPago", .CondicionesPago), New CLS_FieldValues("MetododePago", .MetodoPago),
+                New CLS_FieldValues("FormadePago", .FormaPago), New CLS_FieldValues("Moneda", If(String.IsNullOrEmpty(.Moneda), "MXN", .Moneda)),
+                New CLS_FieldValues("Paridad", If(.Paridad = 0, 1D, .Paridad), n), New CLS_FieldValues("NoControl", .NumeroControl), New CLS_FieldValues("NodeOrden", .NumeroOrden),
+                New CLS_FieldValues("MotivoDescuento", .MotivoDescuento), New CLS_FieldValues("Descuento", .DescuentoImporte, n), New CLS_FieldValues("numIVA", .TasaIva, n),
+                New CLS_FieldValues("TOT_Importe", .Subtotal, n), New CLS_FieldValues("TotalaPagar", .TotalImporte, n), New CLS_FieldValues("IVACalculado", .TotalIva, n),
+                New CLS_FieldValues("Observaciones", .Observaciones1), New CLS_FieldValues("Observaciones2", .Observaciones2), New CLS_FieldValues("Observaciones3", .Observaciones3),
+                New CLS_FieldValues("Observaciones4", .Observaciones4)}
+        End With
+    End Function
+
+    Private Shared Function DetailValues(ByVal OperacionInfo As CLS_OperacionInfo) As List(Of List(Of CLS_FieldValues))
+        Dim n As FieldType = FieldType.decimal_data
+        Return OperacionInfo.Detalle.Select(Function(d) New List(Of CLS_FieldValues) From {
+            New CLS_FieldValues("ClaveProducto", d.Identificacion), New CLS_FieldValues("Cantidad", d.Cantidad, n), New CLS_FieldValues("Medida", d.Unidades),
+            New CLS_FieldValues("Descripcion", d.Descripcion), New CLS_FieldValues("ValorUnitario", d.ValorUnitario, n), New CLS_FieldValues("Importe", d.Importe, n),
+            New CLS_FieldValues("IVA", d.IvaPorciento, n), New CLS_FieldValues("Codigo", d.Codigo)}).ToList()
+    End Function
+
+    ''' <summary>Da de alta la operación en el libro de la serie; devuelve su número de documento.</summary>
+    Public Overridable Function Insert(ByVal SerieInfo As CLS_SerieInfo, ByVal OperacionInfo As CLS_OperacionInfo) As Integer
+        Return Functions.InsertinBook(SerieInfo.BookId, HeaderValues(OperacionInfo), DetailValues(OperacionInfo), Me.ConnectionString)
+    End Function
+
+    ''' <summary>Reescribe el encabezado y las partidas de la operación OperacionInfo.Id.</summary>
+    Public Overridable Function Update(ByVal SerieInfo As CLS_SerieInfo, ByVal OperacionInfo As CLS_OperacionInfo) As Integer
+        Return Functions.UpdateinBook(SerieInfo.BookId, HeaderValues(OperacionInfo), DetailValues(OperacionInfo), OperacionInfo.Id, Me.ConnectionString)
+    End Function
+
+    ''' <summary>Alta si la operación no tiene número, si no actualización; devuelve su número de documento.</summary>
+    Public Overridable Function Save(ByVal SerieInfo As CLS_SerieInfo, ByVal OperacionInfo As CLS_OperacionInfo) As Integer
+        If OperacionInfo.Id > 0 Then
+            Update(SerieInfo, OperacionInfo)
+            Return OperacionInfo.Id
+        End If
+        OperacionInfo.Id = Insert(SerieInfo, OperacionInfo)
+        Return OperacionInfo.Id
+    End Function
+
+    ''' <summary>Marca la operación como generada (con el UUID de su comprobante cuando se da).</summary>
+    Public Function UpdateStatusGenerado(ByVal OperacionInfo As CLS_OperacionInfo, ByVal UUID As String) As Integer
+        Dim header As String = New CLS_MAESTRA With {.ConnectionString = Me.ConnectionString}.GetHeaderTableName(OperacionInfo.BookId)
+        If String.IsNullOrEmpty(header) Then Return 0
+        Dim result As Integer = Execute(Me.ConnectionString, String.Format("update {0} set IsGenerated = 1 where NUM_DOC = @p0", header), OperacionInfo.Id)
+        If Not String.IsNullOrEmpty(UUID) AndAlso QueryTable(Me.ConnectionString, String.Format("select * from {0} where 1 = 0", header)).Columns.Contains("UUID") Then
+            Execute(Me.ConnectionString, String.Format("update {0} set UUID = @p0 where NUM_DOC = @p1", header), UUID, OperacionInfo.Id)
+        End If
+        Return result
+    End Function
+
+    ''' <summary>Marca la operación cuyo comprobante se canceló: deja de estar generada y queda cancelada.</summary>
+    Public Function UpdateStatusCanceladoCFDI(ByVal OperacionInfo As CLS_OperacionInfo) As Integer
+        Dim header As String = New CLS_MAESTRA With {.ConnectionString = Me.ConnectionString}.GetHeaderTableName(OperacionInfo.BookId)
+        If String.IsNullOrEmpty(header) Then Return 0
+        Dim columns As DataColumnCollection = QueryTable(Me.ConnectionString, String.Format("select * from {0} where 1 = 0", header)).Columns
+        Dim sets As New List(Of String) From {"IsGenerated = 0"}
+        If columns.Contains("IsCancelled") Then sets.Add("IsCancelled = 1")
+        If columns.Contains("CancelledOn") Then sets.Add("CancelledOn = getdate()")
+        Return Execute(Me.ConnectionString, String.Format("update {0} set {1} where NUM_DOC = @p0", header, String.Join(", ", sets)), OperacionInfo.Id)
+    End Function
+
+    ''' <summary>Da de baja la operación: su número queda negativo, como se dan de baja los documentos de un libro.</summary>
+    Public Function Delete(ByVal BookId As Integer, ByVal NumDoc As Integer) As Integer
+        Dim header As String = New CLS_MAESTRA With {.ConnectionString = Me.ConnectionString}.GetHeaderTableName(BookId)
+        If String.IsNullOrEmpty(header) Then Return 0
+        Return Execute(Me.ConnectionString, String.Format("update {0} set NUM_DOC = -NUM_DOC where NUM_DOC = @p0", header), NumDoc)
+    End Function
+
+End Class
