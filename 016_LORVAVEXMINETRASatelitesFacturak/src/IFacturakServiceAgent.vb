@@ -11,4 +11,24 @@ End Interface
 <ServiceContractAttribute(Namespace:="http://efacturas.example")>
 Public Interface IFacturakServiceProxy
 
+    ''' <summary>True: the service answers.</summary>
+    <OperationContract()>
+    Function FacturakServiceActive() As Boolean
+
+    ''' <summary>The rows of CFDI files given, each with the CFDI's data and its status at the SAT.</summary>
+    <OperationContract()>
+    Function ValidateSATRequirementsWebService(ByVal CFDDirection As Integer, ByVal Path As String, ByVal ImportStatus As Integer, ByVal Table As DataTable) As DataTable
+
+    ''' <summary>As ValidateSATRequirementsWebService, with whether the CFDI can be cancelled and the status of its cancellation.</summary>
+    <OperationContract()>
+    Function ValidateSATRequirementsDetallado(ByVal CFDDirection As Integer, ByVal Path As String, ByVal ImportStatus As Integer, ByVal Table As DataTable) As DataTable
+
+    ''' <summary>Marks as cancelled the CFDI of an issuer that the service holds; True when it held it.</summary>
+    <OperationContract()>
+    Function CancelaCFDI(ByVal Rfc As String, ByVal UUID As String) As Boolean
+
+    ''' <summary>The CFDIs that an issuer (or receiver) has between two dates.</summary>
+    <OperationContract()>
+    Function GetCFDIsXFechas(ByVal Rfc As String, ByVal Desde As Date, ByVal Hasta As Date) As DataTable
+
 End Interface

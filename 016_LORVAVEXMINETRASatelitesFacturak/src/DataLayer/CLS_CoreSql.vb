@@ -114,6 +114,12 @@ Namespace DataLayer
             Return Row(Name)
         End Function
 
+        ''' <summary>Las tablas de encabezado de los libros de comprobantes emitidos (eFact_Cfds&lt;año&gt;&lt;mes&gt;) activos.</summary>
+        Public Function CfdiTables(ByVal ConnectionString As String) As List(Of String)
+            Return (From row As DataRow In QueryTable(ConnectionString, "select m.tab_enc from dbconf_bloq b inner join dbmaestra m on b.cve_bloq = m.cve_bloq where b.des_bloq like 'eFact_Cfds%' and b.estatus = 'A' order by b.cve_bloq desc").Rows
+                    Select row(0).ToString().Trim()).ToList()
+        End Function
+
         ''' <summary>La clave (CVE_BLOQ) del libro activo de nombre dado, o 0.</summary>
         Public Function BookId(ByVal ConnectionString As String, ByVal BookName As String) As Integer
             Dim value As Object = Scalar(ConnectionString, "select max(cve_bloq) from dbconf_bloq where des_bloq = @p0 and estatus = 'A'", BookName)
