@@ -1,0 +1,37 @@
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+
+''' <summary>
+''' Cancellation (or substitution) of the CFDI of a pending-list operation (xFEC501010): the reason and the substitute
+''' UUID are asked as in every cancellation (Forms.xFEC830010); on OK the CFDI of operation OperationID of series
+''' SerieName is cancelled through the stamping provider.
+''' </summary>
+Public Class xFED100010
+    Inherits Forms.xFEC830010
+
+    Public Property OperationID As Integer
+    Public Property SerieName As String
+
+    Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+        MyBase.OnFormClosing(e)
+        If e.Cancel OrElse DialogResult <> DialogResult.OK Then Return
+        Try
+            Cursor = Cursors.WaitCursor
+            Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(SerieName)
+            Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, OperationID)
+            Dim ComprobanteBAL As New CLS_ComprobanteBAL
+            Dim Comprobante As CLS_ComprobanteInfo = ComprobanteBAL.GetComprobante(New CLS_ComprobanteInfo With {.Id = Operacion.CfdId, .ComprobanteBookId = Operacion.CfdBookId})
+            If Comprobante Is Nothing OrElse String.IsNullOrEmpty(Comprobante.UUID) Then
+                MessageBox.Show("La operación no tiene un CFDI timbrado.", Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            ElseIf ComprobanteBAL.CancelaComprobante(Comprobante, MotivoCancelacion, UUID, False) > 0 Then
+                MessageBox.Show(String.Format("Se canceló el CFDI {0}.", Comprobante.UUID), Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Else
+                MessageBox.Show(String.Format("No se pudo cancelar el CFDI {0}.", Comprobante.UUID), Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Cursor = Cursors.Default
+        End Try
+    End Sub
+
+End Class
