@@ -829,7 +829,7 @@ Public Class xCNC280010
                 If (Rule.Accion = 2) Then
                     Dim NameChk As String = Rule.Parametros.Substring(0, Rule.Parametros.IndexOf(".exe") + 4)
                     If NameChk.Equals("CHK_NET.exe") Then
-                        Dim projectBusinessLayer As New MINETRA.Chk_Net.BusinessLayer.CLS_Project
+                        Dim projectBusinessLayer As New CoreFoundation.Chk_Net.BusinessLayer.CLS_Project
                         Dim errorMessage As String = ""
                         Do
                             Try
