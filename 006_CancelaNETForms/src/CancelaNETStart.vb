@@ -1,0 +1,92 @@
+Imports LORVAVEX.PROCNASA
+Imports LORVAVEX.PROCNASA.Classes
+
+''' <summary>
+''' The start of CancelaNET as the menu rows of 018's CLS_Cancelacion_CHK call it: CancelaNET &lt;user&gt; &lt;password&gt;
+''' &lt;code&gt; [extra]. It loads the configuration, signs the user in and opens the screen of the code; with no code, or
+''' with one whose screen can't open, the list of the program's screens.
+''' </summary>
+Public Module CancelaNETStart
+
+    ''' <summary>
+    ''' A screen of CancelaNET: the code and extra argument of its menu row, its caption and what opens it (given the extra argument), or
+    ''' the reason it can't open yet.
+    ''' </summary>
+    Public Class CancelaNETScreen
+        Public Property Code As String
+        Public Property Caption As String
+        Public Property Extra As String = String.Empty
+        Public Property Open As Func(Of String, Form)
+        Public Property Reason As String
+    End Class
+
+    Public ReadOnly Screens As New List(Of CancelaNETScreen) From {
+        New CancelaNETScreen With {.Code = "A", .Caption = "Configuración General", .Reason = "CancelacionConfigForm aún no compila (CLS_Project de CoreFoundation Chk_Net)."},
+        New CancelaNETScreen With {.Code = "F", .Caption = "Certificados", .Reason = "xCertificados (003) aún no compila."},
+        New CancelaNETScreen With {.Code = "H", .Caption = "Series/Folios", .Reason = "xFolios (003) aún no compila."},
+        New CancelaNETScreen With {.Code = "G", .Caption = "Control de Folios", .Reason = "CLS_FoliosControlBAL y su pantalla aún no compilan."},
+        New CancelaNETScreen With {.Code = "CFGA", .Caption = "Configuración Multiempresa", .Reason = "xFEC140010 (003) aún no compila."},
+        New CancelaNETScreen With {.Code = "E", .Caption = "Datos de la Empresa", .Reason = "xEBC110014 (framework WinForms) aún no compila."},
+        New CancelaNETScreen With {.Code = "PCAN", .Caption = "Cancelaciones Pendientes", .Extra = "1", .Reason = "InvoiceListForm (001) y CancellationResponseForm aún no compilan."},
+        New CancelaNETScreen With {.Code = "REP", .Caption = "Histórico de Cancelaciones", .Extra = "1", .Reason = "CLS_FacturasCancelacion_BAL (012) aún no compila."},
+        New CancelaNETScreen With {.Code = "CHK", .Caption = "Verificación de Tablas", .Reason = "CLS_Cancelacion_CHK (018) aún no compila."}}
+
+    ''' <summary>
+    ''' Codes of the older menu rows, as MenuFix (018, GetNewParameters) rewrites them.
+    ''' </summary>
+    Private ReadOnly LegacyCodes As New Dictionary(Of String, String) From {{"AD", "F"}, {"AE3", "G"}, {"D", "E"}, {"AE", "H"}}
+
+    ''' <summary>
+    ''' Loads the configuration from the program's .config (before any web-service client is made), signs in the user
+    ''' of the command line (asking for one when none is given) and returns the screen of the code; Nothing when the
+    ''' sign-in is cancelled or the code ran a job without a screen. A user of the command line that can't sign in throws.
+    ''' </summary>
+    Public Function Start(ByVal CommandLine As IList(Of String)) As Form
+        Dim Argument = Function(Index As Integer) If(CommandLine.Count > Index, CommandLine(Index).Trim(), String.Empty)
+        [GLOBAL].CONFIG.Read()
+        Dim Usuario As New CLS_USUARIO With {.Login = Argument(0), .Password = Argument(1)}
+        If Not login_(Usuario) Then
+            If String.IsNullOrEmpty(Argument(0)) Then Return Nothing
+            Throw New Exception("Usuario o contraseña incorrectos.")
+        End If
+        Return OpenScreen(Argument(2), Argument(3))
+    End Function
+
+    ''' <summary>
+    ''' The screen of the code (legacy codes included); the list of screens when there is no code or its screen can't open.
+    ''' </summary>
+    Public Function OpenScreen(ByVal Code As String, ByVal Extra As String) As Form
+        If LegacyCodes.ContainsKey(Code) Then Code = LegacyCodes(Code)
+        Dim Screen As CancelaNETScreen = Screens.Find(Function(x) x.Code = Code)
+        If Screen Is Nothing OrElse Screen.Open Is Nothing Then Return New CancelaNETScreensForm()
+        Return Screen.Open(Extra)
+    End Function
+
+End Module
+
+''' <summary>
+''' The list of CancelaNET's screens: each opens on click; one that can't open yet is disabled and tells why.
+''' </summary>
+Public Class CancelaNETScreensForm
+    Inherits Form
+
+    Public Sub New()
+        Text = "CancelaNET"
+        StartPosition = FormStartPosition.CenterScreen
+        ClientSize = New Drawing.Size(520, 420)
+        Dim Panel As New FlowLayoutPanel() With {.Dock = DockStyle.Fill, .FlowDirection = FlowDirection.TopDown, .WrapContents = False, .AutoScroll = True, .Padding = New Padding(8)}
+        For Each Screen As CancelaNETScreen In Screens
+            Dim Item As New Button() With {.Width = 490, .Height = 36, .TextAlign = Drawing.ContentAlignment.MiddleLeft, .UseMnemonic = False, .Tag = Screen,
+                                           .Text = String.Format("[{0}] {1}", Screen.Code, Screen.Caption), .Enabled = Screen.Open IsNot Nothing}
+            If Screen.Open Is Nothing Then Item.Text &= " — " & Screen.Reason
+            AddHandler Item.Click, Sub(sender, e)
+                                       Dim Chosen = CType(CType(sender, Button).Tag, CancelaNETScreen)
+                                       Dim Opened As Form = Chosen.Open(Chosen.Extra)
+                                       If Opened IsNot Nothing Then Opened.Show()
+                                   End Sub
+            Panel.Controls.Add(Item)
+        Next
+        Controls.Add(Panel)
+    End Sub
+
+End Class
