@@ -1,0 +1,33 @@
+''' <summary>Configuración del sistema (directorios, impresión y envío de comprobantes) del programa que usa el núcleo.</summary>
+Public Class CLS_SystemConfigInfo
+    Public Property ModuleName As String = String.Empty
+    Public Property ApplicationDirectory As String = AppDomain.CurrentDomain.BaseDirectory
+    Public Property TempDirectory As String = IO.Path.GetTempPath()
+    Public Property InputDirectory As String = String.Empty
+    Public Property OutputDirectory As String = String.Empty
+    Public Property DefaultMail As String = String.Empty
+    Public Property MessageToClient As String = String.Empty
+    Public Property SucursalPrefix As String = String.Empty
+    Public Property FeedBackProcess As Integer
+    Public Property Encoding As Integer
+    Public Property AutoSaveClients As Boolean
+    Public Property AutoSaveProducts As Boolean
+    Public Property AutomaticSendToMailFactura As Boolean
+    Public Property AutomaticSendToMailNota As Boolean
+    Public Property AutomaticSendToMailPagos As Boolean
+    Public Property AutomaticSendToPrinterFactura As Boolean
+    Public Property AutomaticSendToPrinterNota As Boolean
+    Public Property AutomaticSendToPrinterPagos As Boolean
+    Public Property NumberOfCopiesFactura As Integer = 1
+    Public Property NumberOfCopiesNotas As Integer = 1
+    Public Property PrinterNameFacturas As String = String.Empty
+    Public Property PrinterNameFacturasAux As String = String.Empty
+    Public Property PrinterNameNotas As String = String.Empty
+End Class
+
+''' <summary>La configuración en uso del programa; el arranque del programa la carga.</summary>
+Partial Public Module MOD_General
+
+    Public gSystemConfig As New CLS_SystemConfigInfo
+
+End Module
