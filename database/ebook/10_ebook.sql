@@ -1,6 +1,6 @@
 -- Registry of the eBook framework: books (dbCONF_BLOQ) and their tables (dbMAESTRA), the templates that describe
 -- the fields of a book (dbCONF_DOC, dbDOC_GRL01), reports (dbCONF_REPORTES, dbCONF_REPORTES_PREG), help lookups
--- (dbCONF_AYUDAS) and, for CHK_NET, the projects and satellites of this system (dbPROYECTOS, dbSATELITES).
+-- (dbCONF_AYUDAS), attached files (dbARCHIVOS) and, for CHK_NET, the projects and satellites of this system (dbPROYECTOS, dbSATELITES).
 -- The tables of each book (dbENC<CVE_BLOQ>, dbDET<CVE_BLOQ>) are created by the framework's CreateBook.
 CREATE TABLE dbCONF_DOC (
     CVE_DOC INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
@@ -77,9 +77,32 @@ CREATE TABLE dbCONF_REPORTES_PREG (
 GO
 CREATE TABLE dbCONF_AYUDAS (
     Id INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    Name NVARCHAR(100) NOT NULL,
+    Code NVARCHAR(100) NULL,
     Description NVARCHAR(250) NULL,
-    SQLStatement NVARCHAR(MAX) NULL
+    TableName NVARCHAR(100) NOT NULL,
+    Filter NVARCHAR(500) NULL,
+    FilterId INT NOT NULL DEFAULT (0),
+    Field1 NVARCHAR(100) NULL, Header1 NVARCHAR(100) NULL,
+    Field2 NVARCHAR(100) NULL, Header2 NVARCHAR(100) NULL,
+    Field3 NVARCHAR(100) NULL, Header3 NVARCHAR(100) NULL,
+    Field4 NVARCHAR(100) NULL, Header4 NVARCHAR(100) NULL,
+    Field5 NVARCHAR(100) NULL, Header5 NVARCHAR(100) NULL,
+    Field6 NVARCHAR(100) NULL, Header6 NVARCHAR(100) NULL
+)
+GO
+CREATE TABLE dbARCHIVOS (
+    Id INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    ProgramSec NVARCHAR(100) NOT NULL DEFAULT (''),
+    IdSec INT NOT NULL DEFAULT (0),
+    BookId INT NOT NULL DEFAULT (0),
+    Section NVARCHAR(20) NOT NULL DEFAULT (''),
+    NumDoc INT NOT NULL DEFAULT (0),
+    FieldName NVARCHAR(100) NOT NULL DEFAULT (''),
+    FileName NVARCHAR(250) NULL,
+    ContentType NVARCHAR(100) NULL,
+    FileData VARBINARY(MAX) NULL,
+    AttachDate DATETIME NULL,
+    Usuario NVARCHAR(50) NULL
 )
 GO
 CREATE TABLE dbPROYECTOS (
