@@ -98,18 +98,24 @@ Namespace LORVAVEX.MINETRA.WinForms.Common
         Private Sub Attach()
             Dim Edit As New DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit()
             m_View.GridControl?.RepositoryItems.Add(Edit)
-            m_Column = New GridColumn() With {
-                .FieldName = "CheckMarkSelection",
-                .Caption = "Seleccionar",
-                .Name = "CheckMarkSelection",
-                .UnboundType = DevExpress.Data.UnboundColumnType.Boolean,
-                .ColumnEdit = Edit,
-                .Width = 40,
-                .Visible = True}
+            m_Column = CreateCheckMarkColumn()
+            With m_Column
+                .FieldName = "CheckMarkSelection"
+                .Caption = "Seleccionar"
+                .Name = "CheckMarkSelection"
+                .UnboundType = DevExpress.Data.UnboundColumnType.Boolean
+                .ColumnEdit = Edit
+                .Width = 40
+                .Visible = True
+            End With
             m_View.Columns.Add(m_Column)
             m_Column.VisibleIndex = 0
             m_Column.OptionsColumn.AllowEdit = True
         End Sub
+
+        Protected Overridable Function CreateCheckMarkColumn() As GridColumn
+            Return New GridColumn()
+        End Function
 
         Private Sub Detach()
             If m_View IsNot Nothing AndAlso m_Column IsNot Nothing Then m_View.Columns.Remove(m_Column)
@@ -130,7 +136,13 @@ Namespace LORVAVEX.MINETRA.WinForms.Common
 
         Public Sub New(ByVal View As DevExpress.XtraGrid.Views.BandedGrid.BandedGridView)
             MyBase.New(View)
+            ' A banded view shows the columns of its bands: the check marks go in the first band.
+            If View.Bands.Count > 0 Then View.Bands(0).Columns.Add(DirectCast(Me.CheckMarkColumn, DevExpress.XtraGrid.Views.BandedGrid.BandedGridColumn))
         End Sub
+
+        Protected Overrides Function CreateCheckMarkColumn() As GridColumn
+            Return New DevExpress.XtraGrid.Views.BandedGrid.BandedGridColumn()
+        End Function
 
     End Class
 
