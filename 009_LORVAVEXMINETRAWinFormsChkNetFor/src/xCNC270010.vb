@@ -486,7 +486,7 @@ Public Class xCNC270010
                         Dim pipedserver As Process = New Process()
                         Using pipedserver
                             Dim fileUtilPath = New FileInfo(String.Format("{0}\{1}", CLS_Process.PathFiles.MainPath, PathChk))
-                            procStartInfo.FileName = fileUtilPath.ToString
+                            procStartInfo.FileName = fileUtilPath.FullName
                             procStartInfo.WorkingDirectory = fileUtilPath.DirectoryName
                             procStartInfo.Arguments = ArgumentsChk
                             pipedserver.StartInfo = procStartInfo

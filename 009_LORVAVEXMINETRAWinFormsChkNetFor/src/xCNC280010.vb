@@ -395,11 +395,11 @@ Public Class xCNC280010
                 AddHandler myWebClient.DownloadFileCompleted, AddressOf Download
                 myWebClient.Credentials = New System.Net.NetworkCredential("<DOWNLOAD_USER>", "<DOWNLOAD_PASSWORD>")
                 myWebClient.DownloadFileAsync(New Uri(Classes.CLS_Process.SatelliteInfo.URL), Classes.CLS_Process.PathFiles.DownloadFullFileName)
+
+                completeEvent.Wait()
+
+                Me.Downloaded()
             End If
-
-            completeEvent.Wait()
-
-            Me.Downloaded()
 
 
         Catch ex As Exception
@@ -860,7 +860,7 @@ Public Class xCNC280010
                         Dim myNPro As New Process
                         Using myNPro
                             Dim FullFilePath As IO.FileInfo = New IO.FileInfo($"{Classes.CLS_Process.PathFiles.MainPath}\{NameChk}")
-                            myProcess.FileName = FullFilePath.ToString
+                            myProcess.FileName = FullFilePath.FullName
                             myProcess.WorkingDirectory = FullFilePath.DirectoryName
                             myProcess.Arguments = ParamAux
 
@@ -883,8 +883,8 @@ Public Class xCNC280010
                                     xPreTest = System.Text.Encoding.UTF8.GetString(buffer)
                                     buffer = New Byte(buffer.Length - 1) {}
                                 Loop Until NewPipe.IsMessageComplete
-                                Dim myText = xPreTest.Replace("\0", "")
-                                Call MessageClientProduc(xPreTest)
+                                Dim myText = xPreTest.Replace(vbNullChar, "")
+                                Call MessageClientProduc(myText)
                             Loop Until NewPipe.IsConnected = False
                         End Using
                     End If

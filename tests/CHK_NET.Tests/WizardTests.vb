@@ -1,0 +1,154 @@
+Imports System.Reflection
+Imports Ionic.Zip
+Imports LORVAVEX.MINETRA.WinForms.Chk_Net.Classes
+Imports LORVAVEX.MINETRA.WinForms.Chk_Net.Forms
+Imports LORVAVEX.MINETRA.WinForms.Chk_Net.ProductsService
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The install (xCNC270010) and update (xCNC280010) wizards through their own steps. The products service always
+''' refuses, so the steps after the download start from a package already on disk, with the answer that the service
+''' would give set in the wizard.
+''' </summary>
+Public Class WizardTests
+    Implements IDisposable
+
+    Private ReadOnly MainPath As String = Path.Combine(Path.GetTempPath(), "chknet_" & Guid.NewGuid().ToString("N"))
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Directory.Exists(MainPath) Then Directory.Delete(MainPath, True)
+    End Sub
+
+    <Fact>
+    Public Sub InstallReportsTheRefusalOfTheProductsService()
+        Using Wizard As New xCNC270010 With {.SatelliteName = "CancelaNET", .SatelliteVersion = "1.0"}, Answers As New MessageAnswers()
+            Wizard.Show()
+            SetPaths("CancelaNET", "")
+            Invoke(Wizard, "FindSatellite")
+            Assert.Contains("Licencia no válida", Answers.Texts.Single())
+            Assert.Null(CLS_Process.SatelliteInfo.URL)
+            Assert.False(File.Exists(CLS_Process.PathFiles.DownloadFullFileName))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InstallUnzipsMovesAndStartsTheChkOfAPackageOnDisk()
+        Using Wizard As New xCNC270010 With {.SatelliteName = "CancelaNET", .SatelliteVersion = "1.0"}, Answers As New MessageAnswers()
+            Wizard.Show()
+            SetPaths("CancelaNET", "")
+            Behind(Wizard, "CancelaNET", "1.0")
+            CType(Field(Wizard, "ProcessClass"), CLS_Process).FillDefaultSteps()
+            WritePackage("CancelaNET", "nueva")
+            LORVAVEX.PROCNASA.gUsuario.Login = "admin"
+            LORVAVEX.PROCNASA.gUsuario.Password = "secreta"
+            Invoke(Wizard, "DownloadVersion")
+            Assert.Equal("admin secreta CHK", WaitForFile(Path.Combine(MainPath, "chk.args")))
+            ' Mono's named pipes take no messages: the CHK step stops and the moved files go back.
+            Assert.Contains("Proceso interrumpido", Message(CLS_Process.StepType.CHK))
+            Assert.Equal("[Revertido]", Message(CLS_Process.StepType.MoveFiles))
+            Assert.False(File.Exists(Path.Combine(MainPath, "CancelaNET.exe")))
+            Assert.False(CBool(Field(Wizard, "Result")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UpdateBacksUpTheSatelliteFilesAndRestoresThemWhenTheProjectIsMissing()
+        Directory.CreateDirectory(MainPath)
+        File.WriteAllText(Path.Combine(MainPath, "CancelaNET.exe"), "anterior")
+        File.WriteAllText(Path.Combine(MainPath, "Compartida.dll"), "compartida")
+        Using Wizard As New xCNC280010 With {.SatelliteName = "CancelaNET", .SatelliteVersion = "2.0", .oldVersion = "1.0"}
+            SetPaths("CancelaNET", "1.0")
+            CLS_ProductsDLL.AddFiles("CancelaNET", "1.0", {New CLS_ArchivoInfo With {.Nombre = "CancelaNET.exe"}, New CLS_ArchivoInfo With {.Nombre = "Compartida.dll"}})
+            Dim Products = CLS_ProductsDLL.LoadXML()
+            Products.Add(New CLS_ProductsDLL.SateliteInfo With {.NameSatelite = "Facturak", .NameDll = "Compartida.dll"})
+            CLS_ProductsDLL.SaveXML(Products)
+            Behind(Wizard, "CancelaNET", "2.0")
+            SetField(Wizard, "CallBack", New LORVAVEX.PROCNASA.BackgroundTask.CLS_BackgroundCallBack())
+            CType(Field(Wizard, "ProcessClass"), CLS_Process).FillDefaultStepsUpdate()
+            WritePackage("CancelaNET", "nueva")
+            Invoke(Wizard, "DownloadVersion")
+            Using Backup As ZipFile = ZipFile.Read(CLS_Process.PathFiles.BackupFullFileName)
+                Assert.Equal({"CancelaNET.exe", "Compartida.dll"}, Backup.EntryFileNames.OrderBy(Function(x) x).ToArray())
+            End Using
+            Assert.Equal("Proceso interrumpido. Error: ProjectInfo Vacio.", Message(CLS_Process.StepType.DeleteZip))
+            Assert.Equal("anterior", File.ReadAllText(Path.Combine(MainPath, "CancelaNET.exe")))
+            Assert.Equal("compartida", File.ReadAllText(Path.Combine(MainPath, "Compartida.dll")))
+        End Using
+    End Sub
+
+    ''' <summary>The paths that the wizards' Load gives, under this test's folder.</summary>
+    Private Sub SetPaths(ByVal Satellite As String, ByVal OldVersion As String)
+        CLS_Process.PathFiles.MainPath = MainPath
+        CLS_Process.PathFiles.DownloadFullFolderName = $"{MainPath}\_VersionesMinetra\Downloads\"
+        CLS_Process.PathFiles.DownloadFullFileName = $"{CLS_Process.PathFiles.DownloadFullFolderName}{Satellite}.zip"
+        CLS_Process.PathFiles.BackupFullFolderName = $"{MainPath}\_VersionesMinetra\VersionAnterior\BackUp_{Satellite}{OldVersion}"
+        CLS_Process.PathFiles.BackupFullFileName = $"{CLS_Process.PathFiles.BackupFullFolderName}.zip"
+    End Sub
+
+    ''' <summary>What the products service would answer: the package runs its CHK with the user and password.</summary>
+    Private Shared Sub Behind(ByVal Wizard As Form, ByVal Satellite As String, ByVal Version As String)
+        Dim Info As New CLS_InstalacionInfo With {.Producto = Satellite, .Version = Version, .URLDescarga = "http://127.0.0.1/" & Satellite & ".zip",
+            .Reglas = {New CLS_ReglaInfo With {.Accion = 2, .Parametros = "Chk.exe &USR &PSS CHK"}},
+            .Archivos = {New CLS_ArchivoInfo With {.Nombre = Satellite & ".exe", .Version = Version}}}
+        SetField(Wizard, "InstalacionInfo", Info)
+        SetField(Wizard, "Rules", Info.Reglas)
+        SetField(Wizard, "ProcessClass", New CLS_Process())
+        CLS_Process.SatelliteInfo = New CLS_SatelliteInfo With {.Satellite = Satellite, .Version = Version, .URL = Info.URLDescarga}
+    End Sub
+
+    ''' <summary>The package on disk: the satellite and the CHK program.</summary>
+    Private Shared Sub WritePackage(ByVal Satellite As String, ByVal Content As String)
+        Directory.CreateDirectory(CLS_Process.PathFiles.DownloadFullFolderName)
+        Using Package As New ZipFile()
+            Package.AddEntry(Satellite & ".exe", Content)
+            Package.AddFile(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Chk.exe"), "")
+            Package.Save(CLS_Process.PathFiles.DownloadFullFileName)
+        End Using
+    End Sub
+
+    Private Shared Function Message(ByVal StepNumber As CLS_Process.StepType) As String
+        Return CStr(CLS_Process.ProcessTable.Rows(StepNumber - 1)("Mensaje"))
+    End Function
+
+    Private Shared Function WaitForFile(ByVal FileName As String) As String
+        Dim Limit As Date = Date.Now.AddSeconds(20)
+        While Not File.Exists(FileName) AndAlso Date.Now < Limit
+            Threading.Thread.Sleep(100)
+        End While
+        Return File.ReadAllText(FileName)
+    End Function
+
+    Private Shared Function Field(ByVal Target As Object, ByVal Name As String) As Object
+        Return Target.GetType().GetField(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(Target)
+    End Function
+
+    Private Shared Sub SetField(ByVal Target As Object, ByVal Name As String, ByVal Value As Object)
+        Target.GetType().GetField(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).SetValue(Target, Value)
+    End Sub
+
+    Private Shared Sub Invoke(ByVal Target As Object, ByVal Name As String)
+        Target.GetType().GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Target, Nothing)
+    End Sub
+
+    ''' <summary>Answers Yes to each message box that the wizard shows while it lives, keeping its text.</summary>
+    Private NotInheritable Class MessageAnswers
+        Implements IDisposable
+
+        Public ReadOnly Texts As New List(Of String)
+        Private WithEvents Ticker As New Timer With {.Interval = 100, .Enabled = True}
+
+        Private Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
+            For Each Box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                Texts.Add(CStr(Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)))
+                Box.DialogResult = DialogResult.Yes
+                Box.Close()
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Ticker.Dispose()
+        End Sub
+    End Class
+
+End Class
