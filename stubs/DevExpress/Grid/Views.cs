@@ -205,14 +205,14 @@ namespace DevExpress.XtraGrid.Views.Base
             c.visible = visible;
             visibleOrder.Remove(c);
             if (visible) visibleOrder.Insert(Math.Max(0, Math.Min(index, visibleOrder.Count)), c);
-            OnColumnChanged(c, false);
+            OnColumnChanged(c, true);
         }
         internal virtual IEnumerable<GridColumn> OrderedVisibleColumns() => visibleOrder;
         internal void OnColumnChanged(GridColumn c, bool structural)
         {
             if (dgv == null || initCount > 0) { rebuildPending = true; return; }
             if (structural || c.dgvColumn == null || rebuildPending) { Rebuild(); return; }
-            ApplyColumn(c); ApplyOrder();
+            ApplyColumn(c);
         }
         internal virtual void OnSummaryChanged() { }
         internal int MaxVisibleIndex() => visibleOrder.Count - 1;
@@ -373,7 +373,10 @@ namespace DevExpress.XtraGrid.Views.Base
                     var sel = new DataGridViewCheckBoxColumn { Name = "__select", HeaderText = "", Width = 30, Frozen = false, SortMode = DataGridViewColumnSortMode.NotSortable };
                     dgv.Columns.Add(sel);
                 }
-                foreach (GridColumn c in Columns)
+                // Columns are added in the order shown (DisplayIndex is not relied on), hidden ones last.
+                var ordered = OrderedVisibleColumns().Where(c => Columns.Contains(c)).ToList();
+                ordered.AddRange(Columns.Cast<GridColumn>().Where(c => !ordered.Contains(c)));
+                foreach (GridColumn c in ordered)
                 {
                     var bound = !c.IsUnbound && props?.Find(c.FieldName, true) != null;
                     var type = bound ? props.Find(c.FieldName, true).PropertyType : null;
@@ -386,14 +389,13 @@ namespace DevExpress.XtraGrid.Views.Base
                     dgv.Columns.Add(col);
                     ApplyColumn(c);
                 }
-                foreach (GridColumn c in Columns) if (!Columns.Contains(c)) c.dgvColumn = null;
-                ApplyOrder();
                 ApplyOptions();
                 if (!ReferenceEquals(dgv.DataSource, list)) dgv.DataSource = list;
             }
             finally { syncing = false; }
             ApplySort();
             SyncSelectionToGrid();
+            SyncFocusToGrid();
             OnSummaryChanged();
         }
 
@@ -425,19 +427,11 @@ namespace DevExpress.XtraGrid.Views.Base
             var col = c.dgvColumn;
             if (col == null) return;
             col.HeaderText = c.GetCaption();
-            if (c.Width > 0) col.Width = Math.Max(c.Width, 5);
+            if (c.Width > 0) { col.Width = Math.Max(c.Width, 5); col.FillWeight = Math.Min(Math.Max(c.Width, 1), 1000); }
             if (c.MinWidth > 0 && c.MinWidth < 65536) col.MinimumWidth = Math.Max(2, Math.Min(c.MinWidth, col.Width));
             col.Visible = Columns.Contains(c) && visibleOrder.Contains(c);
             col.ReadOnly = !IsEditable || c.OptionsColumn.ReadOnly || !c.OptionsColumn.AllowEdit || (c.ColumnEdit?.ReadOnly ?? false);
             col.Resizable = c.OptionsColumn.FixedWidth ? DataGridViewTriState.False : DataGridViewTriState.NotSet;
-        }
-
-        void ApplyOrder()
-        {
-            if (dgv == null) return;
-            int i = 0;
-            if (dgv.Columns.Contains("__select")) dgv.Columns["__select"].DisplayIndex = i++;
-            foreach (var c in OrderedVisibleColumns()) if (c.dgvColumn != null && c.dgvColumn.DataGridView == dgv) c.dgvColumn.DisplayIndex = i++;
         }
 
         internal virtual void ApplyOptions() { }
@@ -632,18 +626,19 @@ namespace DevExpress.XtraGrid.Views.Base
                 if (h < 0 || h >= RowCount) return;
                 int prev = FocusedRowHandle;
                 focused = h;
-                if (dgv != null && h < dgv.RowCount && !syncing)
-                {
-                    var col = dgv.CurrentCell?.ColumnIndex ?? -1;
-                    var target = col >= 0 && dgv.Columns[col].Visible ? col : dgv.Columns.Cast<DataGridViewColumn>().Where(c => c.Visible).OrderBy(c => c.DisplayIndex).Select(c => c.Index).DefaultIfEmpty(-1).First();
-                    if (target >= 0)
-                    {
-                        syncing = true;
-                        try { dgv.CurrentCell = dgv.Rows[h].Cells[target]; } catch (Exception) { } finally { syncing = false; }
-                    }
-                }
+                if (!syncing) SyncFocusToGrid();
                 if (prev != FocusedRowHandle) FocusedRowChanged?.Invoke(this, new FocusedRowChangedEventArgs(prev, FocusedRowHandle));
             }
+        }
+        void SyncFocusToGrid()
+        {
+            int h = focused;
+            if (dgv == null || h < 0 || h >= dgv.RowCount) return;
+            var col = dgv.CurrentCell?.ColumnIndex ?? -1;
+            var target = col >= 0 && dgv.Columns[col].Visible ? col : dgv.Columns.Cast<DataGridViewColumn>().Where(c => c.Visible).OrderBy(c => c.DisplayIndex).Select(c => c.Index).DefaultIfEmpty(-1).First();
+            if (target < 0) return;
+            syncing = true;
+            try { dgv.CurrentCell = dgv.Rows[h].Cells[target]; } catch (Exception) { } finally { syncing = false; }
         }
         public GridColumn FocusedColumn
         {
@@ -751,6 +746,17 @@ namespace DevExpress.XtraGrid.Views.Base
             if (o is DataRowView v) v.Delete();
             else if (list != null && !list.IsFixedSize && !list.IsReadOnly) list.RemoveAt(rowHandle);
             if (!(list is IBindingList)) RefreshData();
+            EnsureGridRows();
+        }
+
+        /// <summary>Rebinds the DataGridView when its rows no longer match the list (a row added through AddNew and then posted).</summary>
+        void EnsureGridRows()
+        {
+            if (dgv == null || list == null || dgv.DataSource == null || dgv.RowCount == list.Count) return;
+            syncing = true;
+            try { dgv.DataSource = null; dgv.DataSource = list; } finally { syncing = false; }
+            SyncSelectionToGrid();
+            SyncFocusToGrid();
         }
         public void DeleteSelectedRows() { foreach (var h in GetSelectedRows().OrderByDescending(h => h)) DeleteRow(h); }
 
@@ -782,6 +788,7 @@ namespace DevExpress.XtraGrid.Views.Base
             CloseEditor();
             if (pendingNew != null) { var o = pendingNew; pendingNew = null; (o as IEditableObject)?.EndEdit(); }
             else if (RowObject(focused) is DataRowView v && (v.IsEdit || v.IsNew)) v.EndEdit();
+            EnsureGridRows();
             return true;
         }
         public void CancelUpdateCurrentRow() { if (pendingNew != null) { (pendingNew as IEditableObject)?.CancelEdit(); pendingNew = null; } dgv?.CancelEdit(); }
