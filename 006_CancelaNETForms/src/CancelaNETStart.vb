@@ -21,7 +21,7 @@ Public Module CancelaNETStart
     End Class
 
     Public ReadOnly Screens As New List(Of CancelaNETScreen) From {
-        New CancelaNETScreen With {.Code = "A", .Caption = "Configuración General", .Reason = "CancelacionConfigForm aún no compila (CLS_Project de CoreFoundation Chk_Net)."},
+        New CancelaNETScreen With {.Code = "A", .Caption = "Configuración General", .Open = Function(Extra) New CancelacionConfigForm()},
         New CancelaNETScreen With {.Code = "F", .Caption = "Certificados", .Reason = "xCertificados (003) aún no compila."},
         New CancelaNETScreen With {.Code = "H", .Caption = "Series/Folios", .Reason = "xFolios (003) aún no compila."},
         New CancelaNETScreen With {.Code = "G", .Caption = "Control de Folios", .Reason = "CLS_FoliosControlBAL y su pantalla aún no compilan."},

@@ -50,7 +50,7 @@ Partial Public Class CancelacionConfigForm
 
     End Sub
 
-    Private Sub GuardarBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub GuardarBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles GuardarBarButtonItem.ItemClick
         Try
 
             If FormIsValid() Then
@@ -74,7 +74,7 @@ Partial Public Class CancelacionConfigForm
 
     End Sub
 
-    Private Sub AgregarSimpleButton_Click(sender As Object, e As EventArgs)
+    Private Sub AgregarSimpleButton_Click(sender As Object, e As EventArgs) Handles AgregarSimpleButton.Click
         Try
 
             For Each hora In CancelacionConfigInfo.DailyHours
@@ -105,7 +105,7 @@ Partial Public Class CancelacionConfigForm
 
     End Sub
 
-    Private Sub QuitarHoraSimpleButton_Click(sender As Object, e As EventArgs)
+    Private Sub QuitarHoraSimpleButton_Click(sender As Object, e As EventArgs) Handles QuitarHoraSimpleButton.Click
         Try
 
 
@@ -125,7 +125,7 @@ Partial Public Class CancelacionConfigForm
         End Try
     End Sub
 
-    Private Sub GridView1_ValidatingEditor(sender As Object, e As DevExpress.XtraEditors.Controls.BaseContainerValidateEditorEventArgs)
+    Private Sub GridView1_ValidatingEditor(sender As Object, e As DevExpress.XtraEditors.Controls.BaseContainerValidateEditorEventArgs) Handles GridView1.ValidatingEditor
         Try
             If e.Value Is Nothing Then
                 e.Valid = False
@@ -152,7 +152,7 @@ Partial Public Class CancelacionConfigForm
         End Try
     End Sub
 
-    Private Sub GridView1_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub GridView1_MouseDown(sender As Object, e As MouseEventArgs) Handles GridView1.MouseDown
         Try
 
             Dim view As DevExpress.XtraGrid.Views.Grid.GridView = TryCast(sender, DevExpress.XtraGrid.Views.Grid.GridView)
@@ -175,7 +175,7 @@ Partial Public Class CancelacionConfigForm
         End Try
     End Sub
 
-    Private Sub RFCTextEdit_Validating(sender As Object, e As ComponentModel.CancelEventArgs)
+    Private Sub RFCTextEdit_Validating(sender As Object, e As ComponentModel.CancelEventArgs) Handles RFCTextEdit.Validating
         Dim txtBox = TryCast(sender, DevExpress.XtraEditors.TextEdit)
         ' An empty RFC passes here. OkSimpleButton_Click rejects it when the company is added.
         If String.IsNullOrEmpty(txtBox.Text) Then Exit Sub
@@ -204,12 +204,12 @@ Partial Public Class CancelacionConfigForm
     ''' <summary>
     ''' This only enables the entry controls. The project is added in OkSimpleButton_Click.
     ''' </summary>
-    Private Sub AddProjectSimpleButton_Click(sender As Object, e As EventArgs)
+    Private Sub AddProjectSimpleButton_Click(sender As Object, e As EventArgs) Handles AddProjectSimpleButton.Click
         EnableControls()
 
     End Sub
 
-    Private Sub RemoveProjectSimpleButton_Click(sender As Object, e As EventArgs)
+    Private Sub RemoveProjectSimpleButton_Click(sender As Object, e As EventArgs) Handles RemoveProjectSimpleButton.Click
 
 
         If Not bEnableEvents Then Exit Sub
@@ -248,7 +248,7 @@ Partial Public Class CancelacionConfigForm
 
     End Sub
 
-    Private Sub OkSimpleButton_Click(sender As Object, e As EventArgs)
+    Private Sub OkSimpleButton_Click(sender As Object, e As EventArgs) Handles OkSimpleButton.Click
 
 
         If Not bEnableEvents Then Exit Sub
@@ -294,7 +294,7 @@ Partial Public Class CancelacionConfigForm
         End Try
     End Sub
 
-    Private Sub CancelSimpleButton_Click(sender As Object, e As EventArgs)
+    Private Sub CancelSimpleButton_Click(sender As Object, e As EventArgs) Handles CancelSimpleButton.Click
 
         If Not bEnableEvents Then Exit Sub
 

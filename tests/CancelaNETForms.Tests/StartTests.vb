@@ -1,3 +1,5 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' CancelaNET's start as a menu row calls it (CancelaNET &amp;USR &amp;PASS &lt;code&gt;): the user signs in against the
 ''' users of the database stand-in, and the code opens its screen (the list of screens without one).
