@@ -109,7 +109,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
             For Each FieldRow As DataRow In CLS_BaseDataObject.Query("SELECT * FROM dbDOC_GRL01 WHERE CVE_DOC = @p0 ORDER BY ID", Connection, CLS_BaseDataObject.Params(Id)).Rows
                 Fields.Add(New CLS_Template_Fields With {
                     .Id = CInt(FieldRow("ID")), .FieldName = CStr(FieldRow("NOMBRE")), .Description = If(IsDBNull(FieldRow("DATO_GEN")), "", CStr(FieldRow("DATO_GEN"))),
-                    .SectionType = CStr(FieldRow("TIPO_SEC"))(0), .FieldType = CStr(FieldRow("O_DATO")), .Length = CInt(FieldRow("LONGITUD")),
+                    .SectionType = CStr(FieldRow("TIPO_SEC"))(0), .FieldType = CStr(FieldRow("TIPO_DATO")), .Length = CInt(FieldRow("LONGITUD")),
                     .Coord_X = CInt(FieldRow("COORD_X")), .Coord_Y = CInt(FieldRow("COORD_Y")), .TabIndex = CInt(FieldRow("IDX_TAB")), .Width = CInt(FieldRow("WIDTH")),
                     .Hide = CBool(FieldRow("OCULTO")), .Read_Only = CBool(FieldRow("SOLO_LECTURA")), .isMandatory = CBool(FieldRow("OBLIGATORIO")),
                     .Letter = If(IsDBNull(FieldRow("LETRA")), "", CStr(FieldRow("LETRA"))), .DefaultValue = If(IsDBNull(FieldRow("VALOR_DEF")), "", CStr(FieldRow("VALOR_DEF"))),
@@ -141,7 +141,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
         End Function
 
         Friend Shared Sub InsertField(ByVal TemplateId As Integer, ByVal Field As CLS_Template_Fields, ByVal ConnectionString As String)
-            CLS_BaseDataObject.Execute("INSERT INTO dbDOC_GRL01 (CVE_DOC, NOMBRE, DATO_GEN, TIPO_SEC, O_DATO, LONGITUD, COORD_X, COORD_Y, IDX_TAB, WIDTH, OCULTO, SOLO_LECTURA, OBLIGATORIO, LETRA, VALOR_DEF, DOCUMENTACION, CMPBASE) " &
+            CLS_BaseDataObject.Execute("INSERT INTO dbDOC_GRL01 (CVE_DOC, NOMBRE, DATO_GEN, TIPO_SEC, TIPO_DATO, LONGITUD, COORD_X, COORD_Y, IDX_TAB, WIDTH, OCULTO, SOLO_LECTURA, OBLIGATORIO, LETRA, VALOR_DEF, DOCUMENTACION, CMPBASE) " &
                                        "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12, @p13, @p14, @p15, @p16)", ConnectionString,
                                        CLS_BaseDataObject.Params(TemplateId, Field.FieldName, If(Field.Description, ""), CStr(Field.SectionType), If(Field.FieldType, "TEXTO").ToUpperInvariant(),
                                                                  Field.Length, Field.Coord_X, Field.Coord_Y, Field.TabIndex, Field.Width, Field.Hide, Field.Read_Only, Field.isMandatory,
@@ -152,7 +152,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
         ''' The highest letter that the numeric fields of the template use, or an empty string.
         ''' </summary>
         Public Function GetLastLetter(ByVal TemplateId As Integer) As String
-            Dim Result = CLS_BaseDataObject.Scalar("SELECT MAX(LETRA) FROM dbDOC_GRL01 WHERE CVE_DOC = @p0 AND O_DATO = 'NUMERO'", Connection, CLS_BaseDataObject.Params(TemplateId))
+            Dim Result = CLS_BaseDataObject.Scalar("SELECT MAX(LETRA) FROM dbDOC_GRL01 WHERE CVE_DOC = @p0 AND TIPO_DATO = 'NUMERO'", Connection, CLS_BaseDataObject.Params(TemplateId))
             Return If(Result Is Nothing OrElse IsDBNull(Result), String.Empty, CStr(Result))
         End Function
 
