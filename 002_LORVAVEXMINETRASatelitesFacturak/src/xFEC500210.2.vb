@@ -6,8 +6,6 @@ Imports System.Windows.Forms
 Partial Public Class xFEC500210
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Public Property FieldOperation As String
-    Public Property Refacturacion As Boolean
 
     Private Sub xFEC500010_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 

@@ -166,10 +166,6 @@ Partial Public Class xFEC500211
 #End Region
     'Agregado para maneajar factura desde galbedexOnQ
     Private _operationInfo As CLS_OperacionInfo
-    ''' <summary>
-    ''' Auto-property that stays Nothing unless the caller sets it before use.
-    ''' </summary>
-    Public Property Origen As String
 
 
 #End Region

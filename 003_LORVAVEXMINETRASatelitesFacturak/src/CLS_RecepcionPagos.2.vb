@@ -9,7 +9,6 @@ Imports LORVAVEX.MINETRA.CoreFoundation.eBook
 Partial Public Class CLS_RecepcionPagos
     Dim dt_FactAux As DataTable
 #Region "Propiedades"
-    Public WithEvents SplashScreenManager1 As DevExpress.XtraSplashScreen.SplashScreenManager
 #End Region
 #Region "Metodos Privados"
     '''------------------------------------------------------------------------------

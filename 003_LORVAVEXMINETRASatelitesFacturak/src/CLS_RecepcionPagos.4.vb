@@ -22,10 +22,6 @@ Partial Public Class CLS_RecepcionPagos
 
     Private d As SplashScreenManager
 
-    Public Property ProgramMessageBarStaticItem As BarStaticItem
-
-    Public Property SplashScreenManager1 As SplashScreenManager
-
     ''' <summary>
     ''' Returns True only when the user confirms with OK and every save and posting step finishes.
     ''' Any exception is shown to the user and leaves the result False. OperacionPago is assigned

@@ -20,11 +20,6 @@ Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer.CFDI.v3._3
 Partial Public Class CLS_RecepcionPagos
 
 
-    ''' <summary>
-    ''' This must be set before calling GenerarPagoHotelGenerico, which uses it without a Nothing
-    ''' check.
-    ''' </summary>
-    Public Property SplashScreenManager1 As DevExpress.XtraSplashScreen.SplashScreenManager
 
     ''' <summary>
     ''' Returns True only when the clerk accepts the dialog and every step through posting and

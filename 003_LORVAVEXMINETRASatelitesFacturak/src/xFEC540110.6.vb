@@ -42,7 +42,6 @@ Partial Public Class xFEC540110
     Private isCancelled As Boolean
     Private insertInGuardata As Boolean
     Private idProyectoGuardata As Integer
-    Public Property FieldOperation As String
 #End Region
 
 #Region "Methods"

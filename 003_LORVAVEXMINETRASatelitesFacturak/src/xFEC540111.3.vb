@@ -26,7 +26,6 @@ Partial Public Class xFEC540111
     Private mFields As String
     Private mFieldsTable As String
 
-    Public Property FieldOperation As String
 
 #End Region
 

@@ -36,7 +36,6 @@ Partial Public Class xFEC540112
 
 #Region "Properties"
 
-    Public Property FieldOperation As String
 
 #End Region
 

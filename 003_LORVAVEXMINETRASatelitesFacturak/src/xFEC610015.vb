@@ -57,10 +57,8 @@ Partial Public Class xFEC610015
     Public ActivarFTP As Boolean = False
     Private bandera2 As Boolean = False
     ''' <summary>
-    ''' Until assigned, both enum fields hold the member whose value is zero, not an explicit
-    ''' choice.
+    ''' Until assigned, the enum field holds the member whose value is zero, not an explicit choice.
     ''' </summary>
-    Private cfdDirection As CLS_ComprobanteInfo.eCFDDirection
     Private importStatus As eImportStatusCFD
     Private bandera3 As Boolean = False
     Private valorTexto As String = String.Empty

@@ -31,7 +31,6 @@ Partial Public Class xFEC610114
     Private m_CFDDirection As CLS_ComprobanteInfo.eCFDDirection
     Private m_HideConfirmMessages As Boolean
 
-    Public Property CFDDirection As CLS_ComprobanteInfo.eCFDDirection
 #End Region
 
 #Region " Métodos "

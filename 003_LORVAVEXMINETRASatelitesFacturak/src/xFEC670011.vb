@@ -202,7 +202,6 @@ Imports LORVAVEX.MINETRA.CrystalReports
     Private statusFlag3 As Boolean
 
     Private projectInfo As LORVAVEX.MINETRA.CoreFoundation.CHK_NET.EntityObjects.CLS_ProjectInfo
-    Private licenseServiceProxy As LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_LicenseServiceProxy
 
     ''' <summary>
     ''' The order here matters: designer setup first, then the loaded flag, then the client display.

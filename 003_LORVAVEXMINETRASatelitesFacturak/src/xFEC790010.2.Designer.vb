@@ -1302,6 +1302,4 @@ Partial Class xFEC790010
     Friend WithEvents LayoutControlItem7 As EmptySpaceItem
     Friend WithEvents LayoutControlGroup3 As LayoutControlGroup
     Friend WithEvents EmptySpaceItem12 As EmptySpaceItem
-    Friend WithEvents AutoScaleDimensions As SizeF
-    Friend WithEvents ClientSize As Size
 End Class

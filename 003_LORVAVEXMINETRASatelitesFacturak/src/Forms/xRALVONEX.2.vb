@@ -21,24 +21,6 @@ Partial Public Class xRALVONEX
     Private Ga As String
     Private Ha As Integer
 
-    Public Property RFC As String
-        Get
-            Return Me.Ga
-        End Get
-        Set(ByVal value As String)
-            Me.Ga = value
-        End Set
-    End Property
-
-    Public Property FolioPedido As Integer
-        Get
-            Return Me.Ha
-        End Get
-        Set(ByVal value As Integer)
-            Me.Ha = value
-        End Set
-    End Property
-
     ''' <summary>
     ''' A failed reload is reported as an information message, and the cursor is restored either
     ''' way.
