@@ -573,28 +573,28 @@ namespace DevExpress.XtraGrid.Views.Base
         void SetValue(int rowHandle, GridColumn column, string fieldName, object value)
         {
             var row = RowObject(rowHandle);
-            if (row == null) return;
-            string field = column?.FieldName ?? fieldName;
-            if (column != null && column.IsUnbound) SetUnboundValue(column, row, value);
-            else if (row is DataRowView v)
-            {
-                if (!v.Row.Table.Columns.Contains(field)) { if (column != null) SetUnboundValue(column, row, value); else return; }
-                else
-                {
-                    var dc = v.Row.Table.Columns[field];
-                    v.Row[dc] = Coerce(value, dc.DataType) ?? DBNull.Value;
-                }
-            }
-            else
-            {
-                var p = TypeDescriptor.GetProperties(row).Find(field, true);
-                if (p != null && !p.IsReadOnly) p.SetValue(row, Coerce(value, p.PropertyType));
-                else if (column != null) SetUnboundValue(column, row, value);
-                else return;
-            }
+            if (row == null || !Write(row, column, fieldName, value)) return;
             if (dgv != null && rowHandle >= 0 && rowHandle < dgv.RowCount) dgv.InvalidateRow(rowHandle);
             CellValueChanged?.Invoke(this, new CellValueChangedEventArgs(rowHandle, column, value));
             OnSummaryChanged();
+        }
+
+        bool Write(object row, GridColumn column, string fieldName, object value)
+        {
+            string field = column?.FieldName ?? fieldName;
+            if (column != null && column.IsUnbound) { SetUnboundValue(column, row, value); return true; }
+            if (row is DataRowView v)
+            {
+                if (!v.Row.Table.Columns.Contains(field)) { if (column == null) return false; SetUnboundValue(column, row, value); return true; }
+                var dc = v.Row.Table.Columns[field];
+                v.Row[dc] = Coerce(value, dc.DataType) ?? DBNull.Value;
+                return true;
+            }
+            var p = TypeDescriptor.GetProperties(row).Find(field, true);
+            if (p != null && !p.IsReadOnly) { p.SetValue(row, Coerce(value, p.PropertyType)); return true; }
+            if (column == null) return false;
+            SetUnboundValue(column, row, value);
+            return true;
         }
 
         static object Coerce(object value, Type type)
@@ -832,7 +832,9 @@ namespace DevExpress.XtraGrid.Views.Base
             if (e.RowIndex < 0 || e.RowIndex >= RowCount) return;
             var c = ColumnAt(e.ColumnIndex);
             object value = c != null ? ValueOf(list[e.RowIndex], c, null) : null;
-            if (c != null && !(dgv.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn) && !(dgv.Columns[e.ColumnIndex] is DataGridViewComboBoxColumn) && !(dgv.Columns[e.ColumnIndex] is DataGridViewImageColumn))
+            bool editing = dgv.IsCurrentCellInEditMode && dgv.CurrentCell != null && dgv.CurrentCell.RowIndex == e.RowIndex && dgv.CurrentCell.ColumnIndex == e.ColumnIndex;
+            if (c != null && editing && dgv.Columns[e.ColumnIndex] is DataGridViewTextBoxColumn) { e.Value = EditText(value); e.FormattingApplied = true; }
+            else if (c != null && !(dgv.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn) && !(dgv.Columns[e.ColumnIndex] is DataGridViewComboBoxColumn) && !(dgv.Columns[e.ColumnIndex] is DataGridViewImageColumn))
             {
                 e.Value = DisplayText(e.RowIndex, c, value);
                 e.FormattingApplied = true;
@@ -881,32 +883,48 @@ namespace DevExpress.XtraGrid.Views.Base
         void OnCellValidating(object sender, DataGridViewCellValidatingEventArgs e)
         {
             hasValidated = false;
-            if (!dgv.IsCurrentCellInEditMode || !dgv.IsCurrentCellDirty) return;
+            if (!dgv.IsCurrentCellInEditMode || dgv.EditingControl == null) return;
             var c = ColumnAt(e.ColumnIndex);
-            if (c == null || dgv.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn) return;
-            object value = dgv.Columns[e.ColumnIndex] is DataGridViewComboBoxColumn ? e.FormattedValue : ParseText(c, Convert.ToString(e.FormattedValue));
+            if (c == null || dgv.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn || dgv.Columns[e.ColumnIndex] is DataGridViewComboBoxColumn) return;
+            string text = Convert.ToString(e.FormattedValue);
+            if (text == EditText(ValueOf(list[e.RowIndex], c, null))) return;
+            object value = ParseText(c, text);
+            if (!ValidateValue(e.RowIndex, e.ColumnIndex, ref value)) { e.Cancel = true; return; }
+            validated = value; hasValidated = true;
+            // The grid commits the editor's text: it is the value as validated, in plain form.
+            dgv.EditingControl.Text = EditText(value);
+        }
+
+        static string EditText(object value) => value == null || value is DBNull ? "" : value is IFormattable f ? f.ToString(null, CultureInfo.CurrentCulture) : Convert.ToString(value);
+
+        /// <summary>Raises ValidatingEditor for an edited value; Nothing when the handler rejects it (its error text is shown on the cell).</summary>
+        bool ValidateValue(int row, int column, ref object value)
+        {
             if (value is DBNull) value = null;
             var args = new BaseContainerValidateEditorEventArgs(value);
             ValidatingEditor?.Invoke(this, args);
-            var cell = dgv.Rows[e.RowIndex].Cells[e.ColumnIndex];
-            if (!args.Valid)
-            {
-                e.Cancel = true;
-                cell.ErrorText = string.IsNullOrEmpty(args.ErrorText) ? "Valor no válido" : args.ErrorText;
-                return;
-            }
+            var cell = dgv.Rows[row].Cells[column];
+            if (!args.Valid) { cell.ErrorText = string.IsNullOrEmpty(args.ErrorText) ? "Valor no válido" : args.ErrorText; return false; }
             cell.ErrorText = "";
-            validated = args.Value; hasValidated = true;
+            value = args.Value;
+            return true;
         }
 
         void OnCellParsing(object sender, DataGridViewCellParsingEventArgs e)
         {
             var c = ColumnAt(e.ColumnIndex);
             if (c == null || dgv.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn || dgv.Columns[e.ColumnIndex] is DataGridViewComboBoxColumn) return;
-            var value = hasValidated ? validated ?? DBNull.Value : ParseText(c, Convert.ToString(e.Value));
+            object value;
+            if (hasValidated) value = validated;
+            else
+            {
+                // The editor is committed without a CellValidating (EndEdit): validate here; a rejected value leaves the cell as it was.
+                value = ParseText(c, Convert.ToString(e.Value));
+                if (!ValidateValue(e.RowIndex, e.ColumnIndex, ref value)) { e.Value = dgv.Rows[e.RowIndex].Cells[e.ColumnIndex].Value; e.ParsingApplied = true; return; }
+            }
             hasValidated = false;
             var target = e.DesiredType;
-            if (value is DBNull || value == null) { e.Value = target == typeof(string) ? (object)"" : DBNull.Value; if (target != typeof(string)) e.Value = DBNull.Value; e.ParsingApplied = true; return; }
+            if (value is DBNull || value == null) { e.Value = target == typeof(string) ? (object)"" : DBNull.Value; e.ParsingApplied = true; return; }
             try { e.Value = target == typeof(object) || target.IsInstanceOfType(value) ? value : Convert.ChangeType(value, Nullable.GetUnderlyingType(target) ?? target, CultureInfo.CurrentCulture); e.ParsingApplied = true; }
             catch (Exception) { }
         }
@@ -917,6 +935,12 @@ namespace DevExpress.XtraGrid.Views.Base
             var c = ColumnAt(e.ColumnIndex);
             if (c == null) return;
             dirtyRow = e.RowIndex;
+            if (hasValidated)
+            {
+                // The value as ValidatingEditor left it, where the grid committed the editor's text instead.
+                hasValidated = false;
+                if (!Equals(ValueOf(list[e.RowIndex], c, null), validated ?? DBNull.Value)) { syncing = true; try { Write(list[e.RowIndex], c, null, validated); } finally { syncing = false; } }
+            }
             CellValueChanged?.Invoke(this, new CellValueChangedEventArgs(e.RowIndex, c, ValueOf(list[e.RowIndex], c, null)));
             OnSummaryChanged();
         }
