@@ -14,6 +14,7 @@ Public Class ConfigFormTests
     Public Sub New()
         Directory.CreateDirectory(Folder)
         Environment.CurrentDirectory = Folder
+        LORVAVEX.PROCNASA.GLOBAL.CONFIG.Read()
         LORVAVEX.PROCNASA.GLOBAL.CONFIG.ProjectCode = 7
     End Sub
 
@@ -61,6 +62,34 @@ Public Class ConfigFormTests
             Assert.True(Screen.Visible)
             Screen.Close()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub EachCompanyIsConfiguredOnceByRfcAndProject()
+        Using Answers As New MessageAnswers(), Screen As Form = CancelaNETStart.OpenScreen("A", "")
+            Screen.Show()
+            Control(Screen, "XtraTabControl1").SelectedTabPage = Control(Screen, "XtraTabPage2")
+            Application.DoEvents()
+            AddProject(Screen, "AAA010101AAA", 1)
+            AddProject(Screen, "AAA010101AAA", 2)
+            Assert.Contains("La empresa [AAA010101AAA] ya está en uso", Answers.Texts)
+            AddProject(Screen, "BBB010101BBB", 1)
+            Assert.Contains("El IdProyecto [1] ya está en uso", Answers.Texts)
+            Control(Screen, "AdminEmailTextEdit").Text = "admin@example.com"
+            Control(Screen, "GuardarBarButtonItem").PerformClick()
+            Application.DoEvents()
+        End Using
+        Dim Saved = New LORVAVEX.MINETRA.Satelites.CancelaNET.EntityObjects.CLS_CancelacionConfig_Info().LoadOrSaveFromFile("CancelacionConfig7.xml")
+        Assert.Equal({"AAA010101AAA"}, Saved.ProjectsConfig.Select(Function(x) x.RFC))
+        Assert.Equal(1, Saved.ProjectsConfig(0).ProjectId)
+    End Sub
+
+    Private Shared Sub AddProject(ByVal Screen As Form, ByVal RFC As String, ByVal ProjectId As Integer)
+        Control(Screen, "AddProjectSimpleButton").PerformClick()
+        Control(Screen, "RFCTextEdit").Text = RFC
+        Control(Screen, "IdProjectLookUpEdit").EditValue = ProjectId
+        Control(Screen, "OkSimpleButton").PerformClick()
+        Application.DoEvents()
     End Sub
 
     Private Shared Function Control(ByVal Screen As Form, ByVal Name As String) As Object
