@@ -19,11 +19,11 @@ namespace DevExpress.XtraCharts
 
     public class NumericOptions { public NumericFormat Format { get; set; } public int Precision { get; set; } = 2; }
     public class PointOptions { public NumericOptions ValueNumericOptions { get; } = new NumericOptions(); public string Pattern { get; set; } = ""; }
-    public class SeriesLabelBase { public bool LineVisible { get; set; } = true; public PointOptions PointOptions { get; set; } = new PointOptions(); }
+    public class SeriesLabelBase : ISupportInitialize { public void BeginInit() { } public void EndInit() { } public bool LineVisible { get; set; } = true; public PointOptions PointOptions { get; set; } = new PointOptions(); }
     public class PointSeriesLabel : SeriesLabelBase { }
     public class SideBySideBarSeriesLabel : SeriesLabelBase { }
 
-    public abstract class SeriesViewBase { internal abstract ViewType Type { get; } }
+    public abstract class SeriesViewBase : ISupportInitialize { internal abstract ViewType Type { get; } public void BeginInit() { } public void EndInit() { } }
     public abstract class SimpleDiagramSeriesViewBase : SeriesViewBase { }
     public class PieSeriesView : SimpleDiagramSeriesViewBase { internal override ViewType Type => ViewType.Pie; }
     public class DoughnutSeriesView : PieSeriesView { internal override ViewType Type => ViewType.Doughnut; }
