@@ -57,8 +57,8 @@ Partial Public Class MainForm
 
 
                 ' A fresh user object is created before every login from load, so no values from
-                ' an earlier session reach login_.
-                gUsuario = New CLS_USUARIO
+                ' an earlier session reach login_; it carries the user of the command line, if any.
+                gUsuario = New CLS_USUARIO With {.Login = ValidaNETStart.Argument(0), .Password = ValidaNETStart.Argument(1)}
 
                 ' The load path does not check the Boolean result. A failed login has already
                 ' shown its message inside PerformLoginEvent.
@@ -74,29 +74,29 @@ Partial Public Class MainForm
 
 #Region " *** MENUS *** "
 
-    Private Sub rbbtnEmpresa_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub rbbtnEmpresa_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles rbbtnEmpresa.ItemClick
         PerformMenuCompaniaClick(Nothing)
     End Sub
 
-    Private Sub rbbtnPlantillaCorreo_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub rbbtnPlantillaCorreo_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles rbbtnPlantillaCorreo.ItemClick
         PerformMenuCorreoTemplateClick(Me, Nothing)
     End Sub
 
-    Private Sub rbbtnFormatoImpresion_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub rbbtnFormatoImpresion_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles rbbtnFormatoImpresion.ItemClick
         PerformMenuFormatoImpresionClick(Me)
     End Sub
 
-    Private Sub rbbtnSalir_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub rbbtnSalir_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles rbbtnSalir.ItemClick
         ' This handler, like the other two rbbtnSalir handlers, runs the login again rather than
         ' closing the form. The application exits only when login_ reports failure.
         PerformLoginEvent()
     End Sub
 
-    Private Sub rbbtnSalir2_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub rbbtnSalir2_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles rbbtnSalir2.ItemClick
         PerformLoginEvent()
     End Sub
 
-    Private Sub rbbtnSalir1_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub rbbtnSalir1_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles rbbtnSalir1.ItemClick
         PerformLoginEvent()
     End Sub
 
@@ -139,7 +139,7 @@ Partial Public Class MainForm
     ''' The guard and the wait cursor are both restored in Finally, so an exception from the import
     ''' leaves the form usable and clickable.
     ''' </summary>
-    Private Sub ImportCFDBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub ImportCFDBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ImportCFDBarButtonItem.ItemClick
         If bEnableEvents Then
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
@@ -157,7 +157,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This handler and the next two use the same guard and cursor pattern as the import handler.
     ''' </summary>
-    Private Sub PrintRulesBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub PrintRulesBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles PrintRulesBarButtonItem.ItemClick
         If bEnableEvents Then
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
@@ -172,7 +172,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub GeneralConfigBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub GeneralConfigBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles GeneralConfigBarButtonItem.ItemClick
         If bEnableEvents Then
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
@@ -187,7 +187,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub ReceivedInvoicesBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub ReceivedInvoicesBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ReceivedInvoicesBarButtonItem.ItemClick
         If bEnableEvents Then
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
@@ -209,12 +209,12 @@ Partial Public Class MainForm
     ''' Unlike the handlers above, this one and those below have no bEnableEvents guard, so they run
     ''' even while a guarded action is in progress.
     ''' </summary>
-    Private Sub SuppliersBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub SuppliersBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles SuppliersBarButtonItem.ItemClick
         PerformMenuProveedoresClick()
     End Sub
 
 
-    Private Sub AsistenteBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub AsistenteBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles AsistenteBarButtonItem.ItemClick
         Dim _xFEC790010 As New xFEC790010()
         _xFEC790010.ShowDialog()
     End Sub
@@ -224,7 +224,7 @@ Partial Public Class MainForm
     End Sub
 
 
-    Private Sub PagosRecibidosFormButton_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub PagosRecibidosFormButton_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles PagosRecibidosFormButton.ItemClick
         ShowPagosRecibidos()
     End Sub
 
@@ -232,51 +232,51 @@ Partial Public Class MainForm
     End Sub
 
 
-    Private Sub ReglasImpresionBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub ReglasImpresionBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ReglasImpresionBButtonItm.ItemClick
         PerformReordenarReglasDeImpresionClick(Nothing)
     End Sub
 
-    Private Sub ConfigGralValidaNetBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub ConfigGralValidaNetBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ConfigGralValidaNetBButtonItm.ItemClick
         PerformMenuGeneralvALIDANETConfigClick(Nothing)
     End Sub
-    Private Sub AsistConfigInicialValidanetBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub AsistConfigInicialValidanetBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles AsistConfigInicialValidanetBButtonItm.ItemClick
         performAsistenteValidanet(Nothing)
     End Sub
 
-    Private Sub FacturasRecibidasBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub FacturasRecibidasBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles FacturasRecibidasBButtonItm.ItemClick
         PerformReceivedInvoices(Nothing, "14")
     End Sub
-    Private Sub FacturasRecibidas2BButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub FacturasRecibidas2BButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles FacturasRecibidas2BButtonItm.ItemClick
         PerformReceivedInvoices2(Nothing)
     End Sub
-    Private Sub SelectEsquemaImportDocumentBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub SelectEsquemaImportDocumentBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles SelectEsquemaImportDocumentBButtonItm.ItemClick
         ' This opens the same import as ImportCFDBarButtonItem but passes Nothing instead of Me,
         ' and runs without the guard or the wait cursor.
         PerformImportCfd(Nothing)
     End Sub
-    Private Sub ConfigReglasImpresionBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub ConfigReglasImpresionBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ConfigReglasImpresionBButtonItm.ItemClick
         PerformReglasDeImpresionClick(Nothing)
     End Sub
-    Private Sub FormatosImpresionBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub FormatosImpresionBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles FormatosImpresionBButtonItm.ItemClick
         PerformFormatosDeImpresion(Nothing)
     End Sub
 
-    Private Sub FacturasRecibidas3BButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub FacturasRecibidas3BButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles FacturasRecibidas3BButtonItm.ItemClick
 
         Dim _xFEC630010 As New xFEC630010()
         _xFEC630010.ShowDialog()
     End Sub
-    Private Sub FacturasRecibidas4BButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub FacturasRecibidas4BButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles FacturasRecibidas4BButtonItm.ItemClick
 
         Dim _xFEC630012 As New xFEC630012()
         _xFEC630012.ShowDialog()
     End Sub
-    Private Sub ConectorValidaNetSAPEvnerenBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub ConectorValidaNetSAPEvnerenBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ConectorValidaNetSAPEvnerenBButtonItm.ItemClick
 
         Dim _xFEC820010 As New xFEC820010()
         _xFEC820010.ShowDialog()
     End Sub
-    Private Sub ConectorValidaNetAlbedorBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub ConectorValidaNetAlbedorBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ConectorValidaNetAlbedorBButtonItm.ItemClick
 
         ' The object initializer sets SourceDataFrom after the constructor and before ShowDialog.
         ' The value is therefore visible from the dialog's Load event onward, but not inside its
@@ -284,13 +284,13 @@ Partial Public Class MainForm
         Dim _xFEC820110 As New xFEC820110() With {.SourceDataFrom = xFEC820110.TypeSource.MONI}
         _xFEC820110.ShowDialog()
     End Sub
-    Private Sub ConectorValidaNetDorvovikBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub ConectorValidaNetDorvovikBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ConectorValidaNetDorvovikBButtonItm.ItemClick
 
         ' As with the previous connector, SourceDataFrom is set before the dialog is shown.
         Dim _xFEC820210 As New xFEC820210() With {.SourceDataFrom = xFEC820210.TypeSource.ValidaNET}
         _xFEC820210.ShowDialog()
     End Sub
-    Private Sub CHKValidaNetBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub CHKValidaNetBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles CHKValidaNetBButtonItm.ItemClick
         ExecuteValidaNETChk()
     End Sub
     Private Sub ParametrosUsoBarButtonItem_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ParametrosUsoBarButtonItem.ItemClick
@@ -299,7 +299,7 @@ Partial Public Class MainForm
     Private Sub BarButtonItemConf_Fac_rec_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItemConf_Fac_rec.ItemClick
         PerformConfigReceivedInvoices(Nothing)
     End Sub
-    Private Sub ChkVerificationBarButtonItem_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub ChkVerificationBarButtonItem_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ChkVerificationBarButtonItem.ItemClick
         ' This item and CHKValidaNetBButtonItm both run the same check.
         ExecuteValidaNETChk()
     End Sub

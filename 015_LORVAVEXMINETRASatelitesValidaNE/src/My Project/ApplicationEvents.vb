@@ -1,0 +1,26 @@
+Namespace My
+
+    Partial Friend Class MyApplication
+
+        ''' <summary>
+        ''' ValidaNET &lt;user&gt; &lt;password&gt; &lt;code&gt; [extra…]: the job of the code runs and the program ends, unless
+        ''' the job left a window open, which then becomes the main window; with no code, MainForm.
+        ''' </summary>
+        Private Sub MyApplication_Startup(sender As Object, e As ApplicationServices.StartupEventArgs) Handles Me.Startup
+            Try
+                If ValidaNETStart.Start(e) Then
+                    MainForm = New MainForm()
+                ElseIf Application.OpenForms.Count > 0 Then
+                    MainForm = Application.OpenForms(0)
+                Else
+                    e.Cancel = True
+                End If
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, "ValidaNET", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                e.Cancel = True
+            End Try
+        End Sub
+
+    End Class
+
+End Namespace
