@@ -44,13 +44,13 @@ Namespace LORVAVEX.MINETRA.WinForms.eBook
                 Case TypeCode.Byte, TypeCode.Int16, TypeCode.Int32, TypeCode.Int64, TypeCode.Decimal, TypeCode.Double, TypeCode.Single
                     Dim Numero As New CTRL_NUMERO()
                     Numero.lblField.Text = Caption
-                    Numero.txtField.DataBindings.Add("EditValue", Header, Column.ColumnName, True)
+                    Numero.txtField.DataBindings.Add("EditValue", Header, Column.ColumnName, True, DataSourceUpdateMode.OnPropertyChanged)
                     Numero.txtField.Properties.ReadOnly = [ReadOnly]
                     Return Numero
                 Case TypeCode.Boolean
                     Dim Check As New DevExpress.XtraEditors.CheckEdit() With {.Text = Caption, .Width = 304}
                     Check.Properties.ReadOnly = [ReadOnly]
-                    Check.DataBindings.Add("EditValue", Header, Column.ColumnName, True)
+                    Check.DataBindings.Add("EditValue", Header, Column.ColumnName, True, DataSourceUpdateMode.OnPropertyChanged)
                     Return Check
             End Select
             Dim Panel As New DevExpress.XtraEditors.XtraUserControl() With {.Size = New Size(310, 24)}
@@ -60,7 +60,7 @@ Namespace LORVAVEX.MINETRA.WinForms.eBook
             Editor.Location = New Point(154, 0)
             Editor.Size = New Size(150, 20)
             Editor.Properties.ReadOnly = [ReadOnly]
-            Editor.DataBindings.Add("EditValue", Header, Column.ColumnName, True)
+            Editor.DataBindings.Add("EditValue", Header, Column.ColumnName, True, DataSourceUpdateMode.OnPropertyChanged)
             Panel.Controls.Add(Editor)
             Return Panel
         End Function

@@ -1,0 +1,60 @@
+Imports LORVAVEX.PROCNASA
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
+
+''' <summary>
+''' The book document screen through xFEC690010 (a first-commit screen on xEBC110014) on the
+''' database stand-in: it opens a saved document with the template's header fields, the screen's
+''' own CreateControls replaces the numeric field by its list, and saving writes the value chosen.
+''' </summary>
+Public Class BookScreenTests
+
+    Public Sub New()
+        CONFIG.Read()
+    End Sub
+
+    Private Shared Function CreateBook() As CLS_BookInfo
+        Dim BookName As String = "fw3Book" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim Fields As New CLS_Template_Field_Collection From {
+            New CLS_Template_Fields With {.SectionType = "E"c, .FieldType = "TEXTO", .FieldName = "Concepto", .Description = "Concepto", .TabIndex = 1},
+            New CLS_Template_Fields With {.SectionType = "E"c, .FieldType = "NUMERO", .FieldName = "DifCambValor_Tip", .Description = "Tipo de diferencia", .TabIndex = 2},
+            New CLS_Template_Fields With {.SectionType = "D"c, .FieldType = "TEXTO", .FieldName = "Cuenta", .Length = 20}}
+        Dim Structure_ As New CLS_BookStructure("Facturak", New CLS_BookInfo With {.Name = BookName, .Description = "Diferencias cambiarias"}, "Diferencias cambiarias",
+                                                New CLS_Template With {.Version = "1.0.0.0", .Description = BookName, .Fields = Fields})
+        Dim Existed As Boolean
+        Dim Book As New CLS_Book()
+        Book.VerifyBookStruct(Structure_, Existed)
+        Return Book.GetBook(BookName)
+    End Function
+
+    <Fact>
+    Public Sub ScreenShowsTheDocumentAndSavesTheValueChosenInItsList()
+        Dim Book As CLS_BookInfo = CreateBook()
+        Dim Document As New CLS_Book_Document(Book)
+        Document.SetNumDocto(0)
+        Document.dtEnc.Rows.Add(Document.dtEnc.NewRow())
+        Document.dtEnc.Rows(0)("Concepto") = "Pago en dólares"
+        Dim Number As Integer = Document.Save()
+
+        Using Screen As New xFEC690010 With {.BookId = Book.Id, .DocumentNumber = Number, .OnlyOneDocument = True}
+            Screen.Show()
+            Application.DoEvents()
+
+            Dim Header As Control = Screen.Controls.Find("HeaderPanel", True).Single()
+            Assert.Equal("Pago en dólares", Header.Controls("Concepto").Controls.OfType(Of DevExpress.XtraEditors.TextEdit)().Single().Text)
+            Dim Tipo = DirectCast(Header.Controls("DifCambValor_Tip"), LORVAVEX.MINETRA.WinForms.eBook.CTRL_NUMERO)
+            Assert.False(Tipo.txtField.Visible)
+            Dim List = Tipo.Controls.OfType(Of DevExpress.XtraEditors.LookUpEdit)().Single()
+
+            List.EditValue = 2
+            Screen.Controls.OfType(Of DevExpress.XtraBars.Ribbon.RibbonControl)().Single().Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Guardar").PerformClick()
+
+            Assert.Equal(DialogResult.OK, Screen.DialogResult)
+        End Using
+        Dim Saved As New CLS_Book_Document(Book)
+        Saved.SetNumDocto(Number)
+        Assert.Equal(2D, CDec(Saved.dtEnc.Rows(0)("DifCambValor_Tip")))
+        Assert.Equal("Pago en dólares", Saved.dtEnc.Rows(0)("Concepto"))
+    End Sub
+
+End Class
