@@ -1,19 +1,12 @@
 Imports System.IO
 Imports DevExpress.XtraGrid.Views.Grid
-Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Interfaces
 Imports LORVAVEX.MINETRA.WinForms.eBook
 
 ''' <summary>
-''' Facturak's general module: the state the screens share (interface configuration, connection strings of the
-''' Guardata and SINF projects) and the routines they call unqualified or as ModGlobal.X.
+''' Facturak's general module of the screens: the connection string of the Guardata project they share and the
+''' routines they call unqualified or as ModGlobal.X (the configuration itself is the core's MOD_General).
 ''' </summary>
 Public Module ModGlobal
-
-    ''' <summary>Configuration of the import interface (xFEP150010, xFEC670011), loaded by the screens that use it.</summary>
-    Public gInterfaseBetaConfig As CLS_InterfaseBetaConfigInfo
-
-    ''' <summary>Connection string of the SINF (accounting) project, filled by GetSinfConnectionString.</summary>
-    Public gSinfConnectionString As String = String.Empty
 
     ''' <summary>Connection string of the Guardata project, set by the screens that send to Guardata.</summary>
     Public gGuardataConnectionString As String = String.Empty
