@@ -253,7 +253,7 @@ Module MOD_General
             Dim splash As New DevExpress.XtraSplashScreen.SplashScreenManager
             DevExpress.XtraSplashScreen.SplashScreenManager.ShowForm(GetType(WaitForm1))
 
-            Dim BL = New Facturak.CLS_CertificadoBAL()
+            Dim BL = New Facturak.BusinessLayer.CLS_CertificadoBAL()
             If BL.DownloadCertificatesFromSAT() Then
                 MessageBox.Show("Se registraron los certificados correctamente.")
             End If
