@@ -57,4 +57,27 @@ Public Class BookScreenTests
         Assert.Equal("Pago en dólares", Saved.dtEnc.Rows(0)("Concepto"))
     End Sub
 
+    <Fact>
+    Public Sub TabularBookShowsTheFilteredDocumentsAndWritesTheRowsChanged()
+        Dim Book As CLS_BookInfo = CreateBook()
+        For Each Concepto In {"Leyenda A", "Leyenda B"}
+            Dim Document As New CLS_Book_Document(Book)
+            Document.SetNumDocto(0)
+            Document.dtEnc.Rows.Add(Document.dtEnc.NewRow())
+            Document.dtEnc.Rows(0)("Concepto") = Concepto
+            Document.Save()
+        Next
+
+        Using Control As New LORVAVEX.MINETRA.WinForms.TabularBookXtraUserControl With {.PredefinedFilter = "Concepto = 'Leyenda B'"}
+            Control.BookId = Book.Id
+            Assert.Equal(1, Control.BookDataset.HeaderTable.Rows.Count)
+            ' As xFED140010 stamps the rows shown before it saves them.
+            Control.BookDataset.HeaderTable.Rows(0)("DifCambValor_Tip") = 3
+            Assert.Equal(1, Control.Update())
+        End Using
+        Dim Saved As New CLS_Book_Document(Book)
+        Saved.SetNumDocto(2)
+        Assert.Equal(3D, CDec(Saved.dtEnc.Rows(0)("DifCambValor_Tip")))
+    End Sub
+
 End Class

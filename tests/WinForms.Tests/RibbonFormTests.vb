@@ -1,5 +1,8 @@
 Imports DevExpress.XtraBars
 
+' The screens are built on one thread at a time: Mono's WinForms is not safe to drive from parallel tests.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The ribbon base form through a first-commit screen (xFEP170010's designer): its controls land
 ''' in the base's client panel and ribbon, and the status bar shows its name and the program message.
