@@ -8,12 +8,16 @@ Namespace My
         ''' </summary>
         Private Sub MyApplication_Startup(sender As Object, e As ApplicationServices.StartupEventArgs) Handles Me.Startup
             Try
+                Dim Window As Form = Nothing
                 If ValidaNETStart.Start(e) Then
-                    MainForm = New MainForm()
-                ElseIf Application.OpenForms.Count > 0 Then
-                    MainForm = Application.OpenForms(0)
+                    Window = New MainForm()
                 Else
+                    Window = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible)
+                End If
+                If Window Is Nothing Then
                     e.Cancel = True
+                Else
+                    MainForm = Window
                 End If
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "ValidaNET", MessageBoxButtons.OK, MessageBoxIcon.Error)
