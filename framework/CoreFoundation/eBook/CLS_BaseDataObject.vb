@@ -1,44 +1,9 @@
 Imports System.Data.Common
 Imports LORVAVEX.PROCNASA.DataAccess
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces
 
-Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
-
-    ''' <summary>
-    ''' Types of the values of a book field (CLS_FieldValues): several names stand for the same kind.
-    ''' </summary>
-    Public Module ModEnums
-
-        Public Enum FieldType
-            Texto = 0
-            Caracter = 1
-            [Char] = 2
-            [String] = 3
-            string_data = 4
-            Clave = 5
-            Numero = 10
-            Numerico = 11
-            Number = 12
-            decimal_data = 13
-            eTypeNumeric = 14
-            Fecha = 20
-            DateTime = 21
-            SINO = 30
-        End Enum
-
-        ''' <summary>
-        ''' The template type (TEXTO, NUMERO, FECHA, SINO) of a value type.
-        ''' </summary>
-        Friend Function TemplateType(ByVal Type As FieldType) As String
-            Select Case CInt(Type)
-                Case 10 To 19 : Return "NUMERO"
-                Case 20 To 29 : Return "FECHA"
-                Case 30 : Return "SINO"
-                Case Else : Return "TEXTO"
-            End Select
-        End Function
-
-    End Module
+Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces
 
     ''' <summary>
     ''' Base of the data objects of the books: runs statements on its ConnectionString (the system database of the
@@ -74,31 +39,31 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
         ''' The columns of the header table of the book (no rows), or Nothing when the book doesn't exist.
         ''' </summary>
         Public Function GetHeaderTableSchema(ByVal BookName As String) As DataTable
-            Return TableSchema(New CLS_MAESTRA() With {.ConnectionString = ConnectionString}.GetHeaderTableName(BookName), ConnectionString)
+            Return TableSchema(New eBOOK.DataLayer.CLS_MAESTRA() With {.ConnectionString = ConnectionString}.GetHeaderTableName(BookName), ConnectionString)
         End Function
 
         ''' <summary>
         ''' The header table of the book on another database.
         ''' </summary>
         Public Function GetHeaderTableNameConcentrador(ByVal BookId As Integer, ByVal RemoteConnectionString As String) As String
-            Return New CLS_MAESTRA() With {.ConnectionString = RemoteConnectionString}.GetHeaderTableName(BookId)
+            Return New eBOOK.DataLayer.CLS_MAESTRA() With {.ConnectionString = RemoteConnectionString}.GetHeaderTableName(BookId)
         End Function
 
         ''' <summary>
         ''' Adds the field to the template of the book (TemplateId) when the template has no field of that name;
         ''' Position places it (Y = 20 per position, tab index = 4 per position). The number of fields added.
         ''' </summary>
-        Public Function CheckFieldinTemplate(ByVal Position As Integer, ByVal Type As FieldType, ByVal FieldName As String, ByVal TemplateId As Integer, ByVal Documentation As String, ByVal Length As Integer) As Integer
+        Public Function CheckFieldinTemplate(ByVal Position As Integer, ByVal Type As eBOOK.DataLayer.ModEnums.FieldType, ByVal FieldName As String, ByVal TemplateId As Integer, ByVal Documentation As String, ByVal Length As Integer) As Integer
             Return CheckFieldinTemplate(Position, Type, FieldName, FieldName, TemplateId, Documentation, Length, 112, False, 0, String.Empty)
         End Function
 
-        Public Function CheckFieldinTemplate(ByVal Position As Integer, ByVal Type As FieldType, ByVal FieldName As String, ByVal Description As String, ByVal TemplateId As Integer, ByVal Documentation As String,
+        Public Function CheckFieldinTemplate(ByVal Position As Integer, ByVal Type As eBOOK.DataLayer.ModEnums.FieldType, ByVal FieldName As String, ByVal Description As String, ByVal TemplateId As Integer, ByVal Documentation As String,
                                              ByVal Length As Integer, ByVal Width As Integer, ByVal IsBaseField As Boolean, ByVal Column As Integer, ByVal BaseOrder As String) As Integer
             If TemplateId <= 0 Then Return 0
             Dim Exists = Scalar("SELECT COUNT(*) FROM dbDOC_GRL01 WHERE CVE_DOC = @p0 AND NOMBRE = @p1", ConnectionString, Params(TemplateId, FieldName))
             If CInt(Exists) > 0 Then Return 0
             Dim Field As New eBook.BusinessLayer.CLS_Template_Fields With {
-                .FieldName = FieldName, .Description = Description, .FieldType = TemplateType(Type), .Length = Length, .Width = Width,
+                .FieldName = FieldName, .Description = Description, .FieldType = eBOOK.DataLayer.ModEnums.TemplateType(Type), .Length = Length, .Width = Width,
                 .Coord_X = 5 + Column * 200, .Coord_Y = Position * 20, .TabIndex = Position * 4, .SectionType = "E"c, .Documentation = Documentation,
                 .BaseField = If(IsBaseField, Val(BaseOrder), 0)}
             eBook.BusinessLayer.CLS_Template.InsertField(TemplateId, Field, ConnectionString)
@@ -145,6 +110,46 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 #End Region
 
     End Class
+
+End Namespace
+
+Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
+
+    ''' <summary>
+    ''' Types of the values of a book field (CLS_FieldValues): several names stand for the same kind.
+    ''' </summary>
+    Public Module ModEnums
+
+        Public Enum FieldType
+            Texto = 0
+            Caracter = 1
+            [Char] = 2
+            [String] = 3
+            string_data = 4
+            Clave = 5
+            Numero = 10
+            Numerico = 11
+            Number = 12
+            decimal_data = 13
+            eTypeNumeric = 14
+            Fecha = 20
+            DateTime = 21
+            SINO = 30
+        End Enum
+
+        ''' <summary>
+        ''' The template type (TEXTO, NUMERO, FECHA, SINO) of a value type.
+        ''' </summary>
+        Friend Function TemplateType(ByVal Type As FieldType) As String
+            Select Case CInt(Type)
+                Case 10 To 19 : Return "NUMERO"
+                Case 20 To 29 : Return "FECHA"
+                Case 30 : Return "SINO"
+                Case Else : Return "TEXTO"
+            End Select
+        End Function
+
+    End Module
 
     ''' <summary>
     ''' Registry of the books' tables (dbMAESTRA): the header and detail table of a book, by name or id.
@@ -203,7 +208,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
         ''' The header table of the active book of that name.
         ''' </summary>
         Public Function GetHeaderTableName(ByVal BookName As String, Optional ByVal ConnectionString As String = Nothing) As String
-            Return New CLS_MAESTRA() With {.ConnectionString = ConnectionString}.GetHeaderTableName(BookName)
+            Return New eBOOK.DataLayer.CLS_MAESTRA() With {.ConnectionString = ConnectionString}.GetHeaderTableName(BookName)
         End Function
 
         ''' <summary>
@@ -212,7 +217,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
         Public Function InsertinBook(ByVal Book As Object, ByVal Header As List(Of CLS_FieldValues), ByVal Details As List(Of List(Of CLS_FieldValues)), Optional ByVal ConnectionString As String = Nothing) As Integer
             Dim BookId As Integer = ResolveBook(Book, ConnectionString)
             If String.IsNullOrEmpty(ConnectionString) Then ConnectionString = PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
-            Dim Maestra As New CLS_MAESTRA() With {.ConnectionString = ConnectionString}
+            Dim Maestra As New eBOOK.DataLayer.CLS_MAESTRA() With {.ConnectionString = ConnectionString}
             Dim NumDoc As Integer = eBook.BusinessLayer.CLS_Book.NextDocumentNumber(BookId, ConnectionString)
             Dim Fixed As New List(Of CLS_FieldValues) From {
                 New CLS_FieldValues("NUM_DOC", NumDoc, FieldType.Numero), New CLS_FieldValues("CVE_BLOQ", BookId, FieldType.Numero),
@@ -246,7 +251,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
                 Values.Add(Field.DbValue)
             Next
             Values.Add(NumDoc)
-            Dim Table As String = New CLS_MAESTRA() With {.ConnectionString = ConnectionString}.GetHeaderTableName(BookId)
+            Dim Table As String = New eBOOK.DataLayer.CLS_MAESTRA() With {.ConnectionString = ConnectionString}.GetHeaderTableName(BookId)
             Return CLS_BaseDataObject.Execute(String.Format("UPDATE {0} SET {1} WHERE NUM_DOC = @p{2}", Table, String.Join(", ", Sets), Values.Count - 1),
                                               ConnectionString, CLS_BaseDataObject.Params(Values.ToArray()))
         End Function
@@ -324,6 +329,8 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
     ''' Connection data of a warehouse (016 CLS_AlmacenDAO).
     ''' </summary>
     Public Class CLS_AlmacenInfo
+        Public Property Id As Integer
+        Public Property SerieFactura As String
         Public Property IDAlmacen As String
         Public Property NombreAlmacen As String
         Public Property Servidor As String

@@ -1,3 +1,4 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 

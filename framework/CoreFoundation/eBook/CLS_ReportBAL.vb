@@ -1,5 +1,5 @@
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
-Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject
+Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces.CLS_BaseDataObject
 
 Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 
@@ -26,6 +26,11 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
     ''' A question (parameter) of a report.
     ''' </summary>
     Public Class CLS_ReportQuestionInfo
+        ''' <summary>Environment variables that fill a question.</summary>
+        Public Enum eEnvVar
+            Ninguna = 0
+            NombreUsuario = 1
+        End Enum
         Public Property Id As Integer
         Public Property FieldName As String = String.Empty
         Public Property FilterName As String = String.Empty
@@ -35,7 +40,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
         Public Property HelpId As Integer
         Public Property Obligatorio As Boolean
         Public Property SoloLectura As Boolean
-        Public Property EnvironmentVariable As String = String.Empty
+        Public Property EnvironmentVariable As eEnvVar
     End Class
 
     ''' <summary>
@@ -136,7 +141,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
                 CLS_BaseDataObject.Execute("INSERT INTO dbCONF_REPORTES_PREG (ReportId, FieldName, FilterName, FilterPrompt, FieldType, CompareOperator, HelpId, Obligatorio, SoloLectura, EnvironmentVariable) " &
                                            "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9)", Connection,
                                            CLS_BaseDataObject.Params(Report.Id, If(Question.FieldName, ""), If(Question.FilterName, ""), If(Question.FilterPrompt, ""), If(Question.FieldType, ""),
-                                                                     If(Question.CompareOperator, ""), Question.HelpId, Question.Obligatorio, Question.SoloLectura, If(Question.EnvironmentVariable, "")))
+                                                                     If(Question.CompareOperator, ""), Question.HelpId, Question.Obligatorio, Question.SoloLectura, CStr(CInt(Question.EnvironmentVariable))))
             Next
             Return Report.Id
         End Function
@@ -146,7 +151,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
             Return Table.Rows.Cast(Of DataRow).Select(Function(r) New CLS_ReportQuestionInfo With {
                 .Id = CInt(r("Id")), .FieldName = CStr(r("FieldName")), .FilterName = CStr(r("FilterName")), .FilterPrompt = CStr(r("FilterPrompt")), .FieldType = CStr(r("FieldType")),
                 .CompareOperator = CStr(r("CompareOperator")), .HelpId = CInt(r("HelpId")), .Obligatorio = CBool(r("Obligatorio")), .SoloLectura = CBool(r("SoloLectura")),
-                .EnvironmentVariable = CStr(r("EnvironmentVariable"))}).ToList()
+                .EnvironmentVariable = CType(CInt(Val(r("EnvironmentVariable"))), CLS_ReportQuestionInfo.eEnvVar)}).ToList()
         End Function
 
         Public Function Delete(ByVal Id As Integer) As Integer
@@ -315,6 +320,17 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
                                               CLS_BaseDataObject.Params(BookId, Section, NumDoc, FieldName, Name, Data, Now, If(User, "")))
         End Function
 
+    End Class
+
+End Namespace
+
+Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
+
+    ''' <summary>
+    ''' The attached files under the name the data layer uses.
+    ''' </summary>
+    Public Class CLS_FileAttach
+        Inherits eBOOK.BusinessLayer.CLS_FileAttach
     End Class
 
 End Namespace

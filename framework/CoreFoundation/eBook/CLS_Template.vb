@@ -1,3 +1,4 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces
 Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 
 Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
@@ -25,6 +26,8 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
         Public Property Documentation As String = String.Empty
         ''' <summary>Order of the field among the columns of a help (0: not a help column).</summary>
         Public Property BaseField As Integer
+        ''' <summary>A FECHA field that holds an hour.</summary>
+        Public Property HourType As Boolean
 
         ''' <summary>
         ''' The SQL Server type of the column of the field.

@@ -1,6 +1,6 @@
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
-Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject
+Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces.CLS_BaseDataObject
 
 Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 
@@ -37,6 +37,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
     ''' </summary>
     Public Class CLS_PolicyConfigInfo
         Public Property Id As Integer
+        Public Property Captura As String = String.Empty
         Public Property Serie As String = String.Empty
         Public Property AnioProceso As Integer
         Public Property MesProceso As Integer
@@ -106,7 +107,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
     ''' </summary>
     Public Class CLS_PolicyBAL
 
-        Private ReadOnly Book As New CLS_BookEntity(Of CLS_PolicyConfigInfo)("ePolicyConfig", "Folios de pólizas")
+        Private ReadOnly Book As New CLS_BookEntity(Of CLS_PolicyConfigInfo)("ePolicyConfig", "Capturas de pólizas")
 
         Public Property ConnectionString As String
             Get

@@ -181,6 +181,22 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks
     End Class
 
     ''' <summary>
+    ''' The data of a customer who changed to CFDI 3.3, under the name of the default books.
+    ''' </summary>
+    Public Class CLS_CapturaCambioV33INFO
+        Inherits CoreFoundation.CLS_CapturaCambioV33INFO
+    End Class
+
+    Public Class CLS_ContactUserInfo
+        Public Property UserName As String = String.Empty
+        Public Property Password As String = String.Empty
+    End Class
+
+End Namespace
+
+Namespace LORVAVEX.MINETRA.CoreFoundation
+
+    ''' <summary>
     ''' The data of a customer who changed to CFDI 3.3 (sent to the licence service).
     ''' </summary>
     Public Class CLS_CapturaCambioV33INFO
@@ -192,11 +208,9 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks
         Public Property Distribuidor As String = String.Empty
         Public Property IdLicencia As String = String.Empty
         Public Property Licencia As String = String.Empty
-    End Class
-
-    Public Class CLS_ContactUserInfo
-        Public Property UserName As String = String.Empty
-        Public Property Password As String = String.Empty
+        Public Property IdProyecto As Integer
+        Public Property Usuario As String = String.Empty
+        Public Property Mensaje As String = String.Empty
     End Class
 
 End Namespace
@@ -226,6 +240,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.DefaultBooks
         Public Property Pais As String = String.Empty
         Public Property CodigoPostal As String = String.Empty
         Public Property NroImpuesto1 As String = String.Empty
+        Public Property ClaveCliente As String = String.Empty
     End Class
 
 End Namespace
@@ -309,13 +324,18 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
     ''' </summary>
     Public Class CLS_PolizaBAL
 
-        Private ReadOnly Book As New CLS_BookEntity(Of CLS_PolizaInfo)("ePoliza", "Pólizas")
+        Private ReadOnly Book As CLS_BookEntity(Of CLS_PolizaInfo)
+        Private ReadOnly Captures As New CLS_BookEntity(Of eBook.EntityObjects.CLS_PolicyConfigInfo)("ePolicyConfig", "Capturas de pólizas")
 
         Public Sub New()
+            Me.New("ePoliza")
         End Sub
 
-        Public Sub New(ByVal ConnectionString As String)
-            Me.ConnectionString = ConnectionString
+        ''' <summary>
+        ''' The policies of the book given.
+        ''' </summary>
+        Public Sub New(ByVal BookName As String)
+            Book = New CLS_BookEntity(Of CLS_PolizaInfo)(BookName, "Pólizas")
         End Sub
 
         Public Property ConnectionString As String
@@ -339,10 +359,15 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
         End Function
 
         ''' <summary>
-        ''' The movements captured under the capture id.
+        ''' The capture of policies of that name (PolizaCxC, PolizaCxP), registered the first time; its Id is the
+        ''' capture id of the movements.
         ''' </summary>
-        Public Function GetCapturaPolizaCxC_CxP(ByVal IdCapturaContable As Integer) As List(Of CLS_PolizaInfo)
-            Return Book.FindAll("IdCapturaContable = @p0", IdCapturaContable)
+        Public Function GetCapturaPolizaCxC_CxP(ByVal Captura As String) As eBook.EntityObjects.CLS_PolicyConfigInfo
+            Dim Config = Captures.FindFirst("Captura = @p0", Captura)
+            If Config IsNot Nothing Then Return Config
+            Config = New eBook.EntityObjects.CLS_PolicyConfigInfo With {.Captura = Captura}
+            Captures.Save(Config)
+            Return Config
         End Function
 
         ''' <summary>

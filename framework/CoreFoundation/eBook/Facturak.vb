@@ -122,25 +122,44 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak
     ''' </summary>
     Public Class CLS_ConfiguracionInfo
         Public Enum eInterfaseType
-            Archivo = 0
-            BaseDeDatos = 1
-            WebService = 2
+            CarpetaPersonal = 0
+            Cliente = 1
+            CPanel = 2
+            DireccionIP = 3
+            GenericaSQL = 4
+            Mixta = 5
+            MultiEmpresa = 6
+            SQL_AdminPaq = 7
+            Brarara = 8
         End Enum
         Public Enum eFeedBackProcess
             Ninguno = 0
-            Archivo = 1
-            BaseDeDatos = 2
+            Facturak_To_Terra = 1
+        End Enum
+        Public Enum eImportProcess
+            Manual = 0
+            Automatico = 1
         End Enum
         Public Enum eEncoding
+            UTF8Encoding = 0
+            AnsiEncoding = 1
+            ASCIIEncoding = 2
+            UTF7Encoding = 3
+        End Enum
+        ''' <summary>The encodings by the names the configuration screen lists.</summary>
+        Public Enum eEncodingType
             UTF8 = 0
             ANSI = 1
-            Unicode = 2
+            ASCII = 2
+            UTF7 = 3
         End Enum
         Public Property Id As Integer
         Public Property InterfaseType As eInterfaseType
         Public Property ImportProcess As Integer
         Public Property FeedBackProcess As eFeedBackProcess
         Public Property Encoding As eEncoding
+        Public Property InputDirectory As String = String.Empty
+        Public Property OutputDirectory As String = String.Empty
         Public Property RfcCompany As String = String.Empty
     End Class
 

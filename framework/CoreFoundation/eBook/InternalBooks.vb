@@ -1,6 +1,6 @@
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks
-Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject
+Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces.CLS_BaseDataObject
 
 Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks
 
@@ -264,13 +264,12 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks
         Public Property FilterCollection As New List(Of CLS_TemplateFilters_Detail)
 
         ''' <summary>
-        ''' The filter of the description (Nothing when there is none), with its conditions.
+        ''' The filters with the description and template of the example, with their conditions.
         ''' </summary>
-        Public Shared Function FindBy(ByVal FilterDescription As String) As CLS_TemplateFilters
-            Dim Info = Filters.FindFirst("FilterDescription = @p0", FilterDescription)
-            If Info Is Nothing Then Return Nothing
-            Return New CLS_TemplateFilters With {.Id = Info.Id, .TemplateId = Info.TemplateId, .FilterDescription = Info.FilterDescription, .FilterSelection = Info.FilterSelection,
-                                                 .FilterCollection = Details.FindAll("FilterId = @p0", Info.Id)}
+        Public Shared Function FindBy(ByVal Example As CLS_TemplateFilters) As List(Of CLS_TemplateFilters)
+            Return Filters.FindAll("FilterDescription = @p0 AND (@p1 = 0 OR TemplateId = @p1)", Example.FilterDescription, Example.TemplateId).
+                Select(Function(Info) New CLS_TemplateFilters With {.Id = Info.Id, .TemplateId = Info.TemplateId, .FilterDescription = Info.FilterDescription, .FilterSelection = Info.FilterSelection,
+                                                                   .FilterCollection = Details.FindAll("FilterId = @p0", Info.Id)}).ToList()
         End Function
 
         ''' <summary>

@@ -1,4 +1,4 @@
-Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject
+Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces.CLS_BaseDataObject
 
 Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 
@@ -54,6 +54,8 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
         Public Property Cmp_Binding As String = String.Empty
         Public Property Rel_Def As String = String.Empty
         Public Property DefValue As String = String.Empty
+        ''' <summary>The field is checked again (ActualizaChecka) by the verification of the template.</summary>
+        Public Property ActualizaChecka As Boolean
 
         Protected MustOverride ReadOnly Property Kind As String
         Protected MustOverride ReadOnly Property Caption As String
