@@ -16,8 +16,8 @@ Public Class BookScreenTests
     Private Shared Function CreateBook() As CLS_BookInfo
         Dim BookName As String = "fw3Book" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim Fields As New CLS_Template_Field_Collection From {
-            New CLS_Template_Fields With {.SectionType = "E"c, .FieldType = "TEXTO", .FieldName = "Concepto", .Description = "Concepto", .TabIndex = 1},
-            New CLS_Template_Fields With {.SectionType = "E"c, .FieldType = "NUMERO", .FieldName = "DifCambValor_Tip", .Description = "Tipo de diferencia", .TabIndex = 2},
+            New CLS_Template_Fields With {.SectionType = "E"c, .FieldType = "TEXTO", .FieldName = "Concepto", .Description = "Concepto", .TabIndex = 1, .isMandatory = True},
+            New CLS_Template_Fields With {.SectionType = "E"c, .FieldType = "NUMERO", .FieldName = "DifCambValor_Tip", .Description = "Tipo de diferencia", .TabIndex = 2, .DefaultValue = "1"},
             New CLS_Template_Fields With {.SectionType = "D"c, .FieldType = "TEXTO", .FieldName = "Cuenta", .Length = 20}}
         Dim Structure_ As New CLS_BookStructure("Facturak", New CLS_BookInfo With {.Name = BookName, .Description = "Diferencias cambiarias"}, "Diferencias cambiarias",
                                                 New CLS_Template With {.Version = "1.0.0.0", .Description = BookName, .Fields = Fields})
@@ -78,6 +78,34 @@ Public Class BookScreenTests
         Dim Saved As New CLS_Book_Document(Book)
         Saved.SetNumDocto(2)
         Assert.Equal(3D, CDec(Saved.dtEnc.Rows(0)("DifCambValor_Tip")))
+    End Sub
+
+    <Fact>
+    Public Sub HeaderControlRequiresItsFieldsAndSavesANewDocumentThenItsChanges()
+        Dim Book As CLS_BookInfo = CreateBook()
+        ' As xFEC670012 loads it: the book's documents, a blank row when there is none.
+        Dim Dataset As New CLS_BookDataset(Book.Id, "1 = 1")
+        Dataset.HeaderTable.Rows.Add(Dataset.HeaderTable.NewRow())
+        Using Header As New LORVAVEX.MINETRA.WinForms.eBook.Controls.BookHeaderXtraUserControl With {.BookId = Book.Id, .BookDataset = Dataset}
+            Header.LoadControls()
+            Header.objDocumentUI.InitializeEnvironmentVariables()
+            Assert.Equal("1", Convert.ToString(Dataset.HeaderTable.Rows(0)("DifCambValor_Tip")))
+            Assert.False(Header.DataIsValid)
+
+            Dataset.HeaderTable.Rows(0)("Concepto") = "Matriz"
+            Assert.True(Header.DataIsValid)
+            Header.Save()
+            Dim Number As Integer = CInt(Dataset.HeaderTable.Rows(0)("NUM_DOC"))
+            Assert.True(Number > 0)
+
+            Dataset.HeaderTable.Rows(0)("Concepto") = "Sucursal"
+            Header.Save()
+            Dim Saved As New CLS_Book_Document(Book)
+            Saved.SetNumDocto(Number)
+            Assert.Equal("Sucursal", Saved.dtEnc.Rows(0)("Concepto"))
+            Assert.Equal(1D, CDec(Saved.dtEnc.Rows(0)("DifCambValor_Tip")))
+            Assert.Equal(1, New CLS_BookDataset(Book.Id).HeaderTable.Rows.Count)
+        End Using
     End Sub
 
 End Class

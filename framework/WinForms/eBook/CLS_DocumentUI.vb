@@ -12,6 +12,11 @@ Namespace LORVAVEX.MINETRA.WinForms.eBook
         Public Shared ReadOnly FixedFields As String() = {"NUM_DOC", "NUM_REN", "CVE_BLOQ", "FHA_ALTA", "USUARIO", "ULTIMOUSR"}
 
         Private ReadOnly m_Controls As New Dictionary(Of String, Control)(StringComparer.OrdinalIgnoreCase)
+        Private ReadOnly m_Fields As New List(Of CLS_Template_Fields)
+        Private ReadOnly m_Header As DataTable
+
+        ''' <summary>The number of the document shown (0: a new one).</summary>
+        Public Property DocumentNumber As Integer
 
         ''' <summary>
         ''' Builds into Container the editors of the header fields of the template (those not hidden,
@@ -23,6 +28,8 @@ Namespace LORVAVEX.MINETRA.WinForms.eBook
             If Fields.Count = 0 Then
                 Fields = Header.Columns.Cast(Of DataColumn)().Where(Function(c) Not FixedFields.Contains(c.ColumnName, StringComparer.OrdinalIgnoreCase)).Select(Function(c) New CLS_Template_Fields With {.FieldName = c.ColumnName, .Description = c.Caption}).ToList()
             End If
+            m_Header = Header
+            m_Fields.AddRange(Fields)
             For Each Field In Fields.Where(Function(f) Not f.Hide).OrderBy(Function(f) f.TabIndex)
                 Dim Column As DataColumn = Header.Columns(Field.FieldName)
                 Dim Editor As Control = CreateField(Header, Column, If(String.IsNullOrEmpty(Field.Description), Column.ColumnName, Field.Description), Field.Read_Only)
@@ -31,6 +38,35 @@ Namespace LORVAVEX.MINETRA.WinForms.eBook
                 Container.Controls.Add(Editor)
             Next
         End Sub
+
+        ''' <summary>Takes the number of the document in the first row of the header (0 when it has none).</summary>
+        Public Sub SetDocumentNumber(ByVal Header As DataTable)
+            Dim Number As Object = If(Header.Rows.Count > 0 AndAlso Header.Columns.Contains("NUM_DOC"), Header.Rows(0)("NUM_DOC"), Nothing)
+            Me.DocumentNumber = If(Number Is Nothing OrElse IsDBNull(Number), 0, CInt(Number))
+        End Sub
+
+        ''' <summary>Gives the empty header fields of a new document the default values of their template fields.</summary>
+        Public Sub InitializeEnvironmentVariables()
+            Me.DocumentNumber = 0
+            If m_Header.Rows.Count = 0 Then Return
+            Dim Row As DataRow = m_Header.Rows(0)
+            For Each Field In m_Fields.Where(Function(f) Not String.IsNullOrEmpty(f.DefaultValue))
+                If IsDBNull(Row(Field.FieldName)) Then Row(Field.FieldName) = Field.DefaultValue
+            Next
+        End Sub
+
+        ''' <summary>True when every required field of the template has a value; the first one missing gets the focus.</summary>
+        Public Function DataIsValid() As Boolean
+            If m_Header.Rows.Count = 0 Then Return False
+            For Each Field In m_Fields.Where(Function(f) f.isMandatory)
+                Dim Value As Object = m_Header.Rows(0)(Field.FieldName)
+                If IsDBNull(Value) OrElse Convert.ToString(Value).Trim() = String.Empty Then
+                    GetHeaderControl(Field.FieldName)?.Focus()
+                    Return False
+                End If
+            Next
+            Return True
+        End Function
 
         ''' <summary>The control of the header field FieldName, or Nothing when the screen shows no such field.</summary>
         Public Function GetHeaderControl(ByVal FieldName As String) As Control
