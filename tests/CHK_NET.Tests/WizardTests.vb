@@ -16,6 +16,14 @@ Public Class WizardTests
 
     Private ReadOnly MainPath As String = Path.Combine(Path.GetTempPath(), "chknet_" & Guid.NewGuid().ToString("N"))
 
+    ''' <summary>What CHK_NET's start does first: the settings, and the user signed in.</summary>
+    Shared Sub New()
+        LORVAVEX.PROCNASA.CONFIG.Read()
+        LORVAVEX.PROCNASA.gUsuario.Login = "admin"
+        LORVAVEX.PROCNASA.gUsuario.Password = "admin"
+        LORVAVEX.PROCNASA.Funciones.login_(LORVAVEX.PROCNASA.gUsuario)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If Directory.Exists(MainPath) Then Directory.Delete(MainPath, True)
     End Sub
@@ -33,13 +41,14 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub InstallUnzipsMovesAndStartsTheChkOfAPackageOnDisk()
+    Public Sub InstallUnzipsAndMovesAPackageOnDiskAndStartsTheChk()
         Using Wizard As New xCNC270010 With {.SatelliteName = "CancelaNET", .SatelliteVersion = "1.0"}, Answers As New MessageAnswers()
             Wizard.Show()
             SetPaths("CancelaNET", "")
             Behind(Wizard, "CancelaNET", "1.0")
             CType(Field(Wizard, "ProcessClass"), CLS_Process).FillDefaultSteps()
             WritePackage("CancelaNET", "nueva")
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Chk.exe"), Path.Combine(MainPath, "Chk.exe"))
             LORVAVEX.PROCNASA.gUsuario.Login = "admin"
             LORVAVEX.PROCNASA.gUsuario.Password = "secreta"
             Invoke(Wizard, "DownloadVersion")
@@ -77,13 +86,14 @@ Public Class WizardTests
         End Using
     End Sub
 
-    ''' <summary>The paths that the wizards' Load gives, under this test's folder.</summary>
+    ''' <summary>The paths that the wizards' Load gives, under this test's folder, and a new log as their search starts.</summary>
     Private Sub SetPaths(ByVal Satellite As String, ByVal OldVersion As String)
         CLS_Process.PathFiles.MainPath = MainPath
         CLS_Process.PathFiles.DownloadFullFolderName = $"{MainPath}\_VersionesMinetra\Downloads\"
         CLS_Process.PathFiles.DownloadFullFileName = $"{CLS_Process.PathFiles.DownloadFullFolderName}{Satellite}.zip"
         CLS_Process.PathFiles.BackupFullFolderName = $"{MainPath}\_VersionesMinetra\VersionAnterior\BackUp_{Satellite}{OldVersion}"
         CLS_Process.PathFiles.BackupFullFileName = $"{CLS_Process.PathFiles.BackupFullFolderName}.zip"
+        CLS_Process.PathFiles._LogFullFileName = String.Empty
     End Sub
 
     ''' <summary>What the products service would answer: the package runs its CHK with the user and password.</summary>
@@ -97,12 +107,11 @@ Public Class WizardTests
         CLS_Process.SatelliteInfo = New CLS_SatelliteInfo With {.Satellite = Satellite, .Version = Version, .URL = Info.URLDescarga}
     End Sub
 
-    ''' <summary>The package on disk: the satellite and the CHK program.</summary>
+    ''' <summary>The package on disk: the satellite's program.</summary>
     Private Shared Sub WritePackage(ByVal Satellite As String, ByVal Content As String)
         Directory.CreateDirectory(CLS_Process.PathFiles.DownloadFullFolderName)
         Using Package As New ZipFile()
             Package.AddEntry(Satellite & ".exe", Content)
-            Package.AddFile(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Chk.exe"), "")
             Package.Save(CLS_Process.PathFiles.DownloadFullFileName)
         End Using
     End Sub
