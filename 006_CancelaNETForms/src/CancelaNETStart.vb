@@ -1,5 +1,10 @@
 Imports LORVAVEX.PROCNASA
 Imports LORVAVEX.PROCNASA.Classes
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+Imports LORVAVEX.MINETRA.Satelites.Facturak.DataLayer
+Imports LORVAVEX.MINETRA.WinForms.eBook
 
 ''' <summary>
 ''' The start of CancelaNET as the menu rows of 018's CLS_Cancelacion_CHK call it: CancelaNET &lt;user&gt; &lt;password&gt;
@@ -22,14 +27,23 @@ Public Module CancelaNETStart
 
     Public ReadOnly Screens As New List(Of CancelaNETScreen) From {
         New CancelaNETScreen With {.Code = "A", .Caption = "Configuración General", .Open = Function(Extra) New CancelacionConfigForm()},
-        New CancelaNETScreen With {.Code = "F", .Caption = "Certificados", .Reason = "xCertificados (003) aún no compila."},
-        New CancelaNETScreen With {.Code = "H", .Caption = "Series/Folios", .Reason = "xFolios (003) aún no compila."},
-        New CancelaNETScreen With {.Code = "G", .Caption = "Control de Folios", .Reason = "CLS_FoliosControlBAL y su pantalla aún no compilan."},
+        New CancelaNETScreen With {.Code = "F", .Caption = "Certificados", .Open = Function(Extra) BookScreen(CLS_CertificadoBAL.BookName)},
+        New CancelaNETScreen With {.Code = "H", .Caption = "Series/Folios", .Open = Function(Extra) BookScreen(CLS_SerieDAO.BookName)},
+        New CancelaNETScreen With {.Code = "G", .Caption = "Control de Folios", .Reason = "CLS_FoliosControlBAL (016) aún no compila."},
         New CancelaNETScreen With {.Code = "CFGA", .Caption = "Configuración Multiempresa", .Reason = "xFEC140010 (003) aún no compila."},
-        New CancelaNETScreen With {.Code = "E", .Caption = "Datos de la Empresa", .Reason = "xEBC110014 (framework WinForms) aún no compila."},
+        New CancelaNETScreen With {.Code = "E", .Caption = "Datos de la Empresa", .Open = Function(Extra) BookScreen(CLS_CompaniaBAL.BookName, New CLS_CompaniaBAL().GetDocumentNumber())},
         New CancelaNETScreen With {.Code = "PCAN", .Caption = "Cancelaciones Pendientes", .Extra = "1", .Reason = "InvoiceListForm (001) y CancellationResponseForm aún no compilan."},
         New CancelaNETScreen With {.Code = "REP", .Caption = "Histórico de Cancelaciones", .Extra = "1", .Reason = "CLS_FacturasCancelacion_BAL (012) aún no compila."},
         New CancelaNETScreen With {.Code = "CHK", .Caption = "Verificación de Tablas", .Reason = "CLS_Cancelacion_CHK (018) aún no compila."}}
+
+    ''' <summary>
+    ''' The framework's book screen on a book of the project: on its document, for a book of one document, else on a new one.
+    ''' </summary>
+    Private Function BookScreen(ByVal BookName As String, Optional ByVal DocumentNumber As Integer = 0) As Form
+        Dim BookId As Integer = New CLS_Book().GetId(BookName)
+        If Not BookId > 0 Then Throw New Exception(String.Format("No se encuentra el book {0}; ejecute la verificación de tablas (CHK).", BookName))
+        Return New xEBC110014 With {.BookId = BookId, .DocumentNumber = DocumentNumber, .OnlyOneDocument = DocumentNumber > 0}
+    End Function
 
     ''' <summary>
     ''' Codes of the older menu rows, as MenuFix (018, GetNewParameters) rewrites them.
@@ -81,8 +95,12 @@ Public Class CancelaNETScreensForm
             If Screen.Open Is Nothing Then Item.Text &= " — " & Screen.Reason
             AddHandler Item.Click, Sub(sender, e)
                                        Dim Chosen = CType(CType(sender, Button).Tag, CancelaNETScreen)
-                                       Dim Opened As Form = Chosen.Open(Chosen.Extra)
-                                       If Opened IsNot Nothing Then Opened.Show()
+                                       Try
+                                           Dim Opened As Form = Chosen.Open(Chosen.Extra)
+                                           If Opened IsNot Nothing Then Opened.Show()
+                                       Catch ex As Exception
+                                           MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                       End Try
                                    End Sub
             Panel.Controls.Add(Item)
         Next

@@ -1,3 +1,7 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
+Imports LORVAVEX.MINETRA.WinForms.eBook
+
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
@@ -18,6 +22,23 @@ Public Class StartTests
     <Fact>
     Public Sub WrongPasswordStopsTheStart()
         Assert.Throws(Of Exception)(Function() CancelaNETStart.Start({"admin", "wrong", "A"}))
+    End Sub
+
+    <Fact>
+    Public Sub CompanyDataOpensTheCompanyDocumentUnderItsCodeAndItsLegacyCode()
+        LORVAVEX.PROCNASA.GLOBAL.CONFIG.Read()
+        Call New CLS_Book().VerifyBookStruct(New CLS_CompaniaBAL().GetCompanyInfoBookStructure("CancelaNet"), False)
+        For Each Code As String In {"E", "D"}
+            Using Answers As New MessageAnswers(), Screen As Form = CancelaNETStart.OpenScreen(Code, "")
+                Dim BookScreen = Assert.IsType(Of xEBC110014)(Screen)
+                Screen.Show()
+                Application.DoEvents()
+                Assert.Empty(Answers.Texts)
+                Assert.Equal(New CLS_Book().GetId("eFact_CompanyInfo"), BookScreen.BookId)
+                Assert.Equal(New CLS_CompaniaBAL().GetCompaniaInfo().Id, BookScreen.DocumentNumber)
+                Assert.True(BookScreen.OnlyOneDocument)
+            End Using
+        Next
     End Sub
 
 End Class
