@@ -25,6 +25,7 @@ namespace DevExpress.XtraGrid
         internal readonly DataGridView Grid = new DataGridView { Dock = DockStyle.Fill, BorderStyle = BorderStyle.None, BackgroundColor = SystemColors.Window, AllowUserToAddRows = false, AllowUserToResizeRows = false };
         readonly ToolStrip findBar = new ToolStrip { Dock = DockStyle.Top, GripStyle = ToolStripGripStyle.Hidden, Visible = false };
         readonly ToolStripTextBox findBox = new ToolStripTextBox { Width = 250 };
+        readonly Label caption = new Label { Dock = DockStyle.Top, Height = 20, Visible = false, TextAlign = ContentAlignment.MiddleCenter, Font = new Font(SystemFonts.DefaultFont, FontStyle.Bold) };
         readonly Label footer = new Label { Dock = DockStyle.Bottom, Height = 20, Visible = false, TextAlign = ContentAlignment.MiddleRight, AutoEllipsis = true };
         object dataSource; string dataMember = ""; BaseView mainView; int initCount;
 
@@ -32,6 +33,7 @@ namespace DevExpress.XtraGrid
         {
             Controls.Add(Grid);
             Controls.Add(findBar);
+            Controls.Add(caption);
             Controls.Add(footer);
             findBar.Items.Add(new ToolStripLabel("Buscar:"));
             findBar.Items.Add(findBox);
@@ -115,6 +117,12 @@ namespace DevExpress.XtraGrid
                 int h = (start + k) % v.RowCount;
                 if (cols.Any(c => v.GetRowCellDisplayText(h, c).IndexOf(needle, StringComparison.CurrentCultureIgnoreCase) >= 0)) { v.FocusedRowHandle = h; return; }
             }
+        }
+
+        internal void SetCaption(string text)
+        {
+            caption.Text = text ?? "";
+            caption.Visible = text != null;
         }
 
         internal void SetFooter(string text)

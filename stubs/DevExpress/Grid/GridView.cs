@@ -28,7 +28,8 @@ namespace DevExpress.XtraGrid.Views.Grid
         public bool ColumnAutoWidth { get => columnAutoWidth; set { columnAutoWidth = value; Changed?.Invoke(); } }
         public bool ShowColumnHeaders { get => showColumnHeaders; set { showColumnHeaders = value; Changed?.Invoke(); } }
         public bool ShowIndicator { get => showIndicator; set { showIndicator = value; Changed?.Invoke(); } }
-        public bool ShowViewCaption { get; set; }
+        bool showViewCaption;
+        public bool ShowViewCaption { get => showViewCaption; set { showViewCaption = value; Changed?.Invoke(); } }
         public bool ShowPreview { get; set; }
         public bool ShowGroupedColumns { get; set; }
         public bool ShowChildrenInGroupPanel { get; set; }
@@ -186,7 +187,13 @@ namespace DevExpress.XtraGrid.Views.Grid
             dgv.AllowUserToDeleteRows = IsEditable && OptionsBehavior.AllowDeleteRows == DefaultBoolean.True;
             dgv.ReadOnly = false;
             dgv.EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2;
+            OnCaptionChanged();
             if (OptionsSelection.CheckBoxSelectorColumnWidth > 0 && dgv.Columns.Contains("__select")) dgv.Columns["__select"].Width = OptionsSelection.CheckBoxSelectorColumnWidth;
+        }
+
+        internal override void OnCaptionChanged()
+        {
+            if (GridControl != null && GridControl.MainView == this) GridControl.SetCaption(OptionsView.ShowViewCaption ? ViewCaption : null);
         }
 
         internal override void StyleRow(int rowHandle, DataGridViewCellStyle style, GridColumn column, object value)

@@ -100,7 +100,9 @@ namespace DevExpress.XtraGrid.Views.Base
         GridControl gridControl;
         internal int initCount;
         public string Name { get; set; } = "";
-        public string ViewCaption { get; set; } = "";
+        string viewCaption = "";
+        public string ViewCaption { get => viewCaption; set { viewCaption = value ?? ""; OnCaptionChanged(); } }
+        internal virtual void OnCaptionChanged() { }
         public object Tag { get; set; }
         public GridControl GridControl { get => gridControl; set { gridControl = value; value?.ViewCollection.AddRange(new[] { this }); } }
         public virtual object DataSource => null;
