@@ -278,7 +278,7 @@ namespace DevExpress.XtraGrid.Views.Base
             dgv.DataError += (s, e) => e.ThrowException = false;
             dgv.RowsAdded += (s, e) => CheckRowCount();
             dgv.RowsRemoved += (s, e) => CheckRowCount();
-            dgv.DataBindingComplete += (s, e) => { SyncSelectionToGrid(); CheckRowCount(); };
+            dgv.DataBindingComplete += (s, e) => { SyncSelectionToGrid(); SyncFocusToGrid(); CheckRowCount(); };
             dgv.Click += (s, e) => RaiseClick(e);
             dgv.DoubleClick += (s, e) => RaiseDoubleClick(e);
             dgv.KeyDown += (s, e) => RaiseKeyDown(e);
