@@ -30,7 +30,7 @@ Partial Public Class CLS_RecepcionPagos
             ' the dialog opens and reopened once the user accepts.
             If (Not SplashScreenManager1.IsSplashFormVisible) Then SplashScreenManager1.ShowWaitForm()
             SplashScreenManager1.SetWaitFormDescription("Generando pago(s)")
-            Dim Frm As New FRM_NewPago
+            Dim Frm As New xFEC1120010
 
             Try
                 Dim EntidadBC As New EntidadBAL
