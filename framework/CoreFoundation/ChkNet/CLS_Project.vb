@@ -40,6 +40,21 @@ End Namespace
 Namespace LORVAVEX.MINETRA.CoreFoundation.CHK_NET.EntityObjects
 
     ''' <summary>
+    ''' The companies of a multi-company installation (MultiEConfig.json beside the program).
+    ''' </summary>
+    Public Class CLS_COMPANIES_Info
+        Public Property COMPANIES As New List(Of CONFIGURATION)
+    End Class
+
+    ''' <summary>
+    ''' A company (RFC) and the Facturak database of its documents.
+    ''' </summary>
+    Public Class CONFIGURATION
+        Public Property RFC As String = String.Empty
+        Public Property FacturakDb As String = String.Empty
+    End Class
+
+    ''' <summary>
     ''' A satellite installed in the project (dbSATELITES).
     ''' </summary>
     Public Class CLS_SatelliteInfo
@@ -173,6 +188,35 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer
                 Dim Database As String = CStr(Builder("Initial Catalog"))
                 SqlHelper.ExecuteNonQuery(String.Format("BACKUP DATABASE [{0}] TO DISK = '{1}'", Database, IO.Path.Combine(Folder, String.Format("{0}_{1:yyyyMMddHHmmss}.bak", Database, Now)).Replace("'", "''")), Target, 0)
             Next
+        End Sub
+
+    End Class
+
+    ''' <summary>
+    ''' Reads and writes the companies of a multi-company installation (MultiEConfig.json beside the program).
+    ''' </summary>
+    Public Class CLS_MultiEConfigInfo_BAL
+
+        Public Property FileName As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MultiEConfig.json")
+
+        Private Shared ReadOnly Serializer As New Runtime.Serialization.Json.DataContractJsonSerializer(GetType(CHK_NET.EntityObjects.CLS_COMPANIES_Info))
+
+        ''' <summary>
+        ''' The companies of the file, none when it doesn't exist yet.
+        ''' </summary>
+        Public Function LoadFromFile() As CHK_NET.EntityObjects.CLS_COMPANIES_Info
+            If Not IO.File.Exists(FileName) Then Return New CHK_NET.EntityObjects.CLS_COMPANIES_Info()
+            Using Stream = IO.File.OpenRead(FileName)
+                Dim Result = CType(Serializer.ReadObject(Stream), CHK_NET.EntityObjects.CLS_COMPANIES_Info)
+                If Result.COMPANIES Is Nothing Then Result.COMPANIES = New List(Of CHK_NET.EntityObjects.CONFIGURATION)
+                Return Result
+            End Using
+        End Function
+
+        Public Sub SaveToFile(ByVal Companies As CHK_NET.EntityObjects.CLS_COMPANIES_Info)
+            Using Stream = IO.File.Create(FileName)
+                Serializer.WriteObject(Stream, Companies)
+            End Using
         End Sub
 
     End Class

@@ -103,6 +103,23 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
     End Class
 
     ''' <summary>
+    ''' The log of the CFDIs (book "Bitácora CFDI").
+    ''' </summary>
+    Public Class CLS_Bitacora_CFDI_BAL
+
+        ''' <summary>
+        ''' The entries logged between the two dates (whole days).
+        ''' </summary>
+        Public Function ConsultarBitacora_CFDI(ByVal Desde As Date, ByVal Hasta As Date) As DataTable
+            Dim Table As String = New eBOOK.DataLayer.CLS_MAESTRA().GetHeaderTableName("Bitácora CFDI")
+            If String.IsNullOrEmpty(Table) Then Return New DataTable()
+            Return CLS_BaseDataObject.Query(String.Format("SELECT * FROM {0} WHERE NUM_DOC > 0 AND FHA_ALTA >= @p0 AND FHA_ALTA < @p1 ORDER BY FHA_ALTA", Table),
+                                            PROCNASA.[GLOBAL].CONFIG.SystemConnectionString, CLS_BaseDataObject.Params(Desde.Date, Hasta.Date.AddDays(1)))
+        End Function
+
+    End Class
+
+    ''' <summary>
     ''' The folios of the accounting policies by series, year and month of process (book ePolicyConfig).
     ''' </summary>
     Public Class CLS_PolicyBAL
