@@ -123,6 +123,16 @@ Namespace LORVAVEX.MINETRA.WinForms.Common
             Selection.Clear()
         End Sub
 
+        ''' <summary>
+        ''' On a view that edits nothing the check column takes no ticks: a click on it selects or
+        ''' unselects its row.
+        ''' </summary>
+        Private Sub View_RowCellClick(ByVal sender As Object, ByVal e As RowCellClickEventArgs) Handles m_View.RowCellClick
+            If e.Column Is m_Column AndAlso e.RowHandle >= 0 AndAlso (Not m_View.OptionsBehavior.Editable OrElse m_View.OptionsBehavior.ReadOnly) Then
+                SelectRow(e.RowHandle, Not IsRowSelected(e.RowHandle))
+            End If
+        End Sub
+
         ''' <summary>A tick or untick in the check column selects or unselects its row.</summary>
         Private Sub View_CellValueChanged(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.CellValueChangedEventArgs) Handles m_View.CellValueChanged
             If e.Column Is m_Column Then SetSelected(m_View.GetRow(e.RowHandle), CBool(If(e.Value, False)))
