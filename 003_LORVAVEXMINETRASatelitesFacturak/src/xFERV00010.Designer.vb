@@ -1,0 +1,69 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class xFERV00010
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    'Form reemplaza a Dispose para limpiar la lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Requerido por el Diseñador de Windows Forms
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: el Diseñador de Windows Forms necesita el siguiente procedimiento
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.XrDesignPanel1 = New DevExpress.XtraReports.UserDesigner.XRDesignPanel()
+        Me.GuardarSimpleButton = New DevExpress.XtraEditors.SimpleButton()
+        Me.CerrarSimpleButton = New DevExpress.XtraEditors.SimpleButton()
+        Me.SuspendLayout()
+        '
+        'XrDesignPanel1
+        '
+        Me.XrDesignPanel1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.XrDesignPanel1.Location = New System.Drawing.Point(12, 12)
+        Me.XrDesignPanel1.Name = "XrDesignPanel1"
+        Me.XrDesignPanel1.Size = New System.Drawing.Size(876, 580)
+        Me.XrDesignPanel1.TabIndex = 0
+        '
+        'GuardarSimpleButton
+        '
+        Me.GuardarSimpleButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GuardarSimpleButton.Location = New System.Drawing.Point(732, 605)
+        Me.GuardarSimpleButton.Name = "GuardarSimpleButton"
+        Me.GuardarSimpleButton.Size = New System.Drawing.Size(75, 23)
+        Me.GuardarSimpleButton.TabIndex = 1
+        Me.GuardarSimpleButton.Text = "Guardar"
+        '
+        'CerrarSimpleButton
+        '
+        Me.CerrarSimpleButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CerrarSimpleButton.Location = New System.Drawing.Point(813, 605)
+        Me.CerrarSimpleButton.Name = "CerrarSimpleButton"
+        Me.CerrarSimpleButton.Size = New System.Drawing.Size(75, 23)
+        Me.CerrarSimpleButton.TabIndex = 2
+        Me.CerrarSimpleButton.Text = "Cerrar"
+        '
+        'xFERV00010
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(900, 640)
+        Me.Controls.Add(Me.CerrarSimpleButton)
+        Me.Controls.Add(Me.GuardarSimpleButton)
+        Me.Controls.Add(Me.XrDesignPanel1)
+        Me.Name = "xFERV00010"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Diseñador de formatos de impresión"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents XrDesignPanel1 As DevExpress.XtraReports.UserDesigner.XRDesignPanel
+    Friend WithEvents GuardarSimpleButton As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents CerrarSimpleButton As DevExpress.XtraEditors.SimpleButton
+End Class
