@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports LORVAVEX.PROCNASA.DataAccess
 Imports LORVAVEX.MINETRA.CoreFoundation.Chk_Net.EntityObjects
-Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces.CLS_BaseDataObject
+Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject
 
 Namespace LORVAVEX.MINETRA.CoreFoundation.Chk_Net.EntityObjects
 

@@ -1,6 +1,6 @@
 Imports LORVAVEX.PROCNASA.EntityObjects
 Imports LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects
-Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces.CLS_BaseDataObject
+Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject
 
 Namespace LORVAVEX.MINETRA.CoreFoundation.Estuder
 

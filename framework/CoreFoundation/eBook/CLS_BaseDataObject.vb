@@ -1,9 +1,8 @@
 Imports System.Data.Common
 Imports LORVAVEX.PROCNASA.DataAccess
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces
 
-Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces
+Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 
     ''' <summary>
     ''' Base of the data objects of the books: runs statements on its ConnectionString (the system database of the
@@ -111,9 +110,6 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces
 
     End Class
 
-End Namespace
-
-Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 
     ''' <summary>
     ''' Types of the values of a book field (CLS_FieldValues): several names stand for the same kind.

@@ -1,4 +1,3 @@
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces
 Imports System.Reflection
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer

@@ -1,5 +1,5 @@
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
-Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces.CLS_BaseDataObject
+Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject
 
 Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 

@@ -1,4 +1,3 @@
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces
 Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 
 Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer

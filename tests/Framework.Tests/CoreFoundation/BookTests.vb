@@ -4,7 +4,7 @@ Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.ModEnums
 Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 Imports CLS_MAESTRA = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA
-Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces.CLS_BaseDataObject
+Imports CLS_BaseDataObject = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 
 ''' <summary>
