@@ -33,8 +33,11 @@ Public Class WizardTests
         Using Wizard As New xCNC270010 With {.SatelliteName = "CancelaNET", .SatelliteVersion = "1.0"}, Answers As New MessageAnswers()
             Wizard.Show()
             SetPaths("CancelaNET", "")
-            Invoke(Wizard, "FindSatellite")
-            Assert.Contains("Licencia no válida", Answers.Texts.Single())
+            Dim Pages = CType(Field(Wizard, "_InstallWizardControl"), DevExpress.XtraWizard.WizardControl)
+            Pages.SetNextPage()
+            WaitFor(Function() Pages.SelectedPageIndex > 0)
+            If Pages.SelectedPageIndex = 1 Then Pages.SetNextPage()
+            WaitFor(Function() Answers.Texts.Any(Function(x) x.Contains("Licencia no válida")))
             Assert.Null(CLS_Process.SatelliteInfo.URL)
             Assert.False(File.Exists(CLS_Process.PathFiles.DownloadFullFileName))
         End Using
@@ -120,6 +123,16 @@ Public Class WizardTests
         Return CStr(CLS_Process.ProcessTable.Rows(StepNumber - 1)("Mensaje"))
     End Function
 
+    ''' <summary>Lets the wizard's threads and screen work until the condition holds.</summary>
+    Private Shared Sub WaitFor(ByVal Condition As Func(Of Boolean))
+        Dim Limit As Date = Date.Now.AddSeconds(30)
+        While Not Condition() AndAlso Date.Now < Limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Assert.True(Condition())
+    End Sub
+
     Private Shared Function WaitForFile(ByVal FileName As String) As String
         Dim Limit As Date = Date.Now.AddSeconds(20)
         While Not File.Exists(FileName) AndAlso Date.Now < Limit
@@ -139,25 +152,5 @@ Public Class WizardTests
     Private Shared Sub Invoke(ByVal Target As Object, ByVal Name As String)
         Target.GetType().GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Target, Nothing)
     End Sub
-
-    ''' <summary>Answers Yes to each message box that the wizard shows while it lives, keeping its text.</summary>
-    Private NotInheritable Class MessageAnswers
-        Implements IDisposable
-
-        Public ReadOnly Texts As New List(Of String)
-        Private WithEvents Ticker As New Timer With {.Interval = 100, .Enabled = True}
-
-        Private Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
-            For Each Box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
-                Texts.Add(CStr(Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)))
-                Box.DialogResult = DialogResult.Yes
-                Box.Close()
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Ticker.Dispose()
-        End Sub
-    End Class
 
 End Class
