@@ -83,6 +83,10 @@ Namespace LORVAVEX.EVRERA.BusinessLayer
         Public Class CLS_DateTime
             Inherits PROCNASA.BusinessLayer.CLS_DateTime
         End Class
+
+        Public Class CLS_Excel
+            Inherits MINETRA.WinForms.Common.Classes.CLS_Excel
+        End Class
     End Module
 
 End Namespace

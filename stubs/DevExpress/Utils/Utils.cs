@@ -106,6 +106,9 @@ namespace DevExpress.Utils
     public class ImageCollectionStreamer
     {
         public List<Image> Images { get; } = new List<Image>();
+        public ImageCollectionStreamer() { }
+        /// <summary>An image list read from a resource file (a file reference): the image in the stream.</summary>
+        public ImageCollectionStreamer(System.IO.Stream stream) { Images.Add(Image.FromStream(stream)); }
     }
 
     public class ImageCollectionImages : IEnumerable
