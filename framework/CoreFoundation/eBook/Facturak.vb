@@ -13,7 +13,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak
             CFDI22 = 22 : CFDVersion22 = 22 : ver20 = 22 : Version_2 = 22 : OFv2 = 22
             cfdv30 = 30 : v3_0 = 30 : Version3 = 30
             CFDI32 = 32 : Ver_32 = 32 : _3_2 = 32 : v3_2 = 32 : Ver_312 = 32 : Ver_314 = 32
-            CFDI33 = 33 : CFDI_33 = 33 : CFDI_Generacion_33 = 33 : CFD_33 = 33 : CFDv33 = 33 : Cfd33 = 33 : ThirdThreeVersion = 33
+            CFDI33 = 33 : CFDI_33 = 33 : CFDI_Generacion_33 = 33 : CFD_33 = 33 : CFDv33 = 33 : Cfd33 = 33 : xCFD33 = 33 : ThirdThreeVersion = 33
             Ver3_3 = 33 : Version33 = 33 : _3_3 = 33 : v33 = 33 : v3_3 = 33 : ver33 = 33
             CFDI40 = 40 : CFD_40 = 40 : CFDI_Generacion_40 = 40 : CFDv40 = 40 : Cfd40 = 40 : V40 = 40 : v4 = 40 : Version4 = 40
             Version40 = 40 : Version_4 = 40 : Version401 = 40 : CFDI = 40

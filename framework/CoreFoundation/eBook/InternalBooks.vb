@@ -85,7 +85,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks
     ''' </summary>
     Public Class CLS_AccountingSystemInfo
         Public Property Id As Integer
-        Public Property Code As String = String.Empty
+        Public Property Clave As String = String.Empty
         Public Property Name As String = String.Empty
         Public Property ConnectionString As String = String.Empty
     End Class
@@ -227,7 +227,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks
         End Property
 
         Public Function GetEntityObjects(ByVal Code As String) As CLS_AccountingSystemInfo
-            Return Book.FindFirst("Code = @p0", Code)
+            Return Book.FindFirst("Clave = @p0", Code)
         End Function
 
     End Class
