@@ -2,7 +2,7 @@ Imports LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 
 Partial Public Class CLS_OperacionDAO
-    Inherits LORVAVEX.MINETRA.CoreFoundation.eBook.Interfaces.CLS_BaseDataObject
+    Inherits LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject
 
     ''' <summary>
     ''' Ensures that book BookName's detail table and template TemplateId both hold every

@@ -65,6 +65,8 @@ Namespace BusinessLayer
         Public Property ComprobanteBookId As Integer
         Public Property DigitalSeal As String
         Public Property Email As String
+        Public Property EstadoPagado As Integer
+        Public Property codeProject As String
         Public Property EmisorName As String
         Public Property EmisorRFC As String
         Public Property EsCancelable As eEsCancelable

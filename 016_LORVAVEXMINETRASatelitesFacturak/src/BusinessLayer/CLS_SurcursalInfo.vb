@@ -17,6 +17,8 @@ Namespace BusinessLayer
         Public Property Pais As String
         Public Property CodigoPostal As String
         Public Property Serie As String
+        Public Property Telefono As String
+        Public Property LugarExpedicion As String
 
     End Class
 

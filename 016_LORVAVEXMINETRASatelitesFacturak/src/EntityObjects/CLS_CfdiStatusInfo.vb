@@ -91,6 +91,20 @@ Namespace EntityObjects
         Public Property SendByWebService As Boolean
         Public Property SendIdReport As Integer
 
+        ''' <summary>El cuerpo de correo con que se daban de alta las plantillas.</summary>
+        Public ReadOnly Property GetDefaultEmailBody As String
+            Get
+                Return "Estimado cliente: adjunto encontrará su comprobante fiscal digital."
+            End Get
+        End Property
+
+        ''' <summary>El cuerpo de correo vigente, con el folio, la fecha y el total del comprobante.</summary>
+        Public ReadOnly Property GetDefaultEmailBody2012 As String
+            Get
+                Return "<p>Estimado cliente:</p><p>Adjunto encontrará su comprobante fiscal digital [FolioSeries]-[FolioNumber] del [InvoiceDate] por [Total].</p><p>Gracias por su preferencia.</p>"
+            End Get
+        End Property
+
         Public Function FindBy(ByVal Info As CLS_MailTemplateInfo) As Boolean
             Return Info IsNot Nothing AndAlso Info.OperationType = OperationType
         End Function

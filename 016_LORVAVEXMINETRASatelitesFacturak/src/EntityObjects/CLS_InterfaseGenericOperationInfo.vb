@@ -9,7 +9,7 @@ Namespace EntityObjects
         Public Property DescuentoImporte As Decimal
         Public Property DescuentoPorciento As Decimal
         Public Property Detalle As New List(Of CLS_OperacionDetalleInfo)
-        Public Property EntregarA As String
+        Public Property EntregarA As New BusinessLayer.CLS_ClienteInfo
         Public Property esEditable As Boolean
         Public Property Estatus As String
         Public Property ExpedidoEn As BusinessLayer.CLS_SurcursalInfo
