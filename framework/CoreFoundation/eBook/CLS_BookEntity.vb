@@ -53,7 +53,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
             Dim Position As Integer = 0
             For Each Field In Fields
                 Template.Fields.Add(New CLS_Template_Fields With {.FieldName = Field.Name, .Description = Field.Name, .FieldType = FieldType(Field.PropertyType), .SectionType = "E"c,
-                                                                  .Length = If(FieldType(Field.PropertyType) = "TEXTO", 500, 0), .Coord_X = 5, .Coord_Y = Position * 20, .TabIndex = Position * 4, .Width = 200})
+                                                                  .Length = If(FieldType(Field.PropertyType) = "TEXTO", 4001, 0), .Coord_X = 5, .Coord_Y = Position * 20, .TabIndex = Position * 4, .Width = 200})
                 Position += 1
             Next
             Return New CLS_BookStructure(AssemblyName, New CLS_BookInfo With {.Name = BookName, .Description = Description}, Description, Template)

@@ -235,7 +235,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.Common.BusinessLayer
         ''' True when the table exists in the database of the connection string.
         ''' </summary>
         Public Function TableExists(ByVal TableName As String, ByVal ConnectionString As String) As Boolean
-            Return CInt(CLS_BaseDataObject.Scalar("SELECT COUNT(*) FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = @p0", ConnectionString, CLS_BaseDataObject.Params(TableName))) > 0
+            Return CInt(CLS_BaseDataObject.Scalar("SELECT COUNT(*) FROM sysobjects WHERE name = @p0 AND xtype IN ('U', 'V')", ConnectionString, CLS_BaseDataObject.Params(TableName))) > 0
         End Function
 
         ''' <summary>
