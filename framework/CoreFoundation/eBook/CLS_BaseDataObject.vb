@@ -253,7 +253,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
         End Function
 
         Private Function IsFixed(ByVal Name As String) As Boolean
-            Return {"NUM_DOC", "CVE_BLOQ", "FHA_ALTA", "USUARIO", "ULTIMOUSR", "NUM_REN"}.Contains(Name.ToUpperInvariant())
+            Return eBook.BusinessLayer.CLS_Book.IsFixedColumn(Name)
         End Function
 
         Private Function ResolveBook(ByVal Book As Object, ByVal ConnectionString As String) As Integer

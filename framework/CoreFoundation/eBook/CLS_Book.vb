@@ -116,7 +116,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
         Private Sub AddMissingColumns(ByVal Table As String, ByVal Fields As IEnumerable(Of CLS_Template_Fields))
             Dim Schema = CLS_BaseDataObject.TableSchema(Table, Connection)
             If Schema Is Nothing Then Return
-            Dim Missing = Fields.Where(Function(f) Not Schema.Columns.Contains(f.FieldName)).Select(Function(f) String.Format("[{0}] {1} NULL", f.FieldName, f.ColumnType)).ToList()
+            Dim Missing = Fields.Where(Function(f) Not Schema.Columns.Contains(f.FieldName) AndAlso Not IsFixedColumn(f.FieldName)).GroupBy(Function(f) f.FieldName, StringComparer.OrdinalIgnoreCase).Select(Function(g) g.First()).Select(Function(f) String.Format("[{0}] {1} NULL", f.FieldName, f.ColumnType)).ToList()
             If Missing.Count > 0 Then CLS_BaseDataObject.Execute(String.Format("ALTER TABLE {0} ADD {1}", Table, String.Join(", ", Missing)), Connection, Nothing)
         End Sub
 
@@ -148,13 +148,21 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
             Dim Header As String = "dbENC" & BookId
             Dim Detail As String = "dbDET" & BookId
             CLS_BaseDataObject.Execute("INSERT INTO dbMAESTRA (CVE_BLOQ, TAB_ENC, TAB_DET) VALUES (@p0, @p1, @p2)", Connection, CLS_BaseDataObject.Params(BookId, Header, Detail))
-            Dim Fields As IEnumerable(Of CLS_Template_Fields) = If(WithFields AndAlso Template.Fields IsNot Nothing, Template.Fields, New CLS_Template_Field_Collection())
+            Dim Fields As IEnumerable(Of CLS_Template_Fields) = If(WithFields AndAlso Template.Fields IsNot Nothing, Template.Fields, New CLS_Template_Field_Collection()).
+                Where(Function(f) Not IsFixedColumn(f.FieldName)).GroupBy(Function(f) f.FieldName, StringComparer.OrdinalIgnoreCase).Select(Function(g) g.First())
             Dim Columns = Function(Section As Func(Of CLS_Template_Fields, Boolean)) String.Concat(Fields.Where(Section).Select(Function(f) String.Format(", [{0}] {1} NULL", f.FieldName, f.ColumnType)))
             CLS_BaseDataObject.Execute(String.Format("CREATE TABLE {0} (NUM_DOC INT NOT NULL PRIMARY KEY, CVE_BLOQ INT NOT NULL, FHA_ALTA DATETIME NULL, USUARIO NVARCHAR(50) NULL, ULTIMOUSR NVARCHAR(50) NULL{1})",
                                                      Header, Columns(Function(f) f.SectionType <> "D"c)), Connection, Nothing)
             CLS_BaseDataObject.Execute(String.Format("CREATE TABLE {0} (NUM_DOC INT NOT NULL, NUM_REN INT NOT NULL, CVE_BLOQ INT NOT NULL, FHA_ALTA DATETIME NULL, USUARIO NVARCHAR(50) NULL, ULTIMOUSR NVARCHAR(50) NULL{1}, PRIMARY KEY (NUM_DOC, NUM_REN))",
                                                      Detail, Columns(Function(f) f.SectionType = "D"c)), Connection, Nothing)
             Return BookId
+        End Function
+
+        ''' <summary>
+        ''' The columns that every book table has (the document, its book, who made it and when).
+        ''' </summary>
+        Friend Shared Function IsFixedColumn(ByVal Name As String) As Boolean
+            Return {"NUM_DOC", "NUM_REN", "CVE_BLOQ", "FHA_ALTA", "USUARIO", "ULTIMOUSR"}.Contains(If(Name, "").ToUpperInvariant())
         End Function
 
         ''' <summary>
