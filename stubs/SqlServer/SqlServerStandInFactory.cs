@@ -107,13 +107,16 @@ namespace SqlServerStandIn
     public sealed class StandInTransaction : DbTransaction
     {
         private readonly StandInConnection connection;
+        private bool completed;
         internal MySqlTransaction Inner { get; }
         internal StandInTransaction(StandInConnection connection, MySqlTransaction inner) { this.connection = connection; Inner = inner; }
         public override IsolationLevel IsolationLevel => Inner.IsolationLevel;
-        protected override DbConnection DbConnection => connection;
-        public override void Commit() { Inner.Commit(); connection.CurrentTransaction = null; }
-        public override void Rollback() { Inner.Rollback(); connection.CurrentTransaction = null; }
-        protected override void Dispose(bool disposing) { if (disposing) { Inner.Dispose(); if (connection.CurrentTransaction == this) connection.CurrentTransaction = null; } base.Dispose(disposing); }
+        // As SqlClient: a transaction that has ended has no connection (010 CLS_CancelacionCFDI.vb rolls back only while it has one).
+        protected override DbConnection DbConnection => completed ? null : connection;
+        public override void Commit() { Inner.Commit(); End(); }
+        public override void Rollback() { Inner.Rollback(); End(); }
+        private void End() { completed = true; if (connection.CurrentTransaction == this) connection.CurrentTransaction = null; }
+        protected override void Dispose(bool disposing) { if (disposing) { Inner.Dispose(); End(); } base.Dispose(disposing); }
     }
 
     public sealed class StandInCommand : DbCommand
@@ -142,7 +145,7 @@ namespace SqlServerStandIn
             if (connection == null || connection.State != ConnectionState.Open)
                 throw new InvalidOperationException("ExecuteReader requires an open and available Connection.");
             var transaction = (StandInTransaction)DbTransaction ?? connection.CurrentTransaction;
-            var runner = new TSqlRunner(connection.Inner, transaction?.Inner, CommandTimeout);
+            var runner = new TSqlRunner(connection.Inner, transaction?.Inner, CommandTimeout, SqlServerStandInFactory.ToMySql(connection.ConnectionString));
             return runner.Run(CommandText, CommandType == CommandType.StoredProcedure, parameterHolder.Parameters);
         }
 

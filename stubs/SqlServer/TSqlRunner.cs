@@ -5,6 +5,7 @@
 using System;
 using System.Collections.Generic;
 using System.Data;
+using System.Diagnostics;
 using System.Globalization;
 using System.IO;
 using System.Linq;
@@ -41,13 +42,14 @@ namespace SqlServerStandIn
         private readonly MySqlConnection connection;
         private readonly MySqlTransaction transaction;
         private readonly int timeout;
+        private readonly string login;   // the connection string, password included, for mariadb-dump
         private readonly Result result = new Result();
         private int fetchStatus = -1;
         private long rowCount;
 
-        public TSqlRunner(MySqlConnection connection, MySqlTransaction transaction, int timeout)
+        public TSqlRunner(MySqlConnection connection, MySqlTransaction transaction, int timeout, string login)
         {
-            this.connection = connection; this.transaction = transaction; this.timeout = timeout;
+            this.connection = connection; this.transaction = transaction; this.timeout = timeout; this.login = login;
         }
 
         public Result Run(string text, bool storedProcedure, MySqlParameterCollection parameters)
@@ -189,6 +191,9 @@ namespace SqlServerStandIn
                 case DeallocateCursorStatement c: scope.Cursors.Remove(c.Cursor.Name.Value); return Flow.Normal;
                 case ExecuteStatement e:
                     Exec(e, tokens, scope);
+                    return Flow.Normal;
+                case BackupDatabaseStatement b:
+                    Backup(b, tokens, scope);
                     return Flow.Normal;
                 case ProcedureStatementBody p when p is CreateProcedureStatement || p is AlterProcedureStatement || p is CreateOrAlterProcedureStatement:
                     StoreProcedure(p, tokens);
@@ -461,6 +466,46 @@ namespace SqlServerStandIn
             }
             foreach (var a in args.Where(a => a.Output && a.Name != null)) a.Value = inner.Variables[a.Name].Value;
             return inner.ReturnValue ?? 0;
+        }
+
+        // ---- BACKUP ---------------------------------------------------------------------------------------
+
+        // framework CoreFoundation CLS_Project.BackupProject: "BACKUP DATABASE [<db>] TO DISK = '<folder>/<db>_<time>.bak'".
+        // The file gets mariadb-dump's SQL of the whole database: tables and rows, views, functions, the procedures' table.
+        private void Backup(BackupDatabaseStatement b, IList<TSqlParserToken> tokens, Scope scope)
+        {
+            if (b.Devices.Count != 1 || b.Devices[0].DeviceType != DeviceType.Disk || b.Files.Count > 0 || b.Options.Count > 0)
+                throw new NotSupportedException("a BACKUP other than of a whole database to one file on disk");
+            string database = b.DatabaseName.Identifier?.Value ?? Convert.ToString(Evaluate(b.DatabaseName.ValueExpression, tokens, scope));
+            string path = Convert.ToString(Evaluate(b.Devices[0].PhysicalDevice, tokens, scope));
+            var target = new MySqlConnectionStringBuilder(login);
+            // Mono hands the arguments to the program as a shell would read them: inside double quotes, \ and \" are escapes.
+            string Arg(string a) => "\"" + a.Replace("\\", "\\\\").Replace("\"", "\\\"") + "\"";
+            var start = new ProcessStartInfo("mariadb-dump", string.Join(" ", new[] { "--host=" + target.Server, "--port=" + target.Port, "--user=" + target.UserID,
+                "--single-transaction", "--routines", "--databases", database }.Select(Arg)))
+            { UseShellExecute = false, RedirectStandardOutput = true, RedirectStandardError = true };
+            start.EnvironmentVariables["MYSQL_PWD"] = target.Password ?? "";
+            int exit;
+            string errors;
+            try
+            {
+                using (var file = File.Create(path))
+                using (var process = Process.Start(start))
+                {
+                    var stderr = process.StandardError.ReadToEndAsync();
+                    process.StandardOutput.BaseStream.CopyTo(file);
+                    process.WaitForExit();
+                    exit = process.ExitCode;
+                    errors = stderr.Result;
+                }
+            }
+            catch (Exception e) when (e is IOException || e is UnauthorizedAccessException || e is System.ComponentModel.Win32Exception)
+            {
+                throw new StandInException("Cannot open backup device '" + path + "': " + e.Message + "\nBACKUP DATABASE is terminating abnormally.\nT-SQL: " + Text(b, tokens), e);
+            }
+            if (exit == 0) return;
+            File.Delete(path);
+            throw new StandInException(errors.Trim() + "\nBACKUP DATABASE is terminating abnormally.\nT-SQL: " + Text(b, tokens));
         }
 
         // ---- the server -----------------------------------------------------------------------------------

@@ -285,6 +285,20 @@ namespace SqlServerStandIn
                         return "LPAD(CAST(ROUND(" + Emit(f.Parameters[0]) + ", " + dec + ") AS DECIMAL(38, " + dec + ")), " + len + ", ' ')";
                     });
                     break;
+                case "DB_NAME":
+                    // 009 CLS_ProductsProcess.vb HasBackupPermission: "DB_NAME()" is the database of the connection.
+                    if (f.Parameters.Count > 0) throw Unsupported("DB_NAME of a database id");
+                    Rule(f, () => "DATABASE()"); break;
+                case "HAS_PERMS_BY_NAME":
+                    // 009 CLS_ProductsProcess.vb: "HAS_PERMS_BY_NAME(DB_NAME(), 'DATABASE', 'BACKUP DATABASE')" is 1 when the login's grants,
+                    // global or on that database, hold what mariadb-dump needs to back it up (SELECT and SHOW VIEW).
+                    if (f.Parameters.Count != 3 || !(f.Parameters[1] is StringLiteral c) || !c.Value.Equals("DATABASE", StringComparison.OrdinalIgnoreCase)
+                        || !(f.Parameters[2] is StringLiteral p) || !p.Value.Equals("BACKUP DATABASE", StringComparison.OrdinalIgnoreCase))
+                        throw Unsupported("HAS_PERMS_BY_NAME other than for BACKUP DATABASE");
+                    Rule(f, () => "(SELECT COUNT(DISTINCT PRIVILEGE_TYPE) = 2 FROM (SELECT GRANTEE, PRIVILEGE_TYPE FROM information_schema.USER_PRIVILEGES UNION ALL " +
+                        "SELECT GRANTEE, PRIVILEGE_TYPE FROM information_schema.SCHEMA_PRIVILEGES WHERE " + Emit(f.Parameters[0]) + " LIKE TABLE_SCHEMA) g " +
+                        "WHERE GRANTEE = CONCAT('''', REPLACE(CURRENT_USER(), '@', '''@'''), '''') AND PRIVILEGE_TYPE IN ('SELECT', 'SHOW VIEW'))");
+                    break;
                 case "DATEADD":
                     dateParts.Add(f.Parameters[0]);
                     Rule(f, () => "DATE_ADD(" + DateArgument(f.Parameters[2]) + ", INTERVAL " + Emit(f.Parameters[1]) + " " + DatePart(f.Parameters[0]) + ")"); break;

@@ -1,5 +1,6 @@
 -- Stand-in for SQL Server's system catalog, in MariaDB's own SQL (loaded as it is into every database):
--- the T-SQL procedures that the provider keeps and runs, and the views sysobjects, sysindexes and sys.tables.
+-- the T-SQL procedures that the provider keeps and runs, and the views sysobjects, sysindexes, sys.tables and
+-- sys.database_files (its size in pages of 8 KB, as SQL Server counts it).
 CREATE TABLE IF NOT EXISTS standin_procedures (name VARCHAR(128) PRIMARY KEY, definition LONGTEXT NOT NULL, created DATETIME NOT NULL);
 CREATE OR REPLACE VIEW sysobjects AS
   SELECT TABLE_NAME AS name, CRC32(LOWER(TABLE_NAME)) AS id, IF(TABLE_TYPE = 'VIEW', 'V', 'U') AS xtype, IF(TABLE_TYPE = 'VIEW', 'V', 'U') AS type, CREATE_TIME AS crdate
@@ -12,3 +13,6 @@ CREATE OR REPLACE VIEW sysindexes AS
 CREATE OR REPLACE VIEW sys_tables AS
   SELECT TABLE_NAME AS name, CRC32(LOWER(TABLE_NAME)) AS object_id, CREATE_TIME AS create_date
     FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE() AND TABLE_TYPE = 'BASE TABLE' AND TABLE_NAME <> 'standin_procedures';
+CREATE OR REPLACE VIEW sys_database_files AS
+  SELECT DATABASE() AS name, CAST(CEIL(IFNULL(SUM(DATA_LENGTH + INDEX_LENGTH), 0) / 8192) AS INT) AS size
+    FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE();

@@ -1,6 +1,9 @@
 using System;
 using System.Data;
+using System.IO;
 using System.Linq;
+using LORVAVEX.PROCNASA.DataAccess;
+using MySqlConnector;
 using Xunit;
 
 namespace SqlServer.Tests
@@ -161,6 +164,48 @@ namespace SqlServer.Tests
                 transaction.Rollback();
             }
             Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM dbENC960")));
+            // 010 CLS_CancelacionCFDI.vb rolls back only while "ChkConnections.TransactionEbook.Connection IsNot Nothing": a committed one has none.
+            using (var connection = Db.Open(Cs))
+            {
+                var transaction = connection.BeginTransaction();
+                Assert.Same(connection, transaction.Connection);
+                transaction.Commit();
+                Assert.Null(transaction.Connection);
+            }
+        }
+
+        [Fact]
+        public void UpdateWizardSizesChecksAndBacksUpTheDatabase()
+        {
+            NonQuery("CREATE TABLE dbENC970 (NUM_DOC int, Serie nvarchar(10)); INSERT INTO dbENC970 VALUES (7, 'Respaldo')");
+            // 009 CLS_ProductsProcess.vb CheckSizeDB: the MB of the database's files.
+            Assert.True(Convert.ToDouble(Scalar("SELECT SUM(CAST(size AS BIGINT)) * 8 / 1024 FROM sys.database_files")) > 0);
+            // 009 CLS_ProductsProcess.vb HasBackupPermission: the stand-in's login may; one that may only read tables can't dump the views.
+            const string permission = "SELECT HAS_PERMS_BY_NAME(DB_NAME(), 'DATABASE', 'BACKUP DATABASE')";
+            Assert.Equal(1, Convert.ToInt32(Scalar(permission)));
+            using (var raw = new MySqlConnection("Server=127.0.0.1;Port=33306;User ID=sa;Password=Facturak.2026;SslMode=None"))
+            {
+                raw.Open();
+                new MySqlCommand("CREATE OR REPLACE USER 'standin_reader'@'127.0.0.1' IDENTIFIED BY 'Lectura.2026'; GRANT SELECT ON " + TestDatabase.Name + ".* TO 'standin_reader'@'127.0.0.1'", raw).ExecuteNonQuery();
+                try { Assert.Equal(0, Convert.ToInt32(Db.Scalar(permission, Cs.Replace("User ID=sa;Password=Facturak.2026", "User ID=standin_reader;Password=Lectura.2026")))); }
+                finally { new MySqlCommand("DROP USER 'standin_reader'@'127.0.0.1'", raw).ExecuteNonQuery(); }
+            }
+            // framework CoreFoundation CLS_Project.vb BackupProject
+            string folder = Path.Combine(Path.GetTempPath(), "standin-backup-" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(folder);
+            try
+            {
+                string file = Path.Combine(folder, string.Format("{0}_{1:yyyyMMddHHmmss}.bak", TestDatabase.Name, DateTime.Now));
+                string sql = string.Format("BACKUP DATABASE [{0}] TO DISK = '{1}'", TestDatabase.Name, file.Replace("'", "''"));
+                SqlHelper.ExecuteNonQuery(sql, Cs, 0);
+                string dump = File.ReadAllText(file);
+                Assert.Contains("CREATE TABLE `dbenc970`", dump);
+                Assert.Contains("(7,'Respaldo')", dump);
+                // A folder that isn't there fails the backup, with the statement.
+                var ex = Assert.ThrowsAny<Exception>(() => NonQuery(sql.Replace(folder, Path.Combine(folder, "falta"))));
+                Assert.Contains("BACKUP DATABASE [" + TestDatabase.Name + "]", ex.Message);
+            }
+            finally { Directory.Delete(folder, true); }
         }
     }
 }
