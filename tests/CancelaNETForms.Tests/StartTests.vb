@@ -41,4 +41,20 @@ Public Class StartTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub MultiCompanyConfigurationOpensFacturaksScreenAndSavesIt()
+        Dim FileName As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MultiEConfig.json")
+        IO.File.Delete(FileName)
+        Using Answers As New MessageAnswers(), Screen As Form = CancelaNETStart.OpenScreen("CFGA", "")
+            Assert.Equal("xFEC140010", Screen.Name)
+            Screen.Show()
+            Application.DoEvents()
+            CType(Screen.GetType().GetProperty("ReporteTemplatesBarButtonItem_EC1400010", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevExpress.XtraBars.BarItem).PerformClick()
+            Application.DoEvents()
+            Assert.Equal({"Se guardó la configuración correctamente, cerrando ventana."}, Answers.Texts)
+        End Using
+        Assert.True(IO.File.Exists(FileName))
+        IO.File.Delete(FileName)
+    End Sub
+
 End Class
