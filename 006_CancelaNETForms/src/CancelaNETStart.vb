@@ -31,7 +31,7 @@ Public Module CancelaNETStart
         New CancelaNETScreen With {.Code = "H", .Caption = "Series/Folios", .Open = Function(Extra) BookScreen(CLS_SerieDAO.BookName)},
         New CancelaNETScreen With {.Code = "G", .Caption = "Control de Folios", .Open = Function(Extra) BookScreen("eFact_FoliosControl")},
         New CancelaNETScreen With {.Code = "CFGA", .Caption = "Configuración Multiempresa", .Open = Function(Extra) New LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.Forms.xFEC140010()},
-        New CancelaNETScreen With {.Code = "E", .Caption = "Datos de la Empresa", .Open = Function(Extra) BookScreen(CLS_CompaniaBAL.BookName, New CLS_CompaniaBAL().GetDocumentNumber())},
+        New CancelaNETScreen With {.Code = "E", .Caption = "Datos de la Empresa", .Open = Function(Extra) BookScreen(CLS_CompaniaBAL.BookName, Function() New CLS_CompaniaBAL().GetDocumentNumber())},
         New CancelaNETScreen With {.Code = "PCAN", .Caption = "Cancelaciones Pendientes", .Extra = "1", .Reason = "InvoiceListForm (001, proyecto de Facturak) y CLS_Cancelacion_BAL (018) aún no compilan."},
         New CancelaNETScreen With {.Code = "REP", .Caption = "Histórico de Cancelaciones", .Extra = "1", .Reason = "El reporte de CLS_FacturasCancelacion_BAL (012) aún no existe."},
         New CancelaNETScreen With {.Code = "CHK", .Caption = "Verificación de Tablas", .Reason = "CLS_Cancelacion_CHK (018) aún no compila."}}
@@ -39,9 +39,10 @@ Public Module CancelaNETStart
     ''' <summary>
     ''' The framework's book screen on a book of the project: on its document, for a book of one document, else on a new one.
     ''' </summary>
-    Private Function BookScreen(ByVal BookName As String, Optional ByVal DocumentNumber As Integer = 0) As Form
+    Private Function BookScreen(ByVal BookName As String, Optional ByVal Document As Func(Of Integer) = Nothing) As Form
         Dim BookId As Integer = New CLS_Book().GetId(BookName)
         If Not BookId > 0 Then Throw New Exception(String.Format("No se encuentra el book {0}; ejecute la verificación de tablas (CHK).", BookName))
+        Dim DocumentNumber As Integer = If(Document Is Nothing, 0, Document())
         Return New xEBC110014 With {.BookId = BookId, .DocumentNumber = DocumentNumber, .OnlyOneDocument = DocumentNumber > 0}
     End Function
 
