@@ -63,7 +63,7 @@ Partial Class xFEC790010
         Me.xCtlAddCertificados1 = New xCertificados()
         Me.bxBtnAceptarCertificadoDigital = New SimpleButton()
         Me.xWizardPage_06_Importar = New WizardPage()
-        Me.xAgregarCertificados1 = New AgregarCertificados()
+        Me.xAgregarCertificados1 = New Controls.xCertificados()
         Me.xWizardPage_04_Serie = New WizardPage()
         Me.xAgregarFolios1 = New AgregarSerie_Folios()
         Me.xWizardPage_05_Paginas = New WizardPage()
@@ -1255,7 +1255,7 @@ Partial Class xFEC790010
     Friend WithEvents xCtlAddCertificados1 As xCertificados
     Friend WithEvents bxBtnAceptarCertificadoDigital As SimpleButton
     Friend WithEvents xWizardPage_06_Importar As WizardPage
-    Friend WithEvents xAgregarCertificados1 As AgregarCertificados
+    Friend WithEvents xAgregarCertificados1 As Controls.xCertificados
     Friend WithEvents xWizardPage_04_Serie As WizardPage
     Friend WithEvents xAgregarFolios1 As AgregarSerie_Folios
     Friend WithEvents xWizardPage_05_Paginas As WizardPage

@@ -13,7 +13,7 @@ Partial Class xFEC790010
     Friend WithEvents ilApp As DevExpress.Utils.ImageCollection
     Friend WithEvents xcBuzonVentas As LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.Controls.xCertificados
     Friend WithEvents wpLicenciaActiva As DevExpress.XtraWizard.WizardPage
-    Friend WithEvents acLicencia As AgregarCertificados
+    Friend WithEvents acLicencia As Controls.xCertificados
     Friend WithEvents esiBotonBack As DevExpress.XtraEditors.SimpleButton
     Friend WithEvents wpFolios As DevExpress.XtraWizard.WizardPage
     Friend WithEvents wpConfiguracionRapida As DevExpress.XtraWizard.WizardPage

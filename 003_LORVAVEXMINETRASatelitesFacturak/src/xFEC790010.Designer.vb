@@ -65,7 +65,7 @@ Partial Class xFEC790010
     Private ImageCollection1 As DevExpress.Utils.ImageCollection
     Private xCertificados1 As xCertificados
     Private WizardPage6 As DevExpress.XtraWizard.WizardPage
-    Private AgregarCertificados1 As AgregarCertificados
+    Private AgregarCertificados1 As Controls.xCertificados
     Private xiAgregarCertificado2 As DevExpress.XtraEditors.SimpleButton
     Private WizardPage3 As DevExpress.XtraWizard.WizardPage
     Private WizardPage7 As DevExpress.XtraWizard.WizardPage
