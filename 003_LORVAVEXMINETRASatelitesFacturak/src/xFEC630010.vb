@@ -1,0 +1,10 @@
+''' <summary>Received invoices, as ValidaNET opens them under "Facturas Recibidas [63]": the list of xFEC630014.</summary>
+Public Class xFEC630010
+    Inherits xFEC630014
+
+    Public Sub New()
+        MyBase.New()
+        Text = "Facturas Recibidas [63]"
+    End Sub
+
+End Class
