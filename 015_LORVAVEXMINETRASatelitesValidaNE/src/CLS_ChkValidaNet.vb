@@ -67,6 +67,9 @@ Namespace BusinessLayer.AssemblyStructures
                 End If
 
                 Progress("Plantillas de correo")
+                If Not New CoreFoundation.eBOOK.BusinessLayer.CLS_Book().ChkifBookExists(DataLayer.CLS_MailTemplateDAO.BookName) Then
+                    CoreFoundation.eBook.EntityObjects.MOD_Funciones.CreateBook(DataLayer.CLS_MailTemplateDAO.BookName, "Plantillas de Correo", True, False, 370, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
+                End If
                 Call New DataLayer.CLS_MailTemplateDAO().CheckFields()
                 DataLayer.CLS_MailTemplateDAO.VerifyDefaultTemplatesCfg()
 
