@@ -207,7 +207,11 @@ namespace DevExpress.XtraGrid.Views.Base
             c.visible = visible;
             visibleOrder.Remove(c);
             if (visible) visibleOrder.Insert(Math.Max(0, Math.Min(index, visibleOrder.Count)), c);
-            OnColumnChanged(c, true);
+            if (dgv == null || initCount > 0 || c.dgvColumn == null || rebuildPending) { OnColumnChanged(c, true); return; }
+            // Showing or hiding keeps the grid's columns when the order shown stays right; else they are laid out again.
+            c.dgvColumn.Visible = visible;
+            var shown = dgv.Columns.Cast<DataGridViewColumn>().Where(x => x.Visible && x.Tag is GridColumn).OrderBy(x => x.Index).Select(x => (GridColumn)x.Tag);
+            if (!shown.SequenceEqual(OrderedVisibleColumns().Where(x => x.dgvColumn != null))) Rebuild();
         }
         internal virtual IEnumerable<GridColumn> OrderedVisibleColumns() => visibleOrder;
         internal void OnColumnChanged(GridColumn c, bool structural)
@@ -503,23 +507,23 @@ namespace DevExpress.XtraGrid.Views.Base
 
         GridColumn ColumnOf(string fieldName) => Columns.ColumnByFieldName(fieldName);
 
-        internal object ValueOf(object row, GridColumn column, string fieldName)
+        internal object ValueOf(object row, GridColumn column, string fieldName, int handle = -1)
         {
             if (row == null) return null;
-            if (column != null && column.IsUnbound) return UnboundValue(column, row);
+            if (column != null && column.IsUnbound) return UnboundValue(column, row, handle);
             string field = column?.FieldName ?? fieldName;
-            if (string.IsNullOrEmpty(field)) return column != null ? UnboundValue(column, row) : null;
+            if (string.IsNullOrEmpty(field)) return column != null ? UnboundValue(column, row, handle) : null;
             if (row is DataRowView v)
-                return v.Row.Table.Columns.Contains(field) ? (v.Row.RowState == DataRowState.Deleted ? null : v[field]) : column != null ? UnboundValue(column, row) : null;
+                return v.Row.Table.Columns.Contains(field) ? (v.Row.RowState == DataRowState.Deleted ? null : v[field]) : column != null ? UnboundValue(column, row, handle) : null;
             var p = TypeDescriptor.GetProperties(row).Find(field, true);
-            return p != null ? p.GetValue(row) : column != null ? UnboundValue(column, row) : null;
+            return p != null ? p.GetValue(row) : column != null ? UnboundValue(column, row, handle) : null;
         }
 
-        object UnboundValue(GridColumn column, object row)
+        object UnboundValue(GridColumn column, object row, int handle = -1)
         {
             if (CustomUnboundColumnData != null)
             {
-                var e = new CustomColumnDataEventArgs(column, GetDataSourceRowIndex(HandleOf(row)), row, null, true);
+                var e = new CustomColumnDataEventArgs(column, GetDataSourceRowIndex(handle >= 0 ? handle : HandleOf(row)), row, null, true);
                 CustomUnboundColumnData(this, e);
                 if (e.Value != null) return e.Value;
             }
@@ -533,8 +537,8 @@ namespace DevExpress.XtraGrid.Views.Base
             CustomUnboundColumnData?.Invoke(this, new CustomColumnDataEventArgs(column, GetDataSourceRowIndex(HandleOf(row)), row, value, false));
         }
 
-        public object GetRowCellValue(int rowHandle, string fieldName) => ValueOf(RowObject(rowHandle), ColumnOf(fieldName), fieldName);
-        public object GetRowCellValue(int rowHandle, GridColumn column) => column == null ? null : ValueOf(RowObject(rowHandle), column, null);
+        public object GetRowCellValue(int rowHandle, string fieldName) => ValueOf(RowObject(rowHandle), ColumnOf(fieldName), fieldName, rowHandle);
+        public object GetRowCellValue(int rowHandle, GridColumn column) => column == null ? null : ValueOf(RowObject(rowHandle), column, null, rowHandle);
         public object GetFocusedRowCellValue(string fieldName) => GetRowCellValue(FocusedRowHandle, fieldName);
         public object GetFocusedRowCellValue(GridColumn column) => GetRowCellValue(FocusedRowHandle, column);
         public object GetListSourceRowCellValue(int listSourceRowIndex, string fieldName) => GetRowCellValue(GetRowHandle(listSourceRowIndex), fieldName);
@@ -833,7 +837,7 @@ namespace DevExpress.XtraGrid.Views.Base
         {
             if (e.RowIndex < 0 || e.RowIndex >= RowCount) return;
             var c = ColumnAt(e.ColumnIndex);
-            object value = c != null ? ValueOf(list[e.RowIndex], c, null) : null;
+            object value = c != null ? ValueOf(list[e.RowIndex], c, null, e.RowIndex) : null;
             bool editing = dgv.IsCurrentCellInEditMode && dgv.CurrentCell != null && dgv.CurrentCell.RowIndex == e.RowIndex && dgv.CurrentCell.ColumnIndex == e.ColumnIndex;
             if (c != null && editing && dgv.Columns[e.ColumnIndex] is DataGridViewTextBoxColumn) { e.Value = EditText(value); e.FormattingApplied = true; }
             else if (c != null && !(dgv.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn) && !(dgv.Columns[e.ColumnIndex] is DataGridViewComboBoxColumn) && !(dgv.Columns[e.ColumnIndex] is DataGridViewImageColumn))
@@ -962,7 +966,7 @@ namespace DevExpress.XtraGrid.Views.Base
             if (list == null || e.RowIndex < 0 || e.RowIndex >= list.Count) return;
             if (dgv.Columns[e.ColumnIndex].Name == "__select") { e.Value = selected.Contains(list[e.RowIndex]); return; }
             var c = ColumnAt(e.ColumnIndex);
-            if (c != null) e.Value = UnboundValue(c, list[e.RowIndex]);
+            if (c != null) e.Value = UnboundValue(c, list[e.RowIndex], e.RowIndex);
         }
 
         void OnCellValuePushed(object sender, DataGridViewCellValueEventArgs e)
