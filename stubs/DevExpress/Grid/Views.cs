@@ -433,7 +433,7 @@ namespace DevExpress.XtraGrid.Views.Base
             var col = c.dgvColumn;
             if (col == null) return;
             col.HeaderText = c.GetCaption();
-            if (c.Width > 0) { col.Width = Math.Max(c.Width, 5); col.FillWeight = Math.Min(Math.Max(c.Width, 1), 1000); }
+            if (c.Width > 0) { col.Width = Math.Max(c.Width, 5); col.FillWeight = Math.Min(Math.Max(c.Width, 1), 400); }
             if (c.MinWidth > 0 && c.MinWidth < 65536) col.MinimumWidth = Math.Max(2, Math.Min(c.MinWidth, col.Width));
             col.Visible = Columns.Contains(c) && visibleOrder.Contains(c);
             col.ReadOnly = !IsEditable || c.OptionsColumn.ReadOnly || !c.OptionsColumn.AllowEdit || (c.ColumnEdit?.ReadOnly ?? false);
