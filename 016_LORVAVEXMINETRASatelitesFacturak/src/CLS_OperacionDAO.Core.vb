@@ -164,3 +164,33 @@ Partial Public Class CLS_OperacionDAO
     End Function
 
 End Class
+
+Partial Public Class CLS_OperacionDAO
+
+    ''' <summary>Los campos de encabezado de una operación que graba este acceso a datos, con su tipo de columna.</summary>
+    Private Shared ReadOnly HeaderFields As String()() = {
+        New String() {"ExpedidoEn", "nvarchar(250)"}, New String() {"ExpCalle", "nvarchar(250)"}, New String() {"ExpNoExterior", "nvarchar(50)"}, New String() {"ExpNoInterior", "nvarchar(50)"},
+        New String() {"ExpReferencia", "nvarchar(250)"}, New String() {"ExpColonia", "nvarchar(250)"}, New String() {"ExpLocalidad", "nvarchar(250)"}, New String() {"ExpMunicipio", "nvarchar(250)"},
+        New String() {"ExpEstado", "nvarchar(250)"}, New String() {"ExpPais", "nvarchar(100)"}, New String() {"ExpCodigoPostal", "nvarchar(10)"}, New String() {"ClaveCliente", "nvarchar(50)"},
+        New String() {"RFC", "nvarchar(20)"}, New String() {"NombreComercial", "nvarchar(250)"}, New String() {"RazonSocial", "nvarchar(250)"}, New String() {"Calle", "nvarchar(250)"},
+        New String() {"NoExterior", "nvarchar(50)"}, New String() {"NoInterior", "nvarchar(50)"}, New String() {"Referencia", "nvarchar(250)"}, New String() {"Colonia", "nvarchar(250)"},
+        New String() {"Localidad", "nvarchar(250)"}, New String() {"Municipio", "nvarchar(250)"}, New String() {"Estado", "nvarchar(250)"}, New String() {"Pais", "nvarchar(100)"},
+        New String() {"CodigoPostal", "nvarchar(10)"}, New String() {"Email", "nvarchar(500)"}, New String() {"CondicionesPago", "nvarchar(250)"}, New String() {"MetododePago", "nvarchar(100)"},
+        New String() {"FormadePago", "nvarchar(100)"}, New String() {"Moneda", "nvarchar(10)"}, New String() {"Paridad", "decimal(18,6)"}, New String() {"NoControl", "nvarchar(100)"},
+        New String() {"NodeOrden", "nvarchar(100)"}, New String() {"MotivoDescuento", "nvarchar(250)"}, New String() {"Descuento", "decimal(18,6)"}, New String() {"numIVA", "decimal(18,6)"},
+        New String() {"TOT_Importe", "decimal(18,6)"}, New String() {"TotalaPagar", "decimal(18,6)"}, New String() {"IVACalculado", "decimal(18,6)"}, New String() {"Observaciones", "nvarchar(1000)"},
+        New String() {"Observaciones2", "nvarchar(1000)"}, New String() {"Observaciones3", "nvarchar(1000)"}, New String() {"Observaciones4", "nvarchar(1000)"},
+        New String() {"IsGenerated", "int"}, New String() {"UUID", "nvarchar(50)"}}
+
+    ''' <summary>Agrega a la tabla de encabezado del libro las columnas de operación que le falten. Devuelve cuántas agregó.</summary>
+    Private Function CheckFieldsHeader(ByVal BookName As String, ByVal TemplateId As Integer) As Integer
+        Dim schema As DataTable = CoreFoundation.eBook.EntityObjects.MOD_Funciones.GetHeaderTableSchema(BookName)
+        Dim table As String = New CLS_MAESTRA With {.ConnectionString = Me.ConnectionString}.GetHeaderTableName(BookName)
+        If schema Is Nothing OrElse String.IsNullOrEmpty(table) Then Return 0
+        Dim missing As List(Of String()) = HeaderFields.Where(Function(f) Not schema.Columns.Contains(f(0))).ToList()
+        If missing.Count = 0 Then Return 0
+        Execute(Me.ConnectionString, String.Format("alter table {0} add {1}", table, String.Join(", ", missing.Select(Function(f) String.Format("[{0}] {1} null", f(0), f(1))))))
+        Return missing.Count
+    End Function
+
+End Class

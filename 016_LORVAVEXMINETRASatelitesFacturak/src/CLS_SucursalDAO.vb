@@ -213,7 +213,6 @@ Public Class CLS_SucursalDAO
                         .Plantilla = iCve_Doc,
                         .Tipo_Sec = "E",
                         .Width = 112,
-                        .O_Dato = "1",
                         .C_Dato = 0
                     }
 

@@ -30,4 +30,11 @@ Partial Public Module MOD_General
 
     Public gSystemConfig As New CLS_SystemConfigInfo
 
+    ''' <summary>La carpeta de archivos temporales del programa.</summary>
+    Public ReadOnly Property TempPath As String
+        Get
+            Return gSystemConfig.TempDirectory.TrimEnd(IO.Path.DirectorySeparatorChar, IO.Path.AltDirectorySeparatorChar)
+        End Get
+    End Property
+
 End Module
