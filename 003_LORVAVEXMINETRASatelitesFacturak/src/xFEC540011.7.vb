@@ -23,7 +23,7 @@ Partial Public Class xFEC540011
                     mySplashScreenManager1.CloseWaitForm()
                 End If
 
-                System.Diagnostics.Process.Start(My.Application.Info.AssemblyName, String.Format("-l:{0} -p:{1} -opcion:{2}", GLOBAL.gUsuario.Login, GLOBAL.gUsuario.Password, 0))
+                System.Diagnostics.Process.Start(My.Application.Info.AssemblyName, String.Format("-l:{0} -p:{1} -opcion:{2}", [GLOBAL].gUsuario.Login, [GLOBAL].gUsuario.Password, 0))
 
             Catch ex As Exception
                 MessageBox.Show(String.Format("No fue posible iniciar otras aplicaciones:" & vbNewLine & "{0}", ex.Message), "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

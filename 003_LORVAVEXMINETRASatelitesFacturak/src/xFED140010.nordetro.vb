@@ -77,14 +77,14 @@ Public Class xFED140010
             If Not l_book Is Nothing AndAlso l_book.Id > 0 Then
                 Me.TabularBookUC.BookId = l_book.Id
             Else
-                MessageBox.Show(String.Format(Messages.BookNotFoundMessage, "Libro Normas"), "eFacturas",
+                MessageBox.Show(String.Format(Resources.Messages.BookNotFoundMessage, "Libro Normas"), "eFacturas",
                                 Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
                 Me.Close()
             End If
             Application.DoEvents()
 
         Catch ex As Exception
-            MessageBox.Show(String.Format(Messages.LoadFormErrorMessage, ex.Message), "eFacturas", Windows.Forms.MessageBoxButtons.OK)
+            MessageBox.Show(String.Format(Resources.Messages.LoadFormErrorMessage, ex.Message), "eFacturas", Windows.Forms.MessageBoxButtons.OK)
         End Try
     End Sub
 
@@ -111,12 +111,12 @@ Public Class xFED140010
                 Me.TabularBookUC.Update()
             End If
 
-            MessageBox.Show(Messages.ComplementoSavedSuccessMessage, "eFacturas",
+            MessageBox.Show(Resources.Messages.ComplementoSavedSuccessMessage, "eFacturas",
                                 Windows.Forms.MessageBoxButtons.OK)
             Me.Close()
 
         Catch unhandledEx As Exception
-            MessageBox.Show(String.Format(Messages.SaveComplementoErrorMessage, unhandledEx.Message), "eFacturas", Windows.Forms.MessageBoxButtons.OK)
+            MessageBox.Show(String.Format(Resources.Messages.SaveComplementoErrorMessage, unhandledEx.Message), "eFacturas", Windows.Forms.MessageBoxButtons.OK)
         End Try
     End Sub
 

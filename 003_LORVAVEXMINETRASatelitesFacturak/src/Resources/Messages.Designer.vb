@@ -199,5 +199,28 @@ Namespace Resources
             End Get
         End Property
 
+        Friend Shared ReadOnly Property BookNotFoundMessage() As String
+            Get
+                Return ResourceManager.GetString("BookNotFoundMessage", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property ComplementoSavedSuccessMessage() As String
+            Get
+                Return ResourceManager.GetString("ComplementoSavedSuccessMessage", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property LoadFormErrorMessage() As String
+            Get
+                Return ResourceManager.GetString("LoadFormErrorMessage", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property SaveComplementoErrorMessage() As String
+            Get
+                Return ResourceManager.GetString("SaveComplementoErrorMessage", resourceCulture)
+            End Get
+        End Property
     End Class
 End Namespace
