@@ -466,7 +466,8 @@ namespace DevExpress.XtraGrid.Views.Base
         public int GetVisibleRowHandle(int visibleIndex) => visibleIndex;
         public int GetVisibleIndex(int rowHandle) => rowHandle;
         public int GetDataRowHandleByGroupRowHandle(int groupRowHandle) => groupRowHandle;
-        public int GroupCount => 0;
+        /// <summary>Number of grouping columns the designer sets; the stand-in sorts by them and shows no group rows.</summary>
+        public int GroupCount { get; set; }
         public void ExpandAllGroups() { }
         public void CollapseAllGroups() { }
 
