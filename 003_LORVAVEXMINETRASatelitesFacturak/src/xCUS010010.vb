@@ -487,10 +487,10 @@ Public Class xCUS010010
         If Not m_ImportCFDBAL Is Nothing AndAlso Not m_ImportCFDBAL.ImportCFDXMLTable Is Nothing Then
             ' CurrentRows leaves out deleted rows, so a row removed from the table no longer
             ' enables a button.
-            Dim vCFDsInfoRows As Data.DataRow() = m_ImportCFDBAL.ImportCFDXMLTable.Select("CFDsInfo = True", String.Empty, DataViewRowState.CurrentRows)
+            Dim vCFDsInfoRows As System.Data.DataRow() = m_ImportCFDBAL.ImportCFDXMLTable.Select("CFDsInfo = True", String.Empty, DataViewRowState.CurrentRows)
             m_buttonSaveValidationStatus.Enabled = If((Not vCFDsInfoRows Is Nothing AndAlso vCFDsInfoRows.Length > 0), True, False)
 
-            Dim vCFDsCanceladosRows As Data.DataRow() = m_ImportCFDBAL.ImportCFDXMLTable.Select("CFDsCancelados = True", String.Empty, DataViewRowState.CurrentRows)
+            Dim vCFDsCanceladosRows As System.Data.DataRow() = m_ImportCFDBAL.ImportCFDXMLTable.Select("CFDsCancelados = True", String.Empty, DataViewRowState.CurrentRows)
             m_buttonSendResults.Enabled = If((CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Recibidos) AndAlso (Not vCFDsCanceladosRows Is Nothing AndAlso vCFDsCanceladosRows.Length > 0), True, False)
         End If
         ' An empty grid clears m_SessionClosed. The next batch then gets the close-session save
@@ -508,7 +508,7 @@ Public Class xCUS010010
             SetProgramMessage("Enviando Resultados de Validación a Proveedores ...")
 
             ' Se llena con todos los archivos marcados para envio a proveedores
-            Dim xSendToSupplier As Data.DataRow() = m_ImportCFDBAL.ImportCFDXMLTable.Select("SendEmail = True", String.Empty, DataViewRowState.CurrentRows)
+            Dim xSendToSupplier As System.Data.DataRow() = m_ImportCFDBAL.ImportCFDXMLTable.Select("SendEmail = True", String.Empty, DataViewRowState.CurrentRows)
             Dim vSend2Supplier As Boolean = False
 
             If (Not xSendToSupplier Is Nothing) AndAlso (xSendToSupplier.Length > 0) Then
@@ -544,7 +544,7 @@ Public Class xCUS010010
             SetProgramMessage("Enviando Resultados de Validación a Administrador ...")
 
             ' Se llena con todos los archivos marcados para envio
-            Dim xSendToAdmin As Data.DataRow() = m_ImportCFDBAL.ImportCFDXMLTable.Select("SendEmail = True", String.Empty, DataViewRowState.CurrentRows)
+            Dim xSendToAdmin As System.Data.DataRow() = m_ImportCFDBAL.ImportCFDXMLTable.Select("SendEmail = True", String.Empty, DataViewRowState.CurrentRows)
             Dim vSend2Admin As Boolean = False
 
             If (Not xSendToAdmin Is Nothing) AndAlso (xSendToAdmin.Length > 0) Then

@@ -172,13 +172,13 @@ Partial Public Class xFEC500110
                                         If ObjInfoGeneral.CFDVersion = 4 Or
                                             (gGeneralConfig.CFDVersion = 5) Then
                                             If bContabiliza Then
-                                                Dim prodXCta As Data.DataTable = CLS_ProductoBAL.cxc_ObtenProductosSinCuenta
+                                                Dim prodXCta As System.Data.DataTable = CLS_ProductoBAL.cxc_ObtenProductosSinCuenta
                                                 For j As Integer = 0 To OperacionItem.Detalle.Count - 1
                                                     ' DataTable.Select takes a filter expression, so
                                                     ' single quotes in the product code are doubled.
                                                     ' Without that, a code containing an apostrophe
                                                     ' would break the filter.
-                                                    Dim drr As Data.DataRow() = prodXCta.Select("codprod = '" & OperacionItem.Detalle(j).Identificacion.ToString.Replace("'", "''") & "'")
+                                                    Dim drr As System.Data.DataRow() = prodXCta.Select("codprod = '" & OperacionItem.Detalle(j).Identificacion.ToString.Replace("'", "''") & "'")
                                                     If Not IsNothing(drr) Then
                                                         If drr.Length > 0 Then
                                                             codProducto = OperacionItem.Detalle(j).Identificacion.ToString

@@ -305,8 +305,8 @@ Partial Public Class xFEC540011
 
             ' The checked row is read as a DataRowView. Its UUID and ReceptorRFC columns identify
             ' the invoice for the review dialog.
-            Dim UUID As String = CStr(TryCast(Me.GridCheckMarksSelection1.GetSelectedRow(0), Data.DataRowView)("UUID"))
-            Dim RFC As String = CStr(TryCast(Me.GridCheckMarksSelection1.GetSelectedRow(0), Data.DataRowView)("ReceptorRFC"))
+            Dim UUID As String = CStr(TryCast(Me.GridCheckMarksSelection1.GetSelectedRow(0), System.Data.DataRowView)("UUID"))
+            Dim RFC As String = CStr(TryCast(Me.GridCheckMarksSelection1.GetSelectedRow(0), System.Data.DataRowView)("ReceptorRFC"))
 
             Dim RevisionUUID As xFER150010 = New xFER150010 With {.UUID = UUID, .RFC = RFC}
             ' The dialog is modal, so the selection is cleared only after the user closes it.

@@ -19,7 +19,7 @@ Public Class xFEC500610
 
     Private m_oGridCheckMarksSelection As GridCheckMarksSelection
 
-    Private dsMain As Data.DataSet
+    Private dsMain As System.Data.DataSet
 
     Private Sub xFEC500610_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' bStart makes the branch loading run only on the first Load.
