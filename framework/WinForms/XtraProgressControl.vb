@@ -6,6 +6,7 @@ Namespace LORVAVEX.MINETRA.WinForms
     ''' </summary>
     Public Class XtraProgressControl
         Inherits System.Windows.Forms.UserControl
+        Implements System.ComponentModel.ISupportInitialize
 
         Private ReadOnly MessageLabel As New Label() With {.Dock = DockStyle.Top, .Height = 18}
         Private ReadOnly Bar As New ProgressBar() With {.Dock = DockStyle.Top, .Height = 20}
@@ -20,6 +21,13 @@ Namespace LORVAVEX.MINETRA.WinForms
             Me.Controls.Add(Me.Bar)
             Me.Controls.Add(Me.MessageLabel)
             Me.Bar.Step = 1
+        End Sub
+
+        ' Designers bracket their settings with BeginInit/EndInit.
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
         End Sub
 
         Public Property Message As String

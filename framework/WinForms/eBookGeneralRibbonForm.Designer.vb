@@ -12,7 +12,7 @@ Namespace LORVAVEX.MINETRA.WinForms
             MyBase.Dispose(disposing)
         End Sub
 
-        Private components As System.ComponentModel.IContainer
+        Protected Friend components As System.ComponentModel.IContainer
 
         <System.Diagnostics.DebuggerStepThrough()>
         Private Sub InitializeComponent()
