@@ -151,10 +151,10 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
             Dim Fields As IEnumerable(Of CLS_Template_Fields) = If(WithFields AndAlso Template.Fields IsNot Nothing, Template.Fields, New CLS_Template_Field_Collection()).
                 Where(Function(f) Not IsFixedColumn(f.FieldName)).GroupBy(Function(f) f.FieldName, StringComparer.OrdinalIgnoreCase).Select(Function(g) g.First())
             Dim Columns = Function(Section As Func(Of CLS_Template_Fields, Boolean)) String.Concat(Fields.Where(Section).Select(Function(f) String.Format(", [{0}] {1} NULL", f.FieldName, f.ColumnType)))
-            CLS_BaseDataObject.Execute(String.Format("CREATE TABLE {0} (NUM_DOC INT NOT NULL PRIMARY KEY, CVE_BLOQ INT NOT NULL, FHA_ALTA DATETIME NULL, USUARIO NVARCHAR(50) NULL, ULTIMOUSR NVARCHAR(50) NULL{1})",
-                                                     Header, Columns(Function(f) f.SectionType <> "D"c)), Connection, Nothing)
-            CLS_BaseDataObject.Execute(String.Format("CREATE TABLE {0} (NUM_DOC INT NOT NULL, NUM_REN INT NOT NULL, CVE_BLOQ INT NOT NULL, FHA_ALTA DATETIME NULL, USUARIO NVARCHAR(50) NULL, ULTIMOUSR NVARCHAR(50) NULL{1}, PRIMARY KEY (NUM_DOC, NUM_REN))",
-                                                     Detail, Columns(Function(f) f.SectionType = "D"c)), Connection, Nothing)
+            CLS_BaseDataObject.Execute(String.Format("CREATE TABLE {0} (NUM_DOC INT NOT NULL PRIMARY KEY, CVE_BLOQ INT NOT NULL DEFAULT ({2}), FHA_ALTA DATETIME NULL, USUARIO NVARCHAR(50) NULL, ULTIMOUSR NVARCHAR(50) NULL{1})",
+                                                     Header, Columns(Function(f) f.SectionType <> "D"c), BookId), Connection, Nothing)
+            CLS_BaseDataObject.Execute(String.Format("CREATE TABLE {0} (NUM_DOC INT NOT NULL, NUM_REN INT NOT NULL, CVE_BLOQ INT NOT NULL DEFAULT ({2}), FHA_ALTA DATETIME NULL, USUARIO NVARCHAR(50) NULL, ULTIMOUSR NVARCHAR(50) NULL{1}, PRIMARY KEY (NUM_DOC, NUM_REN))",
+                                                     Detail, Columns(Function(f) f.SectionType = "D"c), BookId), Connection, Nothing)
             Return BookId
         End Function
 
