@@ -37,4 +37,9 @@ Partial Public Module MOD_General
         End Get
     End Property
 
+    ''' <summary>La clave del libro de nombre dado en la base de la conexión dada (la de un concentrador), o 0.</summary>
+    Public Function GetBookIdConcentrador(ByVal BookName As String, ByVal ConnectionString As String) As Integer
+        Return DataLayer.BookId(ConnectionString, BookName)
+    End Function
+
 End Module

@@ -1703,9 +1703,9 @@ Namespace BusinessLayer.Interfaces
 
                 Dim _fecInicial As Date
                 If dtHeaderXML.Columns.Contains("arrival_date") Then
-                    If Not IsDBNull(dtHeaderXML(0)("arrival_date")) Then
-                        If IsDate(comprobarFechaInicial(Split(dtHeaderXML(0)("arrival_date").ToString.Trim, "/"))) Then
-                            _fecInicial = comprobarFechaInicial(Split(dtHeaderXML(0)("arrival_date").ToString.Trim, "/"))
+                    If Not IsDBNull(dtHeaderXML.Rows(0)("arrival_date")) Then
+                        If IsDate(comprobarFechaInicial(Split(dtHeaderXML.Rows(0)("arrival_date").ToString.Trim, "/"))) Then
+                            _fecInicial = comprobarFechaInicial(Split(dtHeaderXML.Rows(0)("arrival_date").ToString.Trim, "/"))
                         Else
                             _fecInicial = Today()
                         End If
@@ -1718,9 +1718,9 @@ Namespace BusinessLayer.Interfaces
 
                 Dim _fecFinal As Date
                 If dtHeaderXML.Columns.Contains("departure_date") Then
-                    If Not IsDBNull(dtHeaderXML(0)("departure_date")) Then
-                        If IsDate(comprobarFechaFinal(Split(dtHeaderXML(0)("departure_date").ToString.Trim, "/"))) Then
-                            _fecFinal = comprobarFechaFinal(Split(dtHeaderXML(0)("departure_date").ToString.Trim, "/"))
+                    If Not IsDBNull(dtHeaderXML.Rows(0)("departure_date")) Then
+                        If IsDate(comprobarFechaFinal(Split(dtHeaderXML.Rows(0)("departure_date").ToString.Trim, "/"))) Then
+                            _fecFinal = comprobarFechaFinal(Split(dtHeaderXML.Rows(0)("departure_date").ToString.Trim, "/"))
                         Else
                             _fecFinal = Today()
                         End If
