@@ -599,7 +599,7 @@ Public Class CLS_Invoices
                     Dim EsCancelable = CLS_CancelacionCFDI.GetEnumEsCancelable(CLS_ComprobanteBAL.GetCfdiStatus(ComprobanteInfo.EmisorRFC, ComprobanteInfo.ReceptorRfc, Convert.ToDouble(ComprobanteInfo.Total), ComprobanteInfo.UUID).EsCancelable)
 
 
-                    Using frmComprobanteCancel As New xFEC830010
+                    Using frmComprobanteCancel As New Forms.xFEC830010
                         frmComprobanteCancel.OnlyBySustitution = EsCancelable = CLS_ComprobanteInfo.eEsCancelable.PorSustitucion
                         ' Closing the form without OK returns False, and Finally still hides the
                         ' progress control.
@@ -745,7 +745,7 @@ Public Class CLS_Invoices
                         Dim EsCancelable = CLS_CancelacionCFDI.GetEnumEsCancelable(CLS_ComprobanteBAL.GetCfdiStatus(ComprobanteInfo.EmisorRFC, ComprobanteInfo.ReceptorRfc, Convert.ToDouble(ComprobanteInfo.Total), ComprobanteInfo.UUID).EsCancelable)
 
 
-                        Using frmComprobanteCancel As New xFEC830010
+                        Using frmComprobanteCancel As New Forms.xFEC830010
                             frmComprobanteCancel.OnlyBySustitution = EsCancelable = CLS_ComprobanteInfo.eEsCancelable.PorSustitucion
                             If Not frmComprobanteCancel.ShowDialog() = DialogResult.OK Then
                                 MessageBox.Show("La operación se canceló por el usuario.", "Cancelar Comprobante", MessageBoxButtons.OK, MessageBoxIcon.Information)
