@@ -121,4 +121,14 @@ Public Class FacturakServiceProxy
         Return If(result, New DataTable())
     End Function
 
+    ''' <summary>1 when the layout made for the request (the report of its id in the reports of the system) has its file, else 0.</summary>
+    Public Function GetStatusForRequest(ByVal IdRequest As Integer) As Integer Implements IFacturakServiceProxy.GetStatusForRequest
+        Dim layout As LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_ReportInfo = GetReportInfo(IdRequest)
+        Return If(layout Is Nothing OrElse layout.fileData Is Nothing OrElse layout.fileData.Length = 0, 0, 1)
+    End Function
+
+    Public Function GetReportInfo(ByVal IdRequest As Integer) As LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_ReportInfo Implements IFacturakServiceProxy.GetReportInfo
+        Return New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_ReportBAL With {.ConnectionString = ConnectionString}.GetReport(IdRequest)
+    End Function
+
 End Class

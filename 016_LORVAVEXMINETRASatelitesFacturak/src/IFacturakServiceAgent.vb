@@ -31,4 +31,12 @@ Public Interface IFacturakServiceProxy
     <OperationContract()>
     Function GetCFDIsXFechas(ByVal Rfc As String, ByVal Desde As Date, ByVal Hasta As Date) As DataTable
 
+    ''' <summary>The status of a template request: 1 when the layout made for it can be downloaded, 0 while it can't.</summary>
+    <OperationContract()>
+    Function GetStatusForRequest(ByVal IdRequest As Integer) As Integer
+
+    ''' <summary>The layout (report and its file) made for a template request; Nothing while there is none.</summary>
+    <OperationContract()>
+    Function GetReportInfo(ByVal IdRequest As Integer) As LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_ReportInfo
+
 End Interface

@@ -66,6 +66,8 @@ Namespace BusinessLayer
         Public Property DigitalSeal As String
         Public Property Email As String
         Public Property EstadoPagado As Integer
+        Public Property EmisorClave As String
+        Public Property Departamento As String
         Public Property codeProject As String
         Public Property EmisorName As String
         Public Property EmisorRFC As String

@@ -56,6 +56,17 @@ Namespace BusinessLayer
             Return m_DAO.GetSeriesTable(String.Format("f.OperationType in (select NUM_DOC from {0} where TypeDescription = 'PAGOS' or CFDType = @p0)", operType), CInt(TypeCFD.Pago))
         End Function
 
+        ''' <summary>
+        ''' La parte de una consulta dinámica que acepta las pólizas de las series de notas de crédito
+        ''' (" or (ep.SerieReferencia in (...))", con las comillas dobladas); vacía si no hay series de egreso.
+        ''' </summary>
+        Public Function GetSeriesNotasCreditoQueryPart() As String
+            Dim egresos As List(Of Integer) = New CLS_TipoComprobanteBAL With {.ConnectionString = ConnectionString}.GetTiposComprobante().Where(Function(t) t.TipoCfd = TypeCFD.Egreso).Select(Function(t) t.Id).ToList()
+            Dim series As List(Of String) = GetSeries().Where(Function(s) egresos.Contains(s.OperationType)).Select(Function(s) "''" & s.Serie.Replace("'", "''''") & "''").ToList()
+            If series.Count = 0 Then Return String.Empty
+            Return String.Format(" or (ep.SerieReferencia in ({0}))", String.Join(",", series))
+        End Function
+
         ''' <summary>La serie activa de un tipo de operación para el cliente de clave dada (su RFC o la primera sin RFC).</summary>
         Public Function GetSerieByCodeClient(ByVal ClaveCliente As String, ByVal TypeOperacion As TypeCFD, ByVal FolioNumber As Decimal) As CLS_SerieInfo
             Dim tipos As List(Of CLS_TipoComprobanteInfo) = New CLS_TipoComprobanteBAL With {.ConnectionString = ConnectionString}.GetTiposComprobante()
