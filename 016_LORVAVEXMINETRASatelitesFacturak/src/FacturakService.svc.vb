@@ -118,7 +118,9 @@ Public Class FacturakServiceProxy
                                                                                         "where NUM_DOC > 0 and (EmisorRFC = @p0 or ReceptorRFC = @p0) and InvoiceDate >= @p1 and InvoiceDate < @p2", table), Rfc, Desde.Date, Hasta.Date.AddDays(1))
             If result Is Nothing Then result = part Else result.Merge(part)
         Next
-        Return If(result, New DataTable())
+        result = If(result, New DataTable())
+        result.TableName = "CFDIs"
+        Return result
     End Function
 
     ''' <summary>1 when the layout made for the request (the report of its id in the reports of the system) has its file, else 0.</summary>

@@ -6,6 +6,11 @@ Imports Org.BouncyCastle.X509
 ''' </summary>
 Public Class FacturakServiceTests
 
+    Public Sub New()
+        ' The data access reads its provider before the web service clients of this test replace the configuration (Mono).
+        LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar("select 1", Settings.Value("SystemConnectionString"))
+    End Sub
+
     <Fact>
     Public Sub UnCfdiTimbradoQuedaVigenteYUnoSinTimbreNoEsValido()
         Dim certificate As X509Certificate = Nothing

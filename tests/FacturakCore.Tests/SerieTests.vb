@@ -8,11 +8,12 @@ Imports LORVAVEX.PROCNASA.DataAccess
 Public Class SerieTests
     Implements IDisposable
 
-    Private Const BookKey As Integer = 990001
-    Private ReadOnly m_Connection As String = ConfigurationManager.AppSettings("SystemConnectionString")
+    Private ReadOnly BookKey As Integer
+    Private ReadOnly m_Connection As String = Settings.Value("SystemConnectionString")
 
     Public Sub New()
-        Dispose()
+        ' The test's book gets the highest key, so that it is the active book of its name while the test runs.
+        BookKey = CInt(SqlHelper.ExecuteScalar("select isnull(max(CVE_BLOQ), 0) + 1000 from dbconf_bloq", m_Connection))
         SqlHelper.ExecuteNonQuery(String.Format("insert into dbconf_bloq (CVE_BLOQ, DES_BLOQ, DESCRIPCION, ESTATUS) values ({0}, 'efact_Folios', 'Series de prueba', 'A')", BookKey), m_Connection)
         SqlHelper.ExecuteNonQuery(String.Format("insert into dbmaestra (CVE_BLOQ, TAB_ENC, TAB_DET) values ({0}, 'dbENC{0}', 'dbDET{0}')", BookKey), m_Connection)
         SqlHelper.ExecuteNonQuery(String.Format("create table dbENC{0} (NUM_DOC int not null primary key, FHA_ALTA datetime null, USUARIO nvarchar(50) null, ULTIMOUSR nvarchar(50) null, " &

@@ -15,7 +15,7 @@ Namespace DataLayer
         Private ReadOnly Property Factory As DbProviderFactory
             Get
                 If m_Factory Is Nothing Then
-                    Dim name As String = System.Configuration.ConfigurationManager.AppSettings("SqlProvider")
+                    Dim name As String = Setting("SqlProvider")
                     If String.IsNullOrWhiteSpace(name) Then name = "System.Data.SqlClient"
                     Dim factoryType As Type = If(name.Contains(","), Type.GetType(name, False), Nothing)
                     m_Factory = If(factoryType IsNot Nothing, CType(factoryType.GetField("Instance").GetValue(Nothing), DbProviderFactory), DbProviderFactories.GetFactory(name))
@@ -23,6 +23,19 @@ Namespace DataLayer
                 Return m_Factory
             End Get
         End Property
+
+        ''' <summary>
+        ''' Una opción de appSettings del .config del programa, leída del archivo mismo cuando ConfigurationManager no la da
+        ''' (en Mono un cliente de servicio web reemplaza la configuración que ConfigurationManager lee).
+        ''' </summary>
+        Friend Function Setting(ByVal Key As String) As String
+            Dim value As String = System.Configuration.ConfigurationManager.AppSettings(Key)
+            If Not String.IsNullOrEmpty(value) Then Return value
+            Dim config = System.Configuration.ConfigurationManager.OpenMappedExeConfiguration(
+                New System.Configuration.ExeConfigurationFileMap With {.ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile}, System.Configuration.ConfigurationUserLevel.None)
+            Dim element = config.AppSettings.Settings(Key)
+            Return If(element Is Nothing, Nothing, element.Value)
+        End Function
 
         Private Function DatabaseOf(ByVal ConnectionString As String) As String
             Dim builder As New DbConnectionStringBuilder With {.ConnectionString = ConnectionString}

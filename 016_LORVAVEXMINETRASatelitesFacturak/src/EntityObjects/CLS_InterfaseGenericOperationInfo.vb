@@ -78,9 +78,9 @@ Namespace EntityObjects
         Public Property Serie As BusinessLayer.CLS_SerieInfo
         Public Property SerieFolioFiscalOriginal As String
         Public Property Subtotal As Decimal
-        Public Property Sucursal As BusinessLayer.CLS_SurcursalInfo
+        Public Property Sucursal As New BusinessLayer.CLS_SurcursalInfo
         Public Property TasaIva As Decimal
-        Public Property TipoComprobante As BusinessLayer.CLS_TipoComprobanteInfo
+        Public Property TipoComprobante As New BusinessLayer.CLS_TipoComprobanteInfo
         Public Property TipoRelacionCFDIRelacionado As String
         Public Property TotalImporte As Decimal
         Public Property TotalIva As Decimal
