@@ -16,7 +16,7 @@ Partial Class xFEC790010
     Friend WithEvents mpCert_NumeroCertificadoTXT As DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents EmptySpaceItem4 As DevExpress.XtraLayout.EmptySpaceItem
     Friend WithEvents LayoutControlItem10 As DevExpress.XtraLayout.EmptySpaceItem
-    Friend WithEvents LayoutControlItem5 As DevExpress.XtraLayout.SimpleLabelItem
+    Friend WithEvents LayoutControlItem5 As DevExpress.XtraLayout.EmptySpaceItem
     Friend WithEvents Grid As DevExpress.XtraGrid.Views.Grid.GridView
     Friend WithEvents CERTIFICADO As DevExpress.XtraGrid.Columns.GridColumn
     Friend WithEvents FECHAINI_VIG As DevExpress.XtraGrid.Columns.GridColumn

@@ -30,7 +30,7 @@ Partial Class xFEC790010
     Private LayoutControl2 As DevExpress.XtraLayout.LayoutControlItem
     Private LayoutControl3 As DevExpress.XtraLayout.LayoutControlItem
     Private TextEdit1 As DevExpress.XtraEditors.TextEdit
-    Private SimpleLabelItem1 As DevExpress.XtraLayout.SimpleLabelItem
+    Private SimpleLabelItem1 As DevExpress.XtraEditors.LabelControl
     Private CheckEdit1 As DevExpress.XtraEditors.CheckEdit
     Private ComboBoxEdit1 As DevExpress.XtraEditors.ComboBoxEdit
     Private SimpleLabelItem2 As DevExpress.XtraLayout.SimpleLabelItem
@@ -95,7 +95,7 @@ Partial Class xFEC790010
     Private GridColumn2 As DevExpress.XtraGrid.Columns.GridColumn
     Private GridColumn3 As DevExpress.XtraGrid.Columns.GridColumn
     Private RepositoryItemProgressBar1 As DevExpress.XtraEditors.Repository.RepositoryItemProgressBar
-    Private RepositoryItemTextEdit1 As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
+    Private RepositoryItemTextEdit1 As DevExpress.XtraEditors.Repository.RepositoryItemProgressBar
     Private GridView3 As DevExpress.XtraGrid.Views.Grid.GridView
     Private GridColumn4 As DevExpress.XtraGrid.Columns.GridColumn
     Private GridColumn9 As DevExpress.XtraGrid.Columns.GridColumn
