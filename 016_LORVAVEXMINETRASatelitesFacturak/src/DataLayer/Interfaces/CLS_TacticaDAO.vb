@@ -31,8 +31,8 @@ Public Class CLS_TacticaDAO
         ' The connection string is resolved once, from the "Tactica" and "ImportInvoices" entry,
         ' and only when it is empty, so a value set by the caller is kept.
         If String.IsNullOrEmpty(Me.TacticaConnectionString) Then
-            Dim DatabaseConnectionBL As New BusinessLayer.InternalBooks.CLS_DatabaseConnection
-            Dim DatabaseConnectionInfo As EntityObjects.InternalBooks.CLS_DatabaseConnectionInfo
+            Dim DatabaseConnectionBL As New CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_DatabaseConnection
+            Dim DatabaseConnectionInfo As CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_DatabaseConnectionInfo
 
             DatabaseConnectionInfo = DatabaseConnectionBL.GetEntityObject("Tactica", "ImportInvoices")
 
