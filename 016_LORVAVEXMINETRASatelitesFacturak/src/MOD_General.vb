@@ -42,4 +42,29 @@ Partial Public Module MOD_General
         Return DataLayer.BookId(ConnectionString, BookName)
     End Function
 
+    ''' <summary>La cadena de conexión a la base del sistema del proyecto dado (registro de proyectos); vacía si no existe.</summary>
+    Public Function GetProjectConnectionString(ByVal ProjectId As Integer) As String
+        Dim projects As New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_Project
+        Dim project = projects.GetProjectFromSys(ProjectId)
+        Return If(project Is Nothing, String.Empty, projects.GetConnectionStringsObject(project).SystemConnectionString)
+    End Function
+
+    ''' <summary>
+    ''' El aviso que impide operar con el satélite dado en la base dada: que no haya conexión a su proyecto. Nothing cuando
+    ''' se puede operar.
+    ''' </summary>
+    Public Function GetSatelliteAlert(ByVal ConnectionString As String, ByVal Satellite As String) As String
+        If String.IsNullOrEmpty(ConnectionString) Then Return String.Format("El proyecto de {0} no está configurado.", Satellite)
+        If Not LORVAVEX.PROCNASA.DataAccess.SqlHelper.VerifyDatabaseConnection(ConnectionString) Then Return String.Format("No hay conexión con la base del proyecto de {0}.", Satellite)
+        Return Nothing
+    End Function
+
+    ''' <summary>Bloquea, dentro de la transacción en curso, el documento dado del libro dado hasta que ésta termine.</summary>
+    Public Sub LockBookByUpdate(ByVal BookName As String, ByVal DocumentId As Integer)
+        Dim connection As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
+        Dim table As String = DataLayer.HeaderTableName(connection, BookName)
+        If String.IsNullOrEmpty(table) Then Return
+        DataLayer.Execute(connection, String.Format("update {0} set NUM_DOC = NUM_DOC where NUM_DOC = @p0", table), DocumentId)
+    End Sub
+
 End Module

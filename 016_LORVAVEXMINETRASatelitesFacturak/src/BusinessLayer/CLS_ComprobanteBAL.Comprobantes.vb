@@ -98,6 +98,12 @@ Namespace BusinessLayer
 
         ''' <summary>El mismo comprobante, leído otra vez de su libro por su UUID.</summary>
         Public Function GetComprobante(ByVal Info As CLS_ComprobanteInfo) As CLS_ComprobanteInfo
+            If String.IsNullOrEmpty(Info.UUID) AndAlso Info.ComprobanteBookId > 0 Then
+                Dim table As String = New CLS_MAESTRA With {.ConnectionString = ConnectionString}.GetHeaderTableName(Info.ComprobanteBookId)
+                If String.IsNullOrEmpty(table) Then Return Nothing
+                Dim rows As DataTable = DataLayer.QueryTable(ConnectionString, String.Format("select * from {0} where NUM_DOC = @p0", table), Info.Id)
+                Return If(rows.Rows.Count = 0, Nothing, DAO().GetComprobante(rows.Rows(0)))
+            End If
             Return If(DAO().GetComprobante(Info.UUID), Info)
         End Function
 
