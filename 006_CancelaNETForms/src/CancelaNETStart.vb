@@ -32,7 +32,7 @@ Public Module CancelaNETStart
         New CancelaNETScreen With {.Code = "G", .Caption = "Control de Folios", .Open = Function(Extra) BookScreen(CLS_FoliosControlBAL.BookName)},
         New CancelaNETScreen With {.Code = "CFGA", .Caption = "Configuración Multiempresa", .Open = Function(Extra) New LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.Forms.xFEC140010()},
         New CancelaNETScreen With {.Code = "E", .Caption = "Datos de la Empresa", .Open = Function(Extra) BookScreen(CLS_CompaniaBAL.BookName, Function() New CLS_CompaniaBAL().GetDocumentNumber())},
-        New CancelaNETScreen With {.Code = "PCAN", .Caption = "Cancelaciones Pendientes", .Extra = "1", .Reason = "InvoiceListForm (001, proyecto de Facturak) y CLS_Cancelacion_BAL (018) aún no compilan."},
+        New CancelaNETScreen With {.Code = "PCAN", .Caption = "Cancelaciones Pendientes", .Extra = "1", .Open = Function(Extra) New LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.Forms.InvoiceListForm With {.TipoPendiente = CInt(Val(Extra))}},
         New CancelaNETScreen With {.Code = "REP", .Caption = "Histórico de Cancelaciones", .Extra = "1", .Reason = "El reporte de CLS_FacturasCancelacion_BAL (012) aún no existe."},
         New CancelaNETScreen With {.Code = "CHK", .Caption = "Verificación de Tablas", .Reason = "CLS_Cancelacion_CHK (018) aún no compila."}}
 

@@ -57,4 +57,20 @@ Public Class StartTests
         IO.File.Delete(FileName)
     End Sub
 
+    <Fact>
+    Public Sub PendingCancellationsOpenTheListOfRequestsToAnswer()
+        Using Answers As New MessageAnswers(), Screen As Form = CancelaNETStart.OpenScreen("PCAN", "1")
+            Dim List = Assert.IsType(Of LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.Forms.InvoiceListForm)(Screen)
+            Screen.Show()
+            Application.DoEvents()
+            Assert.Equal(1, List.TipoPendiente)
+            Assert.True(RibbonGroup(Screen, "ValidaNetRibbonPageGroup").Visible)
+            Assert.False(RibbonGroup(Screen, "FacturakRibbonPageGroup").Visible)
+        End Using
+    End Sub
+
+    Private Shared Function RibbonGroup(ByVal Screen As Form, ByVal Name As String) As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+        Return CType(Screen.GetType().GetProperty(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevExpress.XtraBars.Ribbon.RibbonPageGroup)
+    End Function
+
 End Class
