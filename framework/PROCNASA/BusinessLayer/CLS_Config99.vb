@@ -76,9 +76,24 @@ Namespace LORVAVEX.PROCNASA.BusinessLayer
 
         Private Function Setting(ByVal Key As String, ByVal DefaultValue As String) As String
             Dim Value As String = Nothing
-            If Not String.IsNullOrEmpty(ApplicationName) Then Value = ConfigurationManager.AppSettings(ApplicationName & "." & Key)
-            If Value Is Nothing Then Value = ConfigurationManager.AppSettings(Key)
+            If Not String.IsNullOrEmpty(ApplicationName) Then Value = AppSetting(ApplicationName & "." & Key)
+            If Value Is Nothing Then Value = AppSetting(Key)
             Return If(Value, DefaultValue)
+        End Function
+
+        ''' <summary>
+        ''' A setting of the appSettings of the program's .config; read from the file itself when ConfigurationManager
+        ''' doesn't give it (under Mono a web service client that has run replaces the configuration it reads).
+        ''' Nothing when the setting isn't there.
+        ''' </summary>
+        Friend Shared Function AppSetting(ByVal Key As String) As String
+            Dim Value As String = ConfigurationManager.AppSettings(Key)
+            If Not String.IsNullOrEmpty(Value) Then Return Value
+            Dim FileName As String = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile
+            If String.IsNullOrEmpty(FileName) OrElse Not IO.File.Exists(FileName) Then Return Value
+            Dim Config As Configuration = ConfigurationManager.OpenMappedExeConfiguration(New ExeConfigurationFileMap With {.ExeConfigFilename = FileName}, ConfigurationUserLevel.None)
+            Dim Element As KeyValueConfigurationElement = Config.AppSettings.Settings(Key)
+            Return If(Element Is Nothing, Value, Element.Value)
         End Function
 
         ''' <summary>

@@ -26,7 +26,7 @@ Namespace LORVAVEX.PROCNASA.DataAccess
         Private Shared ReadOnly Property Factory As DbProviderFactory
             Get
                 If m_Factory Is Nothing Then
-                    Dim ProviderName As String = ConfigurationManager.AppSettings("SqlProvider")
+                    Dim ProviderName As String = LORVAVEX.PROCNASA.BusinessLayer.CLS_Config99.AppSetting("SqlProvider")
                     If String.IsNullOrWhiteSpace(ProviderName) Then ProviderName = "System.Data.SqlClient"
                     Dim FactoryType As Type = If(ProviderName.Contains(","), Type.GetType(ProviderName, False), Nothing)
                     If FactoryType IsNot Nothing Then
