@@ -16,6 +16,7 @@ Namespace BusinessLayer
         Public Property ClaveProveedor As String
         Public Property ClaveCliente As String
         Public Property CopiasFactura As Integer
+        Public Property ResidenciaFiscal As String
 
     End Class
 

@@ -30,6 +30,7 @@ Namespace EntityObjects.Complementos
         Public Property TotalPropina As String
         Public Property GranTotalPago As String
         Public Property TotalImporte As String
+        Public Property NoDeControl As String
         Public Property Documentos As New List(Of CLS_DoctoRelacionado)
         Public Property Impuestos As New List(Of CFDLib.CLS_Impuestos)
 

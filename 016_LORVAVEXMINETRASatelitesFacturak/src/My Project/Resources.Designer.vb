@@ -1,0 +1,67 @@
+Option Strict On
+Option Explicit On
+
+Namespace My.Resources
+
+    'Strongly typed access to the resources of Resources.resx.
+    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "16.0.0.0"),
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(),
+     Global.Microsoft.VisualBasic.HideModuleNameAttribute()>
+    Friend Module Resources
+
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Private resourceCulture As Global.System.Globalization.CultureInfo
+
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("LORVAVEX.MINETRA.Satelites.Facturak.Resources", GetType(Resources).Assembly)
+                    resourceMan = temp
+                End If
+                Return resourceMan
+            End Get
+        End Property
+
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>
+        Friend Property Culture() As Global.System.Globalization.CultureInfo
+            Get
+                Return resourceCulture
+            End Get
+            Set(ByVal value As Global.System.Globalization.CultureInfo)
+                resourceCulture = value
+            End Set
+        End Property
+
+        'The T-SQL script SP_VALIDANET_PAGOS_RECIBIDOS (database/scripts).
+        Friend ReadOnly Property SP_VALIDANET_PAGOS_RECIBIDOS() As String
+            Get
+                Return ResourceManager.GetString("SP_VALIDANET_PAGOS_RECIBIDOS", resourceCulture)
+            End Get
+        End Property
+
+        'The T-SQL script SP_RPT_PAGOS_SUB (database/scripts).
+        Friend ReadOnly Property SP_RPT_PAGOS_SUB() As String
+            Get
+                Return ResourceManager.GetString("SP_RPT_PAGOS_SUB", resourceCulture)
+            End Get
+        End Property
+
+        'The T-SQL script SP_RPT_PAGOS_SUB2 (database/scripts).
+        Friend ReadOnly Property SP_RPT_PAGOS_SUB2() As String
+            Get
+                Return ResourceManager.GetString("SP_RPT_PAGOS_SUB2", resourceCulture)
+            End Get
+        End Property
+
+        'The T-SQL script rpt_PagosFacturas (database/scripts).
+        Friend ReadOnly Property rpt_PagosFacturas() As String
+            Get
+                Return ResourceManager.GetString("rpt_PagosFacturas", resourceCulture)
+            End Get
+        End Property
+
+    End Module
+End Namespace
