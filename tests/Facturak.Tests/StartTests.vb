@@ -1,0 +1,53 @@
+Imports LORVAVEX.PROCNASA
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Facturak's start as the program runs it: the user of the command line signs in against the users of the database
+''' stand-in, the configuration of the project is loaded and the option opens its screen.
+''' </summary>
+Public Class StartTests
+
+    <Fact>
+    Public Sub RestartSignsInAndOpensTheListOfScreensThatOpenOnClick()
+        gGeneralConfig = Nothing
+        Using Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"})
+            Dim List = Assert.IsType(Of FacturakScreensForm)(Screen)
+            Assert.Equal("admin", [GLOBAL].gUsuario.Login)
+            Assert.True([GLOBAL].gUsuario.ID > 0)
+            Assert.NotNull(gGeneralConfig)
+            List.Show()
+            Dim Item = CType(List.Controls.Find("Forms.xFEC140010", True).Single(), Button)
+            Assert.Contains("Configuración de empresas", Item.Text)
+            Item.PerformClick()
+            Using Opened As Form = Application.OpenForms.OfType(Of Forms.xFEC140010)().Single()
+                Opened.Close()
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MenuRowOpensTheScreenOfTheClassNameAndAUserControlInAFormOfItsOwn()
+        Using Screen As Form = FacturakStart.Start({"admin", "admin", "xFCP100010"})
+            Assert.IsType(Of Forms.xFCP100010)(Screen)
+        End Using
+        Using Screen As Form = FacturakStart.OpenScreen("CTRL_FacFija")
+            Assert.IsType(Of Forms.CTRL_FacFija)(Screen.Controls.Cast(Of Control)().Single())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WrongPasswordIsRefused()
+        Assert.Throws(Of Exception)(Function() FacturakStart.Start({"-l:admin", "-p:wrong", "-opcion:0"}))
+        Assert.Equal(0, [GLOBAL].gUsuario.ID)
+    End Sub
+
+    <Fact>
+    Public Sub UnknownOptionOpensTheListSayingSo()
+        Using Screen As Form = FacturakStart.OpenScreen("xNOEXISTE")
+            Assert.IsType(Of FacturakScreensForm)(Screen)
+            Assert.Contains("xNOEXISTE", Screen.Controls.Find("MessageLabel", False).Single().Text)
+        End Using
+    End Sub
+
+End Class
