@@ -22,6 +22,15 @@ Namespace LORVAVEX.PROCNASA
         ''' <summary>
         ''' Codes of this product in the projects' registry.
         ''' </summary>
+        ''' <summary>
+        ''' True when the text is a time of day in 24-hour form: HH:mm:ss with ConSegundos, HH:mm without.
+        ''' </summary>
+        Public Function gfncIsTimeValid(ByVal Hora As String, ByVal ConSegundos As Boolean) As Boolean
+            Dim Valor As Date
+            Return Date.TryParseExact(If(Hora, String.Empty).Trim(), If(ConSegundos, {"HH:mm:ss", "H:mm:ss"}, {"HH:mm", "H:mm"}),
+                                      Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, Valor)
+        End Function
+
         Public Class PROJECT
             Public Const SYS_SATELLITE_ID As String = "Facturak"
         End Class

@@ -71,6 +71,7 @@ Namespace DataAccessLayer.Interfase
         Public Property SumaHoja As Decimal
         Public Property TipoComprobante As BusinessLayer.CLS_TipoComprobanteInfo
         Public Property Total As Decimal
+        Public Property GranTotal As Decimal
         Public Property TotalGravable00 As Decimal
         Public Property TotalGravable10 As Decimal
         Public Property TotalGravable15 As Decimal
