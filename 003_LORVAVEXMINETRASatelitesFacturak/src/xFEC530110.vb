@@ -27,11 +27,8 @@ Public Class xFEC530110
         Try
             Using Stream As New MemoryStream()
                 XrDesignPanel1.Report.SaveLayout(Stream)
-                Stream.Position = 0
-                Using Reader As New StreamReader(Stream)
-                    Dim Info As New CLS_TipoComprobanteInfo With {.Id = TipoComprobante.Id, .ReportName = TipoComprobante.Descripcion, .ReportType = "Personalizado"}
-                    Call New CLS_TipoComprobanteBAL().SaveReportLayout(Info, Reader.ReadToEnd())
-                End Using
+                Dim Info As New CLS_TipoComprobanteInfo With {.Id = TipoComprobante.Id, .ReportName = TipoComprobante.Descripcion, .ReportType = "Personalizado"}
+                Call New CLS_TipoComprobanteBAL().SaveReportLayout(Info, Stream.ToArray())
             End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
