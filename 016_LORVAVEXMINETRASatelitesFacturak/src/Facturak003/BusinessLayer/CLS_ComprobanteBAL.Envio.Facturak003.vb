@@ -1,0 +1,68 @@
+Namespace BusinessLayer
+
+    Partial Public Class CLS_ComprobanteBAL
+
+        ''' <summary>
+        ''' Imprime el comprobante en las impresoras de facturas de la configuración y lo envía por correo al receptor de la
+        ''' operación que lo generó, según se pida.
+        ''' </summary>
+        Public Sub PrintAndSendByMail(ByVal Info As CLS_ComprobanteInfo, ByVal Print As Boolean, ByVal SendMail As Boolean)
+            If Info Is Nothing Then Return
+            Dim operacion As CLS_OperacionInfo = Nothing
+            If SendMail AndAlso Info.OperationBookId > 0 Then operacion = New CLS_OperacionBAL With {.ConnectionString = ConnectionString}.GetOperacionByComprobante(Nothing, Info.OperationBookId, Info.OperationId)
+            SendByMail3(Info, operacion, SendMail, Print, gSystemConfig.PrinterNameFacturas, gSystemConfig.PrinterNameFacturasAux, String.Empty, String.Empty)
+        End Sub
+
+        ''' <summary>El comprobante recibido del folio dado.</summary>
+        Public Function GetComprobanteRecibido(ByVal FolioNumber As String) As CLS_ComprobanteInfo
+            Return DAO().GetComprobanteRecibido(FolioNumber)
+        End Function
+
+        ''' <summary>El comprobante recibido de Id dado.</summary>
+        Public Function GetComprobanteRecibido(ByVal ComprobanteId As Integer) As CLS_ComprobanteInfo
+            Return DAO().GetComprobanteRecibido(ComprobanteId)
+        End Function
+
+        ''' <summary>El comprobante del UUID dado en el libro del mes de la fecha dada.</summary>
+        Public Function GetComprobanteByUuidFecha(ByVal UUID As String, ByVal Fecha As Date) As CLS_ComprobanteInfo
+            Return DAO().GetComprobanteByUuidFecha(UUID, Fecha)
+        End Function
+
+    End Class
+
+    Partial Public Class CLS_TipoComprobanteBAL
+
+        ''' <summary>Los tipos de comprobante con su diseño de reporte: Id, Name, ReportType, ReportFileBinary (el diseño) y File.</summary>
+        Public Function GetTiposComprobanteWithReportTable() As DataTable
+            m_DAO.AddReportColumn()
+            Dim result As New DataTable("TiposComprobante")
+            result.Columns.Add("Id", GetType(Integer))
+            result.Columns.Add("Name", GetType(String))
+            result.Columns.Add("ReportType", GetType(String))
+            result.Columns.Add("ReportFileBinary", GetType(String))
+            result.Columns.Add("File", GetType(String))
+            For Each row As DataRow In m_DAO.Book.GetTable(String.Empty).Rows
+                Dim layout As Object = DataLayer.Column(row, "Report")
+                result.Rows.Add(CInt(row("NUM_DOC")), DataLayer.Column(row, "TypeDescription"), DataLayer.Column(row, "ReportType"),
+                                If(TypeOf layout Is Byte(), Text.Encoding.UTF8.GetString(CType(layout, Byte())), Nothing), DataLayer.Column(row, "ReportName"))
+            Next
+            Return result
+        End Function
+
+        ''' <summary>Guarda el diseño de reporte (su XML) del tipo de comprobante.</summary>
+        Public Function SaveReportLayout(ByVal TipoComprobante As CLS_TipoComprobanteInfo, ByVal Layout As String) As Integer
+            Return SaveReportLayout(TipoComprobante, Text.Encoding.UTF8.GetBytes(If(Layout, String.Empty)))
+        End Function
+
+    End Class
+
+    Partial Public Class CLS_SerieBAL
+
+        ''' <summary>La serie de nombre dado, con el folio dado como siguiente (activa o no).</summary>
+        Public Function GetSeriesBySerieFolio(ByVal Serie As String, ByVal Folio As String) As CLS_SerieInfo
+            Return GetSerieFolio(Serie, CLng(Val(Folio)), False)
+        End Function
+
+    End Class
+
+End Namespace
