@@ -1,0 +1,10 @@
+Imports System.Text.RegularExpressions
+
+Partial Public Class CTRL_MultiCompany
+
+    ''' <summary>RFC del SAT: 3 letras (persona moral) o 4 (persona física), fecha AAMMDD y homoclave de 3 caracteres.</summary>
+    Private Shared Function IsRFCValid(ByVal Rfc As String) As Boolean
+        Return Regex.IsMatch(Rfc.Trim.ToUpperInvariant, "^[A-ZÑ&]{3,4}[0-9]{6}[A-Z0-9]{3}$")
+    End Function
+
+End Class
