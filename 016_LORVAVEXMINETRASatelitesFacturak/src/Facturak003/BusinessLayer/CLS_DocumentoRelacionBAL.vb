@@ -1,0 +1,62 @@
+Imports LORVAVEX.MINETRA.Satelites.Facturak.DataLayer
+
+Namespace BusinessLayer
+
+    ''' <summary>Los comprobantes relacionados con las operaciones (anticipos, contrarrecibos, notas): libro eFact_DocumentoRelacion.</summary>
+    Public Class CLS_DocumentoRelacionBAL
+
+        Private ReadOnly m_DAO As New CLS_DocumentoRelacionDAO
+
+        Public Property ConnectionString As String
+            Get
+                Return m_DAO.ConnectionString
+            End Get
+            Set(ByVal value As String)
+                m_DAO.ConnectionString = value
+            End Set
+        End Property
+
+        ''' <summary>Graba la relación: la actualiza si ya tiene Id, si no la inserta.</summary>
+        Public Function Save(ByVal Info As CLS_DocumentoRelacionInfo) As Integer
+            Return If(Info.Id > 0, m_DAO.Update(Info), m_DAO.Insert(Info))
+        End Function
+
+        Public Function Delete(ByVal Folio As Integer) As Integer
+            Return m_DAO.Delete(Folio)
+        End Function
+
+        ''' <summary>Borra las relaciones de la operación dada.</summary>
+        Public Function Delete(ByVal OperationBookId As Integer, ByVal OperationId As Integer) As Integer
+            Return m_DAO.Delete(OperationBookId, OperationId)
+        End Function
+
+        ''' <summary>Los comprobantes relacionados con la operación dada.</summary>
+        Public Function GetDocumentoRelacionTable(ByVal OperationBookId As Integer, ByVal OperationId As Integer) As List(Of CLS_DocumentoRelacionInfo)
+            Return m_DAO.GetDocumentosRelacionTable(OperationBookId, OperationId)
+        End Function
+
+        ''' <summary>Las relaciones (anticipos aplicados) que apuntan al comprobante dado.</summary>
+        Public Function GetDocumentoRelacionTableAnticipos(ByVal ComprobanteBookId As Integer, ByVal ComprobanteId As Integer) As DataTable
+            Return m_DAO.GetDocumentosRelacionTableAnticipos(ComprobanteBookId, ComprobanteId)
+        End Function
+
+        ''' <summary>Marca generadas las relaciones de la operación del comprobante y recalcula si sus comprobantes quedan cubiertos.</summary>
+        Public Sub SetEstatusRelacion(ByVal ComprobanteInfo As CLS_ComprobanteInfo, ByVal Estatus As Boolean)
+            m_DAO.SetEstatusRelacion(ComprobanteInfo, Estatus)
+        End Sub
+
+        ''' <summary>
+        ''' Recalcula el estatus de relación del comprobante del renglón dado (de una consulta de comprobantes emitidos): 1
+        ''' cuando los montos generados que se le aplican suman su total.
+        ''' </summary>
+        Public Sub CheckEstatusRelacion(ByVal Row As DataRow)
+            Dim bookId As Integer = CInt(Row("CVE_BLOQ"))
+            Dim comprobanteId As Integer = CInt(Row("NUM_DOC"))
+            Dim aplicado As Decimal = m_DAO.GetDocumentosRelacionTableAnticipos(bookId, comprobanteId, "and IsGenerated = 1").Rows.Cast(Of DataRow)().Sum(Function(r) CDec(r("Monto")))
+            Dim header As String = New CLS_MAESTRA With {.ConnectionString = ConnectionString}.GetHeaderTableName(bookId)
+            DataLayer.Execute(ConnectionString, String.Format("update {0} set EstatusRelacion = @p0 where NUM_DOC = @p1", header), If(CDec(Row("Total")) = aplicado, 1, 0), comprobanteId)
+        End Sub
+
+    End Class
+
+End Namespace
