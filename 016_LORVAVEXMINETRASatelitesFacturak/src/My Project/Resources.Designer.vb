@@ -63,5 +63,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        'The print layout used when an operation has none of its own (a blank placeholder: the report stand-in lays out the bound rows).
+        Friend ReadOnly Property DefaultFacturaKiosko() As Byte()
+            Get
+                Return CType(ResourceManager.GetObject("DefaultFacturaKiosko", resourceCulture), Byte())
+            End Get
+        End Property
+
     End Module
 End Namespace
