@@ -1,0 +1,40 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks
+
+Namespace BusinessLayer
+
+    Partial Public Class CLS_OperacionBAL
+
+        ''' <summary>La operación de la serie dada que generó el CFDI del UUID dado (para sus pólizas de cuentas por cobrar).</summary>
+        Public Function GetOperacionPolizaCXCByUUID(ByVal SerieInfo As CLS_SerieInfo, ByVal UUID As String) As CLS_OperacionInfo
+            Return m_OperacionDAO.GetOperacionByField(SerieInfo, "UUID", UUID)
+        End Function
+
+        ''' <summary>
+        ''' El comprobante que daría la operación, para verlo en un reporte de muestra: su CFDI 4.0 con el siguiente folio
+        ''' de su serie y sellado con el certificado vigente, sin timbrar, sin registrar y sin consumir el folio.
+        ''' </summary>
+        Public Function GetFakeComprobante(ByVal OperacionInfo As CLS_OperacionInfo, ByVal AddendaInfo As Object) As CLS_ComprobanteInfo
+            Dim serie As CLS_SerieInfo = If(OperacionInfo.Serie, New CLS_SerieBAL With {.ConnectionString = ConnectionString}.GetSeriesBySerie(OperacionInfo.FolioSerie))
+            If serie Is Nothing Then Throw New Exception(String.Format("No existe la serie [{0}].", OperacionInfo.FolioSerie))
+            Dim fecha As Date = If(OperacionInfo.InvoiceDate = Date.MinValue, Now, OperacionInfo.InvoiceDate)
+            Dim certificado As CLS_CertificadoInfo = New CLS_CertificadoBAL With {.ConnectionString = ConnectionString}.GetCertificadoActivo(fecha)
+            If certificado Is Nothing Then Throw New Exception("No existen CERTIFICADOS disponibles para generar CFD. Favor de revisar sus certificados.")
+            Dim compania As CLS_CompaniaInfo = New CLS_CompaniaBAL().GetCompaniaInfo()
+            If compania Is Nothing Then Throw New Exception("No existen datos de la compañia. Favor de revisar su configuración.")
+            Dim lugar As String = If(String.IsNullOrEmpty(OperacionInfo.ExpedidoEn?.CodigoPostal), compania.CodigoPostal, OperacionInfo.ExpedidoEn.CodigoPostal)
+            Dim cfdi = BuildCfdi40(OperacionInfo, serie, compania.Rfc, compania.RazonSocial, compania.RegimenFiscal, lugar)
+            Dim generador As New CFDLib.CFD40()
+            Dim sellado As String = generador.GeneraCFDI(cfdi, certificado.CetificateFileBytes, certificado.KeyFileBytes, certificado.Password)
+            Return New CLS_ComprobanteInfo With {
+                .FolioSeries = serie.Serie, .FolioNumber = CStr(serie.NextFolio), .CertificateSerialNumber = cfdi.NoCertificado, .DigitalSeal = cfdi.Sello,
+                .OriginalString = generador.CadenaOriginal, .CFDXML = sellado, .Version = cfdi.Version, .InvoiceDate = cfdi.Fecha,
+                .EmisorRFC = compania.Rfc, .EmisorName = compania.RazonSocial, .ReceptorRfc = cfdi.Receptor.Rfc, .ReceptorName = cfdi.Receptor.Nombre,
+                .Email = OperacionInfo.Receptor?.Email, .SubTotal = cfdi.SubTotal, .Iva = If(cfdi.Impuestos?.TotalImpuestosTrasladados, 0D), .Total = cfdi.Total,
+                .Moneda = cfdi.Moneda, .Paridad = If(cfdi.TipoCambio, 1D), .OperationType = If(OperacionInfo.TipoComprobante?.Id, serie.OperationType),
+                .SerieId = serie.Id, .OperationId = OperacionInfo.Id, .OperationBookId = serie.BookId, .IDCliente = OperacionInfo.IDCliente}
+        End Function
+
+    End Class
+
+End Namespace
