@@ -5,7 +5,7 @@ Namespace Business
 
     ''' <summary>
     ''' El índice maestro de Guardata (libro gMaestra del proyecto de Guardata). El acceso que dan los llamadores es la
-    ''' cadena de conexión del proyecto; sin él se usa ConnectionString.
+    ''' cadena de conexión del proyecto o la unidad de trabajo abierta sobre él (se usa su base); sin él, ConnectionString.
     ''' </summary>
     Public Class CLS_gMaestraBAL
 
@@ -14,7 +14,9 @@ Namespace Business
         Public Property ConnectionString As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
 
         Private Function Book(ByVal Access As Object) As CLS_EntityBook(Of CLS_gMaestraInfo)
-            Dim connection As String = If(TypeOf Access Is String AndAlso Not String.IsNullOrEmpty(CStr(Access)), CStr(Access), ConnectionString)
+            Dim connection As String = ConnectionString
+            If TypeOf Access Is String AndAlso Not String.IsNullOrEmpty(CStr(Access)) Then connection = CStr(Access)
+            If TypeOf Access Is LORVAVEX.PROCNASA.DataAccess.CLS_SqlCommandWithTransaction Then connection = CType(Access, LORVAVEX.PROCNASA.DataAccess.CLS_SqlCommandWithTransaction).ConnectionString
             Return New CLS_EntityBook(Of CLS_gMaestraInfo)(BookName) With {.ConnectionString = connection}
         End Function
 

@@ -13,7 +13,11 @@ Namespace LORVAVEX.PROCNASA.DataAccess
         Private ReadOnly Transaction As DbTransaction
         Private m_Ended As Boolean
 
+        ''' <summary>The database of the unit of work.</summary>
+        Public ReadOnly Property ConnectionString As String
+
         Public Sub New(ByVal ConnectionString As String)
+            Me.ConnectionString = ConnectionString
             Connection = SqlHelper.CreateConnection(ConnectionString)
             Connection.Open()
             Transaction = Connection.BeginTransaction()
