@@ -100,7 +100,7 @@ End Namespace
 Namespace BusinessLayer.Procesos.DorlaTix
 
     ''' <summary>Proceso alterno de contabilización (idCxCProcesoDeContabilizacion = 2): el de CLS_ContabilizaBAL.</summary>
-    Public Class CLS_ContabilizaBAL
+    Partial Public Class CLS_ContabilizaBAL
         Inherits Procesos.CLS_ContabilizaBAL
     End Class
 
