@@ -11,7 +11,7 @@ Namespace BusinessLayer
             For Each table As String In DataLayer.CfdiTables(ConnectionString)
                 result.Merge(DataLayer.QueryTable(ConnectionString, String.Format("select * from {0} where NUM_DOC > 0 and {1}", table, Condition), Values), False, MissingSchemaAction.Add)
             Next
-            Return result
+            Return WithKeys(result)
         End Function
 
         ''' <summary>El comprobante del UUID dado en el libro de clave dada; Nothing si no está en él.</summary>

@@ -18,9 +18,20 @@ Namespace BusinessLayer
 
 #Region "Consultas de los comprobantes emitidos"
 
+        ''' <summary>
+        ''' Las claves de cada comprobante también con los nombres que leen las pantallas: Id (su NUM_DOC) y
+        ''' ComprobanteBookId (su libro, CVE_BLOQ).
+        ''' </summary>
+        Friend Shared Function WithKeys(ByVal Table As DataTable) As DataTable
+            If Table Is Nothing Then Return Nothing
+            If Not Table.Columns.Contains("Id") AndAlso Table.Columns.Contains("NUM_DOC") Then Table.Columns.Add("Id", GetType(Integer), "NUM_DOC")
+            If Not Table.Columns.Contains("ComprobanteBookId") AndAlso Table.Columns.Contains("CVE_BLOQ") Then Table.Columns.Add("ComprobanteBookId", GetType(Integer), "CVE_BLOQ")
+            Return Table
+        End Function
+
         ''' <summary>Los comprobantes emitidos en el mes dado (de las series del usuario cuando las tiene asignadas).</summary>
         Public Function GetComprobantesEmitidosTable(ByVal Anio As Integer, ByVal Mes As Integer) As DataTable
-            Return DAO().GetComprobantesEmitidosTable(Anio, Mes)
+            Return WithKeys(DAO().GetComprobantesEmitidosTable(Anio, Mes))
         End Function
 
         ''' <summary>Los comprobantes emitidos de la serie dada, de todos los libros de comprobantes.</summary>
@@ -29,17 +40,17 @@ Namespace BusinessLayer
             For Each table As String In DataLayer.CfdiTables(ConnectionString)
                 result.Merge(DataLayer.QueryTable(ConnectionString, String.Format("select * from {0} where NUM_DOC > 0 and FolioSeries = @p0", table), Serie), False, MissingSchemaAction.Add)
             Next
-            Return result
+            Return WithKeys(result)
         End Function
 
         ''' <summary>Los comprobantes emitidos del mes dado, tomando las razones sociales de la base de eBook dada.</summary>
         Public Function GetComprobantesEmitidosTable33(ByVal Anio As Integer, ByVal Mes As Integer, ByVal BaseDatos As String) As DataTable
-            Return DAO().GetComprobantesEmitidosTable33(Anio, Mes, BaseDatos)
+            Return WithKeys(DAO().GetComprobantesEmitidosTable33(Anio, Mes, BaseDatos))
         End Function
 
         ''' <summary>Los comprobantes emitidos del mes dado con los campos dados de la operación que generó cada uno.</summary>
         Public Function GetComprobantesEmitidosWithOperationTable(ByVal Anio As Integer, ByVal Mes As Integer, ByVal FieldOperation As String) As DataTable
-            Return DAO().GetComprobantesEmitidosWithOperationTable(Anio, Mes, FieldOperation)
+            Return WithKeys(DAO().GetComprobantesEmitidosWithOperationTable(Anio, Mes, FieldOperation))
         End Function
 
         ''' <summary>
