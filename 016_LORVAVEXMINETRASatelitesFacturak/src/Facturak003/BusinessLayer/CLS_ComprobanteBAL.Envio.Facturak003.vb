@@ -13,6 +13,22 @@ Namespace BusinessLayer
             SendByMail3(Info, operacion, SendMail, Print, gSystemConfig.PrinterNameFacturas, gSystemConfig.PrinterNameFacturasAux, String.Empty, String.Empty)
         End Sub
 
+        ''' <summary>
+        ''' Vuelve a timbrar con el PAC el XML sellado del comprobante y graba en su libro el XML timbrado, su UUID y su fecha
+        ''' de timbrado.
+        ''' </summary>
+        Public Sub ResignComprobante(ByVal Info As CLS_ComprobanteInfo)
+            If Info Is Nothing OrElse String.IsNullOrWhiteSpace(Info.CFDXML) Then Throw New Exception("El comprobante no tiene XML que timbrar.")
+            Dim credenciales As EntityObjects.CLS_Credentials_Info = CLS_PAC_BAL.GetPacCredentials(CLS_GeneralConfigInfo.ePSECFDI.SW)
+            Dim handler As New CFDLib.Bussines.FacturaHandler()
+            Dim timbrado As String = handler.InvoiceOneTimbraCFDI(gGeneralConfig IsNot Nothing AndAlso gGeneralConfig.CFDIEnProduccion, credenciales.Username, credenciales.Password, Info.CFDXML)
+            Dim timbre As CFDLib.Entities.TimbreFiscalDigitalEntity = handler.GetTimbreFiscalDigital(timbrado)
+            Info.CFDXML = timbrado
+            Info.UUID = timbre.UUID
+            Info.FechaTimbrado = timbre.FechaTimbrado
+            Save(Info, Date.MinValue)
+        End Sub
+
         ''' <summary>El comprobante recibido del folio dado.</summary>
         Public Function GetComprobanteRecibido(ByVal FolioNumber As String) As CLS_ComprobanteInfo
             Return DAO().GetComprobanteRecibido(FolioNumber)
