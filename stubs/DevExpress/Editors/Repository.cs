@@ -539,6 +539,15 @@ namespace DevExpress.XtraEditors.Repository
         public RepositoryItem this[int index] => (RepositoryItem)List[index];
         public RepositoryItem this[string name] { get { foreach (RepositoryItem r in List) if (r.Name == name) return r; return null; } }
         public int Add(RepositoryItem item) => List.Contains(item) ? List.IndexOf(item) : List.Add(item);
+        /// <summary>Creates, adds and returns the repository item of the named editor ("CheckEdit": RepositoryItemCheckEdit).</summary>
+        public RepositoryItem Add(string editorName)
+        {
+            var type = typeof(RepositoryItem).Assembly.GetType(typeof(RepositoryItem).Namespace + ".RepositoryItem" + editorName);
+            if (type == null) throw new ArgumentException("Unknown editor: " + editorName, nameof(editorName));
+            var item = (RepositoryItem)Activator.CreateInstance(type);
+            Add(item);
+            return item;
+        }
         public void AddRange(RepositoryItem[] items) { foreach (var i in items) Add(i); }
         public void Remove(RepositoryItem item) => List.Remove(item);
         public bool Contains(RepositoryItem item) => List.Contains(item);
