@@ -40,7 +40,7 @@ Public Class xCertificados
             Cursor = Cursors.WaitCursor
             CertificadoInfo = ObjBal.ProcessCertificatePrivateFile(CertificadoInfo)
             If Not CertificadoInfo Is Nothing Then
-                Dim CompaniaInfo As LORVAVEX.MINETRA.CoreLibrary.CLS_CompaniaInfo = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo()
+                Dim CompaniaInfo As LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo()
                 result = ObjBal.Save(CertificadoInfo)
                 If result > 0 Then
                     ' The confirmation and the disposal happen only when AllowMessages is True;
