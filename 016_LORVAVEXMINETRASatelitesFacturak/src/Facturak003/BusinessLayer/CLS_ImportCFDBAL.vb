@@ -8,6 +8,8 @@ Namespace BusinessLayer.Interfaces
 
     ''' <summary>Nombres de las columnas de la tabla de importación de CFD (ImportCFDXML) con que la leen las pantallas.</summary>
     Public Class ImportCFDXMLBAL
+        ''' <summary>Separador de las direcciones de correo de un campo.</summary>
+        Public Const ItemSplit As String = ";"
         Public Class FieldsNames
             Public Const IDIMPXML As String = "ImportCFDId"
             Public Const UUID As String = "UUID"
@@ -23,6 +25,16 @@ Namespace BusinessLayer.Interfaces
             Public Const VERIFIED As String = "Verified"
             Public Const BERROR As String = "Error"
         End Class
+    End Class
+
+    ''' <summary>El usuario final (del portal) de un proveedor.</summary>
+    Public Class EndUserSupplier
+        ''' <summary>El usuario de login igual a la clave del proveedor, con su contraseña; vacío cuando no lo hay.</summary>
+        Public Function GetContactInfoByClaveSupplier(ByVal ClaveSupplier As String) As CLS_ContactUserInfo
+            Dim users As DataTable = DataLayer.QueryTable(LORVAVEX.PROCNASA.[GLOBAL].CONFIG.PassConnectionString, "SELECT Login, Password FROM dbUSUARIOS WHERE Login = @p0", ClaveSupplier)
+            If users.Rows.Count = 0 Then Return New CLS_ContactUserInfo()
+            Return New CLS_ContactUserInfo With {.UserName = users.Rows(0)("Login").ToString(), .Password = users.Rows(0)("Password").ToString()}
+        End Function
     End Class
 
     Public Class DBFieldsColumns
