@@ -61,10 +61,12 @@ Namespace BusinessLayer
 
         ''' <summary>El libro de comprobantes del mes de la fecha dada; lo crea si aún no existe.</summary>
         Friend Function Book(ByVal Fecha As Date) As CLS_EntityBook(Of CLS_ComprobanteRow)
-            Dim entity As New CLS_EntityBook(Of CLS_ComprobanteRow)(String.Format("{0}{1:yyyyMM}", CLS_ComprobanteDAO.m_BookNamePrefix, Fecha)) With {.ConnectionString = ConnectionString}
+            Dim name As String = String.Format("{0}{1:yyyyMM}", CLS_ComprobanteDAO.m_BookNamePrefix, Fecha)
+            Dim entity As New CLS_EntityBook(Of CLS_ComprobanteRow)(name) With {.ConnectionString = ConnectionString}
             If String.IsNullOrEmpty(entity.TableName()) Then
                 Dim existed As Boolean
                 Call New CoreFoundation.eBook.BusinessLayer.CLS_Book With {.ConnectionString = ConnectionString}.VerifyBookStruct(entity.GetStructure(My.Application.Info.AssemblyName, "Comprobantes emitidos"), existed)
+                DAO().CheckFields(name)
             End If
             Return entity
         End Function

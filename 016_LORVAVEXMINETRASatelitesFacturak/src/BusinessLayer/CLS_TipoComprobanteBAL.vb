@@ -27,9 +27,9 @@ Namespace BusinessLayer
         End Function
 
         ''' <summary>Tipos que se emiten (no los de comprobantes recibidos).</summary>
-        Public ReadOnly Property GetTiposComprobanteParaEmision As DataTable
+        Public ReadOnly Property GetTiposComprobanteParaEmision As List(Of CLS_TipoComprobanteInfo)
             Get
-                Return m_DAO.Book.GetTable("isnull(CFDDirection, 0) = @p0", CInt(CLS_ComprobanteInfo.eCFDDirection.Emitido))
+                Return m_DAO.GetTiposComprobante().Where(Function(t) t.CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Emitido).ToList()
             End Get
         End Property
 
