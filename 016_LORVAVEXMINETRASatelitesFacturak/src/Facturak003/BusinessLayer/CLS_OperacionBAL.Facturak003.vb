@@ -35,6 +35,27 @@ Namespace BusinessLayer
                 .SerieId = serie.Id, .OperationId = OperacionInfo.Id, .OperationBookId = serie.BookId, .IDCliente = OperacionInfo.IDCliente}
         End Function
 
+        ''' <summary>
+        ''' Agrega al XML del comprobante el nodo cfdi:Addenda con el documento de addenda de la operación (libro de la addenda):
+        ''' un elemento del tipo de addenda con un atributo por campo capturado. La addenda queda fuera del sello.
+        ''' </summary>
+        Public Sub GetAddendaToCfd(ByVal ComprobanteInfo As CLS_ComprobanteInfo, ByVal OperacionInfo As CLS_OperacionInfo, ByVal AddendaInfo As CLS_AddendaInfo)
+            Dim rows As DataTable = New CLS_AddendaBAL().GetAddendaDocumentIdTable(AddendaInfo.AddendaBookId, OperacionInfo.Id, ComprobanteInfo.OperationBookId)
+            If rows.Rows.Count = 0 OrElse String.IsNullOrEmpty(ComprobanteInfo.CFDXML) Then Return
+            Dim document As New Xml.XmlDocument With {.PreserveWhitespace = True}
+            document.LoadXml(ComprobanteInfo.CFDXML)
+            Dim root As Xml.XmlElement = document.DocumentElement
+            Dim addenda As Xml.XmlElement = document.CreateElement("cfdi", "Addenda", root.NamespaceURI)
+            Dim item As Xml.XmlElement = document.CreateElement(Xml.XmlConvert.EncodeLocalName(If(String.IsNullOrWhiteSpace(AddendaInfo.AddendaType), "Addenda", AddendaInfo.AddendaType.Trim())))
+            For Each column As DataColumn In rows.Columns
+                If {"NUM_DOC", "USUARIO", "ULTIMOUSR", "FHA_ALTA", "OPERATIONID", "OPERATIONBOOKID"}.Contains(column.ColumnName.ToUpperInvariant()) Then Continue For
+                Dim value As Object = rows.Rows(0)(column)
+                If Not IsDBNull(value) AndAlso Not String.IsNullOrWhiteSpace(value.ToString()) Then item.SetAttribute(Xml.XmlConvert.EncodeLocalName(column.ColumnName), value.ToString().Trim())
+            Next
+            root.AppendChild(addenda).AppendChild(item)
+            ComprobanteInfo.CFDXML = document.OuterXml
+        End Sub
+
     End Class
 
 End Namespace
