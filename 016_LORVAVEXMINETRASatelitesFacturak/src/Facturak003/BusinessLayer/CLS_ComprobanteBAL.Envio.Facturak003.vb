@@ -4,14 +4,35 @@ Namespace BusinessLayer
 
         ''' <summary>
         ''' Imprime el comprobante en las impresoras de facturas de la configuración y lo envía por correo al receptor de la
-        ''' operación que lo generó, según se pida.
+        ''' operación que lo generó, según se pida. Devuelve el Id del comprobante (0 sin comprobante).
         ''' </summary>
-        Public Sub PrintAndSendByMail(ByVal Info As CLS_ComprobanteInfo, ByVal Print As Boolean, ByVal SendMail As Boolean)
-            If Info Is Nothing Then Return
+        Public Function PrintAndSendByMail(ByVal Info As CLS_ComprobanteInfo, ByVal Print As Boolean, ByVal SendMail As Boolean) As Integer
+            If Info Is Nothing Then Return 0
             Dim operacion As CLS_OperacionInfo = Nothing
             If SendMail AndAlso Info.OperationBookId > 0 Then operacion = New CLS_OperacionBAL With {.ConnectionString = ConnectionString}.GetOperacionByComprobante(Nothing, Info.OperationBookId, Info.OperationId)
             SendByMail3(Info, operacion, SendMail, Print, gSystemConfig.PrinterNameFacturas, gSystemConfig.PrinterNameFacturasAux, String.Empty, String.Empty)
-        End Sub
+            Return Info.Id
+        End Function
+
+        ''' <summary>
+        ''' Genera, imprime (si se pide) y envía la nota de crédito del documento de origen de la operación (ExtraNumerico8: el
+        ''' número de la operación de origen en la misma serie, negativo cuando se tomó completo). Devuelve el comprobante de la
+        ''' nota, o Nothing cuando la operación no tiene documento de origen o éste no tiene comprobante.
+        ''' </summary>
+        Public Function GeneraNotaCredito(ByVal OperacionInfo As CLS_OperacionInfo, ByVal Imprimir As Boolean, ByVal Config As EntityObjects.Interfaces.CLS_GalbedexOnQInfo) As CLS_ComprobanteInfo
+            If OperacionInfo Is Nothing OrElse OperacionInfo.ExtraNumerico8 = 0 Then Return Nothing
+            Dim serie As CLS_SerieInfo = If(OperacionInfo.Serie, New CLS_SerieBAL With {.ConnectionString = ConnectionString}.GetSeriesBySerie(OperacionInfo.FolioSerie))
+            Dim operaciones As New CLS_OperacionBAL With {.ConnectionString = ConnectionString}
+            Dim origen As CLS_OperacionInfo = operaciones.GetOperacion(serie, CInt(Math.Abs(OperacionInfo.ExtraNumerico8)))
+            If origen Is Nothing Then Return Nothing
+            Dim comprobante As CLS_ComprobanteInfo = GetComprobanteBySerieFolio(origen.FolioSerie, origen.FolioNumber)
+            If comprobante Is Nothing Then Return Nothing
+            Dim nota As CLS_OperacionInfo = New CLS_DocumentoRelacionBAL With {.ConnectionString = ConnectionString}.CreateNotaByComprobante(comprobante)
+            If nota Is Nothing Then Return Nothing
+            Dim cfd As CLS_ComprobanteInfo = operaciones.CreateCfdWithLorvavexLibrary2(nota)
+            If cfd IsNot Nothing Then PrintAndSendByMail(cfd, Imprimir, True)
+            Return cfd
+        End Function
 
         ''' <summary>
         ''' Vuelve a timbrar con el PAC el XML sellado del comprobante y graba en su libro el XML timbrado, su UUID y su fecha

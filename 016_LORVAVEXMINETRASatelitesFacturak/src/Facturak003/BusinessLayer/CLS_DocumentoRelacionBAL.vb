@@ -57,6 +57,31 @@ Namespace BusinessLayer
             DataLayer.Execute(ConnectionString, String.Format("update {0} set EstatusRelacion = @p0 where NUM_DOC = @p1", header), If(CDec(Row("Total")) = aplicado, 1, 0), comprobanteId)
         End Sub
 
+        ''' <summary>
+        ''' La nota de crédito por el comprobante dado: su operación, con el mismo receptor y conceptos, como operación nueva de la
+        ''' primera serie activa de egreso, relacionada (tipo 01) con el UUID del comprobante y grabada en el libro de esa serie.
+        ''' Nothing cuando no hay serie de egreso o no se encuentra la operación del comprobante.
+        ''' </summary>
+        Public Function CreateNotaByComprobante(ByVal ComprobanteInfo As CLS_ComprobanteInfo) As CLS_OperacionInfo
+            Dim series As New CLS_SerieBAL With {.ConnectionString = ConnectionString}
+            Dim tipos As New CLS_TipoComprobanteBAL With {.ConnectionString = ConnectionString}
+            Dim serie As CLS_SerieInfo = series.GetSeriesComprobantes().FirstOrDefault(Function(s) s.Active AndAlso tipos.GetTipoComprobante(s.OperationType)?.TipoCfd = TypeCFD.Egreso)
+            If serie Is Nothing Then Return Nothing
+            Dim operaciones As New CLS_OperacionBAL With {.ConnectionString = ConnectionString}
+            Dim nota As CLS_OperacionInfo = operaciones.GetOperacionByComprobante(series.GetSeriesBySerie(ComprobanteInfo.FolioSeries), ComprobanteInfo.OperationBookId, ComprobanteInfo.OperationId)
+            If nota Is Nothing Then Return Nothing
+            nota.Id = 0
+            nota.Serie = serie
+            nota.FolioSerie = serie.Serie
+            nota.FolioNumber = String.Empty
+            nota.IsGenerated = False
+            nota.TipoComprobante = tipos.GetTipoComprobante(serie.OperationType)
+            nota.TipoRelacionCFDIRelacionado = "01"
+            nota.UUIDCFDIRelacionado = ComprobanteInfo.UUID
+            operaciones.Save(nota)
+            Return nota
+        End Function
+
     End Class
 
 End Namespace
