@@ -1,0 +1,30 @@
+Partial Public Class xFEC610013
+
+    ''' <summary>Columns of the import table (CLS_ImportCFDBAL.ImportCFDXMLTable) that the screen reads and writes, by name.</summary>
+    Private Enum eImportColumns
+        ImportCFDId
+        PathDirectoryOrigin
+        DirectoryFileNameCFD
+        FileNameCFD
+        FileReadedBinary
+        TypeCFD
+        CFD_IMPORT_STATUS_CODE
+        CFD_IMPORT_STATUS_DESC
+        CFD_Status_Code
+        CFD_Emisor_Accounting_Id
+        CFD_Emisor_External_Id
+        AcknowledgmentSatus
+        AcknowledgmentSent
+        AcknowledgmentSentNotified
+        TimbreAcknowledgmentSent
+        TimbreAcknowledgmentSentNotified
+        Comparacion_Bien
+        Validaciones
+        AnyFailValidation
+        AnyFailMessage
+        ProgressHorizontal
+    End Enum
+
+    Private Columns As eImportColumns
+
+End Class
