@@ -38,7 +38,7 @@ Partial Public Class xFEC610015 : Inherits eBookGeneralRibbonForm
         End Try
     End Sub
 
-    Private Sub xFormImportFEC610015_SelectImportDirectory(ByVal sender As System.Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles Me.FormClosing, MyBase.Load
+    Private Sub xFormImportFEC610015_SelectImportDirectory(ByVal sender As System.Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles SelectImportDirectoryButtonEdit.ButtonClick
         If Not bEnableEvents Then Exit Sub
         bEnableEvents = False
         Me.Cursor = Cursors.WaitCursor
