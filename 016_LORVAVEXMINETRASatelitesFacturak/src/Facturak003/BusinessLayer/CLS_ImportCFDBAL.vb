@@ -51,6 +51,40 @@ Namespace BusinessLayer.Interfaces
         End Class
     End Class
 
+    ''' <summary>Los nombres de las columnas de la tabla de importación con que la leen la interfase y el servicio.</summary>
+    Public Class ImportCFDDataSet
+        Public Class eCFDXMLTable
+            Public Const NAM_CFD_FILENAME As String = TableColumns.ImportCFDXMLColumns.sXMLFile
+            Public Const NAM_TIME_STAMP As String = "FechaTimbrado"
+            Public Const NAM_UUID As String = ImportCFDXMLBAL.FieldsNames.UUID
+            Public Const NAM_COMPROBANTE_ID As String = "ComprobanteId"
+            Public Const NAM_TIPO_COMPROBANTE_ID As String = "TipoComprobanteId"
+            Public Const NAM_COMPROBANTE_SERIE As String = "Serie"
+            Public Const NAM_COMPROBANTE_FOLIO As String = "Folio"
+            Public Const NAM_COMPROBANTE_TOTAL As String = "Total"
+            Public Const NAM_EMISOR_CLAVE_EMPRESA As String = "EmisorClaveEmpresa"
+            Public Const NAM_EMISOR_NOMBRE As String = ImportCFDXMLBAL.FieldsNames.RAZONSOCIALEMISOR
+            Public Const NAM_EMISOR_RFC As String = ImportCFDXMLBAL.FieldsNames.RfcEmisor
+            Public Const NAM_RECEPTOR_CLAVE_EMPRESA As String = "ReceptorClaveEmpresa"
+            Public Const NAM_RECEPTOR_NOMBRE As String = "NombreReceptor"
+            Public Const NAM_RECEPTOR_RFC As String = "RfcReceptor"
+            Public Const NAM_TOTAL_IMPUESTOS_TRASLADADOS As String = "TotalImpuestosTrasladados"
+            Public Const NAM_TOTAL_IMPUESTOS_RETENIDOS As String = "TotalImpuestosRetenidos"
+            Public Const NAM_TIMBRADO_SAT As String = "TimbradoSAT"
+            Public Const NAM_ES_CANCELADO_SAT As String = "EsCancelado"
+            Public Const NAM_ES_VIGENTE_SAT As String = "EsVigenteSAT"
+            Public Const NAM_ES_EXISTENTE_SAT As String = "EsExistenteSAT"
+            Public Const NAM_TIMBRADO_MAS_DE_24HRS As String = "TimbradoMasDe24Hrs"
+            Public Const NAM_ES_CANCELADO As String = "Cancelado"
+            Public Const NAM_ENVIADO_EMAIL As String = "AcknowledgmentSent"
+            Public Const NAM_CORRECTO_CF_APELLIDOS_RECEPTOR As String = "CorrectoCFApellidosReceptor"
+            Public Const NAM_CORRECTO_CF_INACTIVO As String = "CorrectoCFInactivo"
+            Public Const NAM_ES_VALIDO As String = "IsValidated"
+            Public Const NAM_MESSAGE_ERROR As String = "reasonError"
+            Public Const NAM_EXTENDED_PROPERTIES As String = "ExtendedProperties"
+        End Class
+    End Class
+
     ''' <summary>
     ''' Importación de CFD: carga los XML de una carpeta en la tabla de importación, los valida ante el SAT (por el servicio de
     ''' Facturak), los copia a la carpeta de importados, avisa de los resultados por correo y mueve los leídos a procesados.
@@ -91,19 +125,24 @@ Namespace BusinessLayer.Interfaces
                                             ImportCFDXMLBAL.FieldsNames.NOMBRECOMERCIALEMISOR, ImportCFDXMLBAL.FieldsNames.CLAVE_ESTABLECIMIENTO_EMISOR,
                                             "RfcReceptor", "NombreReceptor", ImportCFDXMLBAL.FieldsNames.UUID, "FechaTimbrado", "Estado",
                                             "reasonError", "CFD_IMPORT_STATUS_DESC", "CFD_Status_Code", "CFD_Emisor_Accounting_Id", "CFD_Emisor_External_Id",
-                                            "AcknowledgmentSatus", "Validaciones", "AnyFailMessage", ImportCFDXMLBAL.FieldsNames.CLAVE_PROVEEDOR,
+                                            "AcknowledgmentSatus", "Validaciones", "AnyFailMessage", "EmisorClaveEmpresa", "ReceptorClaveEmpresa", "ExtendedProperties", ImportCFDXMLBAL.FieldsNames.CLAVE_PROVEEDOR,
                                             ImportCFDXMLBAL.FieldsNames.CORREOELECTRONICO, ImportCFDXMLBAL.FieldsNames.IDRECEPCION, ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE}
                     .Add(name, GetType(String))
                 Next
-                .Add("Total", GetType(Decimal))
+                For Each name As String In {"Total", "TotalImpuestosTrasladados", "TotalImpuestosRetenidos"}
+                    .Add(name, GetType(Decimal))
+                Next
                 For Each name As String In {"IsValidated", "EsCancelado", "AcknowledgmentSent", "AcknowledgmentSentNotified", "TimbreAcknowledgmentSent",
-                                            "TimbreAcknowledgmentSentNotified", "Comparacion_Bien", "AnyFailValidation", ImportCFDXMLBAL.FieldsNames.VERIFIED}
+                                            "TimbreAcknowledgmentSentNotified", "Comparacion_Bien", "AnyFailValidation", ImportCFDXMLBAL.FieldsNames.VERIFIED, "TimbradoSAT",
+                                            "EsVigenteSAT", "EsExistenteSAT", "TimbradoMasDe24Hrs", "Cancelado", "CorrectoCFApellidosReceptor", "CorrectoCFInactivo"}
                     .Add(name, GetType(Boolean)).DefaultValue = False
                 Next
                 For Each name As String In {ImportCFDXMLBAL.FieldsNames.BERROR, "Estatus", "CFD_IMPORT_STATUS_CODE", "ProgressHorizontal"}
                     .Add(name, GetType(Integer)).DefaultValue = 0
                 Next
-                .Add(ImportCFDXMLBAL.FieldsNames.IDPROVEEDOR, GetType(Integer))
+                For Each name As String In {ImportCFDXMLBAL.FieldsNames.IDPROVEEDOR, "ComprobanteId", "TipoComprobanteId"}
+                    .Add(name, GetType(Integer))
+                Next
             End With
             ProgressTable = New DataTable("Progress")
             For Each name As String In {"Value", "Max", "MaxValue", "MaximumValue", "ActualValue", "Progress", "Tamaño"}
@@ -174,10 +213,14 @@ Namespace BusinessLayer.Interfaces
                     ElseIf node.LocalName = "Receptor" Then
                         Row("RfcReceptor") = node.GetAttribute("Rfc")
                         Row("NombreReceptor") = node.GetAttribute("Nombre")
+                    ElseIf node.LocalName = "Impuestos" Then
+                        Row("TotalImpuestosTrasladados") = Val(node.GetAttribute("TotalImpuestosTrasladados"))
+                        Row("TotalImpuestosRetenidos") = Val(node.GetAttribute("TotalImpuestosRetenidos"))
                     End If
                 Next
                 Dim timbre As CFDLib.Entities.TimbreFiscalDigitalEntity = handler.GetTimbreFiscalDigital(document.OuterXml)
                 If timbre IsNot Nothing Then Row(ImportCFDXMLBAL.FieldsNames.UUID) = timbre.UUID
+                Row("TimbradoSAT") = timbre IsNot Nothing
             Catch ex As Exception
                 SetVerificationStatus(Row, FacturakService.eImportStatusCFD.Invalid, False, ex.Message)
             End Try
@@ -209,6 +252,8 @@ Namespace BusinessLayer.Interfaces
                     If Not column.ReadOnly AndAlso Not column.AutoIncrement Then row(column) = result(column.ColumnName)
                 Next
                 Dim valid As Boolean = CBool(result("IsValidated"))
+                row("EsVigenteSAT") = String.Equals(result("Estado").ToString(), "Vigente", StringComparison.OrdinalIgnoreCase)
+                row("EsExistenteSAT") = Not String.IsNullOrEmpty(result("Estado").ToString()) AndAlso Not result("Estado").ToString().StartsWith("No Encontrado", StringComparison.OrdinalIgnoreCase)
                 SetVerificationStatus(row, If(valid, 3, 4), valid, If(valid, "Validado ante el SAT", result("reasonError").ToString()))
             Next
         End Sub

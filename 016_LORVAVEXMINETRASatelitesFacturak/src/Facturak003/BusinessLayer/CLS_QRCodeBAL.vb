@@ -49,6 +49,15 @@ Namespace BusinessLayer
 
     End Class
 
+    Partial Public Class CLS_ComprobanteBAL
+
+        ''' <summary>Da al reporte del comprobante el parámetro QRCode: el texto de su código QR.</summary>
+        Public Sub LoadQRCodeParameters(ByVal Report As Object, ByVal Info As CLS_ComprobanteInfo)
+            Report.SetParameterValue("QRCode", CLS_QRCodeBAL.GetQRText(Info))
+        End Sub
+
+    End Class
+
 End Namespace
 
 Namespace DataLayer
