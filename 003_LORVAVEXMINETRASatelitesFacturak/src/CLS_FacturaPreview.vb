@@ -388,7 +388,7 @@ Public Class CLS_FacturaPreview
                 ' operation mode a missing PDF means nothing opens.
                 If Comprobante And String.IsNullOrWhiteSpace(_FileName) Then
                     Dim _ComprobanteBAL As New CLS_ComprobanteBAL With {
-                        .ConnectionString = SystemConnectionString
+                        .ConnectionString = CONFIG.SystemConnectionString
                     }
 
                     Dim _PrintTemplateInfo As CLS_PrintTemplateInfo = _ComprobanteBAL.GetComprobantePrintRule(ComprobanteInfo)
@@ -401,7 +401,7 @@ Public Class CLS_FacturaPreview
                     Dim _RPTPath As String = String.Empty
 
                     Dim _SerieInfo As CLS_SerieInfo = (New CLS_SerieBAL() With {
-                        .ConnectionString = SystemConnectionString
+                        .ConnectionString = CONFIG.SystemConnectionString
                     }).GetSeriesBySerie(ComprobanteInfo.FolioSeries)
                     ' If no series matches the invoice, Serie.Trim below fails and the outer
                     ' handler reports it.
@@ -448,7 +448,7 @@ Public Class CLS_FacturaPreview
                         If (Not String.IsNullOrEmpty(ComprobanteInfo.PDFFile)) AndAlso IO.File.Exists(ComprobanteInfo.PDFFile) Then
                             'UPDATE FILE
                             Dim _FileFieldAttachmentBAL_ As New CLS_FileFieldAttachmentBAL With {
-                                .ConnectionString = SystemConnectionString
+                                .ConnectionString = CONFIG.SystemConnectionString
                             }
                             _FileFieldAttachmentBAL_.UploadFile(ComprobanteInfo.ComprobanteBookId, "XML", ComprobanteInfo.Id, "PDF", gUsuario.Iniciales, ComprobanteInfo.PDFFile)
                         End If
