@@ -6,6 +6,16 @@ Partial Public Module ModGlobal
     ''' <summary>Messages the screens show in their common situations.</summary>
     Public gSystemMessages As New CLS_SystemMessages
 
+    ''' <summary>The layout of the grid's main view, as for the view itself (RestoreDevexpressLayout).</summary>
+    Public Function RestoreDevexpressLayout(ByVal ParentForm As Form, ByVal Grid As DevExpress.XtraGrid.GridControl) As Boolean
+        Return RestoreDevexpressLayout(ParentForm, CType(Grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView))
+    End Function
+
+    ''' <summary>Saves the layout of the grid's main view, as for the view itself (SaveDevexpressLayout).</summary>
+    Public Function SaveDevexpressLayout(ByVal ParentForm As Form, ByVal Grid As DevExpress.XtraGrid.GridControl) As Boolean
+        Return SaveDevexpressLayout(ParentForm, CType(Grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView))
+    End Function
+
 End Module
 
 Public Class CLS_SystemTerms
