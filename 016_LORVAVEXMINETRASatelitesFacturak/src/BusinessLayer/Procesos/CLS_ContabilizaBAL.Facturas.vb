@@ -102,6 +102,12 @@ Namespace BusinessLayer.Procesos.DorlaTix
     ''' <summary>Proceso alterno de contabilización (idCxCProcesoDeContabilizacion = 2): el de CLS_ContabilizaBAL.</summary>
     Partial Public Class CLS_ContabilizaBAL
         Inherits Procesos.CLS_ContabilizaBAL
+
+        ''' <summary>El cliente (libro eClient) del RFC con ese nombre comercial, o el primero del RFC; Nothing cuando no hay.</summary>
+        Public Function GetClient(ByVal Rfc As String, ByVal NombreComercial As String) As LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_ClientInfo
+            Return New LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer.DefaultBooks.Client().GetClient(Rfc, If(NombreComercial, String.Empty))
+        End Function
+
     End Class
 
 End Namespace
