@@ -97,4 +97,13 @@ Public Class Facturak003Tests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ElQrDelComprobanteLlevaLaLigaDeVerificacionDelSat()
+        Dim info As New CLS_ComprobanteInfo With {.UUID = "6B3D5A4C-0000-4000-8000-000000000003", .EmisorRFC = "EKU9003173C9", .ReceptorRfc = "XAXX010101000", .Total = 116.5D, .DigitalSeal = "ABCDEFGH12345678"}
+
+        Assert.Equal("https://verificacfdi.facturaelectronica.sat.gob.mx/default.aspx?id=6B3D5A4C-0000-4000-8000-000000000003&re=EKU9003173C9&rr=XAXX010101000&tt=116.5&fe=12345678",
+                     CLS_QRCodeBAL.GetQRText(info))
+        Assert.Equal(New Byte() {&H89, &H50, &H4E, &H47}, CLS_QRCodeBAL.GetQRImage(info).Take(4).ToArray())
+    End Sub
+
 End Class
