@@ -65,6 +65,14 @@ Namespace BusinessLayer
             Return DAO().GetComprobanteByUuidFecha(UUID, Fecha)
         End Function
 
+        ''' <summary>Marca cancelado en su libro el comprobante importado (no se cancela ante el SAT); los renglones cambiados.</summary>
+        Public Function CancelaComprobanteImportado(ByVal Info As CLS_ComprobanteInfo) As Integer
+            If Info Is Nothing OrElse Info.Id <= 0 Then Return 0
+            Info.IsCancelled = True
+            Info.CancelledOn = Now
+            Return DAO().UpdateStatusComprobante(Info)
+        End Function
+
     End Class
 
     Partial Public Class CLS_TipoComprobanteBAL
