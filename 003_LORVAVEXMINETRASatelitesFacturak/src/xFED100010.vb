@@ -11,13 +11,17 @@ Public Class xFED100010
     Public Property OperationID As Integer
     Public Property SerieName As String
 
+    ''' <summary>The operation whose CFDI is cancelled: OperationID of series SerieName.</summary>
+    Protected Overridable Function GetOperacion() As CLS_OperacionInfo
+        Return New CLS_OperacionBAL().GetOperacion(New CLS_SerieBAL().GetSeriesBySerie(SerieName), OperationID)
+    End Function
+
     Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
         MyBase.OnFormClosing(e)
         If e.Cancel OrElse DialogResult <> DialogResult.OK Then Return
         Try
             Cursor = Cursors.WaitCursor
-            Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(SerieName)
-            Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, OperationID)
+            Dim Operacion As CLS_OperacionInfo = GetOperacion()
             Dim ComprobanteBAL As New CLS_ComprobanteBAL
             Dim Comprobante As CLS_ComprobanteInfo = ComprobanteBAL.GetComprobante(New CLS_ComprobanteInfo With {.Id = Operacion.CfdId, .ComprobanteBookId = Operacion.CfdBookId})
             If Comprobante Is Nothing OrElse String.IsNullOrEmpty(Comprobante.UUID) Then
