@@ -12,6 +12,7 @@ Namespace LORVAVEX.PROCNASA.BackgroundTask
         Public Property MssgError As String
         Public Property IntValue As Integer
         Public Property BoolValue As Boolean
+        Public Property StrValue As String
         Public Property Obj As Object
         Public Property TableValue As DataTable
     End Class
