@@ -380,7 +380,7 @@ Namespace BusinessLayer
       End Try
     End Function
 
-    Public Function SendOperationToFacturasFijas(ByVal ComprobanteId As Integer, ByVal ComprobanteBookId As Integer, ByVal SerieName As String, ByVal AplicationDate As Date) As Boolean
+    Public Function SendOperationToFacturasFijas(ByVal ComprobanteId As Integer, ByVal ComprobanteBookId As Integer, ByVal SerieName As String, ByVal AplicationDate As Date, Optional ByVal Periodicidad As String = Nothing) As Boolean
       ' Copies the invoice's operation into the eFact_FacturasFijas book for recurring billing,
       ' rather than into the series' book.
       Try
@@ -415,7 +415,7 @@ Namespace BusinessLayer
             ' Periodicidad and SiguienteFecha are set only for a date after 1 January 1900;
             ' otherwise the imported values stay.
             If IsDate(AplicationDate) AndAlso AplicationDate > New Date(1900, 1, 1) Then
-              eBook.dtEnc.Rows(0)("Periodicidad") = 2
+              eBook.dtEnc.Rows(0)("Periodicidad") = If(String.IsNullOrEmpty(Periodicidad), CObj(2), Periodicidad)
               eBook.dtEnc.Rows(0)("SiguienteFecha") = AplicationDate
             End If
             eBook.dtEnc.Rows(0)("FolioSerie") = DBNull.Value
@@ -434,7 +434,7 @@ Namespace BusinessLayer
       End Try
     End Function
 
-    Public Function SendOperationToFacturasFijas2(ByVal OperacionId As Integer, ByVal OperacionBookId As Integer, ByVal SerieName As String, ByVal AplicationDate As Date) As Boolean
+    Public Function SendOperationToFacturasFijas2(ByVal OperacionId As Integer, ByVal OperacionBookId As Integer, ByVal SerieName As String, ByVal AplicationDate As Date, Optional ByVal Periodicidad As String = Nothing) As Boolean
       ' Same as SendOperationToFacturasFijas, but takes the operation id directly instead of
       ' reading it from the stored invoice.
       Try
@@ -460,7 +460,7 @@ Namespace BusinessLayer
             eBook.dtEnc.Rows(0)("UUID") = DBNull.Value
             eBook.dtEnc.Rows(0)("FechaTimbrado") = DBNull.Value
             If IsDate(AplicationDate) AndAlso AplicationDate > New Date(1900, 1, 1) Then
-              eBook.dtEnc.Rows(0)("Periodicidad") = 2
+              eBook.dtEnc.Rows(0)("Periodicidad") = If(String.IsNullOrEmpty(Periodicidad), CObj(2), Periodicidad)
               eBook.dtEnc.Rows(0)("SiguienteFecha") = AplicationDate
             End If
             eBook.dtEnc.Rows(0)("FolioSerie") = DBNull.Value
