@@ -56,6 +56,12 @@ Namespace BusinessLayer
             ComprobanteInfo.CFDXML = document.OuterXml
         End Sub
 
+        ''' <summary>Genera el CFDI de la operación (como CreateCfdWithLorvavexLibrary2); devuelve el Id del comprobante registrado.</summary>
+        Public Function CreateCfdWithLorvavexLibrary(ByVal OperacionInfo As CLS_OperacionInfo, Optional ByVal AddendaInfo As Object = Nothing) As Integer
+            Dim comprobante As CLS_ComprobanteInfo = CreateCfdWithLorvavexLibrary2(OperacionInfo, AddendaInfo)
+            Return If(comprobante Is Nothing, 0, comprobante.Id)
+        End Function
+
     End Class
 
 End Namespace
