@@ -300,6 +300,11 @@ Namespace BusinessLayer.Interfaces
             Return Comprobante IsNot Nothing AndAlso CBool(Row(ImportCFDXMLBAL.FieldsNames.VERIFIED))
         End Function
 
+        ''' <summary>True cuando el comprobante se leyó y la fila (si lleva la columna de verificación) pasó la validación ante el SAT.</summary>
+        Public Function IsValidForImport(ByVal Comprobante As Object, ByVal Row As DataRow, ByRef Folio As Integer, ByVal IsImportacionPorUsuario As Boolean, ByVal IsInstalledNewHash As Boolean, ByVal Owner As Object) As Boolean
+            Return Comprobante IsNot Nothing AndAlso (Not Row.Table.Columns.Contains(ImportCFDXMLBAL.FieldsNames.VERIFIED) OrElse CBool(Row(ImportCFDXMLBAL.FieldsNames.VERIFIED)))
+        End Function
+
         ''' <summary>El proveedor (libro eSupplier) y su correo para el emisor de cada fila.</summary>
         Public Sub LoadSupplierInfo()
             Dim book As New CLS_SupplierBAL()
@@ -432,7 +437,7 @@ Namespace BusinessLayer.Interfaces
         End Function
 
         ''' <summary>True cuando el comprobante se leyó y la fila no tiene error, o se fuerza la importación; cuenta los errores.</summary>
-        Public Function IsValidForImport(ByVal Data As DataSet, ByVal Row As DataRow, ByRef CountError As Integer, ByVal ForceFullImport As Boolean, ByVal IsInstalledNewHash As Boolean, ByVal Owner As Object) As Boolean
+        Public Overloads Function IsValidForImport(ByVal Data As DataSet, ByVal Row As DataRow, ByRef CountError As Integer, ByVal ForceFullImport As Boolean, ByVal IsInstalledNewHash As Boolean, ByVal Owner As Object) As Boolean
             Dim valid As Boolean = Data IsNot Nothing AndAlso Data.Tables.Count > 0 AndAlso (ForceFullImport OrElse Not Row.Table.Columns.Contains("Error") OrElse CInt(Row("Error")) = 0)
             If Not valid Then CountError += 1
             Return valid
