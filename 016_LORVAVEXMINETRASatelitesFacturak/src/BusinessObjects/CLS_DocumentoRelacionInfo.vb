@@ -25,6 +25,23 @@ Namespace BusinessObjects
         Public Property TipoRelacion As String
         Public Property IsGenerated As Boolean
 
+        ''' <summary>Los nombres de las columnas de las tablas de relaciones que leen las pantallas.</summary>
+        Public Enum Field
+            OperationId
+            ComprobanteId
+            ComprobanteBookId
+            UUID
+            FolioSeries
+            FolioNumber
+            Total
+            UUIDRelacionado
+            FolioNumberRelacionado
+            Observaciones2
+            ExtraNumerico1
+            ExtraNumerico5
+            GenNotaAnticipo
+        End Enum
+
     End Class
 
 End Namespace
