@@ -111,6 +111,12 @@ Namespace EntityObjects
             Return Pagos.Count
         End Function
 
+        ''' <summary>Desmarca como importada la operación de ese número de control (folio) y serie, para que Facturak la lea otra vez; los renglones desmarcados.</summary>
+        Public Function UpdateEdiciones(ByVal Folio As String, ByVal Serie As String) As Integer
+            CreateTables()
+            Return DataLayer.Execute(ConnectionString, "UPDATE InterfaseOperacion SET FacturakProcesado = 0 WHERE NumeroControl = @p0 AND FolioSerie = @p1 AND ISNULL(FacturakProcesado, 0) = 1", Folio, Serie)
+        End Function
+
         ''' <summary>La operación aún no importada con ese número de control y serie, con su detalle; Nothing si no hay.</summary>
         Public Function GetGenericSQLOperation(ByVal NumeroControl As String, ByVal FolioSerie As String) As CLS_InterfaseGenericOperationInfo
             CreateTables()
