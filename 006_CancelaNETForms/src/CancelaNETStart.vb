@@ -34,7 +34,11 @@ Public Module CancelaNETStart
         New CancelaNETScreen With {.Code = "E", .Caption = "Datos de la Empresa", .Open = Function(Extra) BookScreen(CLS_CompaniaBAL.BookName, Function() New CLS_CompaniaBAL().GetDocumentNumber())},
         New CancelaNETScreen With {.Code = "PCAN", .Caption = "Cancelaciones Pendientes", .Extra = "1", .Open = Function(Extra) New LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.Forms.InvoiceListForm With {.TipoPendiente = CInt(Val(Extra))}},
         New CancelaNETScreen With {.Code = "REP", .Caption = "Histórico de Cancelaciones", .Extra = "1", .Reason = "El reporte de CLS_FacturasCancelacion_BAL (012) aún no existe."},
-        New CancelaNETScreen With {.Code = "CHK", .Caption = "Verificación de Tablas", .Reason = "CLS_Cancelacion_CHK (018) aún no compila."}}
+        New CancelaNETScreen With {.Code = "CHK", .Caption = "Verificación de Tablas", .Open = Function(Extra)
+                                                                                          ' A job without a screen: the install routine's books, menu and ribbon rows.
+                                                                                          Call New LORVAVEX.MINETRA.Satelites.CancelaNET.BusinessLayer.CLS_Cancelacion_CHK().ExecuteAssemblyBookStructure()
+                                                                                          Return Nothing
+                                                                                      End Function}}
 
     ''' <summary>
     ''' The framework's book screen on a book of the project: on its document, for a book of one document, else on a new one.
