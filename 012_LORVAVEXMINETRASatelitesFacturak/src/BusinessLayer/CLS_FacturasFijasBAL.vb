@@ -44,5 +44,16 @@ Public Class CLS_FacturasFijasBAL
             End If
         End If
     End Function
+
+    ''' <summary>Los renglones de la consulta dada; sin consulta, los encabezados del libro de facturas fijas.</summary>
+    Public Function GetFacturasFijas(ByVal Sql As String) As DataTable
+        Dim cnx As String = Procnasa.GLOBAL.CONFIG.SystemConnectionString
+        If String.IsNullOrEmpty(Sql) Then
+            Dim table As String = DataLayer.HeaderTableName(cnx, BookName)
+            If String.IsNullOrEmpty(table) Then Return New DataTable()
+            Sql = String.Format("select * from {0} where NUM_DOC > 0", table)
+        End If
+        Return DataLayer.QueryTable(cnx, Sql)
+    End Function
 End Class
 End Namespace
