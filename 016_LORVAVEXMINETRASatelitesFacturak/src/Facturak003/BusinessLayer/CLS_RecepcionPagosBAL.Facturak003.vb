@@ -43,6 +43,11 @@ Namespace BusinessLayer.Complementos
             Return m_RecepcionPagosDAO.PagoActual(ID)
         End Function
 
+        ''' <summary>Suprime el pago de ese Id con sus documentos, su comprobante y su póliza (la pantalla ya preguntó, si Pregunta); 1 si lo suprimió.</summary>
+        Public Function SuprimirPago(ByVal ID As Integer, ByVal Pregunta As Boolean) As Integer
+            Return m_RecepcionPagosDAO.SuprimirPago(ID)
+        End Function
+
     End Class
 
 End Namespace
