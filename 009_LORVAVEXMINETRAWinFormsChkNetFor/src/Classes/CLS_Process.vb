@@ -167,7 +167,16 @@ Namespace Global.LORVAVEX.MINETRA.WinForms.Chk_Net.Classes
         End Function
 
         ''' <summary>Adds a line to the log of the process (a new file under the main path once the name has been cleared).</summary>
+        ' The wizard's steps write and read the log from several threads.
+        Private Shared ReadOnly LogLock As New Object()
+
         Public Shared Sub WriteOnLog(ByVal Text As String)
+            SyncLock LogLock
+                WriteOnLogFile(Text)
+            End SyncLock
+        End Sub
+
+        Private Shared Sub WriteOnLogFile(ByVal Text As String)
             If String.IsNullOrEmpty(PathFiles.MainPath) Then Return
             If String.IsNullOrEmpty(PathFiles._LogFullFileName) Then
                 Dim Folder As String = IO.Path.Combine(PathFiles.MainPath, "_VersionesMinetra", "Logs")
@@ -178,8 +187,10 @@ Namespace Global.LORVAVEX.MINETRA.WinForms.Chk_Net.Classes
         End Sub
 
         Public Shared Function ReadLogFile() As String()
-            If String.IsNullOrEmpty(PathFiles._LogFullFileName) OrElse Not IO.File.Exists(PathFiles._LogFullFileName) Then Return New String() {}
-            Return IO.File.ReadAllLines(PathFiles._LogFullFileName)
+            SyncLock LogLock
+                If String.IsNullOrEmpty(PathFiles._LogFullFileName) OrElse Not IO.File.Exists(PathFiles._LogFullFileName) Then Return New String() {}
+                Return IO.File.ReadAllLines(PathFiles._LogFullFileName)
+            End SyncLock
         End Function
 
     End Class
