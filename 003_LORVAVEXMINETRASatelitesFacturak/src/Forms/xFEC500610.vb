@@ -96,18 +96,18 @@ Public Class xFEC500610
 
                         'Crear Operación
                         Dim iId As Integer
-                        Dim lstReceptores As List(Of CommonObjects.CLS_ClienteInfo)
+                        Dim lstReceptores As List(Of CLS_ClienteInfo)
                         Dim dblTasa As Decimal
                         Dim nId_FActura As Integer
 
                         iId = aRow("IdCliente")
                         dblTasa = aRow("TasaIva")
-                        lstReceptores = New BusinessLayer.CLS_ClienteBAL().FindBy(New CommonObjects.CLS_ClienteInfo With {.Id = iId})
+                        lstReceptores = New BusinessLayer.CLS_ClienteBAL().FindBy(New CLS_ClienteInfo With {.Id = iId})
 
                         ' When the client is not found, the receipt is skipped silently. It is
                         ' neither counted nor listed among the errors.
                         If lstReceptores IsNot Nothing AndAlso lstReceptores.Count > 0 Then
-                            Dim oFacturaInfo As New CommonObjects.CLS_OperacionInfo
+                            Dim oFacturaInfo As New CLS_OperacionInfo
                             With oFacturaInfo
                                 .ExpedidoEn = SucursalInfo
                                 .FormaPago = "Efectivo"
@@ -132,7 +132,7 @@ Public Class xFEC500610
                                 .TotalImporte = .Subtotal + .TotalIva
 
 
-                                .Detalle.Add(New BusinessLayer.CLS_OperacionDetalleInfo With
+                                .Detalle.Add(New CLS_OperacionDetalleInfo With
                                {
                                    .Cantidad = 1,
                                    .Descripcion = "Anticipo de sueldo",
