@@ -1,0 +1,300 @@
+Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Complementos
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak
+
+Namespace BusinessLayer.Complementos
+
+    Partial Public Class CLS_RecepcionPagosBAL
+
+        Private Shared ReadOnly NsCfdi As XNamespace = "http://www.sat.gob.mx/cfd/4"
+        Private Shared ReadOnly NsPago10 As XNamespace = "http://www.sat.gob.mx/Pagos"
+        Private Shared ReadOnly NsPago20 As XNamespace = "http://www.sat.gob.mx/Pagos20"
+        Private Const EsquemaPago10 As String = "http://www.sat.gob.mx/Pagos http://www.sat.gob.mx/sitio_internet/cfd/Pagos/Pagos10.xsd"
+        Private Const EsquemaPago20 As String = "http://www.sat.gob.mx/Pagos20 http://www.sat.gob.mx/sitio_internet/cfd/Pagos/Pagos20.xsd"
+
+#Region "Operación del pago"
+
+        ''' <summary>
+        ''' La operación de un comprobante de pago para el receptor de la operación dada (su sucursal, su receptor, su residencia
+        ''' fiscal y su registro tributario). Sin UUID relacionado, toma el UUIDCFDIRelacionado de la operación.
+        ''' </summary>
+        Public Function CreateOperacionPago(ByVal OperacionInfo As CLS_OperacionInfo, ByVal UUIDRelacionado As String, ByVal TipoRelacion As String) As CLS_OperacionInfo
+            If OperacionInfo Is Nothing Then Throw New ArgumentNullException(NameOf(OperacionInfo))
+            Dim receptor As CLS_ClienteInfo = If(OperacionInfo.Receptor, New CLS_ClienteInfo)
+            Dim uuid As String = If(String.IsNullOrEmpty(UUIDRelacionado), OperacionInfo.UUIDCFDIRelacionado, UUIDRelacionado)
+            Dim operacion As CLS_OperacionInfo = CreateOperacionPago(OperacionInfo.ExpedidoEn?.CodigoPostal, receptor.Rfc, receptor.RazonSocial,
+                                                                     OperacionInfo.ResidenciaFiscal, OperacionInfo.NumRegIdTrib, uuid, TipoRelacion, Nothing,
+                                                                     receptor.Email, receptor.RegimenFiscalReceptor,
+                                                                     If(String.IsNullOrEmpty(receptor.CodigoPostal), receptor.DomicilioFical?.CodigoPostal, receptor.CodigoPostal))
+            operacion.IDCliente = OperacionInfo.IDCliente
+            Return operacion
+        End Function
+
+        ''' <summary>
+        ''' Crea y guarda la operación de un comprobante de pago (tipo P) en la serie de pagos dada o, sin ella, en la primera
+        ''' serie de pagos: un solo concepto "Pago" (84111506, ACT, valor 0, no objeto de impuesto), moneda XXX, uso CP01,
+        ''' expedido en ese código postal, para ese receptor; con el CFDI relacionado si se da su UUID (relación 04 si no
+        ''' se dice otra). Devuelve la operación con su Id.
+        ''' </summary>
+        Public Function CreateOperacionPago(ByVal CodigoPostal As String, ByVal Rfc As String, ByVal RazonSocial As String, ByVal ResidenciaFiscal As String,
+                                            ByVal NumRegIdTrib As String, ByVal UUIDRelacionado As String, ByVal TipoRelacion As String,
+                                            ByVal SerieInfo As CLS_SerieInfo, ByVal Email As String, ByVal RegimenFiscalReceptor As String,
+                                            ByVal DomicilioFiscalReceptor As String) As CLS_OperacionInfo
+            Dim serieBAL As New CLS_SerieBAL
+            Dim serie As CLS_SerieInfo = SerieInfo
+            If serie Is Nothing Then
+                Dim series As DataTable = serieBAL.GetSeriesPAG()
+                If series Is Nothing OrElse series.Rows.Count = 0 Then Throw New Exception("No existe una serie de PAGOS. Favor de revisar sus series.")
+                serie = serieBAL.GetSerie(CInt(series.Rows(0)("Id")))
+            ElseIf serie.Id > 0 Then
+                serie = If(serieBAL.GetSerie(serie.Id), serie)
+            End If
+            If serie Is Nothing Then Throw New Exception("No existe una serie de PAGOS. Favor de revisar sus series.")
+
+            Dim operacion As New CLS_OperacionInfo With {
+                .Serie = serie, .FolioSerie = serie.Serie, .BookId = serie.BookId,
+                .TipoComprobante = New CLS_TipoComprobanteInfo With {.Id = serie.OperationType, .TipoCfd = TypeCFD.Pago},
+                .InvoiceDate = Now, .Moneda = "XXX", .ExportacionSAT = "01", .UsoCFDI = "CP01",
+                .ResidenciaFiscal = ResidenciaFiscal, .NumRegIdTrib = NumRegIdTrib}
+            operacion.ExpedidoEn.CodigoPostal = CodigoPostal
+            With operacion.Receptor
+                .Rfc = Rfc
+                .RazonSocial = RazonSocial
+                .Email = Email
+                .RegimenFiscalReceptor = RegimenFiscalReceptor
+                .CodigoPostal = DomicilioFiscalReceptor
+                .UsoCFDI = "CP01"
+            End With
+            If Not String.IsNullOrEmpty(UUIDRelacionado) Then
+                operacion.UUIDCFDIRelacionado = UUIDRelacionado
+                operacion.TipoRelacionCFDIRelacionado = If(String.IsNullOrEmpty(TipoRelacion), "04", TipoRelacion)
+            End If
+            operacion.Detalle.Add(New EntityObjects.CLS_OperacionDetalleInfo With {
+                .ClaveProdServ = "84111506", .Cantidad = 1, .ClaveUnidad = "ACT", .Descripcion = "Pago",
+                .ValorUnitario = 0, .Importe = 0, .ObjetoImp = "01"})
+            operacion.Id = New CLS_OperacionBAL().Save(serie, operacion)
+            Return operacion
+        End Function
+
+#End Region
+
+#Region "Complemento de pagos"
+
+        ''' <summary>El complemento de recepción de pagos 1.0 (pago10:Pagos) de los pagos, con sus documentos relacionados.</summary>
+        Public Function ConvertPagotoCFDPago(ByVal Pagos As List(Of CLS_Pago)) As XElement
+            Dim complemento As New XElement(NsPago10 + "Pagos", New XAttribute(XNamespace.Xmlns + "pago10", NsPago10.NamespaceName), New XAttribute("Version", "1.0"))
+            For Each p As CLS_Pago In Pagos
+                Dim pago As XElement = ElementoPago(NsPago10, p, False)
+                For Each d As CLS_DoctoRelacionado In p.Documentos
+                    pago.Add(Atributos(New XElement(NsPago10 + "DoctoRelacionado"),
+                        "IdDocumento", d.IdDocumento, "Serie", d.Serie, "Folio", d.Folio, "MonedaDR", d.MonedaDR,
+                        "TipoCambioDR", If(d.MonedaDR = p.MonedaP, Nothing, d.TipoCambioDR), "MetodoDePagoDR", d.MetodoDePagoDR,
+                        "NumParcialidad", d.NumParcialidad, "ImpSaldoAnt", Importe(d.ImpSaldoAnt), "ImpPagado", Importe(d.ImpPagado),
+                        "ImpSaldoInsoluto", Importe(d.ImpSaldoInsoluto)))
+                Next
+                complemento.Add(pago)
+            Next
+            Return complemento
+        End Function
+
+        ''' <summary>
+        ''' El complemento de recepción de pagos 2.0 (pago20:Pagos) de los pagos: sus totales (el monto total de los pagos en
+        ''' MXN) y, por pago, sus documentos relacionados con su equivalencia (1 en la misma moneda, si no su tipo de cambio) y
+        ''' ObjetoImpDR 01, pues el documento relacionado no trae el desglose de sus impuestos.
+        ''' </summary>
+        Public Function ConvertPagotoCFDPago40(ByVal Pagos As List(Of CLS_Pago)) As XElement
+            Dim complemento As New XElement(NsPago20 + "Pagos", New XAttribute(XNamespace.Xmlns + "pago20", NsPago20.NamespaceName), New XAttribute("Version", "2.0"))
+            Dim total As Decimal = Pagos.Sum(Function(p) Numero(p.Monto) * If(String.IsNullOrEmpty(p.TipoCambioP) OrElse p.MonedaP = "MXN", 1D, Numero(p.TipoCambioP)))
+            complemento.Add(New XElement(NsPago20 + "Totales", New XAttribute("MontoTotalPagos", total.ToString("0.00", Globalization.CultureInfo.InvariantCulture))))
+            For Each p As CLS_Pago In Pagos
+                Dim pago As XElement = ElementoPago(NsPago20, p, True)
+                For Each d As CLS_DoctoRelacionado In p.Documentos
+                    pago.Add(Atributos(New XElement(NsPago20 + "DoctoRelacionado"),
+                        "IdDocumento", d.IdDocumento, "Serie", d.Serie, "Folio", d.Folio, "MonedaDR", d.MonedaDR,
+                        "EquivalenciaDR", If(d.MonedaDR = p.MonedaP OrElse String.IsNullOrEmpty(d.TipoCambioDR), "1", d.TipoCambioDR),
+                        "NumParcialidad", d.NumParcialidad, "ImpSaldoAnt", Importe(d.ImpSaldoAnt), "ImpPagado", Importe(d.ImpPagado),
+                        "ImpSaldoInsoluto", Importe(d.ImpSaldoInsoluto), "ObjetoImpDR", "01"))
+                Next
+                complemento.Add(pago)
+            Next
+            Return complemento
+        End Function
+
+        ''' <summary>El elemento Pago; TipoCambioRequerido (pagos 2.0) pone 1 en MXN o cuando el pago no trae tipo de cambio.</summary>
+        Private Shared Function ElementoPago(ByVal Ns As XNamespace, ByVal p As CLS_Pago, ByVal TipoCambioRequerido As Boolean) As XElement
+            Dim fecha As Date
+            Dim fechaPago As String = If(Date.TryParse(p.FechaPago, fecha), fecha.ToString("yyyy-MM-ddTHH:mm:ss"), p.FechaPago)
+            Return Atributos(New XElement(Ns + "Pago"),
+                "FechaPago", fechaPago, "FormaDePagoP", p.FormaDePagoP, "MonedaP", p.MonedaP,
+                "TipoCambioP", If(p.MonedaP = "MXN" OrElse String.IsNullOrWhiteSpace(p.TipoCambioP), If(TipoCambioRequerido, "1", Nothing), p.TipoCambioP), "Monto", Importe(p.Monto), "NumOperacion", p.NumOperacion,
+                "RfcEmisorCtaOrd", p.RfcEmisorCtaOrd, "NomBancoOrdExt", p.NomBancoOrdExt, "CtaOrdenante", p.CtaOrdenante,
+                "RfcEmisorCtaBen", p.RfcEmisorCtaBen, "CtaBeneficiario", p.CtaBeneficiario, "TipoCadPago", p.TipoCadPago,
+                "CertPago", p.CertPago, "CadPago", p.CadPago, "SelloPago", p.SelloPago)
+        End Function
+
+        ''' <summary>Añade al elemento los atributos (nombre, valor) con valor, en ese orden.</summary>
+        Private Shared Function Atributos(ByVal Elemento As XElement, ParamArray NombresValores() As String) As XElement
+            For i As Integer = 0 To NombresValores.Length - 2 Step 2
+                If Not String.IsNullOrWhiteSpace(NombresValores(i + 1)) Then Elemento.Add(New XAttribute(NombresValores(i), NombresValores(i + 1).Trim()))
+            Next
+            Return Elemento
+        End Function
+
+        Private Shared Function Numero(ByVal Valor As String) As Decimal
+            Dim d As Decimal
+            If Decimal.TryParse(Valor, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, d) Then Return d
+            If Decimal.TryParse(Valor, d) Then Return d
+            Return 0D
+        End Function
+
+        Private Shared Function Importe(ByVal Valor As String) As String
+            If String.IsNullOrWhiteSpace(Valor) Then Return Nothing
+            Return Math.Round(Numero(Valor), 2).ToString("0.00", Globalization.CultureInfo.InvariantCulture)
+        End Function
+
+        ''' <summary>Los valores de los atributos del complemento, elemento por elemento, en el orden en que están escritos.</summary>
+        Private Shared Function CadenaComplemento(ByVal Complemento As XElement) As List(Of String)
+            Return Complemento.DescendantsAndSelf().SelectMany(Function(e) e.Attributes().Where(Function(a) Not a.IsNamespaceDeclaration).Select(Function(a) a.Value)).ToList()
+        End Function
+
+#End Region
+
+#Region "CFDI del pago"
+
+        ''' <summary>
+        ''' Genera el CFDI 4.0 de pago (tipo P) de la operación de pago con el complemento de pagos dado: con el siguiente folio
+        ''' de su serie, sellado (el complemento entra en la cadena original) con el certificado dado o el vigente, timbrado
+        ''' por el PAC y registrado en el libro de comprobantes; consume el folio y marca la operación como generada.
+        ''' La addenda no entra al CFDI de pago. Devuelve el comprobante.
+        ''' </summary>
+        Public Function CreateCfdWithLorvavexLibrary2(ByVal OperacionInfo As CLS_OperacionInfo, ByVal Pagos As XElement, ByVal AddendaInfo As Object,
+                                                       Optional ByVal CertificadoInfo As CLS_CertificadoInfo = Nothing) As CLS_ComprobanteInfo
+            If OperacionInfo Is Nothing Then Throw New ArgumentNullException(NameOf(OperacionInfo))
+            If Pagos Is Nothing Then Throw New Exception("No se ha indicado el complemento de pagos.")
+            Dim serieBAL As New CLS_SerieBAL
+            Dim serie As CLS_SerieInfo = If(OperacionInfo.Serie, serieBAL.GetSeriesBySerie(OperacionInfo.FolioSerie))
+            If serie Is Nothing Then Throw New Exception(String.Format("No existe la serie [{0}].", OperacionInfo.FolioSerie))
+            serie = If(serieBAL.GetSerie(serie.Id), serie)
+            If Not serie.Active Then Throw New Exception(String.Format("La serie indicada [{0}] no es una serie valida", serie.Serie))
+            If serie.NextFolio > serie.LastFolio Then Throw New Exception(String.Format("No hay folios disponibles para la serie [{0}]. Favor de verificar su serie.", serie.Serie))
+
+            Dim fecha As Date = If(OperacionInfo.InvoiceDate = Date.MinValue, Now, OperacionInfo.InvoiceDate)
+            Dim certificado As CLS_CertificadoInfo = If(CertificadoInfo, New CLS_CertificadoBAL().GetCertificadoActivo(fecha))
+            If certificado Is Nothing Then Throw New Exception("No existen CERTIFICADOS disponibles para generar CFD. Favor de revisar sus certificados.")
+            Dim compania As CLS_CompaniaInfo = New CLS_CompaniaBAL().GetCompaniaInfo()
+            If compania Is Nothing Then Throw New Exception("No existen datos de la compañia. Favor de revisar su configuración.")
+
+            If OperacionInfo.TipoComprobante Is Nothing Then OperacionInfo.TipoComprobante = New CLS_TipoComprobanteInfo With {.Id = serie.OperationType, .TipoCfd = TypeCFD.Pago}
+            Dim lugar As String = If(String.IsNullOrEmpty(OperacionInfo.ExpedidoEn?.CodigoPostal), compania.CodigoPostal, OperacionInfo.ExpedidoEn.CodigoPostal)
+            Dim cfdi = CLS_OperacionBAL.BuildCfdi40(OperacionInfo, serie, compania.Rfc, compania.RazonSocial, compania.RegimenFiscal, lugar)
+            ' El comprobante de pago no lleva forma ni método de pago, ni impuestos, y sus importes son cero en moneda XXX.
+            cfdi.TipoDeComprobante = CFDLib.Entities.Cfd33.Enums.c_TipoDeComprobante.P
+            cfdi.Moneda = "XXX"
+            cfdi.TipoCambio = Nothing
+            cfdi.FormaPago = Nothing
+            cfdi.MetodoPago = Nothing
+            cfdi.CondicionesDePago = Nothing
+            cfdi.Descuento = Nothing
+            cfdi.Impuestos = Nothing
+            cfdi.SubTotal = 0D
+            cfdi.Total = 0D
+            cfdi.Exportacion = "01"
+            cfdi.Receptor.UsoCFDI = "CP01"
+
+            ' CFDLib no escribe el complemento de pagos: su cadena se añade a la del comprobante y se sella aquí.
+            Dim generador As New CFDLib.CFD40()
+            Dim cadenaComprobante As String = generador.GeneraCadenaOriginal(cfdi)
+            Dim piezas As List(Of String) = CadenaComplemento(Pagos)
+            Dim cadena As String = cadenaComprobante.Substring(0, cadenaComprobante.Length - 2) & "|" &
+                                   String.Join("|", piezas.Select(Function(v) CFDLib.Functions_and_Items.Formato.Normaliza(v))) & "||"
+            Dim xml As String = generador.GeneraCFDI(cfdi, certificado.CetificateFileBytes, certificado.KeyFileBytes, certificado.Password)
+            Dim sello As String = CFDLib.Utilities.Sello.Firmar(cadena, CFDLib.Utilities.Sello.LeerLlave(certificado.KeyFileBytes, certificado.Password))
+            Dim documento As XDocument = XDocument.Parse(xml)
+            Dim raiz As XElement = documento.Root
+            raiz.SetAttributeValue("Sello", sello)
+            Dim esNs20 As Boolean = Pagos.Name.Namespace = NsPago20
+            Dim prefijo As String = If(esNs20, "pago20", "pago10")
+            If raiz.Attribute(XNamespace.Xmlns + prefijo) Is Nothing Then raiz.Add(New XAttribute(XNamespace.Xmlns + prefijo, Pagos.Name.NamespaceName))
+            Dim xsi As XNamespace = "http://www.w3.org/2001/XMLSchema-instance"
+            Dim esquema As XAttribute = raiz.Attribute(xsi + "schemaLocation")
+            If esquema IsNot Nothing Then esquema.Value = esquema.Value & " " & If(esNs20, EsquemaPago20, EsquemaPago10)
+            Dim pagosXml As New XElement(Pagos)
+            pagosXml.Attributes().Where(Function(a) a.IsNamespaceDeclaration).Remove()
+            Dim cfdiNs As XNamespace = raiz.Name.Namespace
+            Dim complemento As XElement = raiz.Element(cfdiNs + "Complemento")
+            If complemento Is Nothing Then
+                complemento = New XElement(cfdiNs + "Complemento")
+                Dim addenda As XElement = raiz.Element(cfdiNs + "Addenda")
+                If addenda IsNot Nothing Then addenda.AddBeforeSelf(complemento) Else raiz.Add(complemento)
+            End If
+            complemento.Add(pagosXml)
+            documento.Declaration = New XDeclaration("1.0", "UTF-8", Nothing)
+            Dim sellado As String = documento.Declaration.ToString() & documento.Root.ToString(SaveOptions.DisableFormatting)
+
+            Dim credenciales As EntityObjects.CLS_Credentials_Info = CLS_PAC_BAL.GetPacCredentials(CLS_GeneralConfigInfo.ePSECFDI.SW)
+            Dim handler As New CFDLib.Bussines.FacturaHandler()
+            Dim timbrado As String = handler.InvoiceOneTimbraCFDI(gGeneralConfig IsNot Nothing AndAlso gGeneralConfig.CFDIEnProduccion, credenciales.Username, credenciales.Password, sellado)
+            Dim timbre As CFDLib.Entities.TimbreFiscalDigitalEntity = handler.GetTimbreFiscalDigital(timbrado)
+
+            Dim comprobante As New CLS_ComprobanteInfo With {
+                .FolioSeries = serie.Serie, .FolioNumber = CStr(serie.NextFolio), .FolioApprovalNumber = serie.ApprovalNumber, .FolioApprovalYear = serie.ApprovalYear,
+                .CertificateSerialNumber = cfdi.NoCertificado, .DigitalSeal = sello, .OriginalString = cadena, .CFDXML = timbrado,
+                .Version = cfdi.Version, .UUID = timbre.UUID, .FechaTimbrado = timbre.FechaTimbrado, .InvoiceDate = cfdi.Fecha,
+                .EmisorRFC = compania.Rfc, .EmisorName = compania.RazonSocial, .ReceptorRfc = cfdi.Receptor.Rfc, .ReceptorName = cfdi.Receptor.Nombre,
+                .Email = OperacionInfo.Receptor.Email, .SubTotal = 0D, .Iva = 0D, .Total = 0D, .Moneda = cfdi.Moneda, .Paridad = 1D,
+                .OperationType = If(OperacionInfo.TipoComprobante?.Id, serie.OperationType),
+                .SerieId = serie.Id, .OperationId = OperacionInfo.Id, .OperationBookId = serie.BookId, .IDCliente = OperacionInfo.IDCliente}
+            If New CLS_ComprobanteBAL().Save(comprobante, Date.MinValue) <= 0 Then
+                Throw New Exception("Problema al guardar [CFD] en Base de Datos. Contacte a su administrador de sistemas.")
+            End If
+            serieBAL.SetNextFolio(serie)
+            OperacionInfo.IsGenerated = True
+            OperacionInfo.UUID = timbre.UUID
+            OperacionInfo.BookId = serie.BookId
+            OperacionInfo.FolioNumber = comprobante.FolioNumber
+            Call New CLS_OperacionBAL().UpdateStatusGenerado(OperacionInfo)
+            Return comprobante
+        End Function
+
+#End Region
+
+#Region "Guardar"
+
+        ''' <summary>
+        ''' Guarda los pagos en el libro de pagos (nuevos o actualizados), sus documentos relacionados ligados al pago y los
+        ''' impuestos del pago con sus retenciones y traslados. Devuelve el Id del primer pago.
+        ''' </summary>
+        Public Function Save(ByVal Pagos As List(Of CLS_Pago)) As Integer
+            If Pagos Is Nothing OrElse Pagos.Count = 0 Then Return 0
+            For Each p As CLS_Pago In Pagos
+                If p.Id > 0 Then m_RecepcionPagosDAO.Update2(p) Else p.Id = m_RecepcionPagosDAO.Insert2(p)
+                For Each d As CLS_DoctoRelacionado In p.Documentos
+                    d.OperacionId = p.Id
+                    If d.Id > 0 Then m_RecepcionPagosDAO.Update3(d) Else d.Id = m_RecepcionPagosDAO.Insert3(d)
+                Next
+                If p.Impuestos IsNot Nothing Then
+                    For Each i As CFDLib.CLS_Impuestos In p.Impuestos
+                        i.OperacionId = p.Id
+                        If i.Id > 0 Then m_RecepcionPagosDAO.Update4(i) Else i.Id = m_RecepcionPagosDAO.Insert4(i)
+                        If i.Retenciones IsNot Nothing Then
+                            For Each r As CFDLib.CLS_Retencion In i.Retenciones
+                                r.OperacionId = p.Id
+                                If r.Id > 0 Then m_RecepcionPagosDAO.Update5(r) Else r.Id = m_RecepcionPagosDAO.Insert5(r)
+                            Next
+                        End If
+                        If i.Traslados IsNot Nothing Then
+                            For Each t As CFDLib.CLS_Traslado In i.Traslados
+                                t.OperacionId = p.Id
+                                If t.Id > 0 Then m_RecepcionPagosDAO.Update6(t) Else t.Id = m_RecepcionPagosDAO.Insert6(t)
+                            Next
+                        End If
+                    Next
+                End If
+            Next
+            Return Pagos(0).Id
+        End Function
+
+#End Region
+
+    End Class
+
+End Namespace
