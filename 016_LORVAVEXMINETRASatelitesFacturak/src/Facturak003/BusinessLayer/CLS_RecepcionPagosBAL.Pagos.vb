@@ -295,6 +295,107 @@ Namespace BusinessLayer.Complementos
 
 #End Region
 
+#Region "Actualizar, enviar, exportar y leer pagos"
+
+        ''' <summary>
+        ''' Actualiza el pago guardado IDP con los datos bancarios y de cadena del primer pago de la lista, y sus documentos
+        ''' relacionados (los que ya tienen Id se actualizan, los nuevos se ligan a IDP). Devuelve IDP, o 0 si no se actualizó.
+        ''' </summary>
+        Public Function ActualizarPagos(ByVal IDP As Integer, ByVal Pagos As List(Of CLS_Pago)) As Integer
+            If IDP <= 0 OrElse Pagos Is Nothing OrElse Pagos.Count = 0 Then Return 0
+            Dim resultado As Integer = m_RecepcionPagosDAO.UpdatePago(IDP, Pagos(0))
+            For Each d As CLS_DoctoRelacionado In Pagos(0).Documentos
+                d.OperacionId = IDP
+                If d.Id > 0 Then m_RecepcionPagosDAO.Update3(d) Else d.Id = m_RecepcionPagosDAO.Insert3(d)
+            Next
+            Return resultado
+        End Function
+
+        ''' <summary>
+        ''' Envía por correo el CFDI del pago IdPago (el comprobante que lo timbró) a los correos dados (separados por |, ; o ,)
+        ''' o, sin ellos, al correo del cliente del receptor; con copia y copia oculta si se dan. Imprimir lo imprime además en
+        ''' la impresora de facturas y, con ImprimirAux, también en la auxiliar. Devuelve 1 si se envió y 0 si el pago no
+        ''' tiene comprobante timbrado o no hay a quién enviarlo; con UnSoloPago, un error se lanza en vez de devolver 0.
+        ''' </summary>
+        Public Function EnvioCorreoPago(ByVal IdPago As Integer, Optional ByVal Correos As String = "", Optional ByVal Imprimir As Boolean = False,
+                                        Optional ByVal ImprimirAux As Boolean = False, Optional ByVal UnSoloPago As Boolean = False,
+                                        Optional ByVal CC As String = "", Optional ByVal CCO As String = "") As Integer
+            Try
+                Dim renglon As DataRow = m_RecepcionPagosDAO.EmailPago(IdPago)
+                If renglon Is Nothing Then Return 0
+                Dim comprobanteBAL As New CLS_ComprobanteBAL
+                Dim comprobante As CLS_ComprobanteInfo = comprobanteBAL.GetComprobante(New CLS_ComprobanteInfo With {
+                    .Id = CInt(renglon("NUM_DOC")), .ComprobanteBookId = CInt(renglon("ComprobanteBookID"))})
+                If comprobante Is Nothing OrElse String.IsNullOrEmpty(comprobante.UUID) Then Return 0
+                Dim destino As String = If(String.IsNullOrWhiteSpace(Correos), If(IsDBNull(renglon("Email")), String.Empty, CStr(renglon("Email"))), Correos)
+                destino = destino.Replace("|"c, ";"c)
+                If String.IsNullOrWhiteSpace(destino) Then Return 0
+                comprobante.Email = destino
+                Dim operacion As CLS_OperacionInfo = Nothing
+                If comprobante.OperationBookId > 0 Then operacion = New CLS_OperacionBAL().GetOperacionByComprobante(Nothing, comprobante.OperationBookId, comprobante.OperationId)
+                If operacion IsNot Nothing Then operacion.Receptor.Email = destino
+                comprobanteBAL.SendByMail3(comprobante, operacion, True, Imprimir, gSystemConfig.PrinterNameFacturas,
+                                           If(ImprimirAux, gSystemConfig.PrinterNameFacturasAux, String.Empty), CC, CCO)
+                Return 1
+            Catch ex As Exception
+                If UnSoloPago Then Throw
+                Return 0
+            End Try
+        End Function
+
+        ''' <summary>
+        ''' Escribe el XML del comprobante de pago Id (de esa fecha de alta) en la carpeta dada, con el nombre de salida del
+        ''' comprobante. Devuelve la ruta del archivo, o vacío si el comprobante no existe o no tiene XML.
+        ''' </summary>
+        Public Function ExportToXML2(ByVal Id As Integer, ByVal Path As String, ByVal FechaAlta As Date) As String
+            Dim comprobanteBAL As New CLS_ComprobanteBAL
+            Dim comprobante As CLS_ComprobanteInfo = comprobanteBAL.GetComprobanteByNum_DocFecha(CStr(Id), FechaAlta)
+            If comprobante Is Nothing OrElse String.IsNullOrEmpty(comprobante.CFDXML) Then Return String.Empty
+            Dim nombre As String = comprobanteBAL.GetComprobanteOutputFileName(comprobante)
+            If String.IsNullOrEmpty(nombre) Then nombre = String.Format("{0}{1}", comprobante.FolioSeries, comprobante.FolioNumber)
+            If Not nombre.EndsWith(".xml", StringComparison.OrdinalIgnoreCase) Then nombre &= ".xml"
+            IO.Directory.CreateDirectory(Path)
+            Dim archivo As String = IO.Path.Combine(Path, IO.Path.GetFileName(nombre))
+            IO.File.WriteAllText(archivo, comprobante.CFDXML, New Text.UTF8Encoding(False))
+            Return archivo
+        End Function
+
+        ''' <summary>
+        ''' Los pagos del complemento de recepción de pagos (1.0 o 2.0) de un CFDI, cada uno con sus documentos relacionados;
+        ''' vacía si el XML no trae el complemento.
+        ''' </summary>
+        Public Function GetListPagosFromXML(ByVal CFDXML As String) As List(Of CLS_Pago)
+            Dim lista As New List(Of CLS_Pago)
+            If String.IsNullOrWhiteSpace(CFDXML) Then Return lista
+            Dim documento As XDocument = XDocument.Parse(CFDXML)
+            Dim pagos As XElement = documento.Descendants().FirstOrDefault(Function(e) e.Name.LocalName = "Pagos" AndAlso (e.Name.Namespace = NsPago10 OrElse e.Name.Namespace = NsPago20))
+            If pagos Is Nothing Then Return lista
+            For Each e As XElement In pagos.Elements(pagos.Name.Namespace + "Pago")
+                Dim p As New CLS_Pago With {
+                    .Version = Valor(pagos, "Version"), .FechaPago = Valor(e, "FechaPago"), .FormaDePagoP = Valor(e, "FormaDePagoP"),
+                    .MonedaP = Valor(e, "MonedaP"), .TipoCambioP = Valor(e, "TipoCambioP"), .Monto = Valor(e, "Monto"),
+                    .NumOperacion = Valor(e, "NumOperacion"), .RfcEmisorCtaOrd = Valor(e, "RfcEmisorCtaOrd"), .NomBancoOrdExt = Valor(e, "NomBancoOrdExt"),
+                    .CtaOrdenante = Valor(e, "CtaOrdenante"), .RfcEmisorCtaBen = Valor(e, "RfcEmisorCtaBen"), .CtaBeneficiario = Valor(e, "CtaBeneficiario"),
+                    .TipoCadPago = Valor(e, "TipoCadPago"), .CertPago = Valor(e, "CertPago"), .CadPago = Valor(e, "CadPago"), .SelloPago = Valor(e, "SelloPago")}
+                For Each d As XElement In e.Elements(pagos.Name.Namespace + "DoctoRelacionado")
+                    p.Documentos.Add(New CLS_DoctoRelacionado With {
+                        .IdDocumento = Valor(d, "IdDocumento"), .Serie = Valor(d, "Serie"), .Folio = Valor(d, "Folio"), .MonedaDR = Valor(d, "MonedaDR"),
+                        .TipoCambioDR = If(Valor(d, "TipoCambioDR"), Valor(d, "EquivalenciaDR")), .MetodoDePagoDR = Valor(d, "MetodoDePagoDR"),
+                        .NumParcialidad = Valor(d, "NumParcialidad"), .ImpSaldoAnt = Valor(d, "ImpSaldoAnt"), .ImpPagado = Valor(d, "ImpPagado"),
+                        .ImpSaldoInsoluto = Valor(d, "ImpSaldoInsoluto")})
+                Next
+                lista.Add(p)
+            Next
+            Return lista
+        End Function
+
+        Private Shared Function Valor(ByVal Elemento As XElement, ByVal Nombre As String) As String
+            Dim a As XAttribute = Elemento.Attribute(Nombre)
+            Return If(a Is Nothing, Nothing, a.Value)
+        End Function
+
+#End Region
+
     End Class
 
 End Namespace
