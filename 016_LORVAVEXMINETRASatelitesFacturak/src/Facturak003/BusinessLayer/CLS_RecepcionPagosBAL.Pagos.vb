@@ -396,6 +396,94 @@ Namespace BusinessLayer.Complementos
 
 #End Region
 
+#Region "Pólizas del pago"
+
+        ''' <summary>
+        ''' Póliza CxC del pago: cargo a la cuenta de banco del pago (CuentaPago) por el monto y abono al cliente por lo pagado
+        ''' de cada documento relacionado (o por el monto, sin documentos), en pesos al tipo de cambio del pago; la cancelación
+        ''' la invierte. La cuenta del cliente es la del cliente IDCliente del RFC del pago o, sin él, la del RFC. Se fecha el
+        ''' día del timbrado (hoy sin fecha). FacturasPagadas, la tabla de las facturas del pago de la pantalla, no cambia los
+        ''' movimientos. Devuelve el folio de la póliza.
+        ''' </summary>
+        Public Function GenerarPolizaPago(ByVal Pago As CLS_Pago, ByVal Cancelacion As Boolean, Optional ByVal IDCliente As Integer = 0,
+                                          Optional ByVal FacturasPagadas As DataTable = Nothing, Optional ByVal FechaTimbrado As Date = Nothing) As String
+            Return ContabilizaPagos(New List(Of CLS_Pago) From {Pago}, Cancelacion, Function(p) CuentaCliente(p.RFC, IDCliente), FechaTimbrado)
+        End Function
+
+        ''' <summary>Una sola póliza CxC para varios pagos, con los movimientos de GenerarPolizaPago de cada uno. Devuelve su folio.</summary>
+        Public Function GenerarPolizaPagoMulti(ByVal Pagos As List(Of CLS_Pago), ByVal Cancelacion As Boolean, Optional ByVal IDCliente As Integer = 0,
+                                               Optional ByVal FacturasPagadas As DataTable = Nothing, Optional ByVal FechaTimbrado As Date = Nothing) As String
+            Return ContabilizaPagos(Pagos, Cancelacion, Function(p) CuentaCliente(p.RFC, IDCliente), FechaTimbrado)
+        End Function
+
+        ''' <summary>
+        ''' La póliza del pago en el proceso alterno de contabilización (2): la cuenta del cliente es la del cliente del proceso
+        ''' alterno (libro eClient) del RFC del pago, o la del cliente IDCliente si aquél no la tiene; fechada hoy.
+        ''' </summary>
+        Public Function GenerarPolizaPago_DorlaTix(ByVal Pago As CLS_Pago, ByVal Cancelacion As Boolean, Optional ByVal IDCliente As Integer = 0) As String
+            Dim alterno As New Procesos.DorlaTix.CLS_ContabilizaBAL
+            Return ContabilizaPagos(New List(Of CLS_Pago) From {Pago}, Cancelacion,
+                                    Function(p)
+                                        Dim cliente = alterno.GetClient(p.RFC, String.Empty)
+                                        If cliente IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(cliente.CveCtaContable) Then Return cliente.CveCtaContable
+                                        Return CuentaCliente(p.RFC, IDCliente)
+                                    End Function, Date.MinValue)
+        End Function
+
+        ''' <summary>La póliza del pago con la cuenta del cliente del RFC del pago, fechada hoy.</summary>
+        Public Function GenerarPolizaPago_Aldevia(ByVal Pago As CLS_Pago, ByVal Cancelacion As Boolean) As String
+            Return ContabilizaPagos(New List(Of CLS_Pago) From {Pago}, Cancelacion, Function(p) CuentaCliente(p.RFC, 0), Date.MinValue)
+        End Function
+
+        Private Shared Function CuentaCliente(ByVal Rfc As String, ByVal IDCliente As Integer) As String
+            Dim clientes As New CLS_ClienteBAL
+            Dim cliente As CLS_ClienteInfo = If(IDCliente > 0, clientes.GetClienteByRfcNum_Doc(Rfc, IDCliente), Nothing)
+            If cliente Is Nothing OrElse String.IsNullOrWhiteSpace(cliente.CveCtaContable) Then cliente = clientes.GetClienteByRfc(Rfc)
+            Return If(cliente Is Nothing, String.Empty, cliente.CveCtaContable)
+        End Function
+
+        Private Function ContabilizaPagos(ByVal Pagos As List(Of CLS_Pago), ByVal Cancelacion As Boolean, ByVal Cuenta As Func(Of CLS_Pago, String), ByVal FechaPoliza As Date) As String
+            If Pagos Is Nothing OrElse Pagos.Count = 0 OrElse Pagos.Any(Function(p) p Is Nothing) Then Throw New Exception("No se indicó el pago a contabilizar.")
+            Dim polizas As New CLS_PolizaBAL("ePoliza")
+            Dim captura As Integer = polizas.GetCapturaPolizaCxC_CxP("PolizaCxC").Id
+            Dim fecha As Date = If(FechaPoliza = Date.MinValue, Today, FechaPoliza.Date)
+            Dim folio As String = New CLS_PolicyBAL().GetNextFolio_Serie_AnioMesProceso(fecha.Year, fecha.Month, captura)
+
+            Dim movimientos As New List(Of CLS_PolizaInfo)
+            For Each p As CLS_Pago In Pagos
+                Dim cuentaBanco As String = If(p.CuentaPago, String.Empty).Trim()
+                If String.IsNullOrEmpty(cuentaBanco) Then Throw New Exception(String.Format("El pago {0} no tiene cuenta de banco.", p.NumOperacion))
+                Dim cuentaCliente As String = Cuenta(p)
+                If String.IsNullOrWhiteSpace(cuentaCliente) Then Throw New Exception(String.Format("El cliente {0} no tiene cuenta contable.", p.RFC))
+                Dim paridad As Decimal = If(String.IsNullOrEmpty(p.MonedaP) OrElse p.MonedaP = "MXN", 1D, Numero(p.TipoCambioP))
+                If paridad <= 0 Then paridad = 1D
+                Dim referencia As String = If(String.IsNullOrEmpty(p.NumOperacion), CStr(p.Id), p.NumOperacion)
+                Dim agrega = Sub(cuentaContable As String, importe As Decimal, cargo As Boolean, concepto As String, numReferencia As String)
+                                 If importe = 0 Then Return
+                                 Dim esCargo As Boolean = cargo Xor Cancelacion
+                                 movimientos.Add(New CLS_PolizaInfo With {
+                                     .IdCapturaContable = captura, .FolioPoliza = folio, .NumPoliza = referencia, .ReferPoliza = If(Cancelacion, "C", "P"), .FechaPoliza = fecha,
+                                     .AnioProceso = fecha.Year, .MesProceso = fecha.Month, .Estatus = "P", .EstatusDet = "0", .NumMovimiento = movimientos.Count + 1,
+                                     .FechaMovto = Now, .CveCtaContable = cuentaContable, .CveDepartamento = "50", .Cargo = If(esCargo, Math.Round(importe * paridad, 2), 0D),
+                                     .Credito = If(esCargo, 0D, Math.Round(importe * paridad, 2)), .CveBusqueda1 = If(Cancelacion, "CAN", "PAG"),
+                                     .CveBusqueda2 = referencia, .NumReferencia = numReferencia, .ReferenciaMovto = concepto})
+                             End Sub
+                agrega(cuentaBanco, Numero(p.Monto), True, "PAGO " & p.RFC, referencia)
+                If p.Documentos Is Nothing OrElse p.Documentos.Count = 0 Then
+                    agrega(cuentaCliente, Numero(p.Monto), False, "CLIENTE " & p.RFC, referencia)
+                Else
+                    For Each d As CLS_DoctoRelacionado In p.Documentos
+                        agrega(cuentaCliente, Numero(d.ImpPagado), False, String.Format("CLIENTE {0} {1}{2}", p.RFC, d.Serie, d.Folio), d.Folio)
+                    Next
+                End If
+            Next
+            If movimientos.Count = 0 Then Return String.Empty
+            polizas.Save(movimientos, Nothing)
+            Return folio
+        End Function
+
+#End Region
+
     End Class
 
 End Namespace
