@@ -52,7 +52,7 @@ Namespace LORVAVEX.MINETRA.WinForms
 
         End Sub
 
-        Friend WithEvents ProgressBarControl1 As DevExpress.XtraEditors.ProgressBarControl
+        Public WithEvents ProgressBarControl1 As DevExpress.XtraEditors.ProgressBarControl
         Friend WithEvents MessageLabelControl As DevExpress.XtraEditors.LabelControl
 
     End Class

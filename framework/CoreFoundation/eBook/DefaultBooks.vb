@@ -317,6 +317,10 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
             Return Book.Save(Supplier)
         End Function
 
+        Public Function GetSupplierBookStructure(ByVal AssemblyName As String) As CLS_BookStructure
+            Return Book.GetBookStructure(AssemblyName)
+        End Function
+
     End Class
 
     ''' <summary>
