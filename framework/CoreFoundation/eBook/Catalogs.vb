@@ -28,7 +28,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
         Public Property Id As Integer
         Public Property Descripcion As String = String.Empty
         Public Property ReportName As String = String.Empty
-        Public Property ReportType As Integer
+        Public Property ReportType As String = String.Empty
         Public Property Report As Byte()
     End Class
 
