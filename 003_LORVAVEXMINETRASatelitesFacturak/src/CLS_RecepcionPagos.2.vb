@@ -53,7 +53,7 @@ Partial Public Class CLS_RecepcionPagos
                         Throw New Exception("Existen operaciones nulas en la lista, Acción Cancelada")
                     End If
                     ' Los datos de la factura actual se sobreescriben pero use uno dr las facturas, porque todas las facturas deben de ser del mismo receptor
-                    Dim lDocumentos As List(Of Entity.Complementos.CLS_DoctoRelacionado) = New List(Of Entity.Complementos.CLS_DoctoRelacionado)
+                    Dim lDocumentos As List(Of EntityObjects.Complementos.CLS_DoctoRelacionado) = New List(Of EntityObjects.Complementos.CLS_DoctoRelacionado)
                     Dim ImporteTotal As Double = 0.0
                     ' The first invoice defines the customer; every other invoice must carry the
                     ' same RFC.
@@ -79,7 +79,7 @@ Partial Public Class CLS_RecepcionPagos
                     Dim opbal As New CLS_OperacionBAL
 
                     For Each lOperacion In OperacionList
-                        Dim lDocRelacionado As New Entity.Complementos.CLS_DoctoRelacionado
+                        Dim lDocRelacionado As New EntityObjects.Complementos.CLS_DoctoRelacionado
 
                         ' Each invoice is added to the auxiliary table that posting processes 0
                         ' and 1 read later.
@@ -106,11 +106,11 @@ Partial Public Class CLS_RecepcionPagos
                             End If
                             'validar si ya tiene parcialidades la factura
                             'pasar UUID Y NUMERO DE PAGO PARA SABER SI ES EL PRIMER PAGO DE UNA FACTURA O ES UNA PARCIALIDAD 
-                            Dim lstchildren As List(Of Entity.Complementos.CLS_DoctoRelacionado) = PagoBal.GetDocumentsByUUID(lOperacion.UUID)
-                            Dim pago_complement As Entity.Complementos.CLS_Pago = Nothing
+                            Dim lstchildren As List(Of EntityObjects.Complementos.CLS_DoctoRelacionado) = PagoBal.GetDocumentsByUUID(lOperacion.UUID)
+                            Dim pago_complement As EntityObjects.Complementos.CLS_Pago = Nothing
                             Dim pagoinfo As Double = 0.0
                             Dim pagoedn As Integer = 0
-                            Dim DP As Entity.Complementos.CLS_DoctoRelacionado
+                            Dim DP As EntityObjects.Complementos.CLS_DoctoRelacionado
                             If lstchildren.Count > 0 Then
 
                                 Dim pendientes As Integer = 0
@@ -285,7 +285,7 @@ Partial Public Class CLS_RecepcionPagos
                     If (Pago.ShowDialog() = DialogResult.OK) Then
                         If OmitirSplash = False AndAlso Not SplashScreenManager1.IsSplashFormVisible Then SplashScreenManager1.ShowWaitForm()
 
-                        Dim pagoList As New List(Of Entity.Complementos.CLS_Pago)
+                        Dim pagoList As New List(Of EntityObjects.Complementos.CLS_Pago)
                         pagoList.Add(Pago.Pago)
 
                         'Cargar Sucursal desde Form Pago

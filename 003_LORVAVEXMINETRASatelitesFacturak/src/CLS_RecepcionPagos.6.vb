@@ -26,7 +26,7 @@ Partial Public Class CLS_RecepcionPagos
     ''' mailing completes. Cancelling returns False without saving, and any exception is shown to
     ''' the clerk and also returns False. OperacionPago receives the saved payment operation.
     ''' </summary>
-    Public Function GenerarPagoHotelGenerico(OperacionList As List(Of EntityObjects.CLS_OperacionInfo), ByRef OperacionPago As EntityObjects.CLS_OperacionInfo, Optional OmitirSplash As Boolean = False, Optional IDP As Integer = 0, Optional SeEnviaAlGenerar As Boolean = False) As Boolean
+    Public Function GenerarPagoHotelGenerico(OperacionList As List(Of CLS_OperacionInfo), ByRef OperacionPago As CLS_OperacionInfo, Optional OmitirSplash As Boolean = False, Optional IDP As Integer = 0, Optional SeEnviaAlGenerar As Boolean = False) As Boolean
         Dim CorrectStatus As Boolean = False
         Try
             SetProgramMessage("Obteniendo configuración general de eFacturas desde la Base de Datos.")
@@ -315,7 +315,7 @@ Partial Public Class CLS_RecepcionPagos
 
                         'Vamos a verificar que tipo de versión se trabajará asignar la addenda si es que es de un cliente en especifico
                         SplashScreenManager1.SetWaitFormDescription("Buscando addenda especial para este cliente.")
-                        Dim objAdd As CLS_AddendaInfo = eFacturasCore.CLS_Addenda.SelectAddenda(OperacionPago.Receptor.Rfc, OperacionPago.TipoComprobante.Id, OperacionPago.NumeroOrden)
+                        Dim objAdd As CLS_AddendaInfo = CLS_Addenda.SelectAddenda(OperacionPago.Receptor.Rfc, OperacionPago.TipoComprobante.Id, OperacionPago.NumeroOrden)
                         Dim cfdi As CLS_ComprobanteInfo = Nothing
 
                         If gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion._3_2 Then

@@ -171,7 +171,7 @@ Partial Public Class CLS_RecepcionPagos
 
                         End If
 
-                        Dim ComplementoOP As CLS_Complemento
+                        Dim ComplementoOP As CLS_Pago
                         Dim Pago As New BusinessLayer.Complementos.CLS_RecepcionPagosBAL
                         ' The existing complement for this payment supplies the receipt whose
                         ' folio number is reused.
@@ -186,7 +186,7 @@ Partial Public Class CLS_RecepcionPagos
                         pComp = CompBAL.GetComprobante(pComp)
                         OperacionPago.FolioNumber = pComp.FolioNumber
 
-                        Dim ObjOperacionDAO As New DAO.CLS_OperacionDAO
+                        Dim ObjOperacionDAO As New CLS_OperacionDAO
                         Dim SerieCP As CLS_SerieInfo = (New BusinessLayer.CLS_SerieBAL).GetSeriesBySerie(pComp.FolioSeries)
 
                         Dim opp As CLS_OperacionInfo

@@ -73,7 +73,7 @@ Partial Public Class CLS_RecepcionPagos
               Dim ComprobanteBAL As New CLS_ComprobanteBAL
 
               'Validar
-              If oper.TipoComprobante.TipoCfd <> TypeCFD.Egreso Then
+              If oper.TipoComprobante.TipoCfd <> BusinessLayer.TypeCFD.Egreso Then
                 Throw New Exception("El documento debe ser una nota de crédito.")
               End If
               If oper.Receptor Is Nothing OrElse oper.Receptor.Rfc = String.Empty OrElse oper.Receptor.Rfc <> RFC Then

@@ -99,7 +99,7 @@ Partial Public Class CLS_RecepcionPagos
                         Next
                      End If
 
-                     If Operacion.TipoComprobante.TipoCfd <> CFDLibrary.General.TypeCFD.CFDI Then
+                     If Operacion.TipoComprobante.TipoCfd <> BusinessLayer.TypeCFD.CFDI Then
                         Throw New Exception("Error al crear el objeto pago. Solo aplica para facturas de ingresos válidas.")
                      End If
 

@@ -82,7 +82,7 @@ namespace DevExpress.XtraLayout
         public LayoutControlGroup Parent { get; internal set; }
         public virtual LayoutControl Owner => Parent?.Owner;
         public bool IsHidden => visibility == LayoutVisibility.Never || visibility == LayoutVisibility.OnlyInCustomization;
-        public bool Visible => !IsHidden && (Parent == null || Parent.Visible);
+        public bool Visible { get => !IsHidden && (Parent == null || Parent.Visible); set => Visibility = value ? LayoutVisibility.Always : LayoutVisibility.Never; }
         protected void Changed() => Owner?.RequestArrange();
         public virtual void BeginInit() { }
         public virtual void EndInit() { Changed(); }
