@@ -6,7 +6,7 @@ Partial Public Class xFEC670010
 #Region "Windows Form Designer generated code "
 
     <System.Diagnostics.DebuggerStepThrough()>
-    Private Sub InitializeComponent() Handles Me.Activated
+    Private Sub InitializeComponent()
         components = New Container
         Dim resources As ComponentResourceManager = New ComponentResourceManager(GetType(xFEC670010))
         Dim SuperToolTip1 As DevExpress.Utils.SuperToolTip = New DevExpress.Utils.SuperToolTip()

@@ -50,7 +50,7 @@ Partial Public Class xFEC670010
     Friend WithEvents pa As DevExpress.XtraEditors.TextEdit
     Friend WithEvents qa As DevExpress.XtraLayout.LayoutControlItem
 
-    Private ua As LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.CLS_GeneralConfigInfo
+    Private ua As LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo
 
 #Region " Private Methods "
 
@@ -134,7 +134,7 @@ Partial Public Class xFEC670010
                     ' A missing stored configuration falls back to a new default instance, so the
                     ' SelectedIndex assignments and bindings always have an object to work on.
                     If (Me.ua Is Nothing) Then
-                        Me.ua = New LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.CLS_GeneralConfigInfo
+                        Me.ua = New LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo
                     End If
 
                     ' This relies on item order matching enum values. For example, a stored value

@@ -12,7 +12,7 @@ Partial Public Class xFEC670010
     Private ucToolbar As DevExpress.XtraBars.BarDockControl
     Private btnSave As DevExpress.XtraBars.BarEditItem
 
-    Private oGeneralConfig As LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.CLS_GeneralConfigInfo
+    Private oGeneralConfig As LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo
 
     ''' <summary>
     ''' bEnableEvents is cleared first so no other guarded handler reacts while the save and its
@@ -23,7 +23,7 @@ Partial Public Class xFEC670010
             bEnableEvents = False
             Cursor = Cursors.WaitCursor
             Try
-                ' Save copies the combo selections into oGeneralConfig and commits pending binding
+                ' Save copies the combo selections into ua and commits pending binding
                 ' edits before Validations reads the controls. Save shows its own errors and
                 ' returns normally, so this handler continues after a failure there.
                 Me.Save()
@@ -31,7 +31,7 @@ Partial Public Class xFEC670010
                 If (Not Validations()) Then Return
 
                 Dim GeneralConfigBAL As New CLS_GeneralConfigBAL
-                GeneralConfigBAL.Save(oGeneralConfig)
+                GeneralConfigBAL.Save(ua)
 
                 MessageBox.Show(My.Resources.GeneralMessageSaveSucessfull, My.Resources.GeneralConfigCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
@@ -55,7 +55,7 @@ Partial Public Class xFEC670010
 
                 ' Indices 0 and 4 open nothing. Indices 1, 2 and 3 each check a book structure and
                 ' open the document definition for that source.
-                Select Case ucCFDVersion.SelectedIndex
+                Select Case cboCFDVersion.SelectedIndex
                     Case 0
                     Case 1
                         ShowCbbexFEC110014()
@@ -81,18 +81,18 @@ Partial Public Class xFEC670010
 
     Private Sub Save()
         Try
-            With oGeneralConfig
+            With ua
                 ' The stored values are combo indices, so reordering the combo items changes what
                 ' saved settings mean.
-                .CFDVersion = ucCFDVersion.SelectedIndex
-                .ImportProcessPrefacturas = ucProcessPreinvoice.SelectedIndex
+                .CFDVersion = cboCFDVersion.SelectedIndex
+                .ImportProcessPrefacturas = V.SelectedIndex
 
                 ' EndCurrentEdit pushes the value still being edited into the bound object.
                 ' Without it, a change not yet committed by leaving the control would not reach
                 ' the object.
                 ucRFC.DataBindings(GetEntitySimpleFieldName(Function(x As CLS_EnterprisesInfo) x.RFC)).BindingManagerBase.EndCurrentEdit()
 
-                .PSECFDI = ucPSECFDI.SelectedIndex
+                .PSECFDI = cboPSECFDI.SelectedIndex
 
                 ucPrefix.DataBindings(GetEntitySimpleFieldName(Function(x As CLS_ItemInfo) x.Prefix)).BindingManagerBase.EndCurrentEdit()
                 ucCurrentFolio.DataBindings(GetEntitySimpleFieldName(Function(x As CLS_ItemInfo) x.CurrentFolio)).BindingManagerBase.EndCurrentEdit()
@@ -119,27 +119,27 @@ Partial Public Class xFEC670010
     Private Function Validations() As Boolean
         Try
             ' SelectedIndex is -1 when nothing is chosen.
-            If ucCFDVersion.SelectedIndex < 0 Then
+            If cboCFDVersion.SelectedIndex < 0 Then
                 MessageBox.Show(My.Resources.MsgMustIndicateVersion, My.Resources.EasyInvoicingCaption, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                ucCFDVersion.Focus()
+                cboCFDVersion.Focus()
                 Return False
             End If
 
             ' Versions 1 and 3 need a provider, and versions 2 and 3 need an import process, so
             ' version 3 must pass both checks.
-            If ucCFDVersion.SelectedIndex = 1 OrElse ucCFDVersion.SelectedIndex = 3 Then
-                If ucPSECFDI.SelectedIndex < 0 Then
+            If cboCFDVersion.SelectedIndex = 1 OrElse cboCFDVersion.SelectedIndex = 3 Then
+                If cboPSECFDI.SelectedIndex < 0 Then
                     MessageBox.Show(My.Resources.MsGMustChoosePSE, My.Resources.EasyInvoicingCaption, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                    ucPSECFDI.Focus()
+                    cboPSECFDI.Focus()
                     Return False
                 End If
             End If
 
-            If ucCFDVersion.SelectedIndex = 2 OrElse ucCFDVersion.SelectedIndex = 3 Then
+            If cboCFDVersion.SelectedIndex = 2 OrElse cboCFDVersion.SelectedIndex = 3 Then
                 ' Only a blank editor fails this check; any entered text passes.
-                If ucProcessPreinvoice.Text.Trim = String.Empty Then
+                If V.Text.Trim = String.Empty Then
                     MessageBox.Show(My.Resources.MsgMustSelectProcessPrefacturas, My.Resources.EasyInvoicingCaption, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                    ucProcessPreinvoice.Focus()
+                    V.Focus()
                     Return False
                 End If
             End If
@@ -222,9 +222,9 @@ Partial Public Class xFEC670010
     Private Sub SpinEdit1_EditValueChanged(sender As Object, e As EventArgs)
         ' Keeps the value within 2 to 6. For example, 9 becomes 6 and 0 becomes 2. Setting Value
         ' raises this handler again, but the new value is then in range, so nothing more changes.
-        If ucProcessPreinvoice.Value > 6 Then ucProcessPreinvoice.Value = 6
+        If spGrado.Value > 6 Then spGrado.Value = 6
 
-        If ucProcessPreinvoice.Value < 2 Then ucProcessPreinvoice.Value = 2
+        If spGrado.Value < 2 Then spGrado.Value = 2
     End Sub
 
 End Class

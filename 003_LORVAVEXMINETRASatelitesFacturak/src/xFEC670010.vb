@@ -167,5 +167,5 @@ Partial Public Class xFEC670010
     ''' loaded and saved on its own.
     ''' </summary>
     Private m_DatabaseConnectionInfo2 As LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_DatabaseConnectionInfo
-    Private m_GeneralConfigInfo As LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.CLS_GeneralConfigInfo
+    Private m_GeneralConfigInfo As LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo
 End Class
