@@ -52,7 +52,7 @@ Public Class CLS_Interface2Guardata
             gRetencionesBAL.TypeModule = Business.CLS_gRetencionesBAL.TypeSystem.WinForms
             Dim oGeneralConfigBAL As New CLS_GeneralConfigBAL
             oGeneralConfigBAL.ConnectionString = ConnectionString
-            Dim oGeneralConfigInfo As New Entity.CLS_GeneralConfigInfo
+            Dim oGeneralConfigInfo As New CLS_GeneralConfigInfo
             oGeneralConfigInfo = oGeneralConfigBAL.GetGeneralConfig()
             ' The list carries no names, so its order is the only thing that identifies each flag:
             ' client, supplier, worker, products, supplier products, worker products.

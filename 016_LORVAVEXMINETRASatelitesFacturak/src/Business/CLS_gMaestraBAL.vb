@@ -27,7 +27,7 @@ Namespace Business
 
         ''' <summary>Graba el registro (lo actualiza si su Id existe) y devuelve su Id.</summary>
         Public Function Save(ByVal Info As CLS_gMaestraInfo, Optional ByVal Detalle As Object = Nothing, Optional ByVal Access As Object = Nothing, Optional ByVal ConnectionString As String = Nothing) As Integer
-            Return Book(If(ConnectionString, Access)).Save(Info, Info.Id)
+            Return Book(If(ConnectionString, Access)).SaveCreatingBook(Info, Info.Id, "Índice maestro de Guardata", "XML", "AcuseCancelado", "Informacion")
         End Function
 
         ''' <summary>Graba sólo la fecha de cambio de estatus del registro.</summary>

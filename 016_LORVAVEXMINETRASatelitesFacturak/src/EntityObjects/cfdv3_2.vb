@@ -22,6 +22,7 @@ Namespace EntityObjects.cfdv3_2
         Public Property Receptor As ComprobanteReceptor
         <XmlArrayItem("Concepto")> Public Property Conceptos As New List(Of ComprobanteConcepto)
         Public Property Impuestos As ComprobanteImpuestos
+        Public Property Complemento As New cfdv3_3.ComprobanteComplemento
 
         Private Shared ReadOnly Serializer As New XmlSerializer(GetType(Comprobante))
 

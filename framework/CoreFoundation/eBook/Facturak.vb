@@ -85,7 +85,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak
         Public Property IsDigitalizadorFacturak As Boolean
         Public Property IsPDFRequired As Boolean
         Public Property SavePDFInDB As Boolean
-        Public Property ValInterna As Boolean
+        Public Property ValInterna As String
         Public Property ValidarSoloEnSAT As Boolean
         Public Property ValidateXMLforWebService As Boolean
         Public Property AppendTaxAlways As Boolean

@@ -4,7 +4,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Complementos
 Namespace Business
 
     ''' <summary>Los complementos de pago leídos de otro sistema: sus pagos y documentos relacionados en los libros de RecepcionPagos.</summary>
-    Public Class CLS_ComplementosPagosBAL
+    Partial Public Class CLS_ComplementosPagosBAL
 
         Private ReadOnly m_DAO As New CLS_RecepcionPagosDAO
 
