@@ -281,7 +281,7 @@ Public Class xFEC1000110
             OperacionPago.Receptor.Rfc = p_comprobante.ReceptorRfc
             OperacionPago.Receptor.RazonSocial = p_comprobante.ReceptorName
 
-            Dim _cfdi = M.CreateCfdWithLorvavexLibrary2(OperacionPago, M.ConvertPagotoCFDPago(p_importesList), Nothing, p_comprobante)
+            Dim _cfdi = M.CreateCfdWithLorvavexLibrary2(OperacionPago, M.ConvertPagotoCFDPago(p_importesList), Nothing, Nothing)
 
             Return _cfdi
         Catch
