@@ -218,7 +218,7 @@ Partial Public Class xFEC610015
         End If
     End Sub  ' NewFilesFromDirectory_Boton_ItemClick
 
-    Private Sub LoadFilesFromDirectory_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub LoadFilesFromDirectory_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles xBarButtonItem21.ItemClick
 
         If Me.bEnableEvents Then
             Me.bEnableEvents = False
@@ -240,7 +240,7 @@ Partial Public Class xFEC610015
         End If
     End Sub  ' LoadFilesFromDirectory_Boton_ItemClick
 
-    Private Sub ImportCFDFromDB_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub ImportCFDFromDB_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles xBarButtonItem20.ItemClick
         If Me.bEnableEvents Then
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
@@ -283,7 +283,7 @@ Partial Public Class xFEC610015
         End If
     End Sub  ' ImportCFDFromDB_Boton_ItemClick
 
-    Private Sub ValidateFiles_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub ValidateFiles_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles ForzarRegeneracion.ItemClick
         If Me.bEnableEvents Then
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
@@ -360,7 +360,7 @@ Partial Public Class xFEC610015
         End If
     End Sub
 
-    Private Sub ResetValidation_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub ResetValidation_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles Refrescar.ItemClick
         If Me.bEnableEvents Then
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
@@ -432,7 +432,7 @@ Partial Public Class xFEC610015
         End If
     End Sub ' LoadFiles_Boton_ItemClick
 
-    Private Sub VerifyInterfaseData_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub VerifyInterfaseData_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles Regenerar.ItemClick
         If Me.bEnableEvents Then
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
@@ -452,7 +452,7 @@ Partial Public Class xFEC610015
         End If
     End Sub ' VerifyInterfaseData_Boton_ItemClick
 
-    Private Sub ClearResult_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub ClearResult_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles ClearResult_Boton.ItemClick
         If Me.bEnableEvents Then
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
@@ -479,7 +479,7 @@ Partial Public Class xFEC610015
         End If
     End Sub
 
-    Private Sub ClearInvalidResult_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub ClearInvalidResult_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles Eliminar.ItemClick
         If Me.bEnableEvents Then
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
@@ -491,7 +491,7 @@ Partial Public Class xFEC610015
                     ' compared as a string. Invalid entries are discarded only while the
                     ' Invalid status is selected.
                     If Me.ImportStatus_ComboBox.EditValue = eImportStatusCFD.Invalid.ToString() Then
-                        Dim lTOTAL As Int32 = lOper.DeleteInvalidSelection(Me.M, Me.ImportCFDGrid)
+                        Dim lTOTAL As Int32 = lOper.DeleteInvalidSelection(Me.P, Me.M, Me.I)
                         ' A count of zero means no element was removed.
                         If lTOTAL > 0 Then
                             If Not Me.U Then

@@ -72,7 +72,7 @@ Partial Public Class xFEC610015 : Inherits eBookGeneralRibbonForm
         End If
     End Sub
 
-    Private Sub xFEC610015_PrintPreviewEvent(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub xFEC610015_PrintPreviewEvent(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles Adjuntar.ItemClick
         If Not bEnableEvents Then Exit Sub
         bEnableEvents = False
         Try
@@ -236,6 +236,7 @@ Partial Public Class xFEC610015 : Inherits eBookGeneralRibbonForm
             ' The grid is bound to the table before files are loaded, so the rows added by
             ' LoadFilesFromDirectory show up through the binding.
             ImportCFDTable = mImport.ImportCFDXMLTable
+            N = mImport : importCfdBal = mImport : P = ImportCFDTable : ImportCFDXMLTable = ImportCFDTable : CFDImportDirection = Me.CFDDirection
             Me.ValidateFileControl.ValidatedFilesGridControl.DataSource = ImportCFDTable
             ' A non-empty Path takes precedence over the configured input directory. If the
             ' directory does not exist, nothing is loaded and the grid stays empty without any

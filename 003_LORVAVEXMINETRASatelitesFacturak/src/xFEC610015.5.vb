@@ -36,7 +36,7 @@ Partial Public Class xFEC610015
             Dim servicio As CLS_FacturakServiceProxy = New CLS_FacturakServiceProxy()
             servicio.ActiveService = servicio.FacturakServiceActive()
             ImportCFDGrid.ValidateFilesGridView.MoveFirst()
-            ImportCFDGrid.ShowWaitForm()
+            Me.ShowWaitForm()
             Dim tablaValidar As DataTable
             Dim archivo As String
             Dim contador As Integer
@@ -52,8 +52,8 @@ Partial Public Class xFEC610015
                     ' Rows not bound to P are skipped but still counted, so the caption counter
                     ' keeps matching the grid position.
                     If filaOrigen.Table IsNot Nothing AndAlso filaOrigen.Table Is P Then
-                        ImportCFDGrid.SetWaitFormCaption(String.Format("{0}/{1}", contador, ImportCFDGrid.ValidateFilesGridView.RowCount))
-                        ImportCFDGrid.SetWaitFormDescription("Validando y consultando en el Webservice el estatus de la factura electrónica")
+                        Me.SetWaitFormCaption(String.Format("{0}/{1}", contador, ImportCFDGrid.ValidateFilesGridView.RowCount))
+                        Me.SetWaitFormDescription("Validando y consultando en el Webservice el estatus de la factura electrónica")
                         ' Clone copies only the schema. Each service call gets a one-row table, so
                         ' one invoice is checked at a time.
                         tablaValidar = P.Clone()
@@ -91,10 +91,10 @@ Partial Public Class xFEC610015
 
                         Try
                             If gGeneralConfig.ValidarSoloEnSAT Then
-                                Dim tablaSAT As DataTable = servicio.ValidateSATRequirementsWebService(ImportDirectionComboBoxEdit.SelectedIndex, ImportCFDGrid.Text, ImportCFDGrid.SelectedIndex, tablaValidar)
+                                Dim tablaSAT As DataTable = servicio.ValidateSATRequirementsWebService(ImportDirectionComboBoxEdit.SelectedIndex, SelectImportDirectoryButtonEdit.Text, ImportStatus_ComboBox.SelectedIndex, tablaValidar)
                                 resultado = tablaSAT
                             Else
-                                Dim tablaDetalle As DataTable = servicio.ValidateSATRequirementsDetallado(ImportDirectionComboBoxEdit.SelectedIndex, ImportCFDGrid.Text, ImportCFDGrid.SelectedIndex, tablaValidar)
+                                Dim tablaDetalle As DataTable = servicio.ValidateSATRequirementsDetallado(ImportDirectionComboBoxEdit.SelectedIndex, SelectImportDirectoryButtonEdit.Text, ImportStatus_ComboBox.SelectedIndex, tablaValidar)
                                 resultado = tablaDetalle
                             End If
 
@@ -174,7 +174,7 @@ Partial Public Class xFEC610015
                 ImportCFDGrid.ValidatedFilesGridControl.RefreshDataSource()
             End If
 
-            ImportCFDGrid.CloseWaitForm()
+            Me.CloseWaitForm()
         End If
     End Sub
 

@@ -34,7 +34,7 @@ Partial Public Class xFEC610015
     ''' <summary>
     ''' Procesa los comprobantes de la consola de importación y envía el acuse correspondiente.
     ''' </summary>
-    Private Sub EnviaAcuseAFacturas() Handles Me.ResizeEnd
+    Private Sub EnviaAcuseAFacturas()
         Try
             ValidateFilesGridView.MoveFirst()
             ' The general configuration is loaded on demand because the acuse settings below are
@@ -102,7 +102,7 @@ Partial Public Class xFEC610015
                             If Not File.Exists(_ComprobantePath) Then
                                 CLS_FileAccess.WriteFile(_ComprobantePath, New System.Text.UTF8Encoding().GetBytes(_ComprobantePath))
                             End If
-                            If ImportCFDBAL.ImportCFD(_ComprobantePath, _RFC, _DataRow, TipoProcesoCreacion.cSENDACUSE, False, Nothing) Then
+                            If ImportCFDBAL.ImportCFD(CStr(_DataRow(Campos.cUUID)), _RFC, _DataRow, TipoProcesoCreacion.cSENDACUSE, False, Nothing) Then
                                 ImportCFDBAL.SetVerificationStatus(_DataRow, 7, True, "COMPLETADO")
                                 ' Documents go to Guardata only when a project is set and
                                 ' automatic sending is enabled.
@@ -386,7 +386,7 @@ Partial Public Class xFEC610015
                     Directory.CreateDirectory(TargetDirectory)
                 End If
 
-                Dim TargetFileName As String = Path.Combine(TargetDirectory, FileInfo.Name)
+                Dim TargetFileName As String = IO.Path.Combine(TargetDirectory, FileInfo.Name)
 
                 ' The compare ignores case so that copying a file onto itself never deletes the
                 ' source in the line below.

@@ -72,6 +72,7 @@ Partial Public Class xFEC610015
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        BindControls()
     End Sub
 
     'Descartar reemplazos de formulario despues de limpiar el componente

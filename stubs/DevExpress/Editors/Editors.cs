@@ -668,6 +668,8 @@ namespace DevExpress.XtraEditors
             if (IsHandleCreated) Bar.Update();
         }
         public int Position { get => Bar.Value; set => EditValue = value; }
+        /// <summary>The bar's maximum as a bindable property (the import console binds it to its progress table).</summary>
+        public int Maximum { get => Properties.Maximum; set { Properties.Maximum = value; ApplyProperties(); } }
         public void PerformStep() => Position = Math.Min(Bar.Maximum, Position + Properties.Step);
         public void Increment(int value) => Position = Math.Min(Bar.Maximum, Position + value);
     }

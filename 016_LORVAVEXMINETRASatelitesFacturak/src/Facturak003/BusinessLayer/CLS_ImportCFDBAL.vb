@@ -126,7 +126,8 @@ Namespace BusinessLayer.Interfaces
                                             "RfcReceptor", "NombreReceptor", ImportCFDXMLBAL.FieldsNames.UUID, "FechaTimbrado", "Estado",
                                             "reasonError", "CFD_IMPORT_STATUS_DESC", "CFD_Status_Code", "CFD_Emisor_Accounting_Id", "CFD_Emisor_External_Id",
                                             "AcknowledgmentSatus", "Validaciones", "AnyFailMessage", "EmisorClaveEmpresa", "ReceptorClaveEmpresa", "ExtendedProperties", ImportCFDXMLBAL.FieldsNames.CLAVE_PROVEEDOR,
-                                            ImportCFDXMLBAL.FieldsNames.CORREOELECTRONICO, ImportCFDXMLBAL.FieldsNames.IDRECEPCION, ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE}
+                                            ImportCFDXMLBAL.FieldsNames.CORREOELECTRONICO, ImportCFDXMLBAL.FieldsNames.IDRECEPCION, ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE,
+                                            "FechaEmision", "FormaPago", "MetodoPago", "TipoCambio", "Moneda", "NumRegIdTrib", "UsoCFDI"}
                     .Add(name, GetType(String))
                 Next
                 For Each name As String In {"Total", "TotalImpuestosTrasladados", "TotalImpuestosRetenidos"}
@@ -140,7 +141,7 @@ Namespace BusinessLayer.Interfaces
                 For Each name As String In {ImportCFDXMLBAL.FieldsNames.BERROR, "Estatus", "CFD_IMPORT_STATUS_CODE", "ProgressHorizontal"}
                     .Add(name, GetType(Integer)).DefaultValue = 0
                 Next
-                For Each name As String In {ImportCFDXMLBAL.FieldsNames.IDPROVEEDOR, "ComprobanteId", "TipoComprobanteId"}
+                For Each name As String In {ImportCFDXMLBAL.FieldsNames.IDPROVEEDOR, "ComprobanteId", "TipoComprobanteId", "IdSerieFolio"}
                     .Add(name, GetType(Integer))
                 Next
             End With
@@ -206,6 +207,10 @@ Namespace BusinessLayer.Interfaces
                 Row("Serie") = root.GetAttribute("Serie")
                 Row("Folio") = root.GetAttribute("Folio")
                 Row("Total") = Val(root.GetAttribute("Total"))
+                For Each name As String In {"FormaPago", "MetodoPago", "TipoCambio", "Moneda"}
+                    Row(name) = root.GetAttribute(name)
+                Next
+                Row("FechaEmision") = root.GetAttribute("Fecha")
                 For Each node As XmlElement In root.ChildNodes.OfType(Of XmlElement)()
                     If node.LocalName = "Emisor" Then
                         Row(ImportCFDXMLBAL.FieldsNames.RfcEmisor) = node.GetAttribute("Rfc")
@@ -213,6 +218,8 @@ Namespace BusinessLayer.Interfaces
                     ElseIf node.LocalName = "Receptor" Then
                         Row("RfcReceptor") = node.GetAttribute("Rfc")
                         Row("NombreReceptor") = node.GetAttribute("Nombre")
+                        Row("NumRegIdTrib") = node.GetAttribute("NumRegIdTrib")
+                        Row("UsoCFDI") = node.GetAttribute("UsoCFDI")
                     ElseIf node.LocalName = "Impuestos" Then
                         Row("TotalImpuestosTrasladados") = Val(node.GetAttribute("TotalImpuestosTrasladados"))
                         Row("TotalImpuestosRetenidos") = Val(node.GetAttribute("TotalImpuestosRetenidos"))

@@ -1,0 +1,73 @@
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Interfaces
+
+Partial Class xFEC610015
+
+    Private Const MODULE_NAME As String = "Consola de Importación"
+
+    ''' <summary>
+    ''' The parts of the screen name its designer's controls under other names: the file grid, its view, the progress
+    ''' control, the wait form, the folder and status fields and the ribbon's buttons.
+    ''' </summary>
+    Private Sub BindControls()
+        ImportCFDGrid = XtraImportCFDGrid1
+        ValidateFileControl = XtraImportCFDGrid1
+        xgdFileList = XtraImportCFDGrid1
+        I = xtraProgressBar
+        L = SplashScreenManager1
+        SelectImportDirectoryButtonEdit = tipoCFDIExt
+        ImportStatus_ComboBox = necesitaActualizarTextBoxExt1
+        SelectImportEstatusComboBoxEdit = necesitaActualizarTextBoxExt1
+        J = Timbrar
+        K = New DevExpress.XtraBars.BarButtonItem With {.Caption = "Validar y cargar"}
+        LoadFilesTab = K
+        ValidateAllFilesBarButtonItem = ForzarRegeneracion
+        ViewProcessMessageBarButtonItem = VerLog
+        PrinPreviewButtonItem = Adjuntar
+        ReportsPrintBarButtonItem = xBarButtonItem22
+    End Sub
+
+    Private ReadOnly Property ValidateFilesGridView As DevExpress.XtraGrid.Views.Grid.GridView
+        Get
+            Return ImportCFDGrid.ValidateFilesGridView
+        End Get
+    End Property
+
+    ''' <summary>Relates the validated files to their suppliers; while loading (R), imports them (EnviaAcuseAFacturas).</summary>
+    Private Sub LoadFiles()
+        N.LoadSupplierInfo()
+        If R Then EnviaAcuseAFacturas()
+        ImportCFDGrid.ValidatedFilesGridControl.RefreshDataSource()
+    End Sub
+
+    ''' <summary>Shows the result columns of the validation in the grid (or hides them for the general data).</summary>
+    Private Sub ShowSummaryPages(ByVal GeneralData As Boolean)
+        ImportCFDGrid.ShowValidationColums = Not GeneralData
+    End Sub
+
+    ''' <summary>The summary of the list in the status bar: files, valid and invalid ones.</summary>
+    Private Sub TopInformationPanel(ByVal Visible As Boolean)
+        If P Is Nothing Then Return
+        Dim valid As Integer = P.Select(String.Format("Estatus >= 3 AND {0} = True", ImportCFDXMLBAL.FieldsNames.VERIFIED)).Length
+        Me.SetProgramMessage(String.Format("{0} archivos, {1} válidos, {2} con error", P.Rows.Count, valid, P.Rows.Count - valid))
+    End Sub
+
+    ''' <summary>Accepts the statuses the validation left in the list and refreshes it.</summary>
+    Private Sub ComputeResults()
+        N.Update()
+        ImportCFDGrid.ValidatedFilesGridControl.RefreshDataSource()
+    End Sub
+
+    ''' <summary>Leaves in the list's rows of the series the status and description that the validation service returned.</summary>
+    Private Sub ActualizarEstatusValidacion(ByVal Resultado As DataTable, ByVal Serie As String)
+        If Resultado Is Nothing OrElse Resultado.Rows.Count = 0 Then Return
+        For Each row As DataRow In P.Select(String.Format("CFDSerie = '{0}'", If(Serie, String.Empty).Replace("'", "''")))
+            row("ESTATUS") = Resultado.Rows(0)("ESTATUS")
+            row("ESTATUS_DESCRIPCION") = Resultado.Rows(0)("ESTATUS_DESCRIPCION")
+        Next
+    End Sub
+
+    Private Sub Cerrar_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles Cerrar.ItemClick
+        Me.Close()
+    End Sub
+
+End Class
