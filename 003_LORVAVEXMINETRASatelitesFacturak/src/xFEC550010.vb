@@ -126,7 +126,7 @@ Public Class xFEC550010
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
             Try
-                Facturas.CopyOperation(GridToExcel, GridView2)
+                Facturas.CopyOperation(GridToExcel, ProgressControl)
             Catch ex As Exception
                 MessageBox.Show(String.Format("Ocurrió un error al imprimir el comprobante: {0}", ex.Message))
             Finally

@@ -103,7 +103,7 @@ Partial Public Class xFEP170010
 
             year = Convert.ToInt32(spnAno.Value)
 
-            month = getTipoOperacion(cboMes.Text)
+            month = cboMes.Properties.Items.IndexOf(cboMes.Text) + 1
 
             ' The spinner only allows 2000 to 2100, so this check is the one that rejects the
             ' years it does not cover. Exit Sub inside the Try still runs the Finally block, so
@@ -215,8 +215,8 @@ Partial Public Class xFEP170010
             ' One Pago and one DoctoRelacionado instance are shared by every row. A property is
             ' only overwritten when its column exists, so any other property keeps the last value
             ' assigned to it.
-            Dim pagoEntytity As New CLS_Pago
-            Dim doctoRel As New CLS_DoctoRelacionado
+            Dim pagoEntytity As New EntityObjects.Complementos.CLS_Pago
+            Dim doctoRel As New EntityObjects.Complementos.CLS_DoctoRelacionado
 
 
             ' The SecuenciaId value is read as an XML document. DataSet.ReadXml builds one table
