@@ -1093,10 +1093,10 @@ Public Class CLS_Cancelacion_BAL
             cancelacionConfigInfo.ProjectsConfig = New List(Of CancelacionConfigProjectsConfig)
             ' This default entry maps the current company RFC to the current project code. The
             ' file name depends on that project code, so ProjectCode 7 gives
-            ' CancelacionConfig_7.xml.
+            ' CancelacionConfig7.xml.
             cancelacionConfigInfo.ProjectsConfig.Add(New CancelacionConfigProjectsConfig With {.RFC = oCompaniaInfo.Rfc, .ProjectId = [GLOBAL].CONFIG.ProjectCode})
 
-            cancelacionConfigInfo = cancelacionConfigInfo.LoadOrSaveFromFile($"CancelacionConfig_{[GLOBAL].CONFIG.ProjectCode}.xml")
+            cancelacionConfigInfo = cancelacionConfigInfo.LoadOrSaveFromFile($"CancelacionConfig{[GLOBAL].CONFIG.ProjectCode}.xml")
 
             ' Zero or one entry from the file is replaced by the current company alone. A
             ' single-tenant setup therefore always maps to the current company's RFC, whatever
