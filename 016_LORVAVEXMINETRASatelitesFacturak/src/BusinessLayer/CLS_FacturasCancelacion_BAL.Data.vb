@@ -64,7 +64,13 @@ Namespace BusinessLayer
         ''' de cada una: su libro y número, los de su operación y los nombres de emisor y receptor.
         ''' </summary>
         Public Function GetCancelacionesPendientes(ByVal Tipo As CLS_FacturasCancelacion_Info.eTipoCancelacion, ByVal SoloPendientes As Boolean) As DataTable
-            Dim result As DataTable = FacturasCancelacionDAL.GetTable("Tipo = @p0", CInt(Tipo))
+            Dim rows As DataTable = FacturasCancelacionDAL.GetTable("Tipo = @p0", CInt(Tipo))
+            ' Its readers (CLS_CancelacionCFDI.SolicitudesCanceladasVencidas) take the side as an integer, as the entity does.
+            Dim result As DataTable = rows.Clone()
+            result.Columns("Tipo").DataType = GetType(Integer)
+            For Each row As DataRow In rows.Rows
+                result.ImportRow(row)
+            Next
             For Each name As String In {"COMPROBANTEBOOKID", "COMPROBANTEID", "OPERACIONBOOKID", "OPERACIONID"}
                 If Not result.Columns.Contains(name) Then result.Columns.Add(name, GetType(Integer))
             Next
