@@ -99,7 +99,7 @@ Partial Public Class xFEC500211
             bookDocument.Save()
 
             '---------------------------Generar facturas multiples razones sociales con el mismo RFC Receptor---------------------
-            If RenvovikOnQConfigInfo.FacturaMasDeUnaRazonSocial = True Then
+            If HamptomOnQConfigInfo.FacturaMasDeUnaRazonSocial = True Then
                 ' Connections are looked up by program Facturak and section OnQ.
                 Dim dbConnectionBAL As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_DatabaseConnection
                 Dim dbConnectionInfoList = dbConnectionBAL.FindBy(New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_DatabaseConnectionInfo With {.ProgramName = "Facturak", .ProgramSectionName = "OnQ"})

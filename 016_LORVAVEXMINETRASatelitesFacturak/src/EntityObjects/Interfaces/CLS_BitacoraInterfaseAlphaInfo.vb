@@ -96,6 +96,7 @@ Namespace EntityObjects.Interfaces
         Public Property TipoCuenta As String
         Public Property TipoBusqueda As Integer
         Public Property AgruparDetalle As Integer
+        Public Property EditarDetalle As Integer
 
     End Class
 
