@@ -4,7 +4,7 @@ Partial Class xFEC114010
     Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
 
     <System.Diagnostics.DebuggerStepThrough()>
-    Private Sub InitializeComponent() Handles MyBase.Load
+    Private Sub InitializeComponent()
         Dim liceSvc As New CLS_LicenseServiceProxy
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(xFEC114010))
         Me.WizardControl1 = New DevExpress.XtraWizard.WizardControl()

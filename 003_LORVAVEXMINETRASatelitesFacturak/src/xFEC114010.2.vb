@@ -31,7 +31,7 @@ Partial Public Class xFEC114010
     Private _sesiones As Collection
     Private _version As String
 
-    Private Sub frmWizard_FinishClick(sender As Object, e As WizardPageValidatingEventArgs) Handles MyBase.Load
+    Private Sub frmWizard_FinishClick(sender As Object, e As WizardPageValidatingEventArgs)
         If e.Direction = Direction.Forward Then
             Try
 
@@ -422,7 +422,7 @@ Partial Public Class xFEC114010
                 ' The parent is the catalog account chosen when the accounts were related, and the
                 ' new key is generated beneath it.
                 Dim cuentaPadre As CLS_CuentaContableInfo = cuentaBAL.GetCuentaInfo(row("CveCtaEquivalencia").ToString())
-                cuentaInfo.CveCtaContable = GenerarCveCtaContable(cuentaPadre)
+                cuentaInfo.CveCtaContable = GetNewAccount(cuentaPadre)
                 ' The account type is the first character of the generated key. A key starting
                 ' with 1 gives type 1. A non-digit first character makes CShort throw, which
                 ' aborts the whole assignment.

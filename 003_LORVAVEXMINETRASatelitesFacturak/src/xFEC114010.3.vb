@@ -123,7 +123,7 @@ Partial Public Class xFEC114010
             SendPicture.Description = "Asignando información al nuevo mes del ejercicio"
 
             CapturaCambioV33Proxy = New CoreFoundation.eBook.BusinessLayer.CLS_CapturaCambioV33BAL
-            success = CapturaCambioV33Proxy.SendInfo(__BusinessObject)
+            success = CapturaCambioV33Proxy.SendInfo(_capturaCambio)
 
             Return success
 

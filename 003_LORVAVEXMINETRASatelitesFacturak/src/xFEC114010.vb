@@ -156,7 +156,7 @@ Partial Public Class xFEC114010
 
             ValidateSatelliteSerialKeyXtraUserControl1.Enabled = True
 
-            Me.ConfigurarControles()
+            Me.SetInitialValues()
 
             ' If either account field is Nothing here, the exception goes to the Catch below and
             ' the remaining grid setup is skipped.

@@ -69,7 +69,7 @@ Partial Public Class xFEC670011
                     Dim strPSECFDI() As String = [Enum].GetNames(GetType(Prop.ePSECFDI))
                     If strPSECFDI IsNot Nothing Then
                         If strPSECFDI.Length > 0 Then
-                            For Each val In strPSECFDI
+                            For Each val As String In strPSECFDI
                                 Me.cmbPSECFDI.Properties.Items.Add(val)
                                 ' Both combos get the same list, so the same index mapping
                                 ' applies to PSECFDI and PSECFDIconsultas.
@@ -79,7 +79,7 @@ Partial Public Class xFEC670011
                     End If
 
                     Dim strFeedBackProcess() As String = [Enum].GetNames(GetType(Prop.eFeedBackProcessValNet))
-                    For Each val In strFeedBackProcess
+                    For Each val As String In strFeedBackProcess
                         Me.cmbValNetFeedBackProcess.Properties.Items.Add(val)
                     Next
 
@@ -208,7 +208,7 @@ Partial Public Class xFEC670011
                     Dim strPTP() As String = [Enum].GetNames(GetType(Prop.eTipoClientePago))
                     If strPTP IsNot Nothing Then
                         If strPTP.Length > 0 Then
-                            For Each val In strPTP
+                            For Each val As String In strPTP
                                 Me.slTipoClientePago.Properties.Items.Add(val)
                             Next
                         End If

@@ -17,7 +17,7 @@ Partial Public Class xFEC670011
     ''' v33/v40 when needed, saves, refreshes folios and catalogs, then logs a test/production
     ''' switch. Every early exit leaves dc unsaved.
     ''' </summary>
-    Private Sub GuardarConfiguracion(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles Me.Activated
+    Private Sub GuardarConfiguracion(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
         ' Guards against re-entry while the save runs. Finally restores the flag and cursor,
         ' including after Exit Sub or Return.
         If bEnableEvents Then
@@ -28,7 +28,7 @@ Partial Public Class xFEC670011
                 ' Must run before ValidaConfiguracion so validation sees the values just typed
                 ' into the controls.
                 Me.ActualizarConfiguracion()
-                If Not ValidaConfiguracion() Then Exit Sub
+                If Not Valida() Then Exit Sub
                 Dim strResultado = ""
                 Dim intAnioComp As Integer
                 Dim objCfdiMaster = New Business.CLS_CFDIMaster
@@ -232,11 +232,11 @@ Partial Public Class xFEC670011
 
                     Case 1
                     Case 2
-                        ConfiguraCliente()
+                        btnConfig_Click()
                     Case 3
-                        ControlAutorizacion()
+                        btnDEFAULTBooks_Click()
                     Case 4
-                        ConfiguraFolios()
+                        btnMetaData_Click()
 
                 End Select
             Catch ex As Exception

@@ -277,7 +277,7 @@ Partial Public Class xFEC670011
         End If
     End Sub
 
-    Private Sub MostrarCatalogoF4(sender As Object, e As KeyEventArgs) Handles Me.Activated
+    Private Sub MostrarCatalogoF4(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F4 Then
             Dim frm As New xFEC250012
             frm.ShowDialog()

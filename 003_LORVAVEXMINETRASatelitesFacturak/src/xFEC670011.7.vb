@@ -83,7 +83,7 @@ Partial Public Class xFEC670011
 
 	Private Sub r_ProjectSearch_ButtonClick(sender As Object, e As ButtonPressedEventArgs)
 
-		ShowProjectsCatalog()
+		r_ProjectId_ButtonClick(sender, e)
 
 	End Sub
 

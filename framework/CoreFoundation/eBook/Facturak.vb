@@ -15,14 +15,14 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak
             CFDI32 = 32 : Ver_32 = 32 : _3_2 = 32 : v3_2 = 32 : Ver_312 = 32 : Ver_314 = 32
             CFDI33 = 33 : CFDI_33 = 33 : CFDI_Generacion_33 = 33 : CFD_33 = 33 : CFDv33 = 33 : Cfd33 = 33 : xCFD33 = 33 : ThirdThreeVersion = 33
             Ver3_3 = 33 : Version33 = 33 : _3_3 = 33 : v33 = 33 : v3_3 = 33 : ver33 = 33
-            CFDI40 = 40 : CFD_40 = 40 : CFDI_Generacion_40 = 40 : CFDv40 = 40 : Cfd40 = 40 : V40 = 40 : v4 = 40 : Version4 = 40
+            CFDI40 = 40 : CFD_40 = 40 : CFDI_Generacion_40 = 40 : CFDv40 = 40 : Cfd40 = 40 : V40 = 40 : v4 = 40 : Version4 = 40 : CUATRO = 40
             Version40 = 40 : Version_4 = 40 : Version401 = 40 : CFDI = 40
-            Version5 = 50
+            Version5 = 50 : CINCO = 50
             Todas = 99
         End Enum
 
         Public Enum eTipoClientePago
-            Normal = 0 : ClienteNormal = 0 : Estandar = 0 : Siempre = 0
+            Normal = 0 : ClienteNormal = 0 : Estandar = 0 : Siempre = 0 : CLIENTE_A = 0
             GENERICO = 1 : eGENERIC = 1
             OASIS = 2 : eOASIS = 2
             HOTELGENERICO = 3 : Hotel_Gen = 3
