@@ -711,7 +711,7 @@ Public Class CLS_InvoicesPagos
                         End If
                         Dim _ConnectionString As String = PROCNASA.DataAccess.SqlHelper.BuildSQLConnectionString(LProject.EbookServer, LProject.EbookUser, LProject.EbookPassword, LProject.EbookDatabase)
                         Dim EbookIo As New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore()
-                        Dim _Interface2Guardata As New BusinessLayer.CLS_Interface2Guardata()
+                        Dim _Interface2Guardata As New CLS_Interface2Guardata()
                         Dim SpSplashScreen As SplashScreenManager
                         Dim rowsAffected As Integer = 0
 
@@ -1491,7 +1491,7 @@ Public Class CLS_InvoicesPagos
                     End If
                     Dim _ConnectionString As String = PROCNASA.DataAccess.SqlHelper.BuildSQLConnectionString(LProject.EbookServer, LProject.EbookUser, LProject.EbookPassword, LProject.EbookDatabase)
                     Dim EbookIo As New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore()
-                    Dim _Interface2Guardata As New BusinessLayer.CLS_Interface2Guardata()
+                    Dim _Interface2Guardata As New CLS_Interface2Guardata()
                     Dim SpSplashScreen As SplashScreenManager
                     Dim rowsAffected As Integer = 0
 
@@ -1700,7 +1700,7 @@ Public Class CLS_InvoicesPagos
                     End If
 
                     Me.connectionstring = PROCNASA.DataAccess.SqlHelper.BuildSQLConnectionString(LProject.EbookServer, LProject.EbookUser, LProject.EbookPassword, LProject.EbookDatabase)
-                    Dim _Interface2Guardata As New BusinessLayer.CLS_Interface2Guardata
+                    Dim _Interface2Guardata As New CLS_Interface2Guardata
 
 
                     If Not LProject Is Nothing AndAlso LProject.Id > 0 Then
@@ -1812,7 +1812,7 @@ Public Class CLS_InvoicesPagos
                 ' Row updates use a command on gGuardataConnectionString, which is a different
                 ' connection from the one SendXML uses.
                 Dim _cmd As New PROCNASA.DataAccess.CLS_SqlCommandWithTransaction(gGuardataConnectionString)
-                Dim _Interface2Guardata As New BusinessLayer.CLS_Interface2Guardata
+                Dim _Interface2Guardata As New CLS_Interface2Guardata
                 Dim AcuseEnviado As Boolean = True
                 For counter As Integer = 0 To ArrDoc.Length - 1
                     Try
@@ -1908,7 +1908,7 @@ Public Class CLS_InvoicesPagos
                     End If
 
                     Me.connectionstring = PROCNASA.DataAccess.SqlHelper.BuildSQLConnectionString(LProject.EbookServer, LProject.EbookUser, LProject.EbookPassword, LProject.EbookDatabase)
-                    Dim _Interface2Guardata As New BusinessLayer.CLS_Interface2Guardata
+                    Dim _Interface2Guardata As New CLS_Interface2Guardata
 
 
                     If Not LProject Is Nothing AndAlso LProject.Id > 0 Then
@@ -2372,7 +2372,7 @@ Public Class CLS_InvoicesPagos
                     Dim sHeaderTable As String = oBookInfo.HeaderTableName
                     Dim BookId As Integer = oBookInfo.Id
 
-                    Dim _Interface2Guardata As New BusinessLayer.CLS_Interface2Guardata
+                    Dim _Interface2Guardata As New CLS_Interface2Guardata
 
 
                     If Not LProject Is Nothing AndAlso LProject.Id > 0 Then

@@ -65,6 +65,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak
 
         Public Enum eProcesoDeContabilizar
             Ninguno = 0
+            [Default] = 0
             ALDEVIA = 1
             SORDO_PRIVIRIO = 2
         End Enum
