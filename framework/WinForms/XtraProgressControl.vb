@@ -4,7 +4,7 @@ Namespace LORVAVEX.MINETRA.WinForms
     ''' Progress panel that the screens show over their grid while they walk the selected rows:
     ''' a message, a bar from MinValue to MaxValue advanced by Step, and optionally the percentage.
     ''' </summary>
-    Public Class XtraProgressControl
+    Partial Public Class XtraProgressControl
         Inherits System.Windows.Forms.UserControl
         Implements System.ComponentModel.ISupportInitialize
 

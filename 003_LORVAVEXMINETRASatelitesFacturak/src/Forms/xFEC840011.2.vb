@@ -121,6 +121,7 @@ Partial Public Class xFEC840011
 
                         'MANEJO DE SELECCION MULTIPLE
                         m_gLayoutChecks = New GridBandedCheckMarksSelection(XFacturasFijaBandedGridView)
+                        cgSelection = m_gLayoutChecks
                         'VISTA A USAR PARA FACTURAS FIJAS
                         Dim configGeneral = New CLS_GeneralConfigBAL With {
                             .ConnectionString = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString

@@ -380,7 +380,7 @@ Namespace Forms
                     ctrlFacFija.Dock = DockStyle.Fill
                     ppcFastEdit.Size = New Size(370, 250)
                     ppcFastEdit.Controls.Add(ctrlFacFija)
-                    splcmRenombrarFormatoImpresion.PopupControl = ppcFastEdit
+                    CType(splcmRenombrarFormatoImpresion.Edit, RepositoryItemPopupContainerEdit).PopupControl = ppcFastEdit
                     AddHandler ctrlFacFija.Acept, AddressOf ctrlFacFija_Acept
                     AddHandler ctrlFacFija.Cancel, AddressOf ctrlFacFija_Cancel
 
@@ -445,7 +445,7 @@ Namespace Forms
                     ctrlReemplazarTexto.Dock = DockStyle.Fill
                     ppcFastEditText.Size = New Size(300, 150)
                     ppcFastEditText.Controls.Add(ctrlReemplazarTexto)
-                    splcmFastEditText.PopupControl = ppcFastEditText
+                    CType(splcmFastEditText.Edit, RepositoryItemPopupContainerEdit).PopupControl = ppcFastEditText
                     AddHandler ctrlReemplazarTexto.Acept, AddressOf ctrlReemplazarTexto_Acept
                     AddHandler ctrlReemplazarTexto.Cancel, AddressOf ctrlReemplazarTexto_Cancel
 

@@ -739,5 +739,21 @@ Partial Class xFEC840011
     Friend WithEvents RepositoryItemRichTextEdit1 As DevExpress.XtraEditors.Repository.RepositoryItemRichTextEdit
     Friend WithEvents WaitFormSpinner2 As DevExpress.XtraSplashScreen.SplashScreenManager
     Friend WithEvents RepositoryItemTextEdit2 As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
+    Friend WithEvents ProgressBarControl1 As LORVAVEX.MINETRA.WinForms.XtraProgressControl
+    Friend WithEvents clmnumdocto As New DevExpress.XtraGrid.Views.BandedGrid.BandedGridColumn() With {.FieldName = "NumDocto"}
+    Friend WithEvents lkpExpeditionType As New DevExpress.XtraEditors.Repository.RepositoryItemLookUpEdit()
+    Friend WithEvents tlExpandAll As New DevExpress.XtraBars.BarButtonItem()
+    Friend WithEvents tlFastEditText As New DevExpress.XtraBars.BarButtonItem()
+    Friend WithEvents splcmRenombrarFormatoImpresion As New DevExpress.XtraBars.BarEditItem() With {.Edit = New DevExpress.XtraEditors.Repository.RepositoryItemPopupContainerEdit(), .Visibility = DevExpress.XtraBars.BarItemVisibility.Never}
+    Friend WithEvents splcmFastEditText As New DevExpress.XtraBars.BarEditItem() With {.Edit = New DevExpress.XtraEditors.Repository.RepositoryItemPopupContainerEdit(), .Visibility = DevExpress.XtraBars.BarItemVisibility.Never}
+    Friend WithEvents SearchDateIniFECActualesET34 As New DevExpress.XtraBars.BarEditItem()
+    Friend WithEvents SearchDateEndFECActualesET34 As New DevExpress.XtraBars.BarEditItem()
+    Friend ESTUCTURA As Object
+    Friend WithEvents ACTUALIZARET34GridControl As New DevExpress.XtraEditors.PopupContainerEdit()
+    Friend ACUTALIZARCPPAIGridControl As Object
+    Friend WithEvents PopupEditActualizarET34 As New DevExpress.XtraEditors.Repository.RepositoryItemPopupContainerEdit()
+    Friend WithEvents BarButtonItemActualizarET34 As New DevExpress.XtraBars.BarButtonItem()
+    Friend WithEvents BarEditItemActualizarET34 As New DevExpress.XtraBars.BarEditItem()
+    Friend WithEvents ET34BandedGridView1 As New DevExpress.XtraGrid.GridControl()
 End Class
 End Namespace
