@@ -210,7 +210,7 @@ Public Class xFEC1140010
                                     gGuardataConnectionString = GetSinfConnectionString()
 
                                     If Not String.IsNullOrEmpty(gGuardataConnectionString) AndAlso gGeneralConfig.IsAutomaticSending2Guardata Then
-                                        Dim interface2GuardataCore As Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore = New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore
+                                        Dim interface2GuardataCore As CLS_Interface2Guardata = New CLS_Interface2Guardata
                                         interface2GuardataCore.Save_Pago(CFDIWINFORM_NAME, gGuardataConnectionString, cfdiPagoList.Item(0).Id, comprobanteInfo.UUID)
                                     End If
 

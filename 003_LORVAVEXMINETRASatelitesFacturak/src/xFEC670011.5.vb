@@ -7,15 +7,13 @@ Partial Public Class xFEC670011
 #End Region
 
 #Region "Propiedades"
-    Private dc As CLS_GeneralConfigInfo
-    Private ec As Boolean
 
 #End Region
 #Region "Bebop"
     ''' <summary>
-    ''' Saves the settings: copies control values into dc, validates, runs receivables setup for
+    ''' Saves the settings: copies control values into Config, validates, runs receivables setup for
     ''' v33/v40 when needed, saves, refreshes folios and catalogs, then logs a test/production
-    ''' switch. Every early exit leaves dc unsaved.
+    ''' switch. Every early exit leaves Config unsaved.
     ''' </summary>
     Private Sub GuardarConfiguracion(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
         ' Guards against re-entry while the save runs. Finally restores the flag and cursor,
@@ -34,7 +32,7 @@ Partial Public Class xFEC670011
                 Dim objCfdiMaster = New Business.CLS_CFDIMaster
                 ' Receivables setup applies only to versions v33 and v40. Other versions go
                 ' straight to saving.
-                If (dc.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v33 Or dc.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v40) Then
+                If (Config.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v33 Or Config.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v40) Then
 
 
                     Dim book As CoreFoundation.eBook.EntityObjects.CLS_BookInfo
@@ -52,10 +50,10 @@ Partial Public Class xFEC670011
                         ' Without company data the setup cannot continue. A message for the chosen
                         ' version is shown and nothing is saved.
                         If info Is Nothing Then
-                            If dc.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v33 Then
+                            If Config.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v33 Then
                                 MessageBox.Show(Global.p.a(-2138253150), Global.p.a(-2138056486), MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End If
-                            If dc.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v40 Then
+                            If Config.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v40 Then
                                 MessageBox.Show(Global.p.a(-2138252931), Global.p.a(-2138056486), MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End If
                             Exit Sub
@@ -84,17 +82,17 @@ Partial Public Class xFEC670011
 
                             Select Case strMetodo
                                 Case Global.p.a(-2138253036)
-                                    If dc.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v33 Then
+                                    If Config.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v33 Then
                                         MessageBox.Show(Global.p.a(-2138252852), Global.p.a(-2138056486), MessageBoxButtons.OK, MessageBoxIcon.Information)
                                     End If
-                                    If dc.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v40 Then
+                                    If Config.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v40 Then
                                         MessageBox.Show(Global.p.a(-2138252903), Global.p.a(-2138056486), MessageBoxButtons.OK, MessageBoxIcon.Information)
                                     End If
                                 Case Global.p.a(-2138252823)
-                                    If dc.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v33 Then
+                                    If Config.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v33 Then
                                         MessageBox.Show(Global.p.a(-2138252766), Global.p.a(-2138056486), MessageBoxButtons.OK, MessageBoxIcon.Information)
                                     End If
-                                    If dc.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v40 Then
+                                    If Config.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v40 Then
                                         MessageBox.Show(Global.p.a(-2138252564), Global.p.a(-2138056486), MessageBoxButtons.OK, MessageBoxIcon.Information)
                                     End If
                                 Case Global.p.a(-2138252805)
@@ -152,13 +150,13 @@ Partial Public Class xFEC670011
                             strForm.ShowDialog()
 
                             ' When the wizard completes, automatic posting is forced on and locked
-                            ' so it cannot be unchecked. dc is updated too, because Save below
-                            ' reads dc rather than the control. If the wizard does not complete,
+                            ' so it cannot be unchecked. Config is updated too, because Save below
+                            ' reads Config rather than the control. If the wizard does not complete,
                             ' nothing is saved.
                             If strForm.Completado Then
                                 CheckAutoGenerarCxC.Checked = True
                                 CheckAutoGenerarCxC.Enabled = False
-                                dc.CxCContabilizaAutomatica = True
+                                Config.CxCContabilizaAutomatica = True
                             Else
                                 MessageBox.Show(Global.p.a(-2138252431), Global.p.a(-2138056486), MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Return
@@ -168,7 +166,7 @@ Partial Public Class xFEC670011
                 End If
                 ' Saving happens only after every check has passed. The refresh steps below rely
                 ' on the saved configuration.
-                Call New Satelites.Facturak.BusinessLayer.CLS_GeneralConfigBAL().Save(dc)
+                Call New Satelites.Facturak.BusinessLayer.CLS_GeneralConfigBAL().Save(Config)
 
                 Dim BalconFigF As New CLS_Configurar_Formulario_BAL
                 Dim _ComProBusLo As New Satelites.Facturak.BusinessLayer.CLS_ComprobanteBAL
@@ -196,8 +194,8 @@ Partial Public Class xFEC670011
                 _CFDI33Bus.ActualizarBookClientesCfdi333()
                 _CFDI33Bus.ActualizarBookProductosCfdi333()
                 '[fin] 06/04/2015
-                If ec <> dc.CFDIEnProduccion Then
-                    Dim produccion As String = IIf(dc.CFDIEnProduccion, Global.p.a(-2138252485), Global.p.a(-2138252534))
+                If ProduccionEstadoInicial <> Config.CFDIEnProduccion Then
+                    Dim produccion As String = IIf(Config.CFDIEnProduccion, Global.p.a(-2138252485), Global.p.a(-2138252534))
 
                     Dim bitacora As CoreFoundation.Estuder.BusinessLayer.CLS_Bitacora
                     bitacora = New CoreFoundation.Estuder.BusinessLayer.CLS_Bitacora
@@ -340,19 +338,19 @@ Partial Public Class xFEC670011
 
 #Region "CL"
     ''' <summary>
-    ''' Copies control values into dc. EndCurrentEdit pushes pending edits of bound controls into
+    ''' Copies control values into Config. EndCurrentEdit pushes pending edits of bound controls into
     ''' their data source. An exception here is shown and then swallowed, so the save goes on to
     ''' validation with whatever was copied.
     ''' </summary>
     Private Sub ActualizarConfiguracion()
         Try
             Dim datCFDIGeneracion As DateTime
-            ' A blank selection keeps the version already in dc.
-            If Not String.IsNullOrWhiteSpace(XtraTxtPGEVersion.SelectedItem) Then dc.CFDVersion = [Enum].Parse(GetType(CLS_GeneralConfigInfo.eCFDVersion), XtraTxtPGEVersion.SelectedItem.ToString())
-            dc.ImportProcessPrefacturas = CLS_imporPrefacturas.SelectedIndex
+            ' A blank selection keeps the version already in Config.
+            If Not String.IsNullOrWhiteSpace(XtraTxtPGEVersion.SelectedItem) Then Config.CFDVersion = [Enum].Parse(GetType(CLS_GeneralConfigInfo.eCFDVersion), XtraTxtPGEVersion.SelectedItem.ToString())
+            Config.ImportProcessPrefacturas = CLS_imporPrefacturas.SelectedIndex
             Me.XtraTxtPGERutaEvalCerti.DataBindings(Global.p.a(-2138149585)).BindingManagerBase.EndCurrentEdit()
-            dc.PSECFDI = XtraTxtCFDEnviarCFDIA.SelectedIndex
-            dc.PSECFDIconsultas = comboNumAcuse.SelectedIndex
+            Config.PSECFDI = XtraTxtCFDEnviarCFDIA.SelectedIndex
+            Config.PSECFDIconsultas = comboNumAcuse.SelectedIndex
             Me.XtraTextEdit1.DataBindings(Global.p.a(-2138149585)).BindingManagerBase.EndCurrentEdit()
             Me.XtraTxtPGEUsuario.DataBindings(Global.p.a(-2138081851)).BindingManagerBase.EndCurrentEdit()
             Me.XtraTxtPGEPassword.DataBindings(Global.p.a(-2138081851)).BindingManagerBase.EndCurrentEdit()
@@ -375,28 +373,28 @@ Partial Public Class xFEC670011
             XtraTxtIdProyecto.DataBindings(Global.p.a(-2138149551)).BindingManagerBase.EndCurrentEdit()
             CheckSePuedeEnviarACuentasRelacionadas.DataBindings(Global.p.a(-2138149585)).BindingManagerBase.EndCurrentEdit()
             XtraTxtPGEAnioComp.DataBindings(Global.p.a(-2138149551)).BindingManagerBase.EndCurrentEdit()
-            dc.IsAutoSendAcuse = CheckAutoSendAcuse.Checked
-            dc.SeEnviaAlGenerar = CheckSeEnviaAlGenerar.Checked
-            dc.SeImprimeAlGenerar = CheckSeImprimeAlGenerar.Checked
-            dc.ConservaNombreOriginal = CheckConservaNombreOriginal.Checked
-            dc.SeEnviaCC = CheckSeEnviaCC.Checked
-            dc.AppendTaxAlways = CheckAppendTaxAlways.Checked
-            dc.CierreDiarioActivo = CheckCierreDiario.Checked
+            Config.IsAutoSendAcuse = CheckAutoSendAcuse.Checked
+            Config.SeEnviaAlGenerar = CheckSeEnviaAlGenerar.Checked
+            Config.SeImprimeAlGenerar = CheckSeImprimeAlGenerar.Checked
+            Config.ConservaNombreOriginal = CheckConservaNombreOriginal.Checked
+            Config.SeEnviaCC = CheckSeEnviaCC.Checked
+            Config.AppendTaxAlways = CheckAppendTaxAlways.Checked
+            Config.CierreDiarioActivo = CheckCierreDiario.Checked
 
             ' Non-numeric text makes CInt throw. The Catch below then skips every assignment after
             ' this one.
-            dc.IdProjectHistorial = CInt(XtraTxtIdProyectoHistorial.Text)
+            Config.IdProjectHistorial = CInt(XtraTxtIdProyectoHistorial.Text)
             ' The field is only disabled here and never re-enabled.
             If Not CheckCierreDiario.Checked Then Me.XtraTxtIdProyectoHistorial.Enabled = False
 
-            dc.ValInterna = cmbValInterna.SelectedIndex
+            Config.ValInterna = cmbValInterna.SelectedIndex
             FinalizarEdicion(CheckAutoGenerarPgeConfig, Global.p.a(-2138149585))
             FinalizarEdicion(TxtPathSaveXml, Global.p.a(-2138149551))
             XtraTxtCFDLicenciaVigente.DataBindings(Global.p.a(-2138081851)).BindingManagerBase.EndCurrentEdit()
-            dc.FeedBackProcess = XtraTxtEstatusPago.SelectedIndex
-            dc.SeriePAGDefault = txtSeriePaGDefault.Text
-            dc.TipoPagoClientes = cmbTipoCliente.SelectedIndex
-            dc.CorreosPago = txtCorreoIshPGPago.Text
+            Config.FeedBackProcess = XtraTxtEstatusPago.SelectedIndex
+            Config.SeriePAGDefault = txtSeriePaGDefault.Text
+            Config.TipoPagoClientes = cmbTipoCliente.SelectedIndex
+            Config.CorreosPago = txtCorreoIshPGPago.Text
 
         Catch ex As Exception
             MessageBox.Show(String.Format(Global.p.a(-2138149270), ex.Message))
