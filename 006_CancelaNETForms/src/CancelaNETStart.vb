@@ -32,8 +32,9 @@ Public Module CancelaNETStart
         New CancelaNETScreen With {.Code = "G", .Caption = "Control de Folios", .Open = Function(Extra) BookScreen(CLS_FoliosControlBAL.BookName)},
         New CancelaNETScreen With {.Code = "CFGA", .Caption = "Configuración Multiempresa", .Open = Function(Extra) New LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.Forms.xFEC140010()},
         New CancelaNETScreen With {.Code = "E", .Caption = "Datos de la Empresa", .Open = Function(Extra) BookScreen(CLS_CompaniaBAL.BookName, Function() New CLS_CompaniaBAL().GetDocumentNumber())},
-        New CancelaNETScreen With {.Code = "PCAN", .Caption = "Cancelaciones Pendientes", .Extra = "1", .Open = Function(Extra) New LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.Forms.InvoiceListForm With {.TipoPendiente = CInt(Val(Extra))}},
-        New CancelaNETScreen With {.Code = "REP", .Caption = "Histórico de Cancelaciones", .Extra = "1", .Reason = "El reporte de CLS_FacturasCancelacion_BAL (012) aún no existe."},
+        New CancelaNETScreen With {.Code = "PCAN", .Caption = "Cancelaciones Pendientes", .Extra = "1", .Open = Function(Extra) New LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.Forms.InvoiceListForm With {.TipoPendiente = CInt(Val(Extra)),
+            .ResponseForm = Function(UUIDs, Aceptar) New CancellationResponseForm With {.UUIDs = UUIDs, .AceptarSolicitudes = Aceptar}}},
+        New CancelaNETScreen With {.Code = "REP", .Caption = "Histórico de Cancelaciones", .Extra = "1", .Open = Function(Extra) HistoryScreen(CInt(Val(Extra)))},
         New CancelaNETScreen With {.Code = "CHK", .Caption = "Verificación de Tablas", .Open = Function(Extra)
                                                                                           ' A job without a screen: the install routine's books, menu and ribbon rows.
                                                                                           Call New LORVAVEX.MINETRA.Satelites.CancelaNET.BusinessLayer.CLS_Cancelacion_CHK().ExecuteAssemblyBookStructure()
@@ -48,6 +49,17 @@ Public Module CancelaNETStart
         If Not BookId > 0 Then Throw New Exception(String.Format("No se encuentra el book {0}; ejecute la verificación de tablas (CHK).", BookName))
         Dim DocumentNumber As Integer = If(Document Is Nothing, 0, Document())
         Return New xEBC110014 With {.BookId = BookId, .DocumentNumber = DocumentNumber, .OnlyOneDocument = DocumentNumber > 0}
+    End Function
+
+    ''' <summary>
+    ''' The history of the cancellation requests of a side (REP 1: the suppliers' requests), answered or not, with their
+    ''' comprobantes' data, as the core reads them from the book eFactCancelacion.
+    ''' </summary>
+    Private Function HistoryScreen(ByVal Tipo As Integer) As Form
+        Dim Screen As New Form With {.Text = "Histórico de Cancelaciones", .ClientSize = New Drawing.Size(900, 500), .StartPosition = FormStartPosition.CenterScreen}
+        Screen.Controls.Add(New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False,
+                            .DataSource = New CLS_FacturasCancelacion_BAL().GetCancelacionesPendientes(CType(Tipo, CLS_FacturasCancelacion_Info.eTipoCancelacion), False)})
+        Return Screen
     End Function
 
     ''' <summary>
@@ -110,6 +122,50 @@ Public Class CancelaNETScreensForm
             Panel.Controls.Add(Item)
         Next
         Controls.Add(Panel)
+        Controls.Add(Log)
+    End Sub
+
+    ''' <summary>The engine's log of the monitor's cycles.</summary>
+    Private ReadOnly Log As New ListBox() With {.Dock = DockStyle.Bottom, .Height = 120, .HorizontalScrollbar = True}
+    Private WithEvents Monitor As New Timer()
+
+    Private LastRun As Date = Today
+    Private Retries As Integer
+
+    ''' <summary>
+    ''' CancelaNET's main window is its cancellation monitor: with the automatic process on (general configuration), it
+    ''' looks every TimeInterval seconds (3 at least) whether the engine's cycle is due: at each daily hour, and after a
+    ''' failed cycle every TimeAttemp minutes, Attemps times at most.
+    ''' </summary>
+    Protected Overrides Sub OnLoad(e As EventArgs)
+        MyBase.OnLoad(e)
+        Try
+            Dim General = New LORVAVEX.MINETRA.Satelites.CancelaNET.BusinessLayer.CLS_Cancelacion_BAL().LoadXMLConfig().GeneralConfig
+            Monitor.Interval = Math.Max(General.TimeInterval, 3) * 1000
+            Monitor.Enabled = General.AutomaticEnabled
+        Catch ex As Exception
+            Log.Items.Add(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub Monitor_Tick(sender As Object, e As EventArgs) Handles Monitor.Tick
+        Monitor.Stop()
+        Try
+            Dim Cancelacion As New LORVAVEX.MINETRA.Satelites.CancelaNET.BusinessLayer.CLS_Cancelacion_BAL()
+            Dim Ajustes = Cancelacion.LoadXMLConfig()
+            Dim HourDue As Boolean = Ajustes.DailyHours.Exists(Function(x) Today.Add(x.Hour.TimeOfDay) > LastRun AndAlso Today.Add(x.Hour.TimeOfDay) <= Now)
+            Dim RetryDue As Boolean = Retries > 0 AndAlso Retries <= Ajustes.GeneralConfig.Attemps AndAlso Now >= LastRun.AddMinutes(Ajustes.GeneralConfig.TimeAttemp)
+            If HourDue OrElse RetryDue Then
+                Dim Mensajes As New List(Of String)
+                Retries = If(Cancelacion.MonitorearCancelaciones(Mensajes), 0, Retries + 1)
+                LastRun = Now
+                Log.Items.AddRange(Mensajes.ToArray())
+            End If
+        Catch ex As Exception
+            Log.Items.Add(ex.Message)
+        Finally
+            Monitor.Start()
+        End Try
     End Sub
 
 End Class

@@ -18,6 +18,11 @@ Public Class InvoiceListForm
             _TipoPendiente = value
         End Set
     End Property
+    ''' <summary>
+    ''' The screen that answers the requests of the selected UUIDs (accepting them when True), as the program that opens
+    ''' the list gives it; without one the buttons only check the invoices.
+    ''' </summary>
+    Public Property ResponseForm As Func(Of List(Of String), Boolean, Form)
     Private _ConnectionString As String
     Public Property ConnectionString() As String
         Get
@@ -88,6 +93,7 @@ Public Class InvoiceListForm
                         Console.WriteLine(dato)
                     End If
                 Next
+                If ResponseForm IsNot Nothing Then ResponseForm(datosOrden.ToList(), True).ShowDialog(Me) : loadOptions()
             End If
         Catch ex As Exception
             MessageBox.Show(String.Format("AceptarCancelacionVNBarButtonItem_ItemClick: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -114,6 +120,7 @@ Public Class InvoiceListForm
                         Console.WriteLine(dato)
                     End If
                 Next
+                If ResponseForm IsNot Nothing Then ResponseForm(datosOrden.ToList(), False).ShowDialog(Me) : loadOptions()
             End If
         Catch ex As Exception
             MessageBox.Show(String.Format("RechazarCancelacionVNBarButtonItem_ItemClick: {0}", ex.Message), "Información", MessageBoxButtons.OK, MessageBoxIcon.Error)

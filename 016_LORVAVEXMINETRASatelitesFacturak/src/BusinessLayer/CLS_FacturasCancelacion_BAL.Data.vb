@@ -16,9 +16,18 @@ Namespace BusinessLayer
             Return (From row As DataRow In FacturasCancelacionDAL.GetTable(Where, Values).Rows Select FacturasCancelacionDAL.Read(row)).ToList()
         End Function
 
-        ''' <summary>La solicitud del UUID dado (la más reciente), o Nothing.</summary>
+        ''' <summary>
+        ''' La solicitud del UUID dado (la más reciente), o Nothing; con los nombres de emisor y receptor de su comprobante,
+        ''' como los trae la tabla de pendientes (vacíos si no se encuentra).
+        ''' </summary>
         Public Function GetCancelacionInfo(ByVal UUID As String) As CLS_FacturasCancelacion_Info
-            Return Read("UUID = @p0", UUID).LastOrDefault()
+            Dim info As CLS_FacturasCancelacion_Info = Read("UUID = @p0", UUID).LastOrDefault()
+            If info IsNot Nothing Then
+                Dim comprobante As DataRow = FacturasCancelacionDAL.FindComprobante(UUID, CType(info.Tipo, CLS_FacturasCancelacion_Info.eTipoCancelacion))
+                info.EmisorRazonSocial = If(Column(comprobante, "EmisorName"), "").ToString()
+                info.ReceptorRazonSocial = If(Column(comprobante, "ReceptorName"), "").ToString()
+            End If
+            Return info
         End Function
 
         ''' <summary>Da de alta la solicitud, o la actualiza si ya hay una del mismo UUID y lado. Devuelve su Id.</summary>
