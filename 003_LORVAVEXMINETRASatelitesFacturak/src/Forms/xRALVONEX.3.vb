@@ -381,7 +381,7 @@ Namespace Forms
                     popupContainerControl.Size = New Drawing.Size(370, 250)
                     popupContainerControl.Controls.Add(_CTRL_FacturasFijas)
 
-                    bbiGenerateFrecuentes.PopupControl = popupContainerControl
+                    CType(bbiGenerateFrecuentes.Edit, DevExpress.XtraEditors.Repository.RepositoryItemPopupContainerEdit).PopupControl = popupContainerControl
 
                     'Declaro el add handler del control de facturas fijas
                     AddHandler _CTRL_FacturasFijas.Acept, AddressOf Acept
@@ -460,7 +460,7 @@ Namespace Forms
                     popupContainerControl.Size = New Drawing.Size(300, 150)
                     popupContainerControl.Controls.Add(_CTRL_ReemplazarTexto)
 
-                    bbiChangeStatus.PopupControl = popupContainerControl
+                    CType(bbiChangeStatus.Edit, DevExpress.XtraEditors.Repository.RepositoryItemPopupContainerEdit).PopupControl = popupContainerControl
 
                     'Declaro el add handler del control de reemplazo de texto
                     AddHandler _CTRL_ReemplazarTexto.Acept, AddressOf Acceptc

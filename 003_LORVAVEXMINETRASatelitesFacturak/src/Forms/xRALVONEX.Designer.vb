@@ -960,5 +960,26 @@ Partial Class xRALVONEX
     Friend WithEvents RepositoryItemTextEdit2 As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
     Friend WithEvents RepositoryItemRichTextEdit1 As DevExpress.XtraEditors.Repository.RepositoryItemRichTextEdit
     Friend WithEvents SplashScreenManager1 As DevExpress.XtraSplashScreen.SplashScreenManager
+    Friend WithEvents txtFacFija As New DevExpress.XtraBars.BarEditItem()
+    Friend WithEvents txtReplace As New DevExpress.XtraBars.BarEditItem()
+    Friend WithEvents txtInvoiceDateIni As New DevExpress.XtraBars.BarEditItem()
+    Friend WithEvents txtInvoiceDateFn As New DevExpress.XtraBars.BarEditItem()
+    Friend WithEvents btnCustSelection As New DevExpress.XtraBars.BarButtonItem()
+    Friend WithEvents btnReemplazarConfirmar As New DevExpress.XtraBars.BarButtonItem()
+    Friend WithEvents bbiSearchFrecuentes As New DevExpress.XtraBars.BarButtonItem() With {.Caption = "Frecuentes"}
+    Friend WithEvents bbiSearchStatus As New DevExpress.XtraBars.BarButtonItem() With {.Caption = "Estatus"}
+    Friend WithEvents bbiExpandAll As New DevExpress.XtraBars.BarButtonItem()
+    Friend WithEvents bbiGenerateFrecuentes As New DevExpress.XtraBars.BarEditItem() With {.Edit = New DevExpress.XtraEditors.Repository.RepositoryItemPopupContainerEdit(), .Visibility = DevExpress.XtraBars.BarItemVisibility.Never}
+    Friend WithEvents bbiChangeStatus As New DevExpress.XtraBars.BarEditItem() With {.Edit = New DevExpress.XtraEditors.Repository.RepositoryItemPopupContainerEdit(), .Visibility = DevExpress.XtraBars.BarItemVisibility.Never}
+    Friend WithEvents RepositoryUC As New DevExpress.XtraEditors.Repository.RepositoryItemPopupContainerEdit()
+    Friend WithEvents RepositoryTipo As New DevExpress.XtraEditors.Repository.RepositoryItemLookUpEdit()
+    Friend WithEvents AccionBarButtonItem As New DevExpress.XtraBars.BarButtonItem()
+    Friend WithEvents colCliente As New DevExpress.XtraGrid.Views.BandedGrid.BandedGridColumn()
+    Friend WithEvents colGridCheck As New DevExpress.XtraGrid.Views.BandedGrid.BandedGridColumn()
+    Friend WithEvents col_Inideta As New DevExpress.XtraGrid.Views.BandedGrid.BandedGridColumn()
+    Friend WithEvents col_Enddeta As New DevExpress.XtraGrid.Views.BandedGrid.BandedGridColumn()
+    Friend WithEvents GVIdFacturaFijaCol As New DevExpress.XtraGrid.Views.BandedGrid.BandedGridColumn() With {.FieldName = "NumDocto"}
+    Friend WithEvents GVHeaderIDCol As New DevExpress.XtraGrid.Views.BandedGrid.BandedGridColumn() With {.FieldName = "NUM_DOC"}
+    Friend WithEvents NumDoctoBandedGridColumn As New DevExpress.XtraGrid.Views.BandedGrid.BandedGridColumn() With {.FieldName = "NumDocto"}
 End Class
 End Namespace

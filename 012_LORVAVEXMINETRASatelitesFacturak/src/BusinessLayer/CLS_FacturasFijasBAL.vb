@@ -2,7 +2,7 @@ Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 
 Namespace BusinessLayer
-Public Class CLS_FacturasFijasBAL
+Partial Public Class CLS_FacturasFijasBAL
     Public Const BookName As String = "eFact_FacturasFijas"
 
     ''' <summary>
