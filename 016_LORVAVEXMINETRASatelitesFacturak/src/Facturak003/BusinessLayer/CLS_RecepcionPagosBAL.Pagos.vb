@@ -265,6 +265,7 @@ Namespace BusinessLayer.Complementos
         ''' </summary>
         Public Function Save(ByVal Pagos As List(Of CLS_Pago)) As Integer
             If Pagos Is Nothing OrElse Pagos.Count = 0 Then Return 0
+            VerificaLibrosDePago()
             For Each p As CLS_Pago In Pagos
                 If p.Id > 0 Then m_RecepcionPagosDAO.Update2(p) Else p.Id = m_RecepcionPagosDAO.Insert2(p)
                 For Each d As CLS_DoctoRelacionado In p.Documentos
