@@ -1,0 +1,45 @@
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+
+''' <summary>The related-UUID and advances pickers (xFEC590111, xFEC590110) over the SAT relation types, for a new operation of a series.</summary>
+Public Class xFEC590110Tests
+
+    ''' <summary>Signs in as the start does, opens the screen of the code and gives it a series whose operations are of a new type of the given kind.</summary>
+    Private Shared Function Picker(ByVal Code As String, ByVal Kind As TipoOperacion, ByVal Cfd As TypeCFD) As Form
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim tipo As New CLS_TipoComprobanteInfo With {.Descripcion = "Pruebas " & Kind.ToString(), .TipoCfd = Cfd, .TipoOperacion = Kind,
+                                                      .CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Emitido}
+        Call New DataLayer.CLS_TipoComprobanteDAO().Save(tipo)
+        Dim Screen As Form = FacturakStart.OpenScreen(Code)
+        Screen.GetType().GetProperty("SerieInfo").SetValue(Screen, New CLS_SerieInfo With {.Serie = "A", .OperationType = tipo.Id})
+        Screen.Show()
+        Return Screen
+    End Function
+
+    Private Shared Function Find(Of T As Control)(ByVal Screen As Form, ByVal Name As String) As T
+        Return CType(Screen.Controls.Find(Name, True).Single(), T)
+    End Function
+
+    ''' <summary>F14: a credit note relates its documents as relation 01, fixed, from the SAT list.</summary>
+    <Fact>
+    Public Sub RelatedUuidSelectorFixesRelationOneForACreditNote()
+        Using Screen As Form = Picker("xFEC590111", TipoOperacion.NotaCredito, TypeCFD.Egreso)
+            Dim Relacion = Find(Of DevExpress.XtraEditors.LookUpEdit)(Screen, "LookUpEdit1")
+            Assert.Equal(7, CType(Relacion.Properties.DataSource, DataTable).Rows.Count)
+            Assert.Equal("01", Relacion.EditValue)
+            Assert.False(Relacion.Enabled)
+            Assert.Equal("01", Find(Of Control)(Screen, "MemoEdit1").Text)
+        End Using
+    End Sub
+
+    ''' <summary>F13: the advances picker offers every relation type and shows the description of the chosen one.</summary>
+    <Fact>
+    Public Sub AdvancesPickerShowsTheDescriptionOfTheChosenRelation()
+        Using Screen As Form = Picker("xFEC590110", TipoOperacion.Factura, TypeCFD.Ingreso)
+            Dim Relacion = Find(Of DevExpress.XtraEditors.LookUpEdit)(Screen, "checkEditActive")
+            Assert.Equal(7, CType(Relacion.Properties.DataSource, DataTable).Rows.Count)
+            Relacion.EditValue = "07"
+            Assert.Equal("CFDI por aplicación de anticipo", Find(Of Control)(Screen, "TextEdit9").Text)
+        End Using
+    End Sub
+
+End Class
