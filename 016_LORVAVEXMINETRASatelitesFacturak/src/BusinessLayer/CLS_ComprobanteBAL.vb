@@ -19,7 +19,7 @@ Namespace BusinessLayer
 
 #Region "Attributes"
 
-    Protected m_ComprobanteDAO As CLS_ComprobanteDAO
+    Protected m_ComprobanteDAO As New CLS_ComprobanteDAO
     Private _IsValid As Boolean
     Private _ResultMessage As String
     Public Reader As XmlTextReader

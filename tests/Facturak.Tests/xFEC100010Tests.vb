@@ -1,0 +1,56 @@
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+
+''' <summary>The received-invoice window configuration (xFEC100010) and the duplicated payment receipts (xFEC1000110).</summary>
+Public Class xFEC100010Tests
+
+    ''' <summary>F57: saving the chosen report kind stores it as the screen's search method, which the screen shows when opened again.</summary>
+    <Fact>
+    Public Sub ChosenReportKindIsSavedAndShownAgain()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Using Screen As New xFEC100010, Answers As New xFoliosTests.Answers
+            Screen.Show()
+            xFoliosTests.Part(Screen, "rgTipo").SelectedIndex = 1
+            xFoliosTests.Part(Screen, "btnGuardar").PerformClick()
+            Application.DoEvents()
+            Assert.Contains("Se actualizó el formulario de Configurar.", Answers.Texts)
+        End Using
+        Dim Saved As CLS_Configurar_Formulario_Info = New CLS_Configurar_Formulario_BAL().MetodoBusquedaActualInfo("xFEC100010")
+        Assert.Equal("1", Saved.Componente)
+        Assert.Equal("Incluir Complementos de Pago", Saved.Descripcion)
+        Using Screen As New xFEC100010
+            Screen.Show()
+            Assert.Equal(1, xFoliosTests.Part(Screen, "rgTipo").SelectedIndex)
+        End Using
+    End Sub
+
+    ''' <summary>F22: a stamped payment receipt of a payment made today is listed to be issued again, under the grid's columns.</summary>
+    <Fact>
+    Public Sub PaymentReceiptOfTodayIsListedToBeIssuedAgain()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Tipo As CLS_TipoComprobanteInfo = Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS")
+        Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "PDUP", .OperationType = Tipo.Id, .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}, False)
+        Dim Receipt As New CLS_ComprobanteInfo With {.FolioSeries = "PDUP", .FolioNumber = "7", .UUID = Guid.NewGuid().ToString().ToUpperInvariant(), .Version = "4.0", .OperationType = Tipo.Id,
+                                                     .CFDXML = "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/4"" TipoDeComprobante=""P"" Total=""0""/>", .InvoiceDate = Today,
+                                                     .ReceptorRfc = "XAXX010101000", .ReceptorName = "Cliente"}
+        Dim Comprobantes As New CLS_ComprobanteBAL
+        Comprobantes.CreateComprobanteBook(Today.Year)
+        Comprobantes.Save(Receipt)
+        Dim Payments As New Complementos.CLS_RecepcionPagosBAL
+        Dim Payment As New EntityObjects.Complementos.CLS_Pago With {.FechaPago = Today.ToString("yyyy-MM-dd") & "T10:00:00", .FormaDePagoP = "03", .MonedaP = "MXN", .Monto = "116.00", .RFC = "XAXX010101000", .Version = "2.0"}
+        Payment.Documentos.Add(New EntityObjects.Complementos.CLS_DoctoRelacionado With {.IdDocumento = Guid.NewGuid().ToString(), .Serie = "A", .Folio = "5", .MonedaDR = "MXN",
+                                                                                      .NumParcialidad = "1", .ImpSaldoAnt = "116.00", .ImpPagado = "116.00", .ImpSaldoInsoluto = "0.00"})
+        Payments.UpdatePagoGen(Payments.Save(New List(Of EntityObjects.Complementos.CLS_Pago) From {Payment}), Receipt.Id, Receipt.ComprobanteBookId, 0)
+
+        Using Screen As New xFEC1000110, Answers As New xFoliosTests.Answers
+            Screen.Show()
+            xFoliosTests.Part(Screen, "efecRefrescaBoton").PerformClick()
+            Application.DoEvents()
+            Assert.Equal("", String.Join("|", Answers.Texts))
+            Dim Row As DataRow = CType(xFoliosTests.Part(Screen, "grdComprobantes").DataSource, DataTable).Select(String.Format("UUID = '{0}'", Receipt.UUID)).Single()
+            Assert.Equal({"PDUP", "7", CStr(Receipt.Id), CStr(Receipt.ComprobanteBookId), "False"}, {Row("Serie"), Row("Folio"), Row("Identificador"), Row("BookId"), Row("Duplicar")}.Select(Function(v) CStr(v).Trim()).ToArray())
+        End Using
+    End Sub
+
+End Class

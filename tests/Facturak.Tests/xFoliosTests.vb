@@ -1,0 +1,95 @@
+Imports System.Reflection
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+
+''' <summary>The series/folio screens (Controls.xFolios, AgregarSerie_Folios in xFEC270010, xFEC240210) on the database stand-in.</summary>
+Public Class xFoliosTests
+
+    Private Shared Sub SignIn()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+    End Sub
+
+    ''' <summary>A folio file of the licence server for the given series.</summary>
+    Private Shared Function FolioFile(ByVal Serie As String) As String
+        Dim Path As String = IO.Path.Combine(IO.Path.GetTempPath(), Serie & ".lic")
+        IO.File.WriteAllText(Path, String.Format("<FoliosCfds><Datos><Rfc>AAA010101AAA</Rfc><Serie>{0}</Serie><NoAprobacion>77</NoAprobacion>" &
+                                                 "<AnoAprobacion>2026</AnoAprobacion><FolioInicial>1</FolioInicial><Fecha/><FolioFinal>100</FolioFinal>" &
+                                                 "<Llave>ABCD-1234</Llave></Datos></FoliosCfds>", Serie))
+        Return Path
+    End Function
+
+    ''' <summary>F53: the series control lists each series of the book with its folio range as its detail.</summary>
+    <Fact>
+    Public Sub SeriesControlListsEachSeriesWithItsFolioRange()
+        SignIn()
+        Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "FOLT", .Active = True, .ApprovalNumber = 12, .ApprovalYear = 2026, .FirstFolio = 1, .LastFolio = 50, .NextFolio = 1}, False)
+        Using Host As New Form, Folios As New Controls.xFolios
+            Host.Controls.Add(Folios)
+            Host.Show()
+            Dim Row As DataRow = CType(Part(Folios, "GridControl1").DataSource, DataTable).Select("Serie = 'FOLT'").Single()
+            Dim Detail As DataRow = Row.GetChildRows("FoliosDetalle").Single()
+            Assert.Equal(50L, CLng(Detail("FolioFinal")))
+            Assert.Equal(12, CInt(Detail("NumeroAprobacion")))
+        End Using
+    End Sub
+
+    ''' <summary>F53: a series read from a folio file is not added while the licence server refuses its key.</summary>
+    <Fact>
+    Public Sub SeriesFromAFolioFileIsNotAddedWhileTheLicenceServerRefusesItsKey()
+        SignIn()
+        Using Screen As New Controls.xFEC270010, Answers As New Answers
+            Screen.Show()
+            Dim Refusal = Assert.Throws(Of Exception)(Sub() Part(Part(Screen, "AgregarSerieFolios"), "ButtonEdit1").Text = FolioFile("LICT"))
+            Assert.Equal(New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_LicenseServiceProxy().LastError, Refusal.Message)
+            Assert.Equal("LICT", CType(Part(Screen, "AgregarSerieFolios"), Controls.AgregarSerie_Folios).SerieInfo.Serie)
+            Part(Screen, "GuardarSimpleButton").PerformClick()
+            Application.DoEvents()
+            Assert.Contains("Seleccione un archivo de folios válido.", Answers.Texts)
+        End Using
+        Assert.Null(New CLS_SerieBAL().GetSeriesBySerie("LICT"))
+    End Sub
+
+    ''' <summary>F54: the folio request wizard shows what it asks for and stays short of its result while the licence server refuses the request.</summary>
+    <Fact>
+    Public Sub FolioRequestStaysShortOfItsResultWhileTheLicenceServerRefusesIt()
+        SignIn()
+        Using Wizard As New xFEC240110, Answers As New Answers
+            Wizard.Show()
+            Part(Wizard, "txtLastFolio").EditValue = "77"
+            Part(Wizard, "txtFolioFinal").EditValue = "2026"
+            Part(Wizard, "txtFirstFolio").EditValue = "1"
+            Part(Wizard, "txtApprovalYear").EditValue = "100"
+            Dim Pages = Part(Wizard, "xtrwzrdrqst")
+            Pages.SelectedPage = Part(Wizard, "wzrdbr1")
+            Assert.Contains("Folio Final: 100", CStr(Part(Wizard, "LblFoliosDisp").Text))
+            Pages.SelectedPage = Part(Wizard, "cmplctnwzrdPideInfoPrev")
+            Application.DoEvents()
+            Assert.Same(Part(Wizard, "cmplctnwzrdPideInfoPrev"), Pages.SelectedPage)
+        End Using
+    End Sub
+
+    ''' <summary>A designer field of a screen (its fields are Friend).</summary>
+    Friend Shared Function Part(ByVal Owner As Object, ByVal Name As String) As Object
+        Return Owner.GetType().GetProperty(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(Owner)
+    End Function
+
+    ''' <summary>Answers each message box shown while it lives, keeping its text.</summary>
+    Friend NotInheritable Class Answers
+        Implements IDisposable
+
+        Public ReadOnly Texts As New List(Of String)
+        Private WithEvents Ticker As New Timer With {.Interval = 100, .Enabled = True}
+
+        Private Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
+            For Each Box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                Texts.Add(CStr(Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)))
+                Box.DialogResult = DialogResult.Yes
+                Box.Close()
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Ticker.Dispose()
+        End Sub
+    End Class
+
+End Class
