@@ -28,7 +28,7 @@ Partial Public Class xFEC500211
 #End Region
 
     Private Sub xFEC500012_Activated1(ByVal sender As System.Object, _
-                           ByVal e As System.EventArgs)
+                           ByVal e As System.EventArgs) Handles Me.Activated
 
         ' The load runs only on the first activation. bStart is cleared before the Try, so a load
         ' that fails is not retried when the form is activated again.
