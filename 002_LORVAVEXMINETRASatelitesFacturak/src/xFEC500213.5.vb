@@ -281,8 +281,8 @@ Partial Public Class xFEC500213
             gSystemConfig.TempDirectory = String.Format("{0}TEMP", PROCNASA.Funciones.mod_path_(CLS_GalbedexOnQInfo.DirectorioDeSalida))
             gSystemConfig.ModuleName = "eFact"
 
-            Dim ComprobanteBAL As New Business.CLS_TipoComprobanteBAL
-            Dim ComprobanteInfo As New Business.CLS_TipoComprobanteInfo
+            Dim ComprobanteBAL As New CLS_TipoComprobanteBAL
+            Dim ComprobanteInfo As New CLS_TipoComprobanteInfo
             Dim OperacionDAO As New CLS_OperacionDAO
             Dim ComprobanteCFDI As New CLS_OperacionInfo
 
@@ -300,7 +300,7 @@ Partial Public Class xFEC500213
             Dim operacionBAL2 As New CLS_OperacionBAL
             Dim comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteInfo
             Dim addendaFacturak As CLS_AddendaInfo
-            addendaFacturak = Business.CLS_Addenda.SelectAddenda(ComprobanteCFDI.Receptor.Rfc, CStr(ComprobanteCFDI.TipoComprobante.TipoOperacion), ComprobanteCFDI.NumeroOrden)
+            addendaFacturak = CLS_Addenda.SelectAddenda(ComprobanteCFDI.Receptor.Rfc, CStr(ComprobanteCFDI.TipoComprobante.TipoOperacion), ComprobanteCFDI.NumeroOrden)
             ComprobanteCFDI.Receptor.RegimenFiscalReceptor = "616"
 
 
