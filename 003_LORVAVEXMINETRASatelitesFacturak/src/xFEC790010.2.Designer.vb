@@ -18,7 +18,7 @@ Partial Class xFEC790010
     'Se puede modificar usando el Diseñador de Windows Forms.  
     'No lo modifique con el editor de código.
     <DebuggerStepThrough()>
-    Private Sub InitializeComponent() Handles MyBase.Load
+    Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim SuperToolTip1 As DevExpress.Utils.SuperToolTip = New DevExpress.Utils.SuperToolTip()
         Dim ToolTipTitleItem1 As DevExpress.Utils.ToolTipTitleItem = New DevExpress.Utils.ToolTipTitleItem()

@@ -75,12 +75,12 @@ Partial Public Class xFEC790010
                 Me.FormNameBarStaticItem.Caption = MyBase.Name
                 MyBase.SetProgramMessage("Cargando datos del Satélite...")
                 Try
-                    ' Me is required because the parameter named e hides the method e. The
-                    ' order e, b, c, d is kept as it stands.
-                    Me.e()
+                    ' The configuration is read first, then the issuer's header, the first-run
+                    ' checks and the captions.
+                    InitConfiguration()
                     b()
-                    c()
-                    d()
+                    ValidarDatosDeEjecucion()
+                    Complete()
                 Catch ex As System.Exception
                     System.Windows.Forms.MessageBox.Show(ex.Message, "Carga de formato", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Finally
@@ -98,8 +98,8 @@ Partial Public Class xFEC790010
     ''' </summary>
     Private Sub WelcomeNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            Me.WizardPage2.Visible = True
-            Me.WizardControl1.SetNextPage()
+            Me.WpGeneralConfig.Visible = True
+            Me.WizardExpedir.SetNextPage()
 
             ' Pa is set only after SetNextPage succeeds. If that call throws, Pa keeps its
             ' previous value.
@@ -113,7 +113,7 @@ Partial Public Class xFEC790010
     ''' </summary>
     Private Sub DeleteCertificate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            Me.WizardPageTaxCertificatesControl1.DeleteCertificate()
+            Me.xCtlAddCertificados1.DeleteCertificate()
         Catch ex As System.Exception
             MessageBox.Show(ex.Message, "Errores al generar el documento", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
@@ -124,8 +124,8 @@ Partial Public Class xFEC790010
     ''' </summary>
     Private Sub Page4Next_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            Me.WizardPage4.Visible = True
-            Me.WizardControl1.SetNextPage()
+            Me.WpSymbolics.Visible = True
+            Me.WizardExpedir.SetNextPage()
 
             ' Qa is set only after SetNextPage succeeds. It enables the file checks in
             ' WizardPage4_PageValidating.
@@ -212,7 +212,7 @@ Partial Public Class xFEC790010
 #Region " Wizard's Events "
     Private Sub ProcessEmisorData(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            f()
+            Finish()
         Catch ex As System.Exception
             System.Windows.Forms.MessageBox.Show("Error al procesar los datos del Emisor." + ex.Message)
         End Try
@@ -220,7 +220,7 @@ Partial Public Class xFEC790010
 
     Private Sub ExecuteStep(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            g()
+            ActivarFolioSerie()
         Catch ex As System.Exception
         End Try
     End Sub
@@ -230,7 +230,7 @@ Partial Public Class xFEC790010
     Private Sub EmisorPage_PageValidating(ByVal sender As System.Object, ByVal e As DevExpress.XtraWizard.WizardPageValidatingEventArgs)
         ' Navigation is blocked only when the emisor control reports invalid data. That
         ' control shows nothing from here.
-        If Not Me.CLS_PPPagoEmisorUI1.DataIsValid() Then
+        If Not Me.BookHeaderXtraUserControl_01.DataIsValid() Then
             e.Valid = False
         End If
     End Sub
@@ -242,24 +242,24 @@ Partial Public Class xFEC790010
             ' Going back never validates this page.
             If e.Direction = DevExpress.XtraWizard.Direction.Forward Then
 
-                If Me.cbCFDVersion.EditValue = Nothing Then
-                    Me.cbCFDVersion.Focus()
+                If Me.CmbCFDIVersion.EditValue = Nothing Then
+                    Me.CmbCFDIVersion.Focus()
                     Throw New System.Exception("Debe Seleccionar la Versión del CFDI")
                 End If
 
                 ' EditValue is already set at this point. These checks reject an empty
                 ' displayed text only when the value is CFDI32 (here) or CFDI22 (below).
-                If String.IsNullOrEmpty(Me.cbCFDVersion.Text) Then
-                    If Me.cbCFDVersion.EditValue = CLS_GeneralConfigInfo.eCFDVersion.CFDI32.ToString() Then
-                        Me.cbCFDVersion.Focus()
+                If String.IsNullOrEmpty(Me.CmbCFDIVersion.Text) Then
+                    If Me.CmbCFDIVersion.EditValue = CLS_GeneralConfigInfo.eCFDVersion.CFDI32.ToString() Then
+                        Me.CmbCFDIVersion.Focus()
                         Throw New System.Exception("Debe Seleccionar la Versión del CFDI")
                     End If
 
                 End If
 
-                If String.IsNullOrEmpty(Me.cbCFDVersion.Text) Then
-                    If Me.cbCFDVersion.EditValue = CLS_GeneralConfigInfo.eCFDVersion.CFDI22.ToString() Then
-                        Me.cbCFDVersion.Focus()
+                If String.IsNullOrEmpty(Me.CmbCFDIVersion.Text) Then
+                    If Me.CmbCFDIVersion.EditValue = CLS_GeneralConfigInfo.eCFDVersion.CFDI22.ToString() Then
+                        Me.CmbCFDIVersion.Focus()
                         Throw New System.Exception("Debe Seleccionar la Versión del CFDI")
                     End If
 
@@ -285,15 +285,15 @@ Partial Public Class xFEC790010
                 If e.Direction = DevExpress.XtraWizard.Direction.Forward Then
                     ' h() runs before the visibility changes. If it throws, page 3 stays
                     ' hidden, Pa keeps its value and the page does not validate.
-                    h()
-                    Me.WizardPage2.Visible = False
-                    Me.WizardPage3.Visible = True
+                    SaveCFDIGeneral()
+                    Me.WpGeneralConfig.Visible = False
+                    Me.xWizardPage_03_Certificado.Visible = True
                     Me.Pa = False
 
 
                     ' Certificates are loaded only after page 3 is made visible, and only when
                     ' moving forward.
-                    Me.WizardPageTaxCertificatesControl1.LoadCertificates()
+                    Me.xCtlAddCertificados1.LoadCertificates()
                 End If
 
             Catch ex As Exception
@@ -337,9 +337,9 @@ Partial Public Class xFEC790010
                                 ' i() runs before the page switch. If it throws, page 4 stays
                                 ' visible and Qa stays true, so the next Next repeats every
                                 ' check.
-                                i()
-                                Me.WizardPage4.Visible = False
-                                Me.WizardPage5.Visible = True
+                                SaveSymbolicalCertificates()
+                                Me.WpSymbolics.Visible = False
+                                Me.xWizardPage_06_Importar.Visible = True
                                 Me.Qa = False
                             Else
                                 e.Valid = False
@@ -392,7 +392,7 @@ Partial Public Class xFEC790010
 
             ' BookId is assigned before the header table is checked, so it stays set even when
             ' the load is aborted below.
-            Me.CLS_PPPagoEmisorUI1.BookId = intBookId
+            Me.BookHeaderXtraUserControl_01.BookId = intBookId
 
             If Not (objBookDataset.HeaderTable Is Nothing) Then
                 ' An empty header table gets one new row, so LoadControls and
@@ -401,17 +401,17 @@ Partial Public Class xFEC790010
                     objBookDataset.HeaderTable.Rows.Add(objBookDataset.HeaderTable.NewRow())
                 End If
 
-                Me.CLS_PPPagoEmisorUI1.BookDataset = objBookDataset
-                Me.CLS_PPPagoEmisorUI1.ProgramMessageStaticBarItem = MyBase.ProgramMessageBarStaticItem
-                Me.CLS_PPPagoEmisorUI1.LoadControls()
-                Me.CLS_PPPagoEmisorUI1.Dock = DockStyle.Fill
+                Me.BookHeaderXtraUserControl_01.BookDataset = objBookDataset
+                Me.BookHeaderXtraUserControl_01.ProgramMessageStaticBarItem = MyBase.ProgramMessageBarStaticItem
+                Me.BookHeaderXtraUserControl_01.LoadControls()
+                Me.BookHeaderXtraUserControl_01.Dock = DockStyle.Fill
 
                 ' A positive document number is applied to the header. Zero or less
                 ' initializes the environment variables instead.
                 If objCompaniaBaL.GetDocumentNumber() > 0 Then
-                    Me.CLS_PPPagoEmisorUI1.objDocumentUI.SetDocumentNumber(objBookDataset.HeaderTable)
+                    Me.BookHeaderXtraUserControl_01.objDocumentUI.SetDocumentNumber(objBookDataset.HeaderTable)
                 Else
-                    Me.CLS_PPPagoEmisorUI1.objDocumentUI.InitializeEnvironmentVariables()
+                    Me.BookHeaderXtraUserControl_01.objDocumentUI.InitializeEnvironmentVariables()
                 End If
             Else
                 ' A missing header table aborts the load. The exception reaches the Load

@@ -38,20 +38,20 @@ Partial Public Class xFEC790010
 
     Private Sub ValidarDatosDeEjecucion()
         ' Primera ejecucion
-        If WzConfiguration.dt.Rows.Count <= 0 Then
+        If xCtlAddCertificados1.dt.Rows.Count <= 0 Then
             ' On first run the certificate page is shown. Pa makes SaveSymbolicalCertificates
             ' store the certificates.
-            Me.WpFirm.Visible = False
+            Me.xWizardPage_06_Importar.Visible = False
             Me.WpSymbolics.Visible = True
             Pa = True
         End If
 
         ' Primera ejecuciòn
-        If WzConfiguration.ds.Tables(Global.p.a(-2138075487)).Rows.Count <= 0 AndAlso WzConfiguration.ds.Tables(Global.p.a(-2138075894)).Rows.Count = 1 Then
+        If xFolios1.ds.Tables(Global.p.a(-2138075487)).Rows.Count <= 0 AndAlso xFolios1.ds.Tables(Global.p.a(-2138075894)).Rows.Count = 1 Then
             ' When the first table is empty and the second has exactly one row, the folios page
             ' replaces serie selection.
-            Me.WpSelectSerie.Visible = False
-            Me.WpFolios.Visible = True
+            Me.xWizardPage_04_Serie.Visible = False
+            Me.xWizardPage_05_Paginas.Visible = True
             Qa = True
         End If
 
@@ -60,16 +60,16 @@ Partial Public Class xFEC790010
     Private Sub Complete()
         If Me.IsReciboNET Then
             Me.Text = Global.p.a(-2138249453)
-            Me.WzConfiguration.Text = Global.p.a(-2138249271)
-            Me.WzConfiguration.IntroductionText = Global.p.a(-2138249339)
-            Me.WzConfiguration.FinishText = Global.p.a(-2138251233)
+            Me.WizardExpedir.Text = Global.p.a(-2138249271)
+            Me.xWizardPage1.IntroductionText = Global.p.a(-2138249339)
+            Me.WizardExpedir.FinishText = Global.p.a(-2138251233)
             Me.WpGeneralConfig.Text = Global.p.a(-2138250971)
             Me.WpGeneralConfig.DescriptionText = Global.p.a(-2138250995)
-            Me.WpCertificates.Text = Global.p.a(-2138250829)
-            Me.WpCertificates.DescriptionText = Global.p.a(-2138250866)
+            Me.xWizardPage_03_Certificado.Text = Global.p.a(-2138250829)
+            Me.xWizardPage_03_Certificado.DescriptionText = Global.p.a(-2138250866)
             ' In this mode the certificate and firm pages stay hidden, even if first-run detection
             ' showed them.
-            Me.WpFirm.Visible = False
+            Me.xWizardPage_06_Importar.Visible = False
             Me.WpSymbolics.Visible = False
 
         End If
@@ -89,7 +89,7 @@ Partial Public Class xFEC790010
 
     Private Sub Finish()
         ' The wizard's own data is saved before the ledger header is built from its values.
-        WzConfiguration.Save()
+        BookHeaderXtraUserControl_01.Save()
         Dim sucAddMaster As New CLS_SucursalBAL
         Dim bookId As Integer = New CLS_Book().GetId(Global.p.a(-2138126577))
         Dim seq As Integer = sucAddMaster.GetDocumentNumber()
@@ -102,20 +102,20 @@ Partial Public Class xFEC790010
             row.BeginEdit()
             ' The copied values come from row 0 of the wizard's header table, which must already
             ' hold at least one row.
-            row(Global.p.a(-2138186576)) = WzConfiguration.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138186576))
-            row(Global.p.a(-2138095061)) = WzConfiguration.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138095061))
-            row(Global.p.a(-2138161376)) = WzConfiguration.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138161376))
+            row(Global.p.a(-2138186576)) = BookHeaderXtraUserControl_01.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138186576))
+            row(Global.p.a(-2138095061)) = BookHeaderXtraUserControl_01.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138095061))
+            row(Global.p.a(-2138161376)) = BookHeaderXtraUserControl_01.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138161376))
             ' This column starts empty instead of being copied from the wizard row.
             row(Global.p.a(-2138161362)) = String.Empty
-            row(Global.p.a(-2138089268)) = WzConfiguration.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138089268))
-            row(Global.p.a(-2138186181)) = WzConfiguration.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138186181))
-            row(Global.p.a(-2138186230)) = WzConfiguration.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138186230))
-            row(Global.p.a(-2138089290)) = WzConfiguration.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138089290))
-            row(Global.p.a(-2138161321)) = WzConfiguration.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138161321))
+            row(Global.p.a(-2138089268)) = BookHeaderXtraUserControl_01.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138089268))
+            row(Global.p.a(-2138186181)) = BookHeaderXtraUserControl_01.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138186181))
+            row(Global.p.a(-2138186230)) = BookHeaderXtraUserControl_01.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138186230))
+            row(Global.p.a(-2138089290)) = BookHeaderXtraUserControl_01.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138089290))
+            row(Global.p.a(-2138161321)) = BookHeaderXtraUserControl_01.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138161321))
             row(Global.p.a(-2138076443)) = Global.p.a(-2138256378)
-            row(Global.p.a(-2138071132)) = WzConfiguration.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138071132))
-            row(Global.p.a(-2138187519)) = WzConfiguration.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138187519))
-            row(Global.p.a(-2138162366)) = WzConfiguration.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138162366))
+            row(Global.p.a(-2138071132)) = BookHeaderXtraUserControl_01.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138071132))
+            row(Global.p.a(-2138187519)) = BookHeaderXtraUserControl_01.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138187519))
+            row(Global.p.a(-2138162366)) = BookHeaderXtraUserControl_01.BookDataset.HeaderTable.Rows(0)(Global.p.a(-2138162366))
             row.EndEdit()
             dataSet.HeaderTable.Rows.Add(row)
             dataSet.Update()
@@ -139,14 +139,14 @@ Partial Public Class xFEC790010
             ' change page captions.
             Dim isOlderVersion As Boolean = Ma.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI33 OrElse Ma.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI40
 
-            Me.WpSelectSerie.Visible = Not isOlderVersion
-            Me.WpFolios.Visible = Not isOlderVersion
+            Me.xWizardPage_04_Serie.Visible = Not isOlderVersion
+            Me.xWizardPage_05_Paginas.Visible = Not isOlderVersion
             Me.WpCFDI40.Visible = isOlderVersion
             Me.WpPAC.Visible = isOlderVersion
 
             ' The second "=" compares rather than assigns. WpSelectSerie keeps the visibility set
             ' above, and only WpDownload receives the Boolean result.
-            Me.WpDownload.Visible = Me.WpSelectSerie.Visible = isOlderVersion
+            Me.WpDownload.Visible = Me.xWizardPage_04_Serie.Visible = isOlderVersion
 
             If Ma.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI40 Then
                 WpCFDI40.Text = Global.p.a(-2138250749)
@@ -168,19 +168,19 @@ Partial Public Class xFEC790010
 
     Private Sub SaveSymbolicalCertificates()
         If Me.Pa Then
-            Dim cer As New CLS_CertificadoInfo
-            cer.KeyFile = Me.btnKeyFuente.Text
-            cer.CetificateFile = Me.btnCerificadoFuente.Text
-            cer.Password = Me.txtLlaveCertificado.Text
+            Dim cer As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo
+            cer.KeyFile = Me.eBookWizardPageFinishControl1.bteKeyFile.Text
+            cer.CetificateFile = Me.eBookWizardPageFinishControl1.bteCertFile.Text
+            cer.Password = Me.eBookWizardPageFinishControl1.txtLlaveCertificado.Text
             ' Messages are turned off before saving and are not turned back on here.
-            WzConfiguration.AllowMessages = False
-            WzConfiguration.SaveCertificates(cer)
+            xCtlAddCertificados1.AllowMessages = False
+            xCtlAddCertificados1.SaveCertificates(cer)
         End If
     End Sub
 
     Private Sub ActivarFolioSerie()
         Dim serieActivada As Boolean
-        serieActivada = WzConfiguration.ActivateFolioSerie(WzConfiguration.SerieInfo)
+        serieActivada = xFolios1.ActivateFolioSerie(xAgregarFolios1.SerieInfo)
     End Sub
 
     Private Sub LoadFolioData()
@@ -193,7 +193,7 @@ Partial Public Class xFEC790010
         ' Available is computed rather than stored. For example, 500 purchased and 120 consumed
         ' shows 380; it goes negative if consumption exceeds purchases.
         Me.txtAvailable.Text = (folioInfo.FoliosComprados - folioInfo.FolioConsumidos).ToString(Global.p.a(-2138151425))
-        Me.GridView1.DataSource = folioInfo.Folios
+        Me.GridControl2.DataSource = folioInfo.Folios
         Me.colFecMovimiento.DisplayFormat.FormatType = FormatType.DateTime
         Me.colFecMovimiento.DisplayFormat.FormatString = Global.p.a(-2138113412)
     End Sub
@@ -201,7 +201,7 @@ Partial Public Class xFEC790010
     Private Sub WzConfiguration_SelectedPageChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim pageName As String
         Try
-            pageName = Me.WzConfiguration.SelectedPage.Name
+            pageName = Me.WizardExpedir.SelectedPage.Name
 
             ' Catalog download and migration are offered only on this page. Folio data reloads
             ' whether the user answers Yes or No.

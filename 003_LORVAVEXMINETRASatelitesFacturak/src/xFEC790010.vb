@@ -26,6 +26,16 @@ Partial Public Class xFEC790010
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        InitializeConfigurationPages()
+    End Sub
+
+    ''' <summary>
+    ''' Shows a table (ValidaNET's parameters in use) in a grid in place of the assistant's pages.
+    ''' </summary>
+    Public Sub SetDataSource(ByVal dt As DataTable)
+        Dim Grid As New DevExpress.XtraGrid.GridControl With {.Dock = DockStyle.Fill, .DataSource = dt}
+        Me.WizardExpedir.Visible = False
+        Me.ClientPanel.Controls.Add(Grid)
     End Sub
 
 End Class
