@@ -29,9 +29,9 @@ Namespace BusinessLayer
             Return m_Book.GetAll(String.Join(" and ", conditions), values.ToArray())
         End Function
 
-        ''' <summary>Graba el formato (alta si su Id no existe) y, si lo trae, su reporte; devuelve el Id.</summary>
+        ''' <summary>Graba el formato (alta si su Id no existe; crea el libro la primera vez) y, si lo trae, su reporte; devuelve el Id.</summary>
         Public Function Save(ByVal Template As CLS_PrintTemplateInfo) As Integer
-            Template.Id = m_Book.Save(Template, Template.Id)
+            Template.Id = m_Book.SaveCreatingBook(Template, Template.Id, "Formatos de impresión")
             If Template.Report IsNot Nothing Then SaveReportLayout(Template, Template.Report)
             Return Template.Id
         End Function
