@@ -15,18 +15,8 @@ Partial Public Class xFEC1130010
 #Region " Variables "
     Private p As DevExpress.XtraLayout.LayoutControlItem
 
-    Private Da As GridCheckMarksSelection
-    Private Ea As GridCheckMarksSelection
-    Private Fa As String
     Private Ga As String
 
-    Private Ha As List(Of CLS_OperacionInfo)
-
-    Private Ia As CLS_RecepcionPagosBAL
-    Private Ja As List(Of CLS_Pago)
-    Private Ka As List(Of String)
-
-    Private La As String
     Private Oa As Integer
 #End Region
 
@@ -38,16 +28,17 @@ Partial Public Class xFEC1130010
             ' A blank operation is created on load so OperacionPago is never Nothing before
             ' stamping replaces it.
             OperacionPago = rDB.CreateOperacionPago(String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, Nothing, String.Empty, String.Empty, String.Empty)
-            InitDataTables()
+            CreacionDtComplementos()
+            CreacionDtDocumentosRelacionados()
             InitControls()
             ' The search defaults to the current month and year. The month is shown by name
             ' and converted back by GetMonthNumber.
-            Me.YearSpin.Value = Now.Year
-            Me.MonthTextEdit.Text = MonthName(Now.Month)
+            Me.SpinEditAnio.Value = Now.Year
+            Me.ComboBoxEditMes.Text = MonthName(Now.Month)
             ' The check-mark selections are attached after InitControls so they wrap the
             ' configured grid views.
-            Da = New GridCheckMarksSelection(GridView3)
-            Ea = New GridCheckMarksSelection(GridView4)
+            gridCheckMarksSelection1 = New GridCheckMarksSelection(GridView3)
+            gridCheckMarksSelection2 = New GridCheckMarksSelection(Grd_Partidas_CFDI_DatosGeneralesComplemento)
             FormNameBarStaticItem.Caption = Name
             UserNameBarStaticItem.Caption = PROCNASA.[GLOBAL].CONFIG.Username
         Catch ex As Exception
@@ -57,8 +48,8 @@ Partial Public Class xFEC1130010
 
     Private Sub ShowComplementos_Click(sender As Object, e As EventArgs)
         Try
-            LoadComplementos()
-            GridControl2.DataSource = DtComplementos
+            AgregarNuevoComplemento()
+            GridControl_DatosGeneralesComplemento.DataSource = DtComplementos
         Catch ex As Exception
             MessageBox.Show(ex.ToString, "Minetra", MessageBoxButtons.OK)
         End Try
@@ -80,8 +71,8 @@ Partial Public Class xFEC1130010
                 SplashScreenManager1.SetWaitFormDescription("Procesando Query para consultar documentos...")
                 '-------------------------------------------------------
                 Dim _ComprobanteBAL = New CLS_ComprobanteBAL
-                year = Convert.ToInt32(YearSpin.Value)
-                mes = GetMonthNumber(MonthTextEdit.Text)
+                year = Convert.ToInt32(SpinEditAnio.Value)
+                mes = GetMonthNumber(ComboBoxEditMes.Text)
                 ' CFDI years before 2009 are rejected. A month name that GetMonthNumber does
                 ' not resolve to a positive number is rejected as well.
                 If year <= 2008 Then
@@ -93,7 +84,7 @@ Partial Public Class xFEC1130010
                 End If
 
                 If gGeneralConfig Is Nothing Then
-                    Dim _General As New CoreFoundation.eBook.BusinessLayer.Facturak.CLS_GeneralConfigBAL
+                    Dim _General As New CLS_GeneralConfigBAL
                     gGeneralConfig = _General.LoadGeneralConfiguracion()
                 End If
 
@@ -118,9 +109,9 @@ Partial Public Class xFEC1130010
                 End If
 
                 Dim DT_Comprobantes As DataTable
-                ' An empty Fa lists every issued document of the month; otherwise Fa and Ga
+                ' An empty Fuebaja lists every issued document of the month; otherwise Fuebaja and Ga
                 ' filter by operation. Only CFDI 3.3 uses the database-specific queries.
-                If String.IsNullOrEmpty(Fa.Trim()) Then
+                If String.IsNullOrEmpty(Fuebaja.Trim()) Then
                     If gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.Version33 Then
                         If Not ObjProject Is Nothing AndAlso ObjProject.Id > 0 Then
                             DT_Comprobantes = _ComprobanteBAL.GetComprobantesEmitidosTable33(year, mes, ObjProject.EbookDatabase)
@@ -135,14 +126,14 @@ Partial Public Class xFEC1130010
                 Else
                     If gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.Version33 Then
                         If Not ObjProject Is Nothing AndAlso ObjProject.Id > 0 Then
-                            DT_Comprobantes = _ComprobanteBAL.GetComprobantesEmitidosWithOperationTable33(year, mes, Fa, Ga, ObjProject.EbookDatabase)
+                            DT_Comprobantes = _ComprobanteBAL.GetComprobantesEmitidosWithOperationTable33(year, mes, Fuebaja, Ga, ObjProject.EbookDatabase)
                         ElseIf Not String.IsNullOrWhiteSpace(ProjectSinfGuardata) Then
-                            DT_Comprobantes = _ComprobanteBAL.GetComprobantesEmitidosWithOperationTable33(year, mes, Fa, Ga, ProjectSinfGuardata)
+                            DT_Comprobantes = _ComprobanteBAL.GetComprobantesEmitidosWithOperationTable33(year, mes, Fuebaja, Ga, ProjectSinfGuardata)
                         Else
-                            DT_Comprobantes = _ComprobanteBAL.GetComprobantesEmitidosWithOperationTable(year, mes, Fa)
+                            DT_Comprobantes = _ComprobanteBAL.GetComprobantesEmitidosWithOperationTable(year, mes, Fuebaja)
                         End If
                     Else
-                        DT_Comprobantes = _ComprobanteBAL.GetComprobantesEmitidosWithOperationTable(year, mes, Fa)
+                        DT_Comprobantes = _ComprobanteBAL.GetComprobantesEmitidosWithOperationTable(year, mes, Fuebaja)
                     End If
                 End If
 
@@ -184,7 +175,7 @@ Partial Public Class xFEC1130010
             Finally
                 ' Clearing the invoice check marks keeps old selections from pointing at rows
                 ' of the replaced data source.
-                Da.ClearSelection()
+                gridCheckMarksSelection1.ClearSelection()
                 SetProgramMessage(String.Empty)
                 If SplashScreenManager1.IsSplashFormVisible Then
                     SplashScreenManager1.CloseWaitForm()
@@ -199,12 +190,12 @@ Partial Public Class xFEC1130010
         Try
             ' Exactly one receipt must be checked, because the payment is placed at that
             ' receipt's position.
-            If Ea.SelectedCount = 1 Then
-                If CheckImportes(Ja) Then
+            If gridCheckMarksSelection2.SelectedCount = 1 Then
+                If ValidarSaldosPagos(listaPagos) Then
                     If DtComplementos.Rows.Count > 0 Then
-                        If Ea.SelectedCount > 0 Then
+                        If gridCheckMarksSelection2.SelectedCount > 0 Then
 
-                            Ha = getComprobantesSeleccionados()
+                            listaOperaciones = CrearOperacionesDeVenta()
 
                             If Not SplashScreenManager1.IsSplashFormVisible Then
                                 SplashScreenManager1.ShowWaitForm()
@@ -236,44 +227,44 @@ Partial Public Class xFEC1130010
                             ' Every selected invoice must have a client with an accounting
                             ' account, a posted policy and a positive balance. The first
                             ' failure throws, so no payment is built for any of them.
-                            For index As Integer = 0 To Ha.Count - 1
+                            For index As Integer = 0 To listaOperaciones.Count - 1
 
-                                Dim cliente = _clientBAL.GetClient(Ha(index).Receptor.Rfc)
+                                Dim cliente = _clientBAL.GetClient(listaOperaciones(index).Receptor.Rfc)
                                 If (cliente Is Nothing) OrElse String.IsNullOrEmpty(cliente.CveCtaContable) Then
-                                    Throw New Exception(String.Format("No se encuentra cliente con RFC:{0}", Ha(index).Receptor.Rfc))
+                                    Throw New Exception(String.Format("No se encuentra cliente con RFC:{0}", listaOperaciones(index).Receptor.Rfc))
                                 End If
 
                                 Dim _PolizaBal = New CLS_PolizaBAL() With {.ConnectionString = gSinfConnectionString}
                                 ' The pending balance is read from the client's accounting
                                 ' account by invoice folio, using gSinfConnectionString loaded
                                 ' above.
-                                Dim _saldo As Double = Convert.ToDouble(_PolizaBal.GetSaldoFactura(cliente.CveCtaContable, Ha(index).FolioNumber))
-                                If (String.IsNullOrEmpty(Ha(index).cxcFolioPoliza) OrElse Ha(index).cxcFolioPoliza = "0") Then
-                                    Throw New Exception(String.Format("No se ha contabilizado la factura con folio: {0}", Ha(index).FolioNumber))
+                                Dim _saldo As Double = Convert.ToDouble(_PolizaBal.GetSaldoFactura(cliente.CveCtaContable, listaOperaciones(index).FolioNumber))
+                                If (String.IsNullOrEmpty(listaOperaciones(index).cxcFolioPoliza) OrElse listaOperaciones(index).cxcFolioPoliza = "0") Then
+                                    Throw New Exception(String.Format("No se ha contabilizado la factura con folio: {0}", listaOperaciones(index).FolioNumber))
                                 ElseIf _saldo <= 0 Then
-                                    Throw New Exception("La factura no tiene saldo pendiente por pagar.")
+                                    Throw New Exception("etiquetaCliente factura no tiene saldo pendiente por pagar.")
                                 End If
 
                             Next
 
                             Dim _pagoAux As New CLS_Pago
 
-                            If Ea.SelectedCount > 0 Then
+                            If gridCheckMarksSelection2.SelectedCount > 0 Then
                                 ' The "Id" of the checked receipt row serves as its 1-based
-                                ' position in Ja and Ka. An Id of 1 maps to Ja(0) and Ka(0).
-                                Oa = CInt(TryCast(Ea.GetSelectedRow(0), DataRowView)("Id"))
+                                ' position in listaPagos and listaEtiquetasPago. An Id of 1 maps to listaPagos(0) and listaEtiquetasPago(0).
+                                Oa = CInt(TryCast(gridCheckMarksSelection2.GetSelectedRow(0), DataRowView)("Id"))
                             Else
                                 MessageBox.Show("No se ha seleccionado el Ingreso pendiente por asociar.", "Atención", MessageBoxButtons.OK)
                             End If
                             Dim _pago As CLS_Pago
-                            If Ja.Count > 0 Then
-                                ' Oa is a 1-based position in Ja. When a payment already sits
+                            If listaPagos.Count > 0 Then
+                                ' Oa is a 1-based position in listaPagos. When a payment already sits
                                 ' there it is reused and updated through SetPago; otherwise a
                                 ' new payment is appended. For example, with Oa = 2 and three
-                                ' payments, Ja(1) is reused; with only one payment, a new one
+                                ' payments, listaPagos(1) is reused; with only one payment, a new one
                                 ' is added.
-                                If Ja.Count >= Oa Then
-                                    _pagoAux = Ja(Oa - 1)
+                                If listaPagos.Count >= Oa Then
+                                    _pagoAux = listaPagos(Oa - 1)
                                 Else
                                     _pagoAux = Nothing
                                 End If
@@ -282,27 +273,27 @@ Partial Public Class xFEC1130010
                             End If
 
                             _pago = New CLS_Pago
-                            If Not Ha Is Nothing AndAlso Ha.Count >= 0 Then
-                                La = String.Empty
-                                _pago = rDb.GenerarPagoMulti(Ha, _pagoAux, Ja, La, String.Empty, False, Nothing)
+                            If Not listaOperaciones Is Nothing AndAlso listaOperaciones.Count >= 0 Then
+                                etiquetaCliente = String.Empty
+                                _pago = rDb.GenerarPagoMulti(listaOperaciones, _pagoAux, listaPagos, etiquetaCliente, String.Empty, False, Nothing)
                                 If Not _pagoAux Is Nothing Then
                                     If Not _pago Is Nothing Then
-                                        SetPago(_pagoAux, _pago, Oa - 1)
+                                        ActualizarPago(_pagoAux, _pago, Oa - 1)
                                     End If
                                 Else
                                     If Not _pago Is Nothing Then
-                                        Ja.Add(_pago)
-                                        ' Ka is appended in the same branch as Ja, which keeps
+                                        listaPagos.Add(_pago)
+                                        ' listaEtiquetasPago is appended in the same branch as listaPagos, which keeps
                                         ' both lists aligned by position. The reuse branch
                                         ' adds to neither list.
-                                        Ka.Add(La)
-                                        SetPago(_pago, Oa)
-                                        SetImportesPago(_pago)
+                                        listaEtiquetasPago.Add(etiquetaCliente)
+                                        MostrarPago(_pago, CStr(Oa))
+                                        ActualizarPagos(_pago)
                                         ' Both check-mark selections are cleared after a new
                                         ' payment, so the next link starts from nothing
                                         ' checked.
-                                        Da.ClearSelection()
-                                        Ea.ClearSelection()
+                                        gridCheckMarksSelection1.ClearSelection()
+                                        gridCheckMarksSelection2.ClearSelection()
                                     End If
                                 End If
                                 bEnableEvents = True
@@ -340,33 +331,33 @@ Partial Public Class xFEC1130010
                     SplashScreenManager1.ShowWaitForm()
                 End If
                 Dim UUID As String()
-                ' Ka gains one entry per payment appended to Ja, so Ka(Oa - 1) belongs to the
-                ' same payment as Ja(Oa - 1). The text is split on commas. The first part
+                ' listaEtiquetasPago gains one entry per payment appended to listaPagos, so listaEtiquetasPago(Oa - 1) belongs to the
+                ' same payment as listaPagos(Oa - 1). The text is split on commas. The first part
                 ' fills ResidenciaFiscal and the second fills NumRegIdTrib, each only when the
                 ' invoice left it empty.
-                UUID = Ka(Oa - 1).Split(","c)
-                If String.IsNullOrEmpty(Ha(0).ResidenciaFiscal) Then
-                    Ha(0).ResidenciaFiscal = If(UUID(0) Is Nothing, String.Empty, UUID(0))
+                UUID = listaEtiquetasPago(Oa - 1).Split(","c)
+                If String.IsNullOrEmpty(listaOperaciones(0).ResidenciaFiscal) Then
+                    listaOperaciones(0).ResidenciaFiscal = If(UUID(0) Is Nothing, String.Empty, UUID(0))
                 End If
-                If String.IsNullOrEmpty(Ha(0).NumRegIdTrib) Then
-                    Ha(0).NumRegIdTrib = If(UUID(1) Is Nothing, String.Empty, UUID(1))
+                If String.IsNullOrEmpty(listaOperaciones(0).NumRegIdTrib) Then
+                    listaOperaciones(0).NumRegIdTrib = If(UUID(1) Is Nothing, String.Empty, UUID(1))
                 End If
-                OperacionPago = Ia.CreateOperacionPago(Ha(0).ExpedidoEn.CodigoPostal, Ha(0).Receptor.Rfc, Ha(0).Receptor.RazonSocial, Ha(0).ResidenciaFiscal, Ha(0).NumRegIdTrib, String.Empty, String.Empty, Nothing, String.Empty, String.Empty, String.Empty)
+                OperacionPago = RecepcionPagosBAL.CreateOperacionPago(listaOperaciones(0).ExpedidoEn.CodigoPostal, listaOperaciones(0).Receptor.Rfc, listaOperaciones(0).Receptor.RazonSocial, listaOperaciones(0).ResidenciaFiscal, listaOperaciones(0).NumRegIdTrib, String.Empty, String.Empty, Nothing, String.Empty, String.Empty, String.Empty)
                 SplashScreenManager1.SetWaitFormDescription("Generando comprobante de Pagos...")
-                ' The voucher is built from the operation and all payments in Ja before
+                ' The voucher is built from the operation and all payments in listaPagos before
                 ' anything is saved, so the saved records can take its Ids.
-                Dim pagoComprobanteInfo As CLS_ComprobanteInfo = Ia.CreateCfdWithLorvavexLibrary2(OperacionPago, Ia.ConvertPagotoCFDPago(Ja), Nothing, Nothing)
+                Dim pagoComprobanteInfo As CLS_ComprobanteInfo = RecepcionPagosBAL.CreateCfdWithLorvavexLibrary2(OperacionPago, RecepcionPagosBAL.ConvertPagotoCFDPago(listaPagos), Nothing, Nothing)
                 ' The receivables policy is generated here only when no separate posting
                 ' process is configured. Otherwise cxcFolioPoliza keeps the value set at
                 ' creation, and the message below shows it.
                 If (gGeneralConfig.idCxCProcesoDeContabilizacion = 0) Then
                     SplashScreenManager1.SetWaitFormDescription("Generando póliza de cuentas por cobrar...")
-                    OperacionPago.cxcFolioPoliza = Ia.GenerarPolizaPagoMulti(Ja, False, 0, Nothing, DateTime.MinValue)
+                    OperacionPago.cxcFolioPoliza = RecepcionPagosBAL.GenerarPolizaPagoMulti(listaPagos, False, 0, Nothing, DateTime.MinValue)
                 End If
                 SplashScreenManager1.SetWaitFormDescription("Actualizando Pagos y Operación...")
 
-                Ja(0).OperacionId = OperacionPago.Id
-                Ia.SaveMulti(Ja)
+                listaPagos(0).OperacionId = OperacionPago.Id
+                RecepcionPagosBAL.Save(listaPagos)
                 Dim _operacionBAL = New CLS_OperacionBAL()
                 ' The operation adopts the Id and book of the stamped voucher before it is
                 ' saved, so both records point to the same operation.
@@ -376,8 +367,8 @@ Partial Public Class xFEC1130010
                 If (Not pagoComprobanteInfo Is Nothing) Then
                     ' Each payment is tied to the stamped voucher, its book and the final
                     ' operation Id.
-                    For Each pagoModel As CLS_Pago In Ja
-                        Ia.UpdatePagoGen(pagoModel.Id, pagoComprobanteInfo.Id, pagoComprobanteInfo.ComprobanteBookId, OperacionPago.Id)
+                    For Each pagoModel As CLS_Pago In listaPagos
+                        RecepcionPagosBAL.UpdatePagoGen(pagoModel.Id, pagoComprobanteInfo.Id, pagoComprobanteInfo.ComprobanteBookId, OperacionPago.Id)
                     Next
                 End If
                 Dim documento As String = IIf(Not OperacionPago Is Nothing, String.Format("{0}{1}", OperacionPago.FolioSerie, OperacionPago.FolioNumber), String.Empty)

@@ -9,8 +9,6 @@ Partial Public Class xFEC1130010
 
     Private layoutControlItem22 As DevExpress.XtraLayout.LayoutControlItem
 
-    Private SelectionDoctosRelacionados As LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection
-    Private SelectionComplementos As LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection
 
     ''' <summary>
     ''' Borrar fila
@@ -18,11 +16,11 @@ Partial Public Class xFEC1130010
     Private Sub BorrarFila(ByVal sender As Object, ByVal e As EventArgs)
 
         'Pagos del complemento
-        If (Not SelectionComplementos Is Nothing) Then
+        If (Not gridCheckMarksSelection2 Is Nothing) Then
 
             ' Only a single checked payment takes the delete path; with several checked,
             ' everything is cleared only when every grid row is checked.
-            If (SelectionComplementos.SelectedCount = 1) Then
+            If (gridCheckMarksSelection2.SelectedCount = 1) Then
                 Dim _i As Integer
 
                 Dim m_ID As Integer = 0
@@ -33,8 +31,8 @@ Partial Public Class xFEC1130010
                 Dim ListaDocInsert As New List(Of CLS_DoctoRelacionado)()
                 Dim seDebeInsertar As Boolean = False
 
-                m_ID = CType(CType(SelectionComplementos.GetSelectedRow(0), DataRowView).Row.Item("ID").ToString, Integer)
-                m_Mensaje = String.Format("Esta seguro de eliminar el complemento [{0}]", CType(CType(SelectionComplementos.GetSelectedRow(0), DataRowView).Row.Item("Cliente").ToString, String))
+                m_ID = CType(CType(gridCheckMarksSelection2.GetSelectedRow(0), DataRowView).Row.Item("ID").ToString, Integer)
+                m_Mensaje = String.Format("Esta seguro de eliminar el complemento [{0}]", CType(CType(gridCheckMarksSelection2.GetSelectedRow(0), DataRowView).Row.Item("Cliente").ToString, String))
                 Dim RegInsertar As Object = 0
                 If Windows.Forms.DialogResult.OK = MessageBox.Show(m_Mensaje, "eFacturas", MessageBoxButtons.OKCancel, MessageBoxIcon.Question) Then
                     For _i = 0 To Grd_Partidas_CFDI_DatosGeneralesComplemento.DataRowCount - 1
@@ -75,7 +73,7 @@ Partial Public Class xFEC1130010
                                 Me.DtDocRelacionados.Rows.Remove(lista.Item(i))
                             Next
                             seDebeInsertar = True
-                            SelectionComplementos.ClearSelection()
+                            gridCheckMarksSelection2.ClearSelection()
                             ' Records the deleted payment's position. After the RemoveAt, that
                             ' position in ListaPagos holds the payment that followed it.
                             RegInsertar = _i
@@ -130,12 +128,12 @@ Partial Public Class xFEC1130010
             Else
                 ' When every row is checked, the two tables, the payment list and both selections
                 ' are all cleared together, so nothing is left pointing at removed rows.
-                If SelectionComplementos.IsSelectedAll Or Grd_Partidas_CFDI_DatosGeneralesComplemento.RowCount = SelectionComplementos.SelectedCount Then
+                If gridCheckMarksSelection2.IsSelectedAll Or Grd_Partidas_CFDI_DatosGeneralesComplemento.RowCount = gridCheckMarksSelection2.SelectedCount Then
                     DtComplementos.Rows.Clear()
                     DtDocRelacionados.Rows.Clear()
                     ListaPagos.Clear()
-                    SelectionDoctosRelacionados.ClearSelection()
-                    SelectionComplementos.ClearSelection()
+                    gridCheckMarksSelection1.ClearSelection()
+                    gridCheckMarksSelection2.ClearSelection()
                 Else
                     MessageBox.Show("No hay fila seleccionada")
                 End If
@@ -201,17 +199,17 @@ Partial Public Class xFEC1130010
         Dim BookIdComprobante As Integer
         Dim serieDescripcion As String
 
-        For i = 0 To (SelectionDoctosRelacionados.SelectedCount - 1)
+        For i = 0 To (gridCheckMarksSelection1.SelectedCount - 1)
 
             ' A negative previous balance on any checked row aborts the whole build with an
             ' exception, so no partial list is returned.
-            If (CDbl(TryCast(SelectionDoctosRelacionados.GetSelectedRow(i), DataRowView).Item("Saldo Anterior")) < 0) Then
+            If (CDbl(TryCast(gridCheckMarksSelection1.GetSelectedRow(i), DataRowView).Item("Saldo Anterior")) < 0) Then
                 ListadoOperaciones.Clear()
                 Throw New Exception("No se puede crear la relacion de documentos con valor negativos, vuelva a generar el documento")
             Else
-                IdComprobante = TryCast(SelectionDoctosRelacionados.GetSelectedRow(i), DataRowView).Item("IDOperacion")
-                BookIdComprobante = TryCast(SelectionDoctosRelacionados.GetSelectedRow(i), DataRowView).Item("BookIdOperacion")
-                serieDescripcion = TryCast(SelectionDoctosRelacionados.GetSelectedRow(i), DataRowView).Item("SerieFolio").ToString()
+                IdComprobante = TryCast(gridCheckMarksSelection1.GetSelectedRow(i), DataRowView).Item("IDOperacion")
+                BookIdComprobante = TryCast(gridCheckMarksSelection1.GetSelectedRow(i), DataRowView).Item("BookIdOperacion")
+                serieDescripcion = TryCast(gridCheckMarksSelection1.GetSelectedRow(i), DataRowView).Item("SerieFolio").ToString()
                 objSerieInfo = New CLS_SerieInfo()
                 objComprobanteInfo = New CLS_ComprobanteInfo()
                 objSerieInfo = objCLS_SeriesBAL.GetSeriesBySerie(serieDescripcion)
@@ -291,9 +289,9 @@ Partial Public Class xFEC1130010
 
         If Pagos IsNot Nothing AndAlso Pagos.Count > 0 Then
             For Each pago As CLS_Pago In Pagos
-                If SelectionDoctosRelacionados IsNot Nothing AndAlso SelectionDoctosRelacionados.SelectedCount >= 1 Then
-                    For _i = 0 To SelectionDoctosRelacionados.SelectedCount - 1
-                        uuidSeleccionado = CType(SelectionDoctosRelacionados.GetSelectedRow(_i), DataRowView).Row.Item("").ToString()
+                If gridCheckMarksSelection1 IsNot Nothing AndAlso gridCheckMarksSelection1.SelectedCount >= 1 Then
+                    For _i = 0 To gridCheckMarksSelection1.SelectedCount - 1
+                        uuidSeleccionado = CType(gridCheckMarksSelection1.GetSelectedRow(_i), DataRowView).Row.Item("").ToString()
                         For Each docto As CLS_DoctoRelacionado In pago.Documentos
                             If uuidSeleccionado = docto.IdDocumento Then
                                 If CDbl(docto.ImpSaldoInsoluto) > 0 Then
@@ -434,13 +432,13 @@ Partial Public Class xFEC1130010
 
         Dim ID As Integer = CType(0, Integer)
 
-        If (Not SelectionComplementos Is Nothing) Then
+        If (Not gridCheckMarksSelection2 Is Nothing) Then
 
-            If (SelectionComplementos.SelectedCount = 1) Then
+            If (gridCheckMarksSelection2.SelectedCount = 1) Then
 
                 Dim _i As Integer
 
-                ID = CType(CType(SelectionComplementos.GetSelectedRow(0), DataRowView).Row.Item("ID").ToString, String)
+                ID = CType(CType(gridCheckMarksSelection2.GetSelectedRow(0), DataRowView).Row.Item("ID").ToString, String)
 
                 For _i = 0 To Grd_Partidas_CFDI_DatosGeneralesComplemento.DataRowCount - 1
                     ' Values are set through the grid view, so the change shows at once and

@@ -36,7 +36,7 @@ Partial Public Class xFEC1130010
 
     Private gridCheckMarksSelection1 As LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection
     Private gridCheckMarksSelection2 As LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection
-    Private listaEtiquetasPago As List(Of String)
+    Private listaEtiquetasPago As New List(Of String)
     Private etiquetaCliente As String
 
     Private Sub ActualizarPago(ByVal pagoAnterior As CLS_Pago, ByVal pagoNuevo As CLS_Pago, ByVal indice As Integer)
@@ -80,7 +80,7 @@ Partial Public Class xFEC1130010
         listaEtiquetasPago(indice) = etiquetaCliente
         ' The displayed payment number is 1-based: indice 0 shows "1".
         MostrarPago(pagoNuevo, CStr(indice + 1))
-        MostrarPago(pagoNuevo)
+        ActualizarPagos(pagoNuevo)
         ' Both grids' check marks are cleared after the refresh.
         gridCheckMarksSelection1.ClearSelection()
         gridCheckMarksSelection2.ClearSelection()

@@ -143,6 +143,7 @@ Partial Public Class xFEC1130010
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        InitializeComplementControls()
     End Sub
 
 End Class
