@@ -46,7 +46,7 @@ Partial Public Class xFEC670011
     Friend WithEvents XtraTxtPGEPassword As New DevExpress.XtraEditors.TextEdit
     Friend WithEvents XtraTxtPGERutaEvalCerti As New DevExpress.XtraEditors.TextEdit
     Friend WithEvents XtraTxtPGEUsuario As New DevExpress.XtraEditors.TextEdit
-    Friend WithEvents XtraTxtPGEVersion As New DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents XtraTxtPGEVersion As DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents XtraTxtTimbresDisponibles As New DevExpress.XtraEditors.TextEdit
     Friend WithEvents edtCuentaGastoISHCfdi As New DevExpress.XtraEditors.TextEdit
     Friend WithEvents edtInvoicePostingGroup As New DevExpress.XtraEditors.TextEdit
@@ -83,7 +83,7 @@ Partial Public Class xFEC670011
     Friend WithEvents XtraTxtEstatusPago As New DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents cbxValInterna As New DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents cmbCFDIRegimenFiscal As New DevExpress.XtraEditors.ComboBoxEdit
-    Friend WithEvents cmbCFDVersion As New DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents cmbCFDVersion As DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents cmbImportProcessPrefacturas As New DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents cmbPSECFDI As New DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents cmbPSECFDIConsultas As New DevExpress.XtraEditors.ComboBoxEdit

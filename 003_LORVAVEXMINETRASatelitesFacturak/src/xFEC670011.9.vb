@@ -71,6 +71,7 @@ Partial Public Class xFEC670011
         Me.BarButtonItem1 = New DevExpress.XtraBars.BarButtonItem() With {.Caption = "Guardar", .Name = "BarButtonItem1"}
         Me.RibbonPageGroup1 = New DevExpress.XtraBars.Ribbon.RibbonPageGroup() With {.Text = "Configuración"}
         Me.RibbonPage1 = New DevExpress.XtraBars.Ribbon.RibbonPage() With {.Text = "Configuración general"}
+        Me.LayoutControlItem1 = New DevExpress.XtraLayout.LayoutControlItem() With {.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never}
         Me.RibbonControl.Items.AddRange(New DevExpress.XtraBars.BarItem() {Me.BarButtonItem1})
         Me.RibbonPageGroup1.ItemLinks.Add(Me.BarButtonItem1)
         Me.RibbonPage1.Groups.AddRange(New DevExpress.XtraBars.Ribbon.RibbonPageGroup() {Me.RibbonPageGroup1})
@@ -87,6 +88,10 @@ Partial Public Class xFEC670011
             Editors.Controls.Add(Editor)
         Next
         Me.xtpGeneral.Controls.Add(Editors)
+        ' One tab control and one CFD version list, under the names the load, the validation and the save read them.
+        Me.XtraTabControl1 = Me.TabPane1
+        Me.cmbCFDVersion = Me.cmbVersionCFD
+        Me.XtraTxtPGEVersion = Me.cmbVersionCFD
         Me.ClientPanel.Controls.Add(Me.TabPane1)
         Me.Name = "xFEC670011"
         Me.Text = My.Resources.GeneralConfigCaption

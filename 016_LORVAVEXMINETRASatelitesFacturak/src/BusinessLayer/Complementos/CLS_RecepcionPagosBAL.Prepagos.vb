@@ -45,20 +45,22 @@ Namespace BusinessLayer.Complementos
             Dim Header As String = HeaderTableName(Connection, CLS_RecepcionPagosDAO.BookName)
             Dim Pagos As String = HeaderTableName(Connection, CLS_RecepcionPagosDAO.BookName2)
             If String.IsNullOrEmpty(Header) OrElse String.IsNullOrEmpty(Pagos) Then Return Result
-            Dim Prepagos As DataTable = QueryTable(Connection, String.Format("select h.OperacionId, h.OperacionBookId, sum(cast(p.Monto as decimal(18, 2))) as Total from {0} h inner join {1} p on p.OperacionId = h.NUM_DOC " &
-                "where h.NUM_DOC > 0 and p.NUM_DOC > 0 and (p.ComprobanteId is null or p.ComprobanteId = '' or p.ComprobanteId = '0') group by h.OperacionId, h.OperacionBookId", Header, Pagos))
+            Dim Pendientes = From Pago As DataRow In QueryTable(Connection, String.Format("select h.OperacionId, h.OperacionBookId, p.Monto, p.ComprobanteId from {0} h inner join {1} p on p.OperacionId = h.NUM_DOC " &
+                                                                                   "where h.NUM_DOC > 0 and p.NUM_DOC > 0", Header, Pagos)).Rows
+                             Where Val(If(IsDBNull(Pago("ComprobanteId")), 0, Pago("ComprobanteId"))) = 0
+                             Group By OperacionId = CInt(Pago("OperacionId")), OperacionBookId = CInt(Pago("OperacionBookId")) Into Total = Sum(CDec(Val(If(IsDBNull(Pago("Monto")), 0, Pago("Monto")))))
             Dim Series As List(Of CLS_SerieInfo) = New CLS_SerieBAL().GetSeriesComprobantes()
-            For Each Prepago As DataRow In Prepagos.Rows
-                Dim BookId As Integer = CInt(Prepago("OperacionBookId"))
+            For Each Prepago In Pendientes
+                Dim BookId As Integer = Prepago.OperacionBookId
                 Dim Operaciones As String = New CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA() With {.ConnectionString = Connection}.GetHeaderTableName(BookId)
                 If String.IsNullOrEmpty(Operaciones) Then Continue For
-                Dim Operacion As DataTable = QueryTable(Connection, String.Format("select * from {0} where NUM_DOC = @p0", Operaciones), Prepago("OperacionId"))
+                Dim Operacion As DataTable = QueryTable(Connection, String.Format("select * from {0} where NUM_DOC = @p0", Operaciones), Prepago.OperacionId)
                 If Operacion.Rows.Count = 0 Then Continue For
                 Dim Row As DataRow = Operacion.Rows(0)
                 Dim Serie As CLS_SerieInfo = Series.FirstOrDefault(Function(s) s.BookId = BookId)
                 Dim Value = Function(Name As String) If(Row.Table.Columns.Contains(Name) AndAlso Not IsDBNull(Row(Name)), Row(Name), Nothing)
                 Result.Rows.Add(Row("NUM_DOC"), Serie?.Serie, Value("FolioNumber"), Value("FHA_ALTA"), Value("RazonSocial"), Value("RFC"), Serie?.OperationType, BookId,
-                                Value("NodeOrden"), Prepago("Total"), Val(If(Value("IsGenerated"), 0)) <> 0)
+                                Value("NodeOrden"), Prepago.Total, Val(If(Value("IsGenerated"), 0)) <> 0)
             Next
             Return Result
         End Function

@@ -1,0 +1,51 @@
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+
+''' <summary>The general configuration (xFEC670011) and the accounting setup wizard (xFEC114010).</summary>
+Public Class xFEC670011Tests
+
+    ''' <summary>F48: the configuration opens from the start with the saved settings in the editors its pages bind, and its save keeps the version chosen.</summary>
+    <Fact>
+    Public Sub GeneralConfigurationShowsTheSavedSettingsAndSavesTheChosenVersion()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Configuration As New CLS_GeneralConfigBAL
+        Dim Saved = Configuration.GetGeneralConfig()
+        Saved.DirectorioLayers = "C:\Facturak\Layers"
+        Saved.PaCUrl = "http://localhost/pac"
+        Saved.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
+        Configuration.Save(Saved)
+        Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC670011")
+            Screen.Show()
+            ' The window system activates the shown window; Xvfb has no window manager to do it.
+            GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})
+            Application.DoEvents()
+            Assert.Equal("C:\Facturak\Layers", Screen.Controls.Find("slcRutaArchivos", True).Single().Text)
+            Assert.Equal("http://localhost/pac", Screen.Controls.Find("slcPaCUrl", True).Single().Text)
+            Assert.Empty(Answers.Texts)
+            Dim Version = CType(Screen.Controls.Find("cmbVersionCFD", True).Single(), DevExpress.XtraEditors.ComboBoxEdit)
+            Version.SelectedItem = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CINCO.ToString()
+            CType(GetType(xFEC670011).GetField("BarButtonItem1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevExpress.XtraBars.BarItem).PerformClick()
+            Application.DoEvents()
+        End Using
+        Saved = Configuration.GetGeneralConfig()
+        Assert.Equal("C:\Facturak\Layers", Saved.DirectorioLayers)
+        Assert.Equal(50, CInt(Saved.CFDVersion))
+    End Sub
+
+    ''' <summary>F51: the wizard opens with the company, the licence and the project it sets up.</summary>
+    <Fact>
+    Public Sub AccountingWizardShowsTheCompanyLicenceAndProject()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Company = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo()
+        Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC114010")
+            Screen.Show()
+            Application.DoEvents()
+            Assert.Empty(Answers.Texts)
+            Assert.IsType(Of xFEC114010)(Screen)
+            Assert.Equal(Company.Rfc, xFoliosTests.Part(Screen, "TextEdit2").Text)
+            Assert.Equal(Company.RazonSocial, xFoliosTests.Part(Screen, "TextEdit3").Text)
+            Assert.Equal(LORVAVEX.PROCNASA.[GLOBAL].CONFIG.LicenseSerial, xFoliosTests.Part(Screen, "TextEdit5").Text)
+            Assert.Empty(Answers.Texts)
+        End Using
+    End Sub
+
+End Class
