@@ -39,7 +39,7 @@ Partial Public Class xFEC610114
             ' each pass walk the grid once, and i is used only for the caption.
             ImportGridControl.ValidateFilesGridView.MoveFirst()
 
-            ImportGridControl.ShowWaitForm()
+            Me.ShowWaitForm()
 
 
             For i As Integer = 1 To ImportGridControl.ValidateFilesGridView.RowCount
@@ -51,8 +51,8 @@ Partial Public Class xFEC610114
                     ' Rows from another table are skipped, but the cursor still advances.
                     If selectedRow.Table Is Products_DataTable Then
 
-                        ImportGridControl.SetWaitFormCaption(String.Format("Validando los documentos digitales {0}/{1}", i, ImportGridControl.ValidateFilesGridView.RowCount))
-                        ImportGridControl.SetWaitFormDescription("Por favor espere...")
+                        Me.SetWaitFormCaption(String.Format("Validando los documentos digitales {0}/{1}", i, ImportGridControl.ValidateFilesGridView.RowCount))
+                        Me.SetWaitFormDescription("Por favor espere...")
 
                         Dim Reply As DataTable
                         ' Clone copies only the schema, so each service call gets a one-row table
@@ -110,9 +110,9 @@ Partial Public Class xFEC610114
                         Try
 
                             If gGeneralConfig.ValidarSoloEnSAT = True Then
-                                Reply = obj_FacturakServiceProxy.ValidateSATRequirementsWebService(CType(ImportDirectionComboBoxEdit.SelectedIndex, CLS_ComprobanteInfo.eCFDDirection), ImportPathTextEdit.Text, CType(ImportGridControl.SelectedIndex, FacturakService.eImportStatusCFD), documentTable)
+                                Reply = obj_FacturakServiceProxy.ValidateSATRequirementsWebService(CType(ImportDirectionComboBoxEdit.SelectedIndex, CLS_ComprobanteInfo.eCFDDirection), ImportPathTextEdit.Text, CType(ImportStatusComboBoxEdit.SelectedIndex, FacturakService.eImportStatusCFD), documentTable)
                             Else
-                                Reply = obj_FacturakServiceProxy.ValidateSATRequirementsDetallado(CType(ImportDirectionComboBoxEdit.SelectedIndex, CLS_ComprobanteInfo.eCFDDirection), ImportPathTextEdit.Text, CType(ImportGridControl.SelectedIndex, FacturakService.eImportStatusCFD), documentTable)
+                                Reply = obj_FacturakServiceProxy.ValidateSATRequirementsDetallado(CType(ImportDirectionComboBoxEdit.SelectedIndex, CLS_ComprobanteInfo.eCFDDirection), ImportPathTextEdit.Text, CType(ImportStatusComboBoxEdit.SelectedIndex, FacturakService.eImportStatusCFD), documentTable)
                             End If
 
                             ' The reply is processed before the PDF check, so a missing PDF can
@@ -206,7 +206,7 @@ Partial Public Class xFEC610114
             End If
 
 
-            ImportGridControl.CloseWaitForm()
+            Me.CloseWaitForm()
 
         End If
     End Sub

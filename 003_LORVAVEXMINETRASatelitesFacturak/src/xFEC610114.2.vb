@@ -166,7 +166,7 @@ Partial Public Class xFEC610114
             End Try
         End If
     End Sub
-    Private Sub cmdSeleccionaDirectorio_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub cmdSeleccionaDirectorio_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles SearchBarButtonItem.ItemClick
         If bEnableEvents Then
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
@@ -191,7 +191,7 @@ Partial Public Class xFEC610114
             End Try
         End If
     End Sub
-    Private Sub btn_Process_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles Me.ResizeEnd
+    Private Sub btn_Process_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
         If bEnableEvents Then
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor

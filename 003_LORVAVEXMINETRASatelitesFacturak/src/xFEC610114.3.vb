@@ -37,7 +37,7 @@ Partial Public Class xFEC610114
     ''' once. The Finally block always resets it, so an exception cannot leave the form's
     ''' commands locked.
     ''' </summary>
-    Private Sub Facturar_Click(ByVal sender As Object, ByVal e As ItemClickEventArgs)
+    Private Sub Facturar_Click(ByVal sender As Object, ByVal e As ItemClickEventArgs) Handles AprobarArchivosBarButtonItem.ItemClick
         If Not bEnableEvents Then Exit Sub
 
         bEnableEvents = False
@@ -97,7 +97,7 @@ Partial Public Class xFEC610114
                     ' Deletion is attempted only while the status filter shows the Invalido
                     ' enum name. Any other filter value skips the delete and shows no message.
                     If ImportStatusComboBoxEdit.EditValue = Status.ToString() Then
-                        If mCLS_ImportCFD.DeleteInvalidSelection(GridSelection, ValidatedFilesGridControl) > 0 Then
+                        If mCLS_ImportCFD.DeleteInvalidSelection(DT, GridSelection, XtraProgressControl) > 0 Then
                             If Not ModoBatch Then
                                 MessageBox.Show("Los comprobantes seleccionados fueron eliminados", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End If
@@ -128,7 +128,7 @@ Partial Public Class xFEC610114
 
     End Sub
 
-    Private Sub ValidatedFilesGridControl_ImportCFDGridPrintButtonsItemClick(sender As Object, e As ItemClickEventArgs)
+    Private Sub ValidatedFilesGridControl_ImportCFDGridPrintButtonsItemClick(sender As Object, e As ItemClickEventArgs) Handles PrintListBarButtonItem.ItemClick
         If Not bEnableEvents Then Exit Sub
 
         bEnableEvents = False
@@ -194,7 +194,7 @@ Partial Public Class xFEC610114
         End If
     End Sub
 
-    Private Sub RemoveAllItemsBarButtonItem_ItemClick(sender As Object, e As ItemClickEventArgs)
+    Private Sub RemoveAllItemsBarButtonItem_ItemClick(sender As Object, e As ItemClickEventArgs) Handles RemoveAllItemsBarButtonItem.ItemClick
         If Not bEnableEvents Then Exit Sub
 
         bEnableEvents = False
@@ -391,6 +391,9 @@ Partial Public Class xFEC610114
             ImportCFDBAL = New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Interfaces.CLS_ImportCFDBALVilla(CFDDirection, ImportDirectoryTextEdit.Text, Id)
             ImportCFDBAL.ActivarFTP = ActivarFTP
             DT = ImportCFDBAL.ImportCFDXMLTable
+            gv_importCFDBAL = ImportCFDBAL : m_CLS_ImportCFDBALVilla = ImportCFDBAL : ImportCFDXMLBAL = ImportCFDBAL : CLS_facade = ImportCFDBAL
+            gv_CFDFilesTable = DT : m_dtGrid = DT : ImportCFDXMLTable = DT : Products_DataTable = DT : mCLS_ImportCFD = gv_ImportCFD
+            ModoBatch = AutoProcess : m_HideConfirmMessages = AutoProcess : m_IsAutomaticExecution = AutoProcess : m_CFDDirection = CFDDirection
 
             ValidatedFilesGridControl.DataSource = DT
 

@@ -39,7 +39,7 @@ Partial Public Class xFEC610114
     ''' importing one file per row. A failure on a row is recorded on that row. Any other error ends
     ''' the loop silently, and the wait form is still closed afterwards.
     ''' </summary>
-    Private Sub ImportData() Handles Me.ResizeEnd
+    Private Sub ImportData()
         Try
             mUCImportCFDGrid.ValidateFilesGridView.MoveFirst() 'Movemos el foco al primer registro
 
@@ -69,7 +69,7 @@ Partial Public Class xFEC610114
             End If
             Dim pacWarnings As String
             Dim fileName As String
-            Dim oOperation As CLS_OperacionInfo
+            Dim oOperation As String
             Dim dsData As DataSet
             Dim serieInfo As CLS_SerieInfo
             Dim contabiliza As Procesos.CLS_ContabilizaBAL

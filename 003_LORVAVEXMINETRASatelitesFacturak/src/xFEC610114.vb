@@ -73,6 +73,7 @@ Partial Public Class xFEC610114
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        BindControls()
     End Sub
 
     'Form overrides dispose to clean up the component list.

@@ -53,3 +53,22 @@ Namespace Business
     End Class
 
 End Namespace
+
+Namespace eFacturas.Validacion
+
+    ''' <summary>Los estatus de validación que la importación deja en un CFD (los de SetVerificationStatus).</summary>
+    Public Enum EstatusValidacion
+        Importado = 5
+    End Enum
+
+End Namespace
+
+Namespace BusinessLayer.Procesos
+
+    ''' <summary>El origen con que se contabiliza un comprobante importado, por el tipo de su póliza.</summary>
+    Public NotInheritable Class IdTipoPoliza
+        Public Const Ingreso As String = "FC"
+        Public Const NotaCredito As String = "NC"
+    End Class
+
+End Namespace
