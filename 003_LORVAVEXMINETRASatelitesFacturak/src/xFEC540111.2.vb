@@ -67,13 +67,13 @@ Partial Public Class xFEC540111
                 Try
 
                     ' SHOWS THE FIND PANEL
-                    Me.gridView.ShowFindPanel()
+                    Me.GridView1.ShowFindPanel()
 
-                    _mGridCheckMarksSelections = New WinForms.Common.GridCheckMarksSelection(Me.gridView)
+                    _mGridCheckMarksSelections = New WinForms.Common.GridCheckMarksSelection(Me.GridView1)
                     ' The shared configuration is loaded only if no earlier code did so. It must
                     ' exist before SavePDFInDB is read below.
                     If gGeneralConfig Is Nothing Then
-                        Dim oCLS_GeneralConfig26BAL As New CoreFoundation.eBook.BusinessLayer.Facturak.CLS_GeneralConfigBAL
+                        Dim oCLS_GeneralConfig26BAL As New CLS_GeneralConfigBAL
                         gGeneralConfig = oCLS_GeneralConfig26BAL.LoadGeneralConfiguracion
                     End If
 
@@ -84,14 +84,14 @@ Partial Public Class xFEC540111
                     Me.LoadEstatusCfdi()
 
                     ' SET DEFAULT VALUE FOR EJERCICIO
-                    Me.cboEjercicio.Value = 2019D
+                    Me.SpinEdit1.Value = 2019D
 
                     ' SET DEFAULT VALUE FOR SERIE
-                    Me.cboSerie.Text = String.Empty
+                    Me.ComboBoxEdit1.Text = String.Empty
 
                     ' Seteamos por omision que se haga filtro normal por texto libre
-                    For i As Integer = 0 To System.Convert.ToInt32(Me.gridView.Columns.Count) - 1
-                        Me.gridView.Columns(i).OptionsFilter.AutoFilterCondition = Global.DevExpress.XtraGrid.Columns.AutoFilterCondition.Contains
+                    For i As Integer = 0 To System.Convert.ToInt32(Me.GridView1.Columns.Count) - 1
+                        Me.GridView1.Columns(i).OptionsFilter.AutoFilterCondition = Global.DevExpress.XtraGrid.Columns.AutoFilterCondition.Contains
                     Next
 
                     ' CREATE AN ISTANCE OF THE OF THE FORMS AND COMPONENTS HELPER CLASS
@@ -101,7 +101,7 @@ Partial Public Class xFEC540111
                     ' LAYOUT OF THE FORM CONTROLS AND GRIDVIEWS TO THEIR PROPER USER SETTINGS
 
                     ' CALL THE FORM SETTINGS RESTORER METHOD
-                    Me.oCLS_CFD_CloseGridColumnSelector.RestoreDevexpressLayout(Me, Me.gridView)
+                    Me.oCLS_CFD_CloseGridColumnSelector.RestoreDevexpressLayout(Me, Me.GridView1)
 
                     Me.Text = IIf(Me.IsReciboNet, "PAGO RECIBO NETO", "COMPROBANTES")
 
@@ -124,7 +124,7 @@ Partial Public Class xFEC540111
     ''' </summary>
     Private Sub xFEC540111_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' CALL THE FORM SETTINGS SAVER METHOD
-        Me.oCLS_CFD_CloseGridColumnSelector.SaveDevexpressLayout(Me, Me.gridView)
+        Me.oCLS_CFD_CloseGridColumnSelector.SaveDevexpressLayout(Me, Me.GridView1)
     End Sub
 
 #End Region
@@ -225,7 +225,7 @@ Partial Public Class xFEC540111
             Try
                 Me.SetProgramMessage("Generando archivo de excel...")
 
-                ExportAndOpenExcelFile(Me.gridView)
+                ExportAndOpenExcelFile(Me.GridView1)
 
             Catch ex As Exception
                 MessageBox.Show(String.Format("No fue posible exportar el archvio de excel.{0}Favor de revisar la configuración.", ex.Message))
@@ -245,23 +245,23 @@ Partial Public Class xFEC540111
             Try
                 ' The wait form is shown only if it is not already visible, and Finally closes it
                 ' only if it is visible, so the calls stay paired.
-                If Not Me.gridControl.IsSplashFormVisible Then
-                    Me.gridControl.ShowWaitForm()
+                If Not Me.SplashScreenManager1.IsSplashFormVisible Then
+                    Me.SplashScreenManager1.ShowWaitForm()
                 End If
-                Me.gridControl.SetWaitFormDescription("Generando vista...")
+                Me.SplashScreenManager1.SetWaitFormDescription("Generando vista...")
 
                 ' CREATES AN INSTANCE OF THE G3 LAYER TO GET INFORMATION FROM 
                 ' THE BACK-END
                 Dim oCLS_ComprobanteBAL As New CLS_ComprobanteBAL
 
                 ' The year comes from the combo value, which is set to 2019 when the form loads.
-                Dim wEjercicio As Integer = System.Convert.ToInt32(Me.cboEjercicio.Value)
+                Dim wEjercicio As Integer = System.Convert.ToInt32(Me.SpinEdit1.Value)
 
-                Dim wSerie As String = Me.ShortString_(Me.cboSerie.Text)
+                Dim wSerie As String = Me.ShortString_(Me.ComboBoxEdit1.Text)
 
                 Me.Text = String.Format("COMPROBANTES {0}",
                                         IIf(Me.IsReciboNet, "VENTA PAGO RECIBO NETO", "COMPROBANTES"),
-                                        Me.cboSerie.Text)
+                                        Me.ComboBoxEdit1.Text)
 
                 ' Ejercicios menores al 2009 no se pueden seleccionar
                 If wEjercicio <= 2008 Then
@@ -275,7 +275,7 @@ Partial Public Class xFEC540111
                 End If
 
                 If gGeneralConfig Is Nothing Then
-                    Dim oCLS_GeneralConfig26BAL As New CoreFoundation.eBook.BusinessLayer.Facturak.CLS_GeneralConfigBAL
+                    Dim oCLS_GeneralConfig26BAL As New CLS_GeneralConfigBAL
                     gGeneralConfig = oCLS_GeneralConfig26BAL.LoadGeneralConfiguracion
                 End If
 
@@ -342,7 +342,7 @@ Partial Public Class xFEC540111
                     End If
                 End If
 
-                Me.gridControl.SetWaitFormDescription("Generando vista de rentas...")
+                Me.SplashScreenManager1.SetWaitFormDescription("Generando vista de rentas...")
                 ' FILL THE GRID WITH RENTA ASSOCED DATA
                 Dim wFoundFlag As Boolean = False
 
@@ -434,7 +434,7 @@ Partial Public Class xFEC540111
                     oDataSet.Relations.Add(oDataRelation)
 
                     ' RENEWS THE DATASOURCE S FOR THE DEVEXPRESS GRID
-                    Me.gridControl.DataSource = oDataSet.Tables("Comprobantes")
+                    Me.GridControl1.DataSource = oDataSet.Tables("Comprobantes")
 
                 End If
 
@@ -445,8 +445,8 @@ Partial Public Class xFEC540111
                 Me._mGridCheckMarksSelections.ClearSelection()
 
                 MyBase.SetProgramMessage(String.Empty)
-                If Me.gridControl.IsSplashFormVisible Then
-                    Me.gridControl.CloseWaitForm()
+                If Me.SplashScreenManager1.IsSplashFormVisible Then
+                    Me.SplashScreenManager1.CloseWaitForm()
                 End If
                 Me.bEnableEvents = True
                 Me.Cursor = Cursors.Default
@@ -459,7 +459,7 @@ Partial Public Class xFEC540111
         Try
 
             ' SHOWS THE FIND PANEL
-            Me.gridView.ShowFindPanel()
+            Me.GridView1.ShowFindPanel()
 
         Catch ex As Exception
             MessageBox.Show("Se genero un error al cargar" & ex.Message)

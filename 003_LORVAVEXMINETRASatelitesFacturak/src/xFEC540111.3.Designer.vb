@@ -44,4 +44,18 @@ Partial Class xFEC540111
     Friend WithEvents col_auxiliar5 As DevExpress.XtraGrid.Columns.GridColumn
     Friend WithEvents bbx_previsualizar As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents mnu_prg_full As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents barbtmVerPDF As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents GridControl2 As DevExpress.XtraGrid.GridControl
+    Friend WithEvents GridView2 As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents bbiActualizar As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiOpcionPermiso17 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiOpcionPermiso21 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents lkpSerieP As DevExpress.XtraEditors.LookUpEdit
+    Friend WithEvents lkpSerieT As DevExpress.XtraEditors.LookUpEdit
+    Friend WithEvents bbiGuardata As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiComplementosPago1 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbiComplementosPago2 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents btnRefresh As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents repAnioFacturas_BTI As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents Cu As DevExpress.XtraEditors.ComboBoxEdit
 End Class

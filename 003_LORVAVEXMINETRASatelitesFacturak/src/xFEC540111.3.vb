@@ -81,10 +81,10 @@ Partial Public Class xFEC540111
 
             Try
 
-                If Not CurrentSplashScreenManager.SplashScreenManager1.IsSplashFormVisible Then
-                    CurrentSplashScreenManager.SplashScreenManager1.ShowWaitForm()
+                If Not SplashScreenManager1.IsSplashFormVisible Then
+                    SplashScreenManager1.ShowWaitForm()
                 End If
-                CurrentSplashScreenManager.SplashScreenManager1.SetWaitFormDescription("Cargando parámetros del sistema...")
+                SplashScreenManager1.SetWaitFormDescription("Cargando parámetros del sistema...")
 
                 If gGeneralConfig Is Nothing Then
                     Dim GeneralConfigServer As New CLS_GeneralConfigBAL
@@ -99,10 +99,10 @@ Partial Public Class xFEC540111
                     Throw New Exception("No se ha configurado el Servidor y la Base de Datos para la configuración de los parámetros generales de facturación.")
                 End If
 
-                CurrentSplashScreenManager.SplashScreenManager1.SetWaitFormDescription("Cargando información del sistema...")
+                SplashScreenManager1.SetWaitFormDescription("Cargando información del sistema...")
 
                 Dim RecepcionPagos As New CLS_RecepcionPagos
-                RecepcionPagos.SplashScreenManager1 = CurrentSplashScreenManager
+                RecepcionPagos.SplashScreenManager1 = SplashScreenManager1
                 RecepcionPagos.ProgramMessageBarStaticItem = Me.ProgramMessageBarStaticItem
 
                 Dim OperationList As List(Of CLS_OperacionInfo) = GetComprobantes()
@@ -183,8 +183,8 @@ Partial Public Class xFEC540111
                         bEnableEvents = True
                         bbiActualizar.PerformClick()
                         ' The wait form is closed before the message box so it cannot cover it.
-                        If CurrentSplashScreenManager.SplashScreenManager1.IsSplashFormVisible Then
-                            CurrentSplashScreenManager.SplashScreenManager1.CloseWaitForm()
+                        If SplashScreenManager1.IsSplashFormVisible Then
+                            SplashScreenManager1.CloseWaitForm()
                         End If
 
                         Dim Folio As String = String.Empty
@@ -204,8 +204,8 @@ Partial Public Class xFEC540111
 
                 SetProgramMessage(String.Empty)
                 ' Also runs after an error, so the wait form never stays open.
-                If CurrentSplashScreenManager.SplashScreenManager1.IsSplashFormVisible Then
-                    CurrentSplashScreenManager.SplashScreenManager1.CloseWaitForm()
+                If SplashScreenManager1.IsSplashFormVisible Then
+                    SplashScreenManager1.CloseWaitForm()
                 End If
                 Cursor = Cursors.[Default]
                 bEnableEvents = True
@@ -226,10 +226,10 @@ Partial Public Class xFEC540111
         Dim ComprobanteInfo As CLS_ComprobanteInfo
         Dim OperationList As New List(Of CLS_OperacionInfo)
 
-        If Not CurrentSplashScreenManager.SplashScreenManager1.IsSplashFormVisible Then
-            CurrentSplashScreenManager.SplashScreenManager1.ShowWaitForm()
+        If Not SplashScreenManager1.IsSplashFormVisible Then
+            SplashScreenManager1.ShowWaitForm()
         End If
-        CurrentSplashScreenManager.SplashScreenManager1.SetWaitFormDescription("Cargando documentos...")
+        SplashScreenManager1.SetWaitFormDescription("Cargando documentos...")
 
         ' Builds one operation per selected row, in selection order. GenerarComplementosPago
         ' depends on this order.
@@ -375,7 +375,7 @@ Partial Public Class xFEC540111
 
                 ' Ids of zero or below hide the Guardata option.
                 If gGeneralConfig.IdGuardataProject <= 0 Then
-                    bbiGuardata.Visible = False
+                    bbiGuardata.Visibility = DevExpress.XtraBars.BarItemVisibility.Never
                 End If
             End If
 
@@ -456,8 +456,8 @@ Partial Public Class xFEC540111
             BookInfoFactor = Book.GetBook("CLIE")
             ' Without the "CLIE" book, both payment complement options are hidden.
             If BookInfoFactor Is Nothing Then
-                bbiComplementosPago1.Visible = False
-                bbiComplementosPago2.Visible = False
+                bbiComplementosPago1.Visibility = DevExpress.XtraBars.BarItemVisibility.Never
+                bbiComplementosPago2.Visibility = DevExpress.XtraBars.BarItemVisibility.Never
             End If
 
         Catch ex As Exception

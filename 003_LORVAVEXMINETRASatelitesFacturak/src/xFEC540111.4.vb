@@ -91,10 +91,10 @@ Partial Public Class xFEC540111
                             Respaldado = False
                         End If
                     ElseIf (ComprobanteInfo.isCancelledSAT) Then
-                        CFDIIntegracion.StartCancelacion(ComprobanteInfo.UUID, connString, LoadingForm, "Manual", counterCancelled)
+                        CFDIIntegracion.StartCancelacion(ComprobanteInfo.UUID, connString, SplashScreenManager1, "Manual", counterCancelled)
                         Respaldado = True
                     Else
-                        CFDIIntegracion.StartImportation(ComprobanteInfo.UUID, connString, LoadingForm, "Manual", counterCancelled)
+                        CFDIIntegracion.StartImportation(ComprobanteInfo.UUID, connString, SplashScreenManager1, "Manual", counterCancelled)
                         Respaldado = False
                     End If
                     starImportation = True
@@ -138,8 +138,8 @@ Partial Public Class xFEC540111
 
     Private Function Autorizada() As Boolean
         Try
-            Dim licence = LicenseCode
-            If LicenseSerial = "94646" Or ProjectCode = 94646 Then
+            Dim licence = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.LicenseCode
+            If LORVAVEX.PROCNASA.[GLOBAL].CONFIG.LicenseSerial = "94646" Or LORVAVEX.PROCNASA.[GLOBAL].CONFIG.ProjectCode = 94646 Then
                 Return True
             Else
                 Return False
@@ -155,10 +155,10 @@ Partial Public Class xFEC540111
         If bEnableEvents Then
             bEnableEvents = False
             Try
-                If Not LoadingForm.IsSplashFormVisible Then
-                    LoadingForm.ShowWaitForm()
+                If Not SplashScreenManager1.IsSplashFormVisible Then
+                    SplashScreenManager1.ShowWaitForm()
                 End If
-                LoadingForm.SetWaitFormDescription(MSG_ACTION_OPEN)
+                SplashScreenManager1.SetWaitFormDescription(MSG_ACTION_OPEN)
 
                 If gGeneralConfig Is Nothing Then
                     Dim GeneralConfig = (New CLS_GeneralConfigBAL).LoadGeneralConfiguracion
@@ -173,9 +173,9 @@ Partial Public Class xFEC540111
                     Throw New Exception("No hay configuración de arranque")
                 End If
 
-                LoadingForm.SetWaitFormDescription(MSG_ACTION_CHECKING_PAY)
+                SplashScreenManager1.SetWaitFormDescription(MSG_ACTION_CHECKING_PAY)
                 Dim objRecepcionPago As New CLS_RecepcionPagos
-                objRecepcionPago.SplashScreenManager1 = LoadingForm
+                objRecepcionPago.SplashScreenManager1 = SplashScreenManager1
                 objRecepcionPago.ProgramMessageBarStaticItem = ProgramMessageBarStaticItem
 
                 Dim pagosSeleccionados = GetPagosSeleccionados()
@@ -217,8 +217,8 @@ Partial Public Class xFEC540111
                             ' refresh click fires.
                             bEnableEvents = True
                             btnRefresh.PerformClick()
-                            If LoadingForm.IsSplashFormVisible Then
-                                LoadingForm.CloseWaitForm()
+                            If SplashScreenManager1.IsSplashFormVisible Then
+                                SplashScreenManager1.CloseWaitForm()
                             End If
                             Dim mensajeProvision As String = IIf(PolizaProvision IsNot Nothing, String.Format("Se generó una provisión : {0}-{1}", PolizaProvision.FolioSerie, PolizaProvision.FolioNumber), String.Empty)
                             MessageBox.Show(String.Format("Se generó póliza de pago: {0}" & vbNewLine & vbNewLine & " {1}", PolizaProvision.cxcFolioPoliza, mensajeProvision), "Mensaje Minetra", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -229,8 +229,8 @@ Partial Public Class xFEC540111
                 MessageBox.Show("Ocurrio una excepción: " & ex.Message)
             Finally
                 SetProgramMessage(String.Empty)
-                If LoadingForm.IsSplashFormVisible Then
-                    LoadingForm.CloseWaitForm()
+                If SplashScreenManager1.IsSplashFormVisible Then
+                    SplashScreenManager1.CloseWaitForm()
                 End If
                 Cursor = Cursors.Default
                 bEnableEvents = True
@@ -255,10 +255,10 @@ Partial Public Class xFEC540111
 
                     bEnableEvents = False
                     Me.Cursor = Cursors.WaitCursor
-                    If Not LoadingForm.IsSplashFormVisible Then
-                        LoadingForm.ShowWaitForm()
+                    If Not SplashScreenManager1.IsSplashFormVisible Then
+                        SplashScreenManager1.ShowWaitForm()
                     End If
-                    LoadingForm.SetWaitFormDescription(MSG_ACTION_UPDATE_DATA)
+                    SplashScreenManager1.SetWaitFormDescription(MSG_ACTION_UPDATE_DATA)
                     dt = DirectCast(GridView1.DataSource, DataTable)
                     ' Select returns a separate array, so removing those rows from dt inside the
                     ' loop does not disturb the iteration.
@@ -267,7 +267,7 @@ Partial Public Class xFEC540111
                         Dim dr As DataRow = DirectCast(rows(i), DataRow)
                         dt.Rows.Remove(dr)
                     Next
-                    GridView1.DataSource = dt
+                    GridView1.GridControl.DataSource = dt
                     GridView1.RefreshData()
                     manualRefresh = True
                 Else
@@ -285,8 +285,8 @@ Partial Public Class xFEC540111
             SetProgramMessage(String.Empty)
             bEnableEvents = True
             Me.Cursor = Cursors.Default
-            If LoadingForm.IsSplashFormVisible Then
-                LoadingForm.CloseWaitForm()
+            If SplashScreenManager1.IsSplashFormVisible Then
+                SplashScreenManager1.CloseWaitForm()
             End If
         End Try
 
@@ -304,12 +304,12 @@ Partial Public Class xFEC540111
                     '--------------------contabiliza pagos------------------------------------
                     If (DialogResult.OK = MessageBox.Show("¿Desea contabilizar los complementos de pago del listado?", "Mensaje Minetra", MessageBoxButtons.OKCancel, MessageBoxIcon.Information)) Then
                         Dim connectionString = gSinfConnectionString
-                        If Not LoadingForm.IsSplashFormVisible Then
-                            LoadingForm.ShowWaitForm()
+                        If Not SplashScreenManager1.IsSplashFormVisible Then
+                            SplashScreenManager1.ShowWaitForm()
                         End If
-                        LoadingForm.SetWaitFormDescription("Preparando Polizas")
+                        SplashScreenManager1.SetWaitFormDescription("Preparando Polizas")
                         SetProgramMessage("Cargando información")
-                        Dim bookConnectionString = SystemConnectionString
+                        Dim bookConnectionString = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
 
                         dsPagos = New CLS_BookDataset("PolizaDE", "Poliza", String.Empty, bookConnectionString)
 
@@ -334,7 +334,7 @@ Partial Public Class xFEC540111
 
                         Dim PolizaList As New List(Of CLS_PolizaInfo)
                         For Each foliosPagoCXC As DataRow In polizaOrigenCXCInfo.Rows
-                            LoadingForm.SetWaitFormDescription(String.Format("Contabilizando pago  {0}/{1}", totalCFDIPayROW, polizaOrigenCXCInfo.Rows.Count))
+                            SplashScreenManager1.SetWaitFormDescription(String.Format("Contabilizando pago  {0}/{1}", totalCFDIPayROW, polizaOrigenCXCInfo.Rows.Count))
                             ' Each pending row adds its entries to dsPagos and returns the
                             ' policies that are kept in PolizaList, so the spreadsheet and the
                             ' later save come from the same run.
@@ -342,7 +342,7 @@ Partial Public Class xFEC540111
                             totalCFDIPayROW += 1
                         Next
 
-                        LoadingForm.SetWaitFormDescription("Generando documento excel")
+                        SplashScreenManager1.SetWaitFormDescription("Generando documento excel")
                         SetProgramMessage("Generando documento excel")
                         ' The file name includes the current ticks so that repeated runs in the
                         ' same directory do not overwrite each other's output.
@@ -354,8 +354,8 @@ Partial Public Class xFEC540111
                             CLS_Excel.Save2ExcelFile(dsPagos.HeaderTable, PathLocalOut)
                         End If
 
-                        If LoadingForm.IsSplashFormVisible Then
-                            LoadingForm.CloseWaitForm()
+                        If SplashScreenManager1.IsSplashFormVisible Then
+                            SplashScreenManager1.CloseWaitForm()
                         End If
 
                         If System.IO.File.Exists(PathLocalOut) Then
@@ -382,8 +382,8 @@ Partial Public Class xFEC540111
             ' The check-mark selection is cleared even when the run fails or is cancelled.
             checksel.ClearSelection()
             SetProgramMessage(String.Empty)
-            If LoadingForm.IsSplashFormVisible Then
-                LoadingForm.CloseWaitForm()
+            If SplashScreenManager1.IsSplashFormVisible Then
+                SplashScreenManager1.CloseWaitForm()
             End If
             bEnableEvents = True
             Me.Cursor = Cursors.Default

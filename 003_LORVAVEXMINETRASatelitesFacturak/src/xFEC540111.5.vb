@@ -39,18 +39,18 @@ Partial Public Class xFEC540111
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
             Try
-                If (Not Me.Cu.IsSplashFormVisible) Then
-                    Me.Cu.ShowWaitForm()
+                If (Not Me.SplashScreenManager1.IsSplashFormVisible) Then
+                    Me.SplashScreenManager1.ShowWaitForm()
                 End If
                 If (Me.Cu.SelectedIndex > 0) Then
-                    Me.Cu.SetWaitFormDescription("Buscando facturas...")
+                    Me.SplashScreenManager1.SetWaitFormDescription("Buscando facturas...")
                 Else
-                    Me.Cu.SetWaitFormDescription("Buscando todas las facturas...")
+                    Me.SplashScreenManager1.SetWaitFormDescription("Buscando todas las facturas...")
                 End If
 
                 Dim tablaFacturas As DataTable
                 Dim cfdiDAL = New CLS_ComprobanteBAL
-                Dim serie As String = Me.a(CType(Me.Cu, DevExpress.XtraEditors.TextEdit).Text)
+                Dim serie As String = Me.ShortString_(CType(Me.Cu, DevExpress.XtraEditors.TextEdit).Text)
 
                 Me.Text = String.Format("Facturas emitidas al mes de {0} del {1}", IIf(Ma = True, "DICIEMBRE", "DICIEMBRE"), anio)
                 ' Years up to and including 2008 only show the warning. Nothing is loaded, and the
@@ -141,7 +141,7 @@ Partial Public Class xFEC540111
                     tablaFacturas = filas2
 
                     Dim tablaFacturasPago As DataTable = Nothing
-                    Me.Cu.SetWaitFormDescription("Obteniendo información adicional...")
+                    Me.SplashScreenManager1.SetWaitFormDescription("Obteniendo información adicional...")
 
                     Dim bienDebiHaberEstar As Boolean = False
 
@@ -221,7 +221,7 @@ Partial Public Class xFEC540111
                         tablaFacturas.TableName = "Facturas"
                         tablaFacturasPago.TableName = "FacturasPorPago"
 
-                        Me.Cu.SetWaitFormDescription("Ajustando el estado de Cancelaciones pendientes...")
+                        Me.SplashScreenManager1.SetWaitFormDescription("Ajustando el estado de Cancelaciones pendientes...")
 
                         Dim auditoria As Object = New CLS_OperacionBAL()
                         Dim cfdis As DataTable = auditoria.GetAllCancelacionesPendientesTable(Me.Fa)
@@ -255,8 +255,8 @@ Partial Public Class xFEC540111
                         Dim clfamacionFac = New DataRelation("ClasificacionFactura", tablaFacturas.Columns(ColumnasConsulta.UUID), tablaFacturasPago.Columns(ColumnasConsulta.UUID), False)
                         ds.Relations.Add(clfamacionFac)
 
-                        Me.Cu.SetWaitFormDescription("Actualizando información ...")
-                        Me.Cu.DataSource = ds.Tables("Facturas")
+                        Me.SplashScreenManager1.SetWaitFormDescription("Actualizando información ...")
+                        Me.GridControl1.DataSource = ds.Tables("Facturas")
                     End If
 
                 End If
@@ -268,8 +268,8 @@ Partial Public Class xFEC540111
                 ' events enabled again.
                 Ca.ClearSelection()
                 Me.SetProgramMessage(String.Empty)
-                If (Me.Cu.IsSplashFormVisible) Then
-                    Me.Cu.CloseWaitForm()
+                If (Me.SplashScreenManager1.IsSplashFormVisible) Then
+                    Me.SplashScreenManager1.CloseWaitForm()
                 End If
                 Me.bEnableEvents = True
                 Me.Cursor = Cursors.Default

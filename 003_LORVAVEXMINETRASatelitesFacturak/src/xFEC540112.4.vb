@@ -292,7 +292,7 @@ Partial Public Class xFEC540112
                                 ' A configured project id of 0 means the global ProjectCode is
                                 ' used instead.
                                 If gGeneralConfig.IdSINFProject = 0 Then
-                                    If Item.Id = ProcLorvavex.GLOBAL.CONFIG.ProjectCode Then
+                                    If Item.Id = LORVAVEX.PROCNASA.GLOBAL.CONFIG.ProjectCode Then
                                         xSinfGuardata = Item.EbookDatabase
                                     End If
                                 Else
@@ -304,12 +304,12 @@ Partial Public Class xFEC540112
                         Case "GUARDATA_CUSTOM"
                             For Each eProject In ListProjects
                                 If gGeneralConfig.IdGuardataProject = 0 Then
-                                    If eProject.Id = ProcLorvavex.GLOBAL.CONFIG.ProjectCode Then
-                                        xSinfGuardata = ProcLorvavex.DataAccess.SqlHelper.BuildSQLConnectionString(eProject.EbookServer, eProject.EbookUser, eProject.EbookPassword, eProject.EbookDatabase)
+                                    If eProject.Id = LORVAVEX.PROCNASA.GLOBAL.CONFIG.ProjectCode Then
+                                        xSinfGuardata = LORVAVEX.PROCNASA.DataAccess.SqlHelper.BuildSQLConnectionString(eProject.EbookServer, eProject.EbookUser, eProject.EbookPassword, eProject.EbookDatabase)
                                     End If
                                 Else
                                     If eProject.Id = gGeneralConfig.IdGuardataProject Then
-                                        xSinfGuardata = ProcLorvavex.DataAccess.SqlHelper.BuildSQLConnectionString(eProject.EbookServer, eProject.EbookUser, eProject.EbookPassword, eProject.EbookDatabase)
+                                        xSinfGuardata = LORVAVEX.PROCNASA.DataAccess.SqlHelper.BuildSQLConnectionString(eProject.EbookServer, eProject.EbookUser, eProject.EbookPassword, eProject.EbookDatabase)
                                     End If
                                 End If
                             Next

@@ -143,7 +143,7 @@ Partial Public Class xFEC540112
                     SetProgramMessage(MSGSTR1886)
 
                     ' Cancel works from the grid selection, not from oComprobante.
-                    bCancel1 = Me.Invoices.Cancel(grdCheckMarks, Me.grdViewFactura, bComplemento, False)
+                    bCancel1 = Me.Invoices.Cancel(grdCheckMarks, Me.XtraProgressControl1, bComplemento, False)
 
                     ' The comprobante is reloaded after Cancel so the status, UUID and folio below
                     ' show the post-cancel state.
@@ -613,10 +613,10 @@ Partial Public Class xFEC540112
 
                             ' With no record yet, a cancellation or a full import is started
                             ' depending on the SAT status.
-                            oIntfazGuardata.StartCancelacion(ComprobanteInfo.UUID, StrProjectConn, Me.grdViewFactura, Me.C540112, lngIdImportacion)
+                            oIntfazGuardata.StartCancelacion(ComprobanteInfo.UUID, StrProjectConn, SplashScreenManager1, Me.Name, lngIdImportacion)
                             ImportStartedButNotfinishedKeppy = True
                         Else
-                            oIntfazGuardata.StartImportation(ComprobanteInfo.UUID, StrProjectConn, Me.grdViewFactura, Me.C540112, lngIdImportacion)
+                            oIntfazGuardata.StartImportation(ComprobanteInfo.UUID, StrProjectConn, SplashScreenManager1, Me.Name, lngIdImportacion)
                             ImportStartedButNotfinishedKeppy = False
                         End If
                     End If

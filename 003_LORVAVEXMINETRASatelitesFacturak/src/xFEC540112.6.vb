@@ -24,7 +24,7 @@ Partial Public Class xFEC540112
 
                 ' The total is sent with six decimals, so 1234.5 goes out as "1234.500000". It is
                 ' already a string, so the {2:…} format has no further effect.
-                Dim parametros As String = String.Format("?re={0}&rr={1}&tt={2:0.000000}&id={3}", ComprobanteInfo.EmisorRFC.Rfc("", ""),
+                Dim parametros As String = String.Format("?re={0}&rr={1}&tt={2:0.000000}&id={3}", ComprobanteInfo.EmisorRFC,
                                                    ComprobanteInfo.ReceptorRfc,
                                                    Convert.ToDecimal(ComprobanteInfo.Total).ToString("0.000000"), ComprobanteInfo.UUID.ToString.Trim)
 
@@ -187,7 +187,7 @@ Partial Public Class xFEC540112
                     For Each row In pRows
                         dt.Rows.Remove(row)
                     Next
-                    Me.GridView_Masters.DataSource = dt
+                    Me.GridView_Masters.GridControl.DataSource = dt
                     Me.GridView_Masters.RefreshData()
                     _IsFilterEnBy = True
                 Else

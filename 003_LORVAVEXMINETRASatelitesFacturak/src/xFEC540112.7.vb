@@ -27,15 +27,15 @@ Partial Public Class xFEC540112
         Me.Cursor = Cursors.WaitCursor
         Try
             'Mostramos la pantalla de carga
-            If Not SplashScreenManager.IsSplashFormVisible Then
-                SplashScreenManager.ShowWaitForm()
+            If Not SplashScreenManager1.IsSplashFormVisible Then
+                SplashScreenManager1.ShowWaitForm()
             End If
             ' Index 0 of cbDate means the whole year. Any higher index is passed on as the period
             ' number to the queries in ObtenComprobantesAnio.
             If cbDate.SelectedIndex > 0 Then
-                SplashScreenManager.SetWaitFormDescription("Encontrando los Comprobantes por Periodo de Comercial Ejemplo")
+                SplashScreenManager1.SetWaitFormDescription("Encontrando los Comprobantes por Periodo de Comercial Ejemplo")
             Else
-                SplashScreenManager.SetWaitFormDescription("Encontrando los Comprobantes de Comercial Ejemplo")
+                SplashScreenManager1.SetWaitFormDescription("Encontrando los Comprobantes de Comercial Ejemplo")
             End If
             ' Tabla de datos 
             Dim Dt_Data As DataTable
@@ -129,7 +129,7 @@ Partial Public Class xFEC540112
                     Next
                 End If
 
-                SplashScreenManager.SetWaitFormDescription("Se encontraron los Comprobantes de la empresa Comercial Ejemplo")
+                SplashScreenManager1.SetWaitFormDescription("Se encontraron los Comprobantes de la empresa Comercial Ejemplo")
                 Dim IsNotInSer As Boolean = False
                 If Dt_Data IsNot Nothing Then
                     Dim Dt_Series As DataTable = New BusinessLayer.CLS_SerieBAL().GetSeriesPAG
@@ -199,7 +199,7 @@ Partial Public Class xFEC540112
                     ' is also looked up by name when setting DataSource.
                     Dt_Data.TableName = "FacturasEmitidas"
                     DtValRpu.TableName = "ComprobantesRpu"
-                    SplashScreenManager.SetWaitFormDescription("Cargando los Complementos Asociados...")
+                    SplashScreenManager1.SetWaitFormDescription("Cargando los Complementos Asociados...")
 
                     Dim objOper As Object = New CLS_OperacionBAL
                     Dim DtOperacion As DataTable = objOper.GetDiccionarioOperacion(Me.StrBusquedaOperac)
@@ -242,8 +242,8 @@ Partial Public Class xFEC540112
             Me.chkOperacion.ClearSelection()
             MyBase.SetProgramMessage(String.Empty)
             'si la pantalla de espera está visible, la ocultamos 
-            If SplashScreenManager.IsSplashFormVisible Then
-                SplashScreenManager.CloseWaitForm()
+            If SplashScreenManager1.IsSplashFormVisible Then
+                SplashScreenManager1.CloseWaitForm()
             End If
             'Activamos los eventos 
             Me.bEnableEvents = True

@@ -1,0 +1,72 @@
+Partial Public Class xFEC540111
+
+    Private Const MSG_ACTION_OPEN As String = "Abriendo documentos..."
+    Private Const MSG_ACTION_CHECKING_PAY As String = "Revisando los pagos seleccionados..."
+    Private Const MSG_ACTION_UPDATE_DATA As String = "Actualizando información..."
+
+    ''' <summary>The columns of the comprobante books that the yearly load reads and adds.</summary>
+    Private NotInheritable Class ColumnasConsulta
+        Public Const Serie As String = "FolioSeries"
+        Public Const UUID As String = "UUID"
+        Public Const CancelacionEstatus As String = "EstatusCancelacion"
+        Public Const EstatusCancelacion As String = "TextoEstatusCancelacion"
+        Public Const EmisorNombre As String = "EmisorName"
+        Public Const OperacionCancelacion As String = "OperacionCancelacion"
+        Public Const Estatus As String = "Estatus"
+    End Class
+
+    ''' <summary>The years that can be chosen: from 2009, the first year of electronic invoices, to this one.</summary>
+    Private Sub LoadEjercicios()
+        SpinEdit1.Properties.MinValue = 2009
+        SpinEdit1.Properties.MaxValue = Today.Year
+    End Sub
+
+    ''' <summary>The series of the user in the series list.</summary>
+    Private Sub LoadPeriods()
+        ComboBoxEdit1.Properties.Items.Clear()
+        For Each serie As CLS_SerieInfo In New CLS_SerieBAL().GetSeries()
+            ComboBoxEdit1.Properties.Items.Add(serie.Serie)
+        Next
+    End Sub
+
+    ''' <summary>The months of the year (0: the whole year) in the month list.</summary>
+    Private Sub LoadTipoCfdi()
+        Cu.Properties.Items.Clear()
+        Cu.Properties.Items.Add("Todo el año")
+        Cu.Properties.Items.AddRange(Globalization.CultureInfo.GetCultureInfo("es-MX").DateTimeFormat.MonthNames.Where(Function(m) m <> String.Empty).ToArray())
+        Cu.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>The grid opens with its first column sorted, the most recent comprobantes first.</summary>
+    Private Sub LoadEstatusCfdi()
+        If GridView1.Columns.Count > 0 Then GridView1.Columns(0).SortOrder = DevExpress.Data.ColumnSortOrder.Descending
+    End Sub
+
+    ''' <summary>The series of an item of the series list ("serie" or "serie - description").</summary>
+    Private Function ShortString_(ByVal Text As String) As String
+        If String.IsNullOrEmpty(Text) Then Return String.Empty
+        Return Text.Split({" - "}, StringSplitOptions.None)(0).Trim()
+    End Function
+
+    ''' <summary>The licence counts as expired unless the licence service confirms it.</summary>
+    Private Function LicenseExpirated() As Boolean
+        Return Not New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_LicenseServiceProxy().LicenseServiceActive()
+    End Function
+
+    Private Sub ShowMessageBoxLicenseExpirated()
+        MessageBox.Show("La licencia del programa no está vigente o no pudo verificarse con el servicio de licencias.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+    End Sub
+
+    ''' <summary>The operations of the comprobantes checked in the grid, in the order they were checked.</summary>
+    Private Function GetPagosSeleccionados() As List(Of CLS_OperacionInfo)
+        Dim pagos As New List(Of CLS_OperacionInfo)
+        Dim comprobantes As New CLS_ComprobanteBAL
+        For fila As Integer = 0 To _mGridCheckMarksSelections.SelectedCount - 1
+            Dim row As DataRowView = TryCast(_mGridCheckMarksSelections.GetSelectedRow(fila), DataRowView)
+            Dim comprobante As CLS_ComprobanteInfo = comprobantes.GetComprobante(New CLS_ComprobanteInfo With {.Id = CInt(row("NUM_DOC")), .ComprobanteBookId = CInt(row("CVE_BLOQ"))})
+            pagos.Add(New CLS_OperacionBAL().GetOperacionByComprobante(New CLS_SerieBAL().GetSeriesBySerie(comprobante.FolioSeries), comprobante.OperationBookId, comprobante.OperationId))
+        Next
+        Return pagos
+    End Function
+
+End Class

@@ -1,0 +1,48 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.DefaultBooks
+
+Namespace BusinessLayer.Procesos.Aldevia
+
+    ''' <summary>Contabilización alterna de la cobranza (proceso Aldevia): pólizas de diario de los cobros de los listados de comprobantes.</summary>
+    Partial Public Class CLS_ContabilizaBAL
+
+        Public Property ConnectionString As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
+
+        ''' <summary>
+        ''' La póliza del cobro de un renglón del listado (UUID, FolioSeries, FolioNumber, ReceptorRFC, Total y la cuenta de banco
+        ''' CtaBancoOrden): cargo al banco y abono a la cuenta contable del cliente del RFC por el total (al revés en una
+        ''' cancelación). Con Auxiliar, sus movimientos se agregan también a la tabla de Polizas para revisarlos antes de grabar.
+        ''' Folio es el de la póliza y avanza uno; Origen se anota como referencia del movimiento.
+        ''' </summary>
+        Public Function ContabilizaPFCxC_ALDEVIAPOLIZA_AUX(ByVal Polizas As CLS_BookDataset, ByVal Fecha As Date, ByRef Folio As Integer, ByVal Cobro As DataRow,
+                                                          ByVal Origen As Object, ByVal Cancelacion As Boolean, ByVal Auxiliar As Boolean) As List(Of CLS_PolizaInfo)
+            Dim Valor = Function(Columna As String) If(Cobro.Table.Columns.Contains(Columna) AndAlso Not IsDBNull(Cobro(Columna)), Cobro(Columna).ToString().Trim(), String.Empty)
+            Dim Rfc As String = Valor("ReceptorRFC")
+            Dim Cliente As CLS_ClientInfo = New DefaultBooks.Client With {.ConnectionString = ConnectionString}.GetClient(Rfc)
+            If Cliente Is Nothing OrElse String.IsNullOrEmpty(Cliente.CveCtaContable) Then Throw New Exception(String.Format("No existe la cuenta contable del cliente con RFC {0}", Rfc))
+            Dim Total As Decimal = CDec(Val(Valor("Total")))
+            Dim Referencia As String = String.Format("{0}-{1}", Valor("FolioSeries"), Valor("FolioNumber"))
+            Folio += 1
+            Dim NumPoliza As String = Folio.ToString()
+            Dim Movimiento = Function(Numero As Integer, Cuenta As String, Cargo As Decimal, Credito As Decimal) New CLS_PolizaInfo With {
+                .FolioPoliza = NumPoliza, .NumPoliza = NumPoliza, .ReferPoliza = Referencia, .FechaPoliza = Fecha, .FechaMovto = Fecha,
+                .AnioProceso = Fecha.Year, .MesProceso = Fecha.Month, .NumMovimiento = Numero, .CveCtaContable = Cuenta, .Cargo = Cargo, .Credito = Credito,
+                .NumReferencia = Valor("UUID"), .ReferenciaMovto = If(Origen Is Nothing, String.Empty, Origen.ToString()), .CveBusqueda1 = Rfc}
+            Dim Movimientos As New List(Of CLS_PolizaInfo) From {
+                Movimiento(1, Valor("CtaBancoOrden"), If(Cancelacion, 0D, Total), If(Cancelacion, Total, 0D)),
+                Movimiento(2, Cliente.CveCtaContable, If(Cancelacion, Total, 0D), If(Cancelacion, 0D, Total))}
+            If Auxiliar AndAlso Polizas?.HeaderTable IsNot Nothing Then
+                For Each Poliza As CLS_PolizaInfo In Movimientos
+                    Dim Renglon As DataRow = Polizas.HeaderTable.NewRow()
+                    For Each Propiedad In GetType(CLS_PolizaInfo).GetProperties()
+                        If Polizas.HeaderTable.Columns.Contains(Propiedad.Name) Then Renglon(Propiedad.Name) = Propiedad.GetValue(Poliza)
+                    Next
+                    Polizas.HeaderTable.Rows.Add(Renglon)
+                Next
+            End If
+            Return Movimientos
+        End Function
+
+    End Class
+
+End Namespace
