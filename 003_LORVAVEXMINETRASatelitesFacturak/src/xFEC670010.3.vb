@@ -23,11 +23,11 @@ Partial Public Class xFEC670010
     Friend WithEvents m As DevExpress.XtraBars.BarDockControl
     Friend WithEvents p As DevExpress.XtraBars.BarEditItem
     Friend WithEvents Q As DevExpress.XtraLayout.LayoutControlItem
-    Friend WithEvents R As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents R As New DevExpress.XtraEditors.CheckEdit
     Friend WithEvents S As DevExpress.XtraLayout.LayoutControlItem
-    Friend WithEvents T As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents T As New DevExpress.XtraEditors.CheckEdit
     Friend WithEvents U As DevExpress.XtraLayout.LayoutControlItem
-    Friend WithEvents V As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents V As New DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents W As DevExpress.XtraLayout.LayoutControlItem
     Friend WithEvents X As DevExpress.XtraEditors.SimpleButton
     Friend WithEvents Y As DevExpress.XtraLayout.LayoutControlItem
@@ -40,13 +40,13 @@ Partial Public Class xFEC670010
     Friend WithEvents fa As DevExpress.XtraLayout.LayoutControlItem
     Friend WithEvents ga As DevExpress.XtraBars.BarLargeButtonItem
     Friend WithEvents ha As DevExpress.XtraBars.BarLargeButtonItem
-    Friend WithEvents ia As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ia As New DevExpress.XtraEditors.CheckEdit
     Friend WithEvents ja As DevExpress.XtraLayout.LayoutControlItem
     Friend WithEvents ka As DevExpress.XtraEditors.SpinEdit
     Friend WithEvents la As DevExpress.XtraLayout.LayoutControlItem
     Friend WithEvents ma As DevExpress.LookAndFeel.DefaultLookAndFeel
     Friend WithEvents na As DevExpress.XtraEditors.TextEdit
-    Friend WithEvents oa As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents oa As New DevExpress.XtraLayout.LayoutControlItem
     Friend WithEvents pa As DevExpress.XtraEditors.TextEdit
     Friend WithEvents qa As DevExpress.XtraLayout.LayoutControlItem
 

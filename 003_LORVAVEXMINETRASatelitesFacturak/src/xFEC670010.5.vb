@@ -11,6 +11,15 @@ Partial Public Class xFEC670010
     Friend WithEvents ucNoCertificado As New DevExpress.XtraEditors.TextEdit
     Friend WithEvents ucCertificado As New DevExpress.XtraEditors.TextEdit
 
+    ''' <summary>The toolbar's save button (btnSave) beside the close button, which closes the screen (_Save).</summary>
+    Private Sub AddSaveButton(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        btnSave = New DevExpress.XtraBars.BarEditItem With {.Caption = "Grabar", .Name = "btnSave"}
+        BarManager1.Items.Add(btnSave)
+        Bar2.AddItem(btnSave)
+        AddHandler btnSave.ItemClick, AddressOf btnSave_ItemClick
+        AddHandler ButtonCerrar.ItemClick, AddressOf _Save
+    End Sub
+
     ''' <summary>The window's title.</summary>
     Private Function NameWindows() As String
         Return My.Resources.EasyInvoicingCaption
