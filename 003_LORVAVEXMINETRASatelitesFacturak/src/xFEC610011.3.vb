@@ -234,7 +234,7 @@ Partial Public Class xFEC610011
                     ' Pa is created once and reused, so rows ticked earlier stay ticked on later
                     ' calls.
                     If Me.Pa Is Nothing Then
-                        Me.Pa = New GridCheckMarksSelection(Me.Ua)
+                        Me.Pa = New GridCheckMarksSelection(CType(Me.Ua, DevExpress.XtraGrid.Views.Grid.GridView))
                     End If
 
                     For f As Integer = 0 To Me.Ua.RowCount - 1
