@@ -130,7 +130,7 @@ Partial Public Class xFEC500211
 #Region "Campos Formulario"
 #Region "Campos formulario2"
     Private bookDocument As CLS_Book_Document
-    Private m_ClienteBAL As CLS_ClienteBAL
+    Private m_ClienteBAL As New CLS_ClienteBAL
     ''' <summary>
     ''' The DataTable fields stay Nothing until they are filled, so reading one earlier throws
     ''' NullReferenceException.

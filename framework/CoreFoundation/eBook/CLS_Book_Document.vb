@@ -6,7 +6,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
     ''' <summary>
     ''' One document of a book: its header row (dtEnc) and detail rows (dtDet). SetNumDocto reads a document,
     ''' ImportDocument takes one of another book as a new document of this one; Save writes a new document (with the
-    ''' next number of the book), Update writes the changes of the one read, Delete marks it deleted.
+    ''' next number of the book) or the changes of the one read, Update writes the changes of the one read, Delete marks it deleted.
     ''' </summary>
     Public Class CLS_Book_Document
 
@@ -52,9 +52,14 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
         End Sub
 
         ''' <summary>
-        ''' Writes the header and detail rows as a new document of the book; its number.
+        ''' Writes the header and detail rows as a new document of the book (the changes of the document read, when one
+        ''' was read by its number); its number.
         ''' </summary>
         Public Function Save() As Integer
+            If NumDocto > 0 Then
+                Update()
+                Return NumDocto
+            End If
             NumDocto = CLS_Book.NextDocumentNumber(Book.Id, Connection)
             Dim Line As Integer = 0
             For Each Row As DataRow In dtEnc.Rows.Cast(Of DataRow).Take(1)
