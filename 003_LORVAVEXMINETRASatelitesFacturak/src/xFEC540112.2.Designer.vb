@@ -13,11 +13,7 @@ Partial Class xFEC540112
     Private WithEvents SplashScreenManager2 As DevExpress.XtraSplashScreen.SplashScreenManager
     Friend WithEvents BarButtonItem39 As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents BarButtonItem40 As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents gvwComprobantes As DevExpress.XtraGrid.Views.Grid.GridView
-    Friend WithEvents gcComprobantes As DevExpress.XtraGrid.GridControl
-    Friend WithEvents beFechaAño As DevExpress.XtraEditors.SpinEdit
-    Friend WithEvents beFechaMes As DevExpress.XtraEditors.ComboBoxEdit
-    Friend WithEvents bbtnSaveVoucher As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbtnSaveVoucher As New DevExpress.XtraBars.BarButtonItem
     Friend WithEvents _GridViewMoviments As DevExpress.XtraGrid.Views.Grid.GridView
     Friend WithEvents BarBtnRefresh As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents GridSuccessfulOrders As DevExpress.XtraGrid.GridControl

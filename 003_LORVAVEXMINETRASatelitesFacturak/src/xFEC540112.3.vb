@@ -68,8 +68,8 @@ Partial Public Class xFEC540112
                 Me.Cursor = Cursors.WaitCursor
                 FormNameBarStaticItem.Caption = MyBase.Name
                 Try
-                    gvwComprobantes.ShowFindPanel()
-                    mCheckMarks = New GridCheckMarksSelection(gvwComprobantes)
+                    GridView1.ShowFindPanel()
+                    mCheckMarks = New GridCheckMarksSelection(GridView1)
                     ' gGeneralConfig is loaded only if it has not been loaded yet. SavePDFInDB is
                     ' read from it at the end of this block.
                     If gGeneralConfig Is Nothing Then
@@ -82,23 +82,23 @@ Partial Public Class xFEC540112
                     ConfigureGrids()
                     ConfigureFilters()
                     '//Poner la fecha mas actual
-                    beFechaAño.Value = Year(Now)
+                    SpinEdit1.Value = Year(Now)
                     ' The month name comes from the invariant culture and is then title-cased with
                     ' the current culture. LoadData_Click turns this text back into a number
                     ' through MonthNumber, so both must agree on the month names.
                     Dim mDateFormat As System.Globalization.DateTimeFormatInfo = New System.Globalization.CultureInfo("", False).DateTimeFormat
-                    beFechaMes.Text = System.Globalization.CultureInfo.CurrentCulture.TextInfo.ToTitleCase(mDateFormat.GetMonthName(Month(Now)))
+                    ComboBoxEdit1.Text = System.Globalization.CultureInfo.CurrentCulture.TextInfo.ToTitleCase(mDateFormat.GetMonthName(Month(Now)))
                     '//Activar Columnas
-                    For columnaIndex As Integer = 0 To System.Convert.ToInt32(gvwComprobantes.Columns.Count) - 1
+                    For columnaIndex As Integer = 0 To System.Convert.ToInt32(GridView1.Columns.Count) - 1
                         ' Every column filters by "contains". This is set before the saved layout
                         ' is restored below.
-                        gvwComprobantes.Columns(columnaIndex).OptionsFilter.AutoFilterCondition = DevExpress.XtraGrid.Columns.AutoFilterCondition.Contains
+                        GridView1.Columns(columnaIndex).OptionsFilter.AutoFilterCondition = DevExpress.XtraGrid.Columns.AutoFilterCondition.Contains
                     Next
                     ' The closing handler and the XML and PDF buttons all use mInvoices. It is
                     ' created here, after the grid is configured, and then restores the saved
                     ' layout over that configuration.
                     mInvoices = New CLS_Invoices
-                    mInvoices.RestoreDevexpressLayout(Me, gvwComprobantes)
+                    mInvoices.RestoreDevexpressLayout(Me, GridView1)
                     Me.Text = IIf(mIsReciboNet, "Recibos de Nómina Personal", "Facturas Electrónicas y Recepción de Pagos")
                     bbtnSaveVoucher.Visibility = IIf(gGeneralConfig.SavePDFInDB, DevExpress.XtraBars.BarItemVisibility.Always, DevExpress.XtraBars.BarItemVisibility.Never)
                 Catch ex As Exception
@@ -113,7 +113,7 @@ Partial Public Class xFEC540112
     End Sub
 
     Private Sub xFEC540401_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        mInvoices.SaveDevexpressLayout(Me, gvwComprobantes)
+        mInvoices.SaveDevexpressLayout(Me, GridView1)
     End Sub
 
     Private Sub gvwComprobantes_RowStyle(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Grid.RowStyleEventArgs)
@@ -186,9 +186,9 @@ Partial Public Class xFEC540112
             Try
                 ' With no rows, or with no checked row, nothing is exported and no message is
                 ' shown.
-                If gvwComprobantes.RowCount > 0 AndAlso mCheckMarks.SelectedCount > 0 Then
+                If GridView1.RowCount > 0 AndAlso mCheckMarks.SelectedCount > 0 Then
                     SetProgramMessage("Exportando a Excel...")
-                    CLS_Excel.ExportAndOpenExcelFile(gvwComprobantes)
+                    CLS_Excel.ExportAndOpenExcelFile(GridView1)
                 End If
             Catch ex As Exception
                 MessageBox.Show(String.Format("No se pudo exportar el reporte a Excel, motivo:{0}", ex.Message))
@@ -202,7 +202,7 @@ Partial Public Class xFEC540112
 
 #Region "Methods"
 
-    Private Sub LoadData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LoadData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton1.Click
         Dim mFechaAño As Integer = Nothing
         Dim mFechaMes As String = Nothing
         Dim mProject As CLS_ProjectInfo = Nothing
@@ -217,9 +217,9 @@ Partial Public Class xFEC540112
                 '//Cargando los comprobantes emitidos
                 SplashScreenManager1.SetWaitFormDescription("Cargando Comprobantes Emitidos...")
                 Dim mSerieBal As CLS_ComprobanteBAL = New CLS_ComprobanteBAL()
-                mFechaAño = Convert.ToInt32(beFechaAño.Value)
-                mFechaMes = Me.MonthNumber(beFechaMes.Text)
-                Me.Text = String.Format("{1} {0}...", IIf(mIsReciboNet, "Recibos de Nómina Personal", "Facturas Electrónicas y Recepción de Pagos"), beFechaMes.Text)
+                mFechaAño = Convert.ToInt32(SpinEdit1.Value)
+                mFechaMes = Me.MonthNumber(ComboBoxEdit1.Text)
+                Me.Text = String.Format("{1} {0}...", IIf(mIsReciboNet, "Recibos de Nómina Personal", "Facturas Electrónicas y Recepción de Pagos"), ComboBoxEdit1.Text)
 
                 If mFechaAño <= 2008 Then
                     MessageBox.Show("El año debe ser superior a 2008" _
@@ -392,7 +392,7 @@ Partial Public Class xFEC540112
                     mDataSet.Relations.Add(CType(mRelation, DataRelation))
                     ' The grid is rebound only when a table came back. Otherwise it keeps the data
                     ' it showed before.
-                    gcComprobantes.DataSource = mDataSet.Tables(TABLE_NAME_CONCEPTOS)
+                    GridControl1.DataSource = mDataSet.Tables(TABLE_NAME_CONCEPTOS)
                 End If
 
             Catch ex As Exception

@@ -17,8 +17,8 @@ Partial Public Class xFEC540112
     Private Const FN_CANCELADO As String = "isCancelled"
     Private Const FN_CANCELADO1 As String = "isCancelled"
     Private Const FN_CLS_CONCEPTOS_FOLIOCFD As String = "UUID"
-    Private Const FN_CLS_CONCEPTOS_TIPOCOMPROBANTE As String = "OperationType"
-    Private Const FN_CLS_SERIES_TIPO_COMPROBANTE As String = "OperationType"
+    Private Const FN_CLS_CONCEPTOS_TIPOCOMPROBANTE As String = "FolioSeries"
+    Private Const FN_CLS_SERIES_TIPO_COMPROBANTE As String = "Serie"
     Private Const FN_CLS_CONCEPTOS_IMPORTE As String = "Total"
     Private Const FN_CLS_VALOR16 As String = "IVA"
     Private Const FN_CLS_VALOR0 As String = "SubTotal"
@@ -64,12 +64,12 @@ Partial Public Class xFEC540112
     ''' <summary>The month list (names as LoadData_Click reads them back) and the years from 2009 on.</summary>
     Private Sub LoadLayout()
         Dim meses As Globalization.DateTimeFormatInfo = New Globalization.CultureInfo("", False).DateTimeFormat
-        beFechaMes.Properties.Items.Clear()
+        ComboBoxEdit1.Properties.Items.Clear()
         For mes As Integer = 1 To 12
-            beFechaMes.Properties.Items.Add(Globalization.CultureInfo.CurrentCulture.TextInfo.ToTitleCase(meses.GetMonthName(mes)))
+            ComboBoxEdit1.Properties.Items.Add(Globalization.CultureInfo.CurrentCulture.TextInfo.ToTitleCase(meses.GetMonthName(mes)))
         Next
-        beFechaAño.Properties.MinValue = 2009
-        beFechaAño.Properties.MaxValue = Today.Year
+        SpinEdit1.Properties.MinValue = 2009
+        SpinEdit1.Properties.MaxValue = Today.Year
     End Sub
 
     ''' <summary>The month number (as text) of a month name of the month list; "0" for any other text.</summary>
@@ -84,14 +84,15 @@ Partial Public Class xFEC540112
         mOperationField = If(mFieldOperation, String.Empty)
     End Sub
 
-    ''' <summary>The list's rows are coloured by their cancellation state.</summary>
+    ''' <summary>The rows of the comprobantes and of their payments are coloured by their cancellation state.</summary>
     Private Sub ConfigureGrids()
-        AddHandler gvwComprobantes.RowStyle, AddressOf gvwComprobantes_RowStyle
+        AddHandler GridView1.RowStyle, AddressOf gvwComprobantes_RowStyle
+        AddHandler GridView2.RowStyle, AddressOf gvwComprobantesPagos_RowStyle
     End Sub
 
     ''' <summary>The list filters as it is typed into its filter row.</summary>
     Private Sub ConfigureFilters()
-        gvwComprobantes.OptionsView.ShowAutoFilterRow = True
+        GridView1.OptionsView.ShowAutoFilterRow = True
     End Sub
 
     ''' <summary>The PAC key of the name shown on the PAC selector (the provider of the configuration when none is chosen).</summary>
