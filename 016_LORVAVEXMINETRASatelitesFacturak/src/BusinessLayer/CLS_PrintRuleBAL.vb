@@ -26,13 +26,13 @@ Namespace BusinessLayer
             Return m_Book.GetAll("").Select(Function(row) ToRule(row)).ToList()
         End Function
 
-        ''' <summary>Graba la regla; una regla con el mismo nombre se reemplaza.</summary>
+        ''' <summary>Graba la regla (crea el libro la primera vez); una regla con el mismo nombre se reemplaza.</summary>
         Public Function Save(ByVal Rule As CLS_RuleInfo) As Integer
             Dim existing As CLS_PrintRuleRow = m_Book.GetAll("Nombre = @p0", Rule.Nombre).FirstOrDefault()
             Dim row As New CLS_PrintRuleRow With {.Nombre = Rule.Nombre, .TemplateId = Rule.TemplateId, .TemplateName = Rule.TemplateName,
                                                   .PrinterName = Rule.PrinterName, .Copias = Rule.Copias,
                                                   .Condiciones = String.Join(vbLf, Rule.Rules.Select(Function(r) r.RuleFieldName & vbTab & r.RuleFieldValue))}
-            Return m_Book.Save(row, If(existing Is Nothing, 0, existing.Id))
+            Return m_Book.SaveCreatingBook(row, If(existing Is Nothing, 0, existing.Id), "Reglas de impresión", "Condiciones")
         End Function
 
         Private Shared Function ToRule(ByVal Row As CLS_PrintRuleRow) As CLS_RuleInfo
