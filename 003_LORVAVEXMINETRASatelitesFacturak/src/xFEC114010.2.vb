@@ -96,7 +96,7 @@ Partial Public Class xFEC114010
         End If
     End Sub
 
-    Private Sub pgWizardValidateSatellite_Validating(sender As Object, e As WizardPageValidatingEventArgs)
+    Private Sub pgWizardValidateSatellite_Validating(sender As Object, e As WizardPageValidatingEventArgs) Handles WizardPage2.PageValidating
         If e.Direction = Direction.Forward Then
             ' bEnableEvents blocks re-entry while the licence is checked. The Finally block
             ' restores it even when the check throws, so a later attempt can run.
@@ -271,7 +271,7 @@ Partial Public Class xFEC114010
     End Sub
 #End Region
 
-    Private Sub WizardPage1_Validating(sender As Object, e As WizardPageValidatingEventArgs)
+    Private Sub WizardPage1_Validating(sender As Object, e As WizardPageValidatingEventArgs) Handles WizardPage1.PageValidating
         If AsignarCuentas Then
             If e.Direction = Direction.Forward Then
                 Try
@@ -296,7 +296,7 @@ Partial Public Class xFEC114010
     ''' The steps run in a fixed order, and the first one that fails or throws stops the rest. Steps
     ''' already finished are not undone.
     ''' </summary>
-    Private Sub frmWizard_Validating(sender As Object, e As WizardPageValidatingEventArgs)
+    Private Sub frmWizard_Validating(sender As Object, e As WizardPageValidatingEventArgs) Handles WizardPage6.PageValidating
         If e.Direction = Direction.Forward Then
             Try
                 Dim dialogi As New System.Windows.Forms.DialogResult

@@ -31,9 +31,9 @@ Public Class xFEC670011Tests
         Assert.Equal(50, CInt(Saved.CFDVersion))
     End Sub
 
-    ''' <summary>F51: the wizard opens with the company, the licence and the project it sets up.</summary>
+    ''' <summary>F51: the wizard opens with the company and licence it sets up, and stays on the serial key page while the licence server refuses the key.</summary>
     <Fact>
-    Public Sub AccountingWizardShowsTheCompanyLicenceAndProject()
+    Public Sub AccountingWizardStaysOnTheSerialKeyPageWhileTheLicenceServerRefusesIt()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Company = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo()
         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC114010")
@@ -45,6 +45,16 @@ Public Class xFEC670011Tests
             Assert.Equal(Company.RazonSocial, xFoliosTests.Part(Screen, "TextEdit3").Text)
             Assert.Equal(LORVAVEX.PROCNASA.[GLOBAL].CONFIG.LicenseSerial, xFoliosTests.Part(Screen, "TextEdit5").Text)
             Assert.Empty(Answers.Texts)
+            Dim Pages = CType(xFoliosTests.Part(Screen, "WizardControl1"), DevExpress.XtraWizard.WizardControl)
+            Dim SerialKeyPage = xFoliosTests.Part(Screen, "WizardPage2")
+            Dim SerialKey = CType(Screen, xFEC114010).ValidateSatelliteSerialKeyXtraUserControl1
+            Pages.SelectedPage = SerialKeyPage
+            SerialKey.SerialKey = "ABCD-1234"
+            SerialKey.ValidateSerialKey()
+            Pages.SetNextPage()
+            Application.DoEvents()
+            Assert.Same(SerialKeyPage, Pages.SelectedPage)
+            Assert.Contains("La Licencia es inválida. Verifique scp.xml.", Answers.Texts)
         End Using
     End Sub
 
