@@ -25,7 +25,7 @@ Partial Public Class xFEC1130012
     ''' related documents, the changed amounts are applied. Otherwise the documents that were
     ''' dropped are removed. Every path, including the aborted checks, ends at Finalizar.
     ''' </summary>
-    Private Sub BtnAgregarPago_ItemClick(sender As Object, e As ItemClickEventArgs) Handles MyBase.Load
+    Private Sub BtnAgregarPago_ItemClick(sender As Object, e As ItemClickEventArgs)
 
         Dim DocRel As New Complementos.CLS_Pago
         Dim gvFocusedRowIndex As Integer = gvDoctoRelacionados.FocusedRowHandle
@@ -46,21 +46,21 @@ Partial Public Class xFEC1130012
             .ProgramMessageBarStaticItem = ProgramMessageBarStaticItem
             }
 
-            Dim gvRowHandle = gvDoctoRelacionados.GetRowCellValue(gvFocusedRowIndex, ID_Pagos)
+            Dim gvRowHandle = gvDoctoRelacionados.GetRowCellValue(gvFocusedRowIndex, "UniqueId")
 
-            ' Ca keeps the Id_Pagos of the focused row. Ea copies it later, and rows with a higher
-            ' Id_Pagos are treated as later partial payments of the same documents.
+            ' Ca keeps the "UniqueId" of the focused row. Ea copies it later, and rows with a higher
+            ' "UniqueId" are treated as later partial payments of the same documents.
             Ca = CInt(gvRowHandle.ToString)
 
             If gvFocusedRowIndex >= 0 Then
 
-                If va.Count > 0 Then
+                If ProcPagos.Count > 0 Then
 
-                    If va.Count >= gvFocusedRowIndex Then
+                    If ProcPagos.Count >= gvFocusedRowIndex Then
 
-                        ' va is read by grid row handle, so the grid's row order is taken to match
-                        ' va.
-                        DocRel = va.Item(gvFocusedRowIndex)
+                        ' ProcPagos is read by grid row handle, so the grid's row order is taken to match
+                        ' ProcPagos.
+                        DocRel = ProcPagos.Item(gvFocusedRowIndex)
 
                     Else
 
@@ -78,8 +78,8 @@ Partial Public Class xFEC1130012
                 Dim OpDocs As New List(Of CLS_OperacionInfo)
 
                 ' Only the first document of the payment is looked up, and the search stops at the
-                ' first match. Auto_OperacionList is searched only when Da has none.
-                For Each OD As CLS_OperacionInfo In Da
+                ' first match. Auto_OperacionList is searched only when OperacionReturnedList has none.
+                For Each OD As CLS_OperacionInfo In OperacionReturnedList
                     If DocRel.Documentos(0).IdDocumento = OD.UUID Then
                         OpDocs.Add(OD)
                         Exit For
@@ -102,7 +102,7 @@ Partial Public Class xFEC1130012
                 ' Id. A failed lookup keeps the previous branch.
                 If PF_SucursalInfo Is Nothing = False Then
                     If SucursalIDAux.Trim <> PF_SucursalInfo.Id.ToString.Trim Then
-                        SucursalA = xa.GetSucursal(SucursalIDAux)
+                        SucursalA = PG_SurcursalBAL.GetSucursal(SucursalIDAux)
                         If IsNothing(SucursalA) = False Then
                             PF_SucursalInfo = SucursalA
                         End If
@@ -113,7 +113,7 @@ Partial Public Class xFEC1130012
                 Dim AuxSukOp As New List(Of CLS_OperacionInfo)
 
                 ' If this returns Nothing, nothing is changed apart from the refresh at Finalizar.
-                NewPago = R_Pagos.GenerarPagoMulti(OpDocs, DocRel, va, za, String.Empty, True, PF_SucursalInfo)
+                NewPago = R_Pagos.GenerarPagoMulti(OpDocs, DocRel, ProcPagos, za, String.Empty, True, PF_SucursalInfo)
 
 
                 If PF_SucursalInfo Is Nothing = False Then
@@ -130,10 +130,10 @@ Partial Public Class xFEC1130012
                         If DocRel.Documentos.Count = NewPago.Documentos.Count Then
 
                             Dim CopyOperacionList As New List(Of CLS_OperacionInfo)
-                            For Each Op As CLS_OperacionInfo In Da
+                            For Each Op As CLS_OperacionInfo In OperacionReturnedList
                                 For i = 0 To NewPago.Documentos.Count - 1
                                     If DocRel.Documentos(i).IdDocumento = Op.UUID Then
-                                        ' An operation from Da cannot have its paid amount raised.
+                                        ' An operation from OperacionReturnedList cannot have its paid amount raised.
                                         ' Any increase stops the whole update here, before
                                         ' CopyOperacionList is applied, so no operation or grid
                                         ' row has been changed yet.
@@ -227,12 +227,12 @@ Partial Public Class xFEC1130012
 
                                             ' An exhausted operation that regained balance moves
                                             ' to Auto_OperacionList. One with balance that dropped
-                                            ' to zero or below moves to Da.
+                                            ' to zero or below moves to OperacionReturnedList.
                                             If isForAdd = True AndAlso Convert.ToDouble(Op.TotalImporte) > 0.0 Then
                                                 Auto_OperacionList.Add(Op)
-                                                Da.Remove(Op)
+                                                OperacionReturnedList.Remove(Op)
                                             ElseIf isForAdd = False AndAlso Op.TotalImporte <= 0 Then
-                                                Da.Add(Op)
+                                                OperacionReturnedList.Add(Op)
                                                 Auto_OperacionList.Remove(Op)
                                             End If
 
@@ -256,32 +256,32 @@ Partial Public Class xFEC1130012
 
                                 For Each Dr As DataRow In DtDocRelacionados.Rows
                                     ' SavedFocus starts at the focused row and moves up one each
-                                    ' time Id_Pagos changes after the first match. This assumes
+                                    ' time "UniqueId" changes after the first match. This assumes
                                     ' each payment's rows are contiguous and in the same order as
-                                    ' va.
+                                    ' ProcPagos.
                                     If ParcialidadSaver > 0 Then
 
-                                        If ParcialidadSaver <> CInt(Dr(Id_Pagos)) Then
+                                        If ParcialidadSaver <> CInt(Dr("UniqueId")) Then
                                             SavedFocus += 1
-                                            ParcialidadSaver = Dr(Id_Pagos)
+                                            ParcialidadSaver = Dr("UniqueId")
                                         End If
 
                                     End If
 
-                                    ' Parcia is only set by the row whose Id_Pagos equals Ea.
+                                    ' Parcia is only set by the row whose "UniqueId" equals Ea.
                                     ' Later payments' rows rely on that row coming first, which is
                                     ' what the row-order comment below refers to.
-                                    If Dr(Id_Pagos) > Ea Then
-                                        If Dr(gcImpPagado) = NewPago.Documentos(m).IdDocumento Then
+                                    If Dr("UniqueId") > Ea Then
+                                        If Dr("IdDocumento") = NewPago.Documentos(m).IdDocumento Then
 
                                             If CDbl(DocRel.Documentos(m).ImpPagado) <> CDbl(NewPago.Documentos(m).ImpPagado) Then
-                                                Dr(gcSaldoAnt) = CDbl(Dr(gcSaldoAnt)) + Parcia
-                                                Dr(gcSaldoIns) = CDbl(Dr(gcSaldoIns)) + Parcia
+                                                Dr("ImpSaldoAnt") = CDbl(Dr("ImpSaldoAnt")) + Parcia
+                                                Dr("ImpSaldoInsoluto") = CDbl(Dr("ImpSaldoInsoluto")) + Parcia
 
-                                                For y = 0 To Me.va(SavedFocus).Documentos.Count - 1
-                                                    If Me.va(SavedFocus).Documentos(y).IdDocumento = NewPago.Documentos(m).IdDocumento Then
-                                                        Me.va(SavedFocus).Documentos(y).ImpSaldoAnt = CDbl(Dr(gcSaldoAnt))
-                                                        Me.va(SavedFocus).Documentos(y).ImpSaldoInsoluto = CDbl(Dr(gcSaldoIns))
+                                                For y = 0 To Me.ProcPagos(SavedFocus).Documentos.Count - 1
+                                                    If Me.ProcPagos(SavedFocus).Documentos(y).IdDocumento = NewPago.Documentos(m).IdDocumento Then
+                                                        Me.ProcPagos(SavedFocus).Documentos(y).ImpSaldoAnt = CDbl(Dr("ImpSaldoAnt"))
+                                                        Me.ProcPagos(SavedFocus).Documentos(y).ImpSaldoInsoluto = CDbl(Dr("ImpSaldoInsoluto"))
                                                         Exit For
                                                     End If
                                                 Next
@@ -290,28 +290,28 @@ Partial Public Class xFEC1130012
 
                                         End If
 
-                                    ElseIf Dr(Id_Pagos) = Ea Then
+                                    ElseIf Dr("UniqueId") = Ea Then
 
-                                        If Dr(gcImpPagado) = NewPago.Documentos(m).IdDocumento Then
+                                        If Dr("IdDocumento") = NewPago.Documentos(m).IdDocumento Then
 
                                             If CDbl(DocRel.Documentos(m).ImpPagado) <> CDbl(NewPago.Documentos(m).ImpPagado) Then
-                                                ParcialidadSaver = Dr(Id_Pagos)
+                                                ParcialidadSaver = Dr("UniqueId")
 
                                                 ' Parcia is the row's old amount minus the new paid
                                                 ' amount. For example, a row of 500 with a new
                                                 ' amount of 450 gives 50: this row's outstanding
                                                 ' balance rises by 50, and so do both balances on
                                                 ' later payments' rows.
-                                                Parcia = CDbl(Dr(gcImporte)) - CDbl(NewPago.Documentos(m).ImpPagado) 'Por el ordenamiento de filas
+                                                Parcia = CDbl(Dr("ImpPagado")) - CDbl(NewPago.Documentos(m).ImpPagado) 'Por el ordenamiento de filas
 
 
-                                                Dr(gcImporte) = NewPago.Documentos(m).ImpPagado
-                                                Dr(gcSaldoIns) = CDbl(Dr(gcSaldoIns)) + Parcia
+                                                Dr("ImpPagado") = NewPago.Documentos(m).ImpPagado
+                                                Dr("ImpSaldoInsoluto") = CDbl(Dr("ImpSaldoInsoluto")) + Parcia
 
-                                                For y = 0 To Me.va(SavedFocus).Documentos.Count - 1
-                                                    If Me.va(SavedFocus).Documentos(y).IdDocumento = NewPago.Documentos(m).IdDocumento Then
-                                                        Me.va(SavedFocus).Documentos(y).ImpSaldoAnt = CDbl(Dr(gcSaldoAnt))
-                                                        Me.va(SavedFocus).Documentos(y).ImpSaldoInsoluto = CDbl(Dr(gcSaldoIns))
+                                                For y = 0 To Me.ProcPagos(SavedFocus).Documentos.Count - 1
+                                                    If Me.ProcPagos(SavedFocus).Documentos(y).IdDocumento = NewPago.Documentos(m).IdDocumento Then
+                                                        Me.ProcPagos(SavedFocus).Documentos(y).ImpSaldoAnt = CDbl(Dr("ImpSaldoAnt"))
+                                                        Me.ProcPagos(SavedFocus).Documentos(y).ImpSaldoInsoluto = CDbl(Dr("ImpSaldoInsoluto"))
                                                         Exit For
                                                     End If
                                                 Next
@@ -325,7 +325,7 @@ Partial Public Class xFEC1130012
                                 Next
                             Next
 
-                            ActualizarListaPagos(DocRel, NewPago, gvFocusedRowIndex, Ca)
+                            ReemplazarPago(DocRel, NewPago, gvFocusedRowIndex, Ca)
 
                         Else
 
@@ -357,10 +357,10 @@ Partial Public Class xFEC1130012
 
                             For Each NewD As Complementos.CLS_DoctoRelacionado In IsNewDoctoList
 
-                                For Each Op As CLS_OperacionInfo In Da
+                                For Each Op As CLS_OperacionInfo In OperacionReturnedList
                                     If NewD.IdDocumento = Op.UUID Then
                                         ' Returns the dropped document's paid amount to its
-                                        ' operation. An operation from Da that gets a positive
+                                        ' operation. An operation from OperacionReturnedList that gets a positive
                                         ' balance joins the automatic list.
                                         Op.TotalImporte = Op.TotalImporte + NewD.ImpPagado
                                         NewOID.Add(Op)
@@ -380,11 +380,11 @@ Partial Public Class xFEC1130012
                                 Next
 
                             Next
-                            ' Removal waits until after the loop because Da is enumerated above.
+                            ' Removal waits until after the loop because OperacionReturnedList is enumerated above.
                             ' Removing from a list inside its For Each throws
                             ' InvalidOperationException.
                             For Each IOP As CLS_OperacionInfo In AuxSukOp
-                                Da.Remove(IOP)
+                                OperacionReturnedList.Remove(IOP)
                             Next
 
                             Ea = Ca
@@ -398,41 +398,41 @@ Partial Public Class xFEC1130012
                                 ' shifted by it.
                                 Parcia = 0
                                 For Each Dr As DataRow In DtDocRelacionados.Rows
-                                    If Dr(Id_Pagos) > Ea Then
-                                        If Dr(gcImpPagado) = D.IdDocumento Then
+                                    If Dr("UniqueId") > Ea Then
+                                        If Dr("IdDocumento") = D.IdDocumento Then
                                             ' One earlier partial payment is gone, so the
                                             ' partiality number of later ones drops by one.
-                                            Dr(gcNumParcialidad) -= 1 'Por el ordenamiento de filas
-                                            Dr(gcSaldoAnt) = CDbl(Dr(gcSaldoAnt)) + Parcia
+                                            Dr("NumParcialidad") -= 1 'Por el ordenamiento de filas
+                                            Dr("ImpSaldoAnt") = CDbl(Dr("ImpSaldoAnt")) + Parcia
 
-                                            Dr(gcSaldoIns) += Parcia
+                                            Dr("ImpSaldoInsoluto") += Parcia
                                             ' Quitamos una
 
-                                            For i = 0 To va(Dr(Id_Pagos) - 1).Documentos.Count
-                                                If va(Dr(Id_Pagos) - 1).Documentos(i).IdDocumento = D.IdDocumento Then
-                                                    va(Dr(Id_Pagos) - 1).Documentos(i).NumParcialidad = CInt(Dr(gcNumParcialidad))
-                                                    va(Dr(Id_Pagos) - 1).Documentos(i).ImpSaldoAnt = CDbl(Dr(gcSaldoAnt))
-                                                    va(Dr(Id_Pagos) - 1).Documentos(i).ImpSaldoInsoluto = CDbl(Dr(gcSaldoIns))
+                                            For i = 0 To ProcPagos(Dr("UniqueId") - 1).Documentos.Count
+                                                If ProcPagos(Dr("UniqueId") - 1).Documentos(i).IdDocumento = D.IdDocumento Then
+                                                    ProcPagos(Dr("UniqueId") - 1).Documentos(i).NumParcialidad = CInt(Dr("NumParcialidad"))
+                                                    ProcPagos(Dr("UniqueId") - 1).Documentos(i).ImpSaldoAnt = CDbl(Dr("ImpSaldoAnt"))
+                                                    ProcPagos(Dr("UniqueId") - 1).Documentos(i).ImpSaldoInsoluto = CDbl(Dr("ImpSaldoInsoluto"))
                                                     Exit For
                                                 End If
                                             Next
 
                                         End If
 
-                                    ElseIf Dr(Id_Pagos) = Ea Then
+                                    ElseIf Dr("UniqueId") = Ea Then
 
 
-                                        If Dr(gcImpPagado) = D.IdDocumento Then
+                                        If Dr("IdDocumento") = D.IdDocumento Then
 
-                                            Parcia = Dr(gcImporte)
+                                            Parcia = Dr("ImpPagado")
                                             BorrarFila.Add(Dr)
 
-                                            For i = 0 To va(Ea - 1).Documentos.Count
-                                                If va(Ea - 1).Documentos(i).IdDocumento = D.IdDocumento Then
+                                            For i = 0 To ProcPagos(Ea - 1).Documentos.Count
+                                                If ProcPagos(Ea - 1).Documentos(i).IdDocumento = D.IdDocumento Then
                                                     ' The payment's Monto loses the removed document's
                                                     ' amount.
-                                                    va(Ea - 1).Monto = va(Ea - 1).Monto - Parcia
-                                                    DocMINIST.Add(va(Ea - 1).Documentos(i))
+                                                    ProcPagos(Ea - 1).Monto = ProcPagos(Ea - 1).Monto - Parcia
+                                                    DocMINIST.Add(ProcPagos(Ea - 1).Documentos(i))
                                                     Exit For
                                                 End If
                                             Next
@@ -450,7 +450,7 @@ Partial Public Class xFEC1130012
                                 DtDocRelacionados.Rows.Remove(Dr)
                             Next
 
-                            ActualizarListaPagos(DocRel, NewPago, gvFocusedRowIndex, Ca)
+                            ReemplazarPago(DocRel, NewPago, gvFocusedRowIndex, Ca)
 
                         End If
 
@@ -465,7 +465,7 @@ Partial Public Class xFEC1130012
 ' The GoTo jumps land here so the grid is still refreshed and the wait form closed after an
 ' aborted check.
 Finalizar:
-        gvDoctoRelacionados.RefreshDataSource()
+        gvDoctoRelacionados.GridControl.RefreshDataSource()
 
         If SplashScreenManager1.IsSplashFormVisible Then
             SplashScreenManager1.CloseWaitForm()

@@ -22,14 +22,11 @@ Partial Public Class xFEC1130012
     Inherits eBookGeneralRibbonForm
 
     Private LayoutControlItemAux As DevExpress.XtraLayout.LayoutControlItem
-    Dim RecepcionPagosBAL As CLS_RecepcionPagosBAL
-    Dim PagosList As List(Of CLS_Pago)
-    Dim SucursalBAL As CLS_SucursalBAL
 
     ''' <summary>
     ''' Useada para el grid
     ''' </summary>
-    Dim OperacionReturnedList As List(Of CLS_OperacionInfo)
+    Dim OperacionReturnedList As New List(Of CLS_OperacionInfo)
     Private c_Counter As Integer
     Private c_PokeInData As Boolean
 
@@ -107,8 +104,8 @@ Partial Public Class xFEC1130012
                 If DtComplementos.Rows.Count > 0 Then
 
                     If DtDocRelacionados.Rows.Count > 0 Then
-                        If hasSplashScreen.IsSplashFormVisible = False Then
-                            hasSplashScreen.ShowWaitForm()
+                        If SplashScreenManager1.IsSplashFormVisible = False Then
+                            SplashScreenManager1.ShowWaitForm()
                         End If
 
                         'Temporal, maneja la informacion extra del pdf y key del pdf
@@ -125,7 +122,7 @@ Partial Public Class xFEC1130012
                         ' series, and together they give the operation. Documents whose operation
                         ' is not found are skipped.
                         If OperacionList Is Nothing OrElse OperacionList.Count <= 0 Then
-                            For Each pagosinfo In PagosList
+                            For Each pagosinfo In ProcPagos
                                 For Each doc In pagosinfo.Documentos
                                     OperacionInfo = New CLS_OperacionInfo()
                                     SerieInfo1 = New CLS_SerieInfo()
@@ -170,7 +167,7 @@ Partial Public Class xFEC1130012
                             ' PF_SucursalInfo, ExpedidoEn keeps its loaded postal code.
                             If Not SucursalIDAux.Trim = PF_SucursalInfo.Id.ToString.Trim Then
                                 'no tienen el mismo ID, obtener la nuevamente
-                                suc = SucursalBAL.GetSucursal(SucursalIDAux)
+                                suc = PG_SurcursalBAL.GetSucursal(SucursalIDAux)
                                 'si se obtuvo se asigna, sino se mantiene el anterior
                                 If Not IsNothing(suc) Then
                                     PF_SucursalInfo = suc
@@ -181,13 +178,13 @@ Partial Public Class xFEC1130012
 
                         End If
 
-                        OperacionPago = RecepcionPagosBAL.CreateOperacionPago(OperacionList(0), String.Empty, String.Empty)
+                        OperacionPago = Bal_REP.CreateOperacionPago(OperacionList(0), String.Empty, String.Empty)
 
                         If nClienteID > 0 Then
                             OperacionPago.IDCliente = nClienteID
                         End If
 
-                        hasSplashScreen.SetWaitFormDescription("Guardando información")
+                        SplashScreenManager1.SetWaitFormDescription("Guardando información")
 
                         Dim CFDPago As CLS_ComprobanteInfo
 
@@ -195,12 +192,12 @@ Partial Public Class xFEC1130012
                         ' configured CFD version, 3.3 here and 4.0 below. Both formats go through
                         ' the same stamping call.
                         If gGeneralConfig.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.cfd33 Then
-                            CFDPago = RecepcionPagosBAL.CreateCfdWithLorvavexLibrary2(OperacionPago, RecepcionPagosBAL.ConvertPagotoCFDPago(PagosList), Nothing, Nothing)
+                            CFDPago = Bal_REP.CreateCfdWithLorvavexLibrary2(OperacionPago, Bal_REP.ConvertPagotoCFDPago(ProcPagos), Nothing, Nothing)
                         End If
 
 
                         If gGeneralConfig.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.cfd40 Then
-                            CFDPago = RecepcionPagosBAL.CreateCfdWithLorvavexLibrary2(OperacionPago, RecepcionPagosBAL.ConvertPagotoCFDPago40(PagosList), Nothing, Nothing)
+                            CFDPago = Bal_REP.CreateCfdWithLorvavexLibrary2(OperacionPago, Bal_REP.ConvertPagotoCFDPago40(ProcPagos), Nothing, Nothing)
                         End If
                         Dim opbal As New CLS_OperacionBAL
                         ' Id and BookId are taken from the stamped comprobante before saving, so
@@ -208,28 +205,28 @@ Partial Public Class xFEC1130012
                         OperacionPago.Id = CFDPago.OperationId
                         OperacionPago.BookId = CFDPago.OperationBookId
                         opbal.Save(OperacionPago)
-                        hasSplashScreen.SetWaitFormDescription("Finalizando")
+                        SplashScreenManager1.SetWaitFormDescription("Finalizando")
 
                         ' Only the first payment gets the operation id before SaveMulti. Every
                         ' payment is linked to the operation and the receipt afterwards through
                         ' UpdatePagoGen.
-                        PagosList(0).OperacionId = OperacionPago.Id
-                        RecepcionPagosBAL.SaveMulti(PagosList)
+                        ProcPagos(0).OperacionId = OperacionPago.Id
+                        Bal_REP.Save(ProcPagos)
 
                         'twister 48
                         'Generamos la poliza
                         If gGeneralConfig.idCxCProcesoDeContabilizacion = 0 Then
-                            hasSplashScreen.SetWaitFormDescription("Generando póliza")
+                            SplashScreenManager1.SetWaitFormDescription("Generando póliza")
                             'si no tiene proceso de contabilizacion del sistema de cuentas por cobrar
                             'es es un pago donde se puede generar una póliza de pago
-                            OperacionPago.cxcFolioPoliza = RecepcionPagosBAL.GenerarPolizaPagoMulti(PagosList, False, nClienteID, Nothing, CFDPago.FechaTimbrado)
+                            OperacionPago.cxcFolioPoliza = Bal_REP.GenerarPolizaPagoMulti(ProcPagos, False, nClienteID, Nothing, CFDPago.FechaTimbrado)
                         End If
                         opbal.UpdateFolioPolizaCXC(OperacionPago, False)
 
                         'Actualizar el complemento de pagos con el ID de la operacion
                         If Not CFDPago Is Nothing Then
-                            For Each pago As CLS_Pago In PagosList
-                                RecepcionPagosBAL.UpdatePagoGen(pago.Id, CFDPago.Id, CFDPago.ComprobanteBookId, OperacionPago.Id)
+                            For Each pago As CLS_Pago In ProcPagos
+                                Bal_REP.UpdatePagoGen(pago.Id, CFDPago.Id, CFDPago.ComprobanteBookId, OperacionPago.Id)
                             Next
                         End If
 
@@ -241,8 +238,8 @@ Partial Public Class xFEC1130012
 
                         MessageBox.Show(String.Format("Se ha creado exitosamente una poliza de pago en el modulo de cuentas por cobrar. Folio {0} y una operación. {1}", OperacionPago.cxcFolioPoliza, opCreationMessage), "Recepcion de pagos", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-                        If hasSplashScreen.IsSplashFormVisible = True Then
-                            hasSplashScreen.CloseWaitForm()
+                        If SplashScreenManager1.IsSplashFormVisible = True Then
+                            SplashScreenManager1.CloseWaitForm()
                         End If
 
                         ' The cursor and bEnableEvents are reset before Close. Finally repeats
@@ -267,8 +264,8 @@ Partial Public Class xFEC1130012
                 ' operation or the payments, is not undone by this handler.
                 MessageBox.Show(ex.Message)
             Finally
-                If hasSplashScreen.IsSplashFormVisible = True Then
-                    hasSplashScreen.CloseWaitForm()
+                If SplashScreenManager1.IsSplashFormVisible = True Then
+                    SplashScreenManager1.CloseWaitForm()
                 End If
 
                 Cursor = Cursors.Default
@@ -476,7 +473,7 @@ Partial Public Class xFEC1130012
         ' from index c_Counter - 1 onward are applied, so with 3 grid rows the scan starts at
         ' PagList(2).
         If Not c_PokeInData Then
-            c_Counter = xGridControl1.RowCount
+            c_Counter = gvPagos.RowCount
         End If
 
         For cont = 0 To OperList.Count - 1
@@ -523,8 +520,8 @@ Partial Public Class xFEC1130012
     ''' Returns True as soon as any operation still has TotalImporte above zero. An empty list, or
     ''' one where every amount is zero or negative, returns False.
     ''' </summary>
-    Private Function CuentaCero(PagosList As List(Of CLS_OperacionInfo)) As Boolean
-        For Each pago In PagosList
+    Private Function CuentaCero(ProcPagos As List(Of CLS_OperacionInfo)) As Boolean
+        For Each pago In ProcPagos
 
             If pago.TotalImporte > 0 Then
 

@@ -35,7 +35,7 @@ Partial Public Class xFEC1130012
                 Exit Sub
             Else
                 If Not String.IsNullOrEmpty(sender.Tag.ToString) Then
-                    wa = xa.GetSucursal(sender.Tag.ToString())
+                    wa = PG_SurcursalBAL.GetSucursal(sender.Tag.ToString())
                     ' When no branch matches, SucursalIDAux keeps whatever value it held before.
                     If Not wa Is Nothing Then
                         SucursalIDAux = wa.Id
@@ -282,7 +282,7 @@ Partial Public Class xFEC1130012
         If Not InitialPag Is Nothing Then
             Ea = 1
         Else
-            If Not (focusedRowIndex >= 0 Or Me.Fa) Then
+            If Not (focusedRowIndex >= 0 Or Me.FaFlag) Then
                 Exit Sub
             End If
         End If
@@ -322,42 +322,42 @@ Partial Public Class xFEC1130012
     End Sub
 
     ''' <summary>
-    ''' index must be valid in both va and PagoInfoExtra. The payment is changed in place, so any
-    ''' existing reference to va(index) sees the new values.
+    ''' index must be valid in both ProcPagos and PagoInfoExtra. The payment is changed in place, so any
+    ''' existing reference to ProcPagos(index) sees the new values.
     ''' </summary>
     Private Sub ReemplazarPago(pagoOriginal As CLS_Pago, pagoNuevo As CLS_Pago, index As Integer, myselector As Integer)
 
-        va(index).CadPago = pagoNuevo.CadPago
-        va(index).CertPago = pagoNuevo.CertPago
-        va(index).ComprobanteBookId = pagoNuevo.ComprobanteBookId
-        va(index).ComprobanteId = pagoNuevo.ComprobanteId
-        va(index).CtaBeneficiario = pagoNuevo.CtaBeneficiario
-        va(index).CtaOrdenante = pagoNuevo.CtaOrdenante
-        va(index).CuentaPago = pagoNuevo.CuentaPago
-        va(index).FechaPago = pagoNuevo.FechaPago
-        va(index).FormaDePagoP = pagoNuevo.FormaDePagoP
-        va(index).GranTotalPago = pagoNuevo.GranTotalPago
-        va(index).Id = pagoNuevo.Id
-        va(index).Impuestos = pagoNuevo.Impuestos
-        va(index).IsGenerated = pagoNuevo.IsGenerated
-        va(index).MonedaP = pagoNuevo.MonedaP
+        ProcPagos(index).CadPago = pagoNuevo.CadPago
+        ProcPagos(index).CertPago = pagoNuevo.CertPago
+        ProcPagos(index).ComprobanteBookId = pagoNuevo.ComprobanteBookId
+        ProcPagos(index).ComprobanteId = pagoNuevo.ComprobanteId
+        ProcPagos(index).CtaBeneficiario = pagoNuevo.CtaBeneficiario
+        ProcPagos(index).CtaOrdenante = pagoNuevo.CtaOrdenante
+        ProcPagos(index).CuentaPago = pagoNuevo.CuentaPago
+        ProcPagos(index).FechaPago = pagoNuevo.FechaPago
+        ProcPagos(index).FormaDePagoP = pagoNuevo.FormaDePagoP
+        ProcPagos(index).GranTotalPago = pagoNuevo.GranTotalPago
+        ProcPagos(index).Id = pagoNuevo.Id
+        ProcPagos(index).Impuestos = pagoNuevo.Impuestos
+        ProcPagos(index).IsGenerated = pagoNuevo.IsGenerated
+        ProcPagos(index).MonedaP = pagoNuevo.MonedaP
         ' This passes Monto through Double to normalise the text; for example "100.50" is stored
         ' as "100.5". Text that cannot be converted throws.
-        va(index).Monto = CStr(CDbl(pagoNuevo.Monto))
-        va(index).NomBancoOrdExt = pagoNuevo.NomBancoOrdExt
-        va(index).NumOperacion = pagoNuevo.NumOperacion
-        va(index).OperacionId = pagoNuevo.OperacionId
-        va(index).RFC = pagoNuevo.RFC
-        va(index).RfcEmisorCtaBen = pagoNuevo.RfcEmisorCtaBen
-        va(index).RfcEmisorCtaOrd = pagoNuevo.RfcEmisorCtaOrd
-        va(index).SelloPago = pagoNuevo.SelloPago
-        va(index).TipoCadPago = pagoNuevo.TipoCadPago
-        va(index).TipoCambioP = pagoNuevo.TipoCambioP
-        va(index).TotalPropina = pagoNuevo.TotalPropina
+        ProcPagos(index).Monto = CStr(CDbl(pagoNuevo.Monto))
+        ProcPagos(index).NomBancoOrdExt = pagoNuevo.NomBancoOrdExt
+        ProcPagos(index).NumOperacion = pagoNuevo.NumOperacion
+        ProcPagos(index).OperacionId = pagoNuevo.OperacionId
+        ProcPagos(index).RFC = pagoNuevo.RFC
+        ProcPagos(index).RfcEmisorCtaBen = pagoNuevo.RfcEmisorCtaBen
+        ProcPagos(index).RfcEmisorCtaOrd = pagoNuevo.RfcEmisorCtaOrd
+        ProcPagos(index).SelloPago = pagoNuevo.SelloPago
+        ProcPagos(index).TipoCadPago = pagoNuevo.TipoCadPago
+        ProcPagos(index).TipoCambioP = pagoNuevo.TipoCambioP
+        ProcPagos(index).TotalPropina = pagoNuevo.TotalPropina
         ' The old list object is emptied before it is replaced, so any other holder of that list
         ' sees it empty.
-        va(index).Documentos.Clear()
-        va(index).Documentos = pagoNuevo.Documentos
+        ProcPagos(index).Documentos.Clear()
+        ProcPagos(index).Documentos = pagoNuevo.Documentos
 
         PagoInfoExtra(index) = za
 

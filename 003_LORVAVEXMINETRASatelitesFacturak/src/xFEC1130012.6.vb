@@ -137,23 +137,23 @@ Partial Public Class xFEC1130012
                 Dim rowCount As Integer
                 ' When Fa is set, Ca and Ea take the series row count and rowCount stays 0.
                 ' That 0 is what is later passed to MakerInsertALLPreRegistro_CallBackControl.
-                If Fa Then
-                    Ea = spLookupPadre.lkupSerie.Properties.View.DataRowCount
+                If FaFlag Then
+                    Ea = gvPagos.DataRowCount
                     Ca = Ea
                 Else
-                    rowCount = spLookupPadre.lkupSerie.Properties.View.DataRowCount
+                    rowCount = gvPagos.DataRowCount
                     ' The value from the last series row is converted implicitly from String
                     ' to Integer. A non-numeric value throws and ends in the Catch below.
-                    Ca = spLookupPadre.lkupSerie.Properties.View.GetRowCellValue(rowCount - 1, Global.p.a(-2138082867)).ToString
-                    Ea = spLookupPadre.lkupSerie.Properties.View.GetRowCellValue(rowCount - 1, Global.p.a(-2138082867)).ToString
+                    Ca = gvPagos.GetRowCellValue(rowCount - 1, Global.p.a(-2138082867)).ToString
+                    Ea = gvPagos.GetRowCellValue(rowCount - 1, Global.p.a(-2138082867)).ToString
                 End If
 
-                ' Ca is used as a 1-based position in va. For example, with Ca = 3 and five
-                ' entries, va(2) is the earlier payment. If va is empty or shorter than Ca,
+                ' Ca is used as a 1-based position in ProcPagos. For example, with Ca = 3 and five
+                ' entries, ProcPagos(2) is the earlier payment. If ProcPagos is empty or shorter than Ca,
                 ' datosNewCFDI stays Nothing and a new receipt is generated instead.
-                If va.Count > 0 Then
-                    If va.Count >= Ca Then
-                        datosNewCFDI = va(Ca - 1)
+                If ProcPagos.Count > 0 Then
+                    If ProcPagos.Count >= Ca Then
+                        datosNewCFDI = ProcPagos(Ca - 1)
                     Else
                         datosNewCFDI = Nothing
                     End If
@@ -173,7 +173,7 @@ Partial Public Class xFEC1130012
                     ResultadoPago = RecepcionPagos.GenerarPagoMulti(
                         OperacionList,
                         datosNewCFDI,
-                        va,
+                        ProcPagos,
                         za,
                         Global.p.a(-2138117573),
                         False,
@@ -184,7 +184,7 @@ Partial Public Class xFEC1130012
                     ' the result is added as a new entry.
                     If datosNewCFDI IsNot Nothing Then
                         If ResultadoPago IsNot Nothing Then
-                            MakerInsertALLPreRegistro_CallBackControl(
+                            ReemplazarPago(
                                datosNewCFDI,
                                ResultadoPago,
                                rowCount,
@@ -195,28 +195,28 @@ Partial Public Class xFEC1130012
                     Else
                         If ResultadoPago IsNot Nothing Then
 
-                            ' va and PagoInfoExtra are appended together here, so the same
+                            ' ProcPagos and PagoInfoExtra are appended together here, so the same
                             ' index refers to a payment and its extra data.
-                            Me.va.Add(ResultadoPago)
+                            Me.ProcPagos.Add(ResultadoPago)
                             Me.PagoInfoExtra.Add(za)
 
-                            MakerInsertPreRegistro_CallBackControl(
+                            AgregarDocumentosPago(
                                ResultadoPago,
-                               Ca)
+                               CStr(Ca))
 
-                            EnviaMensajesFinalesDespuesDeGenerar(ResultadoPago)
+                            ActualizarPagoEnGrid(ResultadoPago)
 
-                            ' The automatic list is rebuilt from va after the new payment is
+                            ' The automatic list is rebuilt from ProcPagos after the new payment is
                             ' added, so the next run sees the updated state.
-                            Auto_OperacionList = ActualizaOperacionList(Auto_OperacionList, Me.va)
+                            Auto_OperacionList = ActualizaOperacionList(Auto_OperacionList, Me.ProcPagos)
                         Else
                             ' Generation failed. The last DtComplementos row is dropped only
                             ' when the last series row still holds Ea, so a row added by
                             ' something else is kept.
-                            If spLookupPadre.lkupSerie.Properties.View.RowCount > 0 Then
-                                If CInt(spLookupPadre.lkupSerie.Properties.View.GetRowCellValue(spLookupPadre.lkupSerie.Properties.View.RowCount - 1, Global.p.a(-2138082867))) = Ea Then
-                                    DtComplementos.Rows.RemoveAt(spLookupPadre.lkupSerie.Properties.View.RowCount - 1)
-                                    SplashScreenManager1.RefreshDataSource()
+                            If gvPagos.RowCount > 0 Then
+                                If CInt(gvPagos.GetRowCellValue(gvPagos.RowCount - 1, Global.p.a(-2138082867))) = Ea Then
+                                    DtComplementos.Rows.RemoveAt(gvPagos.RowCount - 1)
+                                    DGA_01.RefreshDataSource()
                                 End If
                             End If
                         End If

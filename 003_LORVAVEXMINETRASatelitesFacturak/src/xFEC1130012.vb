@@ -147,6 +147,7 @@ Partial Public Class xFEC1130012
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        InitializeComplementControls()
     End Sub
 
 End Class
