@@ -9,7 +9,7 @@ Partial Public Class xFEC540111
 #Region "Properties"
 
     Dim oCLS_CFD_CloseGridColumnSelector As CLS_Invoices
-    Dim wParameter As String
+    Dim wParameter As String = String.Empty
     Dim wOperation As String
 
     Private mIsReciboNet As Boolean
@@ -67,9 +67,9 @@ Partial Public Class xFEC540111
                 Try
 
                     ' SHOWS THE FIND PANEL
-                    Me.GridView1.ShowFindPanel()
+                    Me.gvwProductosExistencias.ShowFindPanel()
 
-                    _mGridCheckMarksSelections = New WinForms.Common.GridCheckMarksSelection(Me.GridView1)
+                    _mGridCheckMarksSelections = New WinForms.Common.GridCheckMarksSelection(Me.gvwProductosExistencias)
                     ' The shared configuration is loaded only if no earlier code did so. It must
                     ' exist before SavePDFInDB is read below.
                     If gGeneralConfig Is Nothing Then
@@ -84,14 +84,14 @@ Partial Public Class xFEC540111
                     Me.LoadEstatusCfdi()
 
                     ' SET DEFAULT VALUE FOR EJERCICIO
-                    Me.SpinEdit1.Value = 2019D
+                    Me.spnNumero.Value = 2019D
 
                     ' SET DEFAULT VALUE FOR SERIE
-                    Me.ComboBoxEdit1.Text = String.Empty
+                    Me.cboAnos.Text = String.Empty
 
                     ' Seteamos por omision que se haga filtro normal por texto libre
-                    For i As Integer = 0 To System.Convert.ToInt32(Me.GridView1.Columns.Count) - 1
-                        Me.GridView1.Columns(i).OptionsFilter.AutoFilterCondition = Global.DevExpress.XtraGrid.Columns.AutoFilterCondition.Contains
+                    For i As Integer = 0 To System.Convert.ToInt32(Me.gvwProductosExistencias.Columns.Count) - 1
+                        Me.gvwProductosExistencias.Columns(i).OptionsFilter.AutoFilterCondition = Global.DevExpress.XtraGrid.Columns.AutoFilterCondition.Contains
                     Next
 
                     ' CREATE AN ISTANCE OF THE OF THE FORMS AND COMPONENTS HELPER CLASS
@@ -101,7 +101,7 @@ Partial Public Class xFEC540111
                     ' LAYOUT OF THE FORM CONTROLS AND GRIDVIEWS TO THEIR PROPER USER SETTINGS
 
                     ' CALL THE FORM SETTINGS RESTORER METHOD
-                    Me.oCLS_CFD_CloseGridColumnSelector.RestoreDevexpressLayout(Me, Me.GridView1)
+                    Me.oCLS_CFD_CloseGridColumnSelector.RestoreDevexpressLayout(Me, Me.gvwProductosExistencias)
 
                     Me.Text = IIf(Me.IsReciboNet, "PAGO RECIBO NETO", "COMPROBANTES")
 
@@ -124,7 +124,7 @@ Partial Public Class xFEC540111
     ''' </summary>
     Private Sub xFEC540111_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' CALL THE FORM SETTINGS SAVER METHOD
-        Me.oCLS_CFD_CloseGridColumnSelector.SaveDevexpressLayout(Me, Me.GridView1)
+        Me.oCLS_CFD_CloseGridColumnSelector.SaveDevexpressLayout(Me, Me.gvwProductosExistencias)
     End Sub
 
 #End Region
@@ -216,7 +216,7 @@ Partial Public Class xFEC540111
         End If
     End Sub
 
-    Private Sub barbtmExportarRPTViewXLSX_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub barbtmExportarRPTViewXLSX_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles stiGeneralEXCEL.ItemClick
         ' The whole gridView is exported, not only the checked rows.
         If Me.bEnableEvents Then
             Me.bEnableEvents = False
@@ -225,7 +225,7 @@ Partial Public Class xFEC540111
             Try
                 Me.SetProgramMessage("Generando archivo de excel...")
 
-                ExportAndOpenExcelFile(Me.GridView1)
+                ExportAndOpenExcelFile(Me.gvwProductosExistencias)
 
             Catch ex As Exception
                 MessageBox.Show(String.Format("No fue posible exportar el archvio de excel.{0}Favor de revisar la configuración.", ex.Message))
@@ -237,7 +237,7 @@ Partial Public Class xFEC540111
         End If
     End Sub
 
-    Private Sub barbtmActualizar_ItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub barbtmActualizar_ItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdProductosExistenciasFiltro.Click, cboAnos.SelectedIndexChanged
         If Me.bEnableEvents Then
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
@@ -255,13 +255,13 @@ Partial Public Class xFEC540111
                 Dim oCLS_ComprobanteBAL As New CLS_ComprobanteBAL
 
                 ' The year comes from the combo value, which is set to 2019 when the form loads.
-                Dim wEjercicio As Integer = System.Convert.ToInt32(Me.SpinEdit1.Value)
+                Dim wEjercicio As Integer = System.Convert.ToInt32(Me.spnNumero.Value)
 
-                Dim wSerie As String = Me.ShortString_(Me.ComboBoxEdit1.Text)
+                Dim wSerie As String = Me.ShortString_(Me.cboAnos.Text)
 
                 Me.Text = String.Format("COMPROBANTES {0}",
                                         IIf(Me.IsReciboNet, "VENTA PAGO RECIBO NETO", "COMPROBANTES"),
-                                        Me.ComboBoxEdit1.Text)
+                                        Me.cboAnos.Text)
 
                 ' Ejercicios menores al 2009 no se pueden seleccionar
                 If wEjercicio <= 2008 Then
@@ -357,16 +357,16 @@ Partial Public Class xFEC540111
                     ' IF ALREADY IN THERE, IGNORE THE COMPROBANTE. OTHERWISE, ADD IT AS A NEW COMPROBANTE PAGO TO THE LIST.
                     Dim oListDeleted As New List(Of DataRow)
                     Dim wUUIDRefs As String = String.Empty
-                    ' Invoices whose TipoComprobante equals any SerieFacturak of the payment
+                    ' Invoices whose FolioSeries equals any Serie of the payment
                     ' series are queued for removal from the list. All other invoices have their
-                    ' IDComprobante added to the reference list. For example, IDs 10 and 12 give
+                    ' UUID added to the reference list. For example, UUIDs 10 and 12 give
                     ' "'10'^'12'".
                     For Each oDataRowCOMP As DataRow In wDataTable.Rows
                         ' The flag is rewritten on every pass and is left True only when a match
                         ' ends the loop early, so after the loop it tells whether the current
                         ' invoice was matched.
                         For Each oDataRowRENT As DataRow In oDataTableSeriesPAG.Rows
-                            If oDataRowCOMP("TipoComprobante").ToString = oDataRowRENT("SerieFacturak").ToString Then
+                            If oDataRowCOMP("FolioSeries").ToString = oDataRowRENT("Serie").ToString Then
                                 oListDeleted.Add(oDataRowCOMP)
                                 wFoundFlag = True
                                 Exit For
@@ -378,9 +378,9 @@ Partial Public Class xFEC540111
                             ' The first ID gets no "^" in front, so the separator only appears
                             ' between entries.
                             If String.IsNullOrEmpty(wUUIDRefs) Then
-                                wUUIDRefs = String.Format("'{0}'", oDataRowCOMP("IDComprobante").ToString)
+                                wUUIDRefs = String.Format("'{0}'", oDataRowCOMP("UUID").ToString)
                             Else
-                                wUUIDRefs &= String.Format("^'{0}'", oDataRowCOMP("IDComprobante").ToString)
+                                wUUIDRefs &= String.Format("^'{0}'", oDataRowCOMP("UUID").ToString)
                             End If
                         End If
                     Next
@@ -399,10 +399,10 @@ Partial Public Class xFEC540111
                     Next
 
                     ' When the receipts query returns a table without columns, this adds the key
-                    ' column so the relation below can still be built. It is Decimal to match the
-                    ' invoice IDComprobante column, which the relation requires.
+                    ' column so the relation below can still be built. It is text to match the
+                    ' invoice UUID column, which the relation requires.
                     If wDataTableRENT.Columns.Count = 0 Then
-                        wDataTableRENT.Columns.Add("IDComprobante", Type.GetType("System.Decimal"))
+                        wDataTableRENT.Columns.Add("UUID", Type.GetType("System.String"))
                     End If
 
                     If wDataTable.Columns.Contains("Industria") Then
@@ -428,13 +428,13 @@ Partial Public Class xFEC540111
                     oDataSet.Tables.Add(wDataTable)
                     oDataSet.Tables.Add(wDataTableRENT)
                     ' CREATES A RELATION BETWEEN THE TMP_TABLE AND TOP RECORDS
-                    Dim oDataRelation As DataRelation = New DataRelation("Relacion", wDataTable.Columns("IDComprobante"), wDataTableRENT.Columns("IDComprobante"), False)
+                    Dim oDataRelation As DataRelation = New DataRelation("Relacion", wDataTable.Columns("UUID"), wDataTableRENT.Columns("UUID"), False)
 
                     ' ADD THE DRRELATION OBTECT TO RELATIONS COLLECTIONS OF THE DATASET
                     oDataSet.Relations.Add(oDataRelation)
 
                     ' RENEWS THE DATASOURCE S FOR THE DEVEXPRESS GRID
-                    Me.GridControl1.DataSource = oDataSet.Tables("Comprobantes")
+                    Me.grdEncabezado.DataSource = oDataSet.Tables("Comprobantes")
 
                 End If
 
@@ -459,14 +459,14 @@ Partial Public Class xFEC540111
         Try
 
             ' SHOWS THE FIND PANEL
-            Me.GridView1.ShowFindPanel()
+            Me.gvwProductosExistencias.ShowFindPanel()
 
         Catch ex As Exception
             MessageBox.Show("Se genero un error al cargar" & ex.Message)
         End Try
     End Sub
 
-    Private Sub barbtmExportarXML_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub barbtmExportarXML_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles stiGeneralXML.ItemClick
         ' Only the checked rows held by the selection helper are exported.
         If Me.bEnableEvents Then
             Me.bEnableEvents = False
@@ -487,7 +487,7 @@ Partial Public Class xFEC540111
         End If
     End Sub
 
-    Private Sub barbtmExportarPDF_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub barbtmExportarPDF_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles stiGeneralPDF.ItemClick
         If Me.bEnableEvents Then
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor

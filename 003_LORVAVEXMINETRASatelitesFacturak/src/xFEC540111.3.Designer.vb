@@ -44,9 +44,7 @@ Partial Class xFEC540111
     Friend WithEvents col_auxiliar5 As DevExpress.XtraGrid.Columns.GridColumn
     Friend WithEvents bbx_previsualizar As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents mnu_prg_full As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents barbtmVerPDF As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents GridControl2 As DevExpress.XtraGrid.GridControl
-    Friend WithEvents GridView2 As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents barbtmVerPDF As New DevExpress.XtraBars.BarButtonItem
     Friend WithEvents bbiActualizar As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents bbiOpcionPermiso17 As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents bbiOpcionPermiso21 As DevExpress.XtraBars.BarButtonItem
@@ -57,5 +55,5 @@ Partial Class xFEC540111
     Friend WithEvents bbiComplementosPago2 As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents btnRefresh As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents repAnioFacturas_BTI As DevExpress.XtraEditors.SpinEdit
-    Friend WithEvents Cu As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents Cu As New DevExpress.XtraEditors.ComboBoxEdit
 End Class

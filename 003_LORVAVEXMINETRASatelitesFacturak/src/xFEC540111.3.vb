@@ -316,8 +316,8 @@ Partial Public Class xFEC540111
 
     End Function
 
-    Private Sub VistaPrevia_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs)
-        GridControl2.ShowPrintPreview()
+    Private Sub VistaPrevia_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles stiGeneralPreveiw.ItemClick
+        grdEncabezado.ShowPrintPreview()
     End Sub
 #End Region
 
@@ -434,7 +434,7 @@ Partial Public Class xFEC540111
                         ColumnNew.DisplayFormat.FormatString = "{0:n0}"
                         ColumnNew.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Custom
 
-                        GridView2.Columns.Add(ColumnNew)
+                        gvwProductosExistencias.Columns.Add(ColumnNew)
                     End If
                 End If
             Next

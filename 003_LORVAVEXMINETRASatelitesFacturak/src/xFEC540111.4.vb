@@ -247,7 +247,7 @@ Partial Public Class xFEC540111
 
     Private Sub xbtnFilter_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
         Try
-            If GridView1.RowCount > 0 Then
+            If gvwProductosExistencias.RowCount > 0 Then
                 ' On the first click, non-pending rows are removed from the loaded table in
                 ' memory. Later clicks reload the year from the database in mode 1 instead.
                 If Not manualRefresh Then
@@ -259,7 +259,7 @@ Partial Public Class xFEC540111
                         SplashScreenManager1.ShowWaitForm()
                     End If
                     SplashScreenManager1.SetWaitFormDescription(MSG_ACTION_UPDATE_DATA)
-                    dt = DirectCast(GridView1.DataSource, DataTable)
+                    dt = DirectCast(gvwProductosExistencias.DataSource, DataTable)
                     ' Select returns a separate array, so removing those rows from dt inside the
                     ' loop does not disturb the iteration.
                     Dim rows() As DataRow = dt.Select("statusCobro <> 'Pendiente'")
@@ -267,8 +267,8 @@ Partial Public Class xFEC540111
                         Dim dr As DataRow = DirectCast(rows(i), DataRow)
                         dt.Rows.Remove(dr)
                     Next
-                    GridView1.GridControl.DataSource = dt
-                    GridView1.RefreshData()
+                    gvwProductosExistencias.GridControl.DataSource = dt
+                    gvwProductosExistencias.RefreshData()
                     manualRefresh = True
                 Else
                     Dim year As Integer = Convert.ToInt32(repAnioFacturas_BTI.Value)
@@ -300,7 +300,7 @@ Partial Public Class xFEC540111
                 ' One-based counter, used only for the progress text.
                 Dim totalCFDIPayROW = 1
 
-                If GridView1.RowCount > 0 Then
+                If gvwProductosExistencias.RowCount > 0 Then
                     '--------------------contabiliza pagos------------------------------------
                     If (DialogResult.OK = MessageBox.Show("¿Desea contabilizar los complementos de pago del listado?", "Mensaje Minetra", MessageBoxButtons.OKCancel, MessageBoxIcon.Information)) Then
                         Dim connectionString = gSinfConnectionString
@@ -313,7 +313,7 @@ Partial Public Class xFEC540111
 
                         dsPagos = New CLS_BookDataset("PolizaDE", "Poliza", String.Empty, bookConnectionString)
 
-                        Dim polizaOrigenCXCInfo = DirectCast(GridView1.DataSource, DataTable)
+                        Dim polizaOrigenCXCInfo = DirectCast(gvwProductosExistencias.DataSource, DataTable)
                         SetProgramMessage("Preparando Polizas")
                         ' When the grid has not been filtered yet, it still holds every collection
                         ' status, so the non-pending rows are dropped from the bound table here.

@@ -256,7 +256,7 @@ Partial Public Class xFEC540111
                         ds.Relations.Add(clfamacionFac)
 
                         Me.SplashScreenManager1.SetWaitFormDescription("Actualizando información ...")
-                        Me.GridControl1.DataSource = ds.Tables("Facturas")
+                        Me.grdEncabezado.DataSource = ds.Tables("Facturas")
                     End If
 
                 End If

@@ -17,15 +17,15 @@ Partial Public Class xFEC540111
 
     ''' <summary>The years that can be chosen: from 2009, the first year of electronic invoices, to this one.</summary>
     Private Sub LoadEjercicios()
-        SpinEdit1.Properties.MinValue = 2009
-        SpinEdit1.Properties.MaxValue = Today.Year
+        spnNumero.Properties.MinValue = 2009
+        spnNumero.Properties.MaxValue = Today.Year
     End Sub
 
-    ''' <summary>The series of the user in the series list.</summary>
+    ''' <summary>The periods (months) to list, "number - month", in the period list.</summary>
     Private Sub LoadPeriods()
-        ComboBoxEdit1.Properties.Items.Clear()
-        For Each serie As CLS_SerieInfo In New CLS_SerieBAL().GetSeries()
-            ComboBoxEdit1.Properties.Items.Add(serie.Serie)
+        cboAnos.Properties.Items.Clear()
+        For mes As Integer = 1 To 12
+            cboAnos.Properties.Items.Add(String.Format("{0} - {1}", mes, Globalization.CultureInfo.GetCultureInfo("es-MX").DateTimeFormat.GetMonthName(mes)))
         Next
     End Sub
 
@@ -39,10 +39,10 @@ Partial Public Class xFEC540111
 
     ''' <summary>The grid opens with its first column sorted, the most recent comprobantes first.</summary>
     Private Sub LoadEstatusCfdi()
-        If GridView1.Columns.Count > 0 Then GridView1.Columns(0).SortOrder = DevExpress.Data.ColumnSortOrder.Descending
+        If gvwProductosExistencias.Columns.Count > 0 Then gvwProductosExistencias.Columns(0).SortOrder = DevExpress.Data.ColumnSortOrder.Descending
     End Sub
 
-    ''' <summary>The series of an item of the series list ("serie" or "serie - description").</summary>
+    ''' <summary>The leading key of an item of the period list ("number - month").</summary>
     Private Function ShortString_(ByVal Text As String) As String
         If String.IsNullOrEmpty(Text) Then Return String.Empty
         Return Text.Split({" - "}, StringSplitOptions.None)(0).Trim()
