@@ -55,7 +55,7 @@ Partial Class xFEC790010
             Me.xWizardPage_06_Importar, Me.xWizardPage_05_Paginas, Me.xWizardPage_04_Serie, Me.WpCFDI40, Me.WpPAC, Me.WpDownload,
             Me.xWizardPage_08_Series, Me.xWizardPage_09_Empresas_Alternas, Me.xWizardPage_10_NuevaEmpresa, Me.xWizardPage_07_Final}
         For Each Page As BaseWizardPage In Order
-            Me.WizardExpedir.Pages.Remove(Page)
+            If Me.WizardExpedir.Pages.Contains(Page) Then Me.WizardExpedir.Pages.Remove(Page)
         Next
         Me.WizardExpedir.Pages.AddRange(Order)
 

@@ -94,7 +94,7 @@ Partial Class xFEC790010
     Private GridColumn1 As DevExpress.XtraGrid.Columns.GridColumn
     Private GridColumn2 As DevExpress.XtraGrid.Columns.GridColumn
     Private GridColumn3 As DevExpress.XtraGrid.Columns.GridColumn
-    Private RepositoryItemProgressBar1 As DevExpress.XtraEditors.Repository.RepositoryItemProgressBar
+    Private RepositoryItemProgressBar1 As New DevExpress.XtraEditors.Repository.RepositoryItemProgressBar
     Private RepositoryItemTextEdit1 As DevExpress.XtraEditors.Repository.RepositoryItemProgressBar
     Private GridView3 As DevExpress.XtraGrid.Views.Grid.GridView
     Private GridColumn4 As DevExpress.XtraGrid.Columns.GridColumn
