@@ -59,7 +59,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
             Dim Row = Table.Rows(0)
             Return New CLS_BookInfo With {
                 .Id = CInt(Row("CVE_BLOQ")), .Name = CStr(Row("DES_BLOQ")).Trim(), .Description = Text(Row("DESCRIPCION")), .TemplateId = CInt(Row("CVE_DOC")),
-                .Status = If(CStr(Row("ESTATUS")) = "A", CLS_BookInfo.eStatus.Activo, CLS_BookInfo.eStatus.Inactivo), .PerMonth = CInt(Row("BLQxMES")) <> 0,
+                .Status = If(CStr(Row("ESTATUS")) = "A", CLS_BookInfo.eStatus.Activo, CLS_BookInfo.eStatus.Inactivo), .PerMonth = Text(Row("BLQxMES")).Trim() = "Si",
                 .InitialFolio = CInt(Row("FOLIO_INI")), .ActualFolio = CInt(Row("FOLIO_ACT")), .ModuleName = Text(Row("MODULO")), .IsForModule = Text(Row("MODULO")) <> "",
                 .LastUser = Text(Row("ULTIMOUSR")), .HeaderTableName = Text(Row("TAB_ENC")).Trim(), .DetailTableName = Text(Row("TAB_DET")).Trim()}
         End Function
@@ -142,7 +142,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
         Friend Function CreateBook(ByVal Info As CLS_BookInfo, ByVal Template As CLS_Template, ByVal WithFields As Boolean) As Integer
             CLS_BaseDataObject.Execute("INSERT INTO dbCONF_BLOQ (DES_BLOQ, DESCRIPCION, CVE_DOC, ESTATUS, BLQxMES, FOLIO_INI, FOLIO_ACT, MODULO, ULTIMOUSR) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8)",
                                        Connection, CLS_BaseDataObject.Params(Info.Name, If(Info.Description, ""), Template.Id, If(Info.Status = CLS_BookInfo.eStatus.Activo, "A", "I"),
-                                                                            If(Info.PerMonth, 1, 0), Info.InitialFolio, Math.Max(Info.ActualFolio, Info.InitialFolio),
+                                                                            If(Info.PerMonth, "Si", "No"), Info.InitialFolio, Math.Max(Info.ActualFolio, Info.InitialFolio),
                                                                             If(Info.IsForModule, If(Info.ModuleName, ""), ""), If(Info.LastUser, PROCNASA.[GLOBAL].CONFIG.Username)))
             Dim BookId As Integer = CInt(CLS_BaseDataObject.Scalar("SELECT MAX(CVE_BLOQ) FROM dbCONF_BLOQ WHERE DES_BLOQ = @p0", Connection, CLS_BaseDataObject.Params(Info.Name)))
             Dim Header As String = "dbENC" & BookId
