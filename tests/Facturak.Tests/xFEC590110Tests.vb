@@ -1,11 +1,12 @@
 Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 
-''' <summary>The related-UUID and advances pickers (xFEC590111, xFEC590110) over the SAT relation types, for a new operation of a series.</summary>
+''' <summary>The related-document pickers (xFEC590010, xFEC590110, xFEC590111) over the SAT relation types, for a new operation of a series.</summary>
 Public Class xFEC590110Tests
 
-    ''' <summary>Signs in as the start does, opens the screen of the code and gives it a series whose operations are of a new type of the given kind.</summary>
-    Private Shared Function Picker(ByVal Code As String, ByVal Kind As TipoOperacion, ByVal Cfd As TypeCFD) As Form
+    ''' <summary>Signs in as the start does (with the SINF project given, if any), opens the screen of the code and gives it a series whose operations are of a new type of the given kind.</summary>
+    Private Shared Function Picker(ByVal Code As String, ByVal Kind As TipoOperacion, ByVal Cfd As TypeCFD, Optional ByVal SinfProject As Integer = 0) As Form
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        If SinfProject > 0 Then gGeneralConfig.IdSINFProject = SinfProject
         Dim tipo As New CLS_TipoComprobanteInfo With {.Descripcion = "Pruebas " & Kind.ToString(), .TipoCfd = Cfd, .TipoOperacion = Kind,
                                                       .CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Emitido}
         Call New DataLayer.CLS_TipoComprobanteDAO().Save(tipo)
@@ -40,6 +41,24 @@ Public Class xFEC590110Tests
             Relacion.EditValue = "07"
             Assert.Equal("CFDI por aplicación de anticipo", Find(Of Control)(Screen, "TextEdit9").Text)
         End Using
+    End Sub
+
+    ''' <summary>F12: an income operation is offered relation 03 only, with its description in the notes (message boxes of its load are answered).</summary>
+    <Fact>
+    Public Sub RelatedDocumentsOfAnIncomeOperationOfferTheReturnRelation()
+        Dim Answer As New Timer With {.Interval = 200}
+        AddHandler Answer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList().ForEach(Sub(f) f.Close())
+        Answer.Start()
+        Try
+            Using Screen As Form = Picker("xFEC590010", TipoOperacion.Ingreso, TypeCFD.Ingreso, 1)
+                Dim Relacion = Find(Of DevExpress.XtraEditors.LookUpEdit)(Screen, "lpeTipoRelacion")
+                Assert.Equal({"03"}, CType(Relacion.Properties.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) r("CFDI_ID").ToString()).ToArray())
+                Assert.Equal("03", Relacion.EditValue)
+                Assert.StartsWith("Devolución", Find(Of Control)(Screen, "txtNotes").Text)
+            End Using
+        Finally
+            Answer.Dispose()
+        End Try
     End Sub
 
 End Class
