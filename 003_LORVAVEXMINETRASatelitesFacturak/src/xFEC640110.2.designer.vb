@@ -8,7 +8,7 @@ Partial Class xFEC640110
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <DebuggerStepThrough()>
-    Private Sub InitializeComponent() Handles Me.Activated
+    Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(xFEC640110))
         Dim SuperToolTip1 As SuperToolTip = New SuperToolTip()

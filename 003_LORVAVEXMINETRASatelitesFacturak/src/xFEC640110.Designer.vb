@@ -108,6 +108,7 @@ Partial Public Class xFEC640110
 
     Public Sub New()
         InitializeComponent()
+        InitializeInterfacePages()
     End Sub
 
     'Form overrides dispose to clean up the component list.

@@ -23,8 +23,6 @@ Partial Public Class xFEC640110 : Inherits LORVAVEX.MINETRA.WinForms.eBookGenera
     Private m As ComboBoxEdit
     Private p As CheckEdit
 
-    Private Ra As CLS_ConfiguracionInfo
-
     Private Ta As CLS_DatabaseConnectionInfo
 
 #End Region
@@ -42,7 +40,7 @@ Partial Public Class xFEC640110 : Inherits LORVAVEX.MINETRA.WinForms.eBookGenera
         bEnableEvents = False
         Cursor = Cursors.WaitCursor
         Try
-            objCtrl = _ctrlDatabaseSQLConnection
+            objCtrl = CTRLSQLDatabaseConnectionXtraUserControl
             ' Leaving here still runs the outer Finally, so the form is not left with events
             ' disabled.
             If Not objCtrl.DataIsValid Then
@@ -103,8 +101,8 @@ Partial Public Class xFEC640110 : Inherits LORVAVEX.MINETRA.WinForms.eBookGenera
 #Region " Métodos "
     ''' <summary>
     ''' Pushes pending edits from the bound controls into their data source, then copies the combo
-    ''' indexes into Ra. If any step throws, the remaining steps are skipped, including the Ra
-    ''' assignments, and only a message is shown.
+    ''' indexes into Configuracion. If any step throws, the remaining steps are skipped, including the
+    ''' Configuracion assignments, and only a message is shown.
     ''' </summary>
     Private Sub _UpdateConfigurationObject()
         Try
@@ -132,10 +130,10 @@ Partial Public Class xFEC640110 : Inherits LORVAVEX.MINETRA.WinForms.eBookGenera
 
             ' SelectedIndex is stored as-is, so the item order of each combo must match the
             ' numeric values the fields expect. With nothing selected, the stored value is -1.
-            Ra.InterfaseType = InterfaseType.SelectedIndex
-            Ra.ImportProcess = ImportProcess.SelectedIndex
-            Ra.FeedBackProcess = FeeBackProcess.SelectedIndex
-            Ra.Encoding = cmboxEncoding.SelectedIndex
+            Configuracion.InterfaseType = InterfaseTypeImageComboBoxEdit.SelectedIndex
+            Configuracion.ImportProcess = ImportProcessImageComboBoxEdit.SelectedIndex
+            Configuracion.FeedBackProcess = FeedBackImageComboBoxEdit.SelectedIndex
+            Configuracion.Encoding = EncodingImageComboBoxEdit.SelectedIndex
 
 
         Catch ex As Exception
@@ -163,9 +161,9 @@ Partial Public Class xFEC640110 : Inherits LORVAVEX.MINETRA.WinForms.eBookGenera
                 Return False
             End If
 
-            ' This reads Ra.InterfaseType, not the combo. _UpdateConfigurationObject must run
+            ' This reads Configuracion.InterfaseType, not the combo. _UpdateConfigurationObject must run
             ' first, or the check uses the previous selection.
-            If Ra.InterfaseType = CLS_ConfiguracionInfo.eInterfaseType.Cliente Then
+            If Configuracion.InterfaseType = CLS_ConfiguracionInfo.eInterfaseType.Cliente Then
                 If String.IsNullOrEmpty(MailServerUser.Text) Then
                     MessageBox.Show("Capture el usuario del servidor de correo electrónico.")
                     MailServerUser.Focus()
@@ -180,28 +178,28 @@ Partial Public Class xFEC640110 : Inherits LORVAVEX.MINETRA.WinForms.eBookGenera
             Else
                 ' These three interface types all depend on the SQL connection control holding
                 ' valid data.
-                If Ra.InterfaseType = CLS_ConfiguracionInfo.eInterfaseType.Brarara _
-                  Or Ra.InterfaseType = CLS_ConfiguracionInfo.eInterfaseType.GenericaSQL _
-                  Or Ra.InterfaseType = CLS_ConfiguracionInfo.eInterfaseType.CPanel Then
-                    If Not _ctrlDatabaseSQLConnection.DataIsValid Then
+                If Configuracion.InterfaseType = CLS_ConfiguracionInfo.eInterfaseType.Brarara _
+                  Or Configuracion.InterfaseType = CLS_ConfiguracionInfo.eInterfaseType.GenericaSQL _
+                  Or Configuracion.InterfaseType = CLS_ConfiguracionInfo.eInterfaseType.CPanel Then
+                    If Not CTRLSQLDatabaseConnectionXtraUserControl.DataIsValid Then
                         MessageBox.Show("Error al verificar los datos de conexión a la base de datos.")
                         Return False
                     End If
                 Else
                     ' SQL_AdminPaq is accepted without checking any connection data.
-                    If Ra.InterfaseType = CLS_ConfiguracionInfo.eInterfaseType.SQL_AdminPaq Then
+                    If Configuracion.InterfaseType = CLS_ConfiguracionInfo.eInterfaseType.SQL_AdminPaq Then
                         'no validar datos de SQR automaticamente.
                     Else
                         MessageBox.Show("Se requiere el tipo de interfaz.")
-                        InterfaseType.Focus()
+                        InterfaseTypeImageComboBoxEdit.Focus()
                         Return False
                     End If
                 End If
             End If
 
-            If String.IsNullOrEmpty(Me.cmboxEncoding.Text) Then
+            If String.IsNullOrEmpty(Me.EncodingImageComboBoxEdit.Text) Then
                 MessageBox.Show("Capture una clave de encripción para las facturas generadas por API.")
-                Me.cmboxEncoding.Focus()
+                Me.EncodingImageComboBoxEdit.Focus()
                 Return False
             End If
 
@@ -219,7 +217,7 @@ Partial Public Class xFEC640110 : Inherits LORVAVEX.MINETRA.WinForms.eBookGenera
     ''' </summary>
     Private Sub _CloseTabPages()
         Try
-            For Each _tab As XtraTabPage In xtraTabPanels.TabPages
+            For Each _tab As XtraTabPage In XtraTabControl1.TabPages
                 Dim vTabPage As XtraTabPage = _tab
                 vTabPage.Show()
                 If vTabPage Is tabFeedBack Then

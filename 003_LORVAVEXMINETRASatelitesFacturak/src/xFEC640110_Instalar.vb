@@ -63,7 +63,7 @@ Partial Public Class xFEC640110
                 Me.FormNameBarStaticItem.Caption = Me.Name
 
                 Try
-                    Me.MainNavigationPane.SelectedTabPage = Me.PrincipalNavigationPage
+                    Me.XtraTabControl1.SelectedTabPage = Me.PrincipalNavigationPage
 
                     'Carga los datos
                     Dim objBL As New CLS_ConfiguracionBAL
@@ -151,7 +151,7 @@ Partial Public Class xFEC640110
                     End If
                     ' The connection control works on this instance, so its Save and
                     ' ValidateDatabaseConnection act on the record loaded or created here.
-                    Me.CTRL_SQLDatabaseConnectionXtraUserControl1.ConnectionInfo = DatabaseConnectionInfo
+                    Me.CTRLSQLDatabaseConnectionXtraUserControl.ConnectionInfo = DatabaseConnectionInfo
 
                 Catch ex As Exception
                     MessageBox.Show(String.Format(Global.p.a(-2138235834), ex.Message))
@@ -180,16 +180,16 @@ Partial Public Class xFEC640110
             Try
                 ' Control values are copied into Configuracion before validation. A failed
                 ' DataIsValid therefore keeps the form open with nothing saved.
-                Me.UpdateConfiguracion()
+                Me._UpdateConfigurationObject()
 
-                If (Me.DataIsValid) Then
+                If (Me.ValidateData()) Then
                     ' The database connection is stored only for these three interface types. For
                     ' the others, whatever the connection control holds is not saved.
                     If (Configuracion.InterfaseType = CLS_ConfiguracionInfo.eInterfaseType.DireccionIP) OrElse (Configuracion.InterfaseType = CLS_ConfiguracionInfo.eInterfaseType.Mixta) OrElse (Configuracion.InterfaseType = CLS_ConfiguracionInfo.eInterfaseType.CarpetaPersonal) Then
                         ' The connection is saved before the configuration. If objBL.Save throws,
                         ' the connection stays saved, the error is shown, and the form remains
                         ' open.
-                        Me.CTRL_SQLDatabaseConnectionXtraUserControl1.Save()
+                        Me.CTRLSQLDatabaseConnectionXtraUserControl.Save()
                     End If
 
                     Dim objBL As New CLS_ConfiguracionBAL
@@ -218,7 +218,7 @@ Partial Public Class xFEC640110
             Try
                 ' ValidateDatabaseConnection returning False gets its own message. Only exceptions
                 ' reach the formatted error below.
-                If (CTRL_SQLDatabaseConnectionXtraUserControl1.ValidateDatabaseConnection) Then
+                If (CTRLSQLDatabaseConnectionXtraUserControl.ValidateDatabaseConnection) Then
                     MessageBox.Show(Global.p.a(-2138235866), Global.p.a(-2138056486), MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Else
                     MessageBox.Show(Global.p.a(-2138235889))
@@ -241,7 +241,7 @@ Partial Public Class xFEC640110
             Me.Cursor = Cursors.WaitCursor
 
             Try
-                With Me.CTRL_SQLDatabaseConnectionXtraUserControl1
+                With Me.CTRLSQLDatabaseConnectionXtraUserControl
                     If (.DataIsValid) Then
                         Try
                             'Verificamos los datos básicos de la conexión
@@ -250,7 +250,7 @@ Partial Public Class xFEC640110
                             ' When the direct connection check throws, ComparaConexionBD decides
                             ' whether to continue. Exit Sub inside Try still runs Finally, so
                             ' bEnableEvents and the cursor are restored.
-                            If ComparaConexionBD(.ServerTextEdit.Text, .UserNameTextEdit.Text, .PasswordTextEdit.Text, .DatabaseTextEdit.Text) = False Then
+                            If _CreateDatabase(.ServerTextEdit.Text, .UserNameTextEdit.Text, .PasswordTextEdit.Text, .DatabaseTextEdit.Text) = False Then
                                 Exit Sub
                             End If
                         End Try

@@ -248,6 +248,13 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.Common.BusinessLayer
             Return Net.Dns.GetHostAddresses(Host).Any(Function(a) Net.IPAddress.IsLoopback(a) OrElse Net.Dns.GetHostAddresses(Net.Dns.GetHostName()).Contains(a))
         End Function
 
+        ''' <summary>
+        ''' Creates the database on the server with the user's credentials (through its master database).
+        ''' </summary>
+        Public Sub CreateDatabase(ByVal Server As String, ByVal User As String, ByVal Password As String, ByVal Database As String)
+            PROCNASA.DataAccess.SqlHelper.ExecuteNonQuery(String.Format("CREATE DATABASE [{0}]", Database.Replace("]", "]]")), PROCNASA.DataAccess.SqlHelper.BuildSQLConnectionString(Server, User, Password, "master"))
+        End Sub
+
     End Module
 
 End Namespace

@@ -1,0 +1,25 @@
+Namespace BusinessLayer.Interfaces
+
+    ''' <summary>
+    ''' The eBook book of the interfaz de administradores DradaLin settings (book InterfazDradaLinCfg): the SQL server, database and user of the administrators interface.
+    ''' </summary>
+    Public Class CLS_InterfazDradaLinBAL
+
+        Public Const BookName As String = "InterfazDradaLinCfg"
+
+        Public Shared Function GetBookStructure(ByVal AssemblyName As String) As CoreFoundation.eBook.BusinessLayer.CLS_BookStructure
+            Dim Info As New CoreFoundation.eBook.EntityObjects.CLS_BookInfo With {.ActualFolio = 1, .InitialFolio = 1, .LastUser = PROCNASA.[GLOBAL].gUsuario.Login,
+                .Name = BookName, .Description = "Interfaz DradaLin", .Status = CoreFoundation.eBook.EntityObjects.CLS_BookInfo.eStatus.Activo}
+            Dim Fields As CoreFoundation.eBook.BusinessLayer.CLS_Template_Field_Collection = CLS_InterfazMsDynamicsGPBAL.GetFieldCollectionStructure()
+            Return New CoreFoundation.eBook.BusinessLayer.CLS_BookStructure(AssemblyName, Info, "Book para almacenar la configuración de la interfaz de administradores DradaLin",
+                New CoreFoundation.eBook.BusinessLayer.CLS_Template With {.Description = BookName, .Fields = Fields})
+        End Function
+
+        ''' <summary>The document of the settings (the first of the book), or 0.</summary>
+        Public Function GetDocumentId() As Integer
+            Return DataLayer.FirstDocument(PROCNASA.[GLOBAL].CONFIG.SystemConnectionString, BookName)
+        End Function
+
+    End Class
+
+End Namespace
