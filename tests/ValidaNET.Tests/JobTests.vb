@@ -16,7 +16,42 @@ Public Class JobTests
     Private Shared Function NewReceived(ByVal UUID As String) As Integer
         Return Functions.InsertinBook("eFact_ReceivedCFD", New List(Of CLS_FieldValues) From {
             New CLS_FieldValues("UUID", UUID), New CLS_FieldValues("EmisorRFC", "AAA010101AAA"), New CLS_FieldValues("ReceptorRfc", "XAXX010101000"),
-            New CLS_FieldValues("Total", 100D), New CLS_FieldValues("CFDXML", "<cfdi:Comprobante Version=""4.0"" total=""100.00"" Total=""100.00"" xmlns:cfdi=""http://www.sat.gob.mx/cfd/4"">" & New String(" "c, 60) & "</cfdi:Comprobante>")}, Nothing)
+            New CLS_FieldValues("Total", 100D), New CLS_FieldValues("InvoiceDate", Now.ToString("yyyy-MM-dd HH:mm:ss")), New CLS_FieldValues("CFDXML", "<cfdi:Comprobante Version=""4.0"" total=""100.00"" Total=""100.00"" xmlns:cfdi=""http://www.sat.gob.mx/cfd/4"">" & New String(" "c, 60) & "</cfdi:Comprobante>")}, Nothing)
+    End Function
+
+    ''' <summary>A folder holding one received CFDI (3.3) with a UUID that the SAT stand-in never stamped.</summary>
+    Private Shared Function FolderWithACfdi() As String
+        Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "ValidaNET.Tests", Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(Folder)
+        IO.File.WriteAllText(IO.Path.Combine(Folder, "a.xml"),
+            "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" Version=""3.3"" Serie=""R"" Folio=""9"" " &
+            "Fecha=""2026-03-02T10:00:00"" FormaPago=""03"" MetodoPago=""PUE"" SubTotal=""100.00"" Moneda=""MXN"" Total=""116.00"" TipoDeComprobante=""I"">" &
+            "<cfdi:Emisor Rfc=""AAA010101AAA"" Nombre=""Proveedor""/><cfdi:Receptor Rfc=""XAXX010101000"" Nombre=""Empresa"" UsoCFDI=""G03""/>" &
+            "<cfdi:Complemento><tfd:TimbreFiscalDigital Version=""1.1"" UUID=""" & Guid.NewGuid().ToString().ToUpperInvariant() & """ FechaTimbrado=""2026-03-02T10:01:00""/></cfdi:Complemento></cfdi:Comprobante>")
+        Return Folder
+    End Function
+
+    ''' <summary>Runs the command line with the import configuration (eFact_InterfaseBeta) changed by Change, then puts it back.</summary>
+    Private Shared Function RunWithImportConfig(ByVal Change As Action(Of LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Interfaces.CLS_InterfaseBetaConfigInfo), ByVal CommandLine As String(), Optional ByVal Inspect As Action(Of Form) = Nothing) As List(Of String)
+        Dim BAL As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Interfaces.CLS_InterfaseBetaConfigBAL()
+        Dim Saved = BAL.LoadConfiguration()
+        Dim Config = If(BAL.LoadConfiguration(), New LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Interfaces.CLS_InterfaseBetaConfigInfo())
+        Change(Config)
+        BAL.Save(Config)
+        Try
+            Return Run(CommandLine, Inspect)
+        Finally
+            If Saved IsNot Nothing Then BAL.Save(Saved)
+        End Try
+    End Function
+
+    ''' <summary>The messages that the SMTP stand-in filed for the address.</summary>
+    Private Shared Function MailTo(ByVal Address As String) As List(Of String)
+        Dim Root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until IO.File.Exists(IO.Path.Combine(Root.FullName, "Facturak.sln"))
+            Root = Root.Parent
+        Loop
+        Return IO.Directory.GetFiles(IO.Path.Combine(Root.FullName, "stubs", "Services", "state", "mail"), "*.eml").Select(Function(f) IO.File.ReadAllText(f)).Where(Function(m) m.Contains("X-Recipient: " & Address)).ToList()
     End Function
 
     <Fact>
@@ -74,6 +109,39 @@ Public Class JobTests
     Public Sub SuppliersOpenTheirBook()
         Dim Seen = Run({"admin", "admin", "BBA"})
         Assert.StartsWith("xEBC110014|", Seen.Single())
+    End Sub
+
+    <Fact>
+    Public Sub CfdImportOfAFolderValidatesItsFilesAgainstTheSat()
+        Dim Folder As String = FolderWithACfdi()
+        Dim Files As DataTable = Nothing
+        Dim Seen = RunWithImportConfig(Sub(c)
+                                           c.ImportPath = Folder
+                                           c.AutoStart = True
+                                       End Sub, {"admin", "admin", "PerformReceiveCFDsClick", "1", Folder},
+                                       Sub(Window) If Window.Name = "xFEC610014" Then Files = CType(CType(Window.Controls.Find("XtraImportCFDGrid1", True).Single(), LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable).Copy())
+        Assert.Equal("xFEC610014|Importación de CFDs", Seen.First())
+        Assert.Equal(1, Files.Rows.Count)
+        Assert.Equal(4, CInt(Files.Rows(0)("Estatus")))
+    End Sub
+
+    <Fact>
+    Public Sub PendingCfdsOfTheImportFolderAreMailedToTheResultsAddress()
+        Dim Address As String = Guid.NewGuid().ToString("N") & "@example.com"
+        Dim Folder As String = FolderWithACfdi()
+        RunWithImportConfig(Sub(c)
+                                c.ImportPath = Folder
+                                c.EmailForResults = Address
+                            End Sub, {"admin", "admin", "PerformNotifyPendingCFD"})
+        Assert.Single(MailTo(Address))
+    End Sub
+
+    <Fact>
+    Public Sub ReceivedReportOfTheDayIsMailedToTheResultsAddress()
+        Dim Address As String = Guid.NewGuid().ToString("N") & "@example.com"
+        NewReceived(Guid.NewGuid().ToString().ToUpper())
+        RunWithImportConfig(Sub(c) c.EmailForResults = Address, {"admin", "admin", "PerformSendReceivedReports", "0", "0"})
+        Assert.Contains(MailTo(Address), Function(m) m.Contains("Comprobantes recibidos del"))
     End Sub
 
 End Class
