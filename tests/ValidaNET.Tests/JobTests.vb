@@ -144,4 +144,16 @@ Public Class JobTests
         Assert.Contains(MailTo(Address), Function(m) m.Contains("Comprobantes recibidos del"))
     End Sub
 
+    <Fact>
+    Public Sub MainFormButtonsRunTheRoutinesOfTheirHandlers()
+        Dim Seen As New List(Of String)
+        Using Main As New MainForm()
+            Dim Items = Main.Controls.OfType(Of DevExpress.XtraBars.Ribbon.RibbonControl)().Single().Items.Cast(Of DevExpress.XtraBars.BarItem)()
+            For Each Name As String In {"SuppliersBarButtonItem", "ConfigReglasImpresionBButtonItm", "FacturasRecibidas2BButtonItm"}
+                Seen.AddRange(Run(Sub() Items.Single(Function(i) i.Name = Name).PerformClick()))
+            Next
+        End Using
+        Assert.Equal({"xEBC110014|Proveedores", "xFEC710010|Reglas de Impresión", "xFEC630013|Facturas Recibidas"}, Seen)
+    End Sub
+
 End Class

@@ -2,12 +2,16 @@ Imports System.Collections.ObjectModel
 Imports Microsoft.VisualBasic.ApplicationServices
 
 ''' <summary>
-''' Runs a ValidaNET command line as its menu row does, closing each modal window the job opens once it is idle
+''' Runs a ValidaNET command line as its menu row does (or a job of its main window), closing each modal window the job opens once it is idle
 ''' (after Inspect has looked at it); the names and captions of the windows seen.
 ''' </summary>
 Public Module Windows
 
     Public Function Run(ByVal CommandLine As String(), Optional ByVal Inspect As Action(Of Form) = Nothing) As List(Of String)
+        Return Run(Sub() ValidaNETStart.Start(New StartupEventArgs(New ReadOnlyCollection(Of String)(CommandLine))), Inspect)
+    End Function
+
+    Public Function Run(ByVal Job As Action, Optional ByVal Inspect As Action(Of Form) = Nothing) As List(Of String)
         Dim Seen As New List(Of String)
         Dim Closing As EventHandler = Sub(sender, e)
                                           For Each Window As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.Modal).ToList()
@@ -18,7 +22,7 @@ Public Module Windows
                                       End Sub
         AddHandler Application.Idle, Closing
         Try
-            ValidaNETStart.Start(New StartupEventArgs(New ReadOnlyCollection(Of String)(CommandLine)))
+            Job()
         Finally
             RemoveHandler Application.Idle, Closing
         End Try
