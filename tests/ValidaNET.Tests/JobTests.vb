@@ -156,4 +156,16 @@ Public Class JobTests
         Assert.Equal({"xEBC110014|Proveedores", "xFEC710010|Reglas de Impresión", "xFEC630013|Facturas Recibidas"}, Seen)
     End Sub
 
+    <Fact>
+    Public Sub PrintFormatsListTheSavedPrintTemplates()
+        Dim Name As String = "Formato " & Guid.NewGuid().ToString("N")
+        Call New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_PrintTemplateBAL().Save(New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_PrintTemplateInfo With {.Descripcion = Name, .ReportName = Name, .ReportType = "Factura"})
+        Dim Listed As Integer = 0
+        Run({"admin", "admin", "FI"}, Sub(Window)
+                                          Dim Grid = CType(Window.Controls.Find("GridControl1", True).Single(), DevExpress.XtraGrid.GridControl)
+                                          Listed = CType(Grid.DataSource, DataView).Table.Select(String.Format("ReportName = '{0}'", Name)).Length
+                                      End Sub)
+        Assert.Equal(1, Listed)
+    End Sub
+
 End Class
