@@ -28,7 +28,7 @@ Namespace Business
     End Class
 
     ''' <summary>The move of the program to CFDI 4.0: the configuration takes the version (the books take their 4.0 fields on save).</summary>
-    Public Class CLS_CFDIMaster40
+    Partial Public Class CLS_CFDIMaster40
 
         Public Sub MigrateToCFDI40(ByVal Owner As Windows.Forms.IWin32Window)
             Dim Configuration As New BusinessLayer.CLS_GeneralConfigBAL
