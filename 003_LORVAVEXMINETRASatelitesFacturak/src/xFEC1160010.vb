@@ -542,11 +542,11 @@ Public Class xFEC1160010
                                     With _table
                                         For Each ColumnForStmt As DataColumn In .Columns
                                             If Not String.IsNullOrWhiteSpace(stmtFilter) Then
-                                                stmtFilter &= " OR "
+                                                stmtFilter &= " AND "
                                             End If
                                             ' Names are bracketed so column names with spaces are
                                             ' valid in the Select expression.
-                                            stmtFilter &= String.Format("[{0}] IS NOT NULL", ColumnForStmt.ColumnName)
+                                            stmtFilter &= String.Format("[{0}] IS NULL", ColumnForStmt.ColumnName)
                                         Next
 
                                         Dim rows() As DataRow = .Select(stmtFilter)
