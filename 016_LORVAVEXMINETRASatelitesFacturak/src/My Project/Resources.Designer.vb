@@ -70,5 +70,82 @@ Namespace My.Resources
             End Get
         End Property
 
+        'The T-SQL script FirmasDeFacturasRecibidas (database/scripts).
+        Friend ReadOnly Property FirmasDeFacturasRecibidas() As String
+            Get
+                Return ResourceManager.GetString("FirmasDeFacturasRecibidas", resourceCulture)
+            End Get
+        End Property
+
+        'The T-SQL script FirmasDeFacturasGenerales (database/scripts).
+        Friend ReadOnly Property FirmasDeFacturasGenerales() As String
+            Get
+                Return ResourceManager.GetString("FirmasDeFacturasGenerales", resourceCulture)
+            End Get
+        End Property
+
+        'The T-SQL script FirmasDeFacturasFirmadas (database/scripts).
+        Friend ReadOnly Property FirmasDeFacturasFirmadas() As String
+            Get
+                Return ResourceManager.GetString("FirmasDeFacturasFirmadas", resourceCulture)
+            End Get
+        End Property
+
+        'The T-SQL script FirmasDeFacturasPorFirmar (database/scripts).
+        Friend ReadOnly Property FirmasDeFacturasPorFirmar() As String
+            Get
+                Return ResourceManager.GetString("FirmasDeFacturasPorFirmar", resourceCulture)
+            End Get
+        End Property
+
+        'The layout of a basic report (a blank placeholder: the report stand-in lays out the bound rows).
+        Friend ReadOnly Property Rpt_Fctrk_ConsecutivoFacturas05() As Byte()
+            Get
+                Return CType(ResourceManager.GetObject("Rpt_Fctrk_ConsecutivoFacturas05", resourceCulture), Byte())
+            End Get
+        End Property
+
+        'The layout of a basic report (a blank placeholder: the report stand-in lays out the bound rows).
+        Friend ReadOnly Property Rpt_Fctrk_CFDsListado() As Byte()
+            Get
+                Return CType(ResourceManager.GetObject("Rpt_Fctrk_CFDsListado", resourceCulture), Byte())
+            End Get
+        End Property
+
+        'The layout of a basic report (a blank placeholder: the report stand-in lays out the bound rows).
+        Friend ReadOnly Property Rpt_Fctrk_CFDsByClient() As Byte()
+            Get
+                Return CType(ResourceManager.GetObject("Rpt_Fctrk_CFDsByClient", resourceCulture), Byte())
+            End Get
+        End Property
+
+        'The layout of a basic report (a blank placeholder: the report stand-in lays out the bound rows).
+        Friend ReadOnly Property Rpt_Fctrk_ProdByClient() As Byte()
+            Get
+                Return CType(ResourceManager.GetObject("Rpt_Fctrk_ProdByClient", resourceCulture), Byte())
+            End Get
+        End Property
+
+        'The layout of a basic report (a blank placeholder: the report stand-in lays out the bound rows).
+        Friend ReadOnly Property Rpt_Fctrk_CFDsByClientMayor() As Byte()
+            Get
+                Return CType(ResourceManager.GetObject("Rpt_Fctrk_CFDsByClientMayor", resourceCulture), Byte())
+            End Get
+        End Property
+
+        'The layout of a basic report (a blank placeholder: the report stand-in lays out the bound rows).
+        Friend ReadOnly Property Rpt_Fctrk_GetResultFile_v1_4() As Byte()
+            Get
+                Return CType(ResourceManager.GetObject("Rpt_Fctrk_GetResultFile_v1_4", resourceCulture), Byte())
+            End Get
+        End Property
+
+        'The layout of a basic report (a blank placeholder: the report stand-in lays out the bound rows).
+        Friend ReadOnly Property Rpt_Fctrk_GetImportResult_v1_0() As Byte()
+            Get
+                Return CType(ResourceManager.GetObject("Rpt_Fctrk_GetImportResult_v1_0", resourceCulture), Byte())
+            End Get
+        End Property
+
     End Module
 End Namespace
