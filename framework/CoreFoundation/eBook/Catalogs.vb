@@ -136,14 +136,14 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
         End Property
 
         ''' <summary>
-        ''' Takes the next folio of the policies of the capture in the year and month (yyyyMM-n).
+        ''' Takes the next folio of the policies of the capture in the year and month: its number, counted from 1 in each month.
         ''' </summary>
         Public Function GetNextFolio_Serie_AnioMesProceso(ByVal Anio As Integer, ByVal Mes As Integer, ByVal IdCapturaPoliza As Integer) As String
             Dim Config = If(Book.FindFirst("AnioProceso = @p0 AND MesProceso = @p1 AND IdCapturaPoliza = @p2", Anio, Mes, IdCapturaPoliza),
                             New CLS_PolicyConfigInfo With {.AnioProceso = Anio, .MesProceso = Mes, .IdCapturaPoliza = IdCapturaPoliza})
             Config.UltimoFolio += 1
             Book.Save(Config)
-            Return String.Format("{0:0000}{1:00}-{2}", Anio, Mes, Config.UltimoFolio)
+            Return Config.UltimoFolio.ToString()
         End Function
 
     End Class

@@ -43,6 +43,61 @@ Namespace BusinessLayer.Procesos.Aldevia
             Return Movimientos
         End Function
 
+        ''' <summary>El departamento (Departamento del encabezado) de la última factura leída por ObtenInfoFACTURA.</summary>
+        Public Property DepartamentoFactura As String = String.Empty
+
+        ''' <summary>El servicio (ClaveProducto del primer renglón) de la última factura leída por ObtenInfoFACTURA.</summary>
+        Public Property ServicioFactura As String = String.Empty
+
+        ''' <summary>Toma el departamento y el servicio de la factura; vacíos cuando no los tiene.</summary>
+        Public Sub ObtenInfoFACTURA(ByVal Factura As CLS_Book_Document)
+            Dim Texto = Function(Tabla As DataTable, Columna As String) If(Tabla IsNot Nothing AndAlso Tabla.Rows.Count > 0 AndAlso Tabla.Columns.Contains(Columna),
+                                                                          Tabla.Rows(0)(Columna).ToString().Trim(), String.Empty)
+            DepartamentoFactura = If(Factura Is Nothing, String.Empty, Texto(Factura.dtEnc, "Departamento"))
+            ServicioFactura = If(Factura Is Nothing, String.Empty, Texto(Factura.dtDet, "ClaveProducto"))
+        End Sub
+
+        ''' <summary>La clave contable (CveDepartamento) del departamento en eAldeviaDepartamentos; vacía cuando no está.</summary>
+        Public Function ObtenDeptoContable(ByVal Departamento As String) As String
+            If String.IsNullOrWhiteSpace(Departamento) Then Return String.Empty
+            Dim Renglon = Departamentos.GetAll("Departamento = @p0", Departamento.Trim()).FirstOrDefault()
+            Return If(Renglon Is Nothing, String.Empty, Renglon.CveDepartamento.Trim())
+        End Function
+
+        ''' <summary>La clave contable del departamento de la serie, para una factura sin departamento.</summary>
+        Public Function ObtenDeptoVacio(ByVal Serie As String) As String
+            Dim Renglon = DeLaSerie(Serie)
+            Return If(Renglon Is Nothing, String.Empty, Renglon.CveDepartamento.Trim())
+        End Function
+
+        ''' <summary>El concepto de servicio de la serie, para una factura sin servicio.</summary>
+        Public Function ObtenServicioVacio(ByVal Serie As String) As String
+            Dim Renglon = DeLaSerie(Serie)
+            Return If(Renglon Is Nothing, String.Empty, Renglon.ConceptoServicio.Trim())
+        End Function
+
+        Private Function DeLaSerie(ByVal Serie As String) As CLS_AldeviaDepartamentoInfo
+            Return Departamentos.GetAll("Serie = @p0", If(Serie, String.Empty).Trim()).FirstOrDefault()
+        End Function
+
+        Private ReadOnly Property Departamentos As DataLayer.CLS_EntityBook(Of CLS_AldeviaDepartamentoInfo)
+            Get
+                Return New DataLayer.CLS_EntityBook(Of CLS_AldeviaDepartamentoInfo)("eAldeviaDepartamentos") With {.ConnectionString = ConnectionString}
+            End Get
+        End Property
+
+    End Class
+
+    ''' <summary>
+    ''' Un renglón del libro eAldeviaDepartamentos: la clave contable (CveDepartamento) de un departamento de las facturas, o,
+    ''' con la serie, la clave del departamento y el concepto de servicio de las facturas de esa serie que no los traen.
+    ''' </summary>
+    Public Class CLS_AldeviaDepartamentoInfo
+        Public Property Id As Integer
+        Public Property Departamento As String = String.Empty
+        Public Property Serie As String = String.Empty
+        Public Property CveDepartamento As String = String.Empty
+        Public Property ConceptoServicio As String = String.Empty
     End Class
 
 End Namespace

@@ -315,7 +315,7 @@ Namespace BusinessLayer.Procesos
                             ListPoliza.Add(InsertaPagoFacturaCxC_CargoCtaDevengarOrden(.Item("CtaDevengarOrden"), MontoPagoTotal,
                                                                                    ReferenciaFactura, ReferenciaFacturaSerie, FechaPoliza, _FolioPoliza, _IdCapturaPoliza, EsCancelacion, ConceptoServicio_Encabezado, IndiceUpdate))
                             IndiceUpdate += 1
-                            Dim AldeviaContabiliza As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.Facturak.CLS_ComprobanteBAL
+                            Dim AldeviaContabiliza As New BusinessLayer.CLS_ComprobanteBAL
                             For Each EncFacturaPagar As DataRow In eFacturasPagar_DataSet.HeaderTable.Rows
                                 ' Every header row must carry both CveBusqueda1 and CveBusqueda2.
                                 ' One row without them aborts the whole posting.
