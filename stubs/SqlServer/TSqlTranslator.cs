@@ -168,6 +168,10 @@ namespace SqlServerStandIn
                     // 016 CLS_TacticaDAO.vb: "Nombre + ' ' + Apellido" -> CONCAT(...)
                     Rule(b, () => "CONCAT(" + string.Join(", ", Operands(b).Select(Emit)) + ")");
                     break;
+                case SelectScalarExpression e when e.ColumnName != null && e.ColumnName.FirstTokenIndex >= 0 && e.ColumnName.FirstTokenIndex < e.Expression.FirstTokenIndex:
+                    // 003 xFEC501010.3.vb: "select ..., [Total] = SUM(x)" -> "SUM(x) AS [Total]"
+                    Rule(e, () => Emit(e.Expression) + " AS " + Emit(e.ColumnName));
+                    break;
                 case CastCall c:
                     Rule(c, () => Cast(c.Parameter, c.DataType, null));
                     break;

@@ -30,6 +30,8 @@ namespace SqlServer.Tests
             string books = " select NUM_DOC from dbENC901 where clave is not null group by NUM_DOC ";
             books = string.Format(" {0} union select top 1 NUM_DOC from {1} where clave is not null ", books, "dbENC901");
             Assert.Equal(3, Table(books).Rows.Count);
+            // 003 xFEC501010.3.vb: the configured columns of the pending operations, written "[name] = expression".
+            Assert.Equal("Tornillo", Table("select NUM_DOC, [Texto] = isnull(Descripcion,'') from dbENC901 where NUM_DOC = 2").Rows[0]["Texto"]);
         }
 
         [Fact]
