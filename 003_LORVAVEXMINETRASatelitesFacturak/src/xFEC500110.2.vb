@@ -58,7 +58,7 @@ Partial Public Class xFEC500110
         ' Check marks are cleared before the reload so that no earlier selection carries over to
         ' the refreshed rows.
         Marcador.ClearSelection()
-        ActualizaDatos()
+        UpdateOperations()
     End Sub
 
     Private Sub DForm_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -66,7 +66,7 @@ Partial Public Class xFEC500110
         ' from closing.
         Try
             ModGlobal.SaveDevexpressLayout(Me,
-                                           GridView1)
+                                           gridViewComprasGenerarFiscales)
         Catch
         End Try
     End Sub
@@ -75,28 +75,28 @@ Partial Public Class xFEC500110
                            e As EventArgs) Handles MyBase.Load
         FormNameBarStaticItem.Caption = Me.Name
 
-        LlenaSucursales()
-        LlenaSatelites()
-        ActualizaDatos()
+        LoadEjercicio()
+        LoadOperationFields()
+        UpdateOperations()
 
         ' Marcador is created only in Load, so the new-operation handler relies on Load having run
         ' first.
-        Marcador = New LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection(GridView1)
+        Marcador = New LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection(gridViewComprasGenerarFiscales)
 
-        GridControl1.Visible = False
-        GridView1.ShowFindPanel()
+        xtraGridComprasGenerarFiscales.Visible = False
+        gridViewComprasGenerarFiscales.ShowFindPanel()
 
-        BuscarErrores()
+        CenterProgessBar()
 
         ' Every column defaults to a contains match in the auto-filter row. With no columns, the
         ' loop does nothing.
-        For i = 0 To Convert.ToInt32(GridView1.Columns.Count) - 1
-            GridView1.Columns(i).OptionsFilter.AutoFilterCondition = DevExpress.XtraGrid.Columns.AutoFilterCondition.Contains
+        For i = 0 To Convert.ToInt32(gridViewComprasGenerarFiscales.Columns.Count) - 1
+            gridViewComprasGenerarFiscales.Columns(i).OptionsFilter.AutoFilterCondition = DevExpress.XtraGrid.Columns.AutoFilterCondition.Contains
         Next
 
         ' The saved layout is restored after the defaults above, so the settings from the last
         ' session are applied over them.
-        RestoreDevexpressLayout(Me, GridView1)
+        RestoreDevexpressLayout(Me, gridViewComprasGenerarFiscales)
 
         ' Pedido is 0 unless it is set before the form loads. The split-operation item appears
         ' only when the screen is opened for a positive order number.

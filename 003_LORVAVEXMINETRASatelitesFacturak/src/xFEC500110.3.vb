@@ -18,22 +18,22 @@ Partial Public Class xFEC500110 : Inherits eBookGeneralRibbonForm
 
     Private Sub bbiModify_Click(Sender As System.Object, e As ItemClickEventArgs)
         Try
-            If (gvPreOperaciones.SelectedCount = 0) Then
+            If (Marcador.SelectedCount = 0) Then
                 MessageBox.Show(lngStrings.msgNoRowSelected$, lngStrings.msgSystemName$, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
-            ElseIf gvPreOperaciones.SelectedCount > 1 Then
+            ElseIf Marcador.SelectedCount > 1 Then
                 MessageBox.Show($"Solo {lngStrings.msgafe_moddocument$} es permitido.", lngStrings.msgSystemName$, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 ' Several rows were checked, so the checks are cleared and the user has to
                 ' pick a single document again.
-                gvPreOperaciones.ClearSelection()
+                Marcador.ClearSelection()
                 Exit Sub
             Else
-                If gvPreOperaciones.SelectedCount > 0 Then
+                If Marcador.SelectedCount > 0 Then
                     ' Column 0 of the selected row is read as the operation number. Together
-                    ' with the SERIEFISCAL column, it identifies the operation through its
+                    ' with the Serie column, it identifies the operation through its
                     ' series.
-                    Dim numeroOperacion As Integer = CInt((TryCast(gvPreOperaciones.GetSelectedRow(0), DataRowView)(0)))
-                    Dim serieFiscal As String = CStr((TryCast(gvPreOperaciones.GetSelectedRow(0), DataRowView)("SERIEFISCAL")))
+                    Dim numeroOperacion As Integer = CInt((TryCast(Marcador.GetSelectedRow(0), DataRowView)(0)))
+                    Dim serieFiscal As String = CStr((TryCast(Marcador.GetSelectedRow(0), DataRowView)(CN_SERIE)))
                     Dim serieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(serieFiscal)
                     Dim OperacionInfo As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(serieInfo, numeroOperacion)
 
@@ -56,8 +56,8 @@ Partial Public Class xFEC500110 : Inherits eBookGeneralRibbonForm
                         End If
                         ' Runs after the modal editor closes. The grid is reloaded so it shows
                         ' any changes made to the document.
-                        gvPreOperaciones.ClearSelection()
-                        pLoadReceptores()
+                        Marcador.ClearSelection()
+                        UpdateOperations()
                     End If
                 End If
             End If
@@ -65,7 +65,7 @@ Partial Public Class xFEC500110 : Inherits eBookGeneralRibbonForm
             MessageBox.Show(ex.Message & "")
         End Try
     End Sub
-    Private Sub bbiPreview_Click(Sender As System.Object, e As ItemClickEventArgs)
+    Private Sub bbiPreview_Click(Sender As System.Object, e As ItemClickEventArgs) Handles bbtnImprimir.ItemClick
         Try
             Dim bal1 As New CLS_OperacionBAL
             Dim tipocomp As CLS_TipoComprobanteInfo
@@ -79,28 +79,28 @@ Partial Public Class xFEC500110 : Inherits eBookGeneralRibbonForm
             ' The overlay is shown and DoEvents lets it paint before the slower lookups start.
             ' The progress maximum is the checked count, which is 1 on the path that reaches
             ' the preview.
-            PictureEdit1.Visible = True
-            PictureEdit1.BringToFront()
+            XtraProgressControl1.Visible = True
+            XtraProgressControl1.BringToFront()
             System.Windows.Forms.Application.DoEvents()
-            wtCargaProcesos.Reset()
-            wtCargaProcesos.MaxValue = gvPreOperaciones.SelectedCount
+            XtraProgressControl1.Reset()
+            XtraProgressControl1.MaxValue = Marcador.SelectedCount
             System.Windows.Forms.Application.DoEvents()
 
             ' The early exits still go through Finally, which hides the overlay and clears the
             ' checks.
-            If gvPreOperaciones.SelectedCount = 0 Then
+            If Marcador.SelectedCount = 0 Then
                 MessageBox.Show(lngStrings.msgNoRowSelected$, lngStrings.msgSystemName$, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
-            ElseIf gvPreOperaciones.SelectedCount > 1 Then
+            ElseIf Marcador.SelectedCount > 1 Then
                 MessageBox.Show($"Solo {lngStrings.msgafe_moddocument$} es permitido.", lngStrings.msgSystemName$, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                gvPreOperaciones.ClearSelection()
+                Marcador.ClearSelection()
                 Exit Sub
             Else
-                If gvPreOperaciones.SelectedCount > 0 Then
+                If Marcador.SelectedCount > 0 Then
 
 
-                    snum = CInt(CType(gvPreOperaciones.GetSelectedRow(0), DataRowView)(0))
-                    sf = CStr(CType(gvPreOperaciones.GetSelectedRow(0), DataRowView)("SERIEFISCAL"))
+                    snum = CInt(CType(Marcador.GetSelectedRow(0), DataRowView)(0))
+                    sf = CStr(CType(Marcador.GetSelectedRow(0), DataRowView)(CN_SERIE))
                     ser = oblService.GetSeriesBySerie(sf)
                     tipocomp = TipoF.GetTipoComprobante(ser.OperationType)
 
@@ -112,22 +112,22 @@ Partial Public Class xFEC500110 : Inherits eBookGeneralRibbonForm
                     info.TipoComprobante = tipocomp
 
                     CLS_FacturaPreview.ShowPreviewSelector(info, ser, tipocomp)
-                    wtCargaProcesos.PerformStep()
+                    XtraProgressControl1.PerformStep()
                     System.Windows.Forms.Application.DoEvents()
 
                 Else
                     MessageBox.Show(lngStrings.msgNoValueSelectedII$)
                 End If
             End If
-            PictureEdit1.Visible = False
-            gvPreOperaciones.ClearSelection()
+            XtraProgressControl1.Visible = False
+            Marcador.ClearSelection()
         Catch ex As Exception
             ' Unlike the other handlers, this one reports the stack trace instead of the
             ' message.
             MessageBox.Show(String.Format(lngStrings.msgErrorDebug$, ex.StackTrace))
         Finally
-            PictureEdit1.Visible = False
-            gvPreOperaciones.ClearSelection()
+            XtraProgressControl1.Visible = False
+            Marcador.ClearSelection()
         End Try
     End Sub
 
@@ -139,18 +139,18 @@ Partial Public Class xFEC500110 : Inherits eBookGeneralRibbonForm
             Cursor = Cursors.WaitCursor
             Try
 
-                If (gvPreOperaciones.SelectedCount = 0) Then
+                If (Marcador.SelectedCount = 0) Then
                     MessageBox.Show(lngStrings.msgNoRowSelected$, lngStrings.msgSystemName$, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
-                ElseIf gvPreOperaciones.SelectedCount > 1 Then
+                ElseIf Marcador.SelectedCount > 1 Then
                     MessageBox.Show($"Solo {lngStrings.msgafe_moddocument$} es permitido.", lngStrings.msgSystemName$, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    gvPreOperaciones.ClearSelection()
+                    Marcador.ClearSelection()
                     Exit Sub
                 Else
-                    If gvPreOperaciones IsNot Nothing AndAlso gvPreOperaciones.SelectedCount > 0 Then
+                    If Marcador IsNot Nothing AndAlso Marcador.SelectedCount > 0 Then
 
-                        Dim numeroOperacion As Integer = CInt((TryCast(gvPreOperaciones.GetSelectedRow(0), DataRowView)(0)))
-                        Dim serieFiscal As String = CStr((TryCast(gvPreOperaciones.GetSelectedRow(0), DataRowView)("SERIEFISCAL")))
+                        Dim numeroOperacion As Integer = CInt((TryCast(Marcador.GetSelectedRow(0), DataRowView)(0)))
+                        Dim serieFiscal As String = CStr((TryCast(Marcador.GetSelectedRow(0), DataRowView)(CN_SERIE)))
                         Dim serieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(serieFiscal)
                         Dim tipoComprobanteInfo As CLS_TipoComprobanteInfo = New CLS_TipoComprobanteBAL().GetTipoComprobante(serieInfo.OperationType)
                         Dim operacionInfo As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(serieInfo, numeroOperacion)
@@ -173,7 +173,7 @@ Partial Public Class xFEC500110 : Inherits eBookGeneralRibbonForm
             Catch ex As Exception
                 MessageBox.Show(String.Format(lngStrings.msgUnexpectedError$, ex.Message))
             Finally
-                gvPreOperaciones.ClearSelection()
+                Marcador.ClearSelection()
                 bEnableEvents = True
                 Cursor = Cursors.Default
             End Try

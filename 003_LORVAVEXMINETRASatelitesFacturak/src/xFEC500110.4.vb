@@ -17,8 +17,8 @@ Partial Public Class xFEC500110
     Dim ControlDeSelecciones As LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection
     Dim _OBJ_RECEPCION_PAGOS As CLS_RecepcionPagos
     ''' <summary>
-    ''' Together with mes this sets the first day of the open accounting period used to skip earlier
-    ''' invoice dates.
+    ''' Unused: the first day of the open accounting period, used to skip earlier invoice dates, is
+    ''' that of _CurrentYear and _CurrentMonth (LoadEjercicio).
     ''' </summary>
     Dim año As Integer
     Dim mes As Integer
@@ -28,7 +28,7 @@ Partial Public Class xFEC500110
     ''' products, then generates, posts, handles substitution credit notes, and prints or mails.
     ''' Failed checks skip a row, while missing payment accounts end the whole batch.
     ''' </summary>
-    Private Sub XtraBarButton1_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub XtraBarButton1_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbtnGenerarSAT.ItemClick
 
         Try
 
@@ -46,7 +46,7 @@ Partial Public Class xFEC500110
             ' Once set to False, this flag never goes back to True within the batch. Every later
             ' row then skips CFD generation, and the final summary message is not shown.
             Dim pdf As Boolean = True
-            If ControlDeSelecciones IsNot Nothing AndAlso ControlDeSelecciones.SelectedCount > 0 Then
+            If Marcador IsNot Nothing AndAlso Marcador.SelectedCount > 0 Then
                 Dim ObjOperacion As CLS_OperacionBAL = New CLS_OperacionBAL
                 Dim ObjOperacionSerieBAL As CLS_SerieBAL = New CLS_SerieBAL
                 Dim ObjTipoComprobante As CLS_TipoComprobanteBAL = New CLS_TipoComprobanteBAL
@@ -74,20 +74,20 @@ Partial Public Class xFEC500110
                 Dim periodoCerradoAux As Boolean = False
                 If dtFechaLimite = Windows.Forms.DialogResult.OK Then
 
-                    Me.ProgressBarMain1.Visible = True
-                    Me.ProgressBarMain1.BringToFront()
-                    Me.ProgressBarMain1.Reset()
+                    Me.XtraProgressControl1.Visible = True
+                    Me.XtraProgressControl1.BringToFront()
+                    Me.XtraProgressControl1.Reset()
                     ' One step per selected row. Rows that are skipped with Continue For, or that
                     ' fall outside the period, never step the bar.
-                    Me.ProgressBarMain1.MaxValue = Me.ControlDeSelecciones.SelectedCount
+                    Me.XtraProgressControl1.MaxValue = Me.Marcador.SelectedCount
                     Application.DoEvents()
 
                     Me._cleanGridGeneralDetail()
 
-                    For i As Integer = 0 To Me.ControlDeSelecciones.SelectedCount - 1
+                    For i As Integer = 0 To Me.Marcador.SelectedCount - 1
 
-                        Dim folio As Integer = TryCast(Me.ControlDeSelecciones.GetSelectedRow(i), DataRowView)("Folio")
-                        Dim serie As String = TryCast(Me.ControlDeSelecciones.GetSelectedRow(i), DataRowView)("Serie")
+                        Dim folio As Integer = TryCast(Me.Marcador.GetSelectedRow(i), DataRowView)(CN_ID_OPERACION)
+                        Dim serie As String = TryCast(Me.Marcador.GetSelectedRow(i), DataRowView)("Serie")
                         Dim objSerieInfo As CLS_SerieInfo = ObjOperacionSerieBAL.GetSeriesBySerie(serie)
                         ' Series marked OmitirFactura show a message for each such row and are
                         ' never generated.
@@ -103,10 +103,10 @@ Partial Public Class xFEC500110
                             OperacionItem.FechaFactura = fechaGlobal
                             OperacionItem.TipoComprobante = objTipoComprobanteInfo
 
-                            ' Dates before the first day of año/mes skip this row entirely: no
+                            ' Dates before the first day of the open period skip this row entirely: no
                             ' CFD, no posting and no progress step. The flag only changes the
                             ' wording of the final summary.
-                            If OperacionItem.InvoiceDate < New DateTime(año, mes, 1) Then
+                            If OperacionItem.InvoiceDate < New DateTime(_CurrentYear, _CurrentMonth, 1) Then
                                 periodoCerradoAux = True
                             Else
                                 ' An IDCliente of 0 means the client is looked up by RFC alone.
@@ -371,7 +371,7 @@ Partial Public Class xFEC500110
 
                                             ' Marking the grid row tells the view that this folio
                                             ' now has its XML, before posting runs.
-                                            TryCast(Me.ControlDeSelecciones.GetSelectedRow(i), DataRowView)("xmlAsignado") = 1
+                                            TryCast(Me.Marcador.GetSelectedRow(i), DataRowView)("xmlAsignado") = 1
                                             If bContabiliza Then
                                                 If ObjInfoGeneral.idCxCProcesoDeContabilizacion = 0 Then
                                                     Dim Err As String = String.Empty
@@ -492,7 +492,7 @@ Partial Public Class xFEC500110
                                             ' Invoices with a positive IDFacturaFija are not
                                             ' updated through ActualizaInformacion.
                                             If OperacionItem.IDFacturaFija() <= 0 Then
-                                                ActualizaInformacion(comprobanteInfo, OperacionItem)
+                                                SendInvoice(comprobanteInfo, OperacionItem)
                                             End If
 
                                             ' The new comprobante is printed or mailed only after
@@ -515,7 +515,7 @@ Partial Public Class xFEC500110
                                     ' This step is reached only by rows that have detail lines and
                                     ' pass the date check. The bar can therefore stop short of
                                     ' MaxValue when rows are skipped.
-                                    Me.ProgressBarMain1.PerformStep()
+                                    Me.XtraProgressControl1.PerformStep()
                                     Application.DoEvents()
                                 Else
                                     MessageBox.Show("Emisión Abortada" & vbCrLf &
@@ -529,14 +529,14 @@ Partial Public Class xFEC500110
 
                     Next
 
-                    Me.ProgressBarMain1.Visible = False
+                    Me.XtraProgressControl1.Visible = False
                     ' The selection is cleared before the pending list is reloaded. The Finally
                     ' block clears it again on every exit path.
-                    Me.ControlDeSelecciones.ClearSelection()
-                    Me.ControlDeSelecciones.ClearSelection()
+                    Me.Marcador.ClearSelection()
+                    Me.Marcador.ClearSelection()
 
                     'Cargamos nuevamente los comprobantes
-                    Call ShowEmisorPendientes()
+                    Call UpdateOperations()
 
                     If pdf = True Then
                         Dim MSN As String = "Proceso terminado"
@@ -583,8 +583,8 @@ Partial Public Class xFEC500110
         Finally
             ' This also runs on Exit Sub and Return, so the bar is hidden and the selection
             ' cleared on early exits too.
-            Me.ProgressBarMain1.Visible = False
-            Me.ControlDeSelecciones.ClearSelection()
+            Me.XtraProgressControl1.Visible = False
+            Me.Marcador.ClearSelection()
         End Try
 
     End Sub

@@ -17,21 +17,21 @@ Partial Public Class xFEC500110
     Inherits eBookGeneralRibbonForm
 
     ''' <summary>
-    ''' Check-mark selection on grdOperaciones. Every handler reads the checked rows from here
+    ''' Check-mark selection on gridViewComprasGenerarFiscales. Every handler reads the checked rows from here
     ''' rather than from the focused row, so it must be assigned before any button is clicked.
     ''' </summary>
     Private m_xCC As GridCheckMarksSelection
 
     Private Sub ExportTo(sender As Object, e As ItemClickEventArgs)
-        Dim l_strExportFile As String = CLS_Excel.ExportAndOpenExcelFile(grdOperaciones)
+        Dim l_strExportFile As String = CLS_Excel.ExportAndOpenExcelFile(gridViewComprasGenerarFiscales)
     End Sub
 
-    Private Sub PrintGrid(sender As Object, e As ItemClickEventArgs)
-        grdOperaciones.ShowPrintPreview()
+    Private Sub PrintGrid(sender As Object, e As ItemClickEventArgs) Handles bbtnArchivoPDFEvento.ItemClick
+        gridViewComprasGenerarFiscales.ShowPrintPreview()
     End Sub
 
     Private Sub Find(sender As Object, e As ItemClickEventArgs)
-        Call grdOperaciones.ShowFindPanel()
+        Call gridViewComprasGenerarFiscales.ShowFindPanel()
     End Sub
 
     ''' <summary>
@@ -42,21 +42,21 @@ Partial Public Class xFEC500110
         Try
             ' Editing needs exactly one checked row. Checking more than one clears the whole
             ' selection so the user picks again.
-            If m_xCC.SelectedCount = 0 Then
+            If Marcador.SelectedCount = 0 Then
                 MessageBox.Show(ResourceMessages.MSG_3_SELECT_ONE_OPERATION, ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
-            If m_xCC.SelectedCount > 1 Then
+            If Marcador.SelectedCount > 1 Then
                 MessageBox.Show(String.Format(ResourceMessages.MSG_3_SELECT_ONE_OPERATION_ONLY, ResourceMessages.MSG_3_ONE), ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                m_xCC.ClearSelection()
+                Marcador.ClearSelection()
                 Exit Sub
             End If
 
             ' The grid cell is converted implicitly to Integer. If the checked row is not a
             ' DataRowView, TryCast gives Nothing, the indexer throws, and the Catch shows the
             ' message.
-            Dim l_lngOperationId As Integer = TryCast(m_xCC.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
+            Dim l_lngOperationId As Integer = TryCast(Marcador.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
             Using xEditor As New xFEC860010
                 xEditor.OperationId = l_lngOperationId
                 xEditor.ShowDialog()
@@ -77,21 +77,21 @@ Partial Public Class xFEC500110
             Me.Cursor = Cursors.WaitCursor
             Try
 
-                If m_xCC.SelectedCount = 0 Then
+                If Marcador.SelectedCount = 0 Then
                     MessageBox.Show(ResourceMessages.MSG_3_SELECT_ONE_OPERATION, ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If
 
-                If m_xCC.SelectedCount > 1 Then
+                If Marcador.SelectedCount > 1 Then
                     MessageBox.Show(String.Format(ResourceMessages.MSG_3_SELECT_ONE_OPERATION_ONLY, ResourceMessages.MSG_3_ONE), ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    m_xCC.ClearSelection()
+                    Marcador.ClearSelection()
                     Exit Sub
                 End If
 
                 ' The two checks above leave exactly one checked row at this point.
-                If m_xCC IsNot Nothing AndAlso m_xCC.SelectedCount > 0 Then
-                    l_lngOperationId = TryCast(m_xCC.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
-                    l_strSerie = TryCast(m_xCC.GetSelectedRow(0), System.Data.DataRowView)("Serie")
+                If Marcador IsNot Nothing AndAlso Marcador.SelectedCount > 0 Then
+                    l_lngOperationId = TryCast(Marcador.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
+                    l_strSerie = TryCast(Marcador.GetSelectedRow(0), System.Data.DataRowView)("Serie")
 
                     Dim l_oSerieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(l_strSerie)
                     Dim l_xTipoComprobante As CLS_TipoComprobanteInfo = New CLS_TipoComprobanteBAL().GetTipoComprobante(CInt(l_oSerieInfo.OperationType))
@@ -113,7 +113,7 @@ Partial Public Class xFEC500110
             Finally
                 ' Runs on every path, including the early exits and errors, so after any
                 ' attempt the selection always starts empty.
-                m_xCC.ClearSelection()
+                Marcador.ClearSelection()
                 Me.bEnableEvents = True
                 Me.Cursor = Cursors.Default
             End Try
@@ -126,20 +126,20 @@ Partial Public Class xFEC500110
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
             Try
-                If m_xCC.SelectedCount = 0 Then
+                If Marcador.SelectedCount = 0 Then
                     MessageBox.Show(ResourceMessages.MSG_3_SELECT_ONE_OPERATION, ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If
 
-                If m_xCC.SelectedCount > 1 Then
+                If Marcador.SelectedCount > 1 Then
                     MessageBox.Show(String.Format(ResourceMessages.MSG_3_SELECT_ONE_OPERATION_ONLY, ResourceMessages.MSG_3_ONE), ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    m_xCC.ClearSelection()
+                    Marcador.ClearSelection()
                     Exit Sub
                 End If
 
-                If m_xCC IsNot Nothing AndAlso m_xCC.SelectedCount > 0 Then
-                    l_lngOperationId = TryCast(m_xCC.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
-                    l_strSerie = TryCast(m_xCC.GetSelectedRow(0), System.Data.DataRowView)("Serie")
+                If Marcador IsNot Nothing AndAlso Marcador.SelectedCount > 0 Then
+                    l_lngOperationId = TryCast(Marcador.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
+                    l_strSerie = TryCast(Marcador.GetSelectedRow(0), System.Data.DataRowView)("Serie")
 
                     Dim l_oSerieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(l_strSerie)
                     Dim l_xTipoComprobante As CLS_TipoComprobanteInfo = New CLS_TipoComprobanteBAL().GetTipoComprobante(CInt(l_oSerieInfo.OperationType))
@@ -157,7 +157,7 @@ Partial Public Class xFEC500110
                 ' in the complement error text.
                 MessageBox.Show(String.Format(ResourceMessages.MSG_3_ERROR_CREATING_COMPLEMENT, ex.Message))
             Finally
-                m_xCC.ClearSelection()
+                Marcador.ClearSelection()
                 Me.bEnableEvents = True
                 Me.Cursor = Cursors.Default
             End Try
@@ -168,18 +168,18 @@ Partial Public Class xFEC500110
         ' Same one-row rule as editing an operation, followed by the partial-services editor
         ' for that operation.
         Try
-            If m_xCC.SelectedCount = 0 Then
+            If Marcador.SelectedCount = 0 Then
                 MessageBox.Show(ResourceMessages.MSG_3_SELECT_ONE_OPERATION, ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
-            If m_xCC.SelectedCount > 1 Then
+            If Marcador.SelectedCount > 1 Then
                 MessageBox.Show(String.Format(ResourceMessages.MSG_3_SELECT_ONE_OPERATION_ONLY, ResourceMessages.MSG_3_ONE), ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                m_xCC.ClearSelection()
+                Marcador.ClearSelection()
                 Exit Sub
             End If
 
-            Dim l_lngOperationId As Integer = TryCast(m_xCC.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
+            Dim l_lngOperationId As Integer = TryCast(Marcador.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
 
             Dim l_oBook As New CLS_Book()
             ' Loads the book named by CLS_ServiciosParcialesBAL.BookName before the editor
@@ -198,14 +198,14 @@ Partial Public Class xFEC500110
     Private Sub cmdComplementoComercioExterior_Click(sender As Object, e As ItemClickEventArgs)
         Dim l_lngOperationId As Integer, l_strSerie As String, l_oSerieInfo As CLS_SerieInfo
         Try
-            If m_xCC.SelectedCount = 0 Then
+            If Marcador.SelectedCount = 0 Then
                 MessageBox.Show(ResourceMessages.MSG_3_SELECT_ONE_OPERATION, ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
-            If m_xCC.SelectedCount > 1 Then
+            If Marcador.SelectedCount > 1 Then
                 MessageBox.Show(String.Format(ResourceMessages.MSG_3_SELECT_ONE_OPERATION_ONLY, ResourceMessages.MSG_3_ONE), ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                m_xCC.ClearSelection()
+                Marcador.ClearSelection()
                 Exit Sub
             End If
 
@@ -218,10 +218,10 @@ Partial Public Class xFEC500110
                 l_oCFDIMaster.ComercioExterior()
             End If
 
-            l_lngOperationId = TryCast(m_xCC.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
+            l_lngOperationId = TryCast(Marcador.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
             ' Reads the serie through CN_SERIE. The book id for the editor depends on
             ' resolving this serie.
-            l_strSerie = TryCast(m_xCC.GetSelectedRow(0), System.Data.DataRowView)(CN_SERIE)
+            l_strSerie = TryCast(Marcador.GetSelectedRow(0), System.Data.DataRowView)(CN_SERIE)
             l_oSerieInfo = New CLS_SerieBAL().GetSeriesBySerie(l_strSerie)
             Dim l_oOperacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(l_oSerieInfo, l_lngOperationId)
 
@@ -240,18 +240,18 @@ Partial Public Class xFEC500110
     Private Sub cmdComplementoTuristaAA_Click(sender As Object, e As ItemClickEventArgs)
         ' Same one-row rule, followed by the xFEC960010 editor for the checked operation.
         Try
-            If m_xCC.SelectedCount = 0 Then
+            If Marcador.SelectedCount = 0 Then
                 MessageBox.Show(ResourceMessages.MSG_3_SELECT_ONE_OPERATION, ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
-            If m_xCC.SelectedCount > 1 Then
+            If Marcador.SelectedCount > 1 Then
                 MessageBox.Show(String.Format(ResourceMessages.MSG_3_SELECT_ONE_OPERATION_ONLY, ResourceMessages.MSG_3_ONE), ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                m_xCC.ClearSelection()
+                Marcador.ClearSelection()
                 Exit Sub
             End If
 
-            Dim l_lngOperationId As Integer = TryCast(m_xCC.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
+            Dim l_lngOperationId As Integer = TryCast(Marcador.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
 
             Dim l_oBook As New CLS_Book()
             ' Loads the book named by CLS_INEBAL.BookName before the editor opens. Only the
@@ -270,19 +270,19 @@ Partial Public Class xFEC500110
     Private Sub cmdEditComplInstEduc_Click(sender As Object, e As ItemClickEventArgs)
         Dim l_lngOperationId As Integer, l_strSerie As String
         Try
-            If m_xCC.SelectedCount = 0 Then
+            If Marcador.SelectedCount = 0 Then
                 MessageBox.Show(ResourceMessages.MSG_3_SELECT_ONE_OPERATION, ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
-            If m_xCC.SelectedCount > 1 Then
+            If Marcador.SelectedCount > 1 Then
                 MessageBox.Show(String.Format(ResourceMessages.MSG_3_SELECT_ONE_OPERATION_ONLY, ResourceMessages.MSG_3_ONE), ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                m_xCC.ClearSelection()
+                Marcador.ClearSelection()
                 Exit Sub
             End If
 
-            l_lngOperationId = TryCast(m_xCC.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
-            l_strSerie = TryCast(m_xCC.GetSelectedRow(0), System.Data.DataRowView)(CN_SERIE)
+            l_lngOperationId = TryCast(Marcador.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
+            l_strSerie = TryCast(Marcador.GetSelectedRow(0), System.Data.DataRowView)(CN_SERIE)
 
             Dim l_oSerieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(l_strSerie)
             Dim l_xTipoComprobante As CLS_TipoComprobanteInfo = New CLS_TipoComprobanteBAL().GetTipoComprobante(CInt(l_oSerieInfo.OperationType))
@@ -307,22 +307,22 @@ Partial Public Class xFEC500110
         ' become 12.
         Dim l_dblComplementoId As Double, l_strSerie As String, l_oSerieInfo As CLS_SerieInfo
         Try
-            If m_xCC.SelectedCount = 0 Then
+            If Marcador.SelectedCount = 0 Then
                 ' This handler and the audit editor use the complement messages instead of the
                 ' operation messages for the selection checks.
                 MessageBox.Show(ResourceMessages.MSG_3_SELECT_ONE_COMPLEMENT, ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
-            If m_xCC.SelectedCount > 1 Then
+            If Marcador.SelectedCount > 1 Then
                 MessageBox.Show(String.Format(ResourceMessages.MSG_3_SELECT_ONE_COMPLEMENT_ONLY, ResourceMessages.MSG_3_ONE), ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                m_xCC.ClearSelection()
+                Marcador.ClearSelection()
                 Exit Sub
             End If
 
-            If m_xCC.SelectedCount > 0 Then
-                l_dblComplementoId = TryCast(m_xCC.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
-                l_strSerie = TryCast(m_xCC.GetSelectedRow(0), System.Data.DataRowView)(CN_SERIE)
+            If Marcador.SelectedCount > 0 Then
+                l_dblComplementoId = TryCast(Marcador.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
+                l_strSerie = TryCast(Marcador.GetSelectedRow(0), System.Data.DataRowView)(CN_SERIE)
                 l_oSerieInfo = New CLS_SerieBAL().GetSeriesBySerie(l_strSerie)
                 ' GetOperacion takes the serie looked up from the row, so the row's Serie
                 ' column must name an existing serie.
@@ -345,38 +345,38 @@ Partial Public Class xFEC500110
                         .OperationId = l_dblComplementoId
                         .ShowDialog()
                     End With
-                    m_xCC.ClearSelection()
+                    Marcador.ClearSelection()
                     ' ShowDialog is modal, so the refresh runs only after the editor has
                     ' closed and shows its changes.
-                    Call ActualizaGrid()
+                    Call UpdateOperations()
                 End If
             End If
         Catch ex As Exception
         End Try
     End Sub
 
-    Private Sub cmdEnviarOperacion_Click(sender As Object, e As ItemClickEventArgs)
+    Private Sub cmdEnviarOperacion_Click(sender As Object, e As ItemClickEventArgs) Handles bbtnEliminarEvento.ItemClick
         Try
             ' Deletes every checked row, not just one, and only after the user answers Yes.
             ' With nothing checked the prompt is never shown and nothing happens.
-            If m_xCC.SelectedCount > 0 AndAlso MessageBox.Show(ResourceMessages.MSG_3_LAST_CHANCE_TO_CANCEL_THIS_RECORD, ResourceMessages.TITLE_ERROR, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                progOperacion.Visible = True
-                progOperacion.BringToFront()                  'De la pila la manda hasta el frente
-                progOperacion.Reset()
+            If Marcador.SelectedCount > 0 AndAlso MessageBox.Show(ResourceMessages.MSG_3_LAST_CHANCE_TO_CANCEL_THIS_RECORD, ResourceMessages.TITLE_ERROR, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                XtraProgressControl1.Visible = True
+                XtraProgressControl1.BringToFront()                  'De la pila la manda hasta el frente
+                XtraProgressControl1.Reset()
                 ' One PerformStep per deleted row, so the bar reaches MaxValue exactly when
                 ' the loop ends.
-                progOperacion.MaxValue = m_xCC.SelectedCount
+                XtraProgressControl1.MaxValue = Marcador.SelectedCount
                 ' The loop runs on the UI thread, so DoEvents lets the progress bar repaint
                 ' before and between deletions.
                 Application.DoEvents()
                 ' VB For bounds are inclusive, so the last index is the count minus one. For
                 ' example, 3 checked rows give indexes 0 To 2.
-                Dim l_lngTotalRows As Integer = m_xCC.SelectedCount - 1
+                Dim l_lngTotalRows As Integer = Marcador.SelectedCount - 1
                 For l_lngRenglon As Integer = 0 To l_lngTotalRows
                     ' Each row's id and serie are read by index from the check-mark selection,
                     ' so the selection must not change while the loop runs.
-                    Dim l_dblOperationId As Double = TryCast(m_xCC.GetSelectedRow(l_lngRenglon), System.Data.DataRowView)(CN_ID_OPERACION)
-                    Dim l_strSerie As String = TryCast(m_xCC.GetSelectedRow(l_lngRenglon), System.Data.DataRowView)(CN_SERIE)
+                    Dim l_dblOperationId As Double = TryCast(Marcador.GetSelectedRow(l_lngRenglon), System.Data.DataRowView)(CN_ID_OPERACION)
+                    Dim l_strSerie As String = TryCast(Marcador.GetSelectedRow(l_lngRenglon), System.Data.DataRowView)(CN_SERIE)
                     Dim l_oSerieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(l_strSerie)
                     Dim lobol_OPeracionBAL As CLS_OperacionBAL = New CLS_OperacionBAL()
                     ' Each row is deleted under the BookId of its own serie, so checked rows
@@ -384,14 +384,14 @@ Partial Public Class xFEC500110
                     ' loop stops silently, rows already deleted stay deleted, and the grid is
                     ' not refreshed.
                     lobol_OPeracionBAL.Delete(l_oSerieInfo.BookId, CInt(l_dblOperationId))
-                    progOperacion.PerformStep()
+                    XtraProgressControl1.PerformStep()
                     Application.DoEvents()
                 Next
-                progOperacion.Visible = False
+                XtraProgressControl1.Visible = False
                 ' Clear before refreshing so no check marks remain pointing at rows that no
                 ' longer exist.
-                m_xCC.ClearSelection()
-                Call ActualizaGrid()
+                Marcador.ClearSelection()
+                Call UpdateOperations()
             End If
         Catch ex As Exception
         End Try
@@ -400,20 +400,20 @@ Partial Public Class xFEC500110
     Private Sub cmdEditaOperacionAuditar_Click(sender As Object, e As ItemClickEventArgs)
         Dim l_dblOperationId As Double, l_strSerie As String, l_oSerieInfo As CLS_SerieInfo
         Try
-            If m_xCC.SelectedCount = 0 Then
+            If Marcador.SelectedCount = 0 Then
                 MessageBox.Show(ResourceMessages.MSG_3_SELECT_ONE_COMPLEMENT, ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
-            If m_xCC.SelectedCount > 1 Then
+            If Marcador.SelectedCount > 1 Then
                 MessageBox.Show(String.Format(ResourceMessages.MSG_3_SELECT_ONE_COMPLEMENT_ONLY, ResourceMessages.MSG_3_ONE), ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                m_xCC.ClearSelection()
+                Marcador.ClearSelection()
                 Exit Sub
             End If
 
-            If m_xCC.SelectedCount > 0 Then
-                l_dblOperationId = TryCast(m_xCC.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
-                l_strSerie = TryCast(m_xCC.GetSelectedRow(0), System.Data.DataRowView)(CN_SERIE)
+            If Marcador.SelectedCount > 0 Then
+                l_dblOperationId = TryCast(Marcador.GetSelectedRow(0), System.Data.DataRowView)(CN_ID_OPERACION)
+                l_strSerie = TryCast(Marcador.GetSelectedRow(0), System.Data.DataRowView)(CN_SERIE)
                 l_oSerieInfo = New CLS_SerieBAL().GetSeriesBySerie(l_strSerie)
                 Dim l_oOperacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(l_oSerieInfo, CInt(l_dblOperationId))
                 Dim l_oTipoComprobanteBAL As CLS_TipoComprobanteBAL = New CLS_TipoComprobanteBAL
@@ -445,8 +445,8 @@ Partial Public Class xFEC500110
                             .ShowDialog()
                         End With
                     End If
-                    m_xCC.ClearSelection()
-                    Call ActualizaGrid()
+                    Marcador.ClearSelection()
+                    Call UpdateOperations()
                 End If
             End If
         Catch ex As Exception

@@ -40,19 +40,19 @@ Partial Public Class xFEC500110
         Try
             ' Exactly one pre-invoice must be checked. With more than one, the selection is
             ' cleared and nothing is linked.
-            If _WorkingGrid.SelectedCount = 0 Then
+            If Marcador.SelectedCount = 0 Then
                 MessageBox.Show(My.Resources.eFac500110vb_LinkFacturasFijas_ClickingSelPreFacTxt, My.Resources.MinetraAvisoCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
-            ElseIf _WorkingGrid.SelectedCount > 1 Then
+            ElseIf Marcador.SelectedCount > 1 Then
                 MessageBox.Show(String.Format(My.Resources.eFac500110vb_LinkFacturasFijas_ClickJustOnePreFac, My.Resources.eFac500110vb_LinkFacturasFijas_ClickButtonSynchronizeTransactions), My.Resources.MinetraAvisoCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                _WorkingGrid.ClearSelection()
+                Marcador.ClearSelection()
                 Exit Sub
-            ElseIf _WorkingGrid.SelectedCount > 0 Then
+            ElseIf Marcador.SelectedCount > 0 Then
 
                 ' The id is read as Double and passed to the dialog as is, but truncated with CInt
                 ' for the operation lookup.
-                Dim id As Double = CType(TryCast(_WorkingGrid.GetSelectedRow(0), DataRowView).Item(My.Resources.field_id), Double)
-                Dim serie As String = CType(TryCast(_WorkingGrid.GetSelectedRow(0), DataRowView).Item(My.Resources.field_Serie_Fecha), String)
+                Dim id As Double = CType(TryCast(Marcador.GetSelectedRow(0), DataRowView).Item(CN_ID_OPERACION), Double)
+                Dim serie As String = CType(TryCast(Marcador.GetSelectedRow(0), DataRowView).Item(CN_SERIE), String)
                 Dim serieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(serie)
                 Dim operacion = New CLS_OperacionBAL().GetOperacion(serieInfo, CInt(id))
                 Dim tipocomprobante = New CLS_TipoComprobanteBAL(), TipoComprobanteInfo = New CLS_TipoComprobanteInfo
@@ -68,7 +68,7 @@ Partial Public Class xFEC500110
                 If serieInfo.BookId > 0 Then
                     Dim formFacturasFijas = New xFEC590010 With {.SerieInfo = serieInfo, .OperationId = id}
                     formFacturasFijas.ShowDialog()
-                    _WorkingGrid.ClearSelection()
+                    Marcador.ClearSelection()
                     ' Reloads the grid so the linked pre-invoice shows its new status.
                     UpdateOperations()
                 End If
@@ -128,7 +128,7 @@ Partial Public Class xFEC500110
 
             Dim _Comptype As List(Of CLS_TipoComprobanteInfo) = New CLS_TipoComprobanteBAL().GetTiposComprobante()
 
-            With ComboBoxViewSeries.Properties.Items
+            With cmbRepositorio.Properties.Items
                 .BeginUpdate()
                 For Each _ComprobanteTypeInfo As CLS_TipoComprobanteInfo In _Comptype
                     .Add(_ComprobanteTypeInfo.Descripcion)
@@ -171,7 +171,7 @@ Partial Public Class xFEC500110
             ' Depends on _GeneratedFieldsList, so LoadOperationFields must have run first.
             _Operations = operation.GetOperacionesPendientesTable(_GeneratedFieldsList, Nothing)
 
-            _RecepcionPagos = New CLS_RecepcionPagos With {.ProgramMessageBarStaticItem = ProgramMessageBarStaticItem, .SplashScreenManager1 = _ProgressBarControl}
+            _RecepcionPagos = New CLS_RecepcionPagos With {.ProgramMessageBarStaticItem = ProgramMessageBarStaticItem, .SplashScreenManager1 = SplashScreenManager1}
             UpdateDataSource()
 
         Catch ex As Exception
@@ -184,14 +184,14 @@ Partial Public Class xFEC500110
         Try
             ' The grid is unbound and pending UI messages are processed before the new view is
             ' bound.
-            _BandedGridView.DataSource = Nothing
+            xtraGridComprasGenerarFiscales.DataSource = Nothing
             System.Windows.Forms.Application.DoEvents()
             _DataView = New DataView(_Operations)
             ' Only rows being sent or already sent to recurring invoicing are shown. Single quotes
             ' in ViewSeries are doubled to keep the filter expression valid. Like '*x' matches
-            ' Serie_Fecha values that end with ViewSeries.
-            _DataView.RowFilter = "Estatus in ('Enviando a Facturas Fijas','Enviado a Facturas Fijas')" & IIf(ViewSeries <> String.Empty, String.Format(" and Serie_Fecha Like '*{0}'", Replace(ViewSeries, "'", "''")), String.Empty)
-            _BandedGridView.DataSource = _DataView
+            ' Serie values that end with ViewSeries.
+            _DataView.RowFilter = "Estatus in ('Enviando a Facturas Fijas','Enviado a Facturas Fijas')" & IIf(ViewSeries <> String.Empty, String.Format(" and Serie Like '*{0}'", Replace(ViewSeries, "'", "''")), String.Empty)
+            xtraGridComprasGenerarFiscales.DataSource = _DataView
             System.Windows.Forms.Application.DoEvents()
         Catch ex As Exception
             MessageBox.Show(String.Format(My.Resources.eFac00110_UpdateDataSource, ex.Message))
@@ -199,8 +199,8 @@ Partial Public Class xFEC500110
         End Try
     End Sub
     Private Sub CenterProgessBar()
-        _ProgressBarControl.Top = Me.ClientSize.Height / 2 - _ProgressBarControl.Height / 2
-        _ProgressBarControl.Left = Me.ClientSize.Width / 2 - _ProgressBarControl.Width / 2
+        XtraProgressControl1.Top = Me.ClientSize.Height / 2 - XtraProgressControl1.Height / 2
+        XtraProgressControl1.Left = Me.ClientSize.Width / 2 - XtraProgressControl1.Width / 2
     End Sub
     Private Sub LoadOperationFields()
         Try
@@ -224,7 +224,7 @@ Partial Public Class xFEC500110
                     xColumn.SummaryItem.DisplayFormat = My.Resources.EFAC500110_DisplayFormat_Money
                     xColumn.DisplayFormat.FormatString = My.Resources.EFAC500110_DisplayFormat_Money
                     xColumn.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Custom
-                    _BandedGridView.Columns.Add(xColumn)
+                    gridViewComprasGenerarFiscales.Columns.Add(xColumn)
                 Next
             End If
         Catch
@@ -382,7 +382,7 @@ Partial Public Class xFEC500110
         End Try
     End Sub
 
-    Private Sub Operations_Click(sender As Object, e As ItemClickEventArgs)
+    Private Sub Operations_Click(sender As Object, e As ItemClickEventArgs) Handles ButtonEnviarAFacturasFijas.ItemClick
         ' bEnableEvents blocks re-entry while a send is running. Finally restores it even on the
         ' early Return.
         If Me.bEnableEvents Then
@@ -392,9 +392,9 @@ Partial Public Class xFEC500110
 
                 ' The confirmation names the focused row, but the send uses the grid's checked
                 ' selection.
-                If MessageBox.Show(String.Format(My.Resources.EFAC500110_ConfirmationAuthorizedPreFac, _BandedGridView.GetFocusedRowCellValue(GridColumnId), _BandedGridView.GetFocusedRowCellValue(GridColumnSerieFecha)), My.Resources.MinetraConfirmationCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+                If MessageBox.Show(String.Format(My.Resources.EFAC500110_ConfirmationAuthorizedPreFac, gridViewComprasGenerarFiscales.GetFocusedRowCellValue(CN_ID_OPERACION), gridViewComprasGenerarFiscales.GetFocusedRowCellValue(CN_SERIE)), My.Resources.MinetraConfirmationCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                     SetProgramMessage(My.Resources.eFAC500210_Sincronizando_a_FacturasFijas)
-                    If _Operation.SendPreFacToFacturasFijas(_WorkingGrid) Then
+                    If mInvoices.SendPreFacToFacturasFijas(Marcador) Then
                         MessageBox.Show(My.Resources.EFAC500110_OKAuthorizedPreFac, My.Resources.MinetraAvisoCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Return
                     End If

@@ -68,7 +68,7 @@ Partial Public Class xFEC501010
         ' menu then receives an empty id.
         Dim lCatId As String = String.Empty
         For Each oTipoCOmprobante As CLS_TipoComprobanteInfo In New CLS_TipoComprobanteBAL().GetTiposComprobanteParaEmision
-            If oTipoCOmprobante.TipoOperacion = (Catalogos.TipoOperacion.Factura) Then
+            If oTipoCOmprobante.TipoOperacion = (TipoOperacion.Factura) Then
                 lCatId = oTipoCOmprobante.Id.ToString()
                 Exit For
             End If
@@ -77,7 +77,7 @@ Partial Public Class xFEC501010
         ' The selection is cleared before refreshing so no stale check marks remain on the
         ' reloaded rows.
         Me.ga.ClearSelection()
-        UpdateGridView()
+        cargarSeries()
     End Sub
 
     ''' <summary>
@@ -86,7 +86,7 @@ Partial Public Class xFEC501010
     ''' </summary>
     Private Sub SaveGridLayout(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
-            Call SaveDevexpressLayout(Me, GridView1)
+            Call SaveDevexpressLayout(Me, GridView)
         Catch ex As Exception
             ' Do Nothing
         End Try
@@ -94,21 +94,21 @@ Partial Public Class xFEC501010
 
     Private Sub frm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         FormNameBarStaticItem.Caption = Me.Name
-        LoadOperations()
-        InitializeGrid()
-        UpdateGridView()
+        loadFieldsGeneralConfig()
+        SetPermissions()
+        cargarSeries()
         ' The check-mark selection is attached after the first grid refresh, so the handlers below
         ' assume it exists once loading has finished.
-        ga = New GridCheckMarksSelection(Me.GridView1)
-        ProgressControl.Visible = False
-        GridView1.ShowFindPanel()
-        ConfigGrid()
+        ga = New GridCheckMarksSelection(Me.GridView)
+        XtraProgressControl.Visible = False
+        GridView.ShowFindPanel()
+        ShowProgressControlEvent()
         ' Every column filters by substring match instead of the default condition.
-        For i As Integer = 0 To Convert.ToInt32(GridView1.Columns.Count) - 1 Step 1
-            GridView1.Columns(i).OptionsFilter.AutoFilterCondition = AutoFilterCondition.Contains
+        For i As Integer = 0 To Convert.ToInt32(GridView.Columns.Count) - 1 Step 1
+            GridView.Columns(i).OptionsFilter.AutoFilterCondition = AutoFilterCondition.Contains
         Next
         ' Restored last, so a saved layout is applied over the grid defaults set above.
-        Call RestoreDevexpressLayout(Me, GridView1)
+        Call RestoreDevexpressLayout(Me, GridView)
     End Sub
 
     Private Sub InitializeInfo(ByVal sender As Object, ByVal e As ItemClickEventArgs)
@@ -143,7 +143,7 @@ Partial Public Class xFEC501010
                         ' Cleared and reloaded after the dialog closes so the grid reflects any
                         ' changes made in the detail.
                         Me.ga.ClearSelection()
-                        UpdateGridView()
+                        cargarSeries()
                     End If
                 End If
             End If
@@ -159,12 +159,12 @@ Partial Public Class xFEC501010
             Dim oSerieBAL As New CLS_SerieBAL()
             Dim oTipoComprobanteBAL As New CLS_TipoComprobanteBAL
 
-            ' Visibilidad del ProgressControl.
-            ProgressControl.Visible = True
-            ProgressControl.BringToFront()
-            ProgressControl.Reset()
+            ' Visibilidad del XtraProgressControl.
+            XtraProgressControl.Visible = True
+            XtraProgressControl.BringToFront()
+            XtraProgressControl.Reset()
             ' Only one document can pass the checks below, so this run takes at most one step.
-            ProgressControl.MaxValue = ga.SelectedCount
+            XtraProgressControl.MaxValue = ga.SelectedCount
             Application.DoEvents()
 
             ' Selección válida.
@@ -201,20 +201,20 @@ Partial Public Class xFEC501010
                 oOperacion.InvoiceDate = Now()
                 oOperacion.TipoComprobante = oTipoComprobante
                 CLS_FacturaPreview.ShowPreviewSelector(oOperacion, oSerie, oTipoComprobante)
-                ProgressControl.PerformStep()
+                XtraProgressControl.PerformStep()
                 Application.DoEvents()
             Else
                 MessageBox.Show("Debe seleccionar un elemento para su impresión rápida.")
             End If
-            ' Visibilidad del ProgressControl.
-            ProgressControl.Visible = False
+            ' Visibilidad del XtraProgressControl.
+            XtraProgressControl.Visible = False
             Me.ga.ClearSelection()
         Catch ex As Exception
             ' The exception message is appended directly to the text, with no separator.
             MessageBox.Show(String.Format("Error al imprimir documento{0}", ex.Message))
         Finally
-            ' Visibilidad del ProgressControl.
-            ProgressControl.Visible = False
+            ' Visibilidad del XtraProgressControl.
+            XtraProgressControl.Visible = False
             Me.ga.ClearSelection()
         End Try
     End Sub

@@ -46,25 +46,25 @@ Partial Public Class xFEC501010
 
     Private intBookPositionSerie As Integer
 
-    Private Sub mnu_change_batch_both_operation_methods_Click(a As Object, b As ItemClickEventArgs)
+    Private Sub mnu_change_batch_both_operation_methods_Click(a As Object, b As ItemClickEventArgs) Handles mnu_change_batch_serie_methods_.ItemClick
         Try
             '-- Verifica que se haya seleccionado algo
-            If _gridChecks.SelectedCount = 0 Then
+            If ga.SelectedCount = 0 Then
                 MessageBox.Show("Por favor selecciona una capítulo para modificar la(s) serie(s) de operación(es).", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
             '-- Verifica que se haya seleccionado una sola fila
-            If _gridChecks.SelectedCount > 1 Then
+            If ga.SelectedCount > 1 Then
                 MessageBox.Show("Por favor selecciona solamente una operación para modificar la serie.", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 ' When more than one row is checked, all checks are cleared so the user starts a
                 ' new single selection.
-                _gridChecks.ClearSelection()
+                ga.ClearSelection()
                 Exit Sub
             End If
             ' The checked row must be a DataRowView with an integer "Id" column. Any other row
             ' makes the indexer throw, and the error is shown by the Catch below.
-            Dim intOductioId As Integer = TryCast(_gridChecks.GetSelectedRow(0), DataRowView).Item("Id")
+            Dim intOductioId As Integer = TryCast(ga.GetSelectedRow(0), DataRowView).Item("Id")
 
             Call (New CLS_Book).GetBook(CLS_INEBAL.BookName)
 
@@ -77,27 +77,27 @@ Partial Public Class xFEC501010
         End Try
     End Sub
 
-    Private Sub CancelarOperacion_Click(a As Object, b As ItemClickEventArgs)
+    Private Sub CancelarOperacion_Click(a As Object, b As ItemClickEventArgs) Handles mnu_operations_cancel_.ItemClick
         Try
 
             '-- Verifica que se haya seleccionado algo
-            If _gridChecks.SelectedCount = 0 Then
+            If ga.SelectedCount = 0 Then
                 MessageBox.Show("Por favor selecciona una capítulo para modificar la(s) serie(s) de operación(es).", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
             '-- Verifica que se haya seleccionado una sola fila
-            If _gridChecks.SelectedCount > 1 Then
+            If ga.SelectedCount > 1 Then
                 MessageBox.Show("Por favor selecciona solamente una operación para modificar la serie.", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                _gridChecks.ClearSelection()
+                ga.ClearSelection()
                 Exit Sub
             End If
 
 
             ' "Id" and "Serie" come from the same checked row. The series is looked up by its
             ' text, so it must match an existing series.
-            Dim intOductioId As Integer = TryCast(_gridChecks.GetSelectedRow(0), DataRowView).Item("Id")
-            Dim strSerie As String = TryCast(_gridChecks.GetSelectedRow(0), DataRowView).Item("Serie")
+            Dim intOductioId As Integer = TryCast(ga.GetSelectedRow(0), DataRowView).Item("Id")
+            Dim strSerie As String = TryCast(ga.GetSelectedRow(0), DataRowView).Item("Serie")
             Dim objSerie As CLS_SerieInfo = (New CLS_SerieBAL).GetSeriesBySerie(strSerie)
 
             Dim objTipoComprobanteBAL As New CLS_TipoComprobanteBAL
@@ -165,7 +165,7 @@ Partial Public Class xFEC501010
 
             Dim objTipoComprobanteBAL As New CLS_TipoComprobanteBAL
             Dim lstTipoComprobante As List(Of CLS_TipoComprobanteInfo) = objTipoComprobanteBAL.GetTiposComprobante()
-            Dim ItemsComboSerie As ComboBoxItemCollection = Me.TipoComprobante_.Properties.Items
+            Dim ItemsComboSerie As ComboBoxItemCollection = Me.ComboBoxEdit1.Properties.Items
             ItemsComboSerie.BeginUpdate()
             For Each Item As CLS_TipoComprobanteInfo In lstTipoComprobante
                 ItemsComboSerie.Add(Item.Descripcion)
@@ -202,9 +202,9 @@ Partial Public Class xFEC501010
             Dim listaAdd As New List(Of Integer)
             For Each objserie As CLS_SerieInfo In lstSerie
                 For Each objTipo As CLS_TipoComprobanteInfo In lstTipoComprobante
-                    ' Only series whose comprobante type is not an internal operation are passed
-                    ' on to the pending-operations query.
-                    If (Not objTipo.TipoOperacion = CLS_TipoComprobanteBAL.TipoOperacion.OperacionesInternas) AndAlso (objserie.OperationType = objTipo.Id) Then
+                    ' Series whose comprobante type is an internal operation are left out of the
+                    ' pending-operations query.
+                    If (objTipo.TipoOperacion = TipoOperacion.OperacionesInternas) AndAlso (objserie.OperationType = objTipo.Id) Then
                         listaAdd.Add(objserie.Id)
                     End If
                 Next
@@ -219,7 +219,7 @@ Partial Public Class xFEC501010
             Recepcionpagos_ = New CLS_RecepcionPagos With
             {
             .ProgramMessageBarStaticItem = ProgramMessageBarStaticItem,
-            .SplashScreenManager1 = UcSplash1
+            .SplashScreenManager1 = SplashScreenManager1
             }
 
 
@@ -234,14 +234,14 @@ Partial Public Class xFEC501010
         Try
             ' The data source is cleared and the UI is given a chance to repaint before the new
             ' view is bound. dtb_list_ itself is never filtered; only this DataView is.
-            grid_.DataSource = Nothing
+            GridControl.DataSource = Nothing
             Application.DoEvents()
 
             Dim dv As New DataView(dtb_list_)
             ' Rows with Mostrar = 1 are always hidden. Single quotes in ViewSeries are doubled so
             ' the text stays inside the RowFilter string literal.
             dv.RowFilter = "Mostrar <> 1" & IIf(ViewSeries <> String.Empty, String.Format(" AND Serie like '%{0}%'", Replace(ViewSeries, "'", "''")), String.Empty)
-            grid_.DataSource = dv
+            GridControl.DataSource = dv
             Application.DoEvents()
 
         Catch ex As Exception
@@ -253,8 +253,8 @@ Partial Public Class xFEC501010
         Dim centerOfClient As Size = Me.ClientSize()
         ' Centers the progress control in the client area. The Double results are rounded when
         ' assigned to Top and Left.
-        pgcProgress.Top = centerOfClient.Height / 2 - pgcProgress.Height / 2
-        pgcProgress.Left = centerOfClient.Width / 2 - pgcProgress.Width / 2
+        XtraProgressControl.Top = centerOfClient.Height / 2 - XtraProgressControl.Height / 2
+        XtraProgressControl.Left = centerOfClient.Width / 2 - XtraProgressControl.Width / 2
     End Sub
 
 
@@ -293,7 +293,7 @@ Partial Public Class xFEC501010
                     gcngCampo.SummaryItem.DisplayFormat = "{0:n2}"
                     gcngCampo.DisplayFormat.FormatString = "{0:n2}"
                     gcngCampo.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Custom
-                    GridView1.Columns.Add(gcngCampo)
+                    GridView.Columns.Add(gcngCampo)
                 Next
 
             End If
@@ -383,24 +383,24 @@ Partial Public Class xFEC501010
         SplashScreenManager.CloseForm()
     End Sub
 
-    Private Sub change_fecha_expedicion_Click(sender As Object, e As ItemClickEventArgs)
+    Private Sub change_fecha_expedicion_Click(sender As Object, e As ItemClickEventArgs) Handles mnu_change_operation_fecha_expedicion_method_.ItemClick
         Try
             '-- Verifica que se haya seleccionado algo
-            If _gridChecks.SelectedCount = 0 Then
+            If ga.SelectedCount = 0 Then
                 MessageBox.Show("Por favor selecciona una capítulo para modificar las fecha(s) de expedición.", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
             '-- Verifica que se haya seleccionado una sola fila
-            If _gridChecks.SelectedCount > 1 Then
+            If ga.SelectedCount > 1 Then
                 MessageBox.Show("Por favor selecciona solamente una capítulo para modificar la(s) fecha(s) de expedición.", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                _gridChecks.ClearSelection()
+                ga.ClearSelection()
                 Exit Sub
             End If
 
-            If _gridChecks.SelectedCount > 0 Then
-                Dim intOductioId As Double = TryCast(_gridChecks.GetSelectedRow(0), DataRowView).Item("Id")
-                Dim strSerie As String = TryCast(_gridChecks.GetSelectedRow(0), DataRowView).Item("Serie")
+            If ga.SelectedCount > 0 Then
+                Dim intOductioId As Double = TryCast(ga.GetSelectedRow(0), DataRowView).Item("Id")
+                Dim strSerie As String = TryCast(ga.GetSelectedRow(0), DataRowView).Item("Serie")
                 Dim objSerie As CLS_SerieInfo = (New CLS_SerieBAL).GetSeriesBySerie(strSerie)
                 Dim objOperacion As CLS_OperacionInfo = (New CLS_OperacionBAL).GetOperacion(objSerie, intOductioId)
 
@@ -409,7 +409,7 @@ Partial Public Class xFEC501010
 
                 ' Operations whose comprobante type has TipoOperacion Ninguna cannot have their
                 ' issue date changed.
-                If objTipoComprobanteBAL.GetTipoComprobante(objSerie.OperationType).TipoOperacion = CLS_TipoComprobanteBAL.TipoOperacion.Ninguna Then
+                If objTipoComprobanteBAL.GetTipoComprobante(objSerie.OperationType).TipoOperacion = TipoOperacion.Ninguna Then
                     MessageBox.Show($"No es posible modificar la fecha de expedicion  a esta operación.", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If
@@ -424,7 +424,7 @@ Partial Public Class xFEC501010
                     frm.ShowDialog()
                     ' After the dialog closes, the selection is cleared and the whole screen is
                     ' reloaded through cargarSeries, which also runs the folio warnings again.
-                    _gridChecks.ClearSelection()
+                    ga.ClearSelection()
                     cargarSeries()
                 End If
             End If

@@ -13,33 +13,33 @@ Partial Public Class xFEC501010
     ''' Deletes every ticked invoice after confirmation. An exception stops the remaining
     ''' deletions without a message, and rows deleted before it stay deleted.
     ''' </summary>
-    Private Sub bbiDeleteOperationn_ItemClick(sender As Object, e As ItemClickEventArgs)
+    Private Sub bbiDeleteOperationn_ItemClick(sender As Object, e As ItemClickEventArgs) Handles BarButtonItem2.ItemClick
         Try
-            If gridSelection.SelectedCount > 0 Then
+            If ga.SelectedCount > 0 Then
                 If MessageBox.Show("Deseas borrar el comprobante(s) seleccionado(s)?", MINETRA_APPLICATION, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
-                    Me.pbProgress.Visible = True
-                    Me.pbProgress.BringToFront()
-                    Me.pbProgress.Reset()
+                    Me.XtraProgressControl.Visible = True
+                    Me.XtraProgressControl.BringToFront()
+                    Me.XtraProgressControl.Reset()
                     ' One step per ticked row, so four ticked invoices fill the bar in four
                     ' steps.
-                    Me.pbProgress.MaxValue = gridSelection.SelectedCount
+                    Me.XtraProgressControl.MaxValue = ga.SelectedCount
                     ' Lets the bar paint before the loop holds the UI thread.
                     Application.DoEvents()
-                    For Row As Integer = 0 To gridSelection.SelectedCount - 1
-                        ' Column 0 holds the operation ID and column 1 the series name. The
-                        ' series is looked up to find the book the operation belongs to.
-                        Dim operationID As Double = CDbl((TryCast(gridSelection.GetSelectedRow(Row), DataRowView))(0))
-                        Dim serieName As String = CStr((TryCast(gridSelection.GetSelectedRow(Row), DataRowView))(1))
+                    For Row As Integer = 0 To ga.SelectedCount - 1
+                        ' Column 0 holds the operation ID and the Serie column the series name.
+                        ' The series is looked up to find the book the operation belongs to.
+                        Dim operationID As Double = CDbl((TryCast(ga.GetSelectedRow(Row), DataRowView))(0))
+                        Dim serieName As String = CStr((TryCast(ga.GetSelectedRow(Row), DataRowView))("Serie"))
                         Dim serieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(serieName)
                         Call New CLS_OperacionBAL().Delete(serieInfo.BookId, CInt(operationID))
-                        Me.pbProgress.PerformStep()
+                        Me.XtraProgressControl.PerformStep()
                         Application.DoEvents()
                     Next
-                    Me.pbProgress.Visible = False
+                    Me.XtraProgressControl.Visible = False
                     ' The ticks are cleared before reloading so they don't carry over to the
                     ' new rows.
-                    Me.gridSelection.ClearSelection()
-                    Me.LoadData()
+                    Me.ga.ClearSelection()
+                    Me.cargarSeries()
                 End If
             End If
         Catch
@@ -51,20 +51,20 @@ Partial Public Class xFEC501010
     ''' </summary>
     Private Sub bbiCancelacion_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs)
         Try
-            If gridSelection.SelectedCount = 0 Then
+            If ga.SelectedCount = 0 Then
                 MessageBox.Show(LOCAL_XML_SELECT_DOCUMENT, MINETRA_APPLICATION, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
             ' With several ticked, every tick is cleared, so the user must tick one again.
-            If gridSelection.SelectedCount > 1 Then
+            If ga.SelectedCount > 1 Then
                 MessageBox.Show(String.Format(LOCAL_XML_SELECT_UNIQUE_DOCUMENT, PDF), LOCAL_CFD_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                gridSelection.ClearSelection()
+                ga.ClearSelection()
                 Return
             End If
 
-            Dim operationId As Integer = CInt((TryCast(gridSelection.GetSelectedRow(0), DataRowView))(0))
-            Dim serie As String = CStr((TryCast(gridSelection.GetSelectedRow(0), DataRowView))(1))
+            Dim operationId As Integer = CInt((TryCast(ga.GetSelectedRow(0), DataRowView))(0))
+            Dim serie As String = CStr((TryCast(ga.GetSelectedRow(0), DataRowView))("Serie"))
             ' The modal dialog is disposed once it closes.
             Using cancelProcess As New xFED100010
                 cancelProcess.OperationID = operationId
@@ -81,19 +81,19 @@ Partial Public Class xFEC501010
     ''' </summary>
     Private Sub bbiSustitucion_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs)
         Try
-            If gridSelection.SelectedCount = 0 Then
+            If ga.SelectedCount = 0 Then
                 MessageBox.Show(LOCAL_XML_SELECT_DOCUMENT, MINETRA_APPLICATION, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
-            If gridSelection.SelectedCount > 1 Then
+            If ga.SelectedCount > 1 Then
                 MessageBox.Show(String.Format(LOCAL_XML_SELECT_UNIQUE_DOCUMENT, PDF), LOCAL_CFD_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                gridSelection.ClearSelection()
+                ga.ClearSelection()
                 Return
             End If
 
-            Dim operationId As Integer = CInt((TryCast(gridSelection.GetSelectedRow(0), DataRowView))(0))
-            Dim serie As String = CStr((TryCast(gridSelection.GetSelectedRow(0), DataRowView))(1))
+            Dim operationId As Integer = CInt((TryCast(ga.GetSelectedRow(0), DataRowView))(0))
+            Dim serie As String = CStr((TryCast(ga.GetSelectedRow(0), DataRowView))("Serie"))
             Using cancelProcess As New xFED100010
                 cancelProcess.OperationID = operationId
                 cancelProcess.SerieName = serie

@@ -2,7 +2,7 @@ Partial Class xFEC501010
     Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
 
     <System.Diagnostics.DebuggerStepThrough()>
-    Private Sub InitializeComponent() Handles Me.FormClosing, MyBase.Load
+    Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim SuperToolTip1 As DevExpress.Utils.SuperToolTip = New DevExpress.Utils.SuperToolTip()
         Dim ToolTipTitleItem1 As DevExpress.Utils.ToolTipTitleItem = New DevExpress.Utils.ToolTipTitleItem()

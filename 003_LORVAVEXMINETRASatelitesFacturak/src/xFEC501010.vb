@@ -80,11 +80,11 @@ Partial Public Class xFEC501010
     Private pa As Integer = Now.Year
 
     ''' <summary>
-    ''' Field initializers such as ma, oa and pa have already run by the time a() is called, so a()
+    ''' Field initializers such as ma, oa and pa have already run by the time InitializeComponent is called, so it
     ''' can rely on their values.
     ''' </summary>
     Public Sub New()
-        a()
+        InitializeComponent()
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()> _
