@@ -221,7 +221,7 @@ Partial Public Class xFEC670011
     ''' <summary>
     ''' Index 1 needs no extra setup. Indexes 2 to 4 each open their own configuration.
     ''' </summary>
-    Private Sub CLS_imporPrefacturas_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CLS_imporPrefacturas_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CLS_imporPrefacturas.SelectedIndexChanged
         If bEnableEvents Then
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor

@@ -103,6 +103,8 @@ Partial Public Class xFEC670011
     Friend WithEvents spnTiempoVencimiento As New DevExpress.XtraEditors.SpinEdit
     Friend WithEvents r_RelatedProjectOption As New DevExpress.XtraEditors.RadioGroup
     Friend WithEvents btMigrarComprobantes As New DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents CLS_imporPrefacturas As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents VerifyInvoiceOneSimpleButton As New DevExpress.XtraEditors.SimpleButton With {.Text = "Verificar InvoiceOne"}
     Friend WithEvents TabPane1 As New DevExpress.XtraTab.XtraTabControl
     Friend WithEvents xtpGeneral As New DevExpress.XtraTab.XtraTabPage With {.Text = "General"}
     Friend WithEvents XtraTabPagePGE As New DevExpress.XtraTab.XtraTabPage With {.Text = "PGE"}

@@ -88,8 +88,9 @@ Partial Public Class xFEC670011
             Editors.Controls.Add(Editor)
         Next
         Me.xtpGeneral.Controls.Add(Editors)
-        ' One tab control and one CFD version list, under the names the load, the validation and the save read them.
+        ' One tab control, one CFD version list and one import process list, under the names the load, the validation and the save read them.
         Me.XtraTabControl1 = Me.TabPane1
+        Me.CLS_imporPrefacturas = Me.cmbImportProcessPrefacturas
         Me.cmbCFDVersion = Me.cmbVersionCFD
         Me.XtraTxtPGEVersion = Me.cmbVersionCFD
         Me.ClientPanel.Controls.Add(Me.TabPane1)

@@ -90,7 +90,7 @@ Partial Public Class xFEC670011
         End If
     End Sub
 #End Region
-    Private Sub VerifyInvoiceOneSimpleButton_Click(sender As Object, e As EventArgs)
+    Private Sub VerifyInvoiceOneSimpleButton_Click(sender As Object, e As EventArgs) Handles VerifyInvoiceOneSimpleButton.Click
         If bEnableEvents Then
             ' Same guard as the F4 lookup, so repeated clicks cannot start a second credential
             ' update.

@@ -3,15 +3,16 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The general configuration (xFEC670011) and the accounting setup wizard (xFEC114010).</summary>
 Public Class xFEC670011Tests
 
-    ''' <summary>F48: the configuration opens from the start with the saved settings in the editors its pages bind, and its save keeps the version chosen.</summary>
+    ''' <summary>F48: the configuration opens from the start with the saved settings in the editors its pages bind, and its save keeps the version and import process chosen.</summary>
     <Fact>
-    Public Sub GeneralConfigurationShowsTheSavedSettingsAndSavesTheChosenVersion()
+    Public Sub GeneralConfigurationShowsTheSavedSettingsAndSavesTheChosenVersionAndImportProcess()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Configuration As New CLS_GeneralConfigBAL
         Dim Saved = Configuration.GetGeneralConfig()
         Saved.DirectorioLayers = "C:\Facturak\Layers"
         Saved.PaCUrl = "http://localhost/pac"
         Saved.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
+        Saved.ImportProcessPrefacturas = 0
         Configuration.Save(Saved)
         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC670011")
             Screen.Show()
@@ -23,12 +24,14 @@ Public Class xFEC670011Tests
             Assert.Empty(Answers.Texts)
             Dim Version = CType(Screen.Controls.Find("cmbVersionCFD", True).Single(), DevExpress.XtraEditors.ComboBoxEdit)
             Version.SelectedItem = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CINCO.ToString()
+            CType(Screen.Controls.Find("cmbImportProcessPrefacturas", True).Single(), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = 1
             CType(GetType(xFEC670011).GetField("BarButtonItem1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevExpress.XtraBars.BarItem).PerformClick()
             Application.DoEvents()
         End Using
         Saved = Configuration.GetGeneralConfig()
         Assert.Equal("C:\Facturak\Layers", Saved.DirectorioLayers)
         Assert.Equal(50, CInt(Saved.CFDVersion))
+        Assert.Equal(1, CInt(Saved.ImportProcessPrefacturas))
     End Sub
 
     ''' <summary>F51: the wizard opens with the company and licence it sets up, and stays on the serial key page while the licence server refuses the key.</summary>
