@@ -116,7 +116,7 @@ Public Class FacturakServiceProxy
         For Each table As String In DataLayer.CfdiTables(ConnectionString)
             Dim part As DataTable = DataLayer.QueryTable(ConnectionString, String.Format("select FolioSeries, FolioNumber, UUID, InvoiceDate, EmisorRFC, ReceptorRFC, ReceptorName, SubTotal, Total, IsCancelled from {0} " &
                                                                                         "where NUM_DOC > 0 and (EmisorRFC = @p0 or ReceptorRFC = @p0) and InvoiceDate >= @p1 and InvoiceDate < @p2", table), Rfc, Desde.Date, Hasta.Date.AddDays(1))
-            If result Is Nothing Then result = part Else result.Merge(part)
+            If result Is Nothing Then result = part Else DataLayer.MergeBook(result, part)
         Next
         result = If(result, New DataTable())
         result.TableName = "CFDIs"

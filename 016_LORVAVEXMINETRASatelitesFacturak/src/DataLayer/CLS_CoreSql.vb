@@ -133,6 +133,21 @@ Namespace DataLayer
                     Select row(0).ToString().Trim()).ToList()
         End Function
 
+        ''' <summary>
+        ''' Añade a Result los renglones de Part, un libro de comprobantes más. Los libros creados por CheckFields (float, int) y
+        ''' los creados por su estructura (decimal, texto) dan a una misma columna tipos distintos: Part toma los de Result.
+        ''' </summary>
+        Public Sub MergeBook(ByVal Result As DataTable, ByVal Part As DataTable)
+            Dim typed As DataTable = Part.Clone()
+            For Each c As DataColumn In typed.Columns
+                If Result.Columns.Contains(c.ColumnName) Then c.DataType = Result.Columns(c.ColumnName).DataType
+            Next
+            For Each row As DataRow In Part.Rows
+                typed.ImportRow(row)
+            Next
+            Result.Merge(typed, False, MissingSchemaAction.Add)
+        End Sub
+
         ''' <summary>La clave (CVE_BLOQ) del libro activo de nombre dado, o 0.</summary>
         Public Function BookId(ByVal ConnectionString As String, ByVal BookName As String) As Integer
             Dim value As Object = Scalar(ConnectionString, "select max(cve_bloq) from dbconf_bloq where des_bloq = @p0 and estatus = 'A'", BookName)

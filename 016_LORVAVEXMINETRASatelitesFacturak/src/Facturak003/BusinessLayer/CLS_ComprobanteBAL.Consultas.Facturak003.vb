@@ -9,7 +9,7 @@ Namespace BusinessLayer
         Private Function EmitidosWhere(ByVal Condition As String, ByVal ParamArray Values As Object()) As DataTable
             Dim result As New DataTable(CLS_COMPROBANTE.TableName)
             For Each table As String In DataLayer.CfdiTables(ConnectionString)
-                result.Merge(DataLayer.QueryTable(ConnectionString, String.Format("select * from {0} where NUM_DOC > 0 and {1}", table, Condition), Values), False, MissingSchemaAction.Add)
+                DataLayer.MergeBook(result, DataLayer.QueryTable(ConnectionString, String.Format("select * from {0} where NUM_DOC > 0 and {1}", table, Condition), Values))
             Next
             Return WithKeys(result)
         End Function
@@ -51,10 +51,10 @@ Namespace BusinessLayer
         Public Function GetCFDIsCanceladosPdtesSATTable() As DataTable
             Dim result As New DataTable("CFDIsCanceladosPendientesSAT")
             For Each table As String In DataLayer.CfdiTables(ConnectionString)
-                result.Merge(DataLayer.QueryTable(ConnectionString, String.Format(
+                DataLayer.MergeBook(result, DataLayer.QueryTable(ConnectionString, String.Format(
                     "select NUM_DOC as FolioComId, CVE_BLOQ as ComprobanteBookId, 1 as ComprobanteBook, 0 as Comprobante_Cancelado, FolioSeries as FolioSerie, " &
                     "FolioNumber, ReceptorRFC as BusinessName, ReceptorName as FiscalName, SubTotal, IVA as Tax, Total, InvoiceDate as FechaGenerado, UUID " &
-                    "from {0} where NUM_DOC > 0 and isnull(IsCancelled, 0) = 1 and isnull(IsCancelledSAT, 0) = 0", table)), False, MissingSchemaAction.Add)
+                    "from {0} where NUM_DOC > 0 and isnull(IsCancelled, 0) = 1 and isnull(IsCancelledSAT, 0) = 0", table)))
             Next
             Return result
         End Function

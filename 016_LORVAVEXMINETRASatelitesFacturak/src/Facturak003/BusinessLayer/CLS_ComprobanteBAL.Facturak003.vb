@@ -38,7 +38,7 @@ Namespace BusinessLayer
         Public Function GetComprobantesEmitidosTable(ByVal Serie As String) As DataTable
             Dim result As New DataTable()
             For Each table As String In DataLayer.CfdiTables(ConnectionString)
-                result.Merge(DataLayer.QueryTable(ConnectionString, String.Format("select * from {0} where NUM_DOC > 0 and FolioSeries = @p0", table), Serie), False, MissingSchemaAction.Add)
+                DataLayer.MergeBook(result, DataLayer.QueryTable(ConnectionString, String.Format("select * from {0} where NUM_DOC > 0 and FolioSeries = @p0", table), Serie))
             Next
             Return WithKeys(result)
         End Function
