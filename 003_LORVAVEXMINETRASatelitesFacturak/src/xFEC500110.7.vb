@@ -29,9 +29,11 @@ Partial Public Class xFEC500110
         rbGrupoAcciones.ItemLinks.Add(ButtonEnviarAFacturasFijas)
     End Sub
 
+    ''' <summary>Shows the list, which the screen opens hidden, with the pending operations read again.</summary>
     Private Sub ShowOperations(ByVal sender As Object, ByVal e As EventArgs) Handles btnAceptar.Click, bbtnActualizar.ItemClick, bbtnEventoInicio.ItemClick
         Marcador.ClearSelection()
         UpdateOperations()
+        xtraGridComprasGenerarFiscales.Visible = True
     End Sub
 
 End Class
