@@ -152,7 +152,7 @@ Partial Public Class xFEC501010
         End Try
     End Sub
 
-    Private Sub InitializeFastPrint(ByVal sender As Object, ByVal e As ItemClickEventArgs)
+    Private Sub InitializeFastPrint(ByVal sender As Object, ByVal e As ItemClickEventArgs) Handles XtraPrintExcel.ItemClick
 
         Try
             Dim oBAL As New CLS_OperacionBAL()
