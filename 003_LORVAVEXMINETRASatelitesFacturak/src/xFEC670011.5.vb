@@ -296,7 +296,7 @@ Partial Public Class xFEC670011
             End Try
         End If
     End Sub
-    Private Sub ActualizarControlesPSE(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ActualizarControlesPSE(ByVal sender As Object, ByVal e As System.EventArgs) Handles XtraTxtCFDEnviarCFDIA.SelectedIndexChanged
         ' The private key section is enabled for the same indexes that trigger folio substitution,
         ' except that 4 is excluded.
         If XtraTxtCFDEnviarCFDIA.SelectedIndex = 3 Or XtraTxtCFDEnviarCFDIA.SelectedIndex = 2 Or XtraTxtCFDEnviarCFDIA.SelectedIndex = 6 Or XtraTxtCFDEnviarCFDIA.SelectedIndex = 5 Then

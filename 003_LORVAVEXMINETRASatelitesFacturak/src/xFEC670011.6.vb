@@ -184,7 +184,7 @@ Partial Public Class xFEC670011
 
     End Sub
 
-    Private Sub spnTiempoVencimiento_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub spnTiempoVencimiento_ValueChanged(sender As Object, e As EventArgs) Handles spnTiempoVencimiento.EditValueChanged
         ' This keeps the expiry time between 2 and 6. For example, 9 becomes 6 and 1 becomes 2. If
         ' the assignment re-enters this handler, the clamped value is already in range, so nothing
         ' changes further.
@@ -265,7 +265,7 @@ Partial Public Class xFEC670011
         End Try
     End Function
 
-    Private Sub chkHabilitarTexto_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkHabilitarTexto_CheckedChanged(sender As Object, e As EventArgs) Handles chkHabilitarTexto.CheckedChanged
         edtTextoOpcional.Enabled = chkHabilitarTexto.Checked
         ' Unchecking clears the optional text. Checking turns off the alternate option, so the two
         ' are never both on.
@@ -289,7 +289,7 @@ Partial Public Class xFEC670011
         frm.ShowDialog()
     End Sub
 
-    Private Sub edtProyecto_ButtonClick(sender As Object, e As ButtonPressedEventArgs)
+    Private Sub edtProyecto_ButtonClick(sender As Object, e As ButtonPressedEventArgs) Handles edtProyecto.ButtonClick
         ' bEnableEvents blocks re-entry while the project dialog is open. The Finally block
         ' restores it and the cursor even when the dialog fails.
         If bEnableEvents Then
@@ -317,7 +317,7 @@ Partial Public Class xFEC670011
         End If
     End Sub
 
-    Private Sub chkProyecto_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkProyecto_CheckedChanged(sender As Object, e As EventArgs) Handles chkProyecto.CheckedChanged
         If chkProyecto.Checked Then
             edtProyecto.Enabled = True
         Else

@@ -77,6 +77,15 @@ Partial Public Class xFEC670011
         Me.RibbonPage1.Groups.AddRange(New DevExpress.XtraBars.Ribbon.RibbonPageGroup() {Me.RibbonPageGroup1})
         Me.RibbonControl.Pages.AddRange(New DevExpress.XtraBars.Ribbon.RibbonPage() {Me.RibbonPage1})
         AddHandler Me.BarButtonItem1.ItemClick, AddressOf GuardarConfiguracion
+        ' The PAC settings, the PAC's credentials and the SAT catalogues (CFDI 3.3 download, 4.0 migration) of the version chosen.
+        For Each Item In {New With {.Caption = "PAC", .Click = New DevExpress.XtraBars.ItemClickEventHandler(Sub(s, e) btnConfiguracionPacs_Click())},
+                          New With {.Caption = "Credenciales PAC", .Click = New DevExpress.XtraBars.ItemClickEventHandler(AddressOf r_ConfigurarPAC_ItemClick)},
+                          New With {.Caption = "Catálogos SAT", .Click = New DevExpress.XtraBars.ItemClickEventHandler(AddressOf r_MngCatalogos_ItemClick)}}
+            Dim Button As New DevExpress.XtraBars.BarButtonItem() With {.Caption = Item.Caption}
+            Me.RibbonControl.Items.Add(Button)
+            Me.RibbonPageGroup1.ItemLinks.Add(Button)
+            AddHandler Button.ItemClick, Item.Click
+        Next
         Me.TabPane1.Dock = DockStyle.Fill
         Me.TabPane1.TabPages.AddRange(New DevExpress.XtraTab.XtraTabPage() {Me.xtpGeneral, Me.XtraTabPagePGE, Me.XtraTabPageAvanzado})
         Dim Editors As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True}
