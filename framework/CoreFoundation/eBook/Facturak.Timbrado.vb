@@ -37,6 +37,10 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak
         ''' <summary>The ledger accounts under which the accounting wizard places the customers' and the products' accounts.</summary>
         Public Property CveCtaMayorClientes As String = String.Empty
         Public Property CveCtaMayorProdcts As String = String.Empty
+        ''' <summary>The import of received CFDI run by the service (ValidaNET's assistant): whether, which process and every how many minutes.</summary>
+        Public Property RunInService As Boolean
+        Public Property InServiceProcess As Boolean
+        Public Property InServiceProcessInterval As Integer
     End Class
 
 End Namespace
