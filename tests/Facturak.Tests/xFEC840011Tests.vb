@@ -1,0 +1,111 @@
+Imports System.Reflection
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+
+''' <summary>The billing cut (xFEC840011) on the database stand-in.</summary>
+Public Class xFEC840011Tests
+
+    ''' <summary>F17: Aplicar copies each checked document of the catalogue into the book of the series chosen and renews its validity by its expedition type.</summary>
+    <Fact>
+    Public Sub ApplyCopiesTheCheckedDocumentAndRenewsItsValidity()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Book(CLS_FacturasFijasBAL.BookName, Field("E"c, "NUMERO", "NumDocto"))
+        Dim Catalogue As CLS_BookInfo = Book("HEC740007",
+            Field("E"c, "NUMERO", "NumDocto"), Field("E"c, "FECHA", "FechaAVigencia"), Field("E"c, "TEXTO", "TipoExpedicion"),
+            Field("E"c, "FECHA", "FechaUltimaEdicion"), Field("D"c, "TEXTO", "NumDeEmpleado"))
+        Dim Serie As New CLS_SerieInfo With {.Serie = "CORTE" & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper(), .BookId = Catalogue.Id, .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}
+        Serie.Id = New CLS_SerieBAL().Save(Serie, False)
+        Dim Number As Integer = Document(Catalogue, {"FechaAVigencia", #1/31/2099#}, {"TipoExpedicion", "0"})
+        Dim Before As Integer = New CLS_BookDataset(Catalogue.Id).HeaderTable.Rows.Count
+
+        Using Screen As New Forms.xFEC840011, Answers As New ScreenAnswers(Sub(Dialog) If TypeOf Dialog Is LORVAVEX.PROCNASA.Forms.Generic.xFrmSimpleLookUpSelector Then CType(Dialog, LORVAVEX.PROCNASA.Forms.Generic.xFrmSimpleLookUpSelector).LookUpEdit.EditValue = Serie.Id)
+            Screen.Show()
+            Application.DoEvents()
+            Dim View = CType(CType(Screen.Controls.Find("GridControl1", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+            Dim Checks = CType(Field(Screen, "cgSelection"), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+            Checks.SelectRow(Enumerable.Range(0, View.DataRowCount).Single(Function(h) CInt(View.GetDataRow(h)("NUM_DOC")) = Number), True)
+            Ribbon(Screen, "Aplicar").PerformClick()
+            Assert.Contains("Se actualizaron los datos para 1 documentos", Answers.Texts)
+        End Using
+        Assert.Equal(Before + 1, New CLS_BookDataset(Catalogue.Id).HeaderTable.Rows.Count)
+        Dim Renewed As New CLS_Book_Document(Catalogue)
+        Renewed.SetNumDocto(Number)
+        Assert.Equal(#2/28/2099#, CDate(Renewed.dtEnc.Rows(0)("FechaAVigencia")).Date)
+    End Sub
+
+    Friend Shared Function Field(ByVal Section As Char, ByVal Type As String, ByVal Name As String) As CLS_Template_Fields
+        Return New CLS_Template_Fields With {.SectionType = Section, .FieldType = Type, .FieldName = Name, .Description = Name, .Length = 100}
+    End Function
+
+    ''' <summary>The book of the name with at least the fields given.</summary>
+    Friend Shared Function Book(ByVal Name As String, ByVal ParamArray Fields() As CLS_Template_Fields) As CLS_BookInfo
+        Dim Collection As New CLS_Template_Field_Collection()
+        For Each f In Fields
+            Collection.Add(f)
+        Next
+        Dim Books As New CLS_Book()
+        Books.VerifyBookStruct(New CLS_BookStructure("Facturak", New CLS_BookInfo With {.Name = Name, .Description = Name}, Name,
+                                                     New CLS_Template With {.Version = "1.0.0.0", .Description = Name, .Fields = Collection}), False)
+        Return Books.GetBook(Name)
+    End Function
+
+    ''' <summary>A new document of the book with the header values given and one detail row; its number, also written to NumDocto when the book has it.</summary>
+    Friend Shared Function Document(ByVal Book As CLS_BookInfo, ByVal ParamArray Values()() As Object) As Integer
+        Dim Doc As New CLS_Book_Document(Book)
+        Doc.SetNumDocto(0)
+        Doc.dtEnc.Rows.Add(Doc.dtEnc.NewRow())
+        For Each Value In Values
+            Doc.dtEnc.Rows(0)(CStr(Value(0))) = Value(1)
+        Next
+        Doc.dtDet.Rows.Add(Doc.dtDet.NewRow())
+        Dim Number As Integer = Doc.Save()
+        If Doc.dtEnc.Columns.Contains("NumDocto") Then
+            Doc.SetNumDocto(Number)
+            Doc.dtEnc.Rows(0)("NumDocto") = Number
+            Doc.Save()
+        End If
+        Return Number
+    End Function
+
+    Friend Shared Function Field(ByVal Owner As Object, ByVal Name As String) As Object
+        Return Owner.GetType().GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Owner)
+    End Function
+
+    Friend Shared Function Ribbon(ByVal Screen As Form, ByVal Caption As String) As DevExpress.XtraBars.BarItem
+        Return Screen.Controls.Find("RibbonControl", True).OfType(Of DevExpress.XtraBars.Ribbon.RibbonControl)().Single().Items.Cast(Of DevExpress.XtraBars.BarItem)().First(Function(i) i.Caption = Caption)
+    End Function
+
+    ''' <summary>Answers Yes to each message box shown while it lives, keeping its text, and accepts each other dialog after Fill.</summary>
+    Friend NotInheritable Class ScreenAnswers
+        Implements IDisposable
+
+        Public ReadOnly Texts As New List(Of String)
+        Private ReadOnly Fill As Action(Of Form)
+        Private ReadOnly Known As New HashSet(Of Form)
+        Private WithEvents Ticker As New Timer With {.Interval = 100, .Enabled = True}
+
+        Public Sub New(Optional ByVal Fill As Action(Of Form) = Nothing)
+            Me.Fill = Fill
+            Known.UnionWith(Application.OpenForms.Cast(Of Form)())
+        End Sub
+
+        Private Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
+            For Each Box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso Not Known.Contains(x)).ToList()
+                If Box.GetType().Name = "MessageBoxForm" Then
+                    Texts.Add(CStr(Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)))
+                    Box.DialogResult = DialogResult.Yes
+                ElseIf Fill IsNot Nothing Then
+                    Fill(Box)
+                    Box.DialogResult = DialogResult.OK
+                End If
+                Box.Close()
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Ticker.Dispose()
+        End Sub
+    End Class
+
+End Class
