@@ -43,7 +43,7 @@ Partial Public Class xFEC540111
 
             ' The receipt process gets this form's splash manager and status bar item.
             Dim objRecepcion = New CLS_RecepcionPagos With {.SplashScreenManager1 = SplashScreenManager1, .ProgramMessageBarStaticItem = ProgramMessageBarStaticItem}
-            Dim DtOperacion = ObtenPagosSeleccionados()
+            Dim DtOperacion = GetPagosSeleccionados()
             Dim objOperacion As CLS_OperacionInfo = Nothing
             Dim Bal As New Client
 
@@ -118,12 +118,12 @@ Partial Public Class xFEC540111
 
             Next
 
-            If DtOperacion IsNot Nothing AndAlso DtOperacion.Count > 0 AndAlso objRecepcion.GenerarPagoSOLBENO_copiaFrm(DtOperacion, objOperacion, False, 0) Then
+            If DtOperacion IsNot Nothing AndAlso DtOperacion.Count > 0 AndAlso objRecepcion.GenerarPagoGSM_copiaFrm(DtOperacion, objOperacion, False, 0) Then
 
                 ' Events are turned back on before the click, rather than waiting for the Finally.
                 bEnableEvents = True
 
-                btnBuscaPolizasFact.PerformClick()
+                btnRefresh.PerformClick()
 
                 ' The wait form is closed first so the message box is not shown under it.
                 If SplashScreenManager1.IsSplashFormVisible Then SplashScreenManager1.CloseWaitForm()
