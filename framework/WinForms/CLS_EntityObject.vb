@@ -39,11 +39,13 @@ Namespace LORVAVEX.MINETRA.WinForms
                 Dim Document As New XmlDocument
                 Dim Root As XmlElement = Document.CreateElement(_RootName)
                 Document.AppendChild(Root)
-                Using Writer As XmlWriter = Root.CreateNavigator().AppendChild()
+                Dim Text As New System.Text.StringBuilder
+                Using Writer As XmlWriter = XmlWriter.Create(Text, New XmlWriterSettings With {.OmitXmlDeclaration = True})
                     Dim Names As New XmlSerializerNamespaces
                     Names.Add(String.Empty, String.Empty)
                     Call New XmlSerializer(Entity.GetType(), New XmlRootAttribute(_RulesName)).Serialize(Writer, Entity, Names)
                 End Using
+                Root.InnerXml = Text.ToString()
                 Document.Save(_Path)
             End Sub
 
