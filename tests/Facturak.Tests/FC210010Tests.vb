@@ -1,0 +1,28 @@
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+
+''' <summary>The choice of document type and series to issue (FC210010).</summary>
+Public Class FC210010Tests
+
+    ''' <summary>F07: choosing an issuing type and one of its series hands back the series' book of operations.</summary>
+    <Fact>
+    Public Sub ChosenSeriesHandsBackItsBook()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Tipo As CLS_TipoComprobanteInfo = Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS")
+        Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "EMIT", .OperationType = Tipo.Id, .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}, True)
+        Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie("EMIT")
+        Using Screen As FC210010 = CType(FacturakStart.OpenScreen("FC210010"), FC210010), Answers As New xFEC840011Tests.ScreenAnswers()
+            Screen.Show()
+            GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})
+            CType(xFoliosTests.Part(Screen, "cboTiposComprobantes"), ListControl).SelectedValue = Tipo.Id
+            CType(xFoliosTests.Part(Screen, "cboSerie"), ListControl).SelectedValue = Serie.Id
+            CType(xFoliosTests.Part(Screen, "btnProcess"), Button).PerformClick()
+            Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+            Assert.Equal(DialogResult.OK, Screen.DialogResult)
+            Assert.NotEqual(0, Screen.OperationBook)
+            Assert.Equal(Serie.BookId, Screen.OperationBook)
+        End Using
+    End Sub
+
+End Class
