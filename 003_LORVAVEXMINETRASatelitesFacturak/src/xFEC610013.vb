@@ -684,6 +684,9 @@ Public Class xFEC610013
     Public Sub New()
         MyBase.New()
         Me.InitializeComponent()
+        Me.XtraGridImportCFD = New XtraImportCFDGrid With {.Dock = DockStyle.Fill}
+        Me.Controls.Add(Me.XtraGridImportCFD)
+        Me.XtraGridImportCFD.BringToFront()
     End Sub
 
 #End Region

@@ -25,8 +25,8 @@ Namespace BusinessLayer.Interfase
         End Function
 
         Public Function Save(ByVal Info As CLS_ConfiguracionInfo) As Integer
-            Dim existing As DataTable = m_Book.GetTable("")
-            Return m_Book.Save(Info, If(existing.Rows.Count > 0, CInt(existing.Rows(0)("NUM_DOC")), 0))
+            Dim existing As DataTable = If(String.IsNullOrEmpty(m_Book.TableName()), New DataTable, m_Book.GetTable(""))
+            Return m_Book.SaveCreatingBook(Info, If(existing.Rows.Count > 0, CInt(existing.Rows(0)("NUM_DOC")), 0), "Configuración de la interfaz de archivos")
         End Function
 
     End Class
