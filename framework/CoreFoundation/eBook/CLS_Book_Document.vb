@@ -141,6 +141,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
     Public Class CLS_BookDataset
 
         Public Property HeaderTable As DataTable
+        Private ReadOnly BookKey As Object
         Private ReadOnly TableName As String
         Private ReadOnly Connection As String
 
@@ -153,24 +154,29 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
         End Sub
 
         ''' <summary>
-        ''' Filter is a condition on the columns of the header table; OrderBy, its columns to sort by.
+        ''' Filter is a condition on the columns of the header table, named FEDCFDI in it; OrderBy, its columns to sort by.
         ''' </summary>
         Public Sub New(ByVal Book As Object, ByVal Filter As String, ByVal OrderBy As String, ByVal ConnectionString As String)
             Connection = If(String.IsNullOrEmpty(ConnectionString), PROCNASA.[GLOBAL].CONFIG.SystemConnectionString, ConnectionString)
             Dim Maestra As New eBOOK.DataLayer.CLS_MAESTRA() With {.ConnectionString = Connection}
             TableName = If(TypeOf Book Is String AndAlso Not IsNumeric(Book), Maestra.GetHeaderTableName(CStr(Book)), Maestra.GetHeaderTableName(CInt(Book)))
             If String.IsNullOrEmpty(TableName) Then Throw New Exception(String.Format("No existe el libro {0}.", Book))
-            HeaderTable = CLS_BaseDataObject.Query(String.Format("SELECT * FROM {0} WHERE NUM_DOC > 0{1}{2}", TableName, If(String.IsNullOrWhiteSpace(Filter), "", " AND (" & Filter & ")"),
+            BookKey = Book
+            HeaderTable = CLS_BaseDataObject.Query(String.Format("SELECT * FROM {0} FEDCFDI WHERE NUM_DOC > 0{1}{2}", TableName, If(String.IsNullOrWhiteSpace(Filter), "", " AND (" & Filter & ")"),
                                                                  If(String.IsNullOrWhiteSpace(OrderBy), " ORDER BY NUM_DOC", " ORDER BY " & OrderBy)), Connection, Nothing)
         End Sub
 
         ''' <summary>
-        ''' Writes the changed rows of HeaderTable; the number of rows written.
+        ''' Writes the changed rows of HeaderTable, the added ones as new documents; the number of rows written.
         ''' </summary>
         Public Function Update() As Integer
             Dim Result As Integer = 0
             For Each Row As DataRow In HeaderTable.Rows
                 If Row.RowState = DataRowState.Modified Then Result += BookRows.UpdateRow(TableName, Row, Connection, "NUM_DOC")
+                If Row.RowState = DataRowState.Added Then
+                    Row("NUM_DOC") = eBOOK.DataLayer.Functions.InsertinBook(BookKey, HeaderTable.Columns.Cast(Of DataColumn).Where(Function(c) Not IsDBNull(Row(c))).Select(Function(c) New Common.DataLayer.CLS_FieldValues(c.ColumnName, Row(c))).ToList(), Nothing, Connection)
+                    Result += 1
+                End If
             Next
             HeaderTable.AcceptChanges()
             Return Result
