@@ -213,7 +213,6 @@ Public Class xFEC140010
         Me.LookUpEditEmpresaAviso.EditValue = Nothing
         Me.SplitContainerControl1.Collapsed = False
         Me.LayoutControl1.Enabled = False
-        Me.LayoutControlAviso.Enabled = False
         Me.LookUpEditEmpresaAviso.Focus()
 
     End Sub
