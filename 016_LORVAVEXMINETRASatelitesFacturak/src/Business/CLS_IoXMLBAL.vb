@@ -72,7 +72,12 @@ Namespace Business
 
             ''' <summary>El comprobante del UUID en el origen (cualquiera de los libros de comprobantes); Nothing si no está.</summary>
             Public Function GetComprobanteInfo(ByVal Origen As String, ByVal UUID As String) As CLS_ComprobanteInfo
-                Return New BusinessLayer.CLS_ComprobanteBAL().GetComprobante(UUID)
+                Dim connection As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
+                For Each table As String In CfdiTables(connection)
+                    Dim rows As DataTable = QueryTable(connection, String.Format("select * from {0} where NUM_DOC > 0 and UUID = @p0", table), UUID)
+                    If rows.Rows.Count > 0 Then Return New CLS_ComprobanteDAO With {.ConnectionString = connection}.GetComprobante(rows.Rows(0))
+                Next
+                Return Nothing
             End Function
 
             ''' <summary>Marca en su libro de Facturak que el comprobante está en Guardata (y si allá está cancelado).</summary>

@@ -64,8 +64,7 @@ Namespace BusinessLayer
             Dim name As String = String.Format("{0}{1:yyyyMM}", CLS_ComprobanteDAO.m_BookNamePrefix, Fecha)
             Dim entity As New CLS_EntityBook(Of CLS_ComprobanteRow)(name) With {.ConnectionString = ConnectionString}
             If String.IsNullOrEmpty(entity.TableName()) Then
-                Dim existed As Boolean
-                Call New CoreFoundation.eBook.BusinessLayer.CLS_Book With {.ConnectionString = ConnectionString}.VerifyBookStruct(entity.GetStructure(My.Application.Info.AssemblyName, "Comprobantes emitidos"), existed)
+                entity.CreateBook("Comprobantes emitidos", "CFDXML", "OriginalString", "DigitalSeal", "AcuseCancelado")
                 DAO().CheckFields(name)
             End If
             Return entity

@@ -24,7 +24,15 @@ Namespace DataLayer
         Public Shared ReadOnly Property Fields As List(Of PropertyInfo)
             Get
                 Return GetType(T).GetProperties(BindingFlags.Public Or BindingFlags.Instance).Where(
-                    Function(p) p.CanRead AndAlso p.CanWrite AndAlso p.GetIndexParameters().Length = 0 AndAlso Simple(p.PropertyType) AndAlso p.Name <> "Id").ToList()
+                    Function(p) p.CanRead AndAlso p.CanWrite AndAlso p.GetIndexParameters().Length = 0 AndAlso Simple(p.PropertyType) AndAlso p.Name <> "Id" AndAlso
+                                Not String.Equals(p.Name, "Usuario", StringComparison.OrdinalIgnoreCase)).ToList()
+            End Get
+        End Property
+
+        ''' <summary>La propiedad Usuario de la entidad, que se guarda en la columna USUARIO de todo libro.</summary>
+        Private Shared ReadOnly Property Owner As PropertyInfo
+            Get
+                Return GetType(T).GetProperty("Usuario", BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase)
             End Get
         End Property
 
@@ -51,6 +59,7 @@ Namespace DataLayer
                 End If
                 p.SetValue(entity, value)
             Next
+            If Owner IsNot Nothing AndAlso Row.Table.Columns.Contains("USUARIO") AndAlso Not IsDBNull(Row("USUARIO")) Then Owner.SetValue(entity, Row("USUARIO").ToString())
             Return entity
         End Function
 
@@ -80,7 +89,7 @@ Namespace DataLayer
                 names.Add(p.Name)
                 values.Add(value)
             Next
-            Dim user As String = LORVAVEX.PROCNASA.[GLOBAL].gUsuario.Login
+            Dim user As String = If(If(Owner Is Nothing, Nothing, CStr(Owner.GetValue(Entity))), LORVAVEX.PROCNASA.[GLOBAL].gUsuario.Login)
             If Id > 0 AndAlso CInt(Scalar(ConnectionString, String.Format("select count(*) from {0} where NUM_DOC = @p0", table), Id)) > 0 Then
                 Dim sets As String = String.Join(", ", names.Select(Function(n, i) String.Format("{0} = @p{1}", n, i)))
                 values.Add(user) : values.Add(Id)

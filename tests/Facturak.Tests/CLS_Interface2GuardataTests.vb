@@ -1,0 +1,51 @@
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+
+''' <summary>The sending of issued comprobantes to Guardata (CLS_Interface2Guardata), into a Guardata database on the stand-in.</summary>
+Public Class CLS_Interface2GuardataTests
+
+    ''' <summary>A stamped 3.3 invoice with one IVA transfer and a local tax, issued in Facturak's book of its month.</summary>
+    Private Shared Function Issued(ByVal UUID As String) As CLS_ComprobanteInfo
+        Dim xml As String = String.Format(
+            "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" xmlns:implocal=""http://www.sat.gob.mx/implocal"" " &
+            "Version=""3.3"" Serie=""G"" Folio=""7"" Fecha=""2026-03-02T10:00:00"" FormaPago=""03"" MetodoPago=""PUE"" SubTotal=""100.00"" Moneda=""MXN"" Total=""113.00"" TipoDeComprobante=""I"">" &
+            "<cfdi:Emisor Rfc=""AAA010101AAA"" Nombre=""Emisor""/><cfdi:Receptor Rfc=""XAXX010101000"" Nombre=""Cliente""/>" &
+            "<cfdi:Conceptos><cfdi:Concepto ClaveProdServ=""01010101"" Cantidad=""1"" ClaveUnidad=""H87"" Descripcion=""Servicio"" ValorUnitario=""100.00"" Importe=""100.00"">" &
+            "<cfdi:Impuestos><cfdi:Traslados><cfdi:Traslado Base=""100.00"" Impuesto=""002"" TipoFactor=""Tasa"" TasaOCuota=""0.160000"" Importe=""16.00""/></cfdi:Traslados></cfdi:Impuestos></cfdi:Concepto></cfdi:Conceptos>" &
+            "<cfdi:Impuestos TotalImpuestosTrasladados=""16.00""><cfdi:Traslados><cfdi:Traslado Impuesto=""002"" TipoFactor=""Tasa"" TasaOCuota=""0.160000"" Importe=""16.00""/></cfdi:Traslados></cfdi:Impuestos>" &
+            "<cfdi:Complemento><implocal:ImpuestosLocales version=""1.0"" TotaldeRetenciones=""3.00"" TotaldeTraslados=""0""><implocal:RetencionesLocales ImpLocRetenido=""ISN"" TasadeRetencion=""3.00"" Importe=""3.00""/></implocal:ImpuestosLocales>" &
+            "<tfd:TimbreFiscalDigital Version=""1.1"" UUID=""{0}"" FechaTimbrado=""2026-03-02T10:01:00""/></cfdi:Complemento></cfdi:Comprobante>", UUID)
+        Dim info As New CLS_ComprobanteInfo With {.FolioSeries = "G", .FolioNumber = "7", .UUID = UUID, .CFDXML = xml, .Version = "3.3", .InvoiceDate = #1/15/2019#,
+                                                  .SubTotal = 100, .Iva = 16, .Total = 113, .ReceptorRfc = "XAXX010101000", .ReceptorName = "Cliente"}
+        Call New CLS_ComprobanteBAL().Save(info)
+        Return info
+    End Function
+
+    ''' <summary>F67: an issued invoice goes to Guardata's master index with its taxes, and its book marks it as sent.</summary>
+    <Fact>
+    Public Sub IssuedInvoiceIsImportedIntoGuardataWithItsTaxesAndMarkedInItsBook()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim UUID As String = Guid.NewGuid().ToString().ToUpperInvariant()
+        Issued(UUID)
+        Dim Guardata As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
+        Dim Count As Integer
+        Using Splash As New DevExpress.XtraSplashScreen.SplashScreenManager(CType(Nothing, Form), GetType(WaitForm1), False, False)
+            Dim Errors As Hashtable = New CLS_Interface2Guardata().StartImportation(UUID, Guardata, Splash, "Facturak", Count)
+            Assert.True(Errors.Count = 0, String.Join("; ", Errors.Values.Cast(Of Object)()))
+        End Using
+        Assert.Equal(1, Count)
+        Dim Maestra = New Business.CLS_gMaestraBAL With {.ConnectionString = Guardata}.GetEntityObjectsByUUID(UUID)
+        Assert.Equal(113D, Maestra.Total)
+        Assert.Equal("XAXX010101000", Maestra.RFCReceptor)
+        Assert.Equal("PUE", Maestra.MetodoDePago)
+        Dim Taxes = SqlTable(Guardata, "gTraslados", Maestra.Id)
+        Assert.Equal(16D, CDec(Taxes.Rows.Cast(Of DataRow)().Single()("Importe")))
+        Assert.Equal(3D, CDec(SqlTable(Guardata, "gImpuestosLocales", Maestra.Id).Rows.Cast(Of DataRow)().Single()("TotaldeRetenciones")))
+        Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", UUID).IsInGuardata)
+    End Sub
+
+    Private Shared Function SqlTable(ByVal ConnectionString As String, ByVal Book As String, ByVal IdgMaestra As Integer) As DataTable
+        Dim table As String = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar(String.Format("select m.tab_enc from dbconf_bloq b inner join dbmaestra m on b.cve_bloq = m.cve_bloq where b.des_bloq = '{0}'", Book), ConnectionString).ToString().Trim()
+        Return LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(String.Format("select * from {0} where IdgMaestra = {1}", table, IdgMaestra), ConnectionString)
+    End Function
+
+End Class
