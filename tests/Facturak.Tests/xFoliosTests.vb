@@ -22,9 +22,12 @@ Public Class xFoliosTests
     Public Sub SeriesControlListsEachSeriesWithItsFolioRange()
         SignIn()
         Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "FOLT", .Active = True, .ApprovalNumber = 12, .ApprovalYear = 2026, .FirstFolio = 1, .LastFolio = 50, .NextFolio = 1}, False)
-        Using Host As New Form, Folios As New Controls.xFolios
-            Host.Controls.Add(Folios)
-            Host.Show()
+        Using Folios As New Controls.xFolios, Answers As New Answers
+            Folios.InitData()
+            ' The series' column drawn through the comprobante types raises no error message.
+            Part(Folios, "GridView2").GetRowCellDisplayText(0, "FolioInicio")
+            Application.DoEvents()
+            Assert.Empty(Answers.Texts)
             Dim Row As DataRow = CType(Part(Folios, "GridControl1").DataSource, DataTable).Select("Serie = 'FOLT'").Single()
             Dim Detail As DataRow = Row.GetChildRows("FoliosDetalle").Single()
             Assert.Equal(50L, CLng(Detail("FolioFinal")))
