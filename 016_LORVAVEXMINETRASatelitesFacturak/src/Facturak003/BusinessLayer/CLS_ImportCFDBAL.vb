@@ -144,6 +144,18 @@ Namespace BusinessLayer.Interfaces
                 For Each name As String In {ImportCFDXMLBAL.FieldsNames.IDPROVEEDOR, "ComprobanteId", "TipoComprobanteId", "IdSerieFolio"}
                     .Add(name, GetType(Integer))
                 Next
+                ' Las columnas con que lee la lista el validador de CFD (xCUS010010): archivo, texto, entidades, resultado y contadores.
+                For Each name As String In {"SourceFileName", "FileName", "TextFile", "FullName", "FechaComprobante", "CustomersFiscalKey", "CustomersBusinessName",
+                                            "SuppliersFiscalKey", "SuppliersBusinessName", "RfcProveedor", "NombreProveedor", "RfcCliente", "NombreCliente",
+                                            "ResultadoValidacion", "ProcesadoMsg", "NumCertificado", "CadenaOriginal", "CFDsAttachments"}
+                    .Add(name, GetType(String))
+                Next
+                For Each name As String In {"CFDsInfo", "CFDsCancelados", "CFDsValidado", "CFDsWithLetter", "CiaRegBaseAdmin", "EstatusFinal", "TieneXml", "TienePdf", "Procesado"}
+                    .Add(name, GetType(Boolean)).DefaultValue = False
+                Next
+                For Each name As String In {"EntityId", "CFDsInvalidos", "CFDsTotal"}
+                    .Add(name, GetType(Integer)).DefaultValue = 0
+                Next
             End With
             ProgressTable = New DataTable("Progress")
             For Each name As String In {"Value", "Max", "MaxValue", "MaximumValue", "ActualValue", "Progress", "Tamaño"}
