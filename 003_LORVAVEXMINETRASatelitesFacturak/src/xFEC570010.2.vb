@@ -55,7 +55,7 @@ Partial Public Class xFEC570010
 
                     InitControls()
                     LoadControls()
-                    workingGrid = New GridCheckMarksSelection(Grl_SplashScreen)
+                    workingGrid = New GridCheckMarksSelection(GridView1)
                     workingInvoices = New CLS_Invoices
                     ' Must follow the creation of workingInvoices, which it is called on.
                     workingInvoices.RestoreDevexpressLayout(Me, Grl_DxLayout)
@@ -69,6 +69,7 @@ Partial Public Class xFEC570010
                     AddHandler obgThreadLoadData.GralCallBack, AddressOf obgThreadConfig_CallBack
 
                     bcSenderSplash = New CTRL_LoadingSplash(Me)
+                    ShareLoadedObjects()
 
                     ' Se activa el evento
                     bEnableEvents = True
@@ -161,7 +162,7 @@ Partial Public Class xFEC570010
 
                 ' The query runs on its own thread. Results and progress come back only through
                 ' GralCallBack steps, where SetDatasource binds the grid.
-                obgThreadConfig.RunMethod(New Thread(Sub() CLS_Invoices.GetBillInvoiceForElectronicBilling(objData)))
+                obgThreadConfig.RunMethod(New Thread(Sub() LoadGridDataAsync(objData.Config, objData.RFCClient)))
 
             Catch ex As Exception
                 MessageBox.Show(String.Format("ocurrió un error al obtener el listado de facturas {0}", ex.Message))
@@ -202,11 +203,11 @@ Partial Public Class xFEC570010
             Try
                 SetProgramMessage("Reenviando facturas por correo electrónico.")
 
-                ' Moves focus forward so the editor being typed in, such as teComments, posts its
-                ' pending text before it is read.
+                ' Moves focus forward so the editor being typed in posts its pending text before it
+                ' is read.
                 Me.ProcessTabKey(True)
 
-                workingInvoices.ReSendByEmail(workingGrid, teComments, False)
+                workingInvoices.ReSendByEmail(workingGrid, XtraProgressControl1, False)
 
             Catch ex As Exception
                 MessageBox.Show(String.Format("Ocurrió un error: {0}", ex.Message))
@@ -228,7 +229,7 @@ Partial Public Class xFEC570010
 
             Try
                 SetProgramMessage("Es posible hacer copias en pdf para un cliente especifico.")
-                workingInvoices.CopyOperation(workingGrid, txtRFCClient)
+                workingInvoices.CopyOperation(workingGrid, XtraProgressControl1)
                 workingGrid.ClearSelection()
 
             Catch ex As Exception

@@ -94,7 +94,7 @@ Partial Public Class xFEC570010
             Me.SetProgramMessage(Resources.Messages.msgCancel)
 
             ' Accounting entries are posted only when the cancellation succeeds.
-            If Me.invoices.Cancel(Me.gridSelection, SplashScreenManager1, folioPagosIncompletos, False) Then
+            If Me.invoices.Cancel(Me.gridSelection, XtraProgressControl1, folioPagosIncompletos, False) Then
                 'Consulto la poliza en la SERIE SINF.
                 Dim serie As String = TryCast(Me.gridSelection.GetSelectedRow(0), DataRowView).Item("Serie").ToString
                 Dim opBal As New CLS_OperacionBAL
@@ -309,7 +309,7 @@ Partial Public Class xFEC570010
             Dim regPagos As New CLS_RecepcionPagos
             regPagos.SplashScreenManager1 = SplashScreenManager1
             regPagos.ProgramMessageBarStaticItem = ProgramMessageBarStaticItem
-            Dim invoicesPagosList As List(Of CLS_OperacionInfo) = getObjtSelected()
+            Dim invoicesPagosList As List(Of CLS_OperacionInfo) = GetSelectedOperations()
             Dim polizaInfo As CLS_OperacionInfo = Nothing
 
             Dim clients As New LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer.DefaultBooks.Client 'Crear Instancia del BAL de clientes
