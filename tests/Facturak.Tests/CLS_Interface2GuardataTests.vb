@@ -43,6 +43,26 @@ Public Class CLS_Interface2GuardataTests
         Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", UUID).IsInGuardata)
     End Sub
 
+    ''' <summary>A cancellation reaches the invoice already in Guardata and its book; a UUID that the books lack is reported, not counted.</summary>
+    <Fact>
+    Public Sub CancellationMarksTheGuardataRecordAndAnUnknownUuidIsReported()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim UUID As String = Guid.NewGuid().ToString().ToUpperInvariant()
+        Issued(UUID)
+        Dim Guardata As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
+        Dim Count As Integer
+        Using Splash As New DevExpress.XtraSplashScreen.SplashScreenManager(CType(Nothing, Form), GetType(WaitForm1), False, False)
+            Call New CLS_Interface2Guardata().StartImportation(UUID, Guardata, Splash, "Facturak", Count)
+            Assert.Empty(New CLS_Interface2Guardata().StartCancelacion(UUID, Guardata, Splash, "Facturak", Count))
+            Dim Unknown As String = Guid.NewGuid().ToString()
+            Dim Errors As Hashtable = New CLS_Interface2Guardata().StartImportation(Unknown, Guardata, Splash, "Facturak", Count)
+            Assert.Equal("No se encontró la factura en el origen", Errors(Unknown))
+        End Using
+        Assert.Equal(1, Count)
+        Assert.True(New Business.CLS_gMaestraBAL With {.ConnectionString = Guardata}.GetEntityObjectsByUUID(UUID).Cancelado)
+        Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", UUID).IsCancelledInGuardata)
+    End Sub
+
     Private Shared Function SqlTable(ByVal ConnectionString As String, ByVal Book As String, ByVal IdgMaestra As Integer) As DataTable
         Dim table As String = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar(String.Format("select m.tab_enc from dbconf_bloq b inner join dbmaestra m on b.cve_bloq = m.cve_bloq where b.des_bloq = '{0}'", Book), ConnectionString).ToString().Trim()
         Return LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(String.Format("select * from {0} where IdgMaestra = {1}", table, IdgMaestra), ConnectionString)
