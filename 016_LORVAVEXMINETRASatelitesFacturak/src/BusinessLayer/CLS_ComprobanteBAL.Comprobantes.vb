@@ -41,6 +41,7 @@ Namespace BusinessLayer
             Public Property CancelledOnSAT As Date
             Public Property EstatusCancelacion As Integer
             Public Property AcuseCancelado As String
+            Public Property ReceptorResponse As String
             Public Property IDCliente As Integer
         End Class
 
@@ -83,7 +84,7 @@ Namespace BusinessLayer
                 .CancelledOn = Info.CancelledOn, .EmisorRFC = Info.EmisorRFC, .EmisorName = Info.EmisorName, .ReceptorRFC = Info.ReceptorRfc,
                 .ReceptorName = Info.ReceptorName, .SubTotal = Info.SubTotal, .IVA = Info.Iva, .Total = Info.Total, .Moneda = Info.Moneda, .Paridad = Info.Paridad,
                 .IsCancelledSAT = If(Info.isCancelledSAT, 1, 0), .CancelledOnSAT = Info.CancelledOnSAT, .EstatusCancelacion = Info.EstatusCancelacion,
-                .AcuseCancelado = Info.AcuseCancelado, .IDCliente = Info.IDCliente}, Info.Id)
+                .AcuseCancelado = Info.AcuseCancelado, .IDCliente = Info.IDCliente, .ReceptorResponse = Info.ReceptorResponse}, Info.Id)
             Info.ComprobanteBookId = DataLayer.BookId(ConnectionString, entity.BookName)
             Return Info.Id
         End Function
