@@ -39,8 +39,12 @@ Public Class xFoliosTests
     <Fact>
     Public Sub SeriesFromAFolioFileIsNotAddedWhileTheLicenceServerRefusesItsKey()
         SignIn()
+        Call New CLS_TipoComprobanteBAL().VerifyDefaultCFDTypes()
         Using Screen As New Controls.xFEC270010, Answers As New Answers
             Screen.Show()
+            ' The types' list starts on type 1 and the series' summary names it.
+            Dim Tipo As String = New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Id = 1).Descripcion
+            Assert.Contains("Tipo de Comprobante: " & Tipo, CStr(Part(Part(Screen, "AgregarSerieFolios"), "MemoEdit1").Text))
             Dim Refusal = Assert.Throws(Of Exception)(Sub() Part(Part(Screen, "AgregarSerieFolios"), "ButtonEdit1").Text = FolioFile("LICT"))
             Assert.Equal(New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_LicenseServiceProxy().LastError, Refusal.Message)
             Assert.Equal("LICT", CType(Part(Screen, "AgregarSerieFolios"), Controls.AgregarSerie_Folios).SerieInfo.Serie)

@@ -22,8 +22,12 @@ Namespace BusinessLayer
             Return m_DAO.GetTiposComprobante()
         End Function
 
+        ''' <summary>Los tipos del libro, también con el número del tipo como TipoComprobante y su nombre como Nombre (los que leen las pantallas de series).</summary>
         Public Function GetTiposComprobanteTable() As DataTable
-            Return m_DAO.Book.GetTable("")
+            Dim table As DataTable = m_DAO.Book.GetTable("")
+            If table.Columns.Contains("NUM_DOC") AndAlso Not table.Columns.Contains(EntityObjects.CLS_FoliosInfo.I_KEY_LIBERADOS_PROPERTY_NAME) Then table.Columns.Add(EntityObjects.CLS_FoliosInfo.I_KEY_LIBERADOS_PROPERTY_NAME, GetType(Integer), "NUM_DOC")
+            If table.Columns.Contains("TypeDescription") AndAlso Not table.Columns.Contains(CLS_TipoComprobanteInfo.NOMBRE_PROPERTY_NAME) Then table.Columns.Add(CLS_TipoComprobanteInfo.NOMBRE_PROPERTY_NAME, GetType(String), "TypeDescription")
+            Return table
         End Function
 
         ''' <summary>Tipos que se emiten (no los de comprobantes recibidos).</summary>

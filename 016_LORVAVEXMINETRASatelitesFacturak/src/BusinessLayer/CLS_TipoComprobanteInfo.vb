@@ -3,7 +3,7 @@ Namespace BusinessLayer
     ''' <summary>Tipo de comprobante (libro eFact_OperType).</summary>
     Public Class CLS_TipoComprobanteInfo
 
-        Public Const NOMBRE_PROPERTY_NAME As String = "TypeDescription"
+        Public Const NOMBRE_PROPERTY_NAME As String = "Nombre"
 
         Public Enum eReportsDefault
             PorOmision = 0

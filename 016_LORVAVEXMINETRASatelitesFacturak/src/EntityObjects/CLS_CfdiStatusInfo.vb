@@ -68,7 +68,7 @@ Namespace EntityObjects
 
     ''' <summary>Bloque de folios aprobado de una serie.</summary>
     Public Class CLS_FoliosInfo
-        Public Const I_KEY_LIBERADOS_PROPERTY_NAME As String = "NUM_DOC"
+        Public Const I_KEY_LIBERADOS_PROPERTY_NAME As String = "TipoComprobante"
         Public Property ApprovalNumber As Integer
         Public Property ApprovalYear As Integer
         Public Property FirstFolio As Long
