@@ -37,6 +37,8 @@ Partial Public Class xFEC1130012
         Me.GridControlDoctoRelacionados = New GridControl With {.Name = "GridControlDoctoRelacionados", .Dock = DockStyle.Fill}
         Me.gvDoctoRelacionados = New GridView(Me.GridControlDoctoRelacionados) With {.Name = "gvDoctoRelacionados"}
         Me.GridControlDoctoRelacionados.MainView = Me.gvDoctoRelacionados
+        Me.DGA_01.DataSource = Me.DtComplementos
+        Me.GridControlDoctoRelacionados.DataSource = Me.DtDocRelacionados
 
         Me.TEProyecto = New TextEdit With {.Name = "TEProyecto"}
         Me.LUEReceptor = New TextEdit With {.Name = "LUEReceptor"}
@@ -76,13 +78,6 @@ Partial Public Class xFEC1130012
         AddHandler Me.LUEReceptor.EditValueChanged, AddressOf LKPReceptor_EditValueChanged
         AddHandler Me.LKPReceptor.ButtonClick, AddressOf LKPReceptor_EditValueChanging
         AddHandler Me.txtSucursalID.ButtonClick, Sub(sender, e) BuscarSucursal(sender)
-        AddHandler Me.Load, Sub() BindComplementTables()
-    End Sub
-
-    ''' <summary>The payments and their related documents in their grids, once their columns exist.</summary>
-    Private Sub BindComplementTables()
-        Me.DGA_01.DataSource = Me.DtComplementos
-        Me.GridControlDoctoRelacionados.DataSource = Me.DtDocRelacionados
     End Sub
 
     ''' <summary>Shows the related documents of a payment under its payment row id, in place of those it had.</summary>
