@@ -10,6 +10,7 @@ Public Class FC210010Tests
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
         Dim Tipo As CLS_TipoComprobanteInfo = Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS")
+        xFED140010Tests.VerifyBook("eFact_SEMIT09", "Observaciones:TEXTO")
         Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "EMIT", .OperationType = Tipo.Id, .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}, True)
         Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie("EMIT")
         Using Screen As FC210010 = CType(FacturakStart.OpenScreen("FC210010"), FC210010), Answers As New xFEC840011Tests.ScreenAnswers()

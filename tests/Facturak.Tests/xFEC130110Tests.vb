@@ -1,0 +1,31 @@
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+
+''' <summary>The pre-invoice read from a text file with IVA retention (xFEC130110).</summary>
+Public Class xFEC130110Tests
+
+    ''' <summary>F08: the amounts of the file up to its second separator are saved as an operation of the series, with the retention of their total as its last line.</summary>
+    <Fact>
+    Public Sub FileAmountsAreSavedAsAnOperationWithTheRetention()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Tipo As CLS_TipoComprobanteInfo = Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS")
+        xFED140010Tests.VerifyBook("eFact_STXT09", "Observaciones:TEXTO")
+        Call New CLS_OperacionDAO().CheckFields("eFact_STXT09")
+        Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "TXT", .OperationType = Tipo.Id, .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}, True)
+        Dim Archivo As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllLines(Archivo, {"CONCEPTO".PadRight(49) & "IMPORTE", "Honorarios".PadRight(49) & "1000.00", "Viaticos".PadRight(49) & "500.00",
+                                        "".PadRight(49) & "------", "".PadRight(49) & "------", "Nota".PadRight(49) & "99.00"})
+        Using Screen As New Dalvatix.eFacturasWinForms.xFEC130110 With {.Serie = "TXT"}, Answers As New xFEC840011Tests.ScreenAnswers()
+            Screen.Show()
+            CType(xFoliosTests.Part(Screen, "btnsel_ArchivoTexto"), Control).Text = Archivo
+            CType(xFoliosTests.Part(Screen, "se_Retencion"), DevExpress.XtraEditors.BaseEdit).EditValue = 0.04D
+            CType(xFoliosTests.Part(Screen, "btnAccept"), Button).PerformClick()
+            Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+            Assert.True(Screen.OperationId > 0)
+            Dim Saved As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(New CLS_SerieBAL().GetSeriesBySerie("TXT"), Screen.OperationId)
+            Assert.Equal({1000D, 500D, 60D}, Saved.Detalle.Select(Function(d) CDec(d.Importe)).ToArray())
+        End Using
+    End Sub
+
+End Class
