@@ -61,6 +61,7 @@ Partial Public Class xFEC570010
                                 })
                 dtEmitidos = comprobanteBAL.GetComprobantesEmitidosTable(cboSerie.Text.Trim)
             End If
+            dtEmitidos = WithListColumns(dtEmitidos)
 
             _BackCallBack.FireEvent(New CLS_BackgroundResponseInfo With {
                 .StepCustom = _stepProcessingData,

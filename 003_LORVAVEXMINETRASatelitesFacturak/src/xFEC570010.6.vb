@@ -151,6 +151,29 @@ Partial Public Class xFEC570010
         RecuperarConfiguracionGeneral()
     End Sub
 
+    ''' <summary>
+    ''' The comprobante's number, book, series and folio under the names the screen's actions and CLS_Invoices read them
+    ''' from the list's rows.
+    ''' </summary>
+    Private Shared Function WithListColumns(ByVal Table As DataTable) As DataTable
+        If Table Is Nothing OrElse Not Table.Columns.Contains("NUM_DOC") Then Return Table
+        For Each ColumnName In {"ComprobanteId", "Comprobante", "IDComprobante"}
+            If Not Table.Columns.Contains(ColumnName) Then Table.Columns.Add(ColumnName, GetType(Integer), "NUM_DOC")
+        Next
+        If Not Table.Columns.Contains("bookid") Then Table.Columns.Add("bookid", GetType(Integer), "CVE_BLOQ")
+        If Not Table.Columns.Contains(___SERIE) Then Table.Columns.Add(___SERIE, GetType(String), __complementoPago_serie)
+        If Not Table.Columns.Contains("No. Folio") Then Table.Columns.Add("No. Folio", GetType(String), "FolioNumber")
+        ' The cancellation marks them in the row it cancels.
+        For Each Mark In {New With {.Name = "cancelado", .Source = "IsCancelled"}, New With {.Name = "canceladoSAT", .Source = "IsCancelledSAT"}}
+            If Table.Columns.Contains(Mark.Name) OrElse Not Table.Columns.Contains(Mark.Source) Then Continue For
+            Table.Columns.Add(Mark.Name, GetType(Integer))
+            For Each Row As DataRow In Table.Rows
+                Row(Mark.Name) = If(Not IsDBNull(Row(Mark.Source)) AndAlso CBool(Row(Mark.Source)), 1, 0)
+            Next
+        Next
+        Return Table
+    End Function
+
     ''' <summary>The grid's check marks, the invoices and the list's background task, under each name the screen's parts use.</summary>
     Private Sub ShareLoadedObjects()
         gridSelection = workingGrid
