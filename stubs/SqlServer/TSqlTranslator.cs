@@ -194,6 +194,10 @@ namespace SqlServerStandIn
                         if (side is StringLiteral l && (l.Value.Equals("true", StringComparison.OrdinalIgnoreCase) || l.Value.Equals("false", StringComparison.OrdinalIgnoreCase)))
                             Rule(l, () => l.Value.Equals("true", StringComparison.OrdinalIgnoreCase) ? "1" : "0");
                     break;
+                case SelectStarExpression st when st.Qualifier != null && st.Qualifier.Identifiers.Count > 1 && st.Qualifier.Identifiers[0].Value.Equals("dbo", StringComparison.OrdinalIgnoreCase):
+                    // 003 xFEC500610.vb: "SELECT dbo.Fec_Sucursal.* FROM dbo.Fec_Sucursal" -> "SELECT `Fec_Sucursal`.* ..."
+                    Rule(st, () => string.Join(".", st.Qualifier.Identifiers.Skip(1).Select(i => Quote(i.Value))) + ".*");
+                    break;
                 case SchemaObjectName n when !(n is ChildObjectName):
                     Rule(n, () => Name(n));
                     break;
