@@ -239,7 +239,7 @@ Partial Public Class xFEC570010
             End If
 
             Dim data As CLS_GeneralConfigInfo = gGeneralConfig
-            Dim RfcEmisor As String = cboSerie.Text.Trim
+            Dim RfcEmisor As String = txtRFCClient.Text.Trim
             LoadUUIDRelacion(data, RfcEmisor)
             _chkGrid.ClearSelection()
         Catch ex As Exception
