@@ -60,14 +60,11 @@ Namespace BusinessLayer
             Return New CLS_ComprobanteDAO With {.ConnectionString = ConnectionString}
         End Function
 
-        ''' <summary>El libro de comprobantes del mes de la fecha dada; lo crea si aún no existe.</summary>
+        ''' <summary>El libro de comprobantes del mes de la fecha dada; si aún no existe, se crean los libros de su año (CreateComprobanteBook), todos con las mismas columnas.</summary>
         Friend Function Book(ByVal Fecha As Date) As CLS_EntityBook(Of CLS_ComprobanteRow)
             Dim name As String = String.Format("{0}{1:yyyyMM}", CLS_ComprobanteDAO.m_BookNamePrefix, Fecha)
             Dim entity As New CLS_EntityBook(Of CLS_ComprobanteRow)(name) With {.ConnectionString = ConnectionString}
-            If String.IsNullOrEmpty(entity.TableName()) Then
-                entity.CreateBook("Comprobantes emitidos", "CFDXML", "OriginalString", "DigitalSeal", "AcuseCancelado")
-                DAO().CheckFields(name)
-            End If
+            If String.IsNullOrEmpty(entity.TableName()) Then CreateComprobanteBook(Fecha.Year)
             Return entity
         End Function
 
