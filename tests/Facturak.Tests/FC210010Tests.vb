@@ -3,6 +3,14 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The choice of document type and series to issue (FC210010).</summary>
 Public Class FC210010Tests
 
+    ''' <summary>Series Serie of the given type with its book of operations, holding the columns that the operations and the pending list use.</summary>
+    Friend Shared Function OperationsSerie(ByVal Serie As String, ByVal Tipo As Integer) As CLS_SerieInfo
+        xFED140010Tests.VerifyBook("eFact_S" & Serie & "09", {"Departamento", "Observaciones9", "Paridad:NUMERO", "IsGenerated:NUMERO"}.Select(Function(f) If(f.Contains(":"), f, f & ":TEXTO")).ToArray())
+        Call New CLS_OperacionDAO().CheckFields("eFact_S" & Serie & "09")
+        Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = Serie, .OperationType = Tipo, .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}, True)
+        Return New CLS_SerieBAL().GetSeriesBySerie(Serie)
+    End Function
+
     ''' <summary>F07: choosing an issuing type and one of its series hands back the series' book of operations.</summary>
     <Fact>
     Public Sub ChosenSeriesHandsBackItsBook()
@@ -10,9 +18,7 @@ Public Class FC210010Tests
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
         Dim Tipo As CLS_TipoComprobanteInfo = Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS")
-        xFED140010Tests.VerifyBook("eFact_SEMIT09", "Observaciones:TEXTO")
-        Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "EMIT", .OperationType = Tipo.Id, .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}, True)
-        Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie("EMIT")
+        Dim Serie As CLS_SerieInfo = OperationsSerie("EMIT", Tipo.Id)
         Using Screen As FC210010 = CType(FacturakStart.OpenScreen("FC210010"), FC210010), Answers As New xFEC840011Tests.ScreenAnswers()
             Screen.Show()
             GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})

@@ -10,9 +10,7 @@ Public Class xFEC130110Tests
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
         Dim Tipo As CLS_TipoComprobanteInfo = Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS")
-        xFED140010Tests.VerifyBook("eFact_STXT09", "Observaciones:TEXTO")
-        Call New CLS_OperacionDAO().CheckFields("eFact_STXT09")
-        Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "TXT", .OperationType = Tipo.Id, .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}, True)
+        FC210010Tests.OperationsSerie("TXT", Tipo.Id)
         Dim Archivo As String = IO.Path.GetTempFileName()
         IO.File.WriteAllLines(Archivo, {"CONCEPTO".PadRight(49) & "IMPORTE", "Honorarios".PadRight(49) & "1000.00", "Viaticos".PadRight(49) & "500.00",
                                         "".PadRight(49) & "------", "".PadRight(49) & "------", "Nota".PadRight(49) & "99.00"})
