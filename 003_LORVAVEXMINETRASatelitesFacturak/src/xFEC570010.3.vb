@@ -65,17 +65,17 @@ Partial Public Class xFEC570010
                     For Each rowPAGOS As DataRow In tableUUIDS.Rows
                         ' Receipts already in the cancelled status are skipped, so a second run
                         ' does not ask about them again.
-                        If Not tableUUIDS Is Nothing AndAlso tableUUIDS.Rows.Count > 0 AndAlso Not rowPAGOS.Item("pse_Estatus").ToString().Trim() = Constantes.STATUS_PAGO_CANCELADO Then
+                        If Not tableUUIDS Is Nothing AndAlso tableUUIDS.Rows.Count > 0 AndAlso Not rowPAGOS.Item("IsCancelled").ToString().Trim() = Constantes.STATUS_PAGO_CANCELADO Then
                             ' A receipt without a fiscal folio is cancelled here. One with a folio
                             ' must be cancelled first through its own process.
-                            If String.IsNullOrEmpty(rowPAGOS.Item("fdcFolioFiscal")) Then
+                            If String.IsNullOrEmpty(rowPAGOS.Item("PUUID")) Then
                                 Dim result1 As DialogResult = MessageBox.Show(Resources.Messages.Msg_Quiere_Cancelar_El_Pago, Resources.Messages.msgAviso, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                                 If result1 = DialogResult.Yes Then
                                     Dim invoicePagos As New CLS_InvoicesPagos
                                     ' Passed to Cancel so it knows receipts were cancelled on the
                                     ' way.
                                     folioPagosIncompletos = True
-                                    invoicePagos.CancelarPago(rowPAGOS.Item("fk_IdPago_Serial").ToString, False)
+                                    invoicePagos.CancelarPago(rowPAGOS.Item("idPago").ToString, False)
                                 Else
                                     ' Answering No stops the whole cancellation. Receipts
                                     ' cancelled earlier in this loop stay cancelled.

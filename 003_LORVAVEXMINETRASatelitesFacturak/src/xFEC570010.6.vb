@@ -22,11 +22,11 @@ Partial Public Class xFEC570010
     Friend WithEvents rpgFacturaGlobal As DevExpress.XtraBars.Ribbon.RibbonPageGroup
     Friend WithEvents rpgEnviarCliente As DevExpress.XtraBars.Ribbon.RibbonPageGroup
 
-    ''' <summary>The kinds of project whose connection FindProjectSinfGuardata returns, and the status of a cancelled payment.</summary>
+    ''' <summary>The kinds of project whose connection FindProjectSinfGuardata returns, and the IsCancelled text of a cancelled payment's CFDI.</summary>
     Private NotInheritable Class Constantes
         Public Const GENERAL_CONFIG_PROJECTO_SINF As String = "SINF"
         Public Const GENERAL_CONFIG_PROJECTO_GUARDATA As String = "GUARDATA"
-        Public Const STATUS_PAGO_CANCELADO As String = "C"
+        Public Const STATUS_PAGO_CANCELADO As String = "True"
     End Class
 
     ' The steps the list's load reports, as the screen's callback applies them.
