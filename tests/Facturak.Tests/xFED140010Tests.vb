@@ -20,7 +20,7 @@ Public Class xFED140010Tests
     Public Sub LegendIsSavedUnderTheOperationAndItsSeries()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         VerifyBook(CLS_LeyendasFiscalesBAL.BookName, "OperationId:NUMERO", "SerieId:NUMERO", "Serie:TEXTO", "Leyenda:TEXTO")
-        If New CLS_SerieBAL().GetSeriesBySerie("LEY") Is Nothing Then Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "LEY", .Active = True, .FirstFolio = 1, .LastFolio = 50, .NextFolio = 1}, True)
+        FC210010Tests.OperationsSerie("LEY", 0)
         Dim Operation As Integer = CInt(Now.Ticks Mod 1000000)
         Using Screen As New xFED140010 With {.SerieName = "LEY", .OperationID = Operation}, Answers As New xFEC840011Tests.ScreenAnswers()
             Screen.Show()
