@@ -75,4 +75,36 @@ Partial Class xFEC540110
 
     Friend WithEvents btnAccion13 As DevExpress.XtraBars.BarButtonItem
 
+    Friend WithEvents botnEmbosar As DevExpress.XtraBars.BarButtonItem = New DevExpress.XtraBars.BarButtonItem()
+
+    Friend WithEvents BarItem36 As DevExpress.XtraBars.BarButtonItem = New DevExpress.XtraBars.BarButtonItem()
+
+    Friend WithEvents btnRecepcionImportacion As DevExpress.XtraBars.BarButtonItem
+
+    Friend WithEvents btnHtmlRecepcionImportacion As DevExpress.XtraEditors.SimpleButton
+
+    Friend WithEvents btnCancelarSAT As DevExpress.XtraEditors.SimpleButton
+
+    Friend WithEvents btnPDF As DevExpress.XtraEditors.SimpleButton
+
+    Friend WithEvents btnExcel As DevExpress.XtraEditors.SimpleButton
+
+    Friend WithEvents btnXMLAcuseCancelacion As DevExpress.XtraEditors.SimpleButton
+
+    Friend WithEvents btnSerieFolio As DevExpress.XtraEditors.SimpleButton
+
+    Friend WithEvents btnActualizarE As DevExpress.XtraEditors.SimpleButton
+
+    Friend WithEvents btnOperationSALES As DevExpress.XtraEditors.SimpleButton
+
+    Friend WithEvents btnDigitalizacionCFD As DevExpress.XtraEditors.SimpleButton
+
+    Friend WithEvents btnSuplidoresEnGuardata As DevExpress.XtraEditors.SimpleButton
+
+    Friend WithEvents btnCrearSuplidor As DevExpress.XtraEditors.SimpleButton
+
+    Friend WithEvents tbbTransferirArchivosComprimidos As System.Windows.Forms.ToolStripButton
+
+    Friend WithEvents tbbTransferirArchivos As System.Windows.Forms.ToolStripButton
+
 End Class

@@ -100,15 +100,15 @@ Partial Public Class xFEC540110
                 Me.Cursor = Cursors.WaitCursor
                 FormNameBarStaticItem.Caption = Me.Name
                 Try
-                    GridView1.ShowFindPanel()
+                    Vista1.ShowFindPanel()
                     ' Regularmente se inicializa esta configración aquí, pero dejé la validación para asegurarme que no se repita,
                     ' Pero sin embargo deben de quedarse la variable a nivel local, ya que conceptualmente los datos no se guardan
                     ' en la base de datos, como pudiera ser la lista general de CFDA
                     ' y qeu por el manejo de eventos es más fácil iniciarla a nivel de forma
                     If Va Is Nothing Then
-                        ' The checkmark selection is attached to GridView1 and passed to every
+                        ' The checkmark selection is attached to Vista1 and passed to every
                         ' ribbon action, which read the ticked rows from it.
-                        Va = New GridCheckMarksSelection(GridView1)
+                        Va = New GridCheckMarksSelection(Vista1)
                     End If
                     If MOD_General.gGeneralConfig Is Nothing Then
                         ' The shared configuration is loaded lazily here because SavePDFInDB is
@@ -122,20 +122,20 @@ Partial Public Class xFEC540110
 
                     ' The period and month defaults are set only after ctl_Load_PeriodoRefFecha
                     ' has filled the combos.
-                    Me.cmboPeriodo.Value = Now.Year
-                    Me.cmboMonth.Text = MonthName(Now.Month)
+                    Me.Minetra_SpinEditAnno.Value = Now.Year
+                    Me.Lista_Meses.Text = MonthName(Now.Month)
 
                     ' Every column's auto-filter row matches by substring instead of the default
                     ' condition.
-                    For ColumnNbr As Integer = 0 To Convert.ToInt32(GridView1.Columns.Count) - 1
-                        GridView1.Columns(ColumnNbr).OptionsFilter.AutoFilterCondition = AutoFilterCondition.Contains
+                    For ColumnNbr As Integer = 0 To Convert.ToInt32(Vista1.Columns.Count) - 1
+                        Vista1.Columns(ColumnNbr).OptionsFilter.AutoFilterCondition = AutoFilterCondition.Contains
                     Next
 
                     ' Wa is created only after the earlier setup steps succeed. If any of them
                     ' throws, Wa stays Nothing and the closing handler skips saving the layout.
                     Wa = New CLS_Invoices()
 
-                    CLS_FiscalDocuments.RestoreDevexpressLayout(Me, Me.GridView1)
+                    Wa.RestoreDevexpressLayout(Me, Me.Vista1)
 
                     ' IsReciboNet must be set before the form loads, because the caption is chosen
                     ' once here. Payroll receipts get one of two titles depending on
@@ -165,7 +165,7 @@ Partial Public Class xFEC540110
     Private Sub FrmRetenciones_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The layout is saved only when loading got far enough to create Wa.
         If Wa IsNot Nothing Then
-            Wa.SaveDevexpressLayout(Me, Me.GridView1)
+            Wa.SaveDevexpressLayout(Me, Me.Vista1)
         End If
     End Sub
 
@@ -272,7 +272,7 @@ Partial Public Class xFEC540110
                 Me.ProcessTabKey(True)
                 ' The splash screen manager is handed over so the resend can report progress while
                 ' it works.
-                Wa.ReSendByEmail(Va, Ua, False)
+                Wa.ReSendByEmail(Va, ProgressControl1, False)
             Catch ex As Exception
                 MessageBox.Show(String.Format("Error al intentar mostrar la Representación PDF " & vbCr & vbCr & "{0}", ex.Message))
                 Exit Sub

@@ -41,7 +41,7 @@ Partial Public Class xFEC540110
             Try
                 ' Cancellation works on exactly one checked row. Zero rows stops here, and more
                 ' than one also clears every check mark. Exit Sub inside the Try still runs the
-                ' Finally block, so the event flag, the cursor and cmdCancel.PerformClick are
+                ' Finally block, so the event flag, the cursor and Minetra_ButtonConsultar.PerformClick are
                 ' always restored or run.
                 If _CheckMarks.SelectedCount = 0 Then
                     MessageBox.Show(My.Resources.ResMessagesFEC540110.MsgSelectecAtLeastOneRecord, My.Resources.ResMessagesFEC540110.MsgAttention, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -90,7 +90,7 @@ Partial Public Class xFEC540110
                     End If
                 End If
                 Me.SetProgramMessage(My.Resources.ResMessagesFEC540110.MsgCancellingInvoice) ' Muestra mensaje en barra de estado
-                lseCancelo = _Invoices.Cancel(_CheckMarks, gridViewFacturasEmitidas, bCancelaComplementoDePagoActivado, False)
+                lseCancelo = _Invoices.Cancel(_CheckMarks, ProgressControl1, bCancelaComplementoDePagoActivado, False)
 
                 ' Sending to the custody service is gated on the result that _Invoices itself
                 ' reports, plus a configured project id greater than zero and automatic sending
@@ -101,7 +101,7 @@ Partial Public Class xFEC540110
                     Dim dbConnectionString As String = Nothing
 
                     ' Buscando en conexiones abiertas una con el mismo nombre de proyecto
-                    dbConnectionString = FindProjectSinfGuardata(Business.CLS_TransactionBlockBAL.eEmpresa.Guardata)
+                    dbConnectionString = FindProjectSinfGuardata(Constans.GUARDATA)
                     ' Need open connection get the project with data
                     If String.IsNullOrWhiteSpace(dbConnectionString) Then
                         ' With no open connection, the project is looked up in the local system
@@ -128,7 +128,7 @@ Partial Public Class xFEC540110
                         ' Rows without a UUID are not sent and are only counted as skipped.
                         If Not String.IsNullOrEmpty(TryCast(_CheckMarks.GetSelectedRow(i), DataRowView)("lectfiscal_UUID").ToString.Trim) Then
                             Try
-                                hashError = interface2Guardata.StartCancelacion(TryCast(_CheckMarks.GetSelectedRow(i), DataRowView)("lectfiscal_UUID"), dbConnectionString, eEntity.Guardata, ProgramModules.Facturak, iRecordsCancel)
+                                hashError = interface2Guardata.StartCancelacion(TryCast(_CheckMarks.GetSelectedRow(i), DataRowView)("lectfiscal_UUID"), dbConnectionString, WaitForm1DevEx1, "Facturak", iRecordsCancel)
                                 If Not hashError Is Nothing AndAlso hashError.Keys.Count > 0 Then
                                     ' Only the first error in the table is raised. The Catch below
                                     ' shows it once for this row, and the loop then goes on to the
@@ -222,7 +222,7 @@ Partial Public Class xFEC540110
                         If (If(IsDBNull(MyInvoiceToSendEmail.AcuseCancelado), String.Empty, MyInvoiceToSendEmail.AcuseCancelado) <> String.Empty) Then
                             Me.SetProgramMessage(My.Resources.ResMessagesFEC540110.MsgEnviandoCFD) ' Muestra mensaje en barra de estado
                             ProcessTabKey(True)
-                            _Invoices.ReSendByEmail(_CheckMarks, gridViewFacturasEmitidas, False)
+                            _Invoices.ReSendByEmail(_CheckMarks, ProgressControl1, False)
                             Me.SetProgramMessage(String.Empty)
                         Else
                             Me.SetProgramMessage(My.Resources.ResMessagesFEC540110.MsgNoHayAcuseParaEnviar)
@@ -237,7 +237,7 @@ Partial Public Class xFEC540110
                 Me.Cursor = Cursors.Default
                 ' This runs on every exit, including the early Exit Sub paths. It runs after
                 ' bEnableEvents is reset, so a handler that checks the flag is not skipped.
-                cmdCancel.PerformClick()
+                Minetra_ButtonConsultar.PerformClick()
             End Try
         End If
     End Sub
@@ -253,9 +253,9 @@ Partial Public Class xFEC540110
                 End If
                 Me.SetWaitFormDescription(My.Resources.ResEFC540110.MsgResGettingInformation)
                 Dim oBal As New CLS_ComprobanteBAL
-                Dim theYear As Integer = Convert.ToInt32(cmbYear.Value)
-                Dim theMonth As String = Me.GetMonthNumber(cmbMonth.Text)
-                Me.Text = String.Format(My.Resources.ResEFC540110.MsgResFrmEstatusOfComprobantes, IIf(bFilterSinFacturar, My.Resources.ResEFC540110.MsgResNoBilled, My.Resources.ResEFC540110.MsgResListAd), cmbMonth.Text)
+                Dim theYear As Integer = Convert.ToInt32(Minetra_SpinEditAnno.Value)
+                Dim theMonth As String = Me.GetMonthNumber(Lista_Meses.Text)
+                Me.Text = String.Format(My.Resources.ResEFC540110.MsgResFrmEstatusOfComprobantes, IIf(bFilterSinFacturar, My.Resources.ResEFC540110.MsgResNoBilled, My.Resources.ResEFC540110.MsgResListAd), Lista_Meses.Text)
                 ' Years up to and including 2008, and month numbers of zero or less, are rejected.
                 ' The title has already been changed by then, and the Finally block still closes
                 ' the wait form.
@@ -269,14 +269,14 @@ Partial Public Class xFEC540110
 
                 ' The configuration is reloaded on every refresh and replaces the global one, so
                 ' later actions on this screen see the current settings.
-                Dim gConfig As CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo = (New CoreFoundation.eBook.BusinessLayer.Facturak.CLS_GeneralConfigBAL).LoadGeneralConfiguracion()
+                Dim gConfig As CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo = (New CLS_GeneralConfigBAL).LoadGeneralConfiguracion()
                 gGeneralConfig = gConfig
 
                 Dim ProjectCHK_NET As New CoreFoundation.CHK_NET.EntityObjects.CLS_ProjectInfo
                 Dim dbConnectionString As String = Nothing
 
                 ' Buscando en conexiones abiertas una con el mismo nombre de proyecto
-                dbConnectionString = FindProjectSinfGuardata(Business.CLS_TransactionBlockBAL.eEmpresa.Guardata)
+                dbConnectionString = FindProjectSinfGuardata(Constans.GUARDATA)
 
                 If String.IsNullOrWhiteSpace(dbConnectionString) Then
                     ' A zero SINF project id falls back to the global project code. This change is
@@ -388,14 +388,14 @@ Partial Public Class xFEC540110
 
                         ' These columns are only ever made visible here and are never hidden
                         ' again, so they stay shown even if the payment setting changes later.
-                        gridViewFacturasEmitidas.Columns("lectfiscal_PaymentTerms").Visible = True
-                        gridViewFacturasEmitidas.Columns("ProyectoSAP").Visible = True
+                        Vista1.Columns("lectfiscal_PaymentTerms").Visible = True
+                        Vista1.Columns("ProyectoSAP").Visible = True
                     End If
 
                     ' Only the Ingresos table is bound. The RecepcionDePagos relation in the same
                     ' DataSet is what lets the grid reach each invoice's related payment
                     ' documents.
-                    Me.gridControlFacturasEmitidas.DataSource = ds.Tables("Ingresos")
+                    Me.BardeSinTEspacios1.DataSource = ds.Tables("Ingresos")
 
                 End If
 
@@ -423,7 +423,7 @@ Partial Public Class xFEC540110
             Try
                 Me.SetProgramMessage(My.Resources.ResMessagesFEC540110.MsgExportingData)
                 ' The grid control's current view is exported, and the file is opened.
-                Classes.CLS_Excel.ExportAndOpenExcelFile(gridControlFacturasEmitidas)
+                Classes.CLS_Excel.ExportAndOpenExcelFile(BardeSinTEspacios1)
             Catch Ex As Exception
                 MessageBox.Show(String.Format(My.Resources.ResMessagesFEC540110.ExportInvoiceErrMsg, Ex.Message))
             Finally

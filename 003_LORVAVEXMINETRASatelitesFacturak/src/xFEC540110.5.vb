@@ -28,7 +28,7 @@ Partial Public Class xFEC540110
     Private Sub bbiFindPanel_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
 
         Try
-            gvComprobantes.ShowFindPanel()
+            Vista1.ShowFindPanel()
         Catch ex As Exception
             ' The message joins MOD_Seguridad.StrNoAllow with the exception text. Any failure
             ' opening the find panel reports this way.
@@ -51,7 +51,7 @@ Partial Public Class xFEC540110
             Try
 
                 Me.SetProgramMessage("Exportando la serie a facturas fijas...")
-                cls.CopyOperation(gdvComprobante, gvComprobantes)
+                cls.CopyOperation(gdvComprobante, ProgressControl1)
             Catch ex As Exception
                 MessageBox.Show($"{ex.Message}")
             Finally
@@ -224,10 +224,10 @@ Partial Public Class xFEC540110
             Try
                 ' The confirmation text names the focused row's folio range, while the call below
                 ' receives the ticked rows.
-                Dim sMessage As String = $"¿Desea cancelar las facturas emitidas de la serie {gvComprobantes.GetFocusedRowCellValue(colFolio)} al {gvComprobantes.GetFocusedRowCellValue(colFolioFinal)}?"
+                Dim sMessage As String = $"¿Desea cancelar las facturas emitidas de la serie {Vista1.GetFocusedRowCellValue(colFolio)} al {Vista1.GetFocusedRowCellValue(colFolioFinal)}?"
                 If MessageBox.Show(sMessage, "Facturak", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                     Me.SetProgramMessage("Cancelando todas los comprobantes...")
-                    cls.SendInvoiceToFacturasFijas(gdvComprobante, gvComprobantes)
+                    cls.SendInvoiceToFacturasFijas(gdvComprobante, ProgressControl1)
                     MessageBox.Show("Facturas emitidas cancelados con exito", "Facturak", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             Catch ex As Exception
@@ -397,7 +397,7 @@ Partial Public Class xFEC540110
 
         End Try
         'refrescandoGrid
-        bbiLoadData.PerformClick()
+        Minetra_ButtonConsultar.PerformClick()
     End Sub
 
     ''' <summary>
@@ -415,8 +415,8 @@ Partial Public Class xFEC540110
         Dim OperacionBAL As New CLS_OperacionBAL()
         Dim CobroInfo = New List(Of CLS_OperacionInfo)
 
-        If Not gEF540110.IsSplashFormVisible Then gEF540110.ShowWaitForm()
-        gEF540110.SetWaitFormDescription($"Analizando las facturas seleccionadas...")
+        If Not WaitForm1DevEx1.IsSplashFormVisible Then WaitForm1DevEx1.ShowWaitForm()
+        WaitForm1DevEx1.SetWaitFormDescription($"Analizando las facturas seleccionadas...")
 
         For i = 0 To gdvComprobante.SelectedCount - 1
             Dim Id As Integer = CInt(TryCast(gdvComprobante.GetSelectedRow(i), DataRowView)(xFEC540110.colId))
@@ -458,8 +458,8 @@ Partial Public Class xFEC540110
 
             Try
 
-                If Not gEF540110.IsSplashFormVisible Then gEF540110.ShowWaitForm()
-                gEF540110.SetWaitFormDescription($"Preparando el recepción de pagos...")
+                If Not WaitForm1DevEx1.IsSplashFormVisible Then WaitForm1DevEx1.ShowWaitForm()
+                WaitForm1DevEx1.SetWaitFormDescription($"Preparando el recepción de pagos...")
 
                 ' The general configuration is loaded once and cached in gGeneralConfig. The SINF
                 ' connection string is fetched only while empty, and the balance query below uses
@@ -480,10 +480,10 @@ Partial Public Class xFEC540110
                     Throw New Exception($"El programa no cuenta con una configuración correcta.{vbNewLine}Por favor, revise el parámetro de conexión en la ruta siguiente:{vbNewLine}Empresa -> Configuración -> Parámetros -> Módulo Facturas Electrónicos o comuníquese con personal de Soporte Técnico.")
                 End If
 
-                gEF540110.SetWaitFormDescription($"Buscando facturas a registrar...")
+                WaitForm1DevEx1.SetWaitFormDescription($"Buscando facturas a registrar...")
 
                 Dim rp = New CLS_RecepcionPagos()
-                rp.SplashScreenManager1 = gEF540110
+                rp.SplashScreenManager1 = WaitForm1DevEx1
                 rp.ProgramMessageBarStaticItem = Me.ProgramMessageBarStaticItem
 
 
@@ -522,10 +522,10 @@ Partial Public Class xFEC540110
                     ' The flag is set back before the reload because the reload is triggered while
                     ' this handler is still running.
                     Me.bEnableEvents = True
-                    bbiLoadData.PerformClick()
+                    Minetra_ButtonConsultar.PerformClick()
                     ' The wait form is closed before the message box so it does not cover it. The
                     ' check in the Finally makes the second close do nothing.
-                    If gEF540110.IsSplashFormVisible = True Then gEF540110.CloseWaitForm()
+                    If WaitForm1DevEx1.IsSplashFormVisible = True Then WaitForm1DevEx1.CloseWaitForm()
                     Dim sLabelFactura As String = CStr(IIf(Not oPago Is Nothing, $"{oPago.FolioSerie}{oPago.FolioNumber}", String.Empty))
                     MessageBox.Show($"La recepción de pagos {oPago.cxcFolioPoliza} fue importada con éxito y está en las cuentas por cobrar para su uso.{vbNewLine}{sLabelFactura}", "Facturak", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
@@ -533,7 +533,7 @@ Partial Public Class xFEC540110
                 MessageBox.Show(ex.Message)
             Finally
                 Me.SetProgramMessage(String.Empty)
-                If gEF540110.IsSplashFormVisible = True Then gEF540110.CloseWaitForm()
+                If WaitForm1DevEx1.IsSplashFormVisible = True Then WaitForm1DevEx1.CloseWaitForm()
                 Me.Cursor = Cursors.Default
                 Me.bEnableEvents = True
 

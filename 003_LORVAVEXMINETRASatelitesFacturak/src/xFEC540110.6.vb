@@ -243,7 +243,7 @@ Partial Public Class xFEC540110
                                 column.SummaryItem.DisplayFormat = "{0:#.00}"
                                 column.DisplayFormat.FormatString = "{0:#.00}"
                                 column.DisplayFormat.FormatType = FormatType.Custom
-                                grdvFacturasEmitidas.Columns.Add(column)
+                                Vista1.Columns.Add(column)
                             End If
                         End If
                     End If
@@ -333,10 +333,10 @@ Partial Public Class xFEC540110
                             isCancelled = False
                         End If
                     ElseIf ComprobanteInfo.isCancelledSAT Then
-                        CLS_Interface2Guardata.StartCancelacion(ComprobanteInfo.UUID, _CadenaConexionGuardata, dgvFacturasEmitidas, "0", FunctionReturnType)
+                        CLS_Interface2Guardata.StartCancelacion(ComprobanteInfo.UUID, _CadenaConexionGuardata, WaitForm1DevEx1, "0", FunctionReturnType)
                         isCancelled = True
                     Else
-                        CLS_Interface2Guardata.StartImportation(ComprobanteInfo.UUID, _CadenaConexionGuardata, dgvFacturasEmitidas, "0", FunctionReturnType)
+                        CLS_Interface2Guardata.StartImportation(ComprobanteInfo.UUID, _CadenaConexionGuardata, WaitForm1DevEx1, "0", FunctionReturnType)
                         isCancelled = False
                     End If
 

@@ -55,7 +55,7 @@ Partial Public Class xFEC540110
             ' The confirmation comes after the project lookup, so a missing configuration is
             ' reported before the user is asked anything.
             If System.Windows.Forms.MessageBox.Show(String.Format("¿Desea enviar en archivo {0} operaciones?", oGridCheckMarks.SelectedCount), "Factura Electrónica (CFDI 4.0)", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> Windows.Forms.DialogResult.Yes Then Exit Sub
-            SplashScreenManager1.ShowWaitForm()
+            WaitForm1DevEx1.ShowWaitForm()
             Dim numeroProgresivo As Integer = 0
             Dim contadorErrores As Object = 0
             Dim tmpMessageError As String = String.Empty
@@ -64,11 +64,11 @@ Partial Public Class xFEC540110
             For iterador As Integer = 0 To (oGridCheckMarks.SelectedCount - 1)
                 If Not String.IsNullOrEmpty(TryCast(oGridCheckMarks.GetSelectedRow(iterador), DataRowView)("Comprobante").ToString.Trim) Then
                     Try
-                        SplashScreenManager1.SetWaitFormCaption("Enviando en Archivo (Guardata)")
-                        SplashScreenManager1.SetWaitFormDescription(String.Format("Enviando factura {0} de {1}", iterador + 1, oGridCheckMarks.SelectedCount))
+                        WaitForm1DevEx1.SetWaitFormCaption("Enviando en Archivo (Guardata)")
+                        WaitForm1DevEx1.SetWaitFormDescription(String.Format("Enviando factura {0} de {1}", iterador + 1, oGridCheckMarks.SelectedCount))
                         Dim result_Guardata As Hashtable = ControllerSubset.StartImportation(TryCast(oGridCheckMarks.GetSelectedRow(iterador), DataRowView)("Comprobante"),
                                                                             NumProyectoGuardata_string,
-                                                                            SplashScreenManager1,
+                                                                            WaitForm1DevEx1,
                                                                             "XAXX010101000",
                                                                             numeroProgresivo)
                         ' This runs before the result check, so a cancelled invoice is flagged as
@@ -116,9 +116,9 @@ Partial Public Class xFEC540110
         Finally
             ' Exit Sub inside the Try still runs this Finally, so the grid refreshes and any wait
             ' form closes even when nothing was selected or the user answered No.
-            TSB_Refresh.PerformClick()
-            If SplashScreenManager1.IsSplashFormVisible Then
-                SplashScreenManager1.CloseWaitForm()
+            Minetra_ButtonConsultar.PerformClick()
+            If WaitForm1DevEx1.IsSplashFormVisible Then
+                WaitForm1DevEx1.CloseWaitForm()
             End If
         End Try
     End Sub
@@ -158,8 +158,8 @@ Partial Public Class xFEC540110
         Try
             ' The wait form is shown only when it is not already visible, so a second one is never
             ' opened.
-            If Not SplashScreenManager1.IsSplashFormVisible Then SplashScreenManager1.ShowWaitForm()
-            SplashScreenManager1.SetWaitFormDescription("Calculando pago de parcialidades...")
+            If Not WaitForm1DevEx1.IsSplashFormVisible Then WaitForm1DevEx1.ShowWaitForm()
+            WaitForm1DevEx1.SetWaitFormDescription("Calculando pago de parcialidades...")
             If gGeneralConfig Is Nothing Then gGeneralConfig = New CLS_GeneralConfigBAL().LoadGeneralConfiguracion
             If Not gGeneralConfig Is Nothing Then
                 If String.IsNullOrEmpty(gSinfConnectionString) Then GetSinfConnectionString()
@@ -167,8 +167,8 @@ Partial Public Class xFEC540110
                 Throw New Exception("No existe configuraciones principales.")
             End If
 
-            SplashScreenManager1.SetWaitFormDescription("Calculando pago de parcialidades...")
-            Dim ooREP As New CLS_RecepcionPagos With {.SplashScreenManager1 = SplashScreenManager1, .ProgramMessageBarStaticItem = ProgramMessageBarStaticItem}
+            WaitForm1DevEx1.SetWaitFormDescription("Calculando pago de parcialidades...")
+            Dim ooREP As New CLS_RecepcionPagos With {.SplashScreenManager1 = WaitForm1DevEx1, .ProgramMessageBarStaticItem = ProgramMessageBarStaticItem}
             Dim aldeviaComprobantes As List(Of CLS_OperacionInfo) = GetPagosAldeviaParaFacturar()
             Dim oPolAldevia As CLS_OperacionInfo = Nothing
             Dim oClientBAL As New Client
@@ -191,8 +191,8 @@ Partial Public Class xFEC540110
             If Not aldeviaComprobantes Is Nothing AndAlso aldeviaComprobantes.Count > 0 AndAlso ooREP.GenerarPago_Aldevia(aldeviaComprobantes, oPolAldevia, False, 0) Then
                 ' Events are re-enabled before the refresh so that the refresh handlers can run.
                 bEnableEvents = True
-                TSB_Refresh.PerformClick()
-                If SplashScreenManager1.IsSplashFormVisible Then SplashScreenManager1.CloseWaitForm()
+                Minetra_ButtonConsultar.PerformClick()
+                If WaitForm1DevEx1.IsSplashFormVisible Then WaitForm1DevEx1.CloseWaitForm()
                 Dim str_FolioCFDI As String = IIf(Not oPolAldevia Is Nothing, String.Format("Folio CFDI Complemento: {0}{1}", oPolAldevia.FolioSerie, oPolAldevia.FolioNumber), String.Empty)
                 MessageBox.Show(String.Format("El pago Aldevia fué generado correctamente. " & vbCrLf & "Folio Póliza Pago: {0}" & vbCrLf & "{1}", oPolAldevia.cxcFolioPoliza, str_FolioCFDI), "Factura Electrónica (CFDI 4.0)", MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
             End If
@@ -201,7 +201,7 @@ Partial Public Class xFEC540110
             MessageBox.Show("Pago Aldevia " + ex.Message)
         Finally
             MyBase.SetProgramMessage(String.Empty)
-            If SplashScreenManager1.IsSplashFormVisible Then SplashScreenManager1.CloseWaitForm()
+            If WaitForm1DevEx1.IsSplashFormVisible Then WaitForm1DevEx1.CloseWaitForm()
             Me.Cursor = Cursors.Default
             bEnableEvents = True
         End Try

@@ -1,0 +1,96 @@
+Imports DevExpress.XtraBars
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak
+
+Partial Public Class xFEC540110
+
+    ''' <summary>The kinds of project whose connection FindProjectSinfGuardata returns, and the texts of the screen's settings.</summary>
+    Private NotInheritable Class Constans
+        Public Const SINF As String = "SINF"
+        Public Const GUARDATA As String = "GUARDATA"
+        Public Const BitacoraOperaciones As String = "Operaciones"
+        Public NotInheritable Class DialogMessage
+            Public Const AccessFail As String = "No fue posible aplicar la configuración de la pantalla: {0}"
+        End Class
+    End Class
+
+    ''' <summary>The product key of a payment complement, and the operation id GetOperacionByFolioNumber gives when the folio has no operation.</summary>
+    Private NotInheritable Class Constantes
+        Public Const ClaveProdServ_ComplPago As String = "84111506"
+        Public Const EntRelAnula As String = "0"
+    End Class
+
+    ''' <summary>The origin under which a cancelled invoice is posted (its charges and credits reversed).</summary>
+    Private NotInheritable Class CResCommon
+        Public Const MsgFormsOutput As String = "C"
+    End Class
+
+    ''' <summary>The message of an action the user may not run.</summary>
+    Private NotInheritable Class MOD_Seguridad
+        Public Const StrNoAllow As String = "No tiene permiso para esta acción. "
+    End Class
+
+    ''' <summary>The columns of a ticked row that the addenda lookup reads.</summary>
+    Private Const colId As String = "idComprobante"
+    Private Const colComprobanteBookId As String = "idLibro"
+    Private Const colSerie As String = "ingresos_Serie"
+    Private Const colUUID As String = "lectfiscal_UUID"
+    Private Const colFolio As String = "ingresos_Folio"
+    Private Const colFolioFinal As String = "ingresos_FolioFinal"
+
+    ''' <summary>Set for a screen that lists the receipts received by the current client.</summary>
+    Private bWorkForCurrentClient As Boolean
+
+    ''' <summary>Every action of the screen reads the rows ticked on the designer's grid, and the period filter starts empty.</summary>
+    Private Sub ctl_Init_AfterLoad()
+        _CheckMarks = Va
+        gdvComprobante = Va
+        oGridCheckMarks = Va
+        _Invoices = New CLS_Invoices()
+        cls = _Invoices
+        _DateFilterBegin = String.Empty
+        _DateFilterEnd = String.Empty
+    End Sub
+
+    ''' <summary>The year and month editors start on today's period.</summary>
+    Private Sub ctl_Load_PeriodoRefFecha()
+        Minetra_SpinEditAnno.Value = Now.Year
+        Lista_Meses.SelectedIndex = Now.Month - 1
+    End Sub
+
+    ''' <summary>The list starts empty until its period is consulted.</summary>
+    Private Sub ctl_Populate_ListRemision()
+        BardeSinTEspacios1.DataSource = Nothing
+    End Sub
+
+    ''' <summary>The month's number from the month list ("1 ENERO") or from a month's name.</summary>
+    Private Function GetMonthNumber(ByVal Mes As String) As Integer
+        If Val(Mes) > 0 Then Return CInt(Val(Mes))
+        For iMes As Integer = 1 To 12
+            If String.Equals(MonthName(iMes), Mes.Trim, StringComparison.CurrentCultureIgnoreCase) Then Return iMes
+        Next
+        Return 0
+    End Function
+
+    Private Function TienePermisoDescargarCxC() As Boolean
+        Return False
+    End Function
+
+    Private Sub MostrarAvisoNoPermiso()
+        MessageBox.Show(MOD_Seguridad.StrNoAllow, "Facturak", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    ''' <summary>The operations of the ticked invoices, to be paid (Aldevia).</summary>
+    Private Function GetPagosAldeviaParaFacturar() As List(Of CLS_OperacionInfo)
+        Dim operaciones As New List(Of CLS_OperacionInfo)
+        Dim serieBAL As New CLS_SerieBAL
+        Dim opeBAL As New CLS_OperacionBAL
+        For i As Integer = 0 To oGridCheckMarks.SelectedCount - 1
+            Dim fila As DataRowView = TryCast(oGridCheckMarks.GetSelectedRow(i), DataRowView)
+            Dim serieInfo As CLS_SerieInfo = serieBAL.GetSeriesBySerie(fila(colSerie).ToString)
+            Dim operacion As CLS_OperacionInfo = opeBAL.GetOperacionByComprobante(serieInfo, CInt(fila(colComprobanteBookId)), CInt(fila(colId)))
+            If operacion IsNot Nothing Then operaciones.Add(operacion)
+        Next
+        Return operaciones
+    End Function
+
+End Class
