@@ -135,7 +135,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks
         Public Property RFC As String = String.Empty
         Public Property RazonSocial As String = String.Empty
         Public Property Email As String = String.Empty
-        Public Property ValInterna As Boolean
+        Public Property ValInterna As String = String.Empty
         Public Property RFCType As eRFCType
     End Class
 
