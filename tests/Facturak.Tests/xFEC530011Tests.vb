@@ -1,0 +1,26 @@
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+
+''' <summary>The print layouts of the document types (xFEC530011) as the start opens it.</summary>
+Public Class xFEC530011Tests
+
+    ''' <summary>F58: the design button of a document type opens the report designer, and its "Guardar" stores the layout with the type.</summary>
+    <Fact>
+    Public Sub DesignedLayoutIsSavedWithTheDocumentType()
+        Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC530011"})
+            Screen.Show()
+            Dim View = CType(xFoliosTests.Part(Screen, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView)
+            View.FocusedRowHandle = 0
+            Dim Id As Integer = CInt(View.GetRowCellValue(0, "Id"))
+            Dim Design = xFoliosTests.Part(Screen, "RepositoryItemButtonEditDesign")
+            Design.GetType().GetMethod("RaiseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Design, {Design})
+            Using Designer As xFERV00010 = Application.OpenForms.OfType(Of xFERV00010)().Single()
+                xFoliosTests.Part(Designer, "GuardarSimpleButton").PerformClick()
+            End Using
+            Dim Saved = New CLS_TipoComprobanteBAL().GetTiposComprobanteWithReportTable().Select("Id = " & Id).Single()
+            Assert.StartsWith("Reporte-", CStr(Saved("File")))
+            Assert.Equal("Por Omisión", Saved("ReportType"))
+            Assert.False(String.IsNullOrEmpty(CStr(Saved("ReportFileBinary"))))
+        End Using
+    End Sub
+
+End Class
