@@ -1,5 +1,8 @@
 Partial Public Class CLS_RecepcionPagos
 
+    ''' <summary>The name of the payments' table beside the comprobantes in a list's data set.</summary>
+    Public Const TableName As String = "Pagos"
+
     ''' <summary>
     ''' True when the project variable CXCProcesoAfec of BDBan.Operacion, beside CXCSegAfec and CXCHoraAfec, is 1:
     ''' the payment's CxC journal entry then runs by process 1.

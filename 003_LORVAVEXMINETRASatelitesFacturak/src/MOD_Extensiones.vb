@@ -9,4 +9,10 @@ Public Module MOD_Extensiones
         Return Texto.Replace(Buscar, Reemplazo)
     End Function
 
+    ''' <summary>The SAT's EsCancelable of a CFDI whose cancellation needs the receiver's acceptance.</summary>
+    <Extension()>
+    Public Function CONDICIONAL(ByVal Cancelable As String) As String
+        Return Cancelable & " con aceptación"
+    End Function
+
 End Module

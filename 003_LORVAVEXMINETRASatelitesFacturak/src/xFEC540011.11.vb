@@ -68,7 +68,7 @@ Partial Public Class xFEC540011
             Dim bal As New CLS_RecepcionPagos
             bal.SplashScreenManager1 = Me.splashScreenManager1
             bal.ProgramMessageBarStaticItem = Me.ProgramMessageBarStaticItem
-            Dim PRM_ListOperaciones2 = PTT()
+            Dim PRM_ListOperaciones2 = _GetOperaciones()
             Dim PRM_Operacion2 As CLS_OperacionInfo = Nothing
             Client = New Client
             'COMIENZA VALIDACION DE POLIZA
@@ -176,7 +176,7 @@ Partial Public Class xFEC540011
             bal.SplashScreenManager1 = Me.splashScreenManager1
 
             bal.ProgramMessageBarStaticItem = Me.ProgramMessageBarStaticItem
-            Dim PRM_ListOperaciones2 = PTT()
+            Dim PRM_ListOperaciones2 = _GetOperaciones()
             Dim PRM_Operacion2 As CLS_OperacionInfo = Nothing
             Dim Client2 As Client
             Dim ClientInfo2 As CLS_ClientInfo
@@ -259,7 +259,7 @@ Partial Public Class xFEC540011
             Next
             'TERMINA VALIDACION DE POLIZA
             If PRM_ListOperaciones2 IsNot Nothing AndAlso PRM_ListOperaciones2.Count > 0 Then
-                If bal.GenerarPagoSOLBENO_copiaFrm(PRM_ListOperaciones2, PRM_Operacion2, False, 0) Then
+                If bal.GenerarPagoGSM_copiaFrm(PRM_ListOperaciones2, PRM_Operacion2, False, 0) Then
                     bEnableEvents = True
                     Me.xFER080010_ITEM.PerformClick()
 

@@ -35,5 +35,4 @@ Partial Class xFEC540011
     Friend WithEvents qa As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents ra As DevExpress.XtraGrid.Columns.GridColumn
     Friend WithEvents sa As DevExpress.XtraGrid.Columns.GridColumn
-    Friend WithEvents ta As DevExpress.XtraGrid.Views.Grid.GridView
 End Class

@@ -268,11 +268,11 @@ Partial Public Class xFEC540011
                     Dim dComplementoDePago As DataTable = (New CLS_RecepcionPagosBAL).GetComprobantesByUUID(TryCast(Ta.GetSelectedRow(0), DataRowView)("UUID").ToString)
                     ' Only the first matching payment row is examined, and only when its
                     ' status differs from the given value.
-                    If dComplementoDePago IsNot Nothing AndAlso dComplementoDePago.Rows.Count > 0 AndAlso dComplementoDePago.Rows(0)("ComprobanteStatusId").ToString.Trim() <> p.a(-2138207262) Then
+                    If dComplementoDePago IsNot Nothing AndAlso dComplementoDePago.Rows.Count > 0 AndAlso dComplementoDePago.Rows(0)("ComprobanteStatusId").ToString.Trim() <> Global.p.a(-2138207262) Then
                         ' An empty CanceladoDesde means the payment is still active and can be
                         ' cancelled along with this invoice.
                         If String.IsNullOrEmpty(dComplementoDePago.Rows(0)("CanceladoDesde")) Then 'Si el pago entonces cancelo tambien el pago y el pago no esta cancelado
-                            If MessageBox.Show(p.a(-2138207249), p.a(-2138059611), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                            If MessageBox.Show(Global.p.a(-2138207249), Global.p.a(-2138059611), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                                 Dim bCancelarPago As New CLS_InvoicesPagos()
                                 ' This flag tells Va.Cancel that a payment complement was
                                 ' cancelled with this invoice.
@@ -314,7 +314,7 @@ Partial Public Class xFEC540011
                         'Si se cancelo, se envia a Guardata en caso de estar configurado para el envio en automatico
                         Dim bGuardata As New CLS_ProjectInfo
                         Dim sDBName As String = Nothing
-                        sDBName = FindProjectSinfGuardata(p.a(-2138046552))
+                        sDBName = FindProjectSinfGuardata(Global.p.a(-2138046552))
                         If String.IsNullOrWhiteSpace(sDBName) Then
                             'Busco info de Guardata
                             Dim iBusinessFCC As New CLS_LicenseServiceProxy()
@@ -350,7 +350,7 @@ Partial Public Class xFEC540011
                             ' ErrorType instead.
                             If Not String.IsNullOrEmpty(TryCast(Ta.GetSelectedRow(i), DataRowView)("UUID").ToString.Trim) Then
                                 Try
-                                    Dim iResult As Hashtable = iSharedToGD.StartCancelacion(CStr(TryCast(Ta.GetSelectedRow(i), DataRowView)("UUID")), sDBName, rgReSendByEmail, p.a(-2138059454), iUserGuardata)
+                                    Dim iResult As Hashtable = iSharedToGD.StartCancelacion(CStr(TryCast(Ta.GetSelectedRow(i), DataRowView)("UUID")), sDBName, SplashScreenManager1, Global.p.a(-2138059454), iUserGuardata)
                                     ' Any key in the result is treated as an error. The first
                                     ' one is thrown and caught just below, so one failed row
                                     ' does not stop the loop.
@@ -368,7 +368,7 @@ Partial Public Class xFEC540011
                                 Catch ex As Exception
                                     ' A failure shows a message for this row only, and the
                                     ' loop continues with the next selected row.
-                                    MessageBox.Show(ex.Message, p.a(-2138059437), MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                    MessageBox.Show(ex.Message, Global.p.a(-2138059437), MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 End Try
                             Else
                                 ErrorType += 1
@@ -387,7 +387,7 @@ Partial Public Class xFEC540011
                         Dim sFolio As String = TryCast(Ta.GetSelectedRow(0), DataRowView)("NumFolio").ToString()
                         Dim iPase As String = bBookCampos.GetOperacionByFolioNumber(iSerie, TryCast(Ta.GetSelectedRow(0), DataRowView)("NumFolio").ToString())
                         'tag-contabilidad
-                        If gGeneralConfig.CxCContabilizaAutomatica AndAlso Not String.IsNullOrWhiteSpace(iPase) And iPase <> p.a(-2138058194) Then
+                        If gGeneralConfig.CxCContabilizaAutomatica AndAlso Not String.IsNullOrWhiteSpace(iPase) And iPase <> Global.p.a(-2138058194) Then
                             ' Zero selects the built-in posting process; other values go to
                             ' the Select Case below.
                             If gGeneralConfig.idCxCProcesoDeContabilizacion = 0 Then
@@ -401,12 +401,12 @@ Partial Public Class xFEC540011
                                 ' Both type checks look up the series type again; a series
                                 ' matches at most one of Factura and NotaCredito.
                                 If (New CLS_TipoComprobanteBAL()).GetTipoComprobante(iSerie.OperationType).TipoCfd = TypeCFD.Factura Then
-                                    sPaseC = bContabilizaBAL.ContabilizaFactura(p.a(-2138209054), dComprobante)
-                                    MessageBox.Show(String.Concat(p.a(-2138209046), sPaseC), String.Empty, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                    sPaseC = bContabilizaBAL.ContabilizaFactura(Global.p.a(-2138209054), dComprobante)
+                                    MessageBox.Show(String.Concat(Global.p.a(-2138209046), sPaseC), String.Empty, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 End If
                                 If (New CLS_TipoComprobanteBAL()).GetTipoComprobante(iSerie.OperationType).TipoCfd = TypeCFD.NotaCredito Then
-                                    sPaseC = bContabilizaBAL.ContabilizaNotaDeCredito(p.a(-2138209054), dComprobante, Nothing, String.Empty)
-                                    MessageBox.Show(String.Concat(p.a(-2138209062), sPaseC), String.Empty, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                    sPaseC = bContabilizaBAL.ContabilizaNotaDeCredito(Global.p.a(-2138209054), dComprobante, Nothing, String.Empty)
+                                    MessageBox.Show(String.Concat(Global.p.a(-2138209062), sPaseC), String.Empty, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 End If
                             Else
                                 ' Value 1 posts nothing, and any value other than 1 or 2 also
@@ -421,8 +421,8 @@ Partial Public Class xFEC540011
                                         Dim dComprobante As CLS_Book_Document = bContabilizaSordoBal.ObtenInfoFACTURA(iSerie.Serie, CStr(iFolio))
 
                                         If (New CLS_TipoComprobanteBAL()).GetTipoComprobante(iSerie.OperationType).TipoCfd = TypeCFD.Factura Then
-                                            sPaseC = bContabilizaSordoBal.ContabilizaFactura(p.a(-2138209054), dComprobante)
-                                            MessageBox.Show(String.Concat(p.a(-2138209046), sPaseC), String.Empty, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                            sPaseC = bContabilizaSordoBal.ContabilizaFactura(Global.p.a(-2138209054), dComprobante)
+                                            MessageBox.Show(String.Concat(Global.p.a(-2138209046), sPaseC), String.Empty, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                         End If
                                 End Select
                             End If
@@ -430,8 +430,8 @@ Partial Public Class xFEC540011
                     End If
 
                     ' A DBNull in this column skips sending the receipt entirely.
-                    If Not IsDBNull(TryCast(Ta.GetSelectedRow(0), DataRowView)(p.a(-2138061186))) Then
-                        If CBool(TryCast(Ta.GetSelectedRow(0), DataRowView)(p.a(-2138061186))) AndAlso gGeneralConfig.IsAutoSendAcuse Then
+                    If Not IsDBNull(TryCast(Ta.GetSelectedRow(0), DataRowView)(Global.p.a(-2138061186))) Then
+                        If CBool(TryCast(Ta.GetSelectedRow(0), DataRowView)(Global.p.a(-2138061186))) AndAlso gGeneralConfig.IsAutoSendAcuse Then
                             Dim iAcuseId As Integer = CInt(TryCast(Ta.GetSelectedRow(0), DataRowView)("Id"))
                             Dim iAcuseBookId As Integer = CInt(TryCast(Ta.GetSelectedRow(0), DataRowView)("ComprobanteBookId"))
                             Dim rAcuse As New CLS_ComprobanteInfo()
@@ -445,7 +445,7 @@ Partial Public Class xFEC540011
                                 ' The receipt is e-mailed only once it exists; otherwise only
                                 ' a status message is shown.
                                 If If(IsDBNull(rAcuse.AcuseCancelado), String.Empty, rAcuse.AcuseCancelado) <> String.Empty Then
-                                    Me.SetProgramMessage(p.a(-2138209143))
+                                    Me.SetProgramMessage(Global.p.a(-2138209143))
                                     ' Moving focus forward lets the focused editor validate
                                     ' and commit a pending edit before rgReSendByEmail is
                                     ' read.
@@ -453,7 +453,7 @@ Partial Public Class xFEC540011
                                     Va.ReSendByEmail(Ta, rgReSendByEmail, False)
                                     Me.SetProgramMessage(String.Empty)
                                 Else
-                                    Me.SetProgramMessage(p.a(-2138208942))
+                                    Me.SetProgramMessage(Global.p.a(-2138208942))
                                 End If
                             End If
                         End If
@@ -479,7 +479,7 @@ Partial Public Class xFEC540011
                 ' This runs on every exit path, including the early returns and caught errors.
                 ' It runs after bEnableEvents is set back to True, so handlers that check that
                 ' flag are not skipped.
-                rgReSendByEmail.PerformClick()
+                bbtnRefrescarBarStaticItem.PerformClick()
             End Try
 
         End If

@@ -289,7 +289,7 @@ Partial Public Class xFEC540011
 
             Try
                 SetProgramMessage("Exportando a Archivos XML")
-                objInvoices.CopyOperation(pkGrid, ViewInvoices_GridView)
+                objInvoices.CopyOperation(pkGrid, xtraProgressControl1)
             Catch ex As Exception
                 MessageBox.Show(String.Format("Error al exportar el archivo XML: {0}", ex.Message))
             Finally
@@ -458,7 +458,7 @@ Partial Public Class xFEC540011
                     SetProgramMessage("Enviando CFDI a Facturas-Fijas")
                     ' A success message is shown only when the send returns True. A False
                     ' result closes silently.
-                    If (objInvoices.SendInvoiceToFacturasFijas(pkGrid, ViewInvoices_GridView)) Then
+                    If (objInvoices.SendInvoiceToFacturasFijas(pkGrid, xtraProgressControl1)) Then
                         MessageBox.Show("La operación de envío a FacturasFijas terminó con éxito, revise su bandeja de entrada.", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
                 End If

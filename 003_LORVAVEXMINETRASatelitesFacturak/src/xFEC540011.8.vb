@@ -145,7 +145,7 @@ Partial Public Class xFEC540011
                             SetProgramMessage("Aplicando parámetros...")
                             ' Returns the Id of the copied operation. The later lookup, the
                             ' messages and the final Save all use it.
-                            lOperacionIdRef = grdComprobantes.CopyOperationRefacturacion(cntContabilidad, lOperacionId, lSerieId, SerieFactura, "Iva0", NumeroOrden, dFechaCreacion)
+                            lOperacionIdRef = Va.CopyOperationRefacturacion(cntContabilidad, lOperacionId, lSerieId, SerieFactura, "Iva0", NumeroOrden, dFechaCreacion)
                             SplashScreenManager1.SetWaitFormDescription("Duplicando el comprobante fiscal...")
                             SetProgramMessage("Cancelando el comprobante fiscal original (Refacturado)...")
                             ' The new invoice is dated now, not with the original creation date
@@ -255,7 +255,7 @@ Partial Public Class xFEC540011
                                                     ' is stamped for it.
                                                     Continue For
                                                 ElseIf (gGeneralConfig.CFDVersion = 4 Or (gGeneralConfig.CFDVersion = 5 And gOperationInfoOrigenCon)) Then
-                                                    Dim dtSinCta As DataTable = CLS_ProductoBAL.cxc_ObtenProductosSinCuenta()
+                                                    Dim dtSinCta As DataTable = eBook.BusinessLayer.CLS_ProductoBAL.cxc_ObtenProductosSinCuenta()
                                                     Dim drs1() As DataRow
                                                     For xCont = 0 To gOperation.Detalle.Count - 1
                                                         ' Identificacion is placed unquoted in the filter,

@@ -324,7 +324,7 @@ Partial Public Class xFEC540011
     Private Sub ActualizaEstatusCancelacion(pComprobante As CLS_ComprobanteInfo)
         Try
             Dim mFacturasCancelacionBal As CLS_FacturasCancelacion_BAL
-            Dim mFacturasCancelacionInfo As CLS_FacturasCancelacion_Info
+            Dim mFacturasCancelacionInfo As EntityLayer.CLS_FacturasCancelacion_Info
             mFacturasCancelacionBal = New CLS_FacturasCancelacion_BAL
 
             ' When there is no cancellation record for the UUID, nothing is written.

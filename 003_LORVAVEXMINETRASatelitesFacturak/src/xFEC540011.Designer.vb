@@ -8,7 +8,7 @@ Partial Class xFEC540011
     'Se puede modificar usando el Diseñador de Windows Forms.  
     'No lo modifique con el editor de código.
     <System.Diagnostics.DebuggerStepThrough()>
-    Private Sub InitializeComponent() Handles MyBase.Load, Me.FormClosing
+    Private Sub InitializeComponent()
 
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(xFEC540011))

@@ -42,7 +42,6 @@ Partial Public Class xFEC540011
     Private J As DevExpress.XtraEditors.SpinEdit
     Private K As DevExpress.XtraEditors.LabelControl
     Private ua As DevExpress.XtraGrid.Columns.GridColumn
-    Private va As DevExpress.XtraGrid.Columns.GridColumn
 
     ''' <summary>
     ''' Wa, Xa and gb start as String.Empty. An unset value therefore compares equal to an empty
