@@ -204,7 +204,7 @@ Partial Public Class xFEC540110
 
 #Region "Ribbon"
 
-    Private Sub botnPVP_ItemClick(sender As Object, e As ItemClickEventArgs)
+    Private Sub botnPVP_ItemClick(sender As Object, e As ItemClickEventArgs) Handles ButtonVistaPrevia.ItemClick
         If bEnableEvents Then
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
@@ -224,7 +224,7 @@ Partial Public Class xFEC540110
         End If
     End Sub
 
-    Private Sub botnSeeXML_ItemClick(sender As Object, e As ItemClickEventArgs)
+    Private Sub botnSeeXML_ItemClick(sender As Object, e As ItemClickEventArgs) Handles ButtonDetalle.ItemClick
         If bEnableEvents Then
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
@@ -261,7 +261,7 @@ Partial Public Class xFEC540110
     End Sub
 
 
-    Private Sub butnReenviarCorreo_ItemClick(sender As Object, e As ItemClickEventArgs)
+    Private Sub butnReenviarCorreo_ItemClick(sender As Object, e As ItemClickEventArgs) Handles ButtonEnvioXemail.ItemClick
         If bEnableEvents Then
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor

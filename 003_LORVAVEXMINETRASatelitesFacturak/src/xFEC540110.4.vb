@@ -26,7 +26,7 @@ Partial Public Class xFEC540110
 #Region " Event Handlers for Controls "
 
     'Cancel the Selected Invoice
-    Private Sub Button6_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub Button6_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles ButtonCancelar.ItemClick
         ' bEnableEvents blocks re-entry while a long action is running. Every exit path sets it
         ' back in the Finally block.
         If Me.bEnableEvents Then
@@ -243,7 +243,7 @@ Partial Public Class xFEC540110
     End Sub
 
     ' Cargar Informacion
-    Private Sub cmdRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Minetra_ButtonConsultar.Click
         If Me.bEnableEvents Then
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
@@ -332,6 +332,7 @@ Partial Public Class xFEC540110
                 Dim dtRecepcionDePagos As DataTable
                 Dim BlockedComprobantes As Boolean = False
                 If Not dt Is Nothing Then
+                    ConNombresDeLaPantalla(dt)
                     Dim _sbalAux As New CLS_SerieBAL
                     Dim _dtSeries As DataTable = _sbalAux.GetSeriesPAG
                     Dim _filaActual As DataRow
@@ -341,7 +342,7 @@ Partial Public Class xFEC540110
                         For Each rowAv As DataRow In _dtSeries.Rows()
                             ' Rows whose series is in the payment-series list are queued and later
                             ' dropped from the grid.
-                            If _filaActual.Item("ingresos_Serie").ToString() = rowAv.Item("Serie_Serie").ToString() Then                                ' Se añaden los documentos omitidos para borrarlos del datatable principal
+                            If _filaActual.Item("ingresos_Serie").ToString() = rowAv.Item("Serie").ToString() Then                                ' Se añaden los documentos omitidos para borrarlos del datatable principal
                                 _dvListaCo.Add(_filaActual)
                                 BlockedComprobantes = True
                             Else
@@ -416,7 +417,7 @@ Partial Public Class xFEC540110
     End Sub
 
     ' Exportar a Archivo
-    Private Sub DxButtonExport_Click(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub DxButtonExport_Click(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles ButtonExportar.ItemClick
         If Me.bEnableEvents Then
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor

@@ -129,7 +129,7 @@ Partial Public Class xFEC540110
 
     End Sub
 
-    Private Sub bbiImprimirPDF_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub bbiImprimirPDF_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ButtonCFDI.ItemClick
 
         If Me.bEnableEvents Then
 

@@ -27,7 +27,7 @@ Partial Public Class xFEC540110
 
 #Region "2016.09.07 Factura en Guardata"
 
-    Private Sub OnTSB_EnviarGuardata(ByVal sender As Object, ByVal e As ItemClickEventArgs)
+    Private Sub OnTSB_EnviarGuardata(ByVal sender As Object, ByVal e As ItemClickEventArgs) Handles ButtonEnvioXRed.ItemClick
         Try
             ' This skips sending while the screen is still loading.
             If bIsLoading Then Exit Sub
