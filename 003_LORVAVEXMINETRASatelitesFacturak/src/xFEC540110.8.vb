@@ -71,10 +71,10 @@ Partial Public Class xFEC540110
         Return 0
     End Function
 
-    ''' <summary>The comprobantes' series, folio, UUID, number and book also under the names the screen's actions read.</summary>
+    ''' <summary>The comprobantes' series, folio, UUID, number and book also under the names the screen's actions and CLS_Invoices read.</summary>
     Private Shared Sub ConNombresDeLaPantalla(ByVal Comprobantes As DataTable)
         For Each Nombre As String() In {New String() {"ingresos_Serie", "FolioSeries"}, New String() {"ingresos_Folio", "FolioNumber"}, New String() {"lectfiscal_UUID", "UUID"},
-                                         New String() {"idComprobante", "NUM_DOC"}, New String() {"idLibro", "CVE_BLOQ"}}
+                                         New String() {"idComprobante", "NUM_DOC"}, New String() {"idLibro", "CVE_BLOQ"}, New String() {"ComprobanteId", "NUM_DOC"}}
             If Not Comprobantes.Columns.Contains(Nombre(0)) AndAlso Comprobantes.Columns.Contains(Nombre(1)) Then Comprobantes.Columns.Add(Nombre(0), Comprobantes.Columns(Nombre(1)).DataType, Nombre(1))
         Next
     End Sub
