@@ -259,8 +259,7 @@ Partial Public Class xFEC540011
     Private Sub IniciarControles()
         AddHandler bbtActualizar.ItemClick, AddressOf btnView_ItemClick
         AddHandler sbnContinuar.Click, AddressOf btnView_ItemClick
-        AddHandler rbiImprimirFactura.ItemClick, AddressOf RibbonPageGroup1_ItemClick
-        AddHandler bbtEditar.ItemClick, AddressOf RibbonPageGroup2_ItemClick
+        AddHandler rbiImprimirFactura.ItemClick, AddressOf RibbonPageGroup2_ItemClick
         AddHandler bbtMostrar.ItemClick, AddressOf RibbonPageGroup3_ItemClick
         AddHandler bbtEnviarCorreo.ItemClick, AddressOf RibbonPageGroup5_ItemClick
         AddHandler bbtCambiarCFDVenta.ItemClick, AddressOf rgCancel_ItemClick
@@ -268,7 +267,7 @@ Partial Public Class xFEC540011
         AddHandler bbtFiltrosAgregar.ItemClick, AddressOf Ribbon_ShowFindPanel
         AddHandler bbtDescargarReporte.ItemClick, AddressOf ExportXMLFile
         AddHandler bbtDescargarExcel.ItemClick, AddressOf CustomizeExportFileToolStripButton2_ItemClick
-        AddHandler bbtReportesFacturaExcel.ItemClick, AddressOf PrintPDFFile
+        AddHandler bbtReportesFacturaExcel.ItemClick, AddressOf RibbonPageGroup1_ItemClick
         AddHandler bbtItem1.ItemClick, AddressOf OpenMoreModules_ItemClick
         AddHandler bbtSalir.ItemClick, Sub() Close()
     End Sub

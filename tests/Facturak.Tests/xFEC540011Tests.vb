@@ -1,27 +1,42 @@
+Imports System.Reflection
 Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 
 ''' <summary>The issued invoices by year/month (xFEC540011).</summary>
 Public Class xFEC540011Tests
 
-    ''' <summary>F25: the screen opens on the current month and its Actualizar button lists a comprobante issued today.</summary>
+    ''' <summary>
+    ''' F25: the screen opens on the current month, its Actualizar button lists a comprobante issued today, and Ver Documento
+    ''' shows the XML of the comprobante checked in the list.
+    ''' </summary>
     <Fact>
     Public Sub UpdateListsTheComprobanteIssuedThisMonth()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         ' A series the user sees (the series assigned to users limit the list), else a new one.
         Dim Seen = New CLS_ComprobanteBAL().GetComprobantesEmitidosTable(Now.Year, Now.Month)
         Dim Serie As String = If(Seen IsNot Nothing AndAlso Seen.Rows.Count > 0, Seen.Rows(0)("FolioSeries").ToString(), "EMI")
-        Dim Issued As New CLS_ComprobanteInfo With {.FolioSeries = Serie, .FolioNumber = CStr(Now.Ticks Mod 1000000), .UUID = Guid.NewGuid().ToString().ToUpperInvariant(), .InvoiceDate = Now,
-                                                    .Version = "4.0", .ReceptorRfc = "XAXX010101000", .ReceptorName = "Cliente emitido", .Total = 116D}
+        Dim Uuid As String = Guid.NewGuid().ToString().ToUpperInvariant()
+        Dim Issued As New CLS_ComprobanteInfo With {.FolioSeries = Serie, .FolioNumber = CStr(Now.Ticks Mod 1000000), .UUID = Uuid, .InvoiceDate = Now,
+                                                    .Version = "4.0", .ReceptorRfc = "XAXX010101000", .ReceptorName = "Cliente emitido", .Total = 116D,
+                                                    .CFDXML = String.Format("<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/4"" Serie=""{0}"" Total=""116"" UUID=""{1}"" />", Serie, Uuid)}
         Call New CLS_ComprobanteBAL().Save(Issued)
         Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-MX")
+        Dim Shown As New List(Of Form)
         Try
-            Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As Form = FacturakStart.OpenScreen("xFEC540011")
+            Using Answers As New xFEC840011Tests.ScreenAnswers(AddressOf Shown.Add), Screen As Form = FacturakStart.OpenScreen("xFEC540011")
                 Screen.Show()
                 CType(xFoliosTests.Part(Screen, "bbtActualizar"), DevExpress.XtraBars.BarItem).PerformClick()
                 Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
                 Dim Listed = CType(CType(xFoliosTests.Part(Screen, "LookUpEdit"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
-                Assert.Contains(Issued.UUID, Listed.Rows.Cast(Of DataRow)().Select(Function(r) r("UUID").ToString().ToUpperInvariant()))
+                Dim Row = Listed.Rows.Cast(Of DataRow)().Single(Function(r) r("UUID").ToString().ToUpperInvariant() = Issued.UUID)
+
+                Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                Selection.SelectRow(Listed.Rows.IndexOf(Row), True)
+                CType(xFoliosTests.Part(Screen, "rbiImprimirFactura"), DevExpress.XtraBars.BarItem).PerformClick()
+                Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                Dim Viewer = Assert.IsType(Of xFEC750010)(Shown.Single())
+                Dim Comprobante = CType(GetType(xFEC750010).GetField("mComprobanteInfo", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Viewer), CLS_ComprobanteInfo)
+                Assert.Equal(Issued.UUID, Comprobante.UUID.ToUpperInvariant())
             End Using
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = Culture

@@ -19,12 +19,13 @@ Namespace BusinessLayer
 #Region "Consultas de los comprobantes emitidos"
 
         ''' <summary>
-        ''' Las claves de cada comprobante también con los nombres que leen las pantallas: Id (su NUM_DOC) y
-        ''' ComprobanteBookId (su libro, CVE_BLOQ).
+        ''' Las claves de cada comprobante también con los nombres que leen las pantallas: Id y ComprobanteId (su NUM_DOC)
+        ''' y ComprobanteBookId (su libro, CVE_BLOQ).
         ''' </summary>
         Friend Shared Function WithKeys(ByVal Table As DataTable) As DataTable
             If Table Is Nothing Then Return Nothing
             If Not Table.Columns.Contains("Id") AndAlso Table.Columns.Contains("NUM_DOC") Then Table.Columns.Add("Id", GetType(Integer), "NUM_DOC")
+            If Not Table.Columns.Contains("ComprobanteId") AndAlso Table.Columns.Contains("NUM_DOC") Then Table.Columns.Add("ComprobanteId", GetType(Integer), "NUM_DOC")
             If Not Table.Columns.Contains("ComprobanteBookId") AndAlso Table.Columns.Contains("CVE_BLOQ") Then Table.Columns.Add("ComprobanteBookId", GetType(Integer), "CVE_BLOQ")
             Return Table
         End Function
