@@ -113,13 +113,22 @@ Namespace BusinessLayer.AssemblyStructures
             result.Add(New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_SupplierBAL().GetSupplierBookStructure(m_AssemblyName))
             result.Add(New CLS_TipoComprobanteBAL().GetTipoOperacionBookStructure())
             result.Add(New CLS_CertificadoBAL().GetCertificateBookStructure(m_AssemblyName))
-            ' Book "CFD": the branding (logo and legend) printed on the CFD, by company document (book_id; 0 for every company), that the general configuration assistant edits.
-            Dim CFD As New CoreFoundation.eBook.BusinessLayer.CLS_Template With {.Description = "CFD", .Version = "1.0.0.0", .Fields = New CoreFoundation.eBook.BusinessLayer.CLS_Template_Field_Collection()}
-            For Each Field As String() In {({"book_id", "NUMERO"}), ({"Logotipo", "TEXTO"}), ({"Leyenda", "TEXTO"})}
-                CFD.Fields.Add(New CoreFoundation.eBook.BusinessLayer.CLS_Template_Fields With {.FieldName = Field(0), .Description = Field(0), .FieldType = Field(1), .SectionType = "E"c, .Length = 4001, .Coord_X = 5, .Coord_Y = CFD.Fields.Count * 20, .Width = 200})
-            Next
-            result.Add(New CoreFoundation.eBook.BusinessLayer.CLS_BookStructure(m_AssemblyName, New CoreFoundation.eBook.EntityObjects.CLS_BookInfo With {.Name = "CFD", .Description = "Datos del CFD"}, "Datos del CFD", CFD))
+            ' The branding (logo and legend) printed on the CFD, by company document (book_id; 0 for every company), that the general configuration assistant edits.
+            result.Add(HeaderBookStructure("CFD", "Datos del CFD", "book_id:NUMERO", "Logotipo:TEXTO", "Leyenda:TEXTO"))
+            ' The log of the CFDIs that the screen frmBitacoraCFDI queries, with the columns of its list.
+            result.Add(HeaderBookStructure("Bitácora CFDI", "Bitácora CFDI", "ClienteMinetra:TEXTO", "Cliente:TEXTO", "Nombre Cliente:TEXTO", "Tabla Cliente:TEXTO", "Emisor:TEXTO", "PDF:TEXTO", "XML:TEXTO", "TipoDocumento:TEXTO", "FolioInterno:TEXTO", "Fecha:FECHA", "Usuario:TEXTO", "Estatus:TEXTO"))
             Return result
+        End Function
+
+        ''' <summary>
+        ''' The structure of a book of header fields only, each given as Name:TYPE.
+        ''' </summary>
+        Private Shared Function HeaderBookStructure(ByVal Name As String, ByVal Description As String, ParamArray Fields As String()) As CoreFoundation.eBook.BusinessLayer.CLS_BookStructure
+            Dim Template As New CoreFoundation.eBook.BusinessLayer.CLS_Template With {.Description = Name, .Version = "1.0.0.0", .Fields = New CoreFoundation.eBook.BusinessLayer.CLS_Template_Field_Collection()}
+            For Each Field As String() In Fields.Select(Function(f) f.Split(":"c))
+                Template.Fields.Add(New CoreFoundation.eBook.BusinessLayer.CLS_Template_Fields With {.FieldName = Field(0), .Description = Field(0), .FieldType = Field(1), .SectionType = "E"c, .Length = 4001, .Coord_X = 5, .Coord_Y = Template.Fields.Count * 20, .Width = 200})
+            Next
+            Return New CoreFoundation.eBook.BusinessLayer.CLS_BookStructure(m_AssemblyName, New CoreFoundation.eBook.EntityObjects.CLS_BookInfo With {.Name = Name, .Description = Description}, Description, Template)
         End Function
 
 #End Region

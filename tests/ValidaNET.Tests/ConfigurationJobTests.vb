@@ -27,6 +27,20 @@ Public Class ConfigurationJobTests
     End Sub
 
     <Fact>
+    Public Sub CfdiLogListsTheEntriesOfTheDayInItsBook()
+        Dim Folio As String = Guid.NewGuid().ToString("N")
+        LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook("Bitácora CFDI", New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {
+            New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Nombre Cliente", "Cliente Uno"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("FolioInterno", Folio)}, Nothing)
+        Dim Logged As DataTable = Nothing
+        Run({"admin", "admin", "PerformBitacoraCFDI"}, Sub(Window)
+                                                           If Window.Name <> "frmBitacoraCFDI" Then Return
+                                                           CType(Window.Controls.Find("btnConsultar", True).Single(), Button).PerformClick()
+                                                           Logged = CType(CType(Window.Controls.Find("GridControl1", True).Single(), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+                                                       End Sub)
+        Assert.Equal("Cliente Uno", Logged.Select("FolioInterno = '" & Folio & "'").Single()("Nombre Cliente"))
+    End Sub
+
+    <Fact>
     Public Sub InitialAssistantBindsTheServiceImportSettings()
         Assert.Equal({"xFEC670012|"}, Run({"admin", "admin", "ACI"}))
     End Sub
