@@ -169,7 +169,7 @@ Partial Public Class xFEC540110
 
             WaitForm1DevEx1.SetWaitFormDescription("Calculando pago de parcialidades...")
             Dim ooREP As New CLS_RecepcionPagos With {.SplashScreenManager1 = WaitForm1DevEx1, .ProgramMessageBarStaticItem = ProgramMessageBarStaticItem}
-            Dim aldeviaComprobantes As List(Of CLS_OperacionInfo) = GetPagosAldeviaParaFacturar()
+            Dim aldeviaComprobantes As List(Of CLS_OperacionInfo) = ObtenerOperacionesSeleccionadas()
             Dim oPolAldevia As CLS_OperacionInfo = Nothing
             Dim oClientBAL As New Client
             ' Every invoice is checked before any payment is generated. The first failure aborts

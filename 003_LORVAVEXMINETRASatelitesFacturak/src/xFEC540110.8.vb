@@ -40,7 +40,7 @@ Partial Public Class xFEC540110
     ''' <summary>Set for a screen that lists the receipts received by the current client.</summary>
     Private bWorkForCurrentClient As Boolean
 
-    ''' <summary>Every action of the screen reads the rows ticked on the designer's grid, and the period filter starts empty.</summary>
+    ''' <summary>Every action of the screen reads the rows ticked on the designer's grid, the period filter starts empty and each action has its item.</summary>
     Private Sub ctl_Init_AfterLoad()
         _CheckMarks = Va
         gdvComprobante = Va
@@ -49,6 +49,24 @@ Partial Public Class xFEC540110
         cls = _Invoices
         _DateFilterBegin = String.Empty
         _DateFilterEnd = String.Empty
+        AgregarAcciones()
+    End Sub
+
+    ''' <summary>The screen's actions that its designer gives no item, added to its actions group.</summary>
+    Private Sub AgregarAcciones()
+        Dim Acciones As New Dictionary(Of String, ItemClickEventHandler) From {
+            {"Buscar", AddressOf bbiFindPanel_ItemClick}, {"Copiar operación", AddressOf bbiCopiarOperacion_ItemClick},
+            {"Crear addenda", AddressOf bbiCrearAddenda_ItemClick}, {"Exportar XML", AddressOf bbiExportarXML_ItemClick},
+            {"Exportar PDF", AddressOf bbiExportarPDF_ItemClick}, {"Exportar Word", AddressOf bbiExportarWord_ItemClick},
+            {"Cancelar serie", AddressOf bbiCancelar_ItemClick}, {"Ver acuse", AddressOf bbiVerAcuse_ItemClick},
+            {"Exportar acuse cancelado", AddressOf bbiExportarAcuseCancelado_ItemClick}, {"Cancelación masiva (SAT)", AddressOf bbiCancelarMasivo_Click},
+            {"Generar recepción de pagos", AddressOf bbiGenerarRecepcionPagos_ItemClick}}
+        For Each Accion In Acciones
+            Dim Item As New BarButtonItem With {.Caption = Accion.Key}
+            AddHandler Item.ItemClick, Accion.Value
+            RibbonControl.Items.Add(Item)
+            BarraAcciones.ItemLinks.Add(Item)
+        Next
     End Sub
 
     ''' <summary>The year and month editors start on today's period.</summary>
@@ -86,19 +104,5 @@ Partial Public Class xFEC540110
     Private Sub MostrarAvisoNoPermiso()
         MessageBox.Show(MOD_Seguridad.StrNoAllow, "Facturak", MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
-
-    ''' <summary>The operations of the ticked invoices, to be paid (Aldevia).</summary>
-    Private Function GetPagosAldeviaParaFacturar() As List(Of CLS_OperacionInfo)
-        Dim operaciones As New List(Of CLS_OperacionInfo)
-        Dim serieBAL As New CLS_SerieBAL
-        Dim opeBAL As New CLS_OperacionBAL
-        For i As Integer = 0 To oGridCheckMarks.SelectedCount - 1
-            Dim fila As DataRowView = TryCast(oGridCheckMarks.GetSelectedRow(i), DataRowView)
-            Dim serieInfo As CLS_SerieInfo = serieBAL.GetSeriesBySerie(fila(colSerie).ToString)
-            Dim operacion As CLS_OperacionInfo = opeBAL.GetOperacionByComprobante(serieInfo, CInt(fila(colComprobanteBookId)), CInt(fila(colId)))
-            If operacion IsNot Nothing Then operaciones.Add(operacion)
-        Next
-        Return operaciones
-    End Function
 
 End Class
