@@ -155,7 +155,7 @@ Partial Public Class xFEC501011
                 ' A zero rate does not stop loading. It only flags an error on the VAT rate
                 ' editor.
                 If (Me.ha = 0D) Then
-                    Me.txbClaveProdServ.SetError(Me.cbTasaIVATrasladado, "IVA de la factura es 0. El concepto debe trasladarse el IVA?")
+                    Me.GetCFDIVentas0DxErrorProvider.SetError(Me.cbTasaIVATrasladado, "IVA de la factura es 0. El concepto debe trasladarse el IVA?")
                 End If
 
                 Me.xa = New CLS_OperacionDetalleInfo

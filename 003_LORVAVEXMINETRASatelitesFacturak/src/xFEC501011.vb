@@ -84,7 +84,7 @@ Partial Public Class xFEC501011
     Dim txtCosto As Double = 0.0
     Dim txtRedondeo As Double = 0.0
     Dim btnContenidoDocFis As Double = 0.0
-    Dim cmbSerie As Double = 0.0
+    Dim cmbSerie As DevExpress.XtraEditors.ButtonEdit
     Dim impTotalPartidas As Double = 0.0
     ''' <summary>
     ''' Holds text, unlike the numeric fields above, and starts as an empty string rather than

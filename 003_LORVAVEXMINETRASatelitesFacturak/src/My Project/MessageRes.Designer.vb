@@ -35,6 +35,46 @@ Namespace My.Resources
             End Set
         End Property
 
+        Friend ReadOnly Property _2() As String
+            Get
+                Return ResourceManager.GetString("_2", resourceCulture)
+            End Get
+        End Property
+        Friend ReadOnly Property _3() As String
+            Get
+                Return ResourceManager.GetString("_3", resourceCulture)
+            End Get
+        End Property
+        Friend ReadOnly Property _4() As String
+            Get
+                Return ResourceManager.GetString("_4", resourceCulture)
+            End Get
+        End Property
+        Friend ReadOnly Property _5() As String
+            Get
+                Return ResourceManager.GetString("_5", resourceCulture)
+            End Get
+        End Property
+        Friend ReadOnly Property _7() As String
+            Get
+                Return ResourceManager.GetString("_7", resourceCulture)
+            End Get
+        End Property
+        Friend ReadOnly Property _8() As String
+            Get
+                Return ResourceManager.GetString("_8", resourceCulture)
+            End Get
+        End Property
+        Friend ReadOnly Property _201() As String
+            Get
+                Return ResourceManager.GetString("_201", resourceCulture)
+            End Get
+        End Property
+        Friend ReadOnly Property _209() As String
+            Get
+                Return ResourceManager.GetString("_209", resourceCulture)
+            End Get
+        End Property
         Friend ReadOnly Property _103() As String
             Get
                 Return ResourceManager.GetString("_103", resourceCulture)
