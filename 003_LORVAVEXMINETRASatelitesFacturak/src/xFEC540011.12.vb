@@ -238,7 +238,7 @@ Partial Public Class xFEC540011
     Private Sub ItemIniciar_Click()
         If gTipoOperacion Is Nothing Then gTipoOperacion = String.Empty
         mInvoices = New CLS_Invoices()
-        pkGrid = mGridCheckMarks : objGrid = mGridCheckMarks : Selecciones = mGridCheckMarks
+        pkGrid = mGridCheckMarks : objGrid = mGridCheckMarks : Selecciones = mGridCheckMarks : GridCheckMarksSelection1 = mGridCheckMarks
         objInvoices = mInvoices : mFacturas = mInvoices
     End Sub
 
@@ -270,6 +270,25 @@ Partial Public Class xFEC540011
         AddHandler bbtReportesFacturaExcel.ItemClick, AddressOf RibbonPageGroup1_ItemClick
         AddHandler bbtItem1.ItemClick, AddressOf OpenMoreModules_ItemClick
         AddHandler bbtSalir.ItemClick, Sub() Close()
+        ' The routines the designer's ribbon has no button for, in a group of their own.
+        Dim Group As New DevExpress.XtraBars.Ribbon.RibbonPageGroup("Comprobante")
+        RibbonPage1.Groups.Add(Group)
+        RibbonButton(Group, "Cancelar", AddressOf CancelarFacturaToolStripButton_ItemClick)
+        RibbonButton(Group, "Verificar estatus SAT", Sub() VerificarEstatusSAT())
+        RibbonButton(Group, "Exportar PDF", AddressOf ExportPDFFile)
+        RibbonButton(Group, "Exportar Word", AddressOf ExportWordFile)
+        RibbonButton(Group, "Addenda", AddressOf AddAddenda)
+        RibbonButton(Group, "Ver acuse", AddressOf ShowAcuse_ItemClick)
+        RibbonButton(Group, "Enviar a Guardata", AddressOf btnSendEmittedToGuardata_ItemClick)
+        RibbonButton(Group, "Corrección fiscal", AddressOf btnCorreccionFiscal_ItemClick)
+        RibbonButton(Group, "Revisar UUID", AddressOf xFER050011_ITEM_ITEMClick)
+    End Sub
+
+    Private Sub RibbonButton(ByVal Group As DevExpress.XtraBars.Ribbon.RibbonPageGroup, ByVal Caption As String, ByVal Handler As ItemClickEventHandler)
+        Dim Button As New BarButtonItem() With {.Caption = Caption}
+        Me.RibbonControl.Items.Add(Button)
+        Group.ItemLinks.Add(Button)
+        AddHandler Button.ItemClick, Handler
     End Sub
 
 End Class
