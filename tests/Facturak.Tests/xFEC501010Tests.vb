@@ -1,0 +1,100 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
+
+''' <summary>The CFDI pending list (xFEC501010) over the pending operations of the series, on the stand-in.</summary>
+Public Class xFEC501010Tests
+
+    ''' <summary>A book of the given header fields, as name:type (TEXTO, NUMERO).</summary>
+    Private Shared Sub VerifyBook(ByVal Name As String, ByVal ParamArray Fields() As String)
+        Dim Template As New CLS_Template With {.Version = "1.0.0.0", .Description = Name, .Fields = New CLS_Template_Field_Collection}
+        For Each Field As String In Fields
+            Template.Fields.Add(New CLS_Template_Fields With {.SectionType = "E"c, .FieldName = Field.Split(":"c)(0), .Description = Field.Split(":"c)(0), .FieldType = Field.Split(":"c)(1), .Length = 200, .Width = 100})
+        Next
+        Call New CLS_Book().VerifyBookStruct(New CLS_BookStructure("Facturak", New CLS_BookInfo With {.Name = Name, .Description = Name, .ActualFolio = 1, .InitialFolio = 1}, Name, Template), False)
+    End Sub
+
+    ''' <summary>A pending operation (IsGenerated 0) of series Serie, whose book has the columns that the pending list reads and Extra (which every series' book gets), with the header values given.</summary>
+    Friend Shared Function PendingOperation(ByVal Serie As String, ByVal Extra As String, ByVal ParamArray Values() As CLS_FieldValues) As Integer
+        VerifyBook("eFact_S" & Serie & "09", {"RFC", "RazonSocial", "Municipio", "Estado", "ExpedidoEn", "NoControl", "Moneda", "Departamento", "Observaciones2", "Observaciones3", "NodeOrden",
+                   "Observaciones9", Extra}.Select(Function(f) f & ":TEXTO").Concat({"TOT_Importe:NUMERO", "IVACalculado:NUMERO", "TotalaPagar:NUMERO", "Paridad:NUMERO", "IsGenerated:NUMERO"}).ToArray())
+        If New CLS_SerieBAL().GetSeriesBySerie(Serie) Is Nothing Then Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = Serie, .Active = True, .FirstFolio = 1, .LastFolio = 50, .NextFolio = 1}, True)
+        For Each Book As CLS_BookInfo In New CLS_SerieBAL().GetSeriesComprobantes().Select(Function(x) New CLS_Book().GetBook(x.BookId)).Where(Function(b) b IsNot Nothing)
+            VerifyBook(Book.Name, Extra & ":TEXTO")
+        Next
+        Dim Header As New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "Público en general"), New CLS_FieldValues("IsGenerated", "0")}
+        Header.AddRange(Values)
+        Return Functions.InsertinBook(New CLS_SerieBAL().GetSeriesBySerie(Serie).BookId, Header, Nothing)
+    End Function
+
+    ''' <summary>Runs Action with Serie the only series assigned to the user (book eFact_UserSerie): the pending lists read its operations alone.</summary>
+    Friend Shared Sub WithSerieOfUser(ByVal Serie As String, ByVal Action As Action)
+        VerifyBook("eFact_UserSerie", "AsignadoAUsuario:TEXTO", "Serie:TEXTO")
+        Dim Id As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", Serie)}, Nothing)
+        Dim GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+        Dim Fields As String = GeneralConfig.FieldsOperation
+        Try
+            Action()
+        Finally
+            Dim Assignment As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
+            Assignment.SetNumDocto(Id)
+            Assignment.Delete()
+            GeneralConfig.FieldsOperation = Fields
+            Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
+        End Try
+    End Sub
+
+    ''' <summary>The rows of the screen's list (a DataView over its grid) of series Serie and number NumDoc.</summary>
+    Friend Shared Function Listed(ByVal Grid As DevExpress.XtraGrid.GridControl, ByVal Serie As String, ByVal NumDoc As Integer) As List(Of DataRowView)
+        Return CType(Grid.DataSource, DataView).Cast(Of DataRowView)().Where(Function(r) CStr(r("Serie")) = Serie AndAlso CInt(r("NUM_DOC")) = NumDoc).ToList()
+    End Function
+
+    ''' <summary>F10: the list shows the pending operations that aren't hidden (Mostrar 1), and its delete button takes the checked one out.</summary>
+    <Fact>
+    Public Sub PendingListShowsAndDeletesOperations()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Shown As Integer = PendingOperation("PEN", "Mostrar", New CLS_FieldValues("Mostrar", "0"))
+        Dim Hidden As Integer = PendingOperation("PEN", "Mostrar", New CLS_FieldValues("Mostrar", "1"))
+        WithSerieOfUser("PEN",
+            Sub()
+                Dim GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+                GeneralConfig.FieldsOperation = "Mostrar&Mostrar"
+                Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
+                Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC501010")
+                    Screen.Show()
+                    Application.DoEvents()
+                    Dim Grid = CType(xFoliosTests.Part(Screen, "GridControl"), DevExpress.XtraGrid.GridControl)
+                    Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                    Assert.Empty(Listed(Grid, "PEN", Hidden))
+                    Dim Selection = CType(Screen.GetType().GetField("ga", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Selection.SelectRow(CType(Grid.DataSource, DataView).Cast(Of DataRowView)().ToList().IndexOf(Listed(Grid, "PEN", Shown).Single()), True)
+                    CType(xFoliosTests.Part(Screen, "BarButtonItem2"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Application.DoEvents()
+                    Assert.Equal({"Deseas borrar el comprobante(s) seleccionado(s)?"}, Answers.Texts)
+                    Assert.Empty(Listed(Grid, "PEN", Shown))
+                End Using
+            End Sub)
+    End Sub
+
+    ''' <summary>F10: the catalogue update creates the comercio-exterior books and fills the SAT's fixed catalogues, each read through its help.</summary>
+    <Fact>
+    Public Sub CatalogueUpdateFillsTheComercioExteriorCatalogues()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC501010")
+            Screen.Show()
+            CType(xFoliosTests.Part(Screen, "BarActualizarCatalogo"), DevExpress.XtraBars.BarItem).PerformClick()
+        End Using
+        For Each Book As String In {"ComercioExterior", "ComercioExteriorMercancias", "ComercioExteriorDescripciones", "cceCodigoPostal", "cceMunicipio"}
+            Assert.NotNull(New CLS_Book().GetBook(Book))
+        Next
+        Dim Helps As New CLS_HELP
+        Dim Claves = Function(Catalogo As Complementos.cceCatalogo) Helps.GetHelpTable(Helps.GetHelp(Catalogo.GetorCreateHelp()), Nothing).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Clave"))).ToList()
+        Assert.Contains("MEX", Claves(New Complementos.ccePais))
+        Assert.Contains("USD", Claves(New Complementos.cceMoneda))
+        Assert.Contains("FOB", Claves(New Complementos.cceIncoterm))
+        Assert.Equal(32, Claves(New Complementos.cceEstado).Count)
+    End Sub
+
+End Class
