@@ -1,0 +1,58 @@
+Imports System.Reflection
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
+
+''' <summary>The receipt editor (xFEC501011) as the drafts' Editar opens it for a series' book.</summary>
+Public Class xFEC501011Tests
+
+    ''' <summary>
+    ''' F11: a receipt of a branch and a customer picked by their keys, of 116 with VAT, is worked out as 100 plus 16 and
+    ''' Facturar saves it to the series' book with those amounts and the customer as receiver.
+    ''' </summary>
+    <Fact>
+    Public Sub ReceiptIsWorkedOutAndSavedToTheSeriesBook()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        xFED140010Tests.VerifyBook("spd_Impuesto_Select", "tin_ImpuestoId:NUMERO", "TasaOCuota:TEXTO", "Articulo:TEXTO", "Nombre:TEXTO", "ClaveProdServ:TEXTO", "ClaveUnidad:TEXTO")
+        If New CLS_BookDataset("spd_Impuesto_Select", "tin_ImpuestoId = 2").HeaderTable.Rows.Count = 0 Then
+            Functions.InsertinBook("spd_Impuesto_Select", New List(Of CLS_FieldValues) From {New CLS_FieldValues("tin_ImpuestoId", 2D, LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.decimal_data),
+                                   New CLS_FieldValues("TasaOCuota", "0.16"), New CLS_FieldValues("Articulo", "REC"), New CLS_FieldValues("Nombre", "Recibo"),
+                                   New CLS_FieldValues("ClaveProdServ", "84111505"), New CLS_FieldValues("ClaveUnidad", "E48")}, Nothing)
+        End If
+        xFED140010Tests.VerifyBook("eFact_Sucursales", "Nombre:TEXTO")
+        Call New CLS_SucursalDAO().CheckFields()
+        Dim Sucursal As Integer = Functions.InsertinBook("eFact_Sucursales", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Nombre", "Sucursal Recibos"), New CLS_FieldValues("Rfc", "EKU9003173C9")}, Nothing)
+        Dim Clave As String = "R" & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
+        Call New CLS_ClienteBAL().Save(New CLS_ClienteInfo With {.ClaveCliente = Clave, .Rfc = "XAXX010101000", .RazonSocial = "Cliente Recibo", .RegimenFiscalReceptor = "616", .UsoCFDI = "S01"})
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("RCB", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+
+        Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As New xFEC501011 With {.BookId = Serie.BookId}
+            Screen.Show()
+            Application.DoEvents()
+            Dim Leave As MethodInfo = GetType(xFEC501011).GetMethod("c_txtReciboSerieId_Leave", BindingFlags.NonPublic Or BindingFlags.Instance)
+            For Each Pick In {New With {.Editor = CType(GetType(xFEC501011).GetField("cmbSerie", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), Control), .Value = CStr(Sucursal)},
+                              New With {.Editor = CType(xFoliosTests.Part(Screen, "cmbCliente"), Control), .Value = Clave}}
+                Dim Editor As Control = Pick.Editor
+                Editor.Text = Pick.Value
+                Leave.Invoke(Screen, {Editor, EventArgs.Empty})
+            Next
+            Assert.Equal("Cliente Recibo", xFoliosTests.Part(Screen, "txtRazonSocial").Text)
+            xFoliosTests.Part(Screen, "txtFormaPago").Text = "01"
+            xFoliosTests.Part(Screen, "txtImporte").Text = "116"
+            xFoliosTests.Part(Screen, "btnCalcular").PerformClick()
+            Application.DoEvents()
+            Assert.Equal("", String.Join("|", Answers.Texts))
+            Assert.Equal({"100.00", "16.00", "116.00"}, {xFoliosTests.Part(Screen, "txtSubtotal").Text, xFoliosTests.Part(Screen, "txtIVA").Text, xFoliosTests.Part(Screen, "txtTotal").Text})
+            xFoliosTests.Part(Screen, "btnFacturar").PerformClick()
+            Application.DoEvents()
+            Dim Saved As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, CInt(GetType(xFEC501011).GetField("Numero", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen)))
+            Assert.Equal({100.0, 16.0, 116.0}, {CDbl(Saved.Subtotal), CDbl(Saved.TotalIva), CDbl(Saved.TotalImporte)})
+            Assert.Equal("XAXX010101000", Saved.Receptor.Rfc.Trim())
+        End Using
+    End Sub
+
+End Class
