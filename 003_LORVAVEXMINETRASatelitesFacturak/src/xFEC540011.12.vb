@@ -262,7 +262,6 @@ Partial Public Class xFEC540011
         AddHandler rbiImprimirFactura.ItemClick, AddressOf RibbonPageGroup2_ItemClick
         AddHandler bbtMostrar.ItemClick, AddressOf RibbonPageGroup3_ItemClick
         AddHandler bbtEnviarCorreo.ItemClick, AddressOf RibbonPageGroup5_ItemClick
-        AddHandler bbtCambiarCFDVenta.ItemClick, AddressOf rgCancel_ItemClick
         AddHandler bbtFacturaEstandarAgregarEditar.ItemClick, AddressOf btn_Duplicar_ItemClick
         AddHandler bbtFiltrosAgregar.ItemClick, AddressOf Ribbon_ShowFindPanel
         AddHandler bbtDescargarReporte.ItemClick, AddressOf ExportXMLFile
@@ -273,7 +272,7 @@ Partial Public Class xFEC540011
         ' The routines the designer's ribbon has no button for, in a group of their own.
         Dim Group As New DevExpress.XtraBars.Ribbon.RibbonPageGroup("Comprobante")
         RibbonPage1.Groups.Add(Group)
-        RibbonButton(Group, "Cancelar", AddressOf CancelarFacturaToolStripButton_ItemClick)
+        RibbonButton(Group, "Cancelar", AddressOf rgCancel_ItemClick)
         RibbonButton(Group, "Verificar estatus SAT", Sub() VerificarEstatusSAT())
         RibbonButton(Group, "Exportar PDF", AddressOf ExportPDFFile)
         RibbonButton(Group, "Exportar Word", AddressOf ExportWordFile)

@@ -43,4 +43,33 @@ Public Class xFEC540011Tests
         End Try
     End Sub
 
+    ''' <summary>F25: Cancelar, with the reason given in its dialog, marks the checked comprobante cancelled in its book.</summary>
+    <Fact>
+    Public Sub CancelMarksTheCheckedComprobanteCancelled()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Seen = New CLS_ComprobanteBAL().GetComprobantesEmitidosTable(Now.Year, Now.Month)
+        Dim Serie As String = If(Seen IsNot Nothing AndAlso Seen.Rows.Count > 0, Seen.Rows(0)("FolioSeries").ToString(), "EMI")
+        Dim Issued As New CLS_ComprobanteInfo With {.FolioSeries = Serie, .FolioNumber = CStr(Now.Ticks Mod 1000000), .UUID = Guid.NewGuid().ToString().ToUpperInvariant(), .InvoiceDate = Now,
+                                                    .Version = "4.0", .ReceptorRfc = "XAXX010101000", .ReceptorName = "Cliente cancelado", .Total = 116D}
+        Call New CLS_ComprobanteBAL().Save(Issued)
+        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-MX")
+        Dim Shown As New List(Of Form)
+        Try
+            Using Answers As New xFEC840011Tests.ScreenAnswers(AddressOf Shown.Add), Screen As Form = FacturakStart.OpenScreen("xFEC540011")
+                Screen.Show()
+                CType(xFoliosTests.Part(Screen, "bbtActualizar"), DevExpress.XtraBars.BarItem).PerformClick()
+                Dim Listed = CType(CType(xFoliosTests.Part(Screen, "LookUpEdit"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+                Dim Row = Listed.Rows.Cast(Of DataRow)().Single(Function(r) r("UUID").ToString().ToUpperInvariant() = Issued.UUID)
+                CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection).SelectRow(Listed.Rows.IndexOf(Row), True)
+                CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Cancelar").PerformClick()
+                Dim Cancelled = New CLS_ComprobanteBAL().GetComprobante(New CLS_ComprobanteInfo With {.Id = CInt(Row("Id")), .ComprobanteBookId = CInt(Row("ComprobanteBookId"))})
+                Assert.IsType(Of Forms.xFEC830010)(Shown.Single())
+                Assert.True(Cancelled.IsCancelled, String.Join("|", Answers.Texts))
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+    End Sub
+
 End Class

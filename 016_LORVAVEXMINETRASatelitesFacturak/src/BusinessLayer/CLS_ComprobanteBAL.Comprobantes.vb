@@ -116,7 +116,7 @@ Namespace BusinessLayer
         End Function
 
         ''' <summary>Marca el comprobante como cancelado en su libro (y en el SAT cuando ya lo está allí). Devuelve los renglones cambiados.</summary>
-        Public Function CancelaComprobante(ByVal Info As CLS_ComprobanteInfo, ByVal EsPago As Boolean, ByVal Motivo As Object, ByVal EnviarAlSAT As Boolean) As Integer
+        Public Function CancelaComprobante(ByVal Info As CLS_ComprobanteInfo, ByVal EsPago As Boolean, ByVal Motivo As Object, ByVal EnviarAlSAT As Boolean, Optional ByVal UUIDSustitucion As String = Nothing) As Integer
             If Info Is Nothing Then Return 0
             If EnviarAlSAT Then
                 Dim certificado As CLS_CertificadoInfo = New CLS_CertificadoBAL With {.ConnectionString = ConnectionString}.GetCertificadoActivo(Now)
@@ -124,7 +124,7 @@ Namespace BusinessLayer
                 Dim credenciales As EntityObjects.CLS_Credentials_Info = CLS_PAC_BAL.GetPacCredentials(CLS_GeneralConfigInfo.ePSECFDI.SW)
                 Dim respuesta As CFDLib.Bussines.FacturaHandler.CfdiStatusInfo = New CFDLib.Bussines.FacturaHandler().InvoiceOneCancelaCFDI(
                     gGeneralConfig IsNot Nothing AndAlso gGeneralConfig.CFDIEnProduccion, credenciales.Username, credenciales.Password, Info.EmisorRFC, Info.UUID,
-                    If(Motivo Is Nothing, "02", Motivo.ToString()), Nothing, certificado.KeyFileBytes, certificado.Password)
+                    If(Motivo Is Nothing, "02", Motivo.ToString()), UUIDSustitucion, certificado.KeyFileBytes, certificado.Password)
                 If respuesta IsNot Nothing AndAlso Not String.IsNullOrEmpty(respuesta.AcuseXml) Then Info.AcuseCancelado = respuesta.AcuseXml
             End If
             Info.IsCancelled = True
@@ -134,6 +134,11 @@ Namespace BusinessLayer
 
         Public Function CancelaComprobante(ByVal Info As CLS_ComprobanteInfo, ByVal EnviarAlSAT As Boolean) As Integer
             Return CancelaComprobante(Info, False, Nothing, EnviarAlSAT)
+        End Function
+
+        ''' <summary>La cancelación con el motivo y el UUID que sustituye al comprobante, como la piden las pantallas.</summary>
+        Public Function CancelaComprobante(ByVal Info As CLS_ComprobanteInfo, ByVal Motivo As String, ByVal UUIDSustitucion As String, ByVal EnviarAlSAT As Boolean) As Integer
+            Return CancelaComprobante(Info, False, Motivo, EnviarAlSAT, If(String.IsNullOrEmpty(UUIDSustitucion), Nothing, UUIDSustitucion))
         End Function
 
     End Class
