@@ -1,0 +1,37 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
+
+''' <summary>The operations administration (xFEC500011).</summary>
+Public Class xFEC500011Tests
+
+    ''' <summary>F02: a pending operation of the user's series is listed by its number, and cancelling asks first for a checked one.</summary>
+    <Fact>
+    Public Sub PendingOperationIsListedAndCancellingAsksForACheckedOne()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("ADM", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        Dim Operacion As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "Público en general"),
+                                                                                                      New CLS_FieldValues("IsGenerated", 0)}, Nothing)
+        xFED140010Tests.VerifyBook("eFact_UserSerie", "AsignadoAUsuario:TEXTO", "Serie:TEXTO")
+        Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "ADM")}, Nothing)
+        Try
+            Using Screen As Form = FacturakStart.OpenScreen("xFEC500011"), Answers As New xFEC840011Tests.ScreenAnswers()
+                Screen.Show()
+                Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                Dim Listed = CType(CType(xFoliosTests.Part(Screen, "grdOperaciones"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
+                Dim Row As Integer = Listed.FindIndex(Function(r) CStr(r("Serie")) = "ADM" AndAlso CInt(r("IDCFDI")) = Operacion)
+                Assert.True(Row >= 0)
+                CType(xFoliosTests.Part(Screen, "miDeleteOperacion"), DevExpress.XtraBars.BarItem).PerformClick()
+                Assert.Equal("Debe marcar al menos un registro del grid para cancelarlo", Answers.Texts.Single())
+            End Using
+        Finally
+            Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
+            Document.SetNumDocto(Assignment)
+            Document.Delete()
+        End Try
+    End Sub
+
+End Class
