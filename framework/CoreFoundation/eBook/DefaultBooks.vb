@@ -387,14 +387,15 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
 
     Public Module CLS_Currency
         ''' <summary>
-        ''' The currencies of the SAT catalogue (c_Moneda) that the invoices use.
+        ''' The currencies of the SAT catalogue (c_Moneda) that the invoices use, with the catalogue's decimals.
         ''' </summary>
         Public Function GetSimpleHelpTable() As DataTable
             Dim Table As New DataTable("Monedas")
             Table.Columns.Add("Clave")
             Table.Columns.Add("Descripcion")
-            For Each Currency In {({"MXN", "Peso Mexicano"}), ({"USD", "Dolar americano"}), ({"EUR", "Euro"}), ({"XXX", "Sin moneda"})}
-                Table.Rows.Add(Currency(0), Currency(1))
+            Table.Columns.Add("Decimales", GetType(Integer))
+            For Each Currency In {({"MXN", "Peso Mexicano", "2"}), ({"USD", "Dolar americano", "2"}), ({"EUR", "Euro", "2"}), ({"XXX", "Sin moneda", "0"})}
+                Table.Rows.Add(Currency(0), Currency(1), CInt(Currency(2)))
             Next
             Return Table
         End Function
