@@ -11,9 +11,7 @@ Public Class xFEC540011Tests
     <Fact>
     Public Sub UpdateListsTheComprobanteIssuedThisMonth()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        ' A series the user sees (the series assigned to users limit the list), else a new one.
-        Dim Seen = New CLS_ComprobanteBAL().GetComprobantesEmitidosTable(Now.Year, Now.Month)
-        Dim Serie As String = If(Seen IsNot Nothing AndAlso Seen.Rows.Count > 0, Seen.Rows(0)("FolioSeries").ToString(), "EMI")
+        Dim Serie As String = ListedSerie()
         Dim Uuid As String = Guid.NewGuid().ToString().ToUpperInvariant()
         Dim Issued As New CLS_ComprobanteInfo With {.FolioSeries = Serie, .FolioNumber = CStr(Now.Ticks Mod 1000000), .UUID = Uuid, .InvoiceDate = Now,
                                                     .Version = "4.0", .ReceptorRfc = "XAXX010101000", .ReceptorName = "Cliente emitido", .Total = 116D,
@@ -47,8 +45,7 @@ Public Class xFEC540011Tests
     <Fact>
     Public Sub CancelMarksTheCheckedComprobanteCancelled()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Seen = New CLS_ComprobanteBAL().GetComprobantesEmitidosTable(Now.Year, Now.Month)
-        Dim Serie As String = If(Seen IsNot Nothing AndAlso Seen.Rows.Count > 0, Seen.Rows(0)("FolioSeries").ToString(), "EMI")
+        Dim Serie As String = ListedSerie()
         Dim Issued As New CLS_ComprobanteInfo With {.FolioSeries = Serie, .FolioNumber = CStr(Now.Ticks Mod 1000000), .UUID = Guid.NewGuid().ToString().ToUpperInvariant(), .InvoiceDate = Now,
                                                     .Version = "4.0", .ReceptorRfc = "XAXX010101000", .ReceptorName = "Cliente cancelado", .Total = 116D}
         Call New CLS_ComprobanteBAL().Save(Issued)
@@ -71,5 +68,12 @@ Public Class xFEC540011Tests
             Threading.Thread.CurrentThread.CurrentCulture = Culture
         End Try
     End Sub
+
+    ''' <summary>A series the list shows: one the user sees (series assigned to users limit it) and no payments' series (it leaves those out), else a new one.</summary>
+    Private Shared Function ListedSerie() As String
+        Dim Payments = New CLS_SerieBAL().GetSeriesPAG().Rows.Cast(Of DataRow)().Select(Function(r) r(CLS_Serie.Columns.Serie).ToString()).ToList()
+        Dim Seen = New CLS_ComprobanteBAL().GetComprobantesEmitidosTable(Now.Year, Now.Month)
+        Return If(Seen?.Rows.Cast(Of DataRow)().Select(Function(r) r("FolioSeries").ToString()).FirstOrDefault(Function(x) x <> "" AndAlso Not Payments.Contains(x)), "EMI")
+    End Function
 
 End Class

@@ -20,13 +20,20 @@ Namespace BusinessLayer
 
         ''' <summary>
         ''' Las claves de cada comprobante también con los nombres que leen las pantallas: Id y ComprobanteId (su NUM_DOC)
-        ''' y ComprobanteBookId (su libro, CVE_BLOQ).
+        ''' y ComprobanteBookId (su libro, CVE_BLOQ), y sus marcas de cancelado y canceladoSAT, que la cancelación cambia.
         ''' </summary>
         Friend Shared Function WithKeys(ByVal Table As DataTable) As DataTable
             If Table Is Nothing Then Return Nothing
             If Not Table.Columns.Contains("Id") AndAlso Table.Columns.Contains("NUM_DOC") Then Table.Columns.Add("Id", GetType(Integer), "NUM_DOC")
             If Not Table.Columns.Contains("ComprobanteId") AndAlso Table.Columns.Contains("NUM_DOC") Then Table.Columns.Add("ComprobanteId", GetType(Integer), "NUM_DOC")
             If Not Table.Columns.Contains("ComprobanteBookId") AndAlso Table.Columns.Contains("CVE_BLOQ") Then Table.Columns.Add("ComprobanteBookId", GetType(Integer), "CVE_BLOQ")
+            For Each Mark In {New With {.Name = "cancelado", .Source = "isCancelled"}, New With {.Name = "canceladoSAT", .Source = "isCancelledSAT"}}
+                If Table.Columns.Contains(Mark.Name) OrElse Not Table.Columns.Contains(Mark.Source) Then Continue For
+                Table.Columns.Add(Mark.Name, GetType(Integer))
+                For Each Row As DataRow In Table.Rows
+                    Row(Mark.Name) = If(Not IsDBNull(Row(Mark.Source)) AndAlso CBool(Row(Mark.Source)), 1, 0)
+                Next
+            Next
             Return Table
         End Function
 
