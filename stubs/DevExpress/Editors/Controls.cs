@@ -201,6 +201,11 @@ namespace DevExpress.XtraEditors
         public UserLookAndFeel LookAndFeel { get; } = new UserLookAndFeel();
         public IStyleController StyleController { get; set; }
         public object GetItemValue(int index) => index < 0 || index >= Items.Count ? null : string.IsNullOrEmpty(ValueMember) ? Items[index] : FilterItemOnProperty(Items[index], ValueMember);
+        /// <summary>A bound list selects its first item, as DevExpress's list (and .NET's, which Mono's doesn't follow) does.</summary>
+        protected override void OnDataSourceChanged(EventArgs e) { base.OnDataSourceChanged(e); SelectFirst(); }
+        protected override void OnDisplayMemberChanged(EventArgs e) { base.OnDisplayMemberChanged(e); SelectFirst(); }
+        protected override void OnValueMemberChanged(EventArgs e) { base.OnValueMemberChanged(e); SelectFirst(); }
+        void SelectFirst() { if (Items.Count > 0 && SelectedIndex < 0) SelectedIndex = 0; }
         public void BeginInit() { }
         public void EndInit() { }
     }
@@ -225,6 +230,8 @@ namespace DevExpress.XtraEditors
             return item is CheckedListBoxItem c ? c.Value : string.IsNullOrEmpty(ValueMember) ? item : FilterItemOnProperty(item, ValueMember);
         }
         public string GetDisplayItemValue(int index) => index < 0 || index >= Items.Count ? "" : GetItemText(Items[index]);
+        /// <summary>The checked items as DevExpress gives them: each a CheckedListBoxItem, a plain value wrapped in one.</summary>
+        public new List<CheckedListBoxItem> CheckedItems { get { var r = new List<CheckedListBoxItem>(); foreach (var i in base.CheckedItems) r.Add(i as CheckedListBoxItem ?? new CheckedListBoxItem(i)); return r; } }
         public void CheckAll() { for (int i = 0; i < Items.Count; i++) SetItemChecked(i, true); }
         public void UnCheckAll() { for (int i = 0; i < Items.Count; i++) SetItemChecked(i, false); }
         public void BeginInit() { }
