@@ -13,14 +13,17 @@ Public Class xFEC660010Tests
         Comprobantes.Save(Issued)
         Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-MX")
-        Using Screen As Form = FacturakStart.OpenScreen("xFEC660010"), Answers As New xFEC840011Tests.ScreenAnswers()
-            GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})
-            CType(xFoliosTests.Part(Screen, "btn_Filter"), DevExpress.XtraBars.BarItem).PerformClick()
-            Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
-            Dim Listed = CType(CType(xFoliosTests.Part(Screen, "minetraGridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
-            Assert.Contains(Listed.Cast(Of DataRowView)(), Function(r) String.Equals(r("UUID").ToString(), Issued.UUID, StringComparison.OrdinalIgnoreCase))
-        End Using
-        Threading.Thread.CurrentThread.CurrentCulture = Culture
+        Try
+            Using Screen As Form = FacturakStart.OpenScreen("xFEC660010"), Answers As New xFEC840011Tests.ScreenAnswers()
+                GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})
+                CType(xFoliosTests.Part(Screen, "btn_Filter"), DevExpress.XtraBars.BarItem).PerformClick()
+                Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                Dim Listed = CType(CType(xFoliosTests.Part(Screen, "minetraGridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                Assert.Contains(Listed.Cast(Of DataRowView)(), Function(r) String.Equals(r("UUID").ToString(), Issued.UUID, StringComparison.OrdinalIgnoreCase))
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
     End Sub
 
 End Class
