@@ -1,22 +1,14 @@
-''' <summary>The cancellation reason dialog (xFEC830010).</summary>
+''' <summary>The print rule parameters (xFEC830010) as the start opens it.</summary>
 Public Class xFEC830010Tests
 
-    ''' <summary>F39: cancelling by substitution, the dialog hands back the substitution UUID typed and refuses one that is not a UUID.</summary>
+    ''' <summary>F59: a rule without its format name isn't saved; "Grabar formato" says what is missing and the screen stays open.</summary>
     <Fact>
-    Public Sub SubstitutionHandsBackTheUuidTypedAndRefusesAMalformedOne()
-        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Sustituto As String = Guid.NewGuid().ToString().ToUpperInvariant()
-        Using Screen As New Forms.xFEC830010 With {.OnlyBySustitution = True}, Answers As New xFEC840011Tests.ScreenAnswers()
+    Public Sub RuleWithoutNameIsNotSaved()
+        Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC830010"})
             Screen.Show()
-            Dim Uuid = CType(xFoliosTests.Part(Screen, "TextEdit2"), Control)
-            Uuid.Text = "NO-ES-UUID"
-            CType(xFoliosTests.Part(Screen, "CMDSustitucion"), DevExpress.XtraBars.BarItem).PerformClick()
-            Assert.Contains("Tipo de Caracteres Incorrectos", Answers.Texts.Single())
-            Assert.Null(Screen.UUID)
-            Uuid.Text = Sustituto
-            CType(xFoliosTests.Part(Screen, "CMDSustitucion"), DevExpress.XtraBars.BarItem).PerformClick()
-            Assert.Equal(Sustituto, Screen.UUID)
-            Assert.Equal("02", Screen.MotivoCancelacion)
+            CType(xFoliosTests.Part(Screen, "btn_Save"), DevExpress.XtraBars.BarItem).PerformClick()
+            Assert.Contains("Error al grabar el registro. Error: No ha especificado el nombre del formato, por favor verifique", Answers.Texts)
+            Assert.False(Screen.IsDisposed)
         End Using
     End Sub
 
