@@ -23,7 +23,7 @@ Public Class PendingCancellationTests
         SqlHelper.ExecuteNonQuery("DELETE FROM dbdbfile01 WHERE ProgramCode = 'CancelaNet'", [GLOBAL].CONFIG.EstuderConnectionString)
         Call New LORVAVEX.MINETRA.Satelites.CancelaNET.BusinessLayer.CLS_Cancelacion_CHK().ExecuteAssemblyBookStructure()
         Dim Compania As New CLS_CompaniaBAL()
-        Dim Info = Compania.GetCompaniaInfo()
+        Dim Info = If(Compania.GetCompaniaInfo(), New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo())
         Info.Rfc = Empresa
         Info.RazonSocial = "UNIVERSIDAD ROBOTICA ESPAÑOLA"
         Compania.Save(Info)
