@@ -21,6 +21,7 @@ Public Class xFEC1140010Tests
         Dim OperationId As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.InsertinBook(Serie.BookId, New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {
             New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("RFC", "XAXX010101000"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("RazonSocial", "Público en general"),
             New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("IsGenerated", "0")}, Nothing)
+        Complementos.CLS_RecepcionPagosBAL.VerificaLibrosDePago()
         Dim PrepaymentId As Integer = New DataLayer.Complementos.CLS_RecepcionPagosDAO().Insert(New CLS_RecepcionPagosInfo With {.Version = "2.0", .OperacionId = OperationId, .OperacionBookId = Serie.BookId})
         Dim Payments As New Complementos.CLS_RecepcionPagosBAL
         Payments.Save(New List(Of CLS_Pago) From {New CLS_Pago With {.FechaPago = "2026-03-09T10:00:00", .FormaDePagoP = "01", .MonedaP = "MXN", .Monto = "250.00",

@@ -21,7 +21,7 @@ Namespace BusinessLayer.Complementos
         Private Shared m_LibrosVerificados As String
 
         ''' <summary>Crea los libros de pago que aún no existen en la base de la conexión (una vez por base); # es un número, @ una fecha.</summary>
-        Private Shared Sub VerificaLibrosDePago()
+        Public Shared Sub VerificaLibrosDePago()
             Dim conexion As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
             If m_LibrosVerificados = conexion Then Return
             For Each libro In LibrosDePago
