@@ -448,7 +448,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer.DefaultBooks
         ''' </summary>
         Public Function GetSimpleHelpTable() As DataTable
             Dim Table = Book.GetTable()
-            For Each Column In {"RFC", "RazonSocial", "NombreComercial"}
+            For Each Column In {"NUM_DOC", "RFC", "RazonSocial", "NombreComercial"}
                 If Not Table.Columns.Contains(Column) Then Table.Columns.Add(Column)
             Next
             Return Table.DefaultView.ToTable(False, "NUM_DOC", "RFC", "RazonSocial", "NombreComercial")
