@@ -13,15 +13,20 @@ Public Class xFER130010Tests
                 Dim Fields As New CLS_Template_Field_Collection From {New CLS_Template_Fields With {.SectionType = "E"c, .FieldType = "TEXTO", .FieldName = "Nombre", .Description = "Nombre", .TabIndex = 1}}
                 Call New CLS_Book().VerifyBookStruct(New CLS_BookStructure("Facturak", New CLS_BookInfo With {.Name = Name, .Description = Name}, Name, New CLS_Template With {.Version = "1.0.0.0", .Description = Name, .Fields = Fields}), False)
             Next
+            ' The series book and the users' series book, as the installation creates them, and a series of the test's own.
+            Call New CLS_Book().VerifyBookStruct(New CLS_SerieBAL().GetSeriesBookStructure("Facturak"), False)
+            xFED140010Tests.VerifyBook("eFact_UserSerie", "AsignadoAUsuario:TEXTO", "Serie:TEXTO")
+            If New CLS_SerieBAL().GetSeriesBySerie("USRS") Is Nothing Then Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "USRS", .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}, False)
             Screen.Show()
-            Dim Series As Integer = xFoliosTests.Part(Screen, "CheckedListBoxControlSerie").Items.Count
-            Assert.True(Series > 0)
+            ' Each series name listed, once: series of other runs may share a name.
+            Dim Series As List(Of String) = CType(xFoliosTests.Part(Screen, "CheckedListBoxControlSerie"), CheckedListBox).Items.Cast(Of Object)().Select(Function(i) i.ToString()).Distinct().OrderBy(Function(n) n).ToList()
+            Assert.Contains("USRS", Series)
             xFoliosTests.Part(Screen, "ListBoxControl1").SelectedValue = "admin"
             xFoliosTests.Part(Screen, "CheckEdit_Series").Checked = True
             Try
                 CType(xFoliosTests.Part(Screen, "btnSave"), DevExpress.XtraBars.BarItem).PerformClick()
                 Assert.Contains("Los permisos fueron guardados con exito para el usuario admin", Answers.Texts)
-                Assert.Equal(Series, New CLS_UserSerieBAL().GetUserSerie("WHERE [Usuario]='admin'").Count)
+                Assert.Equal(Series, New CLS_UserSerieBAL().GetUserSerie("WHERE [Usuario]='admin'").Select(Function(u) u.Serie).Distinct().OrderBy(Function(n) n).ToList())
             Finally
                 ' The other screens' tests list every series for admin, as a user with no series of his own.
                 Call New CLS_UserSerieBAL().DeleteByUser("WHERE [Usuario]='admin'")
