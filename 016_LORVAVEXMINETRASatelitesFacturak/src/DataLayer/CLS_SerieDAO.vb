@@ -24,7 +24,7 @@ Namespace DataLayer
             Dim sql As String = String.Format("select distinct f.* from {0} f", table)
             If Not String.IsNullOrEmpty(Filter) Then
                 Dim userSerie As String = HeaderTableName(ConnectionString, "eFact_UserSerie")
-                If Not String.IsNullOrEmpty(userSerie) Then sql &= String.Format(" left outer join {0} us on us.Serie = f.Series", userSerie)
+                If Not String.IsNullOrEmpty(userSerie) Then sql &= String.Format(" left outer join {0} us on us.Serie = f.Series and us.NUM_DOC > 0", userSerie)
                 sql &= " where f.NUM_DOC > 0 and " & Filter
             Else
                 sql &= " where f.NUM_DOC > 0"
