@@ -11,6 +11,13 @@ Public Class xFEC570010Tests
     <Fact>
     Public Sub ClientsInvoicesListedAndTheCheckedOnesXmlShown()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        ' The list goes by the client's RFC in the CFDI 4.0 configuration (the versions before 3.3 go by series).
+        Dim Configuration As New CLS_GeneralConfigBAL
+        Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().VerifyBookStruct(Configuration.GetBookStructure("Facturak"), False)
+        Dim Config = Configuration.GetGeneralConfig()
+        Config.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
+        Configuration.Save(Config)
+        gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
         Dim Uuid As String = Guid.NewGuid().ToString().ToUpper()
         Dim Rfc As String = "CXC" & Uuid.Substring(0, 6) & "AB1"
         Call New CLS_ComprobanteBAL().Save(New CLS_ComprobanteInfo With {.FolioSeries = "CX", .FolioNumber = "7", .UUID = Uuid, .InvoiceDate = Today,
