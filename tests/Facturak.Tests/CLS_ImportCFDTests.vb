@@ -9,6 +9,8 @@ Public Class CLS_ImportCFDTests
     <Fact>
     Public Sub ResultsAreMailedToTheSupplierOfEachIssuer()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetDocumentNumber()
+        If New CLS_InterfaseBetaConfigBAL().LoadConfiguration() Is Nothing Then Call New CLS_InterfaseBetaConfigBAL().Save(New LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Interfaces.CLS_InterfaseBetaConfigInfo())
         Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "CLS_ImportCFDTests", Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(Folder)
         IO.File.WriteAllText(IO.Path.Combine(Folder, "c.xml"),
