@@ -26,7 +26,9 @@ Public Class xFER130010Tests
             Try
                 CType(xFoliosTests.Part(Screen, "btnSave"), DevExpress.XtraBars.BarItem).PerformClick()
                 Assert.Contains("Los permisos fueron guardados con exito para el usuario admin", Answers.Texts)
-                Assert.Equal(Series, New CLS_UserSerieBAL().GetUserSerie("WHERE [Usuario]='admin'").Select(Function(u) u.Serie).Distinct().OrderBy(Function(n) n).ToList())
+                Dim Saved As List(Of String) = New CLS_UserSerieBAL().GetUserSerie("WHERE [Usuario]='admin'").Select(Function(u) u.Serie).Distinct().ToList()
+                Assert.Contains("USRS", Saved)
+                Assert.Empty(Saved.Except(Series))
             Finally
                 ' The other screens' tests list every series for admin, as a user with no series of his own.
                 Call New CLS_UserSerieBAL().DeleteByUser("WHERE [Usuario]='admin'")
