@@ -19,6 +19,7 @@ Public Class xFEC540011Tests
         Call New CLS_ComprobanteBAL().Save(Issued)
         Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-MX")
+        Dim Config = Before40Configuration()
         Dim Shown As New List(Of Form)
         Try
             Using Answers As New xFEC840011Tests.ScreenAnswers(AddressOf Shown.Add), Screen As Form = FacturakStart.OpenScreen("xFEC540011")
@@ -38,6 +39,7 @@ Public Class xFEC540011Tests
             End Using
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = Culture
+            gGeneralConfig = Config
         End Try
     End Sub
 
@@ -51,6 +53,7 @@ Public Class xFEC540011Tests
         Call New CLS_ComprobanteBAL().Save(Issued)
         Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-MX")
+        Dim Config = Before40Configuration()
         Dim Shown As New List(Of Form)
         Try
             Using Answers As New xFEC840011Tests.ScreenAnswers(AddressOf Shown.Add), Screen As Form = FacturakStart.OpenScreen("xFEC540011")
@@ -66,8 +69,19 @@ Public Class xFEC540011Tests
             End Using
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = Culture
+            gGeneralConfig = Config
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Puts a configuration of a CFDI version before 4.0 in the global one and hands back the one that was there: the list reads
+    ''' the comprobante books themselves there, where from 4.0 on it lists only the comprobantes of operations.
+    ''' </summary>
+    Private Shared Function Before40Configuration() As LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo
+        Before40Configuration = gGeneralConfig
+        gGeneralConfig = New CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
+        gGeneralConfig.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI32
+    End Function
 
     ''' <summary>A series the list shows: one the user sees (series assigned to users limit it) and no payments' series (it leaves those out), else a new one.</summary>
     Private Shared Function ListedSerie() As String
