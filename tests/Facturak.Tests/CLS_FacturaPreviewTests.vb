@@ -1,0 +1,26 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+
+''' <summary>The previews of a comprobante or operation (003's CLS_FacturaPreview).</summary>
+Public Class CLS_FacturaPreviewTests
+
+    ''' <summary>F68: the PDF stored with an operation is written to a local file to be opened.</summary>
+    <Fact>
+    Public Sub StoredPdfOfTheOperationIsWrittenToOpen()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Name As String = Guid.NewGuid().ToString("N") & ".pdf"
+        Dim Pdf As Byte() = Text.Encoding.ASCII.GetBytes("%PDF-1.4 " & Name)
+        Dim Source As String = IO.Path.Combine(IO.Path.GetTempPath(), Name)
+        IO.File.WriteAllBytes(Source, Pdf)
+        Call New CLS_FileFieldAttachmentBAL().UploadFile(6868, "XML", 68, "PDF", "admin", Source)
+        Dim Answers As New xFEC840011Tests.ScreenAnswers()
+        CLS_FacturaPreview.ShowPreviewPDF(New CLS_ComprobanteInfo With {.Id = 1, .OperationBookId = 6868, .OperationId = 68})
+        Answers.Dispose()
+        Dim Written As String() = IO.Directory.GetFiles(Environment.CurrentDirectory, "Temp*" & Name)
+        Assert.True(Written.Length = 1, String.Join("|", Answers.Texts))
+        Assert.Equal(Pdf, IO.File.ReadAllBytes(Written.Single()))
+        IO.File.Delete(Written.Single())
+        IO.File.Delete(Source)
+    End Sub
+
+End Class
