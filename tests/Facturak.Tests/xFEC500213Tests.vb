@@ -1,0 +1,59 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.ModEnums
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
+
+''' <summary>The receptions/pre-invoices of issuer companies (002's xFEC500213).</summary>
+Public Class xFEC500213Tests
+
+    ''' <summary>F04: a pending pre-invoice of the OnQ tickets series is listed, and cancelling it once checked takes it out of its series' book and of the list.</summary>
+    <Fact>
+    Public Sub CheckedPreInvoiceOfTheTicketsSeriesIsCancelled()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Connection As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
+        Call New CLS_Book().VerifyBookStruct(Interfaces.CLS_GalbedexOnQBAL.GetBookStructure("Facturak"), False)
+        If New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId() <= 0 Then
+            Functions.InsertinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("IVAPorcentaje", 16D, FieldType.decimal_data),
+                                   New CLS_FieldValues("ISHPorcentaje", 3D, FieldType.decimal_data), New CLS_FieldValues("EditarDetalle", 1D, FieldType.decimal_data)}, Nothing, Connection)
+        End If
+        If New Interfaces.CLS_GalbedexOnQBAL().LoadGeneralConfiguracion().SerieBoletos.Trim() = "" Then
+            Functions.UpdateinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("SerieBoletos", "PFB")}, Nothing, New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId(), Connection)
+        End If
+        Dim Boletos As String = New Interfaces.CLS_GalbedexOnQBAL().LoadGeneralConfiguracion().SerieBoletos.Trim()
+        Dim Folio As Integer = xFEC501010Tests.PendingOperation(Boletos, "Observaciones1")
+        Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(Boletos)
+        Call New CLS_OperacionDAO().CheckFields(New CLS_Book().GetBook(Serie.BookId).Name)
+        Call New CLS_ProductoBAL().SaveToFillCatalog({New With {.Clave = "HOSPEDAJE", .Descripcion = "Hospedaje"}})
+        xFED140010Tests.VerifyBook("eFact_UserSerie", "AsignadoAUsuario:TEXTO", "Serie:TEXTO")
+        Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", Boletos)}, Nothing)
+        Dim GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+        Dim Process As Integer = GeneralConfig.ImportProcessPrefacturas
+        GeneralConfig.ImportProcessPrefacturas = 2
+        Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
+        Try
+            Using Screen As New xFEC500213, Answers As New xFEC840011Tests.ScreenAnswers()
+                Screen.Show()
+                Application.DoEvents()
+                Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                Dim Row As Integer = Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("NUM_DOC")) = Folio)
+                Assert.True(Row >= 0)
+                Dim Selection = CType(Screen.GetType().GetField("TempGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                Selection.SelectRow(Row, True)
+                CType(xFoliosTests.Part(Screen, "DeleteBarLargeButtonItem"), DevExpress.XtraBars.BarItem).PerformClick()
+                Assert.Equal("¿Confirma que desea eliminar la pre-factura seleccionada?", String.Join("|", Answers.Texts))
+                Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                Assert.DoesNotContain(Pending.Cast(Of DataRowView)(), Function(r) CInt(r("NUM_DOC")) = Folio)
+            End Using
+        Finally
+            GeneralConfig.ImportProcessPrefacturas = Process
+            Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
+            Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
+            Document.SetNumDocto(Assignment)
+            Document.Delete()
+        End Try
+        Assert.Equal(0, New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Folio).HeaderTable.Rows.Count)
+    End Sub
+
+End Class
