@@ -25,9 +25,9 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.MinetraLicenseService
 
         Public Sub New()
             ' Read from the file itself: under Mono a web service client replaces the configuration system.
-            Dim setting = ConfigurationManager.OpenMappedExeConfiguration(New ExeConfigurationFileMap With {.ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile}, ConfigurationUserLevel.None).AppSettings.Settings("MinetraLicenseService")
-            If setting Is Nothing Then Throw New ConfigurationErrorsException("Falta la dirección del servicio de licencias (MinetraLicenseService) en la configuración.")
-            Me.Url = setting.Value
+            Dim url As String = LORVAVEX.PROCNASA.BusinessLayer.CLS_Config99.AppSetting("MinetraLicenseService")
+            If url Is Nothing Then Throw New ConfigurationErrorsException("Falta la dirección del servicio de licencias (MinetraLicenseService) en la configuración.")
+            Me.Url = url
         End Sub
 
         <SoapHeader("AuthSoapHdValue")>

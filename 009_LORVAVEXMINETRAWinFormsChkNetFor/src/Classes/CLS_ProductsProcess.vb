@@ -13,9 +13,9 @@ Namespace Global.LORVAVEX.MINETRA.WinForms.Chk_Net.Classes
 
         ''' <summary>True when the products server (appSettings ProductsService) answers a connection.</summary>
         Public Shared Function IsConectedToInternet() As Boolean
-            Dim Setting = ConfigurationManager.OpenMappedExeConfiguration(New ExeConfigurationFileMap With {.ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile}, ConfigurationUserLevel.None).AppSettings.Settings("ProductsService")
+            Dim Setting As String = LORVAVEX.PROCNASA.BusinessLayer.CLS_Config99.AppSetting("ProductsService")
             If Setting Is Nothing Then Return False
-            Dim Address As New Uri(Setting.Value)
+            Dim Address As New Uri(Setting)
             Try
                 Using Client As New Net.Sockets.TcpClient()
                     Return Client.ConnectAsync(Address.Host, Address.Port).Wait(5000) AndAlso Client.Connected

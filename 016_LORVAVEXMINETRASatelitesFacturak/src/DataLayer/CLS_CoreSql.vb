@@ -24,17 +24,9 @@ Namespace DataLayer
             End Get
         End Property
 
-        ''' <summary>
-        ''' Una opción de appSettings del .config del programa, leída del archivo mismo cuando ConfigurationManager no la da
-        ''' (en Mono un cliente de servicio web reemplaza la configuración que ConfigurationManager lee).
-        ''' </summary>
+        ''' <summary>Una opción de appSettings del .config del programa (CLS_Config99.AppSetting la lee del archivo mismo en Mono).</summary>
         Friend Function Setting(ByVal Key As String) As String
-            Dim value As String = System.Configuration.ConfigurationManager.AppSettings(Key)
-            If Not String.IsNullOrEmpty(value) Then Return value
-            Dim config = System.Configuration.ConfigurationManager.OpenMappedExeConfiguration(
-                New System.Configuration.ExeConfigurationFileMap With {.ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile}, System.Configuration.ConfigurationUserLevel.None)
-            Dim element = config.AppSettings.Settings(Key)
-            Return If(element Is Nothing, Nothing, element.Value)
+            Return LORVAVEX.PROCNASA.BusinessLayer.CLS_Config99.AppSetting(Key)
         End Function
 
         Private Function DatabaseOf(ByVal ConnectionString As String) As String

@@ -86,7 +86,7 @@ Namespace LORVAVEX.PROCNASA.BusinessLayer
         ''' doesn't give it (under Mono a web service client that has run replaces the configuration it reads).
         ''' Nothing when the setting isn't there.
         ''' </summary>
-        Friend Shared Function AppSetting(ByVal Key As String) As String
+        Public Shared Function AppSetting(ByVal Key As String) As String
             Dim Value As String = ConfigurationManager.AppSettings(Key)
             If Not String.IsNullOrEmpty(Value) Then Return Value
             Dim FileName As String = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile

@@ -15,9 +15,9 @@ Namespace WsDalvolioTest
 
         Public Sub New()
             ' Read from the file itself: under Mono a web service client replaces the configuration system.
-            Dim setting = ConfigurationManager.OpenMappedExeConfiguration(New ExeConfigurationFileMap With {.ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile}, ConfigurationUserLevel.None).AppSettings.Settings("WsDalvolioTest")
-            If setting Is Nothing Then Throw New ConfigurationErrorsException("Falta la dirección del servicio de recepción (WsDalvolioTest) en la configuración.")
-            Me.Url = setting.Value
+            Dim url As String = LORVAVEX.PROCNASA.BusinessLayer.CLS_Config99.AppSetting("WsDalvolioTest")
+            If url Is Nothing Then Throw New ConfigurationErrorsException("Falta la dirección del servicio de recepción (WsDalvolioTest) en la configuración.")
+            Me.Url = url
         End Sub
 
         <SoapDocumentMethod("http://tempuri.org/RecibeCFD", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)>

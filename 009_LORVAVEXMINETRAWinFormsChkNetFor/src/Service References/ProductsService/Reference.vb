@@ -37,9 +37,9 @@ Namespace Global.LORVAVEX.MINETRA.WinForms.Chk_Net.ProductsService
 
         Public Sub New()
             ' Read from the file itself: under Mono a web service client replaces the configuration system.
-            Dim setting = ConfigurationManager.OpenMappedExeConfiguration(New ExeConfigurationFileMap With {.ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile}, ConfigurationUserLevel.None).AppSettings.Settings("ProductsService")
-            If setting Is Nothing Then Throw New ConfigurationErrorsException("Falta la dirección del servicio de productos (ProductsService) en la configuración.")
-            Me.Url = setting.Value
+            Dim url As String = LORVAVEX.PROCNASA.BusinessLayer.CLS_Config99.AppSetting("ProductsService")
+            If url Is Nothing Then Throw New ConfigurationErrorsException("Falta la dirección del servicio de productos (ProductsService) en la configuración.")
+            Me.Url = url
         End Sub
 
         <SoapDocumentMethod("http://tempuri.org/GetURLBySatelliteVersion", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)>
