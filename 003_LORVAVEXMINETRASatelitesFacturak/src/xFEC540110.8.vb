@@ -1,4 +1,5 @@
 Imports DevExpress.XtraBars
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak
 
 Partial Public Class xFEC540110
@@ -89,11 +90,22 @@ Partial Public Class xFEC540110
         Return 0
     End Function
 
-    ''' <summary>The comprobantes' series, folio, UUID, number and book also under the names the screen's actions and CLS_Invoices read.</summary>
+    ''' <summary>The comprobantes' series, folio, UUID, number and book also under the names the screen's actions and CLS_Invoices read; each one's operation folio and whether it holds a cancellation acuse.</summary>
     Private Shared Sub ConNombresDeLaPantalla(ByVal Comprobantes As DataTable)
         For Each Nombre As String() In {New String() {"ingresos_Serie", "FolioSeries"}, New String() {"ingresos_Folio", "FolioNumber"}, New String() {"lectfiscal_UUID", "UUID"},
                                          New String() {"idComprobante", "NUM_DOC"}, New String() {"idLibro", "CVE_BLOQ"}, New String() {"ComprobanteId", "NUM_DOC"}}
             If Not Comprobantes.Columns.Contains(Nombre(0)) AndAlso Comprobantes.Columns.Contains(Nombre(1)) Then Comprobantes.Columns.Add(Nombre(0), Comprobantes.Columns(Nombre(1)).DataType, Nombre(1))
+        Next
+        ' The cancel button posts the cancellation by the folio of the comprobante's operation and mails its acuse when it holds one.
+        If Comprobantes.Columns.Contains("No_OperationNumber") OrElse Not Comprobantes.Columns.Contains("OperationBookId") Then Return
+        Comprobantes.Columns.Add("No_OperationNumber", GetType(String))
+        Comprobantes.Columns.Add("acuse_cancelado", GetType(Boolean))
+        For Each Fila As DataRow In Comprobantes.Rows
+            Fila("acuse_cancelado") = Not String.IsNullOrEmpty(New CLS_ComprobanteBAL().GetComprobante(New CLS_ComprobanteInfo With {.Id = CInt(Fila("NUM_DOC")), .ComprobanteBookId = CInt(Fila("CVE_BLOQ"))})?.AcuseCancelado)
+            If Val(Fila("OperationBookId").ToString()) <= 0 Then Continue For
+            Dim Operacion As New CLS_Book_Document(New CLS_Book().GetBook(CInt(Fila("OperationBookId"))))
+            Operacion.SetNumDocto(CInt(Val(Fila("OperationId").ToString())))
+            If Operacion.dtEnc.Rows.Count > 0 AndAlso Operacion.dtEnc.Columns.Contains("FolioNumber") Then Fila("No_OperationNumber") = Operacion.dtEnc.Rows(0)("FolioNumber").ToString()
         Next
     End Sub
 
