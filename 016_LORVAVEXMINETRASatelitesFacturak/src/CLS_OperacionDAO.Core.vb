@@ -78,6 +78,7 @@ Partial Public Class CLS_OperacionDAO
             .Observaciones4 = Text(Row, "Observaciones4")
             .IsGenerated = Number(Row, "IsGenerated") <> 0 OrElse String.Equals(Text(Row, "IsGenerated"), "True", StringComparison.OrdinalIgnoreCase)
             .UUID = Text(Row, "UUID")
+            .cxcFolioPoliza = Text(Row, "cxcFolioPoliza") : .cxcFolioPolizaCanc = Text(Row, "cxcFolioPolizaCanc")
             .ExtraNumerico7 = Number(Row, "ExtraNumerico7") : .ExtraNumerico8 = Number(Row, "ExtraNumerico8") : .ExtraNumerico9 = Number(Row, "ExtraNumerico9")
         End With
         Return info

@@ -1,6 +1,8 @@
 Imports System.Reflection
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks
 Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 
 ''' <summary>The payment-complement capture (xFEC1130010) on the database stand-in.</summary>
@@ -45,6 +47,45 @@ Public Class xFEC1130010Tests
             Assert.Equal({"1", "2"}, Complementos.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("ID"))).ToArray())
             Assert.Empty(Answers.Texts)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' F20: the search lists the month's invoices whose operation is posted (cxcFolioPoliza), with their balance in the
+    ''' customer's account; an unposted invoice is left out.
+    ''' </summary>
+    <Fact>
+    Public Sub SearchListsThePostedInvoicesOfTheMonthWithTheirBalance()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        PaymentsSeries()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("BUSQ", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        xFED140010Tests.VerifyBook("eFact_SBUSQ09", "cxcFolioPoliza:TEXTO")
+        Dim Rfc As String = "BUS" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
+        Dim Cuenta As String = "1105-" & Rfc
+        Call New Client().Save(New CLS_ClientInfo With {.RFC = Rfc, .RazonSocial = "Cliente de pagos", .CveCtaContable = Cuenta})
+        Dim Comprobantes As New CLS_ComprobanteBAL
+        Comprobantes.CreateComprobanteBook(Today.Year)
+        Dim Folios As New List(Of String)
+        For Each Poliza In {"7", "0"}
+            Dim Operacion As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("cxcFolioPoliza", Poliza)}, Nothing)
+            Dim Factura As New CLS_ComprobanteInfo With {.FolioSeries = "BUSQ", .FolioNumber = CStr(Operacion), .UUID = Guid.NewGuid().ToString().ToUpper(), .InvoiceDate = Today, .ReceptorRfc = Rfc,
+                                                         .ReceptorName = "Cliente de pagos", .Total = 116D, .OperationBookId = Serie.BookId, .OperationId = Operacion}
+            Comprobantes.Save(Factura)
+            Folios.Add(Factura.FolioNumber)
+        Next
+        Call New CLS_PolizaBAL().Save({New CLS_PolizaInfo With {.CveCtaContable = Cuenta, .NumReferencia = Folios(0), .Cargo = 116D, .CveBusqueda1 = "FAC"}})
+
+        xFEC501010Tests.WithSerieOfUser("BUSQ", Sub()
+                                                    Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC1130010")
+                                                        Screen.Show()
+                                                        Application.DoEvents()
+                                                        CType(xFoliosTests.Part(Screen, "btnMostrar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                        Dim Grid = CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl)
+                                                        Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                                                        Dim Listed = CType(Grid.DataSource, DataTable).Select(String.Format("ReceptorRFC = '{0}'", Rfc))
+                                                        Assert.Equal({Folios(0)}, Listed.Select(Function(r) CStr(r("FolioNumber"))).ToArray())
+                                                        Assert.Equal(116D, CDec(Listed(0)("Saldo Anterior")))
+                                                    End Using
+                                                End Sub)
     End Sub
 
 End Class

@@ -375,11 +375,11 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
         End Function
 
         ''' <summary>
-        ''' Charges less credits of the movements that refer to the invoice (search key 1) of the account.
+        ''' Charges less credits of the account's movements that refer to the invoice's folio number (NumReferencia), given
+        ''' alone or after its series.
         ''' </summary>
-        Public Function GetSaldoFactura(ByVal Referencia As String, ByVal CveCtaContable As String, Optional ByVal CveBusqueda2 As String = Nothing) As Decimal
-            Dim Movements = Book.FindAll("CveBusqueda1 = @p0 AND CveCtaContable = @p1", Referencia, CveCtaContable)
-            If Not String.IsNullOrEmpty(CveBusqueda2) Then Movements = Movements.Where(Function(m) m.CveBusqueda2 = CveBusqueda2).ToList()
+        Public Function GetSaldoFactura(ByVal CveCtaContable As String, ByVal Folio As String, Optional ByVal FolioNumber As String = Nothing) As Decimal
+            Dim Movements = Book.FindAll("CveCtaContable = @p0 AND NumReferencia = @p1", CveCtaContable, If(FolioNumber, Folio))
             Return Movements.Sum(Function(m) m.Cargo - m.Credito)
         End Function
 

@@ -20,10 +20,15 @@ Namespace BusinessLayer
 
         ''' <summary>
         ''' Las claves de cada comprobante también con los nombres que leen las pantallas: Id y ComprobanteId (su NUM_DOC)
-        ''' y ComprobanteBookId (su libro, CVE_BLOQ), y sus marcas de cancelado y canceladoSAT, que la cancelación cambia.
+        ''' y ComprobanteBookId (su libro, CVE_BLOQ), y sus marcas de cancelado y canceladoSAT, que la cancelación cambia; para
+        ''' la captura de pagos, Serie y SerieFolio (FolioSeries), IDOperacion y BookIdOperacion (NUM_DOC, CVE_BLOQ) y Saldo
+        ''' Anterior (Saldo).
         ''' </summary>
         Friend Shared Function WithKeys(ByVal Table As DataTable) As DataTable
             If Table Is Nothing Then Return Nothing
+            For Each Name In {({"Serie", "FolioSeries"}), ({"SerieFolio", "FolioSeries"}), ({"IDOperacion", "NUM_DOC"}), ({"BookIdOperacion", "CVE_BLOQ"}), ({"Saldo Anterior", "Saldo"})}
+                If Not Table.Columns.Contains(Name(0)) AndAlso Table.Columns.Contains(Name(1)) Then Table.Columns.Add(Name(0), Table.Columns(Name(1)).DataType, "[" & Name(1) & "]")
+            Next
             If Not Table.Columns.Contains("Id") AndAlso Table.Columns.Contains("NUM_DOC") Then Table.Columns.Add("Id", GetType(Integer), "NUM_DOC")
             If Not Table.Columns.Contains("ComprobanteId") AndAlso Table.Columns.Contains("NUM_DOC") Then Table.Columns.Add("ComprobanteId", GetType(Integer), "NUM_DOC")
             If Not Table.Columns.Contains("ComprobanteBookId") AndAlso Table.Columns.Contains("CVE_BLOQ") Then Table.Columns.Add("ComprobanteBookId", GetType(Integer), "CVE_BLOQ")
@@ -37,9 +42,26 @@ Namespace BusinessLayer
             Return Table
         End Function
 
-        ''' <summary>Los comprobantes emitidos en el mes dado (de las series del usuario cuando las tiene asignadas).</summary>
+        ''' <summary>
+        ''' Los comprobantes emitidos en el mes dado (de las series del usuario cuando las tiene asignadas), con lo que la
+        ''' consulta de CFDI 3.3 toma también: el folio de la póliza CxC de su operación (cxcFolioPoliza) y su saldo en la
+        ''' cuenta contable del cliente (Saldo).
+        ''' </summary>
         Public Function GetComprobantesEmitidosTable(ByVal Anio As Integer, ByVal Mes As Integer) As DataTable
-            Return WithKeys(DAO().GetComprobantesEmitidosTable(Anio, Mes))
+            Dim Table As DataTable = DAO().GetComprobantesEmitidosTable(Anio, Mes)
+            If Table IsNot Nothing AndAlso Not Table.Columns.Contains("cxcFolioPoliza") Then
+                Table.Columns.Add("cxcFolioPoliza", GetType(Integer))
+                Table.Columns.Add("Saldo", GetType(Decimal))
+                Dim Maestra As New CLS_MAESTRA With {.ConnectionString = ConnectionString}
+                For Each Row As DataRow In Table.Rows
+                    Dim Libro As String = If(IsDBNull(Row("OperationBookId")) OrElse IsDBNull(Row("OperationId")), "", Maestra.GetHeaderTableName(CInt(Row("OperationBookId"))))
+                    Dim Operacion As DataTable = If(Libro = "", Nothing, DataLayer.QueryTable(ConnectionString, String.Format("select * from {0} where NUM_DOC = @p0", Libro), Row("OperationId")))
+                    Row("cxcFolioPoliza") = CInt(Val(If(Operacion Is Nothing OrElse Operacion.Rows.Count = 0, Nothing, DataLayer.Column(Operacion.Rows(0), "cxcFolioPoliza"))))
+                    Dim Cliente = New Client().GetClient(Row("ReceptorRFC").ToString())
+                    Row("Saldo") = If(Cliente Is Nothing, 0D, New CLS_PolizaBAL().GetSaldoFactura(Cliente.CveCtaContable, Row("FolioNumber").ToString()))
+                Next
+            End If
+            Return WithKeys(Table)
         End Function
 
         ''' <summary>Los comprobantes emitidos de la serie dada, de todos los libros de comprobantes.</summary>
