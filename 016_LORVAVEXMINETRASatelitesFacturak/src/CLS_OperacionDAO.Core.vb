@@ -77,7 +77,7 @@ Partial Public Class CLS_OperacionDAO
             .Observaciones1 = Text(Row, "Observaciones") : .Observaciones2 = Text(Row, "Observaciones2") : .Observaciones3 = Text(Row, "Observaciones3")
             .Observaciones4 = Text(Row, "Observaciones4")
             .IsGenerated = Number(Row, "IsGenerated") <> 0 OrElse String.Equals(Text(Row, "IsGenerated"), "True", StringComparison.OrdinalIgnoreCase)
-            .UUID = Text(Row, "UUID")
+            .UUID = Text(Row, "UUID") : .FolioNumber = Column(Row, "FolioNumber")?.ToString()
             .cxcFolioPoliza = Text(Row, "cxcFolioPoliza") : .cxcFolioPolizaCanc = Text(Row, "cxcFolioPolizaCanc")
             .ExtraNumerico7 = Number(Row, "ExtraNumerico7") : .ExtraNumerico8 = Number(Row, "ExtraNumerico8") : .ExtraNumerico9 = Number(Row, "ExtraNumerico9")
         End With
@@ -136,14 +136,17 @@ Partial Public Class CLS_OperacionDAO
         Return OperacionInfo.Id
     End Function
 
-    ''' <summary>Marca la operación como generada (con el UUID de su comprobante cuando se da).</summary>
+    ''' <summary>Marca la operación como generada (con el UUID, la serie y el folio de su comprobante cuando se dan).</summary>
     Public Function UpdateStatusGenerado(ByVal OperacionInfo As CLS_OperacionInfo, ByVal UUID As String) As Integer
         Dim header As String = New CLS_MAESTRA With {.ConnectionString = Me.ConnectionString}.GetHeaderTableName(OperacionInfo.BookId)
         If String.IsNullOrEmpty(header) Then Return 0
         Dim result As Integer = Execute(Me.ConnectionString, String.Format("update {0} set IsGenerated = 1 where NUM_DOC = @p0", header), OperacionInfo.Id)
-        If Not String.IsNullOrEmpty(UUID) AndAlso QueryTable(Me.ConnectionString, String.Format("select * from {0} where 1 = 0", header)).Columns.Contains("UUID") Then
-            Execute(Me.ConnectionString, String.Format("update {0} set UUID = @p0 where NUM_DOC = @p1", header), UUID, OperacionInfo.Id)
-        End If
+        Dim columns As DataColumnCollection = QueryTable(Me.ConnectionString, String.Format("select * from {0} where 1 = 0", header)).Columns
+        For Each field As String() In {New String() {"UUID", UUID}, New String() {"FolioSerie", OperacionInfo.FolioSerie}, New String() {"FolioNumber", OperacionInfo.FolioNumber}}
+            If Not String.IsNullOrEmpty(field(1)) AndAlso columns.Contains(field(0)) Then
+                Execute(Me.ConnectionString, String.Format("update {0} set {1} = @p0 where NUM_DOC = @p1", header, field(0)), field(1), OperacionInfo.Id)
+            End If
+        Next
         Return result
     End Function
 
@@ -182,7 +185,7 @@ Partial Public Class CLS_OperacionDAO
         New String() {"NodeOrden", "nvarchar(100)"}, New String() {"MotivoDescuento", "nvarchar(250)"}, New String() {"Descuento", "decimal(18,6)"}, New String() {"numIVA", "decimal(18,6)"},
         New String() {"TOT_Importe", "decimal(18,6)"}, New String() {"TotalaPagar", "decimal(18,6)"}, New String() {"IVACalculado", "decimal(18,6)"}, New String() {"Observaciones", "nvarchar(1000)"},
         New String() {"Observaciones2", "nvarchar(1000)"}, New String() {"Observaciones3", "nvarchar(1000)"}, New String() {"Observaciones4", "nvarchar(1000)"},
-        New String() {"IsGenerated", "int"}, New String() {"UUID", "nvarchar(50)"},
+        New String() {"IsGenerated", "int"}, New String() {"UUID", "nvarchar(50)"}, New String() {"FolioSerie", "nvarchar(50)"}, New String() {"FolioNumber", "nvarchar(50)"},
         New String() {"ExtraNumerico7", "decimal(18,6)"}, New String() {"ExtraNumerico8", "decimal(18,6)"}, New String() {"ExtraNumerico9", "decimal(18,6)"}}
 
     ''' <summary>Agrega a la tabla de encabezado del libro las columnas de operación que le falten. Devuelve cuántas agregó.</summary>

@@ -1,6 +1,9 @@
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+Imports Org.BouncyCastle.Crypto
+Imports Org.BouncyCastle.Crypto.Generators
+Imports Org.BouncyCastle.Security
 Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 
 ''' <summary>The batch stamping of pending operations (xFEC500010).</summary>
@@ -32,6 +35,78 @@ Public Class xFEC500010Tests
                 Assert.Equal(0, CInt(New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Folio).HeaderTable.Rows(0)("IsGenerated")))
             End Using
         Finally
+            Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
+            Document.SetNumDocto(Assignment)
+            Document.Delete()
+        End Try
+    End Sub
+
+    ''' <summary>A test CSD of the company's RFC: the certificate and its private key encrypted with the password, as the SAT hands them.</summary>
+    Private Shared Function NewCsd(ByVal Password As String) As CLS_CertificadoInfo
+        Dim Generator As New RsaKeyPairGenerator()
+        Generator.Init(New KeyGenerationParameters(New SecureRandom(), 2048))
+        Dim Pair As AsymmetricCipherKeyPair = Generator.GenerateKeyPair()
+        Dim Builder As New Org.BouncyCastle.X509.X509V3CertificateGenerator()
+        Builder.SetSerialNumber(New Org.BouncyCastle.Math.BigInteger(1, Text.Encoding.ASCII.GetBytes("30001000000500003417")))
+        Builder.SetIssuerDN(New Org.BouncyCastle.Asn1.X509.X509Name("CN=AC de prueba"))
+        Builder.SetSubjectDN(New Org.BouncyCastle.Asn1.X509.X509Name("CN=ESCUELA KEMPER URGATE,O=EKU9003173C9"))
+        Builder.SetNotBefore(Date.UtcNow.AddDays(-1))
+        Builder.SetNotAfter(Date.UtcNow.AddYears(1))
+        Builder.SetPublicKey(Pair.Public)
+        Dim Certificate = Builder.Generate(New Org.BouncyCastle.Crypto.Operators.Asn1SignatureFactory("SHA256WithRSA", Pair.Private))
+        Dim Key = Org.BouncyCastle.Pkcs.EncryptedPrivateKeyInfoFactory.CreateEncryptedPrivateKeyInfo(Org.BouncyCastle.Asn1.Pkcs.PkcsObjectIdentifiers.PbeWithShaAnd3KeyTripleDesCbc,
+                                                                                                    Password.ToCharArray(), New Byte(7) {1, 2, 3, 4, 5, 6, 7, 8}, 2048, Pair.Private)
+        Return New CLS_CertificadoInfo With {.CetificateFileBytes = Certificate.GetEncoded(), .KeyFileBytes = Key.GetEncoded(), .Password = Password}
+    End Function
+
+    ''' <summary>F01: a pending operation stamped with the company's active certificate is sealed, stamped by the PAC and recorded in the month's book; the operation is generated with the comprobante's UUID and folio, and the series' next folio advances.</summary>
+    <Fact>
+    Public Sub PendingOperationIsStampedWithTheActiveCertificate()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("TIM", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        Dim Folio As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "PUBLICO EN GENERAL"),
+                                                                                                  New CLS_FieldValues("CodigoPostal", "42501"), New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("numIVA", 16),
+                                                                                                  New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE")},
+                                                  New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 2), New CLS_FieldValues("ValorUnitario", 50),
+                                                                                                                                 New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("IVA", 16)}})
+        xFED140010Tests.VerifyBook("eFact_UserSerie", "AsignadoAUsuario:TEXTO", "Serie:TEXTO")
+        Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "TIM")}, Nothing)
+        Dim Compania As New DefaultBooks.CLS_CompaniaBAL()
+        Dim Empresa = If(Compania.GetCompaniaInfo(), New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo())
+        Empresa.Rfc = "EKU9003173C9" : Empresa.RazonSocial = "ESCUELA KEMPER URGATE" : Empresa.RegimenFiscal = "601" : Empresa.CodigoPostal = "42501"
+        Compania.Save(Empresa)
+        ' The PAC stand-in takes any login of the SW provider.
+        Call New CLS_Book().VerifyBookStruct(CLS_ConfiguracionPacBAL.GetBookStructure("Facturak"), False)
+        CLS_ConfiguracionPacBAL.DefaultValue()
+        LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteNonQuery(String.Format("UPDATE dbENC{0} SET Username = 'demo', Password = '{1}' WHERE PacCode = 'SW'", New CLS_Book().GetId(CLS_ConfiguracionPacBAL.BookName),
+                                                                             LORVAVEX.PROCNASA.BusinessLayer.CLS_Encryption.Encrypt("demo")), LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
+        Dim Certificates As New CLS_CertificadoBAL()
+        Certificates.CreateBook()
+        Dim Certificate As Integer = New Controls.xCertificados With {.AllowMessages = False}.SaveCertificates(NewCsd("12345678a"))
+        Try
+            Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
+                Screen.Show()
+                Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                Dim Selection = CType(Screen.GetType().GetField("mGridSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                Selection.SelectRow(Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CStr(r("Serie")) = "TIM" AndAlso CInt(r("Folio")) = Folio), True)
+                CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
+                Assert.Equal("La transacción finalizó.", Answers.Texts.Single())
+            End Using
+            Dim Comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante("TIM", Folio)
+            Assert.Equal(New CLS_Book().GetId("eFact_Cfds" & Today.ToString("yyyyMM")), Comprobante.ComprobanteBookId)
+            Assert.Contains("<tfd:TimbreFiscalDigital ", Comprobante.CFDXML)
+            Assert.Contains(String.Format("UUID=""{0}""", Comprobante.UUID), Comprobante.CFDXML)
+            Assert.Equal(CStr(Serie.NextFolio), Comprobante.FolioNumber)
+            Assert.Equal(116D, CDec(Comprobante.Total))
+            Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, Folio)
+            Assert.True(Operacion.IsGenerated)
+            Assert.Equal(Comprobante.UUID, Operacion.UUID)
+            Assert.Equal(Comprobante.FolioNumber, Operacion.FolioNumber)
+            Assert.Equal(Serie.NextFolio + 1, New CLS_SerieBAL().GetSerie(Serie.Id).NextFolio)
+        Finally
+            Certificates.Delete(New CLS_CertificadoInfo With {.Id = Certificate})
             Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
             Document.SetNumDocto(Assignment)
             Document.Delete()

@@ -48,6 +48,8 @@ Namespace BusinessLayer
             serieBAL.SetNextFolio(serie)
             OperacionInfo.IsGenerated = True
             OperacionInfo.UUID = timbre.UUID
+            OperacionInfo.FolioSerie = comprobante.FolioSeries
+            OperacionInfo.FolioNumber = comprobante.FolioNumber
             OperacionInfo.BookId = serie.BookId
             m_OperacionDAO.UpdateStatusGenerado(OperacionInfo, timbre.UUID)
             Return comprobante
