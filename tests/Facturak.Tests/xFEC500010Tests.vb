@@ -73,6 +73,37 @@ Public Class xFEC500010Tests
                                                                                                                                  New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("IVA", 16)}})
         xFED140010Tests.VerifyBook("eFact_UserSerie", "AsignadoAUsuario:TEXTO", "Serie:TEXTO")
         Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "TIM")}, Nothing)
+        Try
+            WithStamping(Sub()
+                Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
+                    Screen.Show()
+                    Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                    Dim Selection = CType(Screen.GetType().GetField("mGridSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Selection.SelectRow(Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CStr(r("Serie")) = "TIM" AndAlso CInt(r("Folio")) = Folio), True)
+                    CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.Equal("La transacción finalizó.", Answers.Texts.Single())
+                End Using
+                Dim Comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante("TIM", Folio)
+                Assert.Equal(New CLS_Book().GetId("eFact_Cfds" & Today.ToString("yyyyMM")), Comprobante.ComprobanteBookId)
+                Assert.Contains("<tfd:TimbreFiscalDigital ", Comprobante.CFDXML)
+                Assert.Contains(String.Format("UUID=""{0}""", Comprobante.UUID), Comprobante.CFDXML)
+                Assert.Equal(CStr(Serie.NextFolio), Comprobante.FolioNumber)
+                Assert.Equal(116D, CDec(Comprobante.Total))
+                Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, Folio)
+                Assert.True(Operacion.IsGenerated)
+                Assert.Equal(Comprobante.UUID, Operacion.UUID)
+                Assert.Equal(Comprobante.FolioNumber, Operacion.FolioNumber)
+                Assert.Equal(Serie.NextFolio + 1, New CLS_SerieBAL().GetSerie(Serie.Id).NextFolio)
+            End Sub)
+        Finally
+            Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
+            Document.SetNumDocto(Assignment)
+            Document.Delete()
+        End Try
+    End Sub
+
+    ''' <summary>Runs Action with the company's data, the SW PAC login and an active certificate of its RFC, as the installation leaves them for stamping; the certificate is deleted afterwards.</summary>
+    Friend Shared Sub WithStamping(ByVal Action As Action)
         Dim Compania As New DefaultBooks.CLS_CompaniaBAL()
         Dim Empresa = If(Compania.GetCompaniaInfo(), New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo())
         Empresa.Rfc = "EKU9003173C9" : Empresa.RazonSocial = "ESCUELA KEMPER URGATE" : Empresa.RegimenFiscal = "601" : Empresa.CodigoPostal = "42501"
@@ -86,30 +117,9 @@ Public Class xFEC500010Tests
         Certificates.CreateBook()
         Dim Certificate As Integer = New Controls.xCertificados With {.AllowMessages = False}.SaveCertificates(NewCsd("12345678a"))
         Try
-            Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
-                Screen.Show()
-                Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
-                Dim Selection = CType(Screen.GetType().GetField("mGridSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                Selection.SelectRow(Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CStr(r("Serie")) = "TIM" AndAlso CInt(r("Folio")) = Folio), True)
-                CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
-                Assert.Equal("La transacción finalizó.", Answers.Texts.Single())
-            End Using
-            Dim Comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante("TIM", Folio)
-            Assert.Equal(New CLS_Book().GetId("eFact_Cfds" & Today.ToString("yyyyMM")), Comprobante.ComprobanteBookId)
-            Assert.Contains("<tfd:TimbreFiscalDigital ", Comprobante.CFDXML)
-            Assert.Contains(String.Format("UUID=""{0}""", Comprobante.UUID), Comprobante.CFDXML)
-            Assert.Equal(CStr(Serie.NextFolio), Comprobante.FolioNumber)
-            Assert.Equal(116D, CDec(Comprobante.Total))
-            Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, Folio)
-            Assert.True(Operacion.IsGenerated)
-            Assert.Equal(Comprobante.UUID, Operacion.UUID)
-            Assert.Equal(Comprobante.FolioNumber, Operacion.FolioNumber)
-            Assert.Equal(Serie.NextFolio + 1, New CLS_SerieBAL().GetSerie(Serie.Id).NextFolio)
+            Action()
         Finally
             Certificates.Delete(New CLS_CertificadoInfo With {.Id = Certificate})
-            Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
-            Document.SetNumDocto(Assignment)
-            Document.Delete()
         End Try
     End Sub
 
