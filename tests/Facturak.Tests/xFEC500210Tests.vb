@@ -41,4 +41,55 @@ Public Class xFEC500210Tests
         Assert.Equal(0, New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Folio).HeaderTable.Rows.Count)
     End Sub
 
+    ''' <summary>F03: Generar Factura, in the OnQ import mode and with an active certificate, stamps the checked pre-invoice: its comprobante lands in the month's book with the PAC's UUID, the pre-invoice is generated with that UUID and leaves the list, the series' folio is consumed and the comprobante is mailed to the guest.</summary>
+    <Fact>
+    Public Sub CheckedPreInvoiceIsStamped()
+        GeneratesCheckedPreInvoice("PFT", Function() FacturakStart.OpenScreen("xFEC500210"))
+    End Sub
+
+    ''' <summary>Opens the screen, checks a new pre-invoice of the series (a guest of Pachuca with one line) and presses its Generar Factura, the series also the OnQ tickets series.</summary>
+    Friend Shared Sub GeneratesCheckedPreInvoice(ByVal Name As String, ByVal Open As Func(Of Form))
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie(Name, Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        Dim Address As String = Guid.NewGuid().ToString("N") & "@example.com"
+        Dim Folio As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "PUBLICO EN GENERAL"), New CLS_FieldValues("Email", Address),
+                                                                                                  New CLS_FieldValues("CodigoPostal", "42501"), New CLS_FieldValues("Municipio", "Pachuca"), New CLS_FieldValues("Estado", "Hidalgo"),
+                                                                                                  New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE")},
+                                                  New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 2), New CLS_FieldValues("ValorUnitario", 50),
+                                                                                                                                 New CLS_FieldValues("Descripcion", "Hospedaje"), New CLS_FieldValues("IVA", 16)}})
+        Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_ProductoBAL().SaveToFillCatalog({New With {.Clave = "HOSPEDAJE", .Descripcion = "Hospedaje"}})
+        xFED140010Tests.VerifyBook("eFact_UserSerie", "AsignadoAUsuario:TEXTO", "Serie:TEXTO")
+        Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", Name)}, Nothing)
+        Try
+            xFEC500213Tests.WithOnQ(Sub() xFEC500010Tests.WithStamping(Sub()
+                Using Screen As Form = Open(), Answers As New xFEC840011Tests.ScreenAnswers()
+                    Screen.Show()
+                    Application.DoEvents()
+                    Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                    Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                    Dim Selection = CType(Screen.GetType().GetField("TempGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Selection.SelectRow(Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CStr(r("Serie")) = Name AndAlso CInt(r("NUM_DOC")) = Folio), True)
+                    CType(xFoliosTests.Part(Screen, "bbtnCFD"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.Contains("CFDs generados correctamente", Answers.Texts)
+                    Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                    Assert.DoesNotContain(Pending.Cast(Of DataRowView)(), Function(r) CStr(r("Serie")) = Name AndAlso CInt(r("NUM_DOC")) = Folio)
+                End Using
+                Dim Comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante(Name, Folio)
+                Assert.Equal(New CLS_Book().GetId("eFact_Cfds" & Today.ToString("yyyyMM")), Comprobante.ComprobanteBookId)
+                Assert.Contains(String.Format("UUID=""{0}""", Comprobante.UUID), Comprobante.CFDXML)
+                Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, Folio)
+                Assert.True(Operacion.IsGenerated)
+                Assert.Equal(Comprobante.UUID, Operacion.UUID)
+                Assert.Equal(Serie.NextFolio + 1, New CLS_SerieBAL().GetSerie(Serie.Id).NextFolio)
+                Assert.Single(xFEP150010Tests.MailTo(Address))
+            End Sub), Name)
+        Finally
+            Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
+            Document.SetNumDocto(Assignment)
+            Document.Delete()
+        End Try
+    End Sub
+
 End Class

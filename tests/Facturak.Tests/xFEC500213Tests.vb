@@ -12,12 +12,7 @@ Public Class xFEC500213Tests
     Public Sub CheckedPreInvoiceOfTheTicketsSeriesIsCancelled()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Connection As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
-        Call New CLS_Book().VerifyBookStruct(Interfaces.CLS_GalbedexOnQBAL.GetBookStructure("Facturak"), False)
-        If New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId() <= 0 Then
-            Functions.InsertinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("IVAPorcentaje", 16D, FieldType.decimal_data),
-                                   New CLS_FieldValues("ISHPorcentaje", 3D, FieldType.decimal_data), New CLS_FieldValues("EditarDetalle", 1D, FieldType.decimal_data)}, Nothing, Connection)
-        End If
-        If New Interfaces.CLS_GalbedexOnQBAL().LoadGeneralConfiguracion().SerieBoletos.Trim() = "" Then
+        If OnQConfig().SerieBoletos.Trim() = "" Then
             Functions.UpdateinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("SerieBoletos", "PFB")}, Nothing, New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId(), Connection)
         End If
         Dim Boletos As String = New Interfaces.CLS_GalbedexOnQBAL().LoadGeneralConfiguracion().SerieBoletos.Trim()
@@ -27,33 +22,63 @@ Public Class xFEC500213Tests
         Call New CLS_ProductoBAL().SaveToFillCatalog({New With {.Clave = "HOSPEDAJE", .Descripcion = "Hospedaje"}})
         xFED140010Tests.VerifyBook("eFact_UserSerie", "AsignadoAUsuario:TEXTO", "Serie:TEXTO")
         Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", Boletos)}, Nothing)
-        Dim GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
-        Dim Process As Integer = GeneralConfig.ImportProcessPrefacturas
-        GeneralConfig.ImportProcessPrefacturas = 2
-        Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
         Try
-            Using Screen As New xFEC500213, Answers As New xFEC840011Tests.ScreenAnswers()
-                Screen.Show()
-                Application.DoEvents()
-                Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
-                Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
-                Dim Row As Integer = Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("NUM_DOC")) = Folio)
-                Assert.True(Row >= 0)
-                Dim Selection = CType(Screen.GetType().GetField("TempGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                Selection.SelectRow(Row, True)
-                CType(xFoliosTests.Part(Screen, "DeleteBarLargeButtonItem"), DevExpress.XtraBars.BarItem).PerformClick()
-                Assert.Equal("¿Confirma que desea eliminar la pre-factura seleccionada?", String.Join("|", Answers.Texts))
-                Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
-                Assert.DoesNotContain(Pending.Cast(Of DataRowView)(), Function(r) CInt(r("NUM_DOC")) = Folio)
-            End Using
+            WithOnQ(Sub()
+                Using Screen As New xFEC500213, Answers As New xFEC840011Tests.ScreenAnswers()
+                    Screen.Show()
+                    Application.DoEvents()
+                    Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                    Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                    Dim Row As Integer = Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("NUM_DOC")) = Folio)
+                    Assert.True(Row >= 0)
+                    Dim Selection = CType(Screen.GetType().GetField("TempGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Selection.SelectRow(Row, True)
+                    CType(xFoliosTests.Part(Screen, "DeleteBarLargeButtonItem"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.Equal("¿Confirma que desea eliminar la pre-factura seleccionada?", String.Join("|", Answers.Texts))
+                    Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                    Assert.DoesNotContain(Pending.Cast(Of DataRowView)(), Function(r) CInt(r("NUM_DOC")) = Folio)
+                End Using
+            End Sub)
         Finally
-            GeneralConfig.ImportProcessPrefacturas = Process
-            Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
             Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
             Document.SetNumDocto(Assignment)
             Document.Delete()
         End Try
         Assert.Equal(0, New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Folio).HeaderTable.Rows.Count)
+    End Sub
+
+    ''' <summary>F04: Generar Factura, in the OnQ import mode and with an active certificate, stamps the checked pre-invoice of the issuer company.</summary>
+    <Fact>
+    Public Sub CheckedPreInvoiceIsStamped()
+        xFEC500210Tests.GeneratesCheckedPreInvoice("PFE", Function() New xFEC500213)
+    End Sub
+
+    ''' <summary>The OnQ configuration; its book, and its document when the database has none, created first.</summary>
+    Friend Shared Function OnQConfig() As EntityObjects.Interfaces.CLS_GalbedexOnQInfo
+        Call New CLS_Book().VerifyBookStruct(Interfaces.CLS_GalbedexOnQBAL.GetBookStructure("Facturak"), False)
+        If New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId() <= 0 Then
+            Functions.InsertinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("IVAPorcentaje", 16D, FieldType.decimal_data),
+                                   New CLS_FieldValues("ISHPorcentaje", 3D, FieldType.decimal_data), New CLS_FieldValues("EditarDetalle", 1D, FieldType.decimal_data)}, Nothing, LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
+        End If
+        Return New Interfaces.CLS_GalbedexOnQBAL().LoadGeneralConfiguracion()
+    End Function
+
+    ''' <summary>Runs Action in the OnQ import mode of the pre-invoices (ImportProcessPrefacturas = 2), the OnQ configuration book holding its document and, when given, Boletos as its tickets series (the one xFEC500213 lists); the mode and series loaded are given back afterwards.</summary>
+    Friend Shared Sub WithOnQ(ByVal Action As Action, Optional ByVal Boletos As String = Nothing)
+        Dim Tickets As String = OnQConfig().SerieBoletos
+        Dim GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+        Dim Process As Integer = GeneralConfig.ImportProcessPrefacturas
+        GeneralConfig.ImportProcessPrefacturas = 2
+        Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
+        Try
+            If Boletos IsNot Nothing Then Functions.UpdateinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("SerieBoletos", Boletos)}, Nothing, New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId(), LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
+            Action()
+        Finally
+            GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+            GeneralConfig.ImportProcessPrefacturas = Process
+            Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
+            If Boletos IsNot Nothing Then Functions.UpdateinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("SerieBoletos", Tickets)}, Nothing, New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId(), LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
+        End Try
     End Sub
 
 End Class

@@ -71,10 +71,10 @@ Namespace EntityObjects.Interfaces
         End Enum
 
         Public Enum eImprimirFactura
-            No = 0
-            Si = 1
-            Opcional = 2
-            Avisar = 2
+            Si = 0
+            Avisar = 1
+            Opcional = 1
+            No = 2
         End Enum
 
         ''' <summary>La tasa de IVA y la carpeta de salida de la última configuración leída (las usan las pantallas sin leerla otra vez).</summary>
