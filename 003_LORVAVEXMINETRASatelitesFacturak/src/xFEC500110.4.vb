@@ -370,8 +370,8 @@ Partial Public Class xFEC500110
                                         If Not comprobanteInfo Is Nothing Then
 
                                             ' Marking the grid row tells the view that this folio
-                                            ' now has its XML, before posting runs.
-                                            TryCast(Me.Marcador.GetSelectedRow(i), DataRowView)("xmlAsignado") = 1
+                                            ' now has its XML (the list's IsGenerated), before posting runs.
+                                            TryCast(Me.Marcador.GetSelectedRow(i), DataRowView)("IsGenerated") = 1
                                             If bContabiliza Then
                                                 If ObjInfoGeneral.idCxCProcesoDeContabilizacion = 0 Then
                                                     Dim Err As String = String.Empty

@@ -1,5 +1,8 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 
 ''' <summary>The pending operations generation screen (xFEC500110), on the stand-in.</summary>
 Public Class xFEC500110Tests
@@ -30,6 +33,58 @@ Public Class xFEC500110Tests
                     Assert.Single(Answers.Texts)
                     Assert.Empty(xFEC501010Tests.Listed(Grid, "GFI", Sent))
                 End Using
+            End Sub)
+    End Sub
+
+    ''' <summary>F09: the checked operation being sent to the fixed invoices is generated: stamped by the PAC into the month's comprobante book, the operation generated with its UUID, and the list no longer shows it.</summary>
+    <Fact>
+    Public Sub CheckedOperationIsGeneratedAndStamped()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("GSA", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        xFED140010Tests.VerifyBook(New CLS_Book().GetBook(Serie.BookId).Name, "RegimenFiscalReceptor:TEXTO")
+        ' The list's union reads Estatus from every series' book.
+        For Each Book As CLS_BookInfo In New CLS_SerieBAL().GetSeriesComprobantes().Select(Function(x) New CLS_Book().GetBook(x.BookId)).Where(Function(b) b IsNot Nothing)
+            xFED140010Tests.VerifyBook(Book.Name, "Estatus:TEXTO")
+        Next
+        If New CLS_ClienteBAL().GetClienteByRfc("XAXX010101000") Is Nothing Then Call New CLS_ClienteBAL().Save(New CLS_ClienteInfo With {.ClaveCliente = "PUBGRAL", .Rfc = "XAXX010101000", .RazonSocial = "PUBLICO EN GENERAL", .RegimenFiscalReceptor = "616", .UsoCFDI = "S01"})
+        ' The insurance book whose first document tells the generation how it posts (installed with the accounting).
+        xFED140010Tests.VerifyBook("Seguros", "Cve_Movto:TEXTO", "Forma_Pago:TEXTO")
+        If New CLS_BookDataset("Seguros", "NUM_DOC = 1").HeaderTable.Rows.Count = 0 Then Functions.InsertinBook("Seguros", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cve_Movto", "Definitivo")}, Nothing)
+        Dim Folio As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "PUBLICO EN GENERAL"),
+                                                                                                  New CLS_FieldValues("RegimenFiscalReceptor", "616"), New CLS_FieldValues("CodigoPostal", "42501"), New CLS_FieldValues("IsGenerated", 0),
+                                                                                                  New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE"),
+                                                                                                  New CLS_FieldValues("Estatus", "Enviando a Facturas Fijas")},
+                                                  New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 1), New CLS_FieldValues("ValorUnitario", 100),
+                                                                                                                                 New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("IVA", 16)}})
+        xFEC501010Tests.WithSerieOfUser("GSA",
+            Sub()
+                Dim GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+                GeneralConfig.FieldsOperation = "Estatus&Estatus"
+                Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
+                xFEC500010Tests.WithStamping(
+                    Sub()
+                        Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC500110")
+                            Screen.Show()
+                            Application.DoEvents()
+                            Dim Grid = CType(xFoliosTests.Part(Screen, "xtraGridComprasGenerarFiscales"), DevExpress.XtraGrid.GridControl)
+                            CType(xFoliosTests.Part(Screen, "bbtnActualizar"), DevExpress.XtraBars.BarItem).PerformClick()
+                            Dim Selection = CType(Screen.GetType().GetField("Marcador", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                            Selection.SelectRow(CType(Grid.DataSource, DataView).Cast(Of DataRowView)().ToList().IndexOf(xFEC501010Tests.Listed(Grid, "GSA", Folio).Single()), True)
+                            CType(xFoliosTests.Part(Screen, "bbtnGenerarSAT"), DevExpress.XtraBars.BarItem).PerformClick()
+                            Application.DoEvents()
+                            Assert.Contains("Proceso terminado", Answers.Texts.Single())
+                            Assert.Empty(xFEC501010Tests.Listed(Grid, "GSA", Folio))
+                        End Using
+                        Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, Folio)
+                        Assert.True(Operacion.IsGenerated)
+                        Dim Comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante("GSA", Folio)
+                        Assert.Equal(New CLS_Book().GetId("eFact_Cfds" & Today.ToString("yyyyMM")), Comprobante.ComprobanteBookId)
+                        Assert.Equal(Comprobante.UUID, Operacion.UUID)
+                        Assert.Contains(String.Format("UUID=""{0}""", Comprobante.UUID), Comprobante.CFDXML)
+                        Assert.Equal(116D, CDec(Comprobante.Total))
+                    End Sub)
             End Sub)
     End Sub
 
