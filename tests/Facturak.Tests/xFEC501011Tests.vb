@@ -10,7 +10,8 @@ Public Class xFEC501011Tests
 
     ''' <summary>
     ''' F11: a receipt of a branch and a customer picked by their keys, of 116 with VAT, is worked out as 100 plus 16 and
-    ''' Facturar saves it to the series' book with those amounts and the customer as receiver.
+    ''' Facturar saves it to the series' book with those amounts and the customer as receiver, then generates its CFDI: stamped
+    ''' by the PAC into the month's comprobante book, the receipt generated with its UUID.
     ''' </summary>
     <Fact>
     Public Sub ReceiptIsWorkedOutAndSavedToTheSeriesBook()
@@ -30,29 +31,39 @@ Public Class xFEC501011Tests
         Tipos.VerifyDefaultCFDTypes()
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("RCB", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
 
-        Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As New xFEC501011 With {.BookId = Serie.BookId}
-            Screen.Show()
-            Application.DoEvents()
-            Dim Leave As MethodInfo = GetType(xFEC501011).GetMethod("c_txtReciboSerieId_Leave", BindingFlags.NonPublic Or BindingFlags.Instance)
-            For Each Pick In {New With {.Editor = CType(GetType(xFEC501011).GetField("cmbSerie", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), Control), .Value = CStr(Sucursal)},
-                              New With {.Editor = CType(xFoliosTests.Part(Screen, "cmbCliente"), Control), .Value = Clave}}
-                Dim Editor As Control = Pick.Editor
-                Editor.Text = Pick.Value
-                Leave.Invoke(Screen, {Editor, EventArgs.Empty})
-            Next
-            Assert.Equal("Cliente Recibo", xFoliosTests.Part(Screen, "txtRazonSocial").Text)
-            xFoliosTests.Part(Screen, "txtFormaPago").Text = "01"
-            xFoliosTests.Part(Screen, "txtImporte").Text = "116"
-            xFoliosTests.Part(Screen, "btnCalcular").PerformClick()
-            Application.DoEvents()
-            Assert.Equal("", String.Join("|", Answers.Texts))
-            Assert.Equal({"100.00", "16.00", "116.00"}, {xFoliosTests.Part(Screen, "txtSubtotal").Text, xFoliosTests.Part(Screen, "txtIVA").Text, xFoliosTests.Part(Screen, "txtTotal").Text})
-            xFoliosTests.Part(Screen, "btnFacturar").PerformClick()
-            Application.DoEvents()
-            Dim Saved As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, CInt(GetType(xFEC501011).GetField("Numero", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen)))
-            Assert.Equal({100.0, 16.0, 116.0}, {CDbl(Saved.Subtotal), CDbl(Saved.TotalIva), CDbl(Saved.TotalImporte)})
-            Assert.Equal("XAXX010101000", Saved.Receptor.Rfc.Trim())
-        End Using
+        xFEC500010Tests.WithStamping(
+            Sub()
+                Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As New xFEC501011 With {.BookId = Serie.BookId}
+                    Screen.Show()
+                    Application.DoEvents()
+                    Dim Leave As MethodInfo = GetType(xFEC501011).GetMethod("c_txtReciboSerieId_Leave", BindingFlags.NonPublic Or BindingFlags.Instance)
+                    For Each Pick In {New With {.Editor = CType(GetType(xFEC501011).GetField("cmbSerie", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), Control), .Value = CStr(Sucursal)},
+                                      New With {.Editor = CType(xFoliosTests.Part(Screen, "cmbCliente"), Control), .Value = Clave}}
+                        Dim Editor As Control = Pick.Editor
+                        Editor.Text = Pick.Value
+                        Leave.Invoke(Screen, {Editor, EventArgs.Empty})
+                    Next
+                    Assert.Equal("Cliente Recibo", xFoliosTests.Part(Screen, "txtRazonSocial").Text)
+                    xFoliosTests.Part(Screen, "txtFormaPago").Text = "01"
+                    xFoliosTests.Part(Screen, "txtImporte").Text = "116"
+                    xFoliosTests.Part(Screen, "btnCalcular").PerformClick()
+                    Application.DoEvents()
+                    Assert.Equal("", String.Join("|", Answers.Texts))
+                    Assert.Equal({"100.00", "16.00", "116.00"}, {xFoliosTests.Part(Screen, "txtSubtotal").Text, xFoliosTests.Part(Screen, "txtIVA").Text, xFoliosTests.Part(Screen, "txtTotal").Text})
+                    xFoliosTests.Part(Screen, "btnFacturar").PerformClick()
+                    Application.DoEvents()
+                    Dim Saved As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, CInt(GetType(xFEC501011).GetField("Numero", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen)))
+                    Assert.Equal({100.0, 16.0, 116.0}, {CDbl(Saved.Subtotal), CDbl(Saved.TotalIva), CDbl(Saved.TotalImporte)})
+                    Assert.Equal("XAXX010101000", Saved.Receptor.Rfc.Trim())
+                    Assert.Equal("La factura se ha generado y timbrado exitosamente.", Answers.Texts.Single())
+                    Assert.True(Saved.IsGenerated)
+                    Dim Comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante("RCB", Saved.Id)
+                    Assert.Equal(New CLS_Book().GetId("eFact_Cfds" & Today.ToString("yyyyMM")), Comprobante.ComprobanteBookId)
+                    Assert.Equal(Comprobante.UUID, Saved.UUID)
+                    Assert.Contains(String.Format("UUID=""{0}""", Comprobante.UUID), Comprobante.CFDXML)
+                    Assert.Equal(116D, CDec(Comprobante.Total))
+                End Using
+            End Sub)
     End Sub
 
 End Class
