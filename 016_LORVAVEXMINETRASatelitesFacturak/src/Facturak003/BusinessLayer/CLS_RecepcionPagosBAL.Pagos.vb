@@ -200,13 +200,14 @@ Namespace BusinessLayer.Complementos
             cfdi.Exportacion = "01"
             cfdi.Receptor.UsoCFDI = "CP01"
 
-            ' CFDLib no escribe el complemento de pagos: su cadena se añade a la del comprobante y se sella aquí.
+            ' CFDLib no escribe el complemento de pagos: su cadena se añade a la del comprobante (ya con el número del certificado
+            ' que pone GeneraCFDI) y se sella aquí.
             Dim generador As New CFDLib.CFD40()
+            Dim xml As String = generador.GeneraCFDI(cfdi, certificado.CetificateFileBytes, certificado.KeyFileBytes, certificado.Password)
             Dim cadenaComprobante As String = generador.GeneraCadenaOriginal(cfdi)
             Dim piezas As List(Of String) = CadenaComplemento(Pagos)
             Dim cadena As String = cadenaComprobante.Substring(0, cadenaComprobante.Length - 2) & "|" &
                                    String.Join("|", piezas.Select(Function(v) CFDLib.Functions_and_Items.Formato.Normaliza(v))) & "||"
-            Dim xml As String = generador.GeneraCFDI(cfdi, certificado.CetificateFileBytes, certificado.KeyFileBytes, certificado.Password)
             Dim sello As String = CFDLib.Utilities.Sello.Firmar(cadena, CFDLib.Utilities.Sello.LeerLlave(certificado.KeyFileBytes, certificado.Password))
             Dim documento As XDocument = XDocument.Parse(xml)
             Dim raiz As XElement = documento.Root
