@@ -115,9 +115,13 @@ Namespace BusinessLayer
             Return info
         End Function
 
-        ''' <summary>El comprobante de la serie y el folio dados.</summary>
+        ''' <summary>El comprobante de la serie y el folio dados, buscado en los libros de comprobantes del más reciente al más antiguo.</summary>
         Public Function GetComprobanteBySerieFolio(ByVal Serie As String, ByVal Folio As String) As CLS_ComprobanteInfo
-            Return DAO().GetComprobanteBySerieFolio(New CLS_ComprobanteInfo With {.FolioSeries = Serie, .FolioNumber = Folio})
+            For Each table As String In DataLayer.CfdiTables(ConnectionString)
+                Dim rows As DataTable = DataLayer.QueryTable(ConnectionString, String.Format("select * from {0} where NUM_DOC > 0 and FolioSeries = @p0 and FolioNumber = @p1", table), Serie, Folio)
+                If rows.Rows.Count > 0 Then Return DAO().GetComprobante(rows.Rows(0))
+            Next
+            Return Nothing
         End Function
 
         Public Function GetComprobanteByUUID(ByVal UUID As String) As CLS_ComprobanteInfo

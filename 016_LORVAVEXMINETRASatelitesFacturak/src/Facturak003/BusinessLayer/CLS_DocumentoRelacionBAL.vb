@@ -65,7 +65,7 @@ Namespace BusinessLayer
         Public Function CreateNotaByComprobante(ByVal ComprobanteInfo As CLS_ComprobanteInfo) As CLS_OperacionInfo
             Dim series As New CLS_SerieBAL With {.ConnectionString = ConnectionString}
             Dim tipos As New CLS_TipoComprobanteBAL With {.ConnectionString = ConnectionString}
-            Dim serie As CLS_SerieInfo = series.GetSeriesComprobantes().FirstOrDefault(Function(s) s.Active AndAlso tipos.GetTipoComprobante(s.OperationType)?.TipoCfd = TypeCFD.Egreso)
+            Dim serie As CLS_SerieInfo = series.GetSeriesComprobantes().FirstOrDefault(Function(s) s.Active AndAlso If(tipos.GetTipoComprobante(s.OperationType)?.TipoCfd = TypeCFD.Egreso, False))
             If serie Is Nothing Then Return Nothing
             Dim operaciones As New CLS_OperacionBAL With {.ConnectionString = ConnectionString}
             Dim nota As CLS_OperacionInfo = operaciones.GetOperacionByComprobante(series.GetSeriesBySerie(ComprobanteInfo.FolioSeries), ComprobanteInfo.OperationBookId, ComprobanteInfo.OperationId)
