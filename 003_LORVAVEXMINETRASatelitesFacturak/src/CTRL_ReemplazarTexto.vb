@@ -16,7 +16,7 @@ Namespace Forms
         Public Event Cancel As EventHandler
 
         ''' <summary>Book of the checked documents.</summary>
-        Public Property BookName As String = "RALVONEX"
+        Public Property BookName As String = BusinessLayer.CLS_FacturasFijasBAL.BookName
 
         ''' <summary>True after the text was written to the checked documents.</summary>
         Public Property itSaveInfo As Boolean

@@ -118,7 +118,7 @@ Namespace Forms
                                             ' RALVONEX is the recurring-invoice book. Each
                                             ' checked document is loaded from it and copied into
                                             ' the book of the chosen series.
-                                            Dim bookSTM As CLS_BookInfo = book1.GetBook("RALVONEX")
+                                            Dim bookSTM As CLS_BookInfo = book1.GetBook(CLS_FacturasFijasBAL.BookName)
                                             Dim facf_book As CLS_BookInfo
 
 
@@ -361,7 +361,7 @@ Namespace Forms
                     book = New CLS_Book()
 
                     'Inicio la información del documento base
-                    doc = New CLS_Book_Document(book.GetBook("RALVONEX"))
+                    doc = New CLS_Book_Document(book.GetBook(CLS_FacturasFijasBAL.BookName))
 
                     'Modificamos la accesibilidad de los botones
                     bbiGenerateFrecuentes.Visibility = BarItemVisibility.Always
@@ -442,7 +442,7 @@ Namespace Forms
                     book = New CLS_Book()
 
                     'Inicio la información del documento base
-                    doc = New CLS_Book_Document(book.GetBook("RALVONEX"))
+                    doc = New CLS_Book_Document(book.GetBook(CLS_FacturasFijasBAL.BookName))
 
                     'Modificamos la accesibilidad de los botones
                     bbiChangeStatus.Visibility = BarItemVisibility.Always
@@ -492,7 +492,7 @@ Namespace Forms
             SetProgramMessage("Cargando información...")
 
             'Inicio la información del source 
-            _BookDataset = New CLS_BookDataset("RALVONEX", String.Empty)
+            _BookDataset = New CLS_BookDataset(CLS_FacturasFijasBAL.BookName, String.Empty)
 
             Dim oBAL As New CLS_FacturasFijasBAL
 
@@ -506,7 +506,7 @@ Namespace Forms
                     'Obtenemos el nombre del encabezado
                     Dim book As CLS_Book = New CLS_Book()
 
-                    Dim htable = book.GetBook("RALVONEX").HeaderTableName
+                    Dim htable = book.GetBook(CLS_FacturasFijasBAL.BookName).HeaderTableName
 
                     'Obtenemos los datos necesarios para el documento
                     _BookDataset.HeaderTable = oBAL.GetFacturasFijas(String.Format("SELECT * FROM {0} O WHERE O.RFC = '{1}' AND (O.Status ='P-Pagado' OR O.Status = 'NR-No Renovar' OR O.Status = 'T-Trimestral' OR O.Status = 'S-Semestral' OR O.Status = 'A-1-Año') ", htable, RFC.Replace("'", "''")))

@@ -177,7 +177,7 @@ Namespace Forms
                 If Not (txtInvoiceDateIni.EditValue Is Nothing) Then
                     If Not (txtInvoiceDateFn.EditValue Is Nothing) Then
                         Dim _Business As New CLS_FacturasFijasBAL
-                        Dim _stTable As String = New CLS_Book().GetBook("RALVONEX").HeaderTableName
+                        Dim _stTable As String = New CLS_Book().GetBook(CLS_FacturasFijasBAL.BookName).HeaderTableName
                         dtsFAC84.HeaderTable = _Business.GetFacturasFijas(String.Format("SELECT * FROM {0} where ProcDate >= cast('{1}' as datetime) and ProcDate <= cast('{2}' as datetime)", _stTable, dateIni, dateFn))
                         gdcMaster.DataSource = dtsFAC84.HeaderTable
                         gdcMaster.RefreshDataSource()
@@ -217,7 +217,7 @@ Namespace Forms
                         gdcMaster.SetWaitFormCaption("Operación en proceso...")
                         gdcMaster.SetWaitFormDescription("Guardando datos")
                         Dim _Doc As New CLS_Book()
-                        Dim book As New CLS_Book_Document(_Doc.GetBook("RALVONEX"))
+                        Dim book As New CLS_Book_Document(_Doc.GetBook(CLS_FacturasFijasBAL.BookName))
                         ' The new text is read once and written to every selected invoice.
                         txtFacFija.EditValue = ucFacFija.getNewtext()
                         For i As Integer = 0 To itCheckBandedSelection.SelectedCount - 1

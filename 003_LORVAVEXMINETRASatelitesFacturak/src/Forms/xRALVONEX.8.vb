@@ -148,7 +148,7 @@ Namespace Forms
         ''' <summary>Writes the new frequent text to the product of each checked document, then closes its editor.</summary>
         Private Sub Acept(sender As Object, e As EventArgs)
             Try
-                Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("RALVONEX"))
+                Dim Document As New CLS_Book_Document(New CLS_Book().GetBook(BusinessLayer.CLS_FacturasFijasBAL.BookName))
                 For Index As Integer = 0 To _GridBandedCheckMarksSelection.SelectedCount - 1
                     Document.SetNumDocto(CInt(_GridBandedCheckMarksSelection.GetSelectedRow(Index)("NumDocto")))
                     Document.dtDet.Rows(0)("ProdNombre") = _CTRL_FacturasFijas.getNewtext()
