@@ -42,7 +42,7 @@ Public Class xFEC1140010Tests
         Assert.Empty(Payments.GetComplementoByPrepago(Serie.BookId, OperationId))
     End Sub
 
-    ''' <summary>F19: the ticked prepayment is generated as the payment CFDI of its operation's series, stamped by the PAC; the operation is generated with its UUID, the series' folio consumed, and the payment linked to the comprobante and posted.</summary>
+    ''' <summary>F19: the ticked prepayment is generated as the payment CFDI of its operation's series, stamped by the PAC; the operation is generated with its UUID, the series' folio consumed, the payment linked to the comprobante and posted, and the receipt mailed to the customer.</summary>
     <Fact>
     Public Sub GeneratedPrepaymentIsStampedAsItsPaymentReceipt()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -54,7 +54,7 @@ Public Class xFEC1140010Tests
         Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.Client().Save(New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_ClientInfo With {.RFC = Rfc, .RazonSocial = "Cliente prepago", .CveCtaContable = "1105-" & Rfc})
         Dim Value = Function(Name As String, Given As Object) New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues(Name, Given)
         Dim OperationId As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.InsertinBook(Serie.BookId, {Value("RFC", "XAXX010101000"), Value("RazonSocial", "PUBLICO EN GENERAL"),
-            Value("CodigoPostal", "42501"), Value("IsGenerated", 0)}.ToList(), New List(Of List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues)) From {{Value("Cantidad", 1), Value("Descripcion", "Pago")}.ToList()})
+            Value("CodigoPostal", "42501"), Value("Email", Rfc.ToLower() & "@example.com"), Value("IsGenerated", 0)}.ToList(), New List(Of List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues)) From {{Value("Cantidad", 1), Value("Descripcion", "Pago")}.ToList()})
         Complementos.CLS_RecepcionPagosBAL.VerificaLibrosDePago()
         Dim PrepaymentId As Integer = New DataLayer.Complementos.CLS_RecepcionPagosDAO().Insert(New CLS_RecepcionPagosInfo With {.Version = "2.0", .OperacionId = OperationId, .OperacionBookId = Serie.BookId})
         Dim Pago As New CLS_Pago With {.FechaPago = "2026-03-09T10:00:00", .FormaDePagoP = "03", .MonedaP = "MXN", .Monto = "116.00", .RFC = Rfc, .CuentaPago = "1102-001", .OperacionId = PrepaymentId}
@@ -62,26 +62,33 @@ Public Class xFEC1140010Tests
                                                            .ImpSaldoAnt = "116.00", .ImpPagado = "116.00", .ImpSaldoInsoluto = "0.00"})
         Dim Payments As New Complementos.CLS_RecepcionPagosBAL
         Dim PaymentId As Integer = Payments.Save(New List(Of CLS_Pago) From {Pago})
-        xFEC500010Tests.WithStamping(Sub()
-            Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As Form = FacturakStart.OpenScreen("xFEC1140010")
-                Screen.Show()
-                Application.DoEvents()
-                Dim Listed = CType(CType(xFoliosTests.Part(Screen, "grcMain"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
-                Dim Selection = CType(Screen.GetType().GetField("_GridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                Selection.SelectRow(Listed.Rows.IndexOf(Listed.Select(String.Format("OperationId = {0} AND ComprobanteSerie = 'PREG'", OperationId)).Single()), True)
-                CType(xFoliosTests.Part(Screen, "btnGeneratePOSInvoice"), DevExpress.XtraBars.BarItem).PerformClick()
-                Assert.True(Answers.Texts.Count = 1, String.Join("|", Answers.Texts))
-            End Using
-            Dim Comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante("PREG", OperationId)
-            Assert.Contains(String.Format("UUID=""{0}""", Comprobante.UUID), Comprobante.CFDXML)
-            Assert.Contains("<pago10:Pagos ", Comprobante.CFDXML)
-            Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, OperationId)
-            Assert.True(Operacion.IsGenerated)
-            Assert.Equal(Comprobante.UUID, Operacion.UUID)
-            Assert.Equal(Serie.NextFolio + 1, New CLS_SerieBAL().GetSerie(Serie.Id).NextFolio)
-            Assert.Equal(PaymentId, CInt(Payments.GetComplementoByNumDocP(Comprobante.Id, Comprobante.ComprobanteBookId)))
-            Assert.Equal(1, New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("ePoliza", String.Format("CveCtaContable = '1105-{0}'", Rfc)).HeaderTable.Rows.Count)
-        End Sub)
+        Dim Mailing As Boolean = gSystemConfig.AutomaticSendToMailPagos
+        gSystemConfig.AutomaticSendToMailPagos = True
+        Try
+            xFEC500010Tests.WithStamping(Sub()
+                Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As Form = FacturakStart.OpenScreen("xFEC1140010")
+                    Screen.Show()
+                    Application.DoEvents()
+                    Dim Listed = CType(CType(xFoliosTests.Part(Screen, "grcMain"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+                    Dim Selection = CType(Screen.GetType().GetField("_GridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Selection.SelectRow(Listed.Rows.IndexOf(Listed.Select(String.Format("OperationId = {0} AND ComprobanteSerie = 'PREG'", OperationId)).Single()), True)
+                    CType(xFoliosTests.Part(Screen, "btnGeneratePOSInvoice"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.True(Answers.Texts.Count = 1, String.Join("|", Answers.Texts))
+                End Using
+                Dim Comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante("PREG", OperationId)
+                Assert.Contains(String.Format("UUID=""{0}""", Comprobante.UUID), Comprobante.CFDXML)
+                Assert.Contains("<pago10:Pagos ", Comprobante.CFDXML)
+                Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, OperationId)
+                Assert.True(Operacion.IsGenerated)
+                Assert.Equal(Comprobante.UUID, Operacion.UUID)
+                Assert.Equal(Serie.NextFolio + 1, New CLS_SerieBAL().GetSerie(Serie.Id).NextFolio)
+                Assert.Equal(PaymentId, CInt(Payments.GetComplementoByNumDocP(Comprobante.Id, Comprobante.ComprobanteBookId)))
+                Assert.Equal(1, New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("ePoliza", String.Format("CveCtaContable = '1105-{0}'", Rfc)).HeaderTable.Rows.Count)
+                Assert.Single(xFEP150010Tests.MailTo(Rfc.ToLower() & "@example.com"))
+            End Sub)
+        Finally
+            gSystemConfig.AutomaticSendToMailPagos = Mailing
+        End Try
     End Sub
 
 End Class

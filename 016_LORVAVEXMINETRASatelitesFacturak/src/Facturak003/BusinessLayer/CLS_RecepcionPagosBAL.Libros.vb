@@ -11,7 +11,7 @@ Namespace BusinessLayer.Complementos
             {CLS_RecepcionPagosDAO.BookName, {"Version", "#OperacionId", "#OperacionBookId", "#OperacionGenericId"}},
             {CLS_RecepcionPagosDAO.BookName2, {"CuentaPago", "@FechaPago", "FormaDePagoP", "MonedaP", "TipoCambioP", "Monto", "NumOperacion", "RfcEmisorCtaOrd",
                                                "NomBancoOrdExt", "CtaOrdenante", "RfcEmisorCtaBen", "CtaBeneficiario", "TipoCadPago", "CertPago", "CadPago", "SelloPago",
-                                               "#OperacionId", "#OperacionBookId", "RFC", "TotalPropina", "GranTotalPago", "NoDeControl", "IsGenerated", "#ComprobanteId", "#ComprobanteBookId"}},
+                                               "#OperacionId", "#OperacionBookId", "RFC", "TotalPropina", "GranTotalPago", "NoDeControl", "IsGenerated", "ComprobanteId", "ComprobanteBookId"}},
             {CLS_RecepcionPagosDAO.BookName3, {"IdDocumento", "Serie", "Folio", "MonedaDR", "TipoCambioDR", "TipoCambioFactura", "MetodoDePagoDR", "NumParcialidad", "ImpSaldoAnt",
                                                "ImpPagado", "ImpSaldoInsoluto", "#OperacionId", "PropinaAnt", "PropinaPagada", "PropinaInsoluto", "GranTotal"}},
             {CLS_RecepcionPagosDAO.BookName4, {"TotalImpuestosRetenidos", "TotalImpuestosTrasladados", "#OperacionId"}},
