@@ -44,8 +44,9 @@ Partial Public Class xFEC1130010
         AddHandler Me.bbiBuscar.ItemClick, AddressOf SearchComprobantes_Click
         AddHandler Me.btnMostrar.Click, AddressOf SearchComprobantes_Click
         AddHandler Me.bcConsultar.Click, AddressOf ShowComplementos_Click
-        AddHandler Me.bcInsertar.Click, AddressOf AddComplemento_Click
-        AddHandler Me.btnEliminar.Click, AddressOf BorrarFila
+        ' The designer's btnEliminar is the button named btnInsertar ("Añade"), and its bcInsertar the one named btnEliminar.
+        AddHandler Me.btnEliminar.Click, AddressOf AddComplemento_Click
+        AddHandler Me.bcInsertar.Click, AddressOf BorrarFila
         AddHandler Me.BarButtonItem1.ItemClick, AddressOf BarButtonItem1_ItemClick
     End Sub
 

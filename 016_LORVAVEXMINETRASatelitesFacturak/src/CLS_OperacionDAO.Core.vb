@@ -17,7 +17,7 @@ Partial Public Class CLS_OperacionDAO
         Return If(value Is Nothing, 0D, CDec(Val(value.ToString())))
     End Function
 
-    ''' <summary>La operación NumDoc del libro de operaciones de la serie, con su detalle; Nothing si no existe.</summary>
+    ''' <summary>La operación NumDoc del libro de operaciones de la serie, con su detalle y el tipo de comprobante de la serie; Nothing si no existe.</summary>
     Public Function GetOperacion(ByVal SerieInfo As CLS_SerieInfo, ByVal NumDoc As Integer) As CLS_OperacionInfo
         Dim maestra As New CLS_MAESTRA With {.ConnectionString = Me.ConnectionString}
         Dim header As String = maestra.GetHeaderTableName(SerieInfo.BookId)
@@ -28,6 +28,7 @@ Partial Public Class CLS_OperacionDAO
         info.BookId = SerieInfo.BookId
         info.Serie = SerieInfo
         info.FolioSerie = SerieInfo.Serie
+        If SerieInfo.OperationType > 0 Then info.TipoComprobante = New BusinessLayer.CLS_TipoComprobanteBAL().GetTipoComprobante(SerieInfo.OperationType)
         Dim detail As String = maestra.GetDetailTableName(SerieInfo.BookId)
         If Not String.IsNullOrEmpty(detail) Then
             For Each row As DataRow In QueryTable(Me.ConnectionString, String.Format("select * from {0} where NUM_DOC = @p0", detail), NumDoc).Rows

@@ -88,4 +88,53 @@ Public Class xFEC1130010Tests
                                                 End Sub)
     End Sub
 
+    ''' <summary>
+    ''' F20: a payment row of the complement, a posted credit note of the month checked and "add": the payment captured for it
+    ''' pays its balance in the customer's account (charges less credits) and its document shows under the payment row.
+    ''' </summary>
+    <Fact>
+    Public Sub AddBuildsThePaymentOfTheCheckedCreditNote()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        PaymentsSeries()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("NCPAG", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "NOTAS DE CRÉDITO").Id)
+        xFED140010Tests.VerifyBook("eFact_SNCPAG09", "cxcFolioPoliza:TEXTO")
+        Dim Rfc As String = "NCP" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
+        Call New Client().Save(New CLS_ClientInfo With {.RFC = Rfc, .RazonSocial = "Cliente de pagos", .CveCtaContable = "1105-" & Rfc})
+        Dim Uuid As String = Guid.NewGuid().ToString().ToUpper()
+        Dim Operacion As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {
+            New CLS_FieldValues("RFC", Rfc), New CLS_FieldValues("RazonSocial", "Cliente de pagos"), New CLS_FieldValues("UUID", Uuid), New CLS_FieldValues("MetododePago", "PPD"),
+            New CLS_FieldValues("FormadePago", "03"), New CLS_FieldValues("Moneda", "MXN"), New CLS_FieldValues("TotalaPagar", "116"), New CLS_FieldValues("cxcFolioPoliza", "7")}, Nothing)
+        LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.UpdateinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("FolioNumber", CStr(Operacion))}, Nothing, Operacion)
+        Dim Comprobantes As New CLS_ComprobanteBAL
+        Comprobantes.CreateComprobanteBook(Today.Year)
+        Comprobantes.Save(New CLS_ComprobanteInfo With {.FolioSeries = "NCPAG", .FolioNumber = CStr(Operacion), .UUID = Uuid, .InvoiceDate = Today, .ReceptorRfc = Rfc,
+                                                        .ReceptorName = "Cliente de pagos", .Total = 116D, .OperationBookId = Serie.BookId, .OperationId = Operacion})
+        Call New CLS_PolizaBAL().Save({New CLS_PolizaInfo With {.CveCtaContable = "1105-" & Rfc, .NumReferencia = CStr(Operacion), .Cargo = 116D, .CveBusqueda1 = "FAC"},
+                                       New CLS_PolizaInfo With {.CveCtaContable = "1105-" & Rfc, .NumReferencia = CStr(Operacion), .Credito = 16D, .CveBusqueda1 = "PAG"}})
+
+        xFEC501010Tests.WithSerieOfUser("NCPAG", Sub()
+                                                     Using Answers As New xFEC840011Tests.ScreenAnswers(Sub(Dialog) CType(xFoliosTests.Part(Dialog, "AceptarSimpleButton"), DevExpress.XtraEditors.SimpleButton).PerformClick()),
+                                                           Screen As Form = FacturakStart.OpenScreen("xFEC1130010")
+                                                         Screen.Show()
+                                                         Application.DoEvents()
+                                                         CType(xFoliosTests.Part(Screen, "btnMostrar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                         CType(xFoliosTests.Part(Screen, "bcConsultar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                         Dim Facturas = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+                                                         Checks(Screen, 1).SelectRow(Facturas.Rows.IndexOf(Facturas.Select(String.Format("ReceptorRFC = '{0}'", Rfc)).Single()), True)
+                                                         Checks(Screen, 2).SelectRow(0, True)
+                                                         ' The designer's btnEliminar is its "Añade" button (named btnInsertar).
+                                                         CType(xFoliosTests.Part(Screen, "btnEliminar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                         Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                                                         Dim Documento As DataRow = CType(Screen, xFEC1130010).DtDocRelacionados.Select("ID = '1'").Single()
+                                                         Assert.Equal(Uuid, CStr(Documento("UUIDRelacionado")))
+                                                         Assert.Equal({100D, 100D, 0D}, {"SaldoAnterior", "Importe", "NuevoSaldo"}.Select(Function(c) CDec(Documento(c))).ToArray())
+                                                         Assert.Equal(100D, CDec(CType(Screen, xFEC1130010).DtComplementos.Rows(0)("Monto")))
+                                                     End Using
+                                                 End Sub)
+    End Sub
+
+    Private Shared Function Checks(ByVal Screen As Form, ByVal Number As Integer) As LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection
+        Return CType(GetType(xFEC1130010).GetField("gridCheckMarksSelection" & Number, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+    End Function
+
 End Class

@@ -342,6 +342,13 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
             Book = New CLS_BookEntity(Of CLS_PolizaInfo)(BookName, "Pólizas")
         End Sub
 
+        ''' <summary>
+        ''' The policies (ePoliza) that the operations of the book given are posted to.
+        ''' </summary>
+        Public Sub New(ByVal OperationBookId As Integer)
+            Me.New()
+        End Sub
+
         Public Property ConnectionString As String
             Get
                 Return Book.ConnectionString
