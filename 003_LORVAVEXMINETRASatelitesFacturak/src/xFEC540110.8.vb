@@ -1,5 +1,4 @@
 Imports DevExpress.XtraBars
-Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak
 
 Partial Public Class xFEC540110
@@ -103,9 +102,8 @@ Partial Public Class xFEC540110
         For Each Fila As DataRow In Comprobantes.Rows
             Fila("acuse_cancelado") = Not String.IsNullOrEmpty(New CLS_ComprobanteBAL().GetComprobante(New CLS_ComprobanteInfo With {.Id = CInt(Fila("NUM_DOC")), .ComprobanteBookId = CInt(Fila("CVE_BLOQ"))})?.AcuseCancelado)
             If Val(Fila("OperationBookId").ToString()) <= 0 Then Continue For
-            Dim Operacion As New CLS_Book_Document(New CLS_Book().GetBook(CInt(Fila("OperationBookId"))))
-            Operacion.SetNumDocto(CInt(Val(Fila("OperationId").ToString())))
-            If Operacion.dtEnc.Rows.Count > 0 AndAlso Operacion.dtEnc.Columns.Contains("FolioNumber") Then Fila("No_OperationNumber") = Operacion.dtEnc.Rows(0)("FolioNumber").ToString()
+            Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacionByComprobante(Nothing, CInt(Fila("OperationBookId")), CInt(Val(Fila("OperationId").ToString())))
+            If Operacion?.FolioNumber IsNot Nothing Then Fila("No_OperationNumber") = Operacion.FolioNumber
         Next
     End Sub
 

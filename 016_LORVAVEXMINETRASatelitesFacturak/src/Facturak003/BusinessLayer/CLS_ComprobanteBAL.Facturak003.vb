@@ -52,11 +52,11 @@ Namespace BusinessLayer
             If Table IsNot Nothing AndAlso Not Table.Columns.Contains("cxcFolioPoliza") Then
                 Table.Columns.Add("cxcFolioPoliza", GetType(Integer))
                 Table.Columns.Add("Saldo", GetType(Decimal))
-                Dim Maestra As New CLS_MAESTRA With {.ConnectionString = ConnectionString}
+                Dim Operaciones As New CLS_OperacionBAL With {.ConnectionString = ConnectionString}
                 For Each Row As DataRow In Table.Rows
-                    Dim Libro As String = If(IsDBNull(Row("OperationBookId")) OrElse IsDBNull(Row("OperationId")), "", Maestra.GetHeaderTableName(CInt(Row("OperationBookId"))))
-                    Dim Operacion As DataTable = If(Libro = "", Nothing, DataLayer.QueryTable(ConnectionString, String.Format("select * from {0} where NUM_DOC = @p0", Libro), Row("OperationId")))
-                    Row("cxcFolioPoliza") = CInt(Val(If(Operacion Is Nothing OrElse Operacion.Rows.Count = 0, Nothing, DataLayer.Column(Operacion.Rows(0), "cxcFolioPoliza"))))
+                    Dim Operacion As CLS_OperacionInfo = If(IsDBNull(Row("OperationBookId")) OrElse IsDBNull(Row("OperationId")), Nothing,
+                        Operaciones.GetOperacionByComprobante(Nothing, CInt(Row("OperationBookId")), CInt(Row("OperationId"))))
+                    Row("cxcFolioPoliza") = CInt(Val(Operacion?.cxcFolioPoliza))
                     Dim Cliente = New Client().GetClient(Row("ReceptorRFC").ToString())
                     Row("Saldo") = If(Cliente Is Nothing, 0D, New CLS_PolizaBAL().GetSaldoFactura(Cliente.CveCtaContable, Row("FolioNumber").ToString()))
                 Next
