@@ -6,6 +6,27 @@ Public Class BasicReportsTests
     Private ReadOnly m_Connection As String = Settings.Value("SystemConnectionString")
 
     <Fact>
+    Public Sub LosReportesDeFacturakSeGuardanYLosCubosTomanElDeFacturasActivas()
+        LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString = m_Connection
+        LORVAVEX.PROCNASA.[GLOBAL].CONFIG.EstuderConnectionString = Settings.Value("EstuderConnectionString")
+        Dim reportes As New CLS_ReportBAL With {.ConnectionString = m_Connection}
+
+        CLS_BasicReportsBAL.CreateFacturakReports()
+
+        For Each nombre In {"ConsecutivodeFacturas", "GeneraTablaFactura", "GeneraTablaFacturaClientes", "GeneraTablaFacturaClientesMayor", "GENERATABLAPRODUCTOXCLIENTES"}
+            Assert.NotNull(reportes.GetReport(nombre))
+        Next
+        Dim activas = reportes.GetReport("GetTodasFacturasStatusActivas")
+        Assert.Equal({"@PINITIALDATE", "@PFINALDATE"}, reportes.GetQuestions(activas.Id).Select(Function(q) q.FilterName).ToArray())
+        Dim cubos = New InternalBooks.CLS_OLAPCube().FindBy(New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_OLAPCubeInfo)
+        Assert.Equal(5, cubos.Count)
+        Assert.All(cubos, Sub(c) Assert.Equal(activas.Id, c.ReportSourceId))
+        ' Una segunda corrida actualiza los mismos reportes en lugar de agregar otros.
+        CLS_BasicReportsBAL.CreateFacturakReports()
+        Assert.Equal(activas.Id, reportes.GetReport("GetTodasFacturasStatusActivas").Id)
+    End Sub
+
+    <Fact>
     Public Sub ElReporteDeFirmasDeUnCicloSeGuardaSobreLasTablasDeSusLibrosYUnaVez()
         LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString = m_Connection
         Dim reportes As New CLS_ReportBAL With {.ConnectionString = m_Connection}

@@ -70,7 +70,7 @@ Namespace DataLayer
         End Function
 
         Private Shared Function ExisteProcedimiento(ByVal Nombre As String) As Boolean
-            Return CInt(Scalar(Connection, "SELECT COUNT(*) FROM INFORMATION_SCHEMA.ROUTINES WHERE ROUTINE_NAME = @p0", Nombre)) > 0
+            Return CInt(Scalar(Connection, "SELECT COUNT(*) FROM sysobjects WHERE name = @p0 AND xtype = 'P'", Nombre)) > 0
         End Function
 
         ''' <summary>Crea SP_Fctrk_GetResultFile (acuse de validación de un comprobante recibido) cuando no existe.</summary>

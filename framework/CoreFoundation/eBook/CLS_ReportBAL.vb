@@ -17,7 +17,8 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
         Public Property ReportType As eReportType
         Public Property SQLStatement As String = String.Empty
         Public Property StoredProcedure As String = String.Empty
-        Public Property ActualizarPorChk As Boolean
+        ''' <summary>Whether the CHK refreshes the report; a new report is, as the column's default says.</summary>
+        Public Property ActualizarPorChk As Boolean = True
         Public Property fileName As String = String.Empty
         Public Property fileData As Byte()
     End Class
