@@ -202,9 +202,9 @@ Partial Public Class xFEC501010
             Dim listaAdd As New List(Of Integer)
             For Each objserie As CLS_SerieInfo In lstSerie
                 For Each objTipo As CLS_TipoComprobanteInfo In lstTipoComprobante
-                    ' Series whose comprobante type is an internal operation are left out of the
-                    ' pending-operations query.
-                    If (objTipo.TipoOperacion = TipoOperacion.OperacionesInternas) AndAlso (objserie.OperationType = objTipo.Id) Then
+                    ' Only series whose comprobante type is not an internal operation are passed
+                    ' on to the pending-operations query.
+                    If (Not objTipo.TipoOperacion = CLS_TipoComprobanteBAL.TipoOperacion.OperacionesInternas) AndAlso (objserie.OperationType = objTipo.Id) Then
                         listaAdd.Add(objserie.Id)
                     End If
                 Next
@@ -409,7 +409,7 @@ Partial Public Class xFEC501010
 
                 ' Operations whose comprobante type has TipoOperacion Ninguna cannot have their
                 ' issue date changed.
-                If objTipoComprobanteBAL.GetTipoComprobante(objSerie.OperationType).TipoOperacion = TipoOperacion.Ninguna Then
+                If objTipoComprobanteBAL.GetTipoComprobante(objSerie.OperationType).TipoOperacion = CLS_TipoComprobanteBAL.TipoOperacion.Ninguna Then
                     MessageBox.Show($"No es posible modificar la fecha de expedicion  a esta operación.", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If

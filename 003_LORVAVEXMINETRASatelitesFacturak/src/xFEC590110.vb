@@ -58,8 +58,8 @@ Partial Public Class xFEC590110
 
         Dim oTipoRelacionBAL As New CLS_TipoRelacionBAL
         Dim tblTiposRelaciones As New DataTable()
-        Dim where As String = String.Format("{0},{1}", CLS_TipoRelacionBAL.TipoRelacionId, CLS_TipoRelacionBAL.TipoRelacionName)
-        tblTiposRelaciones = oTipoRelacionBAL.GetTiposRelacionesTable(where, String.Empty)
+        Dim where As String = String.Format("{0}='{1}'", CLS_TipoRelacionBAL.TipoRelacionId, CLS_TipoRelacionBAL.TipoRelacionName)
+        tblTiposRelaciones = oTipoRelacionBAL.GetTiposRelacionesTable(where, String.Format("{0} ASC", CLS_TipoRelacionBAL.TipoRelacionId))
 
         checkEditActive.Properties.DataSource = tblTiposRelaciones
         checkEditActive.Properties.ValueMember = CLS_TipoRelacionBAL.TipoRelacionId
@@ -101,7 +101,7 @@ Partial Public Class xFEC590110
     Private Sub checkEditActive_EditValueChanged(sender As Object, e As System.EventArgs) Handles checkEditActive.EditValueChanged
         Dim tipoRelacionService As New CLS_TipoRelacionBAL
         Dim oRes As New DataTable()
-        Dim where As String = String.Format("{0}", CLS_TiposRelacionSQL.TipoRelacionName)
+        Dim where As String = String.Format("{0} <> ''", CLS_TiposRelacionSQL.TipoRelacionName)
         oRes = tipoRelacionService.GetTiposRelacionesTable(where, _
                                                     String.Format("{0}={1}", CLS_TiposRelacionSQL.TipoRelacionId, _
                                                                   checkEditActive.EditValue))

@@ -25,8 +25,8 @@ Public Class xFEC590111
         Dim dt = New DataTable
         ' The relation type list leaves out the entry whose description is IE, compared without
         ' case.
-        Dim sWhere As String = String.Format("{0},{1}", CLS_TipoRelacionInfo.Field.Valor.ToString, CLS_TipoRelacionInfo.Field.Descripcion.ToString)
-        dt = TipoRelacionBal.GetTiposRelacionesTable(sWhere, String.Format("{0}<>'IE'", CLS_TipoRelacionInfo.Field.Descripcion.ToString))
+        Dim sWhere As String = String.Format("{0} AND UPPER({1})<>UPPER('IE')", CLS_TipoRelacionInfo.Field.Valor.ToString, CLS_TipoRelacionInfo.Field.Descripcion.ToString)
+        dt = TipoRelacionBal.GetTiposRelacionesTable(sWhere, String.Format("ORDER BY {0} ", CLS_TipoRelacionInfo.Field.Valor.ToString))
         LookUpEdit1.Properties.DataSource = dt
         LookUpEdit1.Properties.ValueMember = CLS_TipoRelacionInfo.Field.Valor.ToString
         LookUpEdit1.Properties.DisplayMember = CLS_TipoRelacionInfo.Field.Descripcion.ToString
@@ -70,8 +70,8 @@ Public Class xFEC590111
         Dim Sql As String
         Dim TipoRelacionBal = New CLS_TipoRelacionBAL
         Dim dt = New DataTable
-        Sql = String.Format("{0}", CLS_TipoRelacionInfo.Field.Valor.ToString)
-        dt = TipoRelacionBal.GetTiposRelacionesTable(Sql, String.Format("{0}='{1}'", CLS_TipoRelacionInfo.Field.Valor.ToString, Replace(CStr(LookUpEdit1.EditValue), "'", "''")))
+        Sql = String.Format("and upper({0}) = upper('{0}')", CLS_TipoRelacionInfo.Field.Valor.ToString)
+        dt = TipoRelacionBal.GetTiposRelacionesTable(Sql, String.Format("ORDER BY {0}='{1}' ", CLS_TipoRelacionInfo.Field.Valor.ToString, Replace(CStr(LookUpEdit1.EditValue), "'", "''")))
         ' Throws if the query returns no rows.
         MemoEdit1.Text = dt.Rows(0).Item(CLS_TipoRelacionInfo.Field.Valor.ToString)
     End Sub

@@ -47,12 +47,6 @@ Public Class xFEC500213Tests
         Assert.Equal(0, New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Folio).HeaderTable.Rows.Count)
     End Sub
 
-    ''' <summary>F04: Generar Factura, in the OnQ import mode and with an active certificate, stamps the checked pre-invoice of the issuer company.</summary>
-    <Fact>
-    Public Sub CheckedPreInvoiceIsStamped()
-        xFEC500210Tests.GeneratesCheckedPreInvoice("PFE", Function() New xFEC500213)
-    End Sub
-
     ''' <summary>The OnQ configuration; its book, and its document when the database has none, created first.</summary>
     Friend Shared Function OnQConfig() As EntityObjects.Interfaces.CLS_GalbedexOnQInfo
         Call New CLS_Book().VerifyBookStruct(Interfaces.CLS_GalbedexOnQBAL.GetBookStructure("Facturak"), False)

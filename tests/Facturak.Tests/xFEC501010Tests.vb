@@ -16,7 +16,7 @@ Public Class xFEC501010Tests
         Call New CLS_Book().VerifyBookStruct(New CLS_BookStructure("Facturak", New CLS_BookInfo With {.Name = Name, .Description = Name, .ActualFolio = 1, .InitialFolio = 1}, Name, Template), False)
     End Sub
 
-    ''' <summary>A pending operation (IsGenerated 0) of series Serie, whose book has the columns that the pending list reads and Extra (which every series' book gets), with the header values given.</summary>
+    ''' <summary>A pending operation (IsGenerated 0) of series Serie (an invoice series), whose book has the columns that the pending list reads and Extra (which every series' book gets), with the header values given.</summary>
     Friend Shared Function PendingOperation(ByVal Serie As String, ByVal Extra As String, ByVal ParamArray Values() As CLS_FieldValues) As Integer
         VerifyBook("eFact_S" & Serie & "09", {"RFC", "RazonSocial", "Municipio", "Estado", "ExpedidoEn", "NoControl", "Moneda", "Departamento", "Observaciones2", "Observaciones3", "NodeOrden",
                    "Observaciones9", Extra}.Select(Function(f) f & ":TEXTO").Concat({"TOT_Importe:NUMERO", "IVACalculado:NUMERO", "TotalaPagar:NUMERO", "Paridad:NUMERO", "IsGenerated:NUMERO"}).ToArray())
@@ -24,7 +24,9 @@ Public Class xFEC501010Tests
         For Each Installed As CLS_BookStructure In {New CLS_SerieBAL().GetSeriesBookStructure("Facturak"), New CLS_GeneralConfigBAL().GetBookStructure("Facturak")}
             Call New CLS_Book().VerifyBookStruct(Installed, False)
         Next
-        If New CLS_SerieBAL().GetSeriesBySerie(Serie) Is Nothing Then Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = Serie, .Active = True, .FirstFolio = 1, .LastFolio = 50, .NextFolio = 1}, True)
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        If New CLS_SerieBAL().GetSeriesBySerie(Serie) Is Nothing Then Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = Serie, .OperationType = Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id, .Active = True, .FirstFolio = 1, .LastFolio = 50, .NextFolio = 1}, True)
         For Each Book As CLS_BookInfo In New CLS_SerieBAL().GetSeriesComprobantes().Select(Function(x) New CLS_Book().GetBook(x.BookId)).Where(Function(b) b IsNot Nothing)
             VerifyBook(Book.Name, Extra & ":TEXTO")
         Next

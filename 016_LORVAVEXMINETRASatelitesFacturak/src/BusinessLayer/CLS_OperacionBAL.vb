@@ -57,7 +57,10 @@ Namespace BusinessLayer
             Return m_OperacionDAO.UpdateStatusGenerado(OperacionInfo, OperacionInfo.UUID)
         End Function
 
-        Public Function GetOperacionesPendientesTable(ByVal CamposExtra As String, ByVal SkipSeriesId As List(Of Integer)) As DataTable
+        ''' <summary>Las operaciones pendientes de las series dadas por su Id (Nothing: de todas), con las columnas extra.</summary>
+        Public Function GetOperacionesPendientesTable(ByVal CamposExtra As String, ByVal SeriesId As List(Of Integer)) As DataTable
+            Dim SkipSeriesId As List(Of Integer) = Nothing
+            If SeriesId IsNot Nothing Then SkipSeriesId = New CLS_SerieBAL().GetSeriesComprobantes().Select(Function(s) s.Id).Where(Function(id) Not SeriesId.Contains(id)).ToList()
             Return m_OperacionDAO.GetOperacionesTable(False, If(CamposExtra, ""), SkipSeriesId)
         End Function
 

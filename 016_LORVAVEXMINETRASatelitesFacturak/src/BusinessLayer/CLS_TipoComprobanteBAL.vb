@@ -7,6 +7,9 @@ Namespace BusinessLayer
 
         Public Const BookName As String = "eFact_OperType"
 
+        ''' <summary>Las clases de operación de los tipos, como las nombran las pantallas (CLS_TipoComprobanteBAL.TipoOperacion.Ninguna).</summary>
+        Public Shared ReadOnly Property TipoOperacion As TipoOperacion
+
         Private ReadOnly m_DAO As New CLS_TipoComprobanteDAO
 
         Public Property ConnectionString As String
