@@ -26,7 +26,7 @@ Namespace EntityObjects
         Public Property ExtraNumerico7 As Decimal
         Public Property ExtraNumerico8 As Decimal
         Public Property ExtraNumerico9 As Decimal
-        Public Property FhaPedimento As DateTime
+        Public Property FhaPedimento As String
         Public Property Identificacion As String
         Public Property IepsImporte As Decimal
         Public Property IepsPorcentaje As Decimal
