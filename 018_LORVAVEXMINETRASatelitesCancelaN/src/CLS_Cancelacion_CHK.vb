@@ -58,6 +58,7 @@ Public Class CLS_Cancelacion_CHK
 
             ' The certificate table is altered whether it was just created or already existed.
             _CertificadoBAL.AlterTableCertificateTable()
+            CLS_LibrosFacturakBAL.VerifyDefaultData()
 
             '** Configuración
             Dim _GeneralConfigBAL As New CLS_GeneralConfigBAL
@@ -74,6 +75,7 @@ Public Class CLS_Cancelacion_CHK
             Dim _SerieBAL As New Facturak.BusinessLayer.CLS_FoliosControlBAL
             _SerieBAL.SetFoliosControl()
 
+            Facturak.BusinessLayer.CLS_CancelacionCFDI.VerifySeriesCancelacionEmitidas()
             Facturak.BusinessLayer.CLS_CancelacionCFDI.VerifySeriesCancelacionRecibidas()
             Facturak.BusinessLayer.CLS_CancelacionCFDI.VerifyMailTemplate()
 
@@ -153,6 +155,9 @@ Public Class CLS_Cancelacion_CHK
 
             Dim _CompaniaBAL As New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL
             result.Add(_CompaniaBAL.GetCompanyInfoBookStructure(m_AssemblyName))
+
+            '-> Libros que leen las pantallas de Facturak.
+            result.AddRange(CLS_LibrosFacturakBAL.GetBookStructures(m_AssemblyName))
 
             ''** SELLOS
             Dim strQuery As String = My.Resources.CreateTableSATsellos

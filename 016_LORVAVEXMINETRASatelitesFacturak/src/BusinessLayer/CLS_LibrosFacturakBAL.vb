@@ -1,0 +1,74 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
+
+Namespace BusinessLayer
+
+    ''' <summary>
+    ''' Los libros que leen las pantallas de Facturak y que no crea otro paso de la instalación, con los campos de encabezado
+    ''' que sus lectores leen (# número, @ fecha, D: del detalle); la verificación de tablas (CHK) los crea y deja los datos
+    ''' que esas pantallas dan por hechos.
+    ''' </summary>
+    Public NotInheritable Class CLS_LibrosFacturakBAL
+
+        Private Shared ReadOnly Libros As New Dictionary(Of String, String()) From {
+            {CLS_SucursalDAO.m_BookNamePrefix, {"Nombre"}},
+            {CLS_UserSerieBAL.BookName, {"AsignadoAUsuario", "Serie"}},
+            {CLS_UserSucursalBAL.BookName, {"AsignadoAUsuario", "Sucursal"}},
+            {DataLayer.CLS_DocumentoRelacionDAO.m_BookNamePrefix, {"#ComprobanteBookId", "#ComprobanteId", "FolioSeries", "FolioNumber", "@InvoiceDate", "ReceptorRFC", "ReceptorName", "#SubTotal",
+                                                          "#IVA", "#Total", "UUID", "@FechaTimbrado", "Moneda", "#Paridad", "#OperationBookId", "#OperationId", "TipoRelacion", "#Monto", "#IsGenerated"}},
+            {"HEC740007", {"#NumDocto", "@FechaAVigencia", "#TipoExpedicion", "@FechaUltimaEdicion", "D:NumDeEmpleado"}},
+            {"eProduct", {"Code", "Clave", "Descripcion", "Medida", "#ValorUnitario", "ClaveProdServ", "ClaveUnidad", "ObjetoImpuesto", "CveCtaContable", "#Recurrente",
+                          "CodigoProducto", "#TipoCuenta", "#GeneraISH"}},
+            {CLS_LeyendasFiscalesBAL.BookName, {"#OperationId", "#SerieId", "Serie", "Leyenda"}},
+            {"spd_Impuesto_Select", {"#tin_ImpuestoId", "TasaOCuota", "Articulo", "Nombre", "ClaveProdServ", "ClaveUnidad"}},
+            {"PER040", {"Nombre"}},
+            {"FER130", {"Nombre"}},
+            {"eConfigGral", {"CveCtaIva16", "CveCtaIvaTrasladado", "CveCtaIvaTrasladado16", "AfectaIVAenPagosCxC", "AfectaIVAenChequesCxP", "FacturasAPolizasDolares",
+                             "CveCtaDolaresComplem", "CveCtaUtilidadPerdidaDolares", "CveCtaUtilidadUSD", "CveCtaPerdidaUSD", "CxCContabilizaCtasOrden", "CtaDevengarOrden",
+                             "CtaBancoOrden", "CtaClienteOrden"}},
+            {"Seguros", {"Cve_Movto", "Forma_Pago"}},
+            {"Bitácora CFDI", {"ClienteMinetra", "Cliente", "Nombre Cliente", "Tabla Cliente", "Emisor", "PDF", "XML", "TipoDocumento", "FolioInterno", "@Fecha", "Usuario", "Estatus"}}}
+
+        ''' <summary>Las estructuras de los libros de Facturak.</summary>
+        Public Shared Function GetBookStructures(ByVal AssemblyName As String) As List(Of CLS_BookStructure)
+            Dim result As New List(Of CLS_BookStructure)
+            For Each libro In Libros
+                Dim campos As New CLS_Template_Field_Collection
+                For Each campo As String In libro.Value
+                    Dim nombre As String = campo.Replace("D:", "").TrimStart("#"c, "@"c)
+                    campos.Add(New CLS_Template_Fields With {.SectionType = If(campo.StartsWith("D:"), "D"c, "E"c), .FieldName = nombre, .Description = nombre,
+                                                           .FieldType = If(campo.StartsWith("#"), "NUMERO", If(campo.StartsWith("@"), "FECHA", "TEXTO")), .Length = 4001,
+                                                           .Coord_X = 5, .Coord_Y = 5 + campos.Count * 21, .Width = 112, .TabIndex = campos.Count * 4})
+                Next
+                result.Add(New CLS_BookStructure(AssemblyName, New CLS_BookInfo With {.Name = libro.Key, .Description = libro.Key, .Status = 0}, libro.Key,
+                                                 New CLS_Template With {.Version = "1.0.0.0", .Description = libro.Key, .Fields = campos}))
+            Next
+            Return result
+        End Function
+
+        ''' <summary>
+        ''' Después de crear los libros: los campos de las sucursales, los libros de pagos, el renglón del IVA (impuesto 2) y
+        ''' los componentes que lista la configuración de la ventana de recibidas (xFEC100010).
+        ''' </summary>
+        Public Shared Sub VerifyDefaultData()
+            Call New CLS_SucursalDAO().CheckFields()
+            Complementos.CLS_RecepcionPagosBAL.VerificaLibrosDePago()
+            If New CLS_BookDataset("spd_Impuesto_Select", "tin_ImpuestoId = 2").HeaderTable.Rows.Count = 0 Then
+                Functions.InsertinBook("spd_Impuesto_Select", New List(Of CLS_FieldValues) From {
+                    New CLS_FieldValues("tin_ImpuestoId", 2D, CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.decimal_data), New CLS_FieldValues("TasaOCuota", "0.16"),
+                    New CLS_FieldValues("Articulo", "IVA"), New CLS_FieldValues("Nombre", "IVA"), New CLS_FieldValues("ClaveProdServ", "84111506"), New CLS_FieldValues("ClaveUnidad", "E48")}, Nothing)
+            End If
+            Dim formulario As New CLS_Configurar_Formulario_BAL
+            If formulario.GetComponente("xFEC100010", "ControlInstancia").Rows.Count = 0 Then
+                For Each componente As String In {"Conceptos", "Impuestos", "Clientes", "Receptores", "Complementos de Pago"}
+                    formulario.Update(New CLS_Configurar_Formulario_Info With {.Formulario = "xFEC100010", .Tipo = "ControlInstancia", .GrupoClave = 1,
+                                                                              .Componente = componente.Replace(" ", ""), .Descripcion = "Incluir " & componente, .Estatus = True})
+                Next
+            End If
+        End Sub
+
+    End Class
+
+End Namespace
