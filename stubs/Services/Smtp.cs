@@ -20,7 +20,7 @@ namespace FacturakServices
         {
             var l = new TcpListener(IPAddress.Loopback, port);
             l.Start();
-            new Thread(() => { while (true) { var c = l.AcceptTcpClient(); ThreadPool.QueueUserWorkItem(_ => Session(c)); } }) { IsBackground = true }.Start();
+            new Thread(() => { while (true) { var c = l.AcceptTcpClient(); ThreadPool.QueueUserWorkItem(_ => { try { Session(c); } catch (Exception) { /* a failed session (e.g. a dropped connection) ends that session only */ } }); } }) { IsBackground = true }.Start();
         }
 
         void Session(TcpClient client)
