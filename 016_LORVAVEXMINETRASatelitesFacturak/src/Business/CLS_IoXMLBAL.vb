@@ -6,7 +6,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Complementos
 Namespace Business
 
     ''' <summary>
-    ''' Lectura de comprobantes (XML) hacia los libros de Guardata: el registro de gComprobante de un XML y sus impuestos,
+    ''' Lectura de comprobantes (XML) hacia los libros de Guardata: el registro de gComprobanteENC de un XML y sus impuestos,
     ''' y el paso de un comprobante emitido de Facturak al índice maestro (gMaestra) con su bitácora y su PDF.
     ''' </summary>
     Public Class CLS_IoXMLBAL
@@ -32,7 +32,7 @@ Namespace Business
             Return XDocument.Load(CStr(Row("PATH"))).Root
         End Function
 
-        ''' <summary>El registro de gComprobante del XML cuya ruta trae el renglón (columna PATH), ligado al registro IdgMaestra.</summary>
+        ''' <summary>El registro de gComprobanteENC del XML cuya ruta trae el renglón (columna PATH), ligado al registro IdgMaestra.</summary>
         Public Shared Function CreategComprobanteObject(ByVal Row As DataRow, ByVal IdgMaestra As Integer, ByVal Version As String, Optional ByVal Ruta As String = "") As CLS_gComprobanteInfo
             Dim xml As XElement = ReadXml(Row)
             Dim timbre As XElement = xml.Descendants().FirstOrDefault(Function(x) x.Name.LocalName = "TimbreFiscalDigital")

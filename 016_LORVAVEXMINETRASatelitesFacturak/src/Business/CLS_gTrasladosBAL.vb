@@ -58,10 +58,12 @@ Namespace Business
             Return list
         End Function
 
+        ''' <summary>Graba los impuestos; el libro se crea aunque no haya ninguno, porque la DIOT lo lee.</summary>
         Public Function SaveList(ByVal Impuestos As List(Of CLS_ImpuestoProducto_Info)) As Integer
             Dim book As New CLS_EntityBook(Of CLS_ImpuestoProducto_Info)("gImpuestoProducto") With {.ConnectionString = ConnectionString}
+            If String.IsNullOrEmpty(book.TableName()) Then book.CreateBook("Impuestos por producto de Guardata")
             For Each info As CLS_ImpuestoProducto_Info In Impuestos
-                info.Id = book.SaveCreatingBook(info, info.Id, "Impuestos por producto de Guardata")
+                info.Id = book.Save(info, info.Id)
             Next
             Return Impuestos.Count
         End Function

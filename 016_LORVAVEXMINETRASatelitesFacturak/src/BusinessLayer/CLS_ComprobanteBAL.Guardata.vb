@@ -5,12 +5,12 @@ Namespace BusinessLayer
     Partial Public Class CLS_ComprobanteBAL
 
         ''' <summary>
-        ''' Graba el registro de gComprobante en la base de Guardata de la unidad de trabajo dada (o en la de ConnectionString)
+        ''' Graba el registro de gComprobanteENC en la base de Guardata de la unidad de trabajo dada (o en la de ConnectionString)
         ''' y crea el libro la primera vez; devuelve su Id.
         ''' </summary>
         Public Function Save(ByVal Info As Entity.CLS_gComprobanteInfo, ByVal Access As Object) As Integer
             Dim connection As String = If(TypeOf Access Is LORVAVEX.PROCNASA.DataAccess.CLS_SqlCommandWithTransaction, CType(Access, LORVAVEX.PROCNASA.DataAccess.CLS_SqlCommandWithTransaction).ConnectionString, ConnectionString)
-            Info.Id = New CLS_EntityBook(Of Entity.CLS_gComprobanteInfo)("gComprobante") With {.ConnectionString = connection}.SaveCreatingBook(Info, Info.Id, "Comprobantes de Guardata", "Informacion")
+            Info.Id = New CLS_EntityBook(Of Entity.CLS_gComprobanteInfo)("gComprobanteENC") With {.ConnectionString = connection}.SaveCreatingBook(Info, Info.Id, "Comprobantes de Guardata", "Informacion")
             Return Info.Id
         End Function
 

@@ -1,6 +1,6 @@
 Namespace Entity
 
-    ''' <summary>El comprobante guardado en Guardata (libro gComprobante): los datos de su XML, ligados a su registro de gMaestra.</summary>
+    ''' <summary>El comprobante guardado en Guardata (libro gComprobanteENC): los datos de su XML, ligados a su registro de gMaestra.</summary>
     Public Class CLS_gComprobanteInfo
         Public Property Id As Integer
         Public Property IdgMaestra As Integer

@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.Entity
 
 Namespace Business.Guardata
 
-    ''' <summary>Importa a la base de Guardata dada un comprobante desde su archivo XML (índice maestro, comprobante, impuestos y bitácora).</summary>
+    ''' <summary>Importa a la base de Guardata dada un comprobante desde su archivo XML (índice maestro, comprobante, impuestos, impuestos por producto y bitácora).</summary>
     Public Class CLS_ImportationBAL
 
         Public ReadOnly Property ConnectionString As String
@@ -40,6 +40,8 @@ Namespace Business.Guardata
                 maestra.Id = maestraBAL.Save(maestra)
                 comprobante.IdgMaestra = maestra.Id
                 Call New BusinessLayer.CLS_ComprobanteBAL With {.ConnectionString = ConnectionString}.Save(comprobante, Nothing)
+                Dim impuestosProducto As New CLS_ImpuestoProducto_BAL With {.ConnectionString = ConnectionString}
+                impuestosProducto.SaveList(impuestosProducto.GetImpuestos(comprobante.Id, maestra.XML, ConnectionString))
                 For Each traslado As CLS_gTrasladosInfo In traslados
                     traslado.IdgMaestra = maestra.Id
                     Call New CLS_gTrasladosBAL().Save(traslado, ConnectionString)
