@@ -59,7 +59,7 @@ Partial Public Class CLS_ComprobanteDAO
             .IsInGuardata = Flag(Row, "IsInGuardata") : .IsCancelledInGuardata = Flag(Row, "IsCancelledInGuardata")
             .Departamento = Text(Row, "Departamento") : .PDFFile = Text(Row, "PDFFile") : .AcuseCancelado = Text(Row, "AcuseCancelado")
             .EstadoPagado = CInt(Number(Row, "EstadoPagado")) : .EstatusCancelacion = CType(CInt(Number(Row, "EstatusCancelacion")), CLS_ComprobanteInfo.eEstatusCancelacion)
-            .PSECFDICAN = Text(Row, "PSECFDICAN") : .FolioCancelacion = Text(Row, "FolioCancelacion") : .IDCliente = CInt(Number(Row, "IDCliente"))
+            .PSECFDICAN = CInt(Number(Row, "PSECFDICAN")) : .FolioCancelacion = CStr(CLng(Number(Row, "FolioCancelacion"))) : .IDCliente = CInt(Number(Row, "IDCliente"))
         End With
         Return info
     End Function

@@ -42,8 +42,12 @@ Partial Public Module MOD_General
         Return DataLayer.BookId(ConnectionString, BookName)
     End Function
 
-    ''' <summary>La cadena de conexión a la base del sistema del proyecto dado (registro de proyectos); vacía si no existe.</summary>
+    ''' <summary>
+    ''' La cadena de conexión a la base del sistema del proyecto dado (registro de proyectos); vacía si no existe. El
+    ''' proyecto 0 es la base del sistema misma, como lo lee Facturak (xFEC670011.GetProjectConnectionString).
+    ''' </summary>
     Public Function GetProjectConnectionString(ByVal ProjectId As Integer) As String
+        If ProjectId = 0 Then Return LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
         Dim projects As New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_Project
         Dim project = projects.GetProjectFromSys(ProjectId)
         Return If(project Is Nothing, String.Empty, projects.GetConnectionStringsObject(project).SystemConnectionString)

@@ -167,6 +167,7 @@ namespace FacturakServices
             {
                 r.SetAttributeValue("Estado", "Cancelado");
                 r.SetAttributeValue("EstatusCancelacion", "Cancelado sin aceptación");
+                r.SetAttributeValue("FechaCancelacion", DateTime.Now.ToString("s", CultureInfo.InvariantCulture));
             }
             else r.SetAttributeValue("EstatusCancelacion", "En proceso");
             r.SetAttributeValue("Motivo", motivo);
@@ -182,6 +183,7 @@ namespace FacturakServices
             var acepta = string.Equals(respuesta, "Aceptacion", StringComparison.OrdinalIgnoreCase);
             r.SetAttributeValue("Estado", acepta ? "Cancelado" : "Vigente");
             r.SetAttributeValue("EstatusCancelacion", acepta ? "Cancelado con aceptación" : "Solicitud rechazada");
+            if (acepta) r.SetAttributeValue("FechaCancelacion", DateTime.Now.ToString("s", CultureInfo.InvariantCulture));
             store.Put(uuid, r);
             return Estatus(r, uuid, acepta ? "Aceptacion" : "Rechazo").ToString(SaveOptions.DisableFormatting);
         }
@@ -190,7 +192,10 @@ namespace FacturakServices
             new XElement("Estatus", new XAttribute("UUID", uuid ?? ""), new XAttribute("Fecha", DateTime.Now.ToString("s", CultureInfo.InvariantCulture)),
                 new XAttribute("Estado", (string)r?.Attribute("Estado") ?? "No Encontrado"),
                 new XAttribute("EsCancelable", (string)r?.Attribute("EsCancelable") ?? ""),
-                new XAttribute("EstatusCancelacion", respuesta ?? (string)r?.Attribute("EstatusCancelacion") ?? ""));
+                new XAttribute("EstatusCancelacion", respuesta ?? (string)r?.Attribute("EstatusCancelacion") ?? ""),
+                // A cancelled CFDI's status carries the acuse of its cancellation, dated when it took effect.
+                (string)r?.Attribute("Estado") == "Cancelado" ? new XElement("Acuse", new XAttribute("Fecha", (string)r.Attribute("FechaCancelacion") ?? ""),
+                    new XAttribute("RfcEmisor", (string)r.Attribute("RfcEmisor") ?? ""), new XElement("Folios", new XElement("UUID", uuid), new XElement("EstatusUUID", "201"))) : null);
 
         static byte[] HexBytes(string hex) =>
             Enumerable.Range(0, hex.Length / 2).Select(i => Convert.ToByte(hex.Substring(i * 2, 2), 16)).ToArray();

@@ -12,13 +12,15 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityLayer
 
 ''' <summary>
 ''' The cancellation monitor's cycle (018 CLS_Cancelacion_BAL.MonitorearCancelaciones with the engine CLS_CancelacionCFDI)
-''' on the database stand-in and the PAC and mail stand-ins: a supplier's request to cancel an invoice to the company is
-''' saved to be answered, and the monitor's e-mail gets the summary.
+''' on the database stand-in and the PAC and mail stand-ins: the customers' answers to the company's cancellations are
+''' taken into its comprobantes, a supplier's request to cancel an invoice to the company is saved to be answered, and the
+''' monitor's e-mail gets the summary.
 ''' </summary>
 Public Class MonitorTests
     Implements IDisposable
 
     Private Const Empresa As String = "URE180429TM6"
+    Private Const Cliente As String = "EKU9003173C9"
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "CancelaNETMonitor" & Guid.NewGuid().ToString("N"))
     Private ReadOnly PreviousFolder As String = Environment.CurrentDirectory
 
@@ -60,12 +62,42 @@ Public Class MonitorTests
         Return UUID
     End Function
 
+    ''' <summary>
+    ''' An invoice of 3,000 pesos from the company to a customer, stamped by the PAC and kept in the month's comprobante book as
+    ''' Facturak keeps it, then cancelled by Facturak's cancellation: the PAC waits for the customer's answer.
+    ''' </summary>
+    Private Shared Function FacturaACliente(ByVal Empresa_ As Csd, ByVal Folio As String) As CLS_ComprobanteInfo
+        Dim c As New Comprobante With {.Serie = "F", .Folio = Folio, .Fecha = Now.AddMinutes(-5), .FormaPago = "03", .SubTotal = 3000D, .Total = 3000D,
+            .TipoDeComprobante = Enums.c_TipoDeComprobante.I, .MetodoPago = "PUE", .LugarExpedicion = "86991", .Exportacion = "01",
+            .Emisor = New ComprobanteEmisor With {.Rfc = Empresa, .Nombre = "UNIVERSIDAD ROBOTICA ESPAÑOLA", .RegimenFiscal = "601"},
+            .Receptor = New ComprobanteReceptor With {.Rfc = Cliente, .Nombre = "ESCUELA KEMPER URGATE", .DomicilioFiscalReceptor = "20000", .RegimenFiscalReceptor = "601", .UsoCFDI = "G03"}}
+        c.Conceptos.Add(New ComprobanteConcepto With {.ClaveProdServ = "01010101", .Cantidad = 1, .ClaveUnidad = "E48", .Descripcion = "Servicio", .ValorUnitario = 3000D, .Importe = 3000D, .ObjetoImp = "01"})
+        Dim Handler As New FacturaHandler()
+        Dim Xml As String = Handler.InvoiceOneTimbraCFDI(False, "demo", "demo", New CFD40().GeneraCFDI(c, Empresa_.Cer, Empresa_.Key, Csd.Password))
+        Dim Info As New CLS_ComprobanteInfo With {.FolioSeries = "F", .FolioNumber = Folio, .UUID = Handler.GetTimbreFiscalDigital(Xml).UUID, .InvoiceDate = Now, .Version = "4.0",
+                                                  .EmisorRFC = Empresa, .ReceptorRfc = Cliente, .ReceptorName = "ESCUELA KEMPER URGATE", .Total = 3000D, .CFDXML = Xml}
+        Dim Comprobantes As New CLS_ComprobanteBAL()
+        Comprobantes.Save(Info)
+        Comprobantes.CancelaComprobante(Info, False, "02", True)
+        Return Info
+    End Function
+
     <Fact>
-    Public Sub CycleSavesTheSuppliersRequestsOfThePacToAnswerAndMailsTheSummary()
+    Public Sub CycleTakesTheCustomersAnswersAndTheSuppliersRequestsAndMailsTheSummary()
+        Dim Propia As New Csd(Empresa)
+        Call New CLS_CertificadoBAL().Save(New CLS_CertificadoInfo With {.CetificateFileBytes = Propia.Cer, .KeyFileBytes = Propia.Key, .Password = Csd.Password})
+        Dim Aceptada As CLS_ComprobanteInfo = FacturaACliente(Propia, "1")
+        Dim Rechazada As CLS_ComprobanteInfo = FacturaACliente(Propia, "2")
+        Assert.False(New CLS_ComprobanteBAL().GetComprobante(Aceptada.UUID).IsCancelled)
+        Dim Handler As New FacturaHandler()
+        Handler.InvoiceOneAceptaCancelacion(False, "demo", "demo", Cliente, {Aceptada.UUID}, Nothing, "")
+        Handler.InvoiceOneRechazaCancelacion(False, "demo", "demo", Cliente, {Rechazada.UUID}, Nothing, "")
         Dim UUID As String = SolicitudDeProveedor()
         Dim Monitor As String = "monitor" & Guid.NewGuid().ToString("N") & "@example.com"
         Dim Ajustes As New LORVAVEX.MINETRA.Satelites.CancelaNET.EntityObjects.CLS_CancelacionConfig_Info()
+        Ajustes.GeneralConfig.SearchForClientCancellation = True
         Ajustes.GeneralConfig.SearchForSupplierCancellation = True
+        Ajustes.GeneralConfig.AfterHour = 0
         Ajustes.GeneralConfig.AdminEmail = Monitor
         Ajustes.SaveToFile(String.Format("CancelacionConfig{0}.xml", CONFIG.ProjectCode))
 
@@ -74,6 +106,12 @@ Public Class MonitorTests
             Assert.True(New CLS_Cancelacion_BAL().MonitorearCancelaciones(Mensajes), String.Join(vbLf, Mensajes))
         End Using
 
+        Dim Cancelado As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante(Aceptada.UUID)
+        Assert.True(Cancelado.IsCancelled AndAlso Cancelado.isCancelledSAT, String.Join(vbLf, Mensajes))
+        Assert.Equal(CLS_ComprobanteInfo.eEstatusCancelacion.CanceladoConAceptacion, Cancelado.EstatusCancelacion)
+        Dim Vigente As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante(Rechazada.UUID)
+        Assert.False(Vigente.IsCancelled)
+        Assert.Equal(CLS_ComprobanteInfo.eEstatusCancelacion.SolicitudRechazada, Vigente.EstatusCancelacion)
         Dim Solicitud As CLS_FacturasCancelacion_Info = New CLS_FacturasCancelacion_BAL().GetCancelacionInfo(UUID)
         Assert.Equal(CInt(CLS_FacturasCancelacion_Info.eTipoCancelacion.Proveedor), Solicitud.Tipo)
         Assert.Equal(CLS_ComprobanteInfo.eEstatusCancelacion.EnProceso, Solicitud.EstatusCancelacion)

@@ -17,7 +17,7 @@ Public Class CancelacionCFDITests
         Assert.Equal(CLS_ComprobanteInfo.eEsCancelable.CANCELABLE_CON_ACEPTACION, info.EsCancelable)
         Assert.False(CLS_CancelacionCFDI.IsCancelled(info.EstatusCancelacion))
         Assert.False(info.isCancelledSAT)
-        Assert.False(bal.SetComprobanteEstatusCancelacion(info, enProceso, Nothing))
+        Assert.False(bal.SetComprobanteEstatusCancelacion(New CLS_ComprobanteInfo, New FacturaHandler.CfdiStatusInfo With {.Estado = "Vigente", .EsCancelable = "No cancelable"}, Nothing))
 
         Dim vencido As New FacturaHandler.CfdiStatusInfo With {.Estado = "Cancelado", .EsCancelable = "Cancelable con aceptación", .EstatusCancelacion = "Plazo vencido",
                                                                .Fecha = New Date(2026, 3, 2), .AcuseXml = "<Acuse/>"}

@@ -1106,6 +1106,7 @@ Public Class CLS_CancelacionCFDI
             If EstatusCancelacionInfo IsNot Nothing Then
                 ' A False result here is what raises the not-cancelable error after the commit.
                 ToSave = m_ComprobanteBAL.SetComprobanteEstatusCancelacion(ComprobanteInfo, EstatusCancelacionInfo, gGeneralConfig.PSECFDIconsultas)
+                AcuseXML = EstatusCancelacionInfo.AcuseXml
             End If
 
             Dim FolioNumber As Long

@@ -135,7 +135,7 @@ namespace CFDLib.Bussines
             {
                 UUID = (string)e.Attribute("UUID"), Fecha = DateTime.Parse((string)e.Attribute("Fecha"), CultureInfo.InvariantCulture), PAC = pacName,
                 Estado = (string)e.Attribute("Estado"), EsCancelable = (string)e.Attribute("EsCancelable"),
-                EstatusCancelacion = (string)e.Attribute("EstatusCancelacion"), AcuseXml = xml
+                EstatusCancelacion = (string)e.Attribute("EstatusCancelacion"), AcuseXml = e.Element("Acuse")?.ToString(SaveOptions.DisableFormatting)
             };
         }
     }

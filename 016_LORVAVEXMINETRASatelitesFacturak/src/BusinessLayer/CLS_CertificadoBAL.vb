@@ -84,7 +84,7 @@ Namespace BusinessLayer
 
         ''' <summary>El certificado activo vigente en la fecha dada, o Nothing.</summary>
         Public Function GetCertificadoActivo(ByVal Fecha As Date) As CLS_CertificadoInfo
-            Return m_Book.GetAll("").Select(AddressOf ToInfo).Where(Function(c) c.Active AndAlso c.ValidFrom <= Fecha AndAlso Fecha <= c.ValidTo).
+            Return m_Book.GetAll("Active = @p0", 1).Select(AddressOf ToInfo).Where(Function(c) c.ValidFrom <= Fecha AndAlso Fecha <= c.ValidTo).
                 OrderByDescending(Function(c) c.ValidTo).FirstOrDefault()
         End Function
 

@@ -4,14 +4,14 @@ Namespace BusinessLayer
 
         ''' <summary>
         ''' Toma el estado que el PAC o el SAT dio del comprobante: su estatus de cancelación, si es cancelable y si quedó
-        ''' cancelado en el SAT (con su acuse). Devuelve True cuando algo cambió y hay que guardarlo.
+        ''' cancelado en el SAT (con su acuse). Devuelve False cuando el comprobante no es cancelable, como lo lee el motor de
+        ''' cancelación (CLS_CancelacionCFDI.ObtenerEstatusDeCancelacion).
         ''' </summary>
         Public Function SetComprobanteEstatusCancelacion(ByVal Info As CLS_ComprobanteInfo, ByVal Status As CFDLib.Bussines.FacturaHandler.CfdiStatusInfo, ByVal Pac As Object) As Boolean
             If Status Is Nothing Then Return False
             Dim estatus As CLS_ComprobanteInfo.eEstatusCancelacion = If(String.IsNullOrWhiteSpace(Status.EstatusCancelacion), Info.EstatusCancelacion, CLS_CancelacionCFDI.GetEnumEstatusCancelacion(Status.EstatusCancelacion))
             Dim cancelable As CLS_ComprobanteInfo.eEsCancelable = If(String.IsNullOrWhiteSpace(Status.EsCancelable), Info.EsCancelable, CLS_CancelacionCFDI.GetEnumEsCancelable(Status.EsCancelable))
             Dim cancelado As Boolean = String.Equals(If(Status.Estado, "").Trim(), "Cancelado", StringComparison.OrdinalIgnoreCase)
-            Dim changed As Boolean = estatus <> Info.EstatusCancelacion OrElse cancelable <> Info.EsCancelable OrElse (cancelado AndAlso Not Info.isCancelledSAT)
             Info.EstatusCancelacion = estatus
             Info.EsCancelable = cancelable
             If cancelado AndAlso Not Info.isCancelledSAT Then
@@ -19,7 +19,26 @@ Namespace BusinessLayer
                 Info.CancelledOnSAT = If(Status.Fecha = Date.MinValue, Now, Status.Fecha)
             End If
             If Not String.IsNullOrEmpty(Status.AcuseXml) Then Info.AcuseCancelado = Status.AcuseXml
-            Return changed
+            Return cancelable <> CLS_ComprobanteInfo.eEsCancelable.NO_CANCELABLE
+        End Function
+
+        ''' <summary>
+        ''' Toma la respuesta del PAC a la cancelación del comprobante y el estado que éste da después. Cuando la cancelación
+        ''' espera la aceptación del receptor (En proceso), la registra como solicitud pendiente en el libro de cancelaciones,
+        ''' que sigue el monitor, y devuelve True: el comprobante guarda su estatus sin quedar cancelado. Si no, el comprobante
+        ''' lleva el acuse.
+        ''' </summary>
+        Private Function EnProceso(ByVal Info As CLS_ComprobanteInfo, ByVal Respuesta As CFDLib.Bussines.FacturaHandler.CfdiStatusInfo, ByVal Credenciales As EntityObjects.CLS_Credentials_Info) As Boolean
+            SetComprobanteEstatusCancelacion(Info, New CFDLib.Bussines.FacturaHandler().InvoiceOneConsultaCFDI(gGeneralConfig IsNot Nothing AndAlso gGeneralConfig.CFDIEnProduccion,
+                                             Credenciales.Username, Credenciales.Password, Info.UUID, Info.EmisorRFC, Info.ReceptorRfc, Info.Total), Nothing)
+            If Info.EstatusCancelacion <> CLS_ComprobanteInfo.eEstatusCancelacion.EnProceso Then
+                If Respuesta IsNot Nothing AndAlso Not String.IsNullOrEmpty(Respuesta.AcuseXml) Then Info.AcuseCancelado = Respuesta.AcuseXml
+                Return False
+            End If
+            Call New CLS_FacturasCancelacion_BAL().Save(New CLS_FacturasCancelacion_Info With {.Tipo = CLS_FacturasCancelacion_Info.eTipoCancelacion.Cliente, .UUID = Info.UUID,
+                .RFCEmisor = Info.EmisorRFC, .RFCReceptor = Info.ReceptorRfc, .EmailReceptor = Info.Email, .FolioSerie = Info.FolioSeries, .FolioNumber = CInt(Val(Info.FolioNumber)),
+                .FechaEmision = Info.InvoiceDate, .Total = Info.Total, .EstatusCancelacion = Info.EstatusCancelacion, .FechaSolicitud = Now})
+            Return True
         End Function
 
     End Class

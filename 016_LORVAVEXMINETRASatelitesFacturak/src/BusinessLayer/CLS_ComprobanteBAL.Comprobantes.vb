@@ -125,7 +125,7 @@ Namespace BusinessLayer
                 Dim respuesta As CFDLib.Bussines.FacturaHandler.CfdiStatusInfo = New CFDLib.Bussines.FacturaHandler().InvoiceOneCancelaCFDI(
                     gGeneralConfig IsNot Nothing AndAlso gGeneralConfig.CFDIEnProduccion, credenciales.Username, credenciales.Password, Info.EmisorRFC, Info.UUID,
                     If(Motivo Is Nothing, "02", Motivo.ToString()), UUIDSustitucion, certificado.KeyFileBytes, certificado.Password)
-                If respuesta IsNot Nothing AndAlso Not String.IsNullOrEmpty(respuesta.AcuseXml) Then Info.AcuseCancelado = respuesta.AcuseXml
+                If EnProceso(Info, respuesta, credenciales) Then Return DAO().UpdateStatusComprobante(Info)
             End If
             Info.IsCancelled = True
             If Info.CancelledOn = Date.MinValue Then Info.CancelledOn = Now

@@ -99,7 +99,7 @@ Namespace BusinessLayer
         Public Property OriginalString As String
         Public Property Paridad As Decimal
         Public Property PDFFile As String
-        Public Property PSECFDICAN As String
+        Public Property PSECFDICAN As LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.ePSECFDI
         Public Property ReceptorName As String
         Public Property ReceptorResponse As String
         Public Property ReceptorRfc As String

@@ -54,12 +54,25 @@ Namespace BusinessLayer
         ''' <summary>Las solicitudes del lado y estatus dados hechas hace Horas horas o más.</summary>
         Public Function GetEntityObjects(ByVal Tipo As CLS_FacturasCancelacion_Info.eTipoCancelacion, ByVal Estatus As CLS_ComprobanteInfo.eEstatusCancelacion, ByVal Horas As Integer) As List(Of CLS_FacturasCancelacion_Info)
             Dim limite As Date = Now.AddHours(-Horas)
-            Return Read("Tipo = @p0 and EstatusCancelacion = @p1", CInt(Tipo), CStr(CInt(Estatus))).Where(Function(c) c.FechaSolicitud <= limite).ToList()
+            Return ConComprobante(Read("Tipo = @p0 and EstatusCancelacion = @p1", CInt(Tipo), CStr(CInt(Estatus))).Where(Function(c) c.FechaSolicitud <= limite).ToList())
+        End Function
+
+        ''' <summary>Las solicitudes dadas con el libro y número de su comprobante y de su operación, como los lee el motor de cancelación.</summary>
+        Private Function ConComprobante(ByVal Solicitudes As List(Of CLS_FacturasCancelacion_Info)) As List(Of CLS_FacturasCancelacion_Info)
+            For Each info As CLS_FacturasCancelacion_Info In Solicitudes
+                Dim comprobante As DataRow = FacturasCancelacionDAL.FindComprobante(info.UUID, CType(info.Tipo, CLS_FacturasCancelacion_Info.eTipoCancelacion))
+                If comprobante Is Nothing Then Continue For
+                info.ComprobanteBookId = CInt(Val(comprobante("CVE_BLOQ").ToString()))
+                info.ComprobanteId = CInt(comprobante("NUM_DOC"))
+                info.OperacionBookId = CInt(Val(If(Column(comprobante, "OperationBookId"), 0).ToString()))
+                info.OperacionId = CInt(Val(If(Column(comprobante, "OperationId"), 0).ToString()))
+            Next
+            Return Solicitudes
         End Function
 
         Public Function GetCancelacionesInfo(ByVal UUIDs As List(Of String), ByVal Tipo As CLS_FacturasCancelacion_Info.eTipoCancelacion, ByVal Estatus As CLS_ComprobanteInfo.eEstatusCancelacion) As List(Of CLS_FacturasCancelacion_Info)
-            Return Read("Tipo = @p0 and EstatusCancelacion = @p1", CInt(Tipo), CStr(CInt(Estatus))).
-                Where(Function(c) UUIDs Is Nothing OrElse UUIDs.Contains(c.UUID, StringComparer.OrdinalIgnoreCase)).ToList()
+            Return ConComprobante(Read("Tipo = @p0 and EstatusCancelacion = @p1", CInt(Tipo), CStr(CInt(Estatus))).
+                Where(Function(c) UUIDs Is Nothing OrElse UUIDs.Contains(c.UUID, StringComparer.OrdinalIgnoreCase)).ToList())
         End Function
 
         ''' <summary>Solicitudes de proveedores que aún no tienen los datos de su emisor.</summary>

@@ -39,9 +39,12 @@ Namespace BusinessLayer
             Return m_Book.Save(GeneralConfig, GeneralConfig.Id)
         End Function
 
-        ''' <summary>Deja grabada la configuración cuando aún no existe, para que el proyecto de Guardata pueda asignarse.</summary>
+        ''' <summary>
+        ''' Deja grabada la configuración cuando aún no existe, para que el proyecto de Guardata pueda asignarse; las consultas
+        ''' de estatus van al PAC cuyas credenciales crea la instalación (SW, CLS_ConfiguracionPacBAL.DefaultValue).
+        ''' </summary>
         Public Sub VerifyGuardataSetup()
-            If m_Book.GetTable("").Rows.Count = 0 Then Save(New CLS_GeneralConfigInfo)
+            If m_Book.GetTable("").Rows.Count = 0 Then Save(New CLS_GeneralConfigInfo With {.PSECFDIconsultas = CLS_GeneralConfigInfo.ePSECFDI.SW})
         End Sub
 
         Public Function GetBookStructure(ByVal AssemblyName As String) As CLS_BookStructure

@@ -21,12 +21,12 @@ Namespace BusinessLayer
         ''' <summary>
         ''' Las claves de cada comprobante también con los nombres que leen las pantallas: Id y ComprobanteId (su NUM_DOC)
         ''' y ComprobanteBookId (su libro, CVE_BLOQ), y sus marcas de cancelado y canceladoSAT, que la cancelación cambia; para
-        ''' la captura de pagos, Serie y SerieFolio (FolioSeries), IDOperacion y BookIdOperacion (NUM_DOC, CVE_BLOQ) y Saldo
+        ''' la captura de pagos, Serie y SerieFolio (FolioSeries), NumFolio (FolioNumber), IDOperacion y BookIdOperacion (NUM_DOC, CVE_BLOQ) y Saldo
         ''' Anterior (Saldo).
         ''' </summary>
         Friend Shared Function WithKeys(ByVal Table As DataTable) As DataTable
             If Table Is Nothing Then Return Nothing
-            For Each Name In {({"Serie", "FolioSeries"}), ({"SerieFolio", "FolioSeries"}), ({"IDOperacion", "NUM_DOC"}), ({"BookIdOperacion", "CVE_BLOQ"}), ({"Saldo Anterior", "Saldo"})}
+            For Each Name In {({"Serie", "FolioSeries"}), ({"SerieFolio", "FolioSeries"}), ({"NumFolio", "FolioNumber"}), ({"IDOperacion", "NUM_DOC"}), ({"BookIdOperacion", "CVE_BLOQ"}), ({"Saldo Anterior", "Saldo"})}
                 If Not Table.Columns.Contains(Name(0)) AndAlso Table.Columns.Contains(Name(1)) Then Table.Columns.Add(Name(0), Table.Columns(Name(1)).DataType, "[" & Name(1) & "]")
             Next
             If Not Table.Columns.Contains("Id") AndAlso Table.Columns.Contains("NUM_DOC") Then Table.Columns.Add("Id", GetType(Integer), "NUM_DOC")
@@ -180,7 +180,7 @@ Namespace BusinessLayer
             Dim respuesta As CFDLib.Bussines.FacturaHandler.CfdiStatusInfo = New CFDLib.Bussines.FacturaHandler().InvoiceOneCancelaCFDI(
                 gGeneralConfig IsNot Nothing AndAlso gGeneralConfig.CFDIEnProduccion, credenciales.Username, credenciales.Password, Info.EmisorRFC, Info.UUID,
                 If(String.IsNullOrEmpty(Motivo), "02", Motivo), If(String.IsNullOrWhiteSpace(FolioSustitucion), Nothing, FolioSustitucion.Trim()), certificado.KeyFileBytes, certificado.Password)
-            If respuesta IsNot Nothing AndAlso Not String.IsNullOrEmpty(respuesta.AcuseXml) Then Info.AcuseCancelado = respuesta.AcuseXml
+            If EnProceso(Info, respuesta, credenciales) Then Return DAO().UpdateStatusComprobante(Info)
             Info.IsCancelled = True
             If Info.CancelledOn = Date.MinValue Then Info.CancelledOn = Now
             Return DAO().UpdateStatusComprobante(Info)
