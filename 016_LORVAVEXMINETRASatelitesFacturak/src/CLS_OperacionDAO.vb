@@ -69,6 +69,7 @@ Partial Public Class CLS_OperacionDAO
                     Next
                     If Skip Then Continue For
                 End If
+                If Not IsOperationsBook(Serie.BookId) Then Continue For
                 ' Series whose BookId is listed among the PAG series are left out of the union.
                 Dim rowsPAG = dtPag.Select(String.Format("BookId={0}", Serie.BookId))
                 If rowsPAG.Length > 0 Then
@@ -192,6 +193,14 @@ Partial Public Class CLS_OperacionDAO
     ''' <summary>
     ''' The BookName parameter hides the shared BookName property inside this method.
     ''' </summary>
+    ''' <summary>True when the book exists and its header holds the operations' RFC and IsGenerated (a series created without a book, or on another book, has none).</summary>
+    Public Function IsOperationsBook(ByVal BookId As Integer) As Boolean
+        Dim Tabla As String = New CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA With {.ConnectionString = Me.ConnectionString}.GetHeaderTableName(BookId)
+        If String.IsNullOrEmpty(Tabla) Then Return False
+        Dim Columnas As DataColumnCollection = ExecuteDatatable(String.Format("select * from {0} where 1 = 0", Tabla), Nothing, Nothing).Columns
+        Return Columnas.Contains("RFC") AndAlso Columnas.Contains("IsGenerated")
+    End Function
+
     Public Overridable Function CheckFields(ByVal BookName As String) As Integer
         Try
 

@@ -22,6 +22,7 @@ Partial Public Class CLS_FacturasFijasBAL
                 Dim m_Serie As CLS_SerieInfo = Nothing
                 For Each item As CLS_SerieInfo In m_Series
                     ' Null entries are skipped. Only the first match is used.
+                    If item IsNot Nothing AndAlso Not New CLS_OperacionDAO().IsOperationsBook(item.BookId) Then Continue For ' a series without an operations book has no template to copy
                     If item IsNot Nothing AndAlso (New CLS_TipoComprobanteBAL).GetTipoComprobante(item.OperationType).TipoCfd = TypeCFD.Ingreso Then
                         m_Serie = item
                         Exit For
