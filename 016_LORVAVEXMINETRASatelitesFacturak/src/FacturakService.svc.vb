@@ -1,7 +1,4 @@
 Imports System.ServiceModel.Activation
-Imports System.Globalization
-Imports System.Xml
-Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 
 ''' <summary>
 ''' Facturak's web service: validates CFDI files against the SAT, and answers for the CFDIs recorded in the books of
@@ -123,14 +120,20 @@ Public Class FacturakServiceProxy
         Return result
     End Function
 
-    ''' <summary>1 when the layout made for the request (the report of its id in the reports of the system) has its file, else 0.</summary>
+    ''' <summary>1 when the layout made for the request is attached to it, else 0.</summary>
     Public Function GetStatusForRequest(ByVal IdRequest As Integer) As Integer Implements IFacturakServiceProxy.GetStatusForRequest
         Dim layout As LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_ReportInfo = GetReportInfo(IdRequest)
         Return If(layout Is Nothing OrElse layout.fileData Is Nothing OrElse layout.fileData.Length = 0, 0, 1)
     End Function
 
+    ''' <summary>
+    ''' The layout made for the request of that number (eFact_RequestTemplate): the file attached to it, as report layouts are
+    ''' (ProgramSec the book's name, IdSec the request's number); Nothing while it has none.
+    ''' </summary>
     Public Function GetReportInfo(ByVal IdRequest As Integer) As LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_ReportInfo Implements IFacturakServiceProxy.GetReportInfo
-        Return New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_ReportBAL With {.ConnectionString = ConnectionString}.GetReport(IdRequest)
+        Dim layout = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_FileAttach With {.ConnectionString = ConnectionString}.GetFileAttach(BusinessLayer.CLS_RequestTemplateBAL.BookName, IdRequest, True)
+        If layout Is Nothing Then Return Nothing
+        Return New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_ReportInfo With {.Id = IdRequest, .Name = IO.Path.GetFileNameWithoutExtension(layout.FileName), .fileName = layout.FileName, .fileData = layout.FileData}
     End Function
 
 End Class

@@ -30,6 +30,26 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.MinetraLicenseService
             Me.Url = url
         End Sub
 
+        <SoapDocumentMethod("http://tempuri.org/LicenseServiceActive", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)>
+        Public Function LicenseServiceActive() As Boolean
+            Return CType(Me.Invoke("LicenseServiceActive", New Object() {})(0), Boolean)
+        End Function
+
+        <SoapDocumentMethod("http://tempuri.org/GetProject", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)>
+        Public Function GetProject(ByVal ProjectId As Integer) As Chk_Net.EntityObjects.CLS_ProjectInfo
+            Return CType(Me.Invoke("GetProject", New Object() {ProjectId})(0), Chk_Net.EntityObjects.CLS_ProjectInfo)
+        End Function
+
+        <SoapDocumentMethod("http://tempuri.org/RegisterSatelliteSerialKey", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)>
+        Public Function RegisterSatelliteSerialKey(ByVal ProjectId As Integer, ByVal ProgramCode As String, ByVal SerialKey As String) As Boolean
+            Return CType(Me.Invoke("RegisterSatelliteSerialKey", New Object() {ProjectId, ProgramCode, SerialKey})(0), Boolean)
+        End Function
+
+        <SoapDocumentMethod("http://tempuri.org/GetTrainingSatellites", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)>
+        Public Function GetTrainingSatellites() As Chk_Net.EntityObjects.CLS_TrainingSatelliteInfo()
+            Return CType(Me.Invoke("GetTrainingSatellites", New Object() {})(0), Chk_Net.EntityObjects.CLS_TrainingSatelliteInfo())
+        End Function
+
         <SoapHeader("AuthSoapHdValue")>
         <SoapDocumentMethod("http://tempuri.org/SaveInfoCambioCFDI33", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)>
         Public Function SaveInfoCambioCFDI33(ByVal datos As String) As Integer

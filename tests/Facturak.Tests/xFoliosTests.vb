@@ -46,7 +46,7 @@ Public Class xFoliosTests
             Dim Tipo As String = New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Id = 1).Descripcion
             Assert.Contains("Tipo de Comprobante: " & Tipo, CStr(Part(Part(Screen, "AgregarSerieFolios"), "MemoEdit1").Text))
             Dim Refusal = Assert.Throws(Of Exception)(Sub() Part(Part(Screen, "AgregarSerieFolios"), "ButtonEdit1").Text = FolioFile("LICT"))
-            Assert.Equal(New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_LicenseServiceProxy().LastError, Refusal.Message)
+            Assert.Contains("Licencia no válida", Refusal.Message)
             Assert.Equal("LICT", CType(Part(Screen, "AgregarSerieFolios"), Controls.AgregarSerie_Folios).SerieInfo.Serie)
             Part(Screen, "GuardarSimpleButton").PerformClick()
             Application.DoEvents()

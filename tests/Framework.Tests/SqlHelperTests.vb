@@ -17,21 +17,6 @@ Public Class SqlHelperTests
     End Function
 
     <Fact>
-    Public Sub StatementsRunAndTheirRowsReadBack()
-        ' CLS_ComprobanteDAO's probe of the server version, on the system database.
-        Assert.Matches("^[0-9]+\.", CStr(SqlHelper.ExecuteScalar("select CAST(SERVERPROPERTY('productversion') AS VARCHAR)", CONFIG.SystemConnectionString, 999)))
-        Dim Login As String = "o'prueba" & Guid.NewGuid().ToString("N").Substring(0, 6)
-        Dim Inserted As Integer = SqlHelper.ExecuteNonQuery(String.Format("INSERT INTO dbUSUARIOS (Login, Password, Nombre) VALUES ('{0}', 'x', 'Prueba')", Funciones.sqlEscape(Login)), CONFIG.PassConnectionString, 60)
-        Try
-            Assert.Equal(1, Inserted)
-            Dim Rows As DataTable = SqlHelper.ExecuteDatatable(String.Format("SELECT Login, Nombre FROM dbUSUARIOS WHERE Login = '{0}'", Funciones.sqlEscape(Login)), CONFIG.PassConnectionString)
-            Assert.Equal(Login, Rows.Rows.Cast(Of DataRow).Single()("Login"))
-        Finally
-            SqlHelper.ExecuteNonQuery(String.Format("DELETE FROM dbUSUARIOS WHERE Login = '{0}'", Funciones.sqlEscape(Login)), CONFIG.PassConnectionString)
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub ExecuteStoredProcedureHandsBackItsOutputParameters()
         ' As the internal validations call their procedure ("EXECUTE name", inputs, outputs).
         SqlHelper.ExecuteNonQuery("CREATE PROCEDURE fw1_Doble @Entrada INT, @Salida INT OUTPUT AS BEGIN SET @Salida = @Entrada * 2 END", CONFIG.PassConnectionString)

@@ -1,4 +1,3 @@
-Option Strict On
 Option Explicit On
 
 Namespace Resources

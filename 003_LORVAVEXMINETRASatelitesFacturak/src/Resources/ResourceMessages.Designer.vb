@@ -1,4 +1,3 @@
-Option Strict On
 Option Explicit On
 
 'Strongly typed access to the resources of Resources\ResourceMessages.resx.

@@ -1,4 +1,4 @@
--- Seed of the eBook registry (database/ebook/10_ebook.sql): project 1 of this system, whose three databases are
+-- Seed data of the SQL Server stand-in (stubs/SqlServer): seed of the eBook registry (database/ebook/10_ebook.sql): project 1 of this system, whose three databases are
 -- those of the stand-in server; CHK_NET reads it through CLS_Project.GetProjectFromSys.
 INSERT INTO dbPROYECTOS (Id, ConfigurationName, EbookServer, EbookUser, EbookPassword, EbookDatabase,
     EstuderServer, EstuderUser, EstuderPassword, EstuderDatabase, PasswordServer, PasswordUser, PasswordPassword, PasswordDatabase,

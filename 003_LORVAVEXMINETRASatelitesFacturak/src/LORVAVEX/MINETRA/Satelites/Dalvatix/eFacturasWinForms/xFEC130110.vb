@@ -1,6 +1,5 @@
 Imports LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms
-Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
-Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects
+Imports LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer
 Imports LORVAVEX.PROCNASA.BusinessLayer
 Imports System.IO
 
@@ -116,7 +115,7 @@ Public Class xFEC130110
                         conceptoDetalle.ValorUnitario = conceptoDetalle.Importe
                         CFDInfo.Detalle.Add(conceptoDetalle)
 
-                        Dim oSerieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(Serie)
+                        Dim oSerieInfo As CLS_SerieInfo = New LORVAVEX.MINETRA.Satelites.Dalvatix.BusinessLayer.CLS_SerieBAL().GetSeriesBySerie(Serie)
                         CFDInfo.Serie = oSerieInfo
                         Dim oTipoComprobanteInfo = New CLS_TipoComprobanteBAL().GetTipoComprobante(oSerieInfo.OperationType)
                         CFDInfo.TipoComprobante = oTipoComprobanteInfo
