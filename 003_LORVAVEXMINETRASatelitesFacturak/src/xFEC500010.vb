@@ -518,9 +518,6 @@ Public Class xFEC500010
             ' The whole pending table is kept in mDtblArticulos. The Timbrado filter is applied
             ' later, in CargarFacturaBles.
             mDtblArticulos = _operacionBAL.GetOperacionesPendientesTable(String.Empty, Nothing)
-            ' The pending operations under the names that the grid and the stamping read: Folio (NUM_DOC) and Timbrado (0 until stamped).
-            mDtblArticulos.Columns.Add("Folio", GetType(Integer), "NUM_DOC")
-            mDtblArticulos.Columns.Add(New DataColumn("Timbrado", GetType(Integer)) With {.DefaultValue = 0})
 
             Call CargarFacturaBles()
 

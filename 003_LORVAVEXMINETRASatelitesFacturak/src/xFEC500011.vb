@@ -278,9 +278,6 @@ Public Class xFEC500011
             Dim lOperacionBAL As New CLS_OperacionBAL
 
             mListOperaciones = lOperacionBAL.GetOperacionesPendientesTable(String.Empty, Nothing)
-            ' The pending operations under the names that the grid and the buttons read: IDCFDI (NUM_DOC) and Estatus (IsGenerated).
-            mListOperaciones.Columns.Add("IDCFDI", GetType(Integer), "NUM_DOC")
-            mListOperaciones.Columns.Add("Estatus", GetType(Integer), "IsGenerated")
             PerformRefreshData()
         Catch ex As Exception
             MessageBox.Show(ex.Message)

@@ -28,6 +28,9 @@ Public Class xFEC500010Tests
                 Dim Pending = CType(Grid.DataSource, DataView)
                 Dim Row As Integer = Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CStr(r("Serie")) = "PRE" AndAlso CInt(r("Folio")) = Folio)
                 Assert.True(Row >= 0)
+                Dim View = CType(Grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                Assert.Equal("Público en general", View.GetRowCellValue(Row, "Receptor"))
+                Assert.Equal(Today, CDate(View.GetRowCellValue(Row, "Fecha")).Date)
                 Dim Selection = CType(Screen.GetType().GetField("mGridSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
                 Selection.SelectRow(Row, True)
                 CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
@@ -82,6 +85,8 @@ Public Class xFEC500010Tests
                     Selection.SelectRow(Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CStr(r("Serie")) = "TIM" AndAlso CInt(r("Folio")) = Folio), True)
                     CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
                     Assert.Equal("La transacción finalizó.", Answers.Texts.Single())
+                    Pending = CType(CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                    Assert.DoesNotContain(Pending.Cast(Of DataRowView)(), Function(r) CStr(r("Serie")) = "TIM" AndAlso CInt(r("Folio")) = Folio)
                 End Using
                 Dim Comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante("TIM", Folio)
                 Assert.Equal(New CLS_Book().GetId("eFact_Cfds" & Today.ToString("yyyyMM")), Comprobante.ComprobanteBookId)

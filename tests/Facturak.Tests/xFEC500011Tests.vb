@@ -6,7 +6,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>The operations administration (xFEC500011).</summary>
 Public Class xFEC500011Tests
 
-    ''' <summary>F02: a pending operation of the user's series is listed by its number, and cancelling asks first for a checked one.</summary>
+    ''' <summary>F02: a pending operation of the user's series is listed by its number, under the names of its grid; cancelling asks first for a checked one, and Desmarcar factura marks the checked one in its book.</summary>
     <Fact>
     Public Sub PendingOperationIsListedAndCancellingAsksForACheckedOne()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -24,8 +24,17 @@ Public Class xFEC500011Tests
                 Dim Listed = CType(CType(xFoliosTests.Part(Screen, "grdOperaciones"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
                 Dim Row As Integer = Listed.FindIndex(Function(r) CStr(r("Serie")) = "ADM" AndAlso CInt(r("IDCFDI")) = Operacion)
                 Assert.True(Row >= 0)
+                Dim View = CType(CType(xFoliosTests.Part(Screen, "grdOperaciones"), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                Assert.Equal("Público en general", View.GetRowCellValue(Row, "Receptor.RazonSocial"))
+                Assert.Equal(Operacion, CInt(View.GetRowCellValue(Row, "Folio")))
                 CType(xFoliosTests.Part(Screen, "miDeleteOperacion"), DevExpress.XtraBars.BarItem).PerformClick()
                 Assert.Equal("Debe marcar al menos un registro del grid para cancelarlo", Answers.Texts.Single())
+                ' Desmarcar factura marks the checked operation in its book before it goes to the ERP interface.
+                Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                Selection.SelectRow(Row, True)
+                CType(xFoliosTests.Part(Screen, "miCancelarDocumento"), DevExpress.XtraBars.BarItem).PerformClick()
+                Assert.Equal(1, CInt(New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Operacion).HeaderTable.Rows(0)("DesGenerado")))
+                Assert.DoesNotContain(Answers.Texts, Function(t) t.Contains("DesGenerado"))
             End Using
         Finally
             Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))

@@ -61,8 +61,20 @@ Namespace BusinessLayer
         Public Function GetOperacionesPendientesTable(ByVal CamposExtra As String, ByVal SeriesId As List(Of Integer)) As DataTable
             Dim SkipSeriesId As List(Of Integer) = Nothing
             If SeriesId IsNot Nothing Then SkipSeriesId = New CLS_SerieBAL().GetSeriesComprobantes().Select(Function(s) s.Id).Where(Function(id) Not SeriesId.Contains(id)).ToList()
-            Return m_OperacionDAO.GetOperacionesTable(False, If(CamposExtra, ""), SkipSeriesId)
+            Dim Lista As DataTable = m_OperacionDAO.GetOperacionesTable(False, If(CamposExtra, ""), SkipSeriesId)
+            If Lista Is Nothing Then Return Nothing
+            For i As Integer = 0 To NombresDeLista.GetUpperBound(0)
+                If Not Lista.Columns.Contains(NombresDeLista(i, 0)) Then Lista.Columns.Add(NombresDeLista(i, 0), Lista.Columns(NombresDeLista(i, 1)).DataType, "[" & NombresDeLista(i, 1) & "]")
+            Next
+            ' Timbrado: la generación marca aquí la operación que timbró.
+            If Not Lista.Columns.Contains("Timbrado") Then Lista.Columns.Add(New DataColumn("Timbrado", GetType(Integer)) With {.DefaultValue = 0})
+            Return Lista
         End Function
+
+        ''' <summary>Los nombres con los que las rejillas de las pantallas leen las columnas de la lista de operaciones pendientes.</summary>
+        Private Shared ReadOnly NombresDeLista As String(,) = {{"Folio", "NUM_DOC"}, {"IDCFDI", "NUM_DOC"}, {"Folio_MM", "NUM_DOC"}, {"Fecha", "FHA_ALTA"}, {"InvoiceDate", "FHA_ALTA"},
+            {"Receptor", "RazonSocial"}, {"Receptor.RazonSocial", "RazonSocial"}, {"Nombre_Cte", "RazonSocial"}, {"Num_Cte", "RFC"}, {"Total", "TotalaPagar"},
+            {"Importe_MN", "TotalaPagar"}, {"Import_MN", "TOT_Importe"}, {"Estatus", "IsGenerated"}}
 
         ''' <summary>Las operaciones pendientes de las series y sucursales del usuario.</summary>
         Public Function GetOperacionesPendientesTablePorUsuario() As DataTable

@@ -325,6 +325,8 @@ namespace DevExpress.XtraGrid.Views.Base
             var grid = GridControl;
             var newList = grid != null && grid.MainView == this ? ResolveList(grid.DataSource, grid.DataMember) : list;
             bool changed = !ReferenceEquals(newList, list);
+            // The rows that the binding left in edit are posted when the grid lets go of their list, as the grid posts its focused row.
+            if (changed && list != null) foreach (var v in list.OfType<DataRowView>().Where(r => r.IsEdit).ToList()) v.EndEdit();
             if (list is IBindingList oldBl) oldBl.ListChanged -= OnListChanged;
             list = newList;
             if (list is IBindingList bl) bl.ListChanged += OnListChanged;
