@@ -92,7 +92,7 @@ Partial Public Class xFEC670011
     Friend WithEvents cmbValNetFeedBackProcess As New DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents cmbVersionCFD As New DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents comboNumAcuse As New DevExpress.XtraEditors.ComboBoxEdit
-    Friend WithEvents r_cmbCFDVersion As New DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents r_cmbCFDVersion As DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents slTipoClientePago As New DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents slcSeriePAG As New DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents slcCodPagAClientes As New DevExpress.XtraEditors.LookUpEdit

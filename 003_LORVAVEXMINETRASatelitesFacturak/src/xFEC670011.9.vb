@@ -97,10 +97,11 @@ Partial Public Class xFEC670011
             Editors.Controls.Add(Editor)
         Next
         Me.xtpGeneral.Controls.Add(Editors)
-        ' One tab control, one CFD version list and one import process list, under the names the load, the validation and the save read them.
+        ' One tab control, one CFD version list and one import process list, under the names the load, the validation, the save and the SAT catalogues read them.
         Me.XtraTabControl1 = Me.TabPane1
         Me.CLS_imporPrefacturas = Me.cmbImportProcessPrefacturas
         Me.cmbCFDVersion = Me.cmbVersionCFD
+        Me.r_cmbCFDVersion = Me.cmbVersionCFD
         Me.XtraTxtPGEVersion = Me.cmbVersionCFD
         Me.ClientPanel.Controls.Add(Me.TabPane1)
         Me.Name = "xFEC670011"

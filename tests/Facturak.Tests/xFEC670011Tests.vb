@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The general configuration (xFEC670011) and the accounting setup wizard (xFEC114010).</summary>
 Public Class xFEC670011Tests
 
-    ''' <summary>F48: the configuration opens from the start with the saved settings in the editors its pages bind, and its save keeps the version and import process chosen.</summary>
+    ''' <summary>F48: the configuration opens from the start with the saved settings in the editors its pages bind; "Catálogos SAT" migrates to the version chosen, and its save keeps the version and import process chosen.</summary>
     <Fact>
     Public Sub GeneralConfigurationShowsTheSavedSettingsAndSavesTheChosenVersionAndImportProcess()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -13,7 +13,7 @@ Public Class xFEC670011Tests
         Dim Saved = Configuration.GetGeneralConfig()
         Saved.DirectorioLayers = "C:\Facturak\Layers"
         Saved.PaCUrl = "http://localhost/pac"
-        Saved.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
+        Saved.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CINCO
         Saved.ImportProcessPrefacturas = 0
         Configuration.Save(Saved)
         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC670011")
@@ -25,6 +25,11 @@ Public Class xFEC670011Tests
             Assert.Equal("http://localhost/pac", Screen.Controls.Find("slcPaCUrl", True).Single().Text)
             Assert.Empty(Answers.Texts)
             Dim Version = CType(Screen.Controls.Find("cmbVersionCFD", True).Single(), DevExpress.XtraEditors.ComboBoxEdit)
+            Version.SelectedItem = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40.ToString()
+            CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Catálogos SAT").PerformClick()
+            Application.DoEvents()
+            Assert.Equal({"¿Desea migrar la configuración a CFDI 4.0?", "Catalogos de SAT descargados de manera satisfactoria"}, Answers.Texts)
+            Assert.Equal(40, CInt(Configuration.GetGeneralConfig().CFDVersion))
             Version.SelectedItem = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CINCO.ToString()
             CType(Screen.Controls.Find("cmbImportProcessPrefacturas", True).Single(), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = 1
             CType(GetType(xFEC670011).GetField("BarButtonItem1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevExpress.XtraBars.BarItem).PerformClick()

@@ -234,7 +234,8 @@ namespace DevExpress.XtraBars
         }
         protected internal override ToolStripItem CreateToolStripItem(BarItemLink link, LinkHost host)
         {
-            var ed = edit != null ? edit.CreateEditorFor() : new TextEdit();
+            if (edit == null) return base.CreateToolStripItem(link, host); // no editor: the item shows as its caption
+            var ed = edit.CreateEditorFor();
             int w = EditWidth > 0 ? EditWidth : Width > 0 ? Width : 100;
             ed.Width = w; ed.Height = 20; ed.EditValue = editValue;
             ed.EditValueChanged += (s, e) => EditValue = ((BaseEdit)s).EditValue;
@@ -244,6 +245,7 @@ namespace DevExpress.XtraBars
         }
         protected override void UpdateToolStripItem(ToolStripItem t)
         {
+            if (!(t is ToolStripControlHost)) { base.UpdateToolStripItem(t); return; }
             var link = t.Tag as BarItemLink;
             t.Enabled = Enabled; t.Visible = IsVisible && (link == null || link.Visible);
             t.ToolTipText = !string.IsNullOrEmpty(Caption) ? Caption : Description;
