@@ -26,4 +26,37 @@ Public Class xFCP100010Tests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' T02: at a daily hour gone by since its last check, the started monitor runs the cancellation engine's cycle (the customers'
+    ''' answers and the suppliers' requests) and logs its steps.
+    ''' </summary>
+    <Fact>
+    Public Sub DailyHourRunsTheCancellationEnginesCycle()
+        Dim Bal As New CLS_CancelacionConfig_BAL()
+        Dim Settings = Bal.LoadConfiguration()
+        Settings.DailyHour = Now.AddMinutes(-1).ToString("HH:mm:ss")
+        Settings.AutomaticEnabled = True
+        Bal.SaveConfiguration(Settings)
+        Dim Logged = Function(Monitor As Form) CType(xFoliosTests.Part(Monitor, "LogListView"), ListView).Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToList()
+        Dim Run = Function() As List(Of String)
+                      IO.File.Delete(IO.Path.Combine(Environment.CurrentDirectory, "MonitoreoFacturas.date"))
+                      Using Answers As New xFoliosTests.Answers, Monitor As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFCP100010"})
+                          Monitor.Show()
+                          Dim Limit As Date = Now.AddSeconds(60)
+                          Do Until Logged(Monitor).Any(Function(l) l.Contains("El proceso")) OrElse Now > Limit
+                              Application.DoEvents()
+                              Threading.Thread.Sleep(20)
+                          Loop
+                          Return Logged(Monitor)
+                      End Using
+                  End Function
+
+        xFEC500010Tests.WithStamping(Sub()
+                                         Dim Done As List(Of String) = Run()
+                                         Assert.Contains(Done, Function(l) l.Contains("Cancelaciones pendientes por respuesta de clientes:"))
+                                         Assert.Contains(Done, Function(l) l.Contains("Cancelaciones pendientes por responder a proveedores:"))
+                                         Assert.True(Done.Any(Function(l) l.Contains("El proceso se realizó correctamente!")), String.Join(vbLf, Done))
+                                     End Sub)
+    End Sub
+
 End Class

@@ -19,6 +19,8 @@ Public Class xFCC100010
     Private Sub xFNC100010_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             FormNameBarStaticItem.Caption = Name 'Fill the name of the form
+            ' Opened alone (not from the monitor), it shows the saved configuration.
+            If CancelacionConfigInfo Is Nothing Then CancelacionConfigInfo = CancelacionConfigBAL.LoadConfiguration()
             FillControls()
         Catch ex As Exception
             MessageBox.Show(String.Format("xFNC100010_Load: {0}", ex.Message), "Información!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

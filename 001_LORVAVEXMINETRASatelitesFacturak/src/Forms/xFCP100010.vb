@@ -16,8 +16,6 @@ Public Class xFCP100010
 
     Private ForzarMonitoreo As Boolean = False
 
-    Private contadorFake As Integer = 0
-
 #Region "Methods Form"
     Private Sub xFCP100010_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
@@ -396,26 +394,16 @@ Public Class xFCP100010
 
     Private Function SearchFacturasCancelacion()
         Try
-            ' The first three calls log an error and return False. The fourth logs success,
-            ' returns True and resets the counter.
-            Select Case contadorFake
-                Case 0
-                    Log(String.Format("El proceso tuvo un error!"))
-                    contadorFake += 1
-                    Return False
-                Case 1
-                    Log(String.Format("El proceso tuvo un error! - Reintento {0}", contadorFake))
-                    contadorFake += 1
-                    Return False
-                Case 2
-                    Log(String.Format("El proceso tuvo un error! - Reintento {0}", contadorFake))
-                    contadorFake += 1
-                    Return False
-                Case Else
-                    Log(String.Format("El proceso se realizó correctamente! - Reintento {0}", contadorFake))
-                    contadorFake = 0
-                    Return True
-            End Select
+            ' The cancellation engine's cycle, as CancelaNET's monitor runs it: the customers' answers to the requests in
+            ' process, the suppliers' requests to answer, and the requests completed from the received CFDIs.
+            Dim Mensajes As New List(Of String)
+            Dim CancelacionCFDI As New CLS_CancelacionCFDI()
+            Dim Correcto As Boolean = CancelacionCFDI.ConsultarRespuestasPendientesDeClientes(0, Mensajes)
+            Correcto = CancelacionCFDI.ConsultarRespuestasPendientesAProveedores(Mensajes) AndAlso Correcto
+            CancelacionCFDI.AutoCompletarInformacionComprobantes()
+            Call ListOfCatch(Mensajes)
+            Log(If(Correcto, "El proceso se realizó correctamente!", String.Format("El proceso tuvo un error! - Reintento {0}", CheckAttemps)))
+            Return Correcto
         Catch ex As Exception
             Throw New Exception(String.Format("SearchFacturasCancelacion: {0}", ex.Message))
         End Try
