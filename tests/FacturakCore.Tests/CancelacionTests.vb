@@ -1,33 +1,12 @@
-Imports System.Configuration
-Imports LORVAVEX.PROCNASA.DataAccess
 Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityLayer
 
 ''' <summary>
-''' Solicitudes de cancelación (libro eFactCancelacion, que la prueba registra y quita): una solicitud en proceso sigue
+''' Solicitudes de cancelación (libro eFactCancelacion de la instalación): una solicitud en proceso sigue
 ''' pendiente; al quedar cancelada deja de estarlo y toma su fecha de cancelación.
 ''' </summary>
 Public Class CancelacionTests
-    Implements IDisposable
 
-    Private ReadOnly BookKey As Integer
     Private ReadOnly m_Connection As String = Settings.Value("SystemConnectionString")
-
-    Public Sub New()
-        ' The test's book gets the highest key, so that it is the active book of its name while the test runs.
-        BookKey = CInt(SqlHelper.ExecuteScalar("select isnull(max(CVE_BLOQ), 0) + 1000 from dbconf_bloq", m_Connection))
-        SqlHelper.ExecuteNonQuery(String.Format("insert into dbconf_bloq (CVE_BLOQ, DES_BLOQ, DESCRIPCION, ESTATUS) values ({0}, 'eFactCancelacion', 'Cancelaciones de prueba', 'A')", BookKey), m_Connection)
-        SqlHelper.ExecuteNonQuery(String.Format("insert into dbmaestra (CVE_BLOQ, TAB_ENC, TAB_DET) values ({0}, 'dbENC{0}', 'dbDET{0}')", BookKey), m_Connection)
-        SqlHelper.ExecuteNonQuery(String.Format("create table dbENC{0} (NUM_DOC int not null primary key, FHA_ALTA datetime null, USUARIO nvarchar(50) null, ULTIMOUSR nvarchar(50) null, " &
-                                                "Tipo int null, RFCEmisor nvarchar(20) null, RFCReceptor nvarchar(20) null, EmailEmisor nvarchar(250) null, EmailReceptor nvarchar(250) null, UUID nvarchar(50) null, " &
-                                                "FolioSerie nvarchar(25) null, FolioNumber int null, TipoComprobante nvarchar(5) null, FechaEmision datetime null, Total float null, " &
-                                                "EstatusCancelacion nvarchar(10) null, FechaCancelacion datetime null, FechaSolicitud datetime null)", BookKey), m_Connection)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        SqlHelper.ExecuteNonQuery(String.Format("delete from dbmaestra where CVE_BLOQ = {0}", BookKey), m_Connection)
-        SqlHelper.ExecuteNonQuery(String.Format("delete from dbconf_bloq where CVE_BLOQ = {0}", BookKey), m_Connection)
-        SqlHelper.ExecuteNonQuery(String.Format("IF EXISTS (SELECT name FROM sysobjects WHERE name = 'dbENC{0}') DROP TABLE dbENC{0}", BookKey), m_Connection)
-    End Sub
 
     <Fact>
     Public Sub UnaSolicitudEnProcesoSiguePendienteHastaQuedarCancelada()

@@ -370,13 +370,13 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
         End Function
 
         ''' <summary>
-        ''' The capture of policies of that name (PolizaCxC, PolizaCxP), registered the first time; its Id is the
-        ''' capture id of the movements.
+        ''' The capture of policies of that name (PolizaCxC, PolizaCxP), registered the first time with the current month as
+        ''' its process period; its Id is the capture id of the movements.
         ''' </summary>
         Public Function GetCapturaPolizaCxC_CxP(ByVal Captura As String) As eBook.EntityObjects.CLS_PolicyConfigInfo
             Dim Config = Captures.FindFirst("Captura = @p0", Captura)
             If Config IsNot Nothing Then Return Config
-            Config = New eBook.EntityObjects.CLS_PolicyConfigInfo With {.Captura = Captura}
+            Config = New eBook.EntityObjects.CLS_PolicyConfigInfo With {.Captura = Captura, .AnioProceso = Today.Year, .MesProceso = Today.Month}
             Captures.Save(Config)
             Return Config
         End Function

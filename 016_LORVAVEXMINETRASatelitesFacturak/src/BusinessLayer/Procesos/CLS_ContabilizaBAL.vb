@@ -89,10 +89,10 @@ Namespace BusinessLayer.Procesos
                                                                                  "", "", 0.0, FechaPoliza, _FolioPoliza, _IdCapturaPoliza, False, "", "", 0))
 
                 If String.Compare(BookDoc.dtEnc.Rows(0)("AfectaIVAenPagosCxC"), "S", True) = 0 Then
-                    InsertaPagoFacturaCxC_CargoIVAxTrasladar(CveCtaCliente, NumFactura, CantidadIvaTrasladado, CveCtaIva16,
-                                                         NumFacturaEncPol, FechaPoliza, _FolioPoliza, _IdCapturaPoliza, False, "50")
-                    InsertaPagoFacturaCxC_CreditoIVAtrasladado(CveCtaCliente, NumFactura, CantidadIvaTrasladado, CveCtaIvaTrasladado,
-                                                       NumFacturaEncPol, FechaPoliza, _FolioPoliza, _IdCapturaPoliza, "", False)
+                    _ListPoliza.Add(InsertaPagoFacturaCxC_CargoIVAxTrasladar(CveCtaCliente, NumFactura, CantidadIvaTrasladado, CveCtaIva16,
+                                                         NumFacturaEncPol, FechaPoliza, _FolioPoliza, _IdCapturaPoliza, False, "50"))
+                    _ListPoliza.Add(InsertaPagoFacturaCxC_CreditoIVAtrasladado(CveCtaCliente, NumFactura, CantidadIvaTrasladado, CveCtaIvaTrasladado,
+                                                       NumFacturaEncPol, FechaPoliza, _FolioPoliza, _IdCapturaPoliza, "", False))
                 End If
 
                 Dim _PolicyBAL1 As New CLS_PolizaBAL("ePoliza")
