@@ -1,5 +1,4 @@
 using System;
-using System.Configuration;
 using System.Data;
 using System.Data.Common;
 using LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer;
@@ -28,7 +27,7 @@ namespace LORVAVEX.MINETRA.Satelites.Guardata.Core.DataLayer
         /// <summary>Per supplier, the amounts paid in the month and their VAT.</summary>
         public DataTable GetDIOT(int Year, int Month)
         {
-            string name = ConfigurationManager.AppSettings["SqlProvider"];
+            string name = PROCNASA.BusinessLayer.CLS_Config99.AppSetting("SqlProvider");
             if (string.IsNullOrWhiteSpace(name)) name = "System.Data.SqlClient";
             Type type = name.Contains(",") ? Type.GetType(name, false) : null;
             DbProviderFactory factory = type != null ? (DbProviderFactory)type.GetField("Instance").GetValue(null) : DbProviderFactories.GetFactory(name);
