@@ -13,22 +13,29 @@ Public Class FacturakServiceHostTests
         Return svc
     End Function
 
+    ''' <summary>
+    ''' S01: the template requests that xFEC530130 lists are the documents of the installation's book eFact_RequestTemplate;
+    ''' the service gives a request's layout once the file made for it is attached to it.
+    ''' </summary>
     <Fact>
     Public Sub LaPlantillaDeUnaSolicitudSeDescargaSoloCuandoEstaLista()
-        Dim reports As New CLS_ReportBAL With {.ConnectionString = Connection}
-        Dim ready As Integer = reports.Save(New CLS_ReportInfo With {.Name = "Solicitud " & Guid.NewGuid().ToString("N"), .fileName = "Factura.rpt", .fileData = {1, 2, 3}}, Nothing)
-        Dim pending As Integer = reports.Save(New CLS_ReportInfo With {.Name = "Solicitud " & Guid.NewGuid().ToString("N")}, Nothing)
-        Try
-            Dim svc As CLS_FacturakServiceProxy = ActiveProxy()
-            Assert.Equal(1, svc.GetStatusForRequest(ready))
-            Assert.Equal(0, svc.GetStatusForRequest(pending))
-            Dim layout As CLS_ReportInfo = svc.GetReportInfo(ready)
-            Assert.Equal("Factura.rpt", layout.fileName)
-            Assert.Equal(New Byte() {1, 2, 3}, layout.fileData)
-        Finally
-            reports.Delete(ready)
-            reports.Delete(pending)
-        End Try
+        LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString = Connection
+        Dim request = Function(Regimen As Integer) LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook(CLS_RequestTemplateBAL.BookName, New List(Of CLS_FieldValues) From {
+            New CLS_FieldValues("TRec", 1D, FieldType.decimal_data), New CLS_FieldValues("Regimen", CDec(Regimen), FieldType.decimal_data), New CLS_FieldValues("Date_DSC", 5D, FieldType.decimal_data)}, Nothing)
+        Dim ready As Integer = request(1), pending As Integer = request(2)
+        ' The layout made for the first request, attached to it where the service keeps it.
+        Call New CLS_FileAttach With {.ConnectionString = Connection}.Save(New CLS_FileAttachInfo With {.ProgramSec = CLS_RequestTemplateBAL.BookName, .IdSec = ready, .FileName = "Factura.rpt", .FileData = {1, 2, 3}})
+
+        Dim list As DataRow() = New CLS_RequestTemplateBAL With {.ConnectionString = Connection}.GetRequestTable().Select(String.Format("Id_RequestTemplate IN ({0}, {1})", ready, pending), "Id_RequestTemplate")
+
+        Assert.Equal({1, 2}, list.Select(Function(r) CInt(r("Regimen"))).ToArray())
+        Assert.Equal(5, CInt(list(0)("Date_DSC")))
+        Dim svc As CLS_FacturakServiceProxy = ActiveProxy()
+        Assert.Equal(1, svc.GetStatusForRequest(ready))
+        Assert.Equal(0, svc.GetStatusForRequest(pending))
+        Dim layout As CLS_ReportInfo = svc.GetReportInfo(ready)
+        Assert.Equal("Factura.rpt", layout.fileName)
+        Assert.Equal(New Byte() {1, 2, 3}, layout.fileData)
     End Sub
 
     <Fact>

@@ -29,6 +29,7 @@ Namespace BusinessLayer
                              "CveCtaDolaresComplem", "CveCtaUtilidadPerdidaDolares", "CveCtaUtilidadUSD", "CveCtaPerdidaUSD", "CxCContabilizaCtasOrden", "CtaDevengarOrden",
                              "CtaBancoOrden", "CtaClienteOrden"}},
             {"Seguros", {"Cve_Movto", "Forma_Pago"}},
+            {CLS_RequestTemplateBAL.BookName, {"#TRec", "#Regimen", "#Date_DSC"}},
             {"Bitácora CFDI", {"ClienteMinetra", "Cliente", "Nombre Cliente", "Tabla Cliente", "Emisor", "PDF", "XML", "TipoDocumento", "FolioInterno", "@Fecha", "Usuario", "Estatus"}}}
 
         ''' <summary>Las estructuras de los libros de Facturak.</summary>

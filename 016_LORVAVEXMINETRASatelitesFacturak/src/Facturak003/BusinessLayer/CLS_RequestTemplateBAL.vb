@@ -2,13 +2,16 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.DataLayer
 
 Namespace EntityObjects
 
-    ''' <summary>Una solicitud de plantilla (layout) al servicio de Facturak: tipo (1 uso, 2 receptor), régimen, fecha y estatus.</summary>
+    ''' <summary>
+    ''' Una solicitud de plantilla (layout) al servicio de Facturak: tipo (1 uso, 2 receptor), régimen (1 el tipo de comprobante,
+    ''' 2 la plantilla de impresión que recibe el layout), el Id de ese tipo o plantilla (Date_DSC) y el estatus que da el servicio.
+    ''' </summary>
     Public Class CLS_RequestTemplateInfo
         Public Property Id_RequestTemplate As Integer
         Public Property Selected As Boolean
         Public Property TRec As Integer
-        Public Property Regimen As String
-        Public Property Date_DSC As Date
+        Public Property Regimen As Integer
+        Public Property Date_DSC As Integer
         Public Property estatus As Integer
     End Class
 
@@ -32,7 +35,7 @@ Namespace BusinessLayer
             Dim table As String = HeaderTableName(ConnectionString, BookName)
             If String.IsNullOrEmpty(table) Then Return result
             For Each row As DataRow In QueryTable(ConnectionString, String.Format("select NUM_DOC, TRec, Regimen, Date_DSC from {0} where NUM_DOC > 0 order by NUM_DOC", table)).Rows
-                result.Rows.Add(row("NUM_DOC"), False, If(IsDBNull(row("TRec")), 0, row("TRec")), row("Regimen").ToString(), If(IsDBNull(row("Date_DSC")), DBNull.Value, row("Date_DSC")), 0)
+                result.Rows.Add(row("NUM_DOC"), False, CInt(Val(row("TRec").ToString())), CInt(Val(row("Regimen").ToString())), CInt(Val(row("Date_DSC").ToString())), 0)
             Next
             Return result
         End Function
