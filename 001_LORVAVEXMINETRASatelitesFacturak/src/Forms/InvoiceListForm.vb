@@ -183,21 +183,23 @@ Public Class InvoiceListForm
 
         Try
 
-            Dim dbENC221 As String = "dbENC221"
-            Dim dbENC156 As String = "dbENC156"
-            Dim dbENC206 As String = "dbENC206"
-            Dim dtPendientesRespuesta As DataTable
+            Dim dbENC221 As String = getTablaSolicitudes()
+            Dim dtPendientesRespuesta As New DataTable
             Dim sCommand As String
 
-            ' Inner joins keep only rows of the first table that have a match in both joined
-            ' tables. Rows with NUM_DOC of zero or less are excluded. The grid columns bind by
-            ' field name to the columns this select returns.
-            sCommand = String.Format("select * from {0} " & _
-                                     "inner Join {1} on {1}.NUM_DOC = {0}.ComprobanteId " & _
-                                     "inner Join {2} on {2}.NUM_DOC = {0}.OperacionId " & _
-                                     "where {0}.NUM_DOC > 0 and {0}.Tipo = 0", dbENC221, dbENC156, dbENC206)
+            For Each Libros As DataRow In getLibrosSolicitudes(dbENC221).Rows
+                Dim dbENC156 As String = "dbENC" & CInt(Libros("ComprobanteBookId"))
+                Dim dbENC206 As String = "dbENC" & CInt(Libros("OperacionBookId"))
+                ' Inner joins keep only rows of the first table that have a match in both joined
+                ' tables. Rows with NUM_DOC of zero or less are excluded. The grid columns bind by
+                ' field name to the columns this select returns.
+                sCommand = String.Format("select * from {0} " & _
+                                         "inner Join {1} on {1}.NUM_DOC = {0}.ComprobanteId " & _
+                                         "inner Join {2} on {2}.NUM_DOC = {0}.OperacionId " & _
+                                         "where {0}.NUM_DOC > 0 and {0}.Tipo = 0", dbENC221, dbENC156, dbENC206)
 
-            dtPendientesRespuesta = PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sCommand, ConnectionString)
+                dtPendientesRespuesta.Merge(PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sCommand, ConnectionString), False, MissingSchemaAction.Add)
+            Next
 
             Return dtPendientesRespuesta
 
@@ -212,19 +214,21 @@ Public Class InvoiceListForm
 
         Try
 
-            Dim dbENC221 As String = "dbENC221"
-            Dim dbENC156 As String = "dbENC156"
-            Dim dbENC206 As String = "dbENC206"
-            Dim dtPendientesRespuesta As DataTable
+            Dim dbENC221 As String = getTablaSolicitudes()
+            Dim dtPendientesRespuesta As New DataTable
             Dim sCommand As String
 
-            ' This query matches getPendientesRespuesta except for the Tipo filter.
-            sCommand = String.Format("select * from {0} " & _
-                                     "inner Join {1} on {1}.NUM_DOC = {0}.ComprobanteId " & _
-                                     "inner Join {2} on {2}.NUM_DOC = {0}.OperacionId " & _
-                                     "where {0}.NUM_DOC > 0 and {0}.Tipo = 1", dbENC221, dbENC156, dbENC206)
+            For Each Libros As DataRow In getLibrosSolicitudes(dbENC221).Rows
+                Dim dbENC156 As String = "dbENC" & CInt(Libros("ComprobanteBookId"))
+                Dim dbENC206 As String = "dbENC" & CInt(Libros("OperacionBookId"))
+                ' This query matches getPendientesRespuesta except for the Tipo filter.
+                sCommand = String.Format("select * from {0} " & _
+                                         "inner Join {1} on {1}.NUM_DOC = {0}.ComprobanteId " & _
+                                         "inner Join {2} on {2}.NUM_DOC = {0}.OperacionId " & _
+                                         "where {0}.NUM_DOC > 0 and {0}.Tipo = 1", dbENC221, dbENC156, dbENC206)
 
-            dtPendientesRespuesta = PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sCommand, ConnectionString)
+                dtPendientesRespuesta.Merge(PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sCommand, ConnectionString), False, MissingSchemaAction.Add)
+            Next
 
             Return dtPendientesRespuesta
 
@@ -240,16 +244,18 @@ Public Class InvoiceListForm
     Public Function getAcuseCancelado(ByVal ComprobanteID As Integer)
         Try
 
-            Dim dbENC221 As String = "dbENC221"
-            Dim dbENC156 As String = "dbENC156"
-            Dim dtAcuseCancelado As DataTable
+            Dim dbENC221 As String = getTablaSolicitudes()
+            Dim dtAcuseCancelado As New DataTable
             Dim sCommand As String
 
-            sCommand = String.Format("select * from {0} " &
-                                     "inner Join {1} on {1}.NUM_DOC = {0}.ComprobanteId " &
-                                     "where {0}.NUM_DOC > 0 and {1}.NUM_DOC = '{2}'", dbENC221, dbENC156, ComprobanteID)
+            For Each Libros As DataRow In getLibrosSolicitudes(dbENC221).Rows
+                Dim dbENC156 As String = "dbENC" & CInt(Libros("ComprobanteBookId"))
+                sCommand = String.Format("select * from {0} " &
+                                         "inner Join {1} on {1}.NUM_DOC = {0}.ComprobanteId " &
+                                         "where {0}.NUM_DOC > 0 and {1}.NUM_DOC = '{2}'", dbENC221, dbENC156, ComprobanteID)
 
-            dtAcuseCancelado = PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sCommand, ConnectionString)
+                dtAcuseCancelado.Merge(PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sCommand, ConnectionString), False, MissingSchemaAction.Add)
+            Next
 
             If dtAcuseCancelado IsNot Nothing And dtAcuseCancelado.Rows.Count > 0 Then
                 If dtAcuseCancelado.Rows(0)("AcuseCancelado") IsNot DBNull.Value Then
@@ -267,10 +273,25 @@ Public Class InvoiceListForm
         End Try
     End Function
 
+    ''' <summary>The table of the cancellation requests' book (eFactCancelacion), looked up by its name.</summary>
+    Private Function getTablaSolicitudes() As String
+        Return "dbENC" & New CoreFoundation.eBook.BusinessLayer.CLS_Book().GetId(CLS_FacturasCancelacion_BAL.BookName)
+    End Function
+
+    ''' <summary>
+    ''' The comprobante and operation books that the requests name (ComprobanteBookId, OperacionBookId): the lists join each
+    ''' pair's tables (dbENC&lt;book id&gt;).
+    ''' </summary>
+    Private Function getLibrosSolicitudes(ByVal dbENC221 As String) As DataTable
+        Return PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(String.Format("select distinct ComprobanteBookId, OperacionBookId from {0} " &
+                                                                            "where NUM_DOC > 0 and ComprobanteBookId > 0 and OperacionBookId > 0", dbENC221), ConnectionString)
+    End Function
+
     Public Function getVerifyUUID(ByVal UUID As String)
         Try
 
-            Dim dbENC148 As String = "dbENC148"
+            ' The received CFDs' book (ValidaNET), whose UUIDs the answers need.
+            Dim dbENC148 As String = "dbENC" & New CoreFoundation.eBook.BusinessLayer.CLS_Book().GetId(DataLayer.CLS_ReceivedComprobanteDAO.BookName)
             Dim dtVerificaUUID As DataTable
             Dim sCommand As String
 

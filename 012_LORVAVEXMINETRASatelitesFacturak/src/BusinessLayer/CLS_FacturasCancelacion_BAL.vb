@@ -246,6 +246,12 @@ Public Class CLS_FacturasCancelacion_BAL
         End With
         Fields.Add(Field)
 
+        ' The request's comprobante and operation, which the engine saves and the pending list (InvoiceListForm) joins.
+        For Each Name As String In {"ComprobanteId", "ComprobanteBookId", "OperacionId", "OperacionBookId"}
+            Fields.Add(New CLS_Template_Fields With {.SectionType = "E"c, .FieldType = "NUMERO", .FieldName = Name, .Description = Name,
+                                                    .Coord_X = 5, .Coord_Y = 303 + 22 * (Fields.Count - 14), .Width = 112, .TabIndex = 4 * Fields.Count})
+        Next
+
         Return Fields
     End Function
 

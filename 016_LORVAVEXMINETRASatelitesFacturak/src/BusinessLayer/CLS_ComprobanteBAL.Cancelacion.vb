@@ -37,7 +37,8 @@ Namespace BusinessLayer
             End If
             Call New CLS_FacturasCancelacion_BAL().Save(New CLS_FacturasCancelacion_Info With {.Tipo = CLS_FacturasCancelacion_Info.eTipoCancelacion.Cliente, .UUID = Info.UUID,
                 .RFCEmisor = Info.EmisorRFC, .RFCReceptor = Info.ReceptorRfc, .EmailReceptor = Info.Email, .FolioSerie = Info.FolioSeries, .FolioNumber = CInt(Val(Info.FolioNumber)),
-                .FechaEmision = Info.InvoiceDate, .Total = Info.Total, .EstatusCancelacion = Info.EstatusCancelacion, .FechaSolicitud = Now})
+                .FechaEmision = Info.InvoiceDate, .Total = Info.Total, .EstatusCancelacion = Info.EstatusCancelacion, .FechaSolicitud = Now,
+                .ComprobanteId = Info.Id, .ComprobanteBookId = Info.ComprobanteBookId, .OperacionId = Info.OperationId, .OperacionBookId = Info.OperationBookId})
             Return True
         End Function
 

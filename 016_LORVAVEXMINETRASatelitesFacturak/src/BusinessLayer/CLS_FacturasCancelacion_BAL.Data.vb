@@ -142,6 +142,10 @@ Namespace DataLayer
             Public Property EstatusCancelacion As String
             Public Property FechaCancelacion As Date
             Public Property FechaSolicitud As Date
+            Public Property ComprobanteId As Integer
+            Public Property ComprobanteBookId As Integer
+            Public Property OperacionId As Integer
+            Public Property OperacionBookId As Integer
         End Class
 
         Private ReadOnly m_Book As New CLS_EntityBook(Of CLS_CancelacionRow)(BusinessLayer.CLS_FacturasCancelacion_BAL.BookName)
@@ -164,14 +168,16 @@ Namespace DataLayer
             Return New CLS_FacturasCancelacion_Info With {.Id = r.Id, .Tipo = r.Tipo, .RFCEmisor = r.RFCEmisor, .RFCReceptor = r.RFCReceptor, .EmailEmisor = r.EmailEmisor,
                 .EmailReceptor = r.EmailReceptor, .UUID = r.UUID, .FolioSerie = r.FolioSerie, .FolioNumber = r.FolioNumber, .TipoComprobante = r.TipoComprobante,
                 .FechaEmision = r.FechaEmision, .Total = r.Total, .EstatusCancelacion = CType(CInt(Val(If(r.EstatusCancelacion, "0"))), CLS_ComprobanteInfo.eEstatusCancelacion),
-                .FechaCancelacion = r.FechaCancelacion, .FechaSolicitud = r.FechaSolicitud}
+                .FechaCancelacion = r.FechaCancelacion, .FechaSolicitud = r.FechaSolicitud, .ComprobanteId = r.ComprobanteId, .ComprobanteBookId = r.ComprobanteBookId,
+                .OperacionId = r.OperacionId, .OperacionBookId = r.OperacionBookId}
         End Function
 
         Friend Function Save(ByVal Info As CLS_FacturasCancelacion_Info) As Integer
             Return m_Book.Save(New CLS_CancelacionRow With {.Tipo = Info.Tipo, .RFCEmisor = Info.RFCEmisor, .RFCReceptor = Info.RFCReceptor, .EmailEmisor = Info.EmailEmisor,
                 .EmailReceptor = Info.EmailReceptor, .UUID = Info.UUID, .FolioSerie = Info.FolioSerie, .FolioNumber = Info.FolioNumber, .TipoComprobante = Info.TipoComprobante,
                 .FechaEmision = Info.FechaEmision, .Total = Info.Total, .EstatusCancelacion = CStr(CInt(Info.EstatusCancelacion)), .FechaCancelacion = Info.FechaCancelacion,
-                .FechaSolicitud = Info.FechaSolicitud}, Info.Id)
+                .FechaSolicitud = Info.FechaSolicitud, .ComprobanteId = Info.ComprobanteId, .ComprobanteBookId = Info.ComprobanteBookId, .OperacionId = Info.OperacionId,
+                .OperacionBookId = Info.OperacionBookId}, Info.Id)
         End Function
 
         Friend Function UpdateEstatus(ByVal Info As CLS_FacturasCancelacion_Info) As Integer
