@@ -56,7 +56,7 @@ Partial Public Class xFEC500210
     ''' </summary>
     Private GeneralConfigBAL As New Global.LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_GeneralConfigBAL
     Private GeneralConfig As Global.LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo
-    Private HamptomOnQConfigInfo As Global.LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Interfaces.CLS_GalbedexOnQInfo
+    Private HamptomOnQConfigInfo As New Global.LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Interfaces.CLS_GalbedexOnQInfo
     Private PreFacturasPorUsuario As Boolean = True
     ''' <summary>
     ''' These are public fields, not properties, so callers can change them at any time without

@@ -145,7 +145,7 @@ Partial Public Class xFEC500211
     ''' This field has the same type as QR_Micros_ConfigInfo but is a separate reference, so
     ''' assigning one does not set the other.
     ''' </summary>
-    Private HamptomOnQConfigInfo As EntityObjects.Interfaces.CLS_GalbedexOnQInfo
+    Private HamptomOnQConfigInfo As New EntityObjects.Interfaces.CLS_GalbedexOnQInfo
     ''' <summary>
     ''' Both rates start at 0 until they are assigned, so reading them before the configuration is
     ''' loaded gives 0 rather than an error.

@@ -135,7 +135,7 @@ Partial Public Class xFEC500213
     ''' Stays Nothing until assigned, so it cannot be read during construction.
     ''' </summary>
     Dim GeneralConfig As CLS_GeneralConfigInfo
-    Dim HamptomOnQConfigInfo As CLS_GalbedexOnQInfo
+    Dim HamptomOnQConfigInfo As New CLS_GalbedexOnQInfo
 
     ''' <summary>
     ''' Starts as True for every new instance of the form.

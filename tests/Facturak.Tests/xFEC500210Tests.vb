@@ -47,7 +47,7 @@ Public Class xFEC500210Tests
         GeneratesCheckedPreInvoice("PFT", Function() FacturakStart.OpenScreen("xFEC500210"))
     End Sub
 
-    ''' <summary>A pre-invoice that re-issues an earlier one of its series (ExtraNumerico8) is stamped, and the earlier invoice gets its credit note: a comprobante of an Egreso series related to the earlier invoice's UUID.</summary>
+    ''' <summary>A pre-invoice that re-issues an earlier one of its series (ExtraNumerico8) is stamped outside the OnQ import mode, and the earlier invoice gets its credit note: a comprobante of an Egreso series related to the earlier invoice's UUID.</summary>
     <Fact>
     Public Sub ReissuingPreInvoiceGeneratesCreditNoteOfTheEarlierInvoice()
         Dim Tipos As New CLS_TipoComprobanteBAL
@@ -62,7 +62,7 @@ Public Class xFEC500210Tests
                 Assert.Contains(New CLS_BookDataset("eFact_Cfds" & Today.ToString("yyyyMM")).HeaderTable.Rows.Cast(Of DataRow)().Select(Function(r) r("CFDXML").ToString()),
                                 Function(x) x.Contains("TipoDeComprobante=""E""") AndAlso x.Contains(String.Format("<cfdi:CfdiRelacionado UUID=""{0}""", Invoice.UUID)))
                 Assert.True(New CLS_OperacionBAL().GetOperacion(Serie, Reissue).IsGenerated)
-            End Sub)
+            End Sub, OnQ:=False)
     End Sub
 
     ''' <summary>Opens the screen, checks a new pre-invoice of the series and presses its Generar Factura.</summary>
@@ -83,8 +83,8 @@ Public Class xFEC500210Tests
             End Sub)
     End Sub
 
-    ''' <summary>Runs Action with the invoices' series Name assigned to the user, in the OnQ import mode with Name as its tickets series, and ready to stamp.</summary>
-    Private Shared Sub WithPreInvoices(ByVal Name As String, ByVal Action As Action(Of CLS_SerieInfo))
+    ''' <summary>Runs Action with the invoices' series Name assigned to the user, in the OnQ import mode with Name as its tickets series (or in the installation's import mode), and ready to stamp.</summary>
+    Private Shared Sub WithPreInvoices(ByVal Name As String, ByVal Action As Action(Of CLS_SerieInfo), Optional ByVal OnQ As Boolean = True)
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
@@ -93,7 +93,7 @@ Public Class xFEC500210Tests
         xFED140010Tests.VerifyBook("eFact_UserSerie", "AsignadoAUsuario:TEXTO", "Serie:TEXTO")
         Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", Name)}, Nothing)
         Try
-            xFEC500213Tests.WithOnQ(Sub() xFEC500010Tests.WithStamping(Sub() Action(Serie)), Name)
+            If OnQ Then xFEC500213Tests.WithOnQ(Sub() xFEC500010Tests.WithStamping(Sub() Action(Serie)), Name) Else xFEC500010Tests.WithStamping(Sub() Action(Serie))
         Finally
             Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
             Document.SetNumDocto(Assignment)

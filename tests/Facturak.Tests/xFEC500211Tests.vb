@@ -19,7 +19,7 @@ Public Class xFEC500211Tests
         Call New CLS_Book().VerifyBookStruct(New CLS_BookStructure("Facturak", New CLS_BookInfo With {.Name = BookName, .Description = BookName, .Status = 0}, BookName, Template), False)
     End Sub
 
-    ''' <summary>F06: the edited customer data of a pre-invoice are saved to its document, with the use of CFDI of a named customer.</summary>
+    ''' <summary>F06: the edited customer data of a pre-invoice are saved to its document, with the use of CFDI of a named customer, outside the OnQ import mode too.</summary>
     <Fact>
     Public Sub EditedPreInvoiceIsSavedToItsDocument()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -51,7 +51,7 @@ Public Class xFEC500211Tests
 
         Dim GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
         Dim Process As Integer = GeneralConfig.ImportProcessPrefacturas
-        GeneralConfig.ImportProcessPrefacturas = 2
+        GeneralConfig.ImportProcessPrefacturas = 0
         Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
         Try
             Using Screen As New xFEC500211 With {.OperationInfo = New CLS_OperacionInfo With {.BookId = Book.Id, .Id = NumDoc, .FolioSerie = "HOTT"}}, Answers As New xFoliosTests.Answers
