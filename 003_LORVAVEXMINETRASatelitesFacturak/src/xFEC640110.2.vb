@@ -22,7 +22,7 @@ Partial Public Class xFEC640110
             Dim VerificarEstructura As Boolean
             ' The book structure is verified before the entry window opens, so the window is built
             ' against a checked layout.
-            objLibro.VerifyBookStruct(CLS_InterfazStoreProcedureBAL.GetBookStructure(_GetBusinessUnit()), VerificarEstructura)
+            objLibro.VerifyBookStruct(CLS_InterfazStoreProcedureBAL.GetBookStructure(Global.m.awd()), VerificarEstructura)
             Using XfrmLibro As New eBook.xEBC110014
                 With XfrmLibro
                     .BookId = objLibro.GetId(Global.p.a(-2138239288))
@@ -47,7 +47,7 @@ Partial Public Class xFEC640110
             Dim VerificarEstructura As Boolean
             ' Same steps as import VAT, but with the invoice-account interface and its own book
             ' key.
-            objLibro.VerifyBookStruct(CLS_InterfazMsDynamicsGPBAL.GetBookStructure(_GetBusinessUnit()), VerificarEstructura)
+            objLibro.VerifyBookStruct(CLS_InterfazMsDynamicsGPBAL.GetBookStructure(Global.m.awd()), VerificarEstructura)
             Using XfrmLibro As New eBook.xEBC110014
                 With XfrmLibro
                     .BookId = objLibro.GetId(Global.p.a(-2138239346))
