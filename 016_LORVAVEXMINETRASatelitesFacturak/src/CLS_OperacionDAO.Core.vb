@@ -185,7 +185,7 @@ Partial Public Class CLS_OperacionDAO
         New String() {"FormadePago", "nvarchar(100)"}, New String() {"Moneda", "nvarchar(10)"}, New String() {"Paridad", "decimal(18,6)"}, New String() {"NoControl", "nvarchar(100)"},
         New String() {"NodeOrden", "nvarchar(100)"}, New String() {"MotivoDescuento", "nvarchar(250)"}, New String() {"Descuento", "decimal(18,6)"}, New String() {"numIVA", "decimal(18,6)"},
         New String() {"TOT_Importe", "decimal(18,6)"}, New String() {"TotalaPagar", "decimal(18,6)"}, New String() {"IVACalculado", "decimal(18,6)"}, New String() {"Observaciones", "nvarchar(1000)"},
-        New String() {"Observaciones2", "nvarchar(1000)"}, New String() {"Observaciones3", "nvarchar(1000)"}, New String() {"Observaciones4", "nvarchar(1000)"},
+        New String() {"Observaciones2", "nvarchar(1000)"}, New String() {"Observaciones3", "nvarchar(1000)"}, New String() {"Observaciones4", "nvarchar(1000)"}, New String() {"Observaciones9", "nvarchar(1000)"}, New String() {"Departamento", "nvarchar(250)"},
         New String() {"IsGenerated", "int"}, New String() {"DesGenerado", "int"}, New String() {"UUID", "nvarchar(50)"}, New String() {"FolioSerie", "nvarchar(50)"}, New String() {"FolioNumber", "nvarchar(50)"},
         New String() {"ExtraNumerico7", "decimal(18,6)"}, New String() {"ExtraNumerico8", "decimal(18,6)"}, New String() {"ExtraNumerico9", "decimal(18,6)"}}
 

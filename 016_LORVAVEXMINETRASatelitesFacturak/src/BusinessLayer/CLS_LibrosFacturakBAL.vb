@@ -18,7 +18,7 @@ Namespace BusinessLayer
             {CLS_UserSucursalBAL.BookName, {"AsignadoAUsuario", "Sucursal"}},
             {DataLayer.CLS_DocumentoRelacionDAO.m_BookNamePrefix, {"#ComprobanteBookId", "#ComprobanteId", "FolioSeries", "FolioNumber", "@InvoiceDate", "ReceptorRFC", "ReceptorName", "#SubTotal",
                                                           "#IVA", "#Total", "UUID", "@FechaTimbrado", "Moneda", "#Paridad", "#OperationBookId", "#OperationId", "TipoRelacion", "#Monto", "#IsGenerated"}},
-            {"HEC740007", {"#NumDocto", "@FechaAVigencia", "#TipoExpedicion", "@FechaUltimaEdicion", "D:NumDeEmpleado"}},
+            {"HEC740007", {"#NumDocto", "@FechaAVigencia", "TipoExpedicion", "@FechaUltimaEdicion", "D:NumDeEmpleado"}},
             {"eProduct", {"Code", "Clave", "Descripcion", "Medida", "#ValorUnitario", "ClaveProdServ", "ClaveUnidad", "ObjetoImpuesto", "CveCtaContable", "#Recurrente",
                           "CodigoProducto", "#TipoCuenta", "#GeneraISH"}},
             {CLS_LeyendasFiscalesBAL.BookName, {"#OperationId", "#SerieId", "Serie", "Leyenda"}},
