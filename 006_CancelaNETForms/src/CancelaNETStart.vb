@@ -27,7 +27,7 @@ Public Module CancelaNETStart
 
     Public ReadOnly Screens As New List(Of CancelaNETScreen) From {
         New CancelaNETScreen With {.Code = "A", .Caption = "Configuración General", .Open = Function(Extra) New CancelacionConfigForm()},
-        New CancelaNETScreen With {.Code = "F", .Caption = "Certificados", .Open = Function(Extra) BookScreen(CLS_CertificadoBAL.BookName)},
+        New CancelaNETScreen With {.Code = "F", .Caption = "Certificados", .Open = Function(Extra) LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.FacturakStart.OpenScreen("Controls.xCertificados")},
         New CancelaNETScreen With {.Code = "H", .Caption = "Series/Folios", .Open = Function(Extra) BookScreen(CLS_SerieDAO.BookName)},
         New CancelaNETScreen With {.Code = "G", .Caption = "Control de Folios", .Open = Function(Extra) BookScreen(CLS_FoliosControlBAL.BookName)},
         New CancelaNETScreen With {.Code = "CFGA", .Caption = "Configuración Multiempresa", .Open = Function(Extra) New LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.Forms.xFEC140010()},

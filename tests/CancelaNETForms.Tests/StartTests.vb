@@ -41,6 +41,36 @@ Public Class StartTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' F (and its legacy code AD): Facturak's certificates control with the saved certificates; the active certificate is read
+    ''' from its row alone, so a row typed into the book itself (file paths where the certificate and key go) doesn't stop it.
+    ''' </summary>
+    <Fact>
+    Public Sub CertificatesOpenFacturaksCertificatesAndTheActiveOneIsRead()
+        LORVAVEX.PROCNASA.GLOBAL.CONFIG.Read()
+        Call New LORVAVEX.MINETRA.Satelites.CancelaNET.BusinessLayer.CLS_Cancelacion_CHK().ExecuteAssemblyBookStructure()
+        Dim Certificados As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoBAL()
+        Dim Tecleado As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook(LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoBAL.BookName,
+            New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Data", "/home/csd/empresa.cer"),
+                New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("KeyData", "/home/csd/empresa.key"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Active", 0)}, Nothing)
+        Dim Id As Integer = Certificados.Save(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo With {.SerialNumber = Guid.NewGuid().ToString("N").Substring(0, 20),
+                                                  .ValidFrom = Today.AddDays(-1), .ValidTo = Today.AddYears(5), .Data = Convert.ToBase64String({1, 2, 3}), .KeyFileBytes = {1}})
+        Try
+            Assert.Equal(Id, Certificados.GetCertificadoActivo(Now).Id)
+            Certificados.Delete(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo With {.Id = Tecleado})
+            For Each Code As String In {"F", "AD"}
+                Using Answers As New MessageAnswers(), Screen As Form = CancelaNETStart.OpenScreen(Code, "")
+                    Screen.Show()
+                    Application.DoEvents()
+                    Dim Control = Assert.IsType(Of LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.Controls.xCertificados)(Screen.Controls(0))
+                    Assert.Single(Control.dt.Select("CertificadoId = " & Id))
+                End Using
+            Next
+        Finally
+            Certificados.Delete(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo With {.Id = Id})
+        End Try
+    End Sub
+
     <Fact>
     Public Sub MultiCompanyConfigurationOpensFacturaksScreenAndSavesIt()
         Dim FileName As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MultiEConfig.json")
