@@ -9,6 +9,10 @@ Public Class xFEC1150010
 
     Public Class ValidationRules
         Public Property UseRulePdfNH As Boolean
+        Public Property UseRuleClaveT As Boolean
+        Public Property UseRuleMetodo As Boolean
+        Public Property UseRuleTipoC As Boolean
+        Public Property UseRulePago As Boolean
     End Class
 
     ' Declaración de constantes.
@@ -63,6 +67,10 @@ Public Class xFEC1150010
     Public Sub FillControls()
         Try
             _CE_PdfNH.Checked = _validations.UseRulePdfNH
+            _CE_ClaveT.Checked = _validations.UseRuleClaveT
+            _CE_Metodo.Checked = _validations.UseRuleMetodo
+            _CE_TipoC.Checked = _validations.UseRuleTipoC
+            _CE_Pago.Checked = _validations.UseRulePago
         Catch ex As Exception
             Throw New Exception(String.Format(My.Resources.ReadValidationException, ex.Message))
         End Try
@@ -71,6 +79,10 @@ Public Class xFEC1150010
     Public Sub ReadControls()
         Try
             _validations.UseRulePdfNH = _CE_PdfNH.Checked
+            _validations.UseRuleClaveT = _CE_ClaveT.Checked
+            _validations.UseRuleMetodo = _CE_Metodo.Checked
+            _validations.UseRuleTipoC = _CE_TipoC.Checked
+            _validations.UseRulePago = _CE_Pago.Checked
         Catch ex As Exception
             Throw New Exception(String.Format(My.Resources.ReadValidationException, ex.Message))
         End Try
