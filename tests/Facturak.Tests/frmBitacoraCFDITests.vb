@@ -8,7 +8,6 @@ Public Class frmBitacoraCFDITests
     <Fact>
     Public Sub QueryListsWhatWasLoggedThatDay()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        xFED140010Tests.VerifyBook("Bitácora CFDI", "Cliente:TEXTO", "Emisor:TEXTO", "TipoDocumento:TEXTO", "FolioInterno:TEXTO", "Usuario:TEXTO", "Estatus:TEXTO")
         Dim Folio As String = Guid.NewGuid().ToString("N")
         Functions.InsertinBook("Bitácora CFDI", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cliente", "C001"), New CLS_FieldValues("FolioInterno", Folio), New CLS_FieldValues("Estatus", "Exitoso")}, Nothing)
         Using Screen As Form = FacturakStart.OpenScreen("frmBitacoraCFDI"), Answers As New xFEC840011Tests.ScreenAnswers()

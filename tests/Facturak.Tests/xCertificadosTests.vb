@@ -8,7 +8,6 @@ Public Class xCertificadosTests
     Public Sub FocusedCertificateIsDeleted()
         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:Controls.xCertificados"})
             Dim Certificates As New CLS_CertificadoBAL()
-            Certificates.CreateBook()
             Dim Id As Integer = Certificates.Save(New CLS_CertificadoInfo With {.SerialNumber = Guid.NewGuid().ToString("N").Substring(0, 20), .ValidFrom = Today, .ValidTo = Today.AddYears(4), .Data = "", .KeyFileBytes = {1}})
             Screen.Show()
             Dim Control = CType(Screen.Controls(0), Controls.xCertificados)

@@ -18,7 +18,6 @@ Public Class xFEC500010Tests
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("PRE", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
         Dim Folio As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "Público en general"),
                                                                                                   New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("TOT_Importe", 100), New CLS_FieldValues("TotalaPagar", 116)}, Nothing)
-        xFED140010Tests.VerifyBook("eFact_UserSerie", "AsignadoAUsuario:TEXTO", "Serie:TEXTO")
         Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "PRE")}, Nothing)
         Try
             Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
@@ -74,7 +73,6 @@ Public Class xFEC500010Tests
                                                                                                   New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE")},
                                                   New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 2), New CLS_FieldValues("ValorUnitario", 50),
                                                                                                                                  New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("IVA", 16)}})
-        xFED140010Tests.VerifyBook("eFact_UserSerie", "AsignadoAUsuario:TEXTO", "Serie:TEXTO")
         Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "TIM")}, Nothing)
         Try
             WithStamping(Sub()
@@ -114,12 +112,9 @@ Public Class xFEC500010Tests
         Empresa.Rfc = "EKU9003173C9" : Empresa.RazonSocial = "ESCUELA KEMPER URGATE" : Empresa.RegimenFiscal = "601" : Empresa.CodigoPostal = "42501"
         Compania.Save(Empresa)
         ' The PAC stand-in takes any login of the SW provider.
-        Call New CLS_Book().VerifyBookStruct(CLS_ConfiguracionPacBAL.GetBookStructure("Facturak"), False)
-        CLS_ConfiguracionPacBAL.DefaultValue()
         LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteNonQuery(String.Format("UPDATE dbENC{0} SET Username = 'demo', Password = '{1}' WHERE PacCode = 'SW'", New CLS_Book().GetId(CLS_ConfiguracionPacBAL.BookName),
                                                                              LORVAVEX.PROCNASA.BusinessLayer.CLS_Encryption.Encrypt("demo")), LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
         Dim Certificates As New CLS_CertificadoBAL()
-        Certificates.CreateBook()
         Dim Certificate As Integer = New Controls.xCertificados With {.AllowMessages = False}.SaveCertificates(NewCsd("12345678a"))
         Try
             Action()

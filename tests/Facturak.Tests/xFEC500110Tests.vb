@@ -50,7 +50,6 @@ Public Class xFEC500110Tests
         Next
         If New CLS_ClienteBAL().GetClienteByRfc("XAXX010101000") Is Nothing Then Call New CLS_ClienteBAL().Save(New CLS_ClienteInfo With {.ClaveCliente = "PUBGRAL", .Rfc = "XAXX010101000", .RazonSocial = "PUBLICO EN GENERAL", .RegimenFiscalReceptor = "616", .UsoCFDI = "S01"})
         ' The insurance book whose first document tells the generation how it posts (installed with the accounting).
-        xFED140010Tests.VerifyBook("Seguros", "Cve_Movto:TEXTO", "Forma_Pago:TEXTO")
         If New CLS_BookDataset("Seguros", "NUM_DOC = 1").HeaderTable.Rows.Count = 0 Then Functions.InsertinBook("Seguros", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cve_Movto", "Definitivo")}, Nothing)
         Dim Folio As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "PUBLICO EN GENERAL"),
                                                                                                   New CLS_FieldValues("RegimenFiscalReceptor", "616"), New CLS_FieldValues("CodigoPostal", "42501"), New CLS_FieldValues("IsGenerated", 0),

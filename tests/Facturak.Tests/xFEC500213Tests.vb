@@ -20,7 +20,6 @@ Public Class xFEC500213Tests
         Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(Boletos)
         Call New CLS_OperacionDAO().CheckFields(New CLS_Book().GetBook(Serie.BookId).Name)
         Call New CLS_ProductoBAL().SaveToFillCatalog({New With {.Clave = "HOSPEDAJE", .Descripcion = "Hospedaje"}})
-        xFED140010Tests.VerifyBook("eFact_UserSerie", "AsignadoAUsuario:TEXTO", "Serie:TEXTO")
         Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", Boletos)}, Nothing)
         Try
             WithOnQ(Sub()

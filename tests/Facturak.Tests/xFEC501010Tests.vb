@@ -37,7 +37,6 @@ Public Class xFEC501010Tests
 
     ''' <summary>Runs Action with Serie the only series assigned to the user (book eFact_UserSerie): the pending lists read its operations alone.</summary>
     Friend Shared Sub WithSerieOfUser(ByVal Serie As String, ByVal Action As Action)
-        VerifyBook("eFact_UserSerie", "AsignadoAUsuario:TEXTO", "Serie:TEXTO")
         Dim Id As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", Serie)}, Nothing)
         Dim GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
         Dim Fields As String = GeneralConfig.FieldsOperation

@@ -16,14 +16,6 @@ Public Class xFEC501011Tests
     <Fact>
     Public Sub ReceiptIsWorkedOutAndSavedToTheSeriesBook()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        xFED140010Tests.VerifyBook("spd_Impuesto_Select", "tin_ImpuestoId:NUMERO", "TasaOCuota:TEXTO", "Articulo:TEXTO", "Nombre:TEXTO", "ClaveProdServ:TEXTO", "ClaveUnidad:TEXTO")
-        If New CLS_BookDataset("spd_Impuesto_Select", "tin_ImpuestoId = 2").HeaderTable.Rows.Count = 0 Then
-            Functions.InsertinBook("spd_Impuesto_Select", New List(Of CLS_FieldValues) From {New CLS_FieldValues("tin_ImpuestoId", 2D, LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.decimal_data),
-                                   New CLS_FieldValues("TasaOCuota", "0.16"), New CLS_FieldValues("Articulo", "REC"), New CLS_FieldValues("Nombre", "Recibo"),
-                                   New CLS_FieldValues("ClaveProdServ", "84111505"), New CLS_FieldValues("ClaveUnidad", "E48")}, Nothing)
-        End If
-        xFED140010Tests.VerifyBook("eFact_Sucursales", "Nombre:TEXTO")
-        Call New CLS_SucursalDAO().CheckFields()
         Dim Sucursal As Integer = Functions.InsertinBook("eFact_Sucursales", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Nombre", "Sucursal Recibos"), New CLS_FieldValues("Rfc", "EKU9003173C9")}, Nothing)
         Dim Clave As String = "R" & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
         Call New CLS_ClienteBAL().Save(New CLS_ClienteInfo With {.ClaveCliente = Clave, .Rfc = "XAXX010101000", .RazonSocial = "Cliente Recibo", .RegimenFiscalReceptor = "616", .UsoCFDI = "S01"})

@@ -21,7 +21,6 @@ Public Class xFEC540110Tests
         Dim Uuid As String = Guid.NewGuid().ToString().ToUpper()
         Call New CLS_ComprobanteBAL().Save(New CLS_ComprobanteInfo With {.FolioSeries = "RT", .FolioNumber = "9", .UUID = Uuid, .InvoiceDate = Today,
                                            .ReceptorRfc = "XAXX010101000", .ReceptorName = "PUBLICO EN GENERAL", .Total = 116, .Email = "cliente@example.com"})
-        xFED140010Tests.VerifyBook("eFact_UserSerie", "AsignadoAUsuario:TEXTO", "Serie:TEXTO")
         Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "RT")}, Nothing)
         Try
             Using Screen As Form = FacturakStart.OpenScreen("xFEC540110"), Answers As New xFEC840011Tests.ScreenAnswers()
@@ -47,7 +46,6 @@ Public Class xFEC540110Tests
         Dim Uuid As String = Guid.NewGuid().ToString().ToUpper()
         Call New CLS_ComprobanteBAL().Save(New CLS_ComprobanteInfo With {.FolioSeries = "RT", .FolioNumber = "10", .UUID = Uuid, .InvoiceDate = Today, .Total = 116,
                                            .ReceptorRfc = "XAXX010101000", .CFDXML = "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/4"" Version=""4.0"" Serie=""RT"" Folio=""10"" />"})
-        xFED140010Tests.VerifyBook("eFact_UserSerie", "AsignadoAUsuario:TEXTO", "Serie:TEXTO")
         Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "RT")}, Nothing)
         Dim Shown As New List(Of Form)
         Try
@@ -80,7 +78,6 @@ Public Class xFEC540110Tests
         Tipos.VerifyDefaultCFDTypes()
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("CANP", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
         xFED140010Tests.VerifyBook("eFact_SCANP09", "FolioNumber:TEXTO")
-        xFED140010Tests.VerifyBook("eConfigGral", "CveCtaIva16:TEXTO")
         If New CLS_BookDataset("eConfigGral", "NUM_DOC = 1").HeaderTable.Rows.Count = 0 Then Functions.InsertinBook("eConfigGral", New List(Of CLS_FieldValues) From {New CLS_FieldValues("CveCtaIva16", "2101-016")}, Nothing)
         Dim Rfc As String = "CAN" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
         Call New Client().Save(New CLS_ClientInfo With {.RFC = Rfc, .RazonSocial = "Cliente cancelado", .CveCtaContable = "1105-" & Rfc})
@@ -93,7 +90,6 @@ Public Class xFEC540110Tests
         Comprobantes.Save(New CLS_ComprobanteInfo With {.FolioSeries = "CANP", .FolioNumber = Folio, .UUID = Uuid, .InvoiceDate = Today, .Version = "4.0", .ReceptorRfc = Rfc,
                                                         .ReceptorName = "Cliente cancelado", .Total = 116D, .OperationBookId = Serie.BookId, .OperationId = Operacion})
         Dim Configuration As New CLS_GeneralConfigBAL
-        Call New CLS_Book().VerifyBookStruct(Configuration.GetBookStructure("Facturak"), False)
         Dim Config = Configuration.GetGeneralConfig()
         Dim Before = New With {Config.CFDVersion, Config.CxCContabilizaAutomatica, Config.idCxCProcesoDeContabilizacion}
         Config.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40

@@ -13,7 +13,6 @@ Public Class xFEC570010Tests
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         ' The list goes by the client's RFC in the CFDI 4.0 configuration (the versions before 3.3 go by series).
         Dim Configuration As New CLS_GeneralConfigBAL
-        Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().VerifyBookStruct(Configuration.GetBookStructure("Facturak"), False)
         Dim Config = Configuration.GetGeneralConfig()
         Config.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
         Configuration.Save(Config)

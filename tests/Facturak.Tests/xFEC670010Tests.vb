@@ -8,8 +8,6 @@ Public Class xFEC670010Tests
     Public Sub ChosenVersionAndImportProcessAreSaved()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Configuration As New CLS_GeneralConfigBAL
-        ' The install routine keeps the configuration's book in the structure of its settings.
-        Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().VerifyBookStruct(Configuration.GetBookStructure("Facturak"), False)
         Dim Before = Configuration.GetGeneralConfig()
         Before.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI33
         Before.ImportProcessPrefacturas = 0

@@ -8,8 +8,6 @@ Public Class xFEC670011Tests
     Public Sub GeneralConfigurationShowsTheSavedSettingsAndSavesTheChosenVersionAndImportProcess()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Configuration As New CLS_GeneralConfigBAL
-        ' The install routine keeps the configuration's book in the structure of its settings.
-        Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().VerifyBookStruct(Configuration.GetBookStructure("Facturak"), False)
         Dim Saved = Configuration.GetGeneralConfig()
         Saved.DirectorioLayers = "C:\Facturak\Layers"
         Saved.PaCUrl = "http://localhost/pac"

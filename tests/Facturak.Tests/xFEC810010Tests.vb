@@ -5,9 +5,6 @@ Public Class xFEC810010Tests
     <Fact>
     Public Sub ParametersPageWontPassWithoutItsChoices()
         Using Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC810010"}), Answers As New xFEC840011Tests.ScreenAnswers()
-            ' The branches' book, as the installation creates it.
-            xFED140010Tests.VerifyBook("eFact_Sucursales", "Nombre:TEXTO")
-            Call New CLS_SucursalDAO().CheckFields()
             Screen.Show()
             Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
             Dim Wizard = CType(xFoliosTests.Part(Screen, "wizardControl1"), DevExpress.XtraWizard.WizardControl)

@@ -11,9 +11,7 @@ Public Class xFEC840011Tests
     Public Sub ApplyCopiesTheCheckedDocumentAndRenewsItsValidity()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Book(CLS_FacturasFijasBAL.BookName, Field("E"c, "NUMERO", "NumDocto"))
-        Dim Catalogue As CLS_BookInfo = Book("HEC740007",
-            Field("E"c, "NUMERO", "NumDocto"), Field("E"c, "FECHA", "FechaAVigencia"), Field("E"c, "TEXTO", "TipoExpedicion"),
-            Field("E"c, "FECHA", "FechaUltimaEdicion"), Field("D"c, "TEXTO", "NumDeEmpleado"))
+        Dim Catalogue As CLS_BookInfo = New CLS_Book().GetBook("HEC740007")
         Dim Serie As New CLS_SerieInfo With {.Serie = "CORTE" & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper(), .BookId = Catalogue.Id, .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}
         Serie.Id = New CLS_SerieBAL().Save(Serie, False)
         Dim Number As Integer = Document(Catalogue, {"FechaAVigencia", #1/31/2099#}, {"TipoExpedicion", "0"})

@@ -19,7 +19,6 @@ Public Class xFED140010Tests
     <Fact>
     Public Sub LegendIsSavedUnderTheOperationAndItsSeries()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        VerifyBook(CLS_LeyendasFiscalesBAL.BookName, "OperationId:NUMERO", "SerieId:NUMERO", "Serie:TEXTO", "Leyenda:TEXTO")
         FC210010Tests.OperationsSerie("LEY", 0)
         Dim Operation As Integer = CInt(Now.Ticks Mod 1000000)
         Using Screen As New xFED140010 With {.SerieName = "LEY", .OperationID = Operation}, Answers As New xFEC840011Tests.ScreenAnswers()
