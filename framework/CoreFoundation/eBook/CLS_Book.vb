@@ -185,14 +185,14 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
     Public Module MOD_Funciones
 
         ''' <summary>
-        ''' A book on a copy of the template given, with its columns; its id.
+        ''' A book on the template given, with its columns; its id. A registered template is shared (as the books of a series
+        ''' share theirs), a new one is registered first.
         ''' </summary>
         Public Function CreateBook(ByVal BookName As String, ByVal Description As String, ByVal Active As Boolean, ByVal Template As BusinessLayer.CLS_Template,
                                    ByVal PerMonth As Boolean, ByVal ConnectionString As String) As Integer
-            Dim Copy As New BusinessLayer.CLS_Template With {.Description = BookName, .Version = Template.Version, .PnlHeight = Template.PnlHeight,
-                                                             .Fields = Template.Fields, .ConnectionString = ConnectionString}
-            Copy.Insert()
-            Return New BusinessLayer.CLS_Book() With {.ConnectionString = ConnectionString}.CreateBook(NewInfo(BookName, Description, Active, PerMonth), Copy, True)
+            Template.ConnectionString = ConnectionString
+            If Template.Id <= 0 Then Template.Insert()
+            Return New BusinessLayer.CLS_Book() With {.ConnectionString = ConnectionString}.CreateBook(NewInfo(BookName, Description, Active, PerMonth), Template, True)
         End Function
 
         ''' <summary>
