@@ -27,7 +27,8 @@ Public Class StartTests
     <Fact>
     Public Sub CompanyDataOpensTheCompanyDocumentUnderItsCodeAndItsLegacyCode()
         LORVAVEX.PROCNASA.GLOBAL.CONFIG.Read()
-        Call New CLS_Book().VerifyBookStruct(New CLS_CompaniaBAL().GetCompanyInfoBookStructure("CancelaNet"), False)
+        ' The installation (CHK) holds the company's book.
+        CancelaNETStart.OpenScreen("CHK", "")
         For Each Code As String In {"E", "D"}
             Using Answers As New MessageAnswers(), Screen As Form = CancelaNETStart.OpenScreen(Code, "")
                 Dim BookScreen = Assert.IsType(Of xEBC110014)(Screen)
