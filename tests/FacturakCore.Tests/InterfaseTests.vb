@@ -87,4 +87,61 @@ Public Class InterfaseTests
         End Try
     End Sub
 
+    ''' <summary>Archivos genéricos (.dig con sus partidas .cpo, y .pag de pagos cuando no hay .dig): los buenos quedan en las tablas de intercambio, el mal formado se reporta.</summary>
+    <Fact>
+    Public Sub LosArchivosGenericosBuenosQuedanEnLaInterfazYElMaloSeReporta()
+        Dim connection As String = Settings.Value("InterfaseConnectionString")
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "FacturakCoreTests", Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Dim control As String = "G" & Now.ToString("HHmmssff")
+        ' Encabezado 3.3: emisor, tipo, folio, serie, sucursal, forma y método de pago, moneda, control, receptor, uso, importes (42-53); sin impuestos locales (84).
+        Dim dig = Function(n As String)
+                      Dim c = Enumerable.Repeat("", 86).ToArray()
+                      c(1) = "3.3" : c(2) = "EKU9003173C9" : c(3) = "FACTURA" : c(4) = n : c(5) = "A" : c(6) = "1" : c(8) = "01" : c(10) = "PUE" : c(12) = "MXN" : c(13) = "1" : c(14) = control & n
+                      c(20) = "XAXX010101000" : c(22) = "PUBLICO EN GENERAL" : c(32) = "64000" : c(41) = "G03" : c(42) = "100" : c(51) = "16" : c(52) = "16" : c(53) = "116" : c(80) = "0" : c(81) = "0" : c(83) = "0"
+                      Return String.Join("|", c)
+                  End Function
+        ' Partida: clave SAT, cantidad, unidad, descripción, valor unitario, importe (16), pedimento en cero (21-23).
+        Dim partida = Enumerable.Repeat("0", 47).ToArray()
+        partida(0) = "" : partida(2) = "01010101" : partida(4) = "H87" : partida(5) = "PIEZA" : partida(8) = "Producto" : partida(9) = "100" : partida(16) = "100"
+        For i = 24 To 33 : partida(i) = "" : Next
+        Dim cpo As String = String.Join("|", partida)
+        ' Pago: encabezado H (control, emisor, receptor, fecha, forma, moneda, monto en 23, estatus) y su documento D.
+        Dim pago = Function(n As String)
+                       Dim h = Enumerable.Repeat("", 48).ToArray(), d = Enumerable.Repeat("0", 32).ToArray()
+                       h(0) = "H" : h(1) = "1.0" : h(2) = control & n : h(4) = "EKU9003173C9" : h(5) = "XAXX010101000" : h(8) = "2026-01-05T10:00:00" : h(9) = "03" : h(10) = "MXN" : h(11) = "1" : h(12) = "1" : h(23) = "116" : h(24) = "A"
+                       For i = 37 To 47 : h(i) = "0" : Next
+                       d(0) = "D" : d(1) = Guid.NewGuid().ToString() : d(2) = "A" : d(3) = n : d(4) = "MXN" : d(5) = "MXN" : d(6) = "PPD" : d(9) = "116" : d(10) = "116"
+                       For i = 12 To 21 : d(i) = "" : Next
+                       Return {String.Join("|", h), String.Join("|", d)}
+                   End Function
+        Dim previous As String = gSystemConfig.InputDirectory
+        Try
+            gSystemConfig.InputDirectory = folder
+            For Each n In {"1", "2"}
+                IO.File.WriteAllText(IO.Path.Combine(folder, "F" & n & ".dig"), dig(n))
+                IO.File.WriteAllText(IO.Path.Combine(folder, "F" & n & ".cpo"), cpo)
+            Next
+            IO.File.WriteAllText(IO.Path.Combine(folder, "F3.dig"), "|3.3|EKU9003173C9|FACTURA")
+            IO.File.WriteAllText(IO.Path.Combine(folder, "F3.cpo"), cpo)
+            Call New DataLayer.Interfaces.CLS_FilesGenericDAO(connection).ImportDocuments()
+            IO.File.Delete(IO.Path.Combine(folder, "F3.dig"))
+            IO.File.WriteAllLines(IO.Path.Combine(folder, "P1.pag"), pago("1"))
+            IO.File.WriteAllLines(IO.Path.Combine(folder, "P2.pag"), pago("2"))
+            IO.File.WriteAllLines(IO.Path.Combine(folder, "P3.pag"), {pago("3")(0), pago("4")(0)})
+            Call New DataLayer.Interfaces.CLS_FilesGenericDAO(connection).ImportDocuments()
+
+            Dim operaciones As DataTable = SqlHelper.ExecuteDatatable(String.Format("select NumeroControl, TotalImporte from InterfaseOperacion where NumeroControl like '{0}%' order by NumeroControl", control), connection)
+            Assert.Equal({control & "1", control & "2"}, operaciones.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("NumeroControl"))).ToArray())
+            Dim pagos As DataTable = SqlHelper.ExecuteDatatable(String.Format("select NoDeControl, Monto from PagoEncabezado where NoDeControl like '{0}%' order by NoDeControl", control), connection)
+            Assert.Equal({control & "1", control & "2"}, pagos.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("NoDeControl"))).ToArray())
+            Assert.Equal(116D, CDec(pagos.Rows(0)("Monto")))
+            Assert.Contains(EntityObjects.MOD_Interfase.Mensajes, Function(m) m.Contains("ErrorImportacion:F3.dig"))
+            Assert.Contains(EntityObjects.MOD_Interfase.Mensajes, Function(m) m.Contains("ErrorImportacion:P3.pag:Error de formato"))
+        Finally
+            gSystemConfig.InputDirectory = previous
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
 End Class

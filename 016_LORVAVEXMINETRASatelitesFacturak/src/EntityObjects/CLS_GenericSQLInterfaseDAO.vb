@@ -6,7 +6,7 @@ Namespace EntityObjects
 
     ''' <summary>
     ''' Base de los lectores de interfaces: deja las operaciones y pagos leídos en las tablas de intercambio de la base
-    ''' de la interfaz (InterfaseOperacion y su detalle, InterfasePago y sus documentos), de donde Facturak los importa,
+    ''' de la interfaz (InterfaseOperacion y su detalle, PagoEncabezado y sus documentos), de donde Facturak los importa,
     ''' y lee los campos de los renglones delimitados de sus archivos.
     ''' </summary>
     Public Class CLS_GenericSQLInterfaseDAO
@@ -53,7 +53,7 @@ Namespace EntityObjects
         Public Sub CreateTables()
             For Each table In {New With {.Name = "InterfaseOperacion", .Parent = "", .Type = GetType(CLS_InterfaseGenericOperationInfo), .Extra = "ReceptorRfc NVARCHAR(20) NULL, ReceptorRazonSocial NVARCHAR(250) NULL, ReceptorEmail NVARCHAR(250) NULL, ReceptorCodigoPostal NVARCHAR(10) NULL, TipoComprobanteId INT NULL, SucursalId INT NULL, FacturakProcesado BIT NULL"},
                                New With {.Name = "InterfaseOperacionDetalle", .Parent = "OperacionId INT NOT NULL", .Type = GetType(CLS_OperacionDetalleInfo), .Extra = ""},
-                               New With {.Name = "InterfasePago", .Parent = "", .Type = GetType(CLS_InterphasePago), .Extra = "FacturakProcesado BIT NULL"},
+                               New With {.Name = "PagoEncabezado", .Parent = "", .Type = GetType(CLS_InterphasePago), .Extra = "FacturakProcesado BIT NULL, FacturakError BIT NULL"},
                                New With {.Name = "InterfasePagoDocumento", .Parent = "PagoId INT NOT NULL", .Type = GetType(CLS_InterphaseDoctoRelacionado), .Extra = ""}}
                 Dim definition As New List(Of String) From {"Id INT IDENTITY(1,1) NOT NULL PRIMARY KEY"}
                 If table.Parent <> "" Then definition.Add(table.Parent)
@@ -103,7 +103,7 @@ Namespace EntityObjects
         Public Function InsertPago(ByVal Pagos As List(Of CLS_InterphasePago)) As Integer
             CreateTables()
             For Each pago As CLS_InterphasePago In Pagos
-                Dim id As Integer = InsertRow("InterfasePago", pago, New Dictionary(Of String, Object) From {{"FacturakProcesado", 0}})
+                Dim id As Integer = InsertRow("PagoEncabezado", pago, New Dictionary(Of String, Object) From {{"FacturakProcesado", 0}, {"FacturakError", 0}})
                 For Each documento As CLS_InterphaseDoctoRelacionado In If(pago.Documentos, New List(Of CLS_InterphaseDoctoRelacionado))
                     InsertRow("InterfasePagoDocumento", documento, New Dictionary(Of String, Object) From {{"PagoId", id}})
                 Next

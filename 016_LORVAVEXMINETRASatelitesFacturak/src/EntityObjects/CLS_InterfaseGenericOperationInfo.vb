@@ -37,7 +37,7 @@ Namespace EntityObjects
         Public Property IepsImporte As Decimal
         Public Property IepsPorciento As Decimal
         Public Property Impuestos As New List(Of BusinessLayer.CLS_ImpuestoInfo)
-        Public Property ImpuestosLocales As Decimal
+        Public Property ImpuestosLocales As String
         Public Property InvoiceDate As DateTime
         Public Property ISHImporte As Boolean
         Public Property ISHPorciento As Boolean
