@@ -351,7 +351,7 @@ Public Class xCUS010010
                     If m_ImportTable.Rows.Count > 0 Then
                         ' Deletion only happens while the status filter shows Rechazado.
                         If ImportStatusComboBoxEdit.EditValue = eImportStatusCFD.Rechazado.ToString Then
-                            If m_ImportCFD.DeleteInvalidSelection(m_CheckMarksSelection, m_ProgressControl) > 0 Then
+                            If m_ImportCFD.DeleteInvalidSelection(m_ImportTable, m_CheckMarksSelection, m_ProgressControl) > 0 Then
                                 If AutoProcess = False Then MessageBox.Show("Proceso de eliminación de Archivos Inválidos finalizado con éxito", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             ElseIf AutoProcess = False Then
                                 MessageBox.Show("No existen archivos Inválidos Seleccionados", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -628,6 +628,7 @@ Public Class xCUS010010
             If System.IO.Directory.Exists(gGeneralConfig.ImportInputDirectory) Then m_ImportCFDBAL.LoadFilesFromDirectory(gGeneralConfig.ImportInputDirectory)
 
             ' Se enlaza la barra de progreso con la tabla de progreso del proceso de validación de archivos
+            m_ProgressControl.DataBindings.Clear()
             m_ProgressControl.DataBindings.Add("ActualProgress", m_ImportCFDBAL.ProgressTable, "ActualValue")
             m_ProgressControl.DataBindings.Add("MaxProgress", m_ImportCFDBAL.ProgressTable, "MaximumValue")
             m_ProgressControl.DataBindings.Add("ProcessDescription", m_ImportCFDBAL.ProgressTable, "ProcessDescription")

@@ -138,7 +138,7 @@ Namespace BusinessLayer.Interfaces
                                             "EsVigenteSAT", "EsExistenteSAT", "TimbradoMasDe24Hrs", "Cancelado", "CorrectoCFApellidosReceptor", "CorrectoCFInactivo"}
                     .Add(name, GetType(Boolean)).DefaultValue = False
                 Next
-                For Each name As String In {ImportCFDXMLBAL.FieldsNames.BERROR, "Estatus", "CFD_IMPORT_STATUS_CODE", "ProgressHorizontal"}
+                For Each name As String In {ImportCFDXMLBAL.FieldsNames.BERROR, "Estatus", "CFD_IMPORT_STATUS_CODE", "CFD_IMPORTSTATUS", "ProgressHorizontal"}
                     .Add(name, GetType(Integer)).DefaultValue = 0
                 Next
                 For Each name As String In {ImportCFDXMLBAL.FieldsNames.IDPROVEEDOR, "ComprobanteId", "TipoComprobanteId", "IdSerieFolio"}
@@ -150,7 +150,7 @@ Namespace BusinessLayer.Interfaces
                                             "ResultadoValidacion", "ProcesadoMsg", "NumCertificado", "CadenaOriginal", "CFDsAttachments"}
                     .Add(name, GetType(String))
                 Next
-                For Each name As String In {"CFDsInfo", "CFDsCancelados", "CFDsValidado", "CFDsWithLetter", "CiaRegBaseAdmin", "EstatusFinal", "TieneXml", "TienePdf", "Procesado"}
+                For Each name As String In {"CFDsInfo", "CFDsCancelados", "SendEmail", "CFDsValidado", "CFDsWithLetter", "CiaRegBaseAdmin", "EstatusFinal", "TieneXml", "TienePdf", "Procesado"}
                     .Add(name, GetType(Boolean)).DefaultValue = False
                 Next
                 For Each name As String In {"EntityId", "CFDsInvalidos", "CFDsTotal"}
@@ -165,6 +165,23 @@ Namespace BusinessLayer.Interfaces
                 ProgressTable.Columns.Add(name, GetType(String)).DefaultValue = String.Empty
             Next
             ProgressTable.Rows.Add(ProgressTable.NewRow())
+        End Sub
+
+        ''' <summary>Los nombres con que las pantallas escriben y leen un mismo dato de la fila (ruta, archivo, texto, emisor, receptor, fecha).</summary>
+        Private Shared ReadOnly SameColumns As String()() = {New String() {TableColumns.ImportCFDXMLColumns.sPath, "SourceFileName"}, New String() {TableColumns.ImportCFDXMLColumns.sXMLFile, "FileName"},
+            New String() {DBFieldsColumns.ImportCFDXMLColumns.Xml, "TextFile", "FileReadedBinary"}, New String() {ImportCFDXMLBAL.FieldsNames.RfcEmisor, "RfcProveedor", "SuppliersFiscalKey"},
+            New String() {ImportCFDXMLBAL.FieldsNames.RAZONSOCIALEMISOR, "NombreProveedor", "SuppliersBusinessName"}, New String() {"RfcReceptor", "RfcCliente", "CustomersFiscalKey"},
+            New String() {"NombreReceptor", "NombreCliente", "CustomersBusinessName"}, New String() {"FechaEmision", "FechaComprobante"}}
+
+        ''' <summary>Llena cada nombre vacío de un dato con el primero de sus nombres que lo tiene.</summary>
+        Protected Shared Sub JoinColumns(ByVal Row As DataRow)
+            For Each names As String() In SameColumns
+                Dim value As Object = names.Select(Function(n) Row(n)).FirstOrDefault(Function(v) Not IsDBNull(v) AndAlso v.ToString() <> "")
+                If value Is Nothing Then Continue For
+                For Each name As String In names
+                    If IsDBNull(Row(name)) OrElse Row(name).ToString() = "" Then Row(name) = value
+                Next
+            Next
         End Sub
 
         ''' <summary>El texto del archivo (UTF-8 salvo que se dé otra codificación).</summary>
@@ -202,6 +219,7 @@ Namespace BusinessLayer.Interfaces
                 row("FileReadedBinary") = row(DBFieldsColumns.ImportCFDXMLColumns.Xml)
                 row("TypeCFD") = CFDDirection.ToString()
                 ReadComprobanteData(row)
+                JoinColumns(row)
                 ImportCFDXMLTable.Rows.Add(row)
                 added += 1
             Next
@@ -249,6 +267,7 @@ Namespace BusinessLayer.Interfaces
         Public Sub SetVerificationStatus(ByVal Row As DataRow, ByVal Status As Integer, ByVal Success As Boolean, ByVal Message As String)
             Row("Estatus") = Status
             Row("CFD_IMPORT_STATUS_CODE") = Status
+            Row("CFD_IMPORTSTATUS") = If(Status = eVerificationStatus.Validado, If(Success, FacturakService.eImportStatusCFD.Valid, FacturakService.eImportStatusCFD.Invalido), Status)
             Row(ImportCFDXMLBAL.FieldsNames.VERIFIED) = Success
             Row(ImportCFDXMLBAL.FieldsNames.BERROR) = If(Success, 0, 1)
             Row("AnyFailValidation") = Not Success
@@ -259,6 +278,10 @@ Namespace BusinessLayer.Interfaces
 
         ''' <summary>Valida ante el SAT (por el servicio de Facturak) cada fila aún no verificada.</summary>
         Public Sub ValidateSATRequirements()
+            For Each row As DataRow In ImportCFDXMLTable.Select(ImportCFDXMLBAL.FieldsNames.VERIFIED & " = False AND Estatus = 0")
+                JoinColumns(row)
+                If IsDBNull(row(ImportCFDXMLBAL.FieldsNames.UUID)) Then ReadComprobanteData(row)
+            Next
             Dim pending() As DataRow = ImportCFDXMLTable.Select(ImportCFDXMLBAL.FieldsNames.VERIFIED & " = False AND Estatus = 0")
             Dim proxy As New CLS_FacturakServiceProxy() With {.ActiveService = Not ValidarSoloEnSAT AndAlso New CLS_FacturakServiceProxy().FacturakServiceActive()}
             For i As Integer = 0 To pending.Length - 1
@@ -274,6 +297,13 @@ Namespace BusinessLayer.Interfaces
                 row("EsVigenteSAT") = String.Equals(result("Estado").ToString(), "Vigente", StringComparison.OrdinalIgnoreCase)
                 row("EsExistenteSAT") = Not String.IsNullOrEmpty(result("Estado").ToString()) AndAlso Not result("Estado").ToString().StartsWith("No Encontrado", StringComparison.OrdinalIgnoreCase)
                 SetVerificationStatus(row, If(valid, 3, 4), valid, If(valid, "Validado ante el SAT", result("reasonError").ToString()))
+            Next
+            ' El resultado de cada archivo leído (inválido, válido o rechazado), con los nombres que lee el validador de CFD: se guarda el válido; el rechazado y el válido se avisan.
+            For Each row As DataRow In ImportCFDXMLTable.Select("Estatus >= 2 AND Estatus <= 4")
+                JoinColumns(row)
+                Dim valid As Boolean = CBool(row(ImportCFDXMLBAL.FieldsNames.VERIFIED))
+                row("EstatusFinal") = valid : row("ResultadoValidacion") = row("Validaciones")
+                row("CFDsInfo") = valid : row("CFDsCancelados") = Not valid : row("SendEmail") = True
             Next
         End Sub
 
@@ -298,8 +328,29 @@ Namespace BusinessLayer.Interfaces
             Dim target As String = Path.Combine(folder, String.Format("{0}_{1}.xml", RfcEmisor, If(String.IsNullOrEmpty(UUID), Row(ImportCFDXMLBAL.FieldsNames.IDIMPXML).ToString(), UUID)))
             File.WriteAllText(target, Row(DBFieldsColumns.ImportCFDXMLColumns.Xml).ToString(), System.Text.Encoding.UTF8)
             Row(ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE) = target
+            If CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Recibido Then Row("ComprobanteId") = SaveReceived(Row)
             SetVerificationStatus(Row, 5, True, String.Format("Importado ({0})", Origen))
             Return True
+        End Function
+
+        ''' <summary>Registra el CFD recibido de la fila en el libro eFact_ReceivedCFD con los datos de su XML (el mismo documento cuando su UUID ya está); su Id.</summary>
+        Protected Function SaveReceived(ByVal Row As DataRow) As Integer
+            Dim book As New DataLayer.CLS_EntityBook(Of CLS_ComprobanteBAL.CLS_ComprobanteRow)(DataLayer.CLS_ReceivedComprobanteDAO.BookName)
+            If String.IsNullOrEmpty(book.TableName()) Then Call New CLS_ComprobanteBAL().CreateComprobanteBook(Now.Year)
+            Dim document As New XmlDocument()
+            document.LoadXml(Row(DBFieldsColumns.ImportCFDXMLColumns.Xml).ToString())
+            Dim root As XmlElement = document.DocumentElement
+            Dim timbre As CFDLib.Entities.TimbreFiscalDigitalEntity = New CFDLib.Bussines.FacturaHandler().GetTimbreFiscalDigital(document.OuterXml)
+            Dim uuid As String = Row(ImportCFDXMLBAL.FieldsNames.UUID).ToString()
+            Dim saved As DataTable = book.GetTable("UUID = @p0", uuid)
+            Return book.Save(New CLS_ComprobanteBAL.CLS_ComprobanteRow With {
+                .FolioSeries = root.GetAttribute("Serie"), .FolioNumber = CInt(Val(root.GetAttribute("Folio"))), .CertificateSerialNumber = root.GetAttribute("NoCertificado"),
+                .DigitalSeal = root.GetAttribute("Sello"), .CFDXML = document.OuterXml, .Version = root.GetAttribute("Version"), .UUID = uuid,
+                .InvoiceDate = CDate(root.GetAttribute("Fecha")), .FechaTimbrado = If(timbre Is Nothing, Date.MinValue, timbre.FechaTimbrado),
+                .EmisorRFC = Row(ImportCFDXMLBAL.FieldsNames.RfcEmisor).ToString(), .EmisorName = Row(ImportCFDXMLBAL.FieldsNames.RAZONSOCIALEMISOR).ToString(),
+                .ReceptorRFC = Row("RfcReceptor").ToString(), .ReceptorName = Row("NombreReceptor").ToString(), .SubTotal = Val(root.GetAttribute("SubTotal")),
+                .IVA = Val(Row("TotalImpuestosTrasladados").ToString()), .Total = Val(root.GetAttribute("Total")), .Moneda = root.GetAttribute("Moneda"),
+                .Paridad = Val(root.GetAttribute("TipoCambio"))}, If(saved.Rows.Count = 0, 0, CInt(saved.Rows(0)("NUM_DOC"))))
         End Function
 
         Public Function ImportCFD_MultiRFC(ByVal FilePath As String, ByVal FullName As String, ByVal Row As DataRow) As Boolean
@@ -308,8 +359,13 @@ Namespace BusinessLayer.Interfaces
 
         ''' <summary>El comprobante del archivo, de la versión 2.x o 3.x de su esquema.</summary>
         Public Function LoadComprobante(ByVal FileName As String, ByVal Version As String) As Object
-            Dim type As Type = If(If(Version, "").StartsWith("2"), GetType(EntityObjects.cfdv2_2.Comprobante), GetType(EntityObjects.cfdv3_2.Comprobante))
-            Using reader As New StreamReader(FileName)
+            Dim document As New XmlDocument()
+            document.Load(FileName)
+            ' El esquema lo da el espacio de nombres del comprobante; el de la versión 4.0 no tiene clase propia: se devuelve el documento leído.
+            Dim type As Type = If(document.DocumentElement.NamespaceURI = "http://www.sat.gob.mx/cfd/2", GetType(EntityObjects.cfdv2_2.Comprobante),
+                                  If(document.DocumentElement.NamespaceURI = "http://www.sat.gob.mx/cfd/3", GetType(EntityObjects.cfdv3_2.Comprobante), Nothing))
+            If type Is Nothing Then Return document
+            Using reader As New XmlNodeReader(document)
                 Return New XmlSerializer(type).Deserialize(reader)
             End Using
         End Function
@@ -340,9 +396,9 @@ Namespace BusinessLayer.Interfaces
             ImportCFDXMLTable.AcceptChanges()
         End Sub
 
-        ''' <summary>Mueve a &lt;carpeta de origen&gt;\Procesados los archivos leídos y cierra la sesión.</summary>
+        ''' <summary>Mueve a &lt;carpeta de origen&gt;\Procesados los CFD leídos con resultado (el archivo que no es un CFD se queda) y cierra la sesión.</summary>
         Public Sub SaveAndFinishSesion()
-            For Each row As DataRow In ImportCFDXMLTable.Select("Estatus >= 3")
+            For Each row As DataRow In ImportCFDXMLTable.Select("Estatus >= 3 AND " & ImportCFDXMLBAL.FieldsNames.UUID & " IS NOT NULL")
                 Dim source As String = row(TableColumns.ImportCFDXMLColumns.sPath).ToString()
                 If Not File.Exists(source) Then Continue For
                 Dim folder As String = Path.Combine(Path.GetDirectoryName(source), "Procesados")
