@@ -9,6 +9,8 @@ Public Class xFEC100010Tests
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Using Screen As New xFEC100010, Answers As New xFoliosTests.Answers
             Screen.Show()
+            ' The components that the installation lists for the window, each a check box.
+            Assert.Equal(5, CType(xFoliosTests.Part(Screen, "GroupControl1"), Control).Controls.OfType(Of DevExpress.XtraEditors.CheckEdit)().Count())
             xFoliosTests.Part(Screen, "rgTipo").SelectedIndex = 1
             xFoliosTests.Part(Screen, "btnGuardar").PerformClick()
             Application.DoEvents()
