@@ -1692,13 +1692,14 @@ Public Class CLS_Invoices
                             vigente = True
                             Dim cancelado_depurado = False
                             ' The total is cut out of the raw XML text instead of being parsed.
-                            ' IndexOf("total=") + 7 skips the six characters of total= and also
-                            ' the opening quote. The 50 characters taken from there are then cut
-                            ' at the next double quote. Example: for total="1160.00" the window
-                            ' starts at the 1 and yields "1160.00". The search is case-sensitive.
-                            ' Substring throws when fewer than 50 characters follow, and the outer
-                            ' Catch then shows the error and skips the remaining ids.
-                            Dim DataCfdi As String = ComprobanteInfo.CFDXML.Substring(ComprobanteInfo.CFDXML.IndexOf("total=") + 7, 50)
+                            ' IndexOf(" Total=") + 8 skips the space, the six characters of Total=
+                            ' and the opening quote; the search ignores case, so it finds the total
+                            ' of 3.2 (total=) and of 3.3/4.0 (Total=) but not SubTotal=. The 50
+                            ' characters taken from there are then cut at the next double quote.
+                            ' Example: for Total="1160.00" the window starts at the 1 and yields
+                            ' "1160.00". Substring throws when fewer than 50 characters follow, and
+                            ' the outer Catch then shows the error and skips the remaining ids.
+                            Dim DataCfdi As String = ComprobanteInfo.CFDXML.Substring(ComprobanteInfo.CFDXML.IndexOf(" Total=", StringComparison.OrdinalIgnoreCase) + 8, 50)
                             ' Converting the text to Decimal uses the current culture and throws
                             ' on anything non-numeric, which ends the whole run in the outer
                             ' Catch.

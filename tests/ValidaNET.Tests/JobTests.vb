@@ -12,11 +12,20 @@ Public Class JobTests
         Call New CLS_ChkValidaNet().ExecuteAssemblyBookStructure()
     End Sub
 
-    ''' <summary>A received CFD in its book; its document number.</summary>
-    Private Shared Function NewReceived(ByVal UUID As String) As Integer
+    ''' <summary>A supplier's CFDI 4.0 of 116 pesos to the company, stamped at the PAC, in the received book; its document number.</summary>
+    Friend Shared Function NewReceived(Optional ByVal Folio As Integer = 1) As Integer
+        Dim Proveedor As New Csd("EKU9003173C9")
+        Dim c As New CFDLib.Entities.Cfd33.Comprobante With {.Serie = "P", .Folio = CStr(Folio), .Fecha = Now.AddMinutes(-5), .FormaPago = "03", .SubTotal = 100D, .Total = 116D,
+            .TipoDeComprobante = CFDLib.Entities.Cfd33.Enums.c_TipoDeComprobante.I, .MetodoPago = "PUE", .LugarExpedicion = "20000", .Exportacion = "01",
+            .Emisor = New CFDLib.Entities.Cfd33.ComprobanteEmisor With {.Rfc = "EKU9003173C9", .Nombre = "ESCUELA KEMPER URGATE", .RegimenFiscal = "601"},
+            .Receptor = New CFDLib.Entities.Cfd33.ComprobanteReceptor With {.Rfc = "URE180429TM6", .Nombre = "UNIVERSIDAD ROBOTICA ESPAÑOLA", .DomicilioFiscalReceptor = "86991", .RegimenFiscalReceptor = "601", .UsoCFDI = "G03"}}
+        c.Conceptos.Add(New CFDLib.Entities.Cfd33.ComprobanteConcepto With {.ClaveProdServ = "01010101", .Cantidad = 1, .ClaveUnidad = "E48", .Descripcion = "Servicio", .ValorUnitario = 100D, .Importe = 100D, .ObjetoImp = "01"})
+        Dim Handler As New CFDLib.Bussines.FacturaHandler()
+        Dim Xml As String = Handler.InvoiceOneTimbraCFDI(False, "demo", "demo", New CFDLib.CFD40().GeneraCFDI(c, Proveedor.Cer, Proveedor.Key, Csd.Password))
         Return Functions.InsertinBook("eFact_ReceivedCFD", New List(Of CLS_FieldValues) From {
-            New CLS_FieldValues("UUID", UUID), New CLS_FieldValues("EmisorRFC", "AAA010101AAA"), New CLS_FieldValues("ReceptorRfc", "XAXX010101000"),
-            New CLS_FieldValues("Total", 100D), New CLS_FieldValues("InvoiceDate", Now.ToString("yyyy-MM-dd HH:mm:ss")), New CLS_FieldValues("CFDXML", "<cfdi:Comprobante Version=""4.0"" total=""100.00"" Total=""100.00"" xmlns:cfdi=""http://www.sat.gob.mx/cfd/4"">" & New String(" "c, 60) & "</cfdi:Comprobante>")}, Nothing)
+            New CLS_FieldValues("UUID", Handler.GetTimbreFiscalDigital(Xml).UUID), New CLS_FieldValues("EmisorRFC", "EKU9003173C9"), New CLS_FieldValues("ReceptorRfc", "URE180429TM6"),
+            New CLS_FieldValues("FolioSeries", "P"), New CLS_FieldValues("FolioNumber", Folio), New CLS_FieldValues("Total", 116D),
+            New CLS_FieldValues("InvoiceDate", Now.ToString("yyyy-MM-dd HH:mm:ss")), New CLS_FieldValues("CFDXML", Xml)}, Nothing)
     End Function
 
     ''' <summary>A folder holding one received CFDI (3.3) with a UUID that the SAT stand-in never stamped.</summary>
@@ -76,7 +85,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub ReceivedInvoicesListTheReceivedBook()
-        Dim Id As Integer = NewReceived(Guid.NewGuid().ToString().ToUpper())
+        Dim Id As Integer = NewReceived()
         Dim Listed As Integer = 0
         Dim Seen = Run({"admin", "admin", "CEA"}, Sub(Window)
                                                       Dim Grid = CType(Window.Controls.Find("GridControlReceived", True).Single(), DevExpress.XtraGrid.GridControl)
@@ -88,7 +97,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub ValidationAgainstTheSatChecksTheIdsOfTheFourthArgument()
-        Dim Id As Integer = NewReceived(Guid.NewGuid().ToString().ToUpper())
+        Dim Id As Integer = NewReceived()
         Dim Seen = Run({"admin", "admin", "PerformValidaContraSATClick", CStr(Id)})
         Assert.Contains(Seen, Function(s) s.EndsWith("|Proceso Concluido"))
     End Sub
@@ -139,7 +148,7 @@ Public Class JobTests
     <Fact>
     Public Sub ReceivedReportOfTheDayIsMailedToTheResultsAddress()
         Dim Address As String = Guid.NewGuid().ToString("N") & "@example.com"
-        NewReceived(Guid.NewGuid().ToString().ToUpper())
+        NewReceived()
         RunWithImportConfig(Sub(c) c.EmailForResults = Address, {"admin", "admin", "PerformSendReceivedReports", "0", "0"})
         Assert.Contains(MailTo(Address), Function(m) m.Contains("Comprobantes recibidos del"))
     End Sub
