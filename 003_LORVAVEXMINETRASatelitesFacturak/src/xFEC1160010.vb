@@ -68,10 +68,10 @@ Public Class xFEC1160010
 
             CheckColumns()
 
-            ' Runs synchronously on the UI thread before _worker exists, and ends by closing the
-            ' form.
+            ' Runs on the UI thread once Load has returned (a form can't close inside its own Load),
+            ' and ends by closing the form.
             If Me.IsAutomatic Then
-                PendientesporRecibirPorCFDOXML()
+                Me.BeginInvoke(New MethodInvoker(AddressOf PendientesporRecibirPorCFDOXML))
             End If
 
             'Assign the event handles we created

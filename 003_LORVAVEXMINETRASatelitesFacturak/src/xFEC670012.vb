@@ -157,7 +157,7 @@ Partial Public Class xFEC670012
         Try
             Dim document As New eBookBO.DefaultBooks.CLS_CompaniaBAL()
 
-            Dim adItemId As Integer = (New eBookBOFactory.CLS_Book).GetId(eBookBO.DefaultBooks.CLS_CompaniaBAL.BookName)
+            Dim adItemId As Integer = (New eBookBOFactory.CLS_Book).GetId("")
             Dim documentTypeId As Integer = document.GetDocumentNumber
             ' The filter is the document type id compared with 1, for example id 7 gives "7 = 1".
             Dim predefinedFilter As String = String.Format("{0} = 1", documentTypeId)

@@ -65,6 +65,8 @@ Namespace BusinessLayer.AssemblyStructures
                 Else
                     _CertificadoBAL.CreateBook()
                 End If
+                ' The SAT's seal certificates (SATsellos), which the certificate download registers.
+                SqlHelper.ExecuteNonQuery(My.Resources.CreateTableSATsellos, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
 
                 Progress("Plantillas de correo")
                 If Not New CoreFoundation.eBOOK.BusinessLayer.CLS_Book().ChkifBookExists(DataLayer.CLS_MailTemplateDAO.BookName) Then
@@ -110,7 +112,10 @@ Namespace BusinessLayer.AssemblyStructures
             Dim result As New List(Of CoreFoundation.eBook.BusinessLayer.CLS_BookStructure)
             result.Add(New CLS_GeneralConfigBAL().GetBookStructure(m_AssemblyName))
             result.Add(New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompanyInfoBookStructure(m_AssemblyName))
-            result.Add(New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_SupplierBAL().GetSupplierBookStructure(m_AssemblyName))
+            ' The suppliers, with the supplier's key (ClaveProveedor) that the ERP connectors' query (CLS_InterfazEvnerenDAO) reads.
+            Dim Suppliers = New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_SupplierBAL().GetSupplierBookStructure(m_AssemblyName)
+            AddHeaderFields(Suppliers.Template, "ClaveProveedor:TEXTO")
+            result.Add(Suppliers)
             result.Add(New CLS_TipoComprobanteBAL().GetTipoOperacionBookStructure())
             result.Add(New CLS_CertificadoBAL().GetCertificateBookStructure(m_AssemblyName))
             ' The branding (logo and legend) printed on the CFD, by company document (book_id; 0 for every company), that the general configuration assistant edits.
@@ -125,11 +130,18 @@ Namespace BusinessLayer.AssemblyStructures
         ''' </summary>
         Private Shared Function HeaderBookStructure(ByVal Name As String, ByVal Description As String, ParamArray Fields As String()) As CoreFoundation.eBook.BusinessLayer.CLS_BookStructure
             Dim Template As New CoreFoundation.eBook.BusinessLayer.CLS_Template With {.Description = Name, .Version = "1.0.0.0", .Fields = New CoreFoundation.eBook.BusinessLayer.CLS_Template_Field_Collection()}
+            AddHeaderFields(Template, Fields)
+            Return New CoreFoundation.eBook.BusinessLayer.CLS_BookStructure(m_AssemblyName, New CoreFoundation.eBook.EntityObjects.CLS_BookInfo With {.Name = Name, .Description = Description}, Description, Template)
+        End Function
+
+        ''' <summary>
+        ''' Adds header fields to the template, each given as Name:TYPE, below the fields it holds.
+        ''' </summary>
+        Private Shared Sub AddHeaderFields(ByVal Template As CoreFoundation.eBook.BusinessLayer.CLS_Template, ParamArray Fields As String())
             For Each Field As String() In Fields.Select(Function(f) f.Split(":"c))
                 Template.Fields.Add(New CoreFoundation.eBook.BusinessLayer.CLS_Template_Fields With {.FieldName = Field(0), .Description = Field(0), .FieldType = Field(1), .SectionType = "E"c, .Length = 4001, .Coord_X = 5, .Coord_Y = Template.Fields.Count * 20, .Width = 200})
             Next
-            Return New CoreFoundation.eBook.BusinessLayer.CLS_BookStructure(m_AssemblyName, New CoreFoundation.eBook.EntityObjects.CLS_BookInfo With {.Name = Name, .Description = Description}, Description, Template)
-        End Function
+        End Sub
 
 #End Region
 

@@ -26,18 +26,20 @@ Public Module ValidaNETStart
     End Function
 
     ''' <summary>
-    ''' Loads the configuration and, when a code is given, signs in the user of the command line and runs the code's
-    ''' job; True when MainForm is to open (no code).
+    ''' Loads the configuration, signs in the user of the command line (a wrong one ends the start before MainForm,
+    ''' which signs the user in again) and, when a code is given, runs the code's job; True when MainForm is to open.
     ''' </summary>
     Public Function Start(ByVal e As ApplicationServices.StartupEventArgs) As Boolean
         [GLOBAL].CONFIG.Read()
-        If e.CommandLine.Count < 3 OrElse String.IsNullOrEmpty(e.CommandLine(2).Trim()) Then Return True
-        Dim Usuario As New CLS_USUARIO With {.Login = e.CommandLine(0).Trim(), .Password = e.CommandLine(1).Trim()}
+        If e.CommandLine.Count = 0 Then Return True
+        Dim Code As String = If(e.CommandLine.Count > 2, e.CommandLine(2).Trim(), String.Empty)
+        Dim Usuario As New CLS_USUARIO With {.Login = e.CommandLine(0).Trim(), .Password = If(e.CommandLine.Count > 1, e.CommandLine(1).Trim(), String.Empty)}
         If Not login_(Usuario) Then
             If String.IsNullOrEmpty(Usuario.Login) Then Return False
             Throw New Exception("Usuario o contraseña incorrectos.")
         End If
-        RunOption(e.CommandLine(2).Trim(), e)
+        If Code = "" Then Return True
+        RunOption(Code, e)
         Return False
     End Function
 
@@ -77,6 +79,8 @@ Public Module ValidaNETStart
             Case "PerformMenuFormatoImpresionClick" : PerformMenuFormatoImpresionClick(Nothing)
             Case "PerformConfigReceivedInvoices" : PerformConfigReceivedInvoices(Nothing)
             Case "ShowPagosRecibidos" : ShowPagosRecibidos()
+            Case "PerformPreviewDataFactRecibidas" : PerformPreviewDataFactRecibidas(Parameter(0))
+            Case "VerXMLFact" : VerXMLFact(Parameter(0))
             Case "PerformDownloadCertificates" : PerformDownloadCertificates()
             Case "PerformBitacoraCFDI" : PerformBitacoraCFDI()
             Case "PerformSuppliersImport" : PerformSuppliersImport(OptionParameters)

@@ -42,7 +42,20 @@ Public Class ConfigurationJobTests
 
     <Fact>
     Public Sub InitialAssistantBindsTheServiceImportSettings()
-        Assert.Equal({"xFEC670012|"}, Run({"admin", "admin", "ACI"}))
+        Dim BAL As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_GeneralConfigBAL()
+        Dim Config = LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+        Dim Saved As String = Config.ImportInputDirectory
+        Dim Folder As String = "Entrada " & Guid.NewGuid().ToString("N")
+        Config.ImportInputDirectory = Folder
+        BAL.Save(Config)
+        Dim Shown As Object = Nothing
+        Try
+            Run({"admin", "admin", "ACI"}, Sub(Window) If Window.Name = "xFEC670012" Then Shown = CType(Window.Controls.Find("ImportInputDirectoryTextEdit", True).Single(), DevExpress.XtraEditors.ButtonEdit).EditValue)
+        Finally
+            Config.ImportInputDirectory = Saved
+            BAL.Save(Config)
+        End Try
+        Assert.Equal(Folder, Shown)
     End Sub
 
     <Fact>

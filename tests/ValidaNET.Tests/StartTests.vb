@@ -22,6 +22,7 @@ Public Class StartTests
     <Fact>
     Public Sub WrongPasswordOrUnknownCodeStopsTheStart()
         Assert.Throws(Of Exception)(Function() ValidaNETStart.Start(Args("admin", "wrong", "DJ")))
+        Assert.Throws(Of Exception)(Function() ValidaNETStart.Start(Args("admin", "wrong")))
         Dim ex = Assert.Throws(Of Exception)(Function() ValidaNETStart.Start(Args("admin", "admin", "ZZZ")))
         Assert.Contains("ZZZ", ex.Message)
         Assert.Equal("admin", LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login)

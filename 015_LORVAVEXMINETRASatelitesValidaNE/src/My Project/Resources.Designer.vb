@@ -34,6 +34,13 @@ Namespace My.Resources
             End Set
         End Property
 
+        'The T-SQL script CreateTableSATsellos (database/scripts): the table of the SAT's seal certificates.
+        Friend ReadOnly Property CreateTableSATsellos() As String
+            Get
+                Return ResourceManager.GetString("CreateTableSATsellos", resourceCulture)
+            End Get
+        End Property
+
         Friend ReadOnly Property ParametrosValidaNET() As String
             Get
                 Return ResourceManager.GetString("ParametrosValidaNET", resourceCulture)

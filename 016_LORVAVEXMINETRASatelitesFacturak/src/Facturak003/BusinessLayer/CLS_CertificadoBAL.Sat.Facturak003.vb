@@ -27,6 +27,8 @@ Namespace BusinessLayer
             Dim added As Integer = 0
             For Each block As String In Regex.Split(text, "-----(?:BEGIN|END) CERTIFICATE-----|\r?\n[ \t]*\r?\n")
                 Dim base64 As String = Regex.Replace(block, "\s", "")
+                ' The text between two PEM blocks is empty: it holds no certificate.
+                If base64 = "" Then Continue For
                 Dim certificate As X509Certificate2
                 Try
                     certificate = New X509Certificate2(Convert.FromBase64String(base64))

@@ -1,0 +1,96 @@
+Imports System.Configuration
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Clientes.ValroNor
+Imports Org.BouncyCastle.Asn1.X509
+Imports Org.BouncyCastle.Crypto
+Imports Org.BouncyCastle.Crypto.Generators
+Imports Org.BouncyCastle.Crypto.Operators
+Imports Org.BouncyCastle.Security
+Imports Org.BouncyCastle.X509
+
+''' <summary>
+''' ValidaNET's jobs on the received CFDs, the suppliers and the SAT's certificates, as its start runs them.
+''' </summary>
+Public Class ReceivedJobTests
+
+    Shared Sub New()
+        LORVAVEX.PROCNASA.GLOBAL.CONFIG.Read()
+        Call New LORVAVEX.MINETRA.Satelites.ValidaNET.BusinessLayer.AssemblyStructures.CLS_ChkValidaNet().ExecuteAssemblyBookStructure()
+    End Sub
+
+    <Fact>
+    Public Sub CompanyDataOpensTheCompanyBook()
+        Dim BookId As Integer
+        Dim Seen = Run({"admin", "admin", "PerformMenuCompaniaClick"}, Sub(Window) BookId = CType(Window, LORVAVEX.MINETRA.WinForms.eBook.xEBC110014).BookId)
+        Assert.StartsWith("xEBC110014|", Seen.Single())
+        Assert.Equal(New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().GetId("eFact_CompanyInfo"), BookId)
+    End Sub
+
+    <Fact>
+    Public Sub ReceivedCfdXmlOpensInTheViewerByItsFolio()
+        Dim Folio As Integer = New Random().Next(100000, 999999)
+        JobTests.NewReceived(Folio)
+        Assert.Equal({"xFEC750010|Visor de Comprobantes Fiscales Electrónicos"}, Run({"admin", "admin", "VerXMLFact", CStr(Folio)}))
+    End Sub
+
+    <Fact>
+    Public Sub ConnectorListsTheReceivedCfdsWithTheSuppliersKey()
+        Dim Id As Integer = JobTests.NewReceived()
+        Functions.InsertinBook("eSupplier", New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "EKU9003173C9"), New CLS_FieldValues("ClaveProveedor", "P-0042")}, Nothing)
+        Dim Rows As DataTable = Nothing
+        Run({"admin", "admin", "82"}, Sub(Window)
+                                          CType(Window.Controls.Find("DateEditTo", True).Single(), DevExpress.XtraEditors.DateEdit).DateTime = Today.AddDays(1)
+                                          Window.Controls.OfType(Of DevExpress.XtraBars.Ribbon.RibbonControl)().Single().Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Name = "BarButtonItemQuery").PerformClick()
+                                          Rows = CType(CType(Window.Controls.Find("GridControlReceived", True).Single(), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+                                      End Sub)
+        Assert.Contains(Rows.Rows.Cast(Of DataRow)(), Function(r) CStr(r("ClaveProveedor")) = "P-0042")
+    End Sub
+
+    <Fact>
+    Public Sub AutomaticSuppliersImportRunsOnItsFolderWithoutAWindow()
+        Dim Folder As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "ValidaNET.Tests", Guid.NewGuid().ToString("N"))
+        System.IO.Directory.CreateDirectory(Folder)
+        System.IO.File.WriteAllText(System.IO.Path.Combine(Folder, "proveedores.xlsx"), "no es un libro de Excel")
+        CLS_NHConfig_Info.SaveConfig(New CLS_NHConfig_Info.GeneralConfig With {.InputDirectory = Folder})
+        Try
+            Assert.Empty(Run({"admin", "admin", "PerformSuppliersImport", "1"}))
+        Finally
+            System.IO.File.Delete(System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, CLS_NHConfig_Info.FileName))
+        End Try
+        Assert.True(System.IO.File.Exists(System.IO.Path.Combine(Folder, "Invalid", "proveedores.xlsx")))
+    End Sub
+
+    ''' <summary>A certificate in PEM with the serial number given (20 digits, as the SAT numbers them).</summary>
+    Private Shared Function Pem(ByVal Serial As String) As String
+        Dim Generator As New RsaKeyPairGenerator()
+        Generator.Init(New KeyGenerationParameters(New SecureRandom(), 1024))
+        Dim Pair = Generator.GenerateKeyPair()
+        Dim Certificate As New X509V3CertificateGenerator()
+        Certificate.SetSerialNumber(New Org.BouncyCastle.Math.BigInteger(1, Text.Encoding.ASCII.GetBytes(Serial)))
+        Certificate.SetIssuerDN(New X509Name("CN=SAT"))
+        Certificate.SetSubjectDN(New X509Name("CN=SAT"))
+        Certificate.SetNotBefore(Today.AddDays(-1))
+        Certificate.SetNotAfter(Today.AddYears(1))
+        Certificate.SetPublicKey(Pair.Public)
+        Return "-----BEGIN CERTIFICATE-----" & vbLf & Convert.ToBase64String(Certificate.Generate(New Asn1SignatureFactory("SHA256WITHRSA", Pair.Private)).GetEncoded(), Base64FormattingOptions.InsertLineBreaks) & vbLf & "-----END CERTIFICATE-----" & vbLf
+    End Function
+
+    <Fact>
+    Public Sub SatCertificatesOfTheConfiguredAddressAreRegistered()
+        Dim Serials = {"3000" & New Random().Next(10000000, 99999999) & "00000001", "3000" & New Random().Next(10000000, 99999999) & "00000002"}
+        Dim File As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pem")
+        System.IO.File.WriteAllText(File, Pem(Serials(0)) & Pem(Serials(1)))
+        Dim Config = ConfigurationManager.OpenMappedExeConfiguration(New ExeConfigurationFileMap With {.ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile}, ConfigurationUserLevel.None)
+        Config.AppSettings.Settings.Remove("SatCertificatesUrl")
+        Config.AppSettings.Settings.Add("SatCertificatesUrl", New Uri(File).AbsoluteUri)
+        Config.Save()
+        ConfigurationManager.RefreshSection("appSettings")
+        Using Answers As New MessageAnswers()
+            ValidaNETStart.Start(New ApplicationServices.StartupEventArgs(New ObjectModel.ReadOnlyCollection(Of String)({"admin", "admin", "PerformDownloadCertificates"})))
+            Assert.Contains("Se registraron los certificados correctamente.", Answers.Texts)
+        End Using
+        Assert.Equal(2, Query(String.Format("select NoCertificado from SATsellos where NoCertificado in ('{0}', '{1}')", Serials(0), Serials(1))).Rows.Count)
+    End Sub
+
+End Class
