@@ -167,7 +167,7 @@ Partial Public Class xFEC790010
     End Sub
 
     Private Sub SaveSymbolicalCertificates()
-        If Me.Pa Then
+        If Me.Qa Then
             Dim cer As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo
             cer.KeyFile = Me.eBookWizardPageFinishControl1.bteKeyFile.Text
             cer.CetificateFile = Me.eBookWizardPageFinishControl1.bteCertFile.Text

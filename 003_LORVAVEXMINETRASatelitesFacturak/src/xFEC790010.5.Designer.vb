@@ -67,6 +67,7 @@ Partial Class xFEC790010
         AddHandler Me.WizardExpedir.SelectedPageChanged, AddressOf WzConfiguration_SelectedPageChanged
         AddHandler Me.WizardExpedir.FinishClick, AddressOf ProcessEmisorData
         AddHandler Me.bxBtnAceptarCertificadoDigital.Click, AddressOf Page4Next_Click
+        AddHandler Me.xBtnBuscarCSD.Click, AddressOf DeleteCertificate_Click
         AddHandler Me.xBtnEliminarFolio.Click, AddressOf btnAddSerie_Click
         AddHandler Me.SimpleButton1.Click, AddressOf eBookInfo_Click
         AddHandler Me.LinkLabel1.LinkClicked, AddressOf VideoTraining_LinkClicked

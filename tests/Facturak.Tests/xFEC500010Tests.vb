@@ -44,12 +44,12 @@ Public Class xFEC500010Tests
     End Sub
 
     ''' <summary>A test CSD of the company's RFC: the certificate and its private key encrypted with the password, as the SAT hands them.</summary>
-    Private Shared Function NewCsd(ByVal Password As String) As CLS_CertificadoInfo
+    Friend Shared Function NewCsd(ByVal Password As String, Optional ByVal Serial As String = "30001000000500003417") As CLS_CertificadoInfo
         Dim Generator As New RsaKeyPairGenerator()
         Generator.Init(New KeyGenerationParameters(New SecureRandom(), 2048))
         Dim Pair As AsymmetricCipherKeyPair = Generator.GenerateKeyPair()
         Dim Builder As New Org.BouncyCastle.X509.X509V3CertificateGenerator()
-        Builder.SetSerialNumber(New Org.BouncyCastle.Math.BigInteger(1, Text.Encoding.ASCII.GetBytes("30001000000500003417")))
+        Builder.SetSerialNumber(New Org.BouncyCastle.Math.BigInteger(1, Text.Encoding.ASCII.GetBytes(Serial)))
         Builder.SetIssuerDN(New Org.BouncyCastle.Asn1.X509.X509Name("CN=AC de prueba"))
         Builder.SetSubjectDN(New Org.BouncyCastle.Asn1.X509.X509Name("CN=ESCUELA KEMPER URGATE,O=EKU9003173C9"))
         Builder.SetNotBefore(Date.UtcNow.AddDays(-1))
@@ -115,7 +115,8 @@ Public Class xFEC500010Tests
         LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteNonQuery(String.Format("UPDATE dbENC{0} SET Username = 'demo', Password = '{1}' WHERE PacCode = 'SW'", New CLS_Book().GetId(CLS_ConfiguracionPacBAL.BookName),
                                                                              LORVAVEX.PROCNASA.BusinessLayer.CLS_Encryption.Encrypt("demo")), LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
         Dim Certificates As New CLS_CertificadoBAL()
-        Dim Certificate As Integer = New Controls.xCertificados With {.AllowMessages = False}.SaveCertificates(NewCsd("12345678a"))
+        Assert.Empty(xFEC790010Tests.AddCertificate(NewCsd("12345678a")))
+        Dim Certificate As Integer = CInt(Certificates.GetCertificadosTable().Select("NumeroSerie = '30001000000500003417'").Single()("CertificadoId"))
         Try
             Action()
         Finally

@@ -74,7 +74,10 @@ Public Class xCertificados
                 If result = System.Windows.Forms.DialogResult.Yes Then
                     Dim id As Integer = CInt(Me.GridView1.GetFocusedRowCellValue("CertificadoId"))
                     Dim estado As String = Me.GridView1.GetFocusedRowCellDisplayText("Estado")
-                    FiltroBal.GetCertificado(id)
+                    CertificadoInfo = FiltroBal.GetCertificado(id)
+                    CertificadoInfo.Active = estado <> "Activo"
+                    FiltroBal.Save(CertificadoInfo)
+                    Call LoadCertificates()
                 End If
             End If
         Catch ex As Exception

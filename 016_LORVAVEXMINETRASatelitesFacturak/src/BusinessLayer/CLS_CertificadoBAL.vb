@@ -63,17 +63,20 @@ Namespace BusinessLayer
             Return info
         End Function
 
+        ''' <summary>Los certificados guardados con las columnas que muestra la lista de certificados: el titular (razón social) es el del certificado.</summary>
         Public Function GetCertificadosTable() As DataTable
             Dim table As DataTable = m_Book.GetTable("")
             Dim result As New DataTable()
             result.Columns.Add("CertificadoId", GetType(Integer))
-            result.Columns.Add("SerialNumber", GetType(String))
-            result.Columns.Add("ValidFrom", GetType(Date))
-            result.Columns.Add("ValidTo", GetType(Date))
+            result.Columns.Add("CompaniaNombre", GetType(String))
+            result.Columns.Add("NumeroSerie", GetType(String))
+            result.Columns.Add("FechaVencimiento", GetType(Date))
             result.Columns.Add("Estado", GetType(String))
             For Each row As DataRow In table.Rows
                 Dim info As CLS_CertificadoInfo = ToInfo(m_Book.Read(row))
-                result.Rows.Add(info.Id, info.SerialNumber, info.ValidFrom, info.ValidTo, If(info.Active, "Activo", "Inactivo"))
+                Dim titular As String = String.Empty
+                If info.CetificateFileBytes IsNot Nothing Then titular = String.Join(" ", New Org.BouncyCastle.X509.X509CertificateParser().ReadCertificate(info.CetificateFileBytes).SubjectDN.GetValueList(Org.BouncyCastle.Asn1.X509.X509Name.CN).Cast(Of Object)())
+                result.Rows.Add(info.Id, titular, info.SerialNumber, info.ValidTo, If(info.Active, "Activo", "Inactivo"))
             Next
             Return result
         End Function
