@@ -29,7 +29,6 @@ Public Class MonitorTests
         SqlHelper.ExecuteNonQuery("DELETE FROM dbRibbonConfiguration WHERE ProgramCode = 'CancelaNet'", CONFIG.EstuderConnectionString)
         SqlHelper.ExecuteNonQuery("DELETE FROM dbdbfile01 WHERE ProgramCode = 'CancelaNet'", CONFIG.EstuderConnectionString)
         Call New CLS_Cancelacion_CHK().ExecuteAssemblyBookStructure()
-        Call New CLS_ComprobanteBAL().CreateComprobanteBook(Today.Year)
         Dim Compania As New CLS_CompaniaBAL()
         Dim Info = If(Compania.GetCompaniaInfo(), New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo())
         Info.Rfc = Empresa
