@@ -35,7 +35,7 @@ Public Class xFoliosTests
         End Using
     End Sub
 
-    ''' <summary>F53: a series read from a folio file is not added while the licence server refuses its key.</summary>
+    ''' <summary>F53: a series read from a folio file is not added while the licence server refuses its key, and the refusal is reported.</summary>
     <Fact>
     Public Sub SeriesFromAFolioFileIsNotAddedWhileTheLicenceServerRefusesItsKey()
         SignIn()
@@ -45,8 +45,8 @@ Public Class xFoliosTests
             ' The types' list starts on type 1 and the series' summary names it.
             Dim Tipo As String = New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Id = 1).Descripcion
             Assert.Contains("Tipo de Comprobante: " & Tipo, CStr(Part(Part(Screen, "AgregarSerieFolios"), "MemoEdit1").Text))
-            Dim Refusal = Assert.Throws(Of Exception)(Sub() Part(Part(Screen, "AgregarSerieFolios"), "ButtonEdit1").Text = FolioFile("LICT"))
-            Assert.Contains("Licencia no válida", Refusal.Message)
+            Part(Part(Screen, "AgregarSerieFolios"), "ButtonEdit1").Text = FolioFile("LICT")
+            Assert.Contains(Answers.Texts, Function(t) t.Contains("Licencia no válida"))
             Assert.Equal("LICT", CType(Part(Screen, "AgregarSerieFolios"), Controls.AgregarSerie_Folios).SerieInfo.Serie)
             Part(Screen, "GuardarSimpleButton").PerformClick()
             Application.DoEvents()

@@ -38,7 +38,11 @@ Public Class AgregarSerie_Folios
 
     Private Sub ButtonEdit1_EditValueChanged(sender As Object, e As EventArgs) Handles ButtonEdit1.EditValueChanged
         ' Runs on every edit value change, including each keystroke typed into the box.
-        Dim resp As Boolean = ValidationKey(Me.ButtonEdit1.Text)
+        Try
+            Dim resp As Boolean = ValidationKey(Me.ButtonEdit1.Text)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
     End Sub
     Private Sub LookUpEdit1_EditValueChanged(sender As Object, e As EventArgs) Handles LookUpEdit1.EditValueChanged
         If Me.LookUpEdit1.ItemIndex >= 0 Then
