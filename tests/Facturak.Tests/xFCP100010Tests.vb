@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The cancellation monitor (xFCP100010, tray) as the start opens it.</summary>
 Public Class xFCP100010Tests
 
-    ''' <summary>F61: the monitor's "Configuración" opens its settings (xFCC100010), whose "Guardar" writes CancelacionConfig.xml.</summary>
+    ''' <summary>F61: the monitor's "Configuración" opens its settings (xFCC100010), whose "Guardar" writes CancelacionConfig.xml; opened alone, they show it.</summary>
     <Fact>
     Public Sub SettingsOfTheMonitorAreSavedToItsFile()
         Dim Attempts As Integer = New Random().Next(4, 90)
@@ -23,6 +23,13 @@ Public Class xFCP100010Tests
             Assert.Contains("Configuración guardada correctamente", Answers.Texts)
             Assert.Equal(Attempts, New CLS_CancelacionConfig_BAL().LoadConfiguration().Attemps)
             Monitor.Close()
+        End Using
+        ' Opened alone (not from the monitor), the settings show the saved ones.
+        Using Answers As New xFoliosTests.Answers, Config As Form = FacturakStart.OpenScreen("Forms.xFCC100010")
+            Config.Show()
+            Application.DoEvents()
+            Assert.Empty(Answers.Texts)
+            Assert.Equal(CDec(Attempts), CDec(xFoliosTests.Part(Config, "AttempsSpinEdit").Value))
         End Using
     End Sub
 
