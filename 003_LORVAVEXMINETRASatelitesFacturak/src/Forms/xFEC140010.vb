@@ -130,11 +130,11 @@ Public Class xFEC140010
                 End If
 
                 ' Only one entry per RFC is allowed in the list.
-                If (configJson.COMPANIES.Exists(Function(current) (current.RFC = Me.LookUpEditEmpresaAviso.Text))) Then
-                    MessageBox.Show(String.Format("El RFC {0} ya se encuentra registrado, ingresar el nombre de otro RFC", Me.LookUpEditEmpresaAviso.Text), "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                If (configJson.COMPANIES.Exists(Function(current) (current.RFC = Me.TextEditConfiguracionDatos.Text))) Then
+                    MessageBox.Show(String.Format("El RFC {0} ya se encuentra registrado, ingresar el nombre de otro RFC", Me.TextEditConfiguracionDatos.Text), "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 Else
-                    configJson.COMPANIES.Add(New CONFIGURATION With {.RFC = Me.LookUpEditEmpresaAviso.Text, .FacturakDb = Me.LookUpEditEmpresaAviso.Text})
+                    configJson.COMPANIES.Add(New CONFIGURATION With {.RFC = Me.TextEditConfiguracionDatos.Text, .FacturakDb = Me.LookUpEditEmpresaAviso.Text})
                     ' The grid is rebound before UIView collapses the form, so the new row shows
                     ' once the panel closes.
                     LlenarGridAviso()
