@@ -112,10 +112,10 @@ Partial Public Class xFEC1130012
                         If PagoInfoExtra(0).ToString.Contains("-|-") = False Then
                             PagoInfoExtra(0) = "-|-"
                         End If
-                        ' The first comma-separated piece of PagoInfoExtra(0) fills
+                        ' The first "-|-"-separated piece of PagoInfoExtra(0) fills
                         ' ResidenciaFiscal and the second fills NumRegIdTrib. Each is used only
                         ' when the operation's own value is empty.
-                        Dim PDFKeys = PagoInfoExtra(0).Split(",")
+                        Dim PDFKeys = PagoInfoExtra(0).Split({"-|-"}, StringSplitOptions.None)
 
                         ' When no operations were loaded, they are rebuilt from each payment's
                         ' related documents: the UUID gives the comprobante, the Serie gives the

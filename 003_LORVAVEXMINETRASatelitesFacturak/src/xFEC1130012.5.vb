@@ -243,6 +243,10 @@ Partial Public Class xFEC1130012
         DtDocRelacionados.Columns.Add("ImpSaldoAnt")
         DtDocRelacionados.Columns.Add("ImpPagado")
         DtDocRelacionados.Columns.Add("ImpSaldoInsoluto")
+        ' The kind of each document (2: a credit note), whether it is paid and the amount it paid, which Generar complemento reads.
+        DtDocRelacionados.Columns.Add("TipoRelacion", GetType(Integer))
+        DtDocRelacionados.Columns.Add("EstaPagada", GetType(Integer))
+        DtDocRelacionados.Columns.Add("ImportePagado", GetType(Decimal))
 
     End Sub
 
