@@ -238,7 +238,7 @@ Partial Public Class xFEC540011
     Private Sub ItemIniciar_Click()
         If gTipoOperacion Is Nothing Then gTipoOperacion = String.Empty
         mInvoices = New CLS_Invoices()
-        pkGrid = mGridCheckMarks : objGrid = mGridCheckMarks : Selecciones = mGridCheckMarks : GridCheckMarksSelection1 = mGridCheckMarks
+        pkGrid = mGridCheckMarks : objGrid = mGridCheckMarks : Selecciones = mGridCheckMarks : GridCheckMarksSelection1 = mGridCheckMarks : _Selection = mGridCheckMarks
         objInvoices = mInvoices : mFacturas = mInvoices
     End Sub
 
@@ -257,6 +257,9 @@ Partial Public Class xFEC540011
 
     ''' <summary>The ribbon's buttons and the search button, each wired to its handler.</summary>
     Private Sub IniciarControles()
+        ' The designer's columns show the list's fields: folio fiscal, folio, client and date.
+        dgcCFDDocumentoFolioMaterializado.FieldName = "UUID" : dgcCFDDocumentoFolio1.FieldName = "FolioNumber"
+        dgcCFDDocumentoReceptorRazonSocial1.FieldName = "ReceptorName" : dgcCFDDocumentoFecha1.FieldName = "InvoiceDate"
         AddHandler bbtActualizar.ItemClick, AddressOf btnView_ItemClick
         AddHandler sbnContinuar.Click, AddressOf btnView_ItemClick
         AddHandler rbiImprimirFactura.ItemClick, AddressOf RibbonPageGroup2_ItemClick

@@ -74,7 +74,7 @@ Partial Public Class xFEC540011
                 mSplashManager.ShowWaitForm()
                 mSplashManager.SetWaitFormCaption("Guardatas - Facturak")
 
-                mFolioSeries = TryCast(Me._Selection.GetSelectedRow(mCont), DataRowView).Item("FolioSeries").ToString
+                mFolioSeries = TryCast(Me._Selection.GetSelectedRow(mCont), DataRowView).Item("UUID").ToString
 
                 mComprobanteBAL = New CLS_ComprobanteBAL
                 mComprobante = New CLS_ComprobanteInfo

@@ -57,7 +57,9 @@ Partial Public Class CLS_ComprobanteDAO
             .Moneda = Text(Row, "Moneda") : .Paridad = Number(Row, "Paridad") : .NumeroControl = Text(Row, "NoControl")
             .codeProject = Text(Row, "codeProject") : .isCancelledSAT = Flag(Row, "IsCancelledSAT") : .CancelledOnSAT = Fecha(Row, "CancelledOnSAT")
             .IsInGuardata = Flag(Row, "IsInGuardata") : .IsCancelledInGuardata = Flag(Row, "IsCancelledInGuardata")
-            .Departamento = Text(Row, "Departamento") : .PDFFile = Text(Row, "PDFFile") : .AcuseCancelado = Text(Row, "AcuseCancelado")
+            .Departamento = Text(Row, "Departamento") : .PDFFile = Text(Row, "PDFFile")
+            ' A comprobante with no cancellation acuse stored has none (Nothing), as the acuse viewers check it.
+            .AcuseCancelado = If(Text(Row, "AcuseCancelado") = "", Nothing, Text(Row, "AcuseCancelado"))
             .EstadoPagado = CInt(Number(Row, "EstadoPagado")) : .EstatusCancelacion = CType(CInt(Number(Row, "EstatusCancelacion")), CLS_ComprobanteInfo.eEstatusCancelacion)
             .PSECFDICAN = CInt(Number(Row, "PSECFDICAN")) : .FolioCancelacion = CStr(CLng(Number(Row, "FolioCancelacion"))) : .IDCliente = CInt(Number(Row, "IDCliente"))
         End With

@@ -108,10 +108,16 @@ Public Class FacturakServiceProxy
         Return changed > 0
     End Function
 
+    ''' <summary>
+    ''' The comprobantes of the company's RFC issued between the dates, with the columns the comprobantes' search (xFEC580010)
+    ''' shows and names their XML blobs by: FolioInterno (the comprobante's number in its book), FechaEmitido, Serie, Folio and
+    ''' EstadoFactura (Vigente or Cancelado).
+    ''' </summary>
     Public Function GetCFDIsXFechas(ByVal Rfc As String, ByVal Desde As Date, ByVal Hasta As Date) As DataTable Implements IFacturakServiceProxy.GetCFDIsXFechas
         Dim result As DataTable = Nothing
         For Each table As String In DataLayer.CfdiTables(ConnectionString)
-            Dim part As DataTable = DataLayer.QueryTable(ConnectionString, String.Format("select FolioSeries, FolioNumber, UUID, InvoiceDate, EmisorRFC, ReceptorRFC, ReceptorName, SubTotal, Total, IsCancelled from {0} " &
+            Dim part As DataTable = DataLayer.QueryTable(ConnectionString, String.Format("select concat(NUM_DOC, '') as FolioInterno, InvoiceDate as FechaEmitido, ReceptorRFC as ReceptorRfc, ReceptorName as ReceptorNombre, FolioSeries as Serie, FolioNumber as Folio, Version, " &
+                                                                                        "case when IsCancelled = 1 then 'Cancelado' else 'Vigente' end as EstadoFactura, SubTotal as Subtotal, Descuento, Total, UUID, EmisorRFC from {0} " &
                                                                                         "where NUM_DOC > 0 and (EmisorRFC = @p0 or ReceptorRFC = @p0) and InvoiceDate >= @p1 and InvoiceDate < @p2", table), Rfc, Desde.Date, Hasta.Date.AddDays(1))
             If result Is Nothing Then result = part Else DataLayer.MergeBook(result, part)
         Next
@@ -132,7 +138,7 @@ Public Class FacturakServiceProxy
     ''' </summary>
     Public Function GetReportInfo(ByVal IdRequest As Integer) As LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_ReportInfo Implements IFacturakServiceProxy.GetReportInfo
         Dim layout = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_FileAttach With {.ConnectionString = ConnectionString}.GetFileAttach(BusinessLayer.CLS_RequestTemplateBAL.BookName, IdRequest, True)
-        If layout Is Nothing Then Return Nothing
+        If layout Is Nothing OrElse layout.Id = 0 Then Return Nothing
         Return New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_ReportInfo With {.Id = IdRequest, .Name = IO.Path.GetFileNameWithoutExtension(layout.FileName), .fileName = layout.FileName, .fileData = layout.FileData}
     End Function
 

@@ -5,89 +5,151 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 Public Class xFEC540011Tests
 
     ''' <summary>
-    ''' F25: the screen opens on the current month, its Actualizar button lists a comprobante issued today, and Ver Documento
-    ''' shows the XML of the comprobante checked in the list.
+    ''' F25: the screen opens on the current month, its Actualizar button lists the comprobantes issued today with their
+    ''' folio fiscal, folio and client in the grid's columns, and Ver Documento shows the XML of the comprobante checked.
     ''' </summary>
     <Fact>
     Public Sub UpdateListsTheComprobanteIssuedThisMonth()
-        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Serie As String = ListedSerie()
-        Dim Uuid As String = Guid.NewGuid().ToString().ToUpperInvariant()
-        Dim Issued As New CLS_ComprobanteInfo With {.FolioSeries = Serie, .FolioNumber = CStr(Now.Ticks Mod 1000000), .UUID = Uuid, .InvoiceDate = Now,
-                                                    .Version = "4.0", .ReceptorRfc = "XAXX010101000", .ReceptorName = "Cliente emitido", .Total = 116D,
-                                                    .CFDXML = String.Format("<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/4"" Serie=""{0}"" Total=""116"" UUID=""{1}"" />", Serie, Uuid)}
-        Call New CLS_ComprobanteBAL().Save(Issued)
-        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-MX")
-        Dim Config = Before40Configuration()
+        Dim Issued = IssueTwo()(0)
         Dim Shown As New List(Of Form)
-        Try
-            Using Answers As New xFEC840011Tests.ScreenAnswers(AddressOf Shown.Add), Screen As Form = FacturakStart.OpenScreen("xFEC540011")
-                Screen.Show()
-                CType(xFoliosTests.Part(Screen, "bbtActualizar"), DevExpress.XtraBars.BarItem).PerformClick()
-                Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
-                Dim Listed = CType(CType(xFoliosTests.Part(Screen, "LookUpEdit"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
-                Dim Row = Listed.Rows.Cast(Of DataRow)().Single(Function(r) r("UUID").ToString().ToUpperInvariant() = Issued.UUID)
-
-                Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                Selection.SelectRow(Listed.Rows.IndexOf(Row), True)
+        OnChecked({Issued}, AddressOf Shown.Add,
+            Sub(Screen, Answers)
+                Dim View = CType(xFoliosTests.Part(Screen, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView)
+                Dim Handle = View.GetRowHandle(Listed(Screen).Rows.IndexOf(Row(Screen, Issued)))
+                Assert.Equal(Issued.UUID, View.GetRowCellDisplayText(Handle, CType(xFoliosTests.Part(Screen, "dgcCFDDocumentoFolioMaterializado"), DevExpress.XtraGrid.Columns.GridColumn)))
+                Assert.Equal(Issued.ReceptorName, View.GetRowCellDisplayText(Handle, CType(xFoliosTests.Part(Screen, "dgcCFDDocumentoReceptorRazonSocial1"), DevExpress.XtraGrid.Columns.GridColumn)))
                 CType(xFoliosTests.Part(Screen, "rbiImprimirFactura"), DevExpress.XtraBars.BarItem).PerformClick()
                 Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
                 Dim Viewer = Assert.IsType(Of xFEC750010)(Shown.Single())
                 Dim Comprobante = CType(GetType(xFEC750010).GetField("mComprobanteInfo", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Viewer), CLS_ComprobanteInfo)
                 Assert.Equal(Issued.UUID, Comprobante.UUID.ToUpperInvariant())
-            End Using
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = Culture
-            gGeneralConfig = Config
-        End Try
+            End Sub)
     End Sub
 
-    ''' <summary>F25: Cancelar, with the reason given in its dialog, marks the checked comprobante cancelled in its book.</summary>
+    ''' <summary>F25: Cancelar, with the reason given in its dialog, marks the checked comprobante cancelled in its book; two checked are refused.</summary>
     <Fact>
     Public Sub CancelMarksTheCheckedComprobanteCancelled()
-        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Serie As String = ListedSerie()
-        Dim Issued As New CLS_ComprobanteInfo With {.FolioSeries = Serie, .FolioNumber = CStr(Now.Ticks Mod 1000000), .UUID = Guid.NewGuid().ToString().ToUpperInvariant(), .InvoiceDate = Now,
-                                                    .Version = "4.0", .ReceptorRfc = "XAXX010101000", .ReceptorName = "Cliente cancelado", .Total = 116D}
-        Call New CLS_ComprobanteBAL().Save(Issued)
-        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-MX")
-        Dim Config = Before40Configuration()
+        Dim Issued = IssueTwo()
         Dim Shown As New List(Of Form)
-        Try
-            Using Answers As New xFEC840011Tests.ScreenAnswers(AddressOf Shown.Add), Screen As Form = FacturakStart.OpenScreen("xFEC540011")
-                Screen.Show()
-                CType(xFoliosTests.Part(Screen, "bbtActualizar"), DevExpress.XtraBars.BarItem).PerformClick()
-                Dim Listed = CType(CType(xFoliosTests.Part(Screen, "LookUpEdit"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
-                Dim Row = Listed.Rows.Cast(Of DataRow)().Single(Function(r) r("UUID").ToString().ToUpperInvariant() = Issued.UUID)
-                CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection).SelectRow(Listed.Rows.IndexOf(Row), True)
-                CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Cancelar").PerformClick()
-                Dim Cancelled = New CLS_ComprobanteBAL().GetComprobante(New CLS_ComprobanteInfo With {.Id = CInt(Row("Id")), .ComprobanteBookId = CInt(Row("ComprobanteBookId"))})
+        OnChecked(Issued, AddressOf Shown.Add,
+            Sub(Screen, Answers)
+                Click(Screen, "Cancelar")
+                Assert.Contains("Solo se puede cancelar un comprobante a la vez", Answers.Texts.Single())
+                Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                Selection.SelectRow(Listed(Screen).Rows.IndexOf(Row(Screen, Issued(0))), True)
+                Click(Screen, "Cancelar")
                 Assert.IsType(Of Forms.xFEC830010)(Shown.Single())
-                Assert.True(Cancelled.IsCancelled, String.Join("|", Answers.Texts))
-            End Using
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = Culture
-            gGeneralConfig = Config
-        End Try
+                Assert.DoesNotContain(Answers.Texts, Function(t) t.Contains("NumFolio"))
+                Assert.True(New CLS_ComprobanteBAL().GetComprobante(Issued(0).UUID).IsCancelled, String.Join("|", Answers.Texts))
+            End Sub)
+    End Sub
+
+    ''' <summary>F25: Verificar estatus SAT asks the SAT for each checked comprobante and counts those it doesn't know.</summary>
+    <Fact>
+    Public Sub SatStatusCountsTheCheckedComprobantesTheSatDoesNotKnow()
+        OnChecked(IssueTwo(), Nothing,
+            Sub(Screen, Answers)
+                Click(Screen, "Verificar estatus SAT")
+                Assert.Contains("No Encontrados en SAT: 2", Answers.Texts.Single())
+            End Sub)
+    End Sub
+
+    ''' <summary>F25: Exportar PDF writes the PDF of each checked comprobante in the folder chosen, Crear correo mails each to its client.</summary>
+    <Fact>
+    Public Sub ExportAndMailActOnEachCheckedComprobante()
+        Dim Issued = IssueTwo()
+        Dim Folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(Folder)
+        OnChecked(Issued, Sub(Box) CType(Box.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box), FolderBrowserDialog).SelectedPath = Folder,
+            Sub(Screen, Answers)
+                Click(Screen, "Exportar PDF")
+                Assert.Equal(Issued.Select(Function(c) c.FolioSeries & c.FolioNumber & ".pdf"), IO.Directory.GetFiles(Folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(f) f))
+            End Sub)
+        OnChecked(Issued, Nothing,
+            Sub(Screen, Answers)
+                Click(Screen, "Crear Correo Electrónico")
+                Assert.Contains("concluido satisfactoriamente", Answers.Texts.Last())
+                Assert.All(Issued, Sub(c) Assert.NotEmpty(xFEP150010Tests.MailTo(c.Email)))
+            End Sub)
+    End Sub
+
+    ''' <summary>F25/F37: Ver acuse opens the acuse viewer (xFEC770010) on the acuse stored with the checked cancelled comprobante.</summary>
+    <Fact>
+    Public Sub ShowAcuseOpensTheStoredAcuse()
+        Dim Issued = IssueTwo()
+        Issued(0).IsCancelled = True
+        Issued(0).AcuseCancelado = String.Format("<Acuse><Folios><UUID>{0}</UUID></Folios></Acuse>", Issued(0).UUID)
+        Call New CLS_ComprobanteBAL().Save(Issued(0))
+        Dim Shown As New List(Of Form)
+        OnChecked({Issued(0)}, AddressOf Shown.Add,
+            Sub(Screen, Answers)
+                Click(Screen, "Ver acuse")
+                Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                Assert.Equal(Issued(0).AcuseCancelado, CType(GetType(xFEC770010).GetField("m_Xml", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Assert.IsType(Of xFEC770010)(Shown.Single())), Xml.XmlDocument).OuterXml)
+            End Sub)
     End Sub
 
     ''' <summary>
-    ''' Puts a configuration of a CFDI version before 4.0 in the global one and hands back the one that was there: the list reads
-    ''' the comprobante books themselves there, where from 4.0 on it lists only the comprobantes of operations.
+    ''' Opens the screen as the start does, in a configuration of a CFDI version before 4.0 (the list reads the comprobante
+    ''' books themselves there, where from 4.0 on it lists only the comprobantes of operations), lists the month, checks the
+    ''' given comprobantes and runs the action, answering message boxes and filling other dialogs with Fill.
     ''' </summary>
-    Private Shared Function Before40Configuration() As LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo
-        Before40Configuration = gGeneralConfig
+    Private Shared Sub OnChecked(ByVal Issued As IEnumerable(Of CLS_ComprobanteInfo), ByVal Fill As Action(Of Form), ByVal Action As Action(Of Form, xFEC840011Tests.ScreenAnswers))
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-MX")
+        Dim Config = gGeneralConfig
         gGeneralConfig = New CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
         gGeneralConfig.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI32
+        Try
+            Using Answers As New xFEC840011Tests.ScreenAnswers(Fill), Screen As Form = FacturakStart.OpenScreen("xFEC540011")
+                Screen.Show()
+                CType(xFoliosTests.Part(Screen, "bbtActualizar"), DevExpress.XtraBars.BarItem).PerformClick()
+                Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                For Each Comprobante In Issued
+                    Selection.SelectRow(Listed(Screen).Rows.IndexOf(Row(Screen, Comprobante)), True)
+                Next
+                Action(Screen, Answers)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+            gGeneralConfig = Config
+        End Try
+    End Sub
+
+    Private Shared Function Listed(ByVal Screen As Form) As DataTable
+        Return CType(CType(xFoliosTests.Part(Screen, "LookUpEdit"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
     End Function
 
-    ''' <summary>A series the list shows: one the user sees (series assigned to users limit it) and no payments' series (it leaves those out), else a new one.</summary>
-    Private Shared Function ListedSerie() As String
+    Private Shared Function Row(ByVal Screen As Form, ByVal Comprobante As CLS_ComprobanteInfo) As DataRow
+        Return Listed(Screen).Rows.Cast(Of DataRow)().Single(Function(r) r("UUID").ToString().ToUpperInvariant() = Comprobante.UUID)
+    End Function
+
+    Private Shared Sub Click(ByVal Screen As Form, ByVal Caption As String)
+        CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = Caption).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Two comprobantes issued today to clients with an e-mail, in a series of invoices that the list shows (one the user
+    ''' sees, as series assigned to users limit it, and no payments' series, which it leaves out).
+    ''' </summary>
+    Friend Shared Function IssueTwo() As List(Of CLS_ComprobanteInfo)
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Payments = New CLS_SerieBAL().GetSeriesPAG().Rows.Cast(Of DataRow)().Select(Function(r) r(CLS_Serie.Columns.Serie).ToString()).ToList()
         Dim Seen = New CLS_ComprobanteBAL().GetComprobantesEmitidosTable(Now.Year, Now.Month)
-        Return If(Seen?.Rows.Cast(Of DataRow)().Select(Function(r) r("FolioSeries").ToString()).FirstOrDefault(Function(x) x <> "" AndAlso Not Payments.Contains(x)), "EMI")
+        Dim Name = If(Seen?.Rows.Cast(Of DataRow)().Select(Function(r) r("FolioSeries").ToString()).FirstOrDefault(Function(x) x <> "" AndAlso Not Payments.Contains(x)), "EMI")
+        Dim Serie = If(New CLS_SerieBAL().GetSeriesBySerie(Name), FC210010Tests.OperationsSerie(Name, New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id))
+        Return Enumerable.Range(1, 2).Select(
+            Function(i)
+                Dim Uuid = Guid.NewGuid().ToString().ToUpperInvariant()
+                Dim Issued As New CLS_ComprobanteInfo With {.FolioSeries = Name, .SerieId = Serie.Id, .OperationType = Serie.OperationType, .FolioNumber = CStr(Now.Ticks Mod 1000000 + i),
+                    .UUID = Uuid, .InvoiceDate = Now, .Version = "4.0", .ReceptorRfc = "XAXX010101000", .ReceptorName = "Cliente " & Uuid.Substring(0, 8), .Total = 116D * i,
+                    .Email = Uuid.Substring(0, 8).ToLowerInvariant() & "@example.com",
+                    .CFDXML = String.Format("<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/4"" Serie=""{0}"" Total=""{1}"" UUID=""{2}"" />", Name, 116 * i, Uuid)}
+                Call New CLS_ComprobanteBAL().Save(Issued)
+                Return Issued
+            End Function).ToList()
     End Function
 
 End Class

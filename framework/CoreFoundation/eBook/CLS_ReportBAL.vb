@@ -352,12 +352,13 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer
         End Property
 
         ''' <summary>
-        ''' The file of the record (with its data when WithData), Nothing when it has none.
+        ''' The file of the record (with its data when WithData); an empty one (Id 0, no FileName) when it has none, as its
+        ''' callers read it.
         ''' </summary>
         Public Function GetFileAttach(ByVal ProgramSec As String, ByVal IdSec As Integer, ByVal WithData As Boolean) As eBook.EntityObjects.CLS_FileAttachInfo
             Dim Row = CLS_BaseDataObject.Query("SELECT Id, ProgramSec, IdSec, FileName, ContentType, AttachDate, FileData FROM dbARCHIVOS WHERE ProgramSec = @p0 AND IdSec = @p1 ORDER BY Id DESC", Connection,
                                                CLS_BaseDataObject.Params(ProgramSec, IdSec)).Rows.Cast(Of DataRow).FirstOrDefault()
-            If Row Is Nothing Then Return Nothing
+            If Row Is Nothing Then Return New eBook.EntityObjects.CLS_FileAttachInfo With {.ProgramSec = ProgramSec, .IdSec = IdSec, .FileName = "", .ContentType = ""}
             Return New eBook.EntityObjects.CLS_FileAttachInfo With {.Id = CInt(Row("Id")), .ProgramSec = CStr(Row("ProgramSec")), .IdSec = CInt(Row("IdSec")),
                                                                     .FileName = If(IsDBNull(Row("FileName")), "", CStr(Row("FileName"))), .ContentType = If(IsDBNull(Row("ContentType")), "", CStr(Row("ContentType"))),
                                                                     .AttachDate = If(IsDBNull(Row("AttachDate")), Now, CDate(Row("AttachDate"))),

@@ -20,19 +20,19 @@ Namespace BusinessLayer
 
         ''' <summary>
         ''' Las claves de cada comprobante también con los nombres que leen las pantallas: Id y ComprobanteId (su NUM_DOC)
-        ''' y ComprobanteBookId (su libro, CVE_BLOQ), y sus marcas de cancelado y canceladoSAT, que la cancelación cambia; para
-        ''' la captura de pagos, Serie y SerieFolio (FolioSeries), NumFolio (FolioNumber), IDOperacion y BookIdOperacion (NUM_DOC, CVE_BLOQ) y Saldo
+        ''' y ComprobanteBookId (su libro, CVE_BLOQ), y sus marcas de cancelado, canceladoSAT y enviado, que la cancelación y el envío cambian; para
+        ''' la captura de pagos, Serie y SerieFolio (FolioSeries), NumFolio (FolioNumber), ComprobanteCancelado (isCancelled), IDOperacion y BookIdOperacion (NUM_DOC, CVE_BLOQ) y Saldo
         ''' Anterior (Saldo).
         ''' </summary>
         Friend Shared Function WithKeys(ByVal Table As DataTable) As DataTable
             If Table Is Nothing Then Return Nothing
-            For Each Name In {({"Serie", "FolioSeries"}), ({"SerieFolio", "FolioSeries"}), ({"NumFolio", "FolioNumber"}), ({"IDOperacion", "NUM_DOC"}), ({"BookIdOperacion", "CVE_BLOQ"}), ({"Saldo Anterior", "Saldo"})}
+            For Each Name In {({"Serie", "FolioSeries"}), ({"SerieFolio", "FolioSeries"}), ({"NumFolio", "FolioNumber"}), ({"ComprobanteCancelado", "isCancelled"}), ({"IDOperacion", "NUM_DOC"}), ({"BookIdOperacion", "CVE_BLOQ"}), ({"Saldo Anterior", "Saldo"})}
                 If Not Table.Columns.Contains(Name(0)) AndAlso Table.Columns.Contains(Name(1)) Then Table.Columns.Add(Name(0), Table.Columns(Name(1)).DataType, "[" & Name(1) & "]")
             Next
             If Not Table.Columns.Contains("Id") AndAlso Table.Columns.Contains("NUM_DOC") Then Table.Columns.Add("Id", GetType(Integer), "NUM_DOC")
             If Not Table.Columns.Contains("ComprobanteId") AndAlso Table.Columns.Contains("NUM_DOC") Then Table.Columns.Add("ComprobanteId", GetType(Integer), "NUM_DOC")
             If Not Table.Columns.Contains("ComprobanteBookId") AndAlso Table.Columns.Contains("CVE_BLOQ") Then Table.Columns.Add("ComprobanteBookId", GetType(Integer), "CVE_BLOQ")
-            For Each Mark In {New With {.Name = "cancelado", .Source = "isCancelled"}, New With {.Name = "canceladoSAT", .Source = "isCancelledSAT"}}
+            For Each Mark In {New With {.Name = "cancelado", .Source = "isCancelled"}, New With {.Name = "canceladoSAT", .Source = "isCancelledSAT"}, New With {.Name = "enviado", .Source = "isSent"}}
                 If Table.Columns.Contains(Mark.Name) OrElse Not Table.Columns.Contains(Mark.Source) Then Continue For
                 Table.Columns.Add(Mark.Name, GetType(Integer))
                 For Each Row As DataRow In Table.Rows
