@@ -75,6 +75,9 @@ Namespace BusinessLayer.AssemblyStructures
                 Call New DataLayer.CLS_MailTemplateDAO().CheckFields()
                 DataLayer.CLS_MailTemplateDAO.VerifyDefaultTemplatesCfg()
 
+                Progress("Pagos recibidos")
+                VerifyPagosRecibidosSubset()
+
                 Progress("Menú")
                 VerifyMenu()
 
@@ -122,6 +125,9 @@ Namespace BusinessLayer.AssemblyStructures
             result.Add(HeaderBookStructure("CFD", "Datos del CFD", "book_id:NUMERO", "Logotipo:TEXTO", "Leyenda:TEXTO"))
             ' The log of the CFDIs that the screen frmBitacoraCFDI queries, with the columns of its list.
             result.Add(HeaderBookStructure("Bitácora CFDI", "Bitácora CFDI", "ClienteMinetra:TEXTO", "Cliente:TEXTO", "Nombre Cliente:TEXTO", "Tabla Cliente:TEXTO", "Emisor:TEXTO", "PDF:TEXTO", "XML:TEXTO", "TipoDocumento:TEXTO", "FolioInterno:TEXTO", "Fecha:FECHA", "Usuario:TEXTO", "Estatus:TEXTO"))
+            ' The subsets (chains of stored procedures) that the lists of ShowPagosRecibidos run (CLS_SubSet), with their processes.
+            result.Add(HeaderBookStructure("iSubSets", "Subconjuntos", "Name:TEXTO", "Description:TEXTO"))
+            result.Add(HeaderBookStructure("iSubSetProcesses", "Procesos de los subconjuntos", "SubsetId:NUMERO", "Orden:NUMERO", "Process:TEXTO", "Parameters:TEXTO"))
             Return result
         End Function
 
@@ -180,6 +186,20 @@ Namespace BusinessLayer.AssemblyStructures
             Catch ex As Exception
                 Throw New Exception(String.Format("VerifyMenu:  {0}", ex.Message))
             End Try
+        End Sub
+
+        ''' <summary>
+        ''' The subset RecepcionPagoRecibidosSubset of the received payments list (ShowPagosRecibidos): one process, the
+        ''' procedure SP_VALIDANET_RECEPCION_PAGOS that lists the documents of the payments series' book eFact_SRECPAG09.
+        ''' </summary>
+        Public Sub VerifyPagosRecibidosSubset()
+            SqlHelper.ExecuteNonQuery(My.Resources.SP_VALIDANET_RECEPCION_PAGOS, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
+            If New CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_SubSet().GetSubSetConfiguration("RecepcionPagoRecibidosSubset") IsNot Nothing Then Return
+            Dim SubsetId As Integer = CoreFoundation.eBook.DataLayer.Functions.InsertinBook("iSubSets", New List(Of CoreFoundation.Common.DataLayer.CLS_FieldValues) From {
+                New CoreFoundation.Common.DataLayer.CLS_FieldValues("Name", "RecepcionPagoRecibidosSubset"), New CoreFoundation.Common.DataLayer.CLS_FieldValues("Description", "Pagos recibidos")}, Nothing)
+            CoreFoundation.eBook.DataLayer.Functions.InsertinBook("iSubSetProcesses", New List(Of CoreFoundation.Common.DataLayer.CLS_FieldValues) From {
+                New CoreFoundation.Common.DataLayer.CLS_FieldValues("SubsetId", SubsetId), New CoreFoundation.Common.DataLayer.CLS_FieldValues("Orden", 1),
+                New CoreFoundation.Common.DataLayer.CLS_FieldValues("Process", "SP_VALIDANET_RECEPCION_PAGOS")}, Nothing)
         End Sub
 
 #End Region

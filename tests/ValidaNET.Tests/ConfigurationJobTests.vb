@@ -60,7 +60,7 @@ Public Class ConfigurationJobTests
 
     <Fact>
     Public Sub AutomaticCfdImportOpensWithItsListCleared()
-        Assert.Equal({"xCUS010010|Importación y Validación de CFDs"}, Run({"admin", "admin", "PerformImportCfdII", "1"}))
+        Assert.Equal({"xCUS010010|Importación y Validación de CFDs"}, JobTests.RunWithImportConfig(Sub(c) c.AutoStart = False, {"admin", "admin", "PerformImportCfdII", "1"}))
     End Sub
 
 End Class

@@ -41,7 +41,7 @@ Public Class JobTests
     End Function
 
     ''' <summary>Runs the command line with the import configuration (eFact_InterfaseBeta) changed by Change, then puts it back.</summary>
-    Private Shared Function RunWithImportConfig(ByVal Change As Action(Of LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Interfaces.CLS_InterfaseBetaConfigInfo), ByVal CommandLine As String(), Optional ByVal Inspect As Action(Of Form) = Nothing) As List(Of String)
+    Friend Shared Function RunWithImportConfig(ByVal Change As Action(Of LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Interfaces.CLS_InterfaseBetaConfigInfo), ByVal CommandLine As String(), Optional ByVal Inspect As Action(Of Form) = Nothing) As List(Of String)
         Dim BAL As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Interfaces.CLS_InterfaseBetaConfigBAL()
         Dim Saved = BAL.LoadConfiguration()
         Dim Config = If(BAL.LoadConfiguration(), New LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Interfaces.CLS_InterfaseBetaConfigInfo())

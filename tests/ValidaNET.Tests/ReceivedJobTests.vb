@@ -61,6 +61,24 @@ Public Class ReceivedJobTests
         Assert.True(System.IO.File.Exists(System.IO.Path.Combine(Folder, "Invalid", "proveedores.xlsx")))
     End Sub
 
+    <Fact>
+    Public Sub ReceivedPaymentsListTheDocumentsOfTheRecpagSeries()
+        Dim Fields As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Template_Field_Collection From {
+            New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Template_Fields With {.FieldName = "UUID", .Description = "UUID", .FieldType = "TEXTO", .Length = 100, .SectionType = "E"c}}
+        Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().VerifyBookStruct(New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookStructure("Facturak",
+            New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_BookInfo With {.Name = "eFact_SRECPAG09", .Description = "Serie RECPAG", .ActualFolio = 1, .InitialFolio = 1},
+            "Operaciones de la serie RECPAG", New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Template With {.Description = "eFact_SRECPAG09", .Fields = Fields}), False)
+        Dim UUIDs = {Guid.NewGuid().ToString(), Guid.NewGuid().ToString()}
+        For Each UUID As String In UUIDs
+            Functions.InsertinBook("eFact_SRECPAG09", New List(Of CLS_FieldValues) From {New CLS_FieldValues("UUID", UUID)}, Nothing)
+        Next
+        Run({"admin", "admin", "ShowPagosRecibidos"})
+        Using List As Form = Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Name = "xEBC560013")
+            Dim Rows = CType(CType(List.Controls.Find("SubsetGridControl", True).Single(), DevExpress.XtraGrid.GridControl).DataSource, DataTable).Rows.Cast(Of DataRow)()
+            Assert.True(UUIDs.All(Function(u) Rows.Any(Function(r) CStr(r("UUID")) = u)))
+        End Using
+    End Sub
+
     ''' <summary>A certificate in PEM with the serial number given (20 digits, as the SAT numbers them).</summary>
     Private Shared Function Pem(ByVal Serial As String) As String
         Dim Generator As New RsaKeyPairGenerator()

@@ -41,6 +41,13 @@ Namespace My.Resources
             End Get
         End Property
 
+        'The T-SQL script SP_VALIDANET_RECEPCION_PAGOS (database/scripts): the received payments of the series RECPAG.
+        Friend ReadOnly Property SP_VALIDANET_RECEPCION_PAGOS() As String
+            Get
+                Return ResourceManager.GetString("SP_VALIDANET_RECEPCION_PAGOS", resourceCulture)
+            End Get
+        End Property
+
         Friend ReadOnly Property ParametrosValidaNET() As String
             Get
                 Return ResourceManager.GetString("ParametrosValidaNET", resourceCulture)
