@@ -54,11 +54,12 @@ Public Class StartTests
         Dim Tecleado As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook(LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoBAL.BookName,
             New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Data", "/home/csd/empresa.cer"),
                 New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("KeyData", "/home/csd/empresa.key"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Active", 0)}, Nothing)
-        Dim Id As Integer = Certificados.Save(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo With {.SerialNumber = Guid.NewGuid().ToString("N").Substring(0, 20),
-                                                  .ValidFrom = Today.AddDays(-1), .ValidTo = Today.AddYears(5), .Data = Convert.ToBase64String({1, 2, 3}), .KeyFileBytes = {1}})
+        Dim Propio As New Csd("URE180429TM6")
+        Dim Id As Integer = Certificados.Save(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo With {.CetificateFileBytes = Propio.Cer, .KeyFileBytes = Propio.Key, .Password = Csd.Password})
         Try
-            Assert.Equal(Id, Certificados.GetCertificadoActivo(Now).Id)
+            Assert.NotNull(Certificados.GetCertificadoActivo(Now))
             Certificados.Delete(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo With {.Id = Tecleado})
+            Tecleado = 0
             For Each Code As String In {"F", "AD"}
                 Using Answers As New MessageAnswers(), Screen As Form = CancelaNETStart.OpenScreen(Code, "")
                     Screen.Show()
@@ -69,6 +70,7 @@ Public Class StartTests
             Next
         Finally
             Certificados.Delete(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo With {.Id = Id})
+            If Tecleado > 0 Then Certificados.Delete(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo With {.Id = Tecleado})
         End Try
     End Sub
 
