@@ -5,19 +5,23 @@ Public Class CLS_Interface2GuardataTests
 
     ''' <summary>A stamped 3.3 invoice with one IVA transfer and a local tax, issued in Facturak's book of its month.</summary>
     Private Shared Function Issued(ByVal UUID As String) As CLS_ComprobanteInfo
-        Dim xml As String = String.Format(
+        Dim info As New CLS_ComprobanteInfo With {.FolioSeries = "G", .FolioNumber = "7", .UUID = UUID, .CFDXML = Stamped(UUID, "G", "7"), .Version = "3.3", .InvoiceDate = #1/15/2019#,
+                                                  .SubTotal = 100, .Iva = 16, .Total = 113, .ReceptorRfc = "XAXX010101000", .ReceptorName = "Cliente"}
+        Call New CLS_ComprobanteBAL().Save(info)
+        Return info
+    End Function
+
+    ''' <summary>The stamped CFDI 3.3 of that invoice, under the given series and folio.</summary>
+    Private Shared Function Stamped(ByVal UUID As String, ByVal Serie As String, ByVal Folio As String) As String
+        Return String.Format(
             "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" xmlns:implocal=""http://www.sat.gob.mx/implocal"" " &
-            "Version=""3.3"" Serie=""G"" Folio=""7"" Fecha=""2026-03-02T10:00:00"" FormaPago=""03"" MetodoPago=""PUE"" SubTotal=""100.00"" Moneda=""MXN"" Total=""113.00"" TipoDeComprobante=""I"">" &
+            "Version=""3.3"" Serie=""{1}"" Folio=""{2}"" Fecha=""2026-03-02T10:00:00"" FormaPago=""03"" MetodoPago=""PUE"" SubTotal=""100.00"" Moneda=""MXN"" Total=""113.00"" TipoDeComprobante=""I"">" &
             "<cfdi:Emisor Rfc=""AAA010101AAA"" Nombre=""Emisor""/><cfdi:Receptor Rfc=""XAXX010101000"" Nombre=""Cliente""/>" &
             "<cfdi:Conceptos><cfdi:Concepto ClaveProdServ=""01010101"" Cantidad=""1"" ClaveUnidad=""H87"" Descripcion=""Servicio"" ValorUnitario=""100.00"" Importe=""100.00"">" &
             "<cfdi:Impuestos><cfdi:Traslados><cfdi:Traslado Base=""100.00"" Impuesto=""002"" TipoFactor=""Tasa"" TasaOCuota=""0.160000"" Importe=""16.00""/></cfdi:Traslados></cfdi:Impuestos></cfdi:Concepto></cfdi:Conceptos>" &
             "<cfdi:Impuestos TotalImpuestosTrasladados=""16.00""><cfdi:Traslados><cfdi:Traslado Impuesto=""002"" TipoFactor=""Tasa"" TasaOCuota=""0.160000"" Importe=""16.00""/></cfdi:Traslados></cfdi:Impuestos>" &
             "<cfdi:Complemento><implocal:ImpuestosLocales version=""1.0"" TotaldeRetenciones=""3.00"" TotaldeTraslados=""0""><implocal:RetencionesLocales ImpLocRetenido=""ISN"" TasadeRetencion=""3.00"" Importe=""3.00""/></implocal:ImpuestosLocales>" &
-            "<tfd:TimbreFiscalDigital Version=""1.1"" UUID=""{0}"" FechaTimbrado=""2026-03-02T10:01:00""/></cfdi:Complemento></cfdi:Comprobante>", UUID)
-        Dim info As New CLS_ComprobanteInfo With {.FolioSeries = "G", .FolioNumber = "7", .UUID = UUID, .CFDXML = xml, .Version = "3.3", .InvoiceDate = #1/15/2019#,
-                                                  .SubTotal = 100, .Iva = 16, .Total = 113, .ReceptorRfc = "XAXX010101000", .ReceptorName = "Cliente"}
-        Call New CLS_ComprobanteBAL().Save(info)
-        Return info
+            "<tfd:TimbreFiscalDigital Version=""1.1"" UUID=""{0}"" FechaTimbrado=""2026-03-02T10:01:00""/></cfdi:Complemento></cfdi:Comprobante>", UUID, Serie, Folio)
     End Function
 
     ''' <summary>F67: an issued invoice goes to Guardata's master index with its taxes, and its book marks it as sent.</summary>
@@ -61,6 +65,35 @@ Public Class CLS_Interface2GuardataTests
         Assert.Equal(1, Count)
         Assert.True(New Business.CLS_gMaestraBAL With {.ConnectionString = Guardata}.GetEntityObjectsByUUID(UUID).Cancelado)
         Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", UUID).IsCancelledInGuardata)
+    End Sub
+
+    ''' <summary>F67: "Enviar a Guardata" of the issued invoices' list sends the checked invoices of the month to the Guardata project of the general configuration and marks each as sent in its book.</summary>
+    <Fact>
+    Public Sub CheckedInvoicesAreSentFromTheIssuedList()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Configuration As New CLS_GeneralConfigBAL
+        Dim Config = Configuration.GetGeneralConfig()
+        Dim Before As Integer = Config.IdGuardataProject
+        Config.IdGuardataProject = New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_Project().DeserializeProjects().First().Id
+        Configuration.Save(Config)
+        Dim Invoices = xFEC540011Tests.IssueTwo()
+        For Each Invoice In Invoices
+            Invoice.CFDXML = Stamped(Invoice.UUID, Invoice.FolioSeries, Invoice.FolioNumber)
+            Call New CLS_ComprobanteBAL().Save(Invoice)
+        Next
+        Try
+            xFEC540011Tests.OnChecked(Invoices, Nothing,
+                Sub(Screen, Answers)
+                    ' The user clicks a row of the list: the current record.
+                    CType(xFoliosTests.Part(Screen, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView).FocusedRowHandle = 1
+                    xFEC540011Tests.Click(Screen, "Enviar a Guardata")
+                    Assert.Contains("Fueron enviados 2 comprobantes", Answers.Texts.Last())
+                End Sub)
+        Finally
+            Config.IdGuardataProject = Before
+            Configuration.Save(Config)
+        End Try
+        Assert.All(Invoices, Sub(i) Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", i.UUID).IsInGuardata))
     End Sub
 
     Private Shared Function SqlTable(ByVal ConnectionString As String, ByVal Book As String, ByVal IdgMaestra As Integer) As DataTable

@@ -94,7 +94,7 @@ Public Class xFEC540011Tests
     ''' books themselves there, where from 4.0 on it lists only the comprobantes of operations), lists the month, checks the
     ''' given comprobantes and runs the action, answering message boxes and filling other dialogs with Fill.
     ''' </summary>
-    Private Shared Sub OnChecked(ByVal Issued As IEnumerable(Of CLS_ComprobanteInfo), ByVal Fill As Action(Of Form), ByVal Action As Action(Of Form, xFEC840011Tests.ScreenAnswers))
+    Friend Shared Sub OnChecked(ByVal Issued As IEnumerable(Of CLS_ComprobanteInfo), ByVal Fill As Action(Of Form), ByVal Action As Action(Of Form, xFEC840011Tests.ScreenAnswers))
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-MX")
@@ -126,7 +126,7 @@ Public Class xFEC540011Tests
         Return Listed(Screen).Rows.Cast(Of DataRow)().Single(Function(r) r("UUID").ToString().ToUpperInvariant() = Comprobante.UUID)
     End Function
 
-    Private Shared Sub Click(ByVal Screen As Form, ByVal Caption As String)
+    Friend Shared Sub Click(ByVal Screen As Form, ByVal Caption As String)
         CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = Caption).PerformClick()
     End Sub
 
