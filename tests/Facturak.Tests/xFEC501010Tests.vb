@@ -73,6 +73,7 @@ Public Class xFEC501010Tests
                     Dim Grid = CType(xFoliosTests.Part(Screen, "GridControl"), DevExpress.XtraGrid.GridControl)
                     Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
                     Assert.Empty(Listed(Grid, "PEN", Hidden))
+                    Assert.Equal("Público en general", Listed(Grid, "PEN", Shown).Single()("Proveedor"))
                     Dim Selection = CType(Screen.GetType().GetField("ga", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
                     Selection.SelectRow(CType(Grid.DataSource, DataView).Cast(Of DataRowView)().ToList().IndexOf(Listed(Grid, "PEN", Shown).Single()), True)
                     CType(xFoliosTests.Part(Screen, "BarButtonItem2"), DevExpress.XtraBars.BarItem).PerformClick()

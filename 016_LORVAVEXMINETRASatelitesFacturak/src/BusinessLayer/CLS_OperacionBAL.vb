@@ -74,7 +74,8 @@ Namespace BusinessLayer
         ''' <summary>Los nombres con los que las rejillas de las pantallas leen las columnas de la lista de operaciones pendientes.</summary>
         Private Shared ReadOnly NombresDeLista As String(,) = {{"Folio", "NUM_DOC"}, {"IDCFDI", "NUM_DOC"}, {"Folio_MM", "NUM_DOC"}, {"Fecha", "FHA_ALTA"}, {"InvoiceDate", "FHA_ALTA"},
             {"Receptor", "RazonSocial"}, {"Receptor.RazonSocial", "RazonSocial"}, {"Nombre_Cte", "RazonSocial"}, {"Num_Cte", "RFC"}, {"Total", "TotalaPagar"},
-            {"Importe_MN", "TotalaPagar"}, {"Import_MN", "TOT_Importe"}, {"Estatus", "IsGenerated"}}
+            {"Importe_MN", "TotalaPagar"}, {"Import_MN", "TOT_Importe"}, {"Estatus", "IsGenerated"}, {"Proveedor", "RazonSocial"}, {"Identificacion", "RFC"},
+            {"FechaComprobante", "FHA_ALTA"}, {"TotalComercial", "TOT_Importe"}, {"TotalImpuesto", "IVACalculado"}}
 
         ''' <summary>Las operaciones pendientes de las series y sucursales del usuario.</summary>
         Public Function GetOperacionesPendientesTablePorUsuario() As DataTable
