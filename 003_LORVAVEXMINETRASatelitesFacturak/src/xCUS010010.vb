@@ -727,7 +727,7 @@ Public Class xCUS010010
                             Else
                                 xResultsTable = xImportProxy.ValidateSATRequirementsDetallado(CType(ImportDirectionComboBoxEdit.SelectedIndex, CLS_ComprobanteInfo.eCFDDirection), ImportedDirectoryButtonEdit.Text, CType(ImportStatusComboBoxEdit.SelectedIndex, FacturakService.eImportStatusCFD), xDataTable)
                             End If
-                            SaveBBValidado(xResultsTable, CStr(xNewRow.Item("FileName")))
+                            SaveBBValidado(xResultsTable, CStr(xNewRow.Item("SourceFileName")))
 
                             vPdfFile = String.Empty
                             ' Si el PDF es requerido y no existe, el comprobante se marca como inválido
@@ -1010,7 +1010,7 @@ Public Class xCUS010010
                 vIsFinishValidation = ImportCFDGrid.ValidateFilesGridView.IsLastVisibleRow
                 ImportCFDGrid.ValidateFilesGridView.MoveNext()
                 System.Windows.Forms.Application.DoEvents()
-                SaveBBValidado(dv.Table, vFilePath)
+                SaveBBValidado(New DataRow() {vCFDRow}.CopyToDataTable(), vFilePath)
             End Try
         End While
 

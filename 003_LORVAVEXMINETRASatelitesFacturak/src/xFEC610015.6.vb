@@ -241,10 +241,8 @@ Partial Public Class xFEC610015
                     ' the UI thread.
                     Application.DoEvents()
 
-                    ' Every row of ImportCFDXMLTable with this path gets the fields of row 0 of
-                    ' the grid's table, not the fields of the focused row. That table must
-                    ' therefore hold at least one row.
-                    UpdateDuplicateTransaction(_dv.Table, _ComprobantePath)
+                    ' Every row of ImportCFDXMLTable with this path gets the fields of the processed row.
+                    UpdateDuplicateTransaction(New DataRow() {_DataRow}.CopyToDataTable(), _ComprobantePath)
                 End Try
             Loop
 

@@ -79,6 +79,8 @@ namespace FacturakServices
             ctx.Response.StatusCode = status;
             ctx.Response.ContentType = "text/xml; charset=utf-8";
             ctx.Response.ContentLength64 = bytes.Length;
+            // One request a connection: a client that reuses the connection for its next call would wait on it until its timeout.
+            ctx.Response.KeepAlive = false;
             ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
             ctx.Response.Close();
         }

@@ -4,38 +4,48 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak
 Public Class xFEC610015Tests
 
     ''' <summary>
-    ''' F42: "Importar de Pac" validates the folder's files against the SAT stand-in, which doesn't know an unstamped UUID,
-    ''' so none is imported; clearing the result moves the file to the folder's Procesados.
+    ''' F42: the folder's files are validated against the SAT stand-in (the broken one is rejected), Timbrar imports the valid ones into
+    ''' the received-CFD book, and closing moves the CFDs read to the folder's Procesados, leaving the broken file.
     ''' </summary>
     <Fact>
-    Public Sub ImportValidatesTheFolderAgainstTheSatAndMovesTheCheckedFilesToProcessed()
-        Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "xFEC610015Tests", Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(Folder)
-        IO.File.WriteAllText(IO.Path.Combine(Folder, "a.xml"),
-            "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" Version=""3.3"" Serie=""R"" Folio=""9"" " &
-            "Fecha=""2026-03-02T10:00:00"" FormaPago=""03"" MetodoPago=""PUE"" SubTotal=""100.00"" Moneda=""MXN"" Total=""116.00"" TipoDeComprobante=""I"">" &
-            "<cfdi:Emisor Rfc=""AAA010101AAA"" Nombre=""Proveedor""/><cfdi:Receptor Rfc=""XAXX010101000"" Nombre=""Empresa"" UsoCFDI=""G03""/>" &
-            "<cfdi:Complemento><tfd:TimbreFiscalDigital Version=""1.1"" UUID=""" & Guid.NewGuid().ToString().ToUpperInvariant() & """ FechaTimbrado=""2026-03-02T10:01:00""/></cfdi:Complemento></cfdi:Comprobante>")
-        Using Console = CType(FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC610015"}), xFEC610015)
-            If New BusinessLayer.Interfaces.CLS_InterfaseBetaConfigBAL().LoadConfiguration() Is Nothing Then
-                Call New BusinessLayer.Interfaces.CLS_InterfaseBetaConfigBAL().Save(New EntityObjects.Interfaces.CLS_InterfaseBetaConfigInfo With {.ImportPath = Folder})
-            End If
+    Public Sub ValidatedFilesAreImportedIntoTheReceivedBookAndMovedToProcessed()
+        Dim Folder As String = Nothing
+        Dim UUIDs As String() = CLS_ImportCFDTests.ImportFolder(Folder)
+        Using Answers As New xFoliosTests.Answers, Console = CType(FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC610015"}), xFEC610015)
+            CLS_ImportCFDTests.SupplierWithTemplate()
             gGeneralConfig.ValidateXMLforWebService = False
             gGeneralConfig.ImportedDirectory = IO.Path.Combine(Folder, "Importados")
             Console.Path = Folder
-            Console.AutoProcess = True
+            Console.CFDDirection = BusinessLayer.CLS_ComprobanteInfo.eCFDDirection.Recibido
             Console.Show()
-            Dim Grid = CType(Console.Controls.Find("XtraImportCFDGrid1", True)(0), XtraImportCFDGrid)
-            Dim Files = CType(Grid.ValidatedFilesGridControl.DataSource, DataTable)
-            Assert.Equal(1, Files.Rows.Count)
-            Assert.Equal("G03", Files.Rows(0)("UsoCFDI"))
+            Dim Files = CType(CType(Console.Controls.Find("XtraImportCFDGrid1", True)(0), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
+            Assert.Equal(3, Files.Rows.Count)
+            Dim Ribbon = Console.Controls.Find("RibbonControl", True).OfType(Of DevExpress.XtraBars.Ribbon.RibbonControl)().Single()
+            Ribbon.Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Ejecutar Proceso de Actualización").PerformClick()
+            Assert.Equal({1, 1, 2}, Files.Rows.Cast(Of DataRow)().OrderBy(Function(r) r("FileName")).Select(Function(r) CInt(r("CFD_IMPORTSTATUS"))).ToArray())
+            Ribbon.Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Timbrar").PerformClick()
+            Dim Received As New LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.CLS_ReceivedComprobanteDAO()
+            Assert.Equal({116D, 290D}, UUIDs.Select(Function(u) CDec(Received.GetComprobante(u).Total)).ToArray())
+            Console.Close()
+            Assert.Equal({"a.xml", "b.xml"}, IO.Directory.GetFiles(IO.Path.Combine(Folder, "Procesados")).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
+            Assert.True(IO.File.Exists(IO.Path.Combine(Folder, "c.xml")))
+        End Using
+    End Sub
 
+    ''' <summary>F42: "Importar de Pac" validates and imports the folder's CFDIs into the received-CFD book and moves them to Procesados.</summary>
+    <Fact>
+    Public Sub ImportFromPacImportsTheValidFilesIntoTheReceivedBook()
+        Dim Folder As String = Nothing
+        Dim UUIDs As String() = CLS_ImportCFDTests.ImportFolder(Folder)
+        Using Answers As New xFoliosTests.Answers, Console = CType(FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC610015"}), xFEC610015)
+            gGeneralConfig.ValidateXMLforWebService = False
+            gGeneralConfig.ImportedDirectory = IO.Path.Combine(Folder, "Importados")
+            Console.Path = Folder
+            Console.CFDDirection = BusinessLayer.CLS_ComprobanteInfo.eCFDDirection.Recibido
+            Console.Show()
             Console.Controls.Find("RibbonControl", True).OfType(Of DevExpress.XtraBars.Ribbon.RibbonControl)().Single().Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Importar de Pac").PerformClick()
-
-            Assert.Equal(4, CInt(Files.Rows(0)("Estatus")))
-            Assert.False(CBool(Files.Rows(0)("IsValidated")))
-            Assert.False(IO.Directory.Exists(gGeneralConfig.ImportedDirectory))
-            Assert.True(IO.File.Exists(IO.Path.Combine(Folder, "Procesados", "a.xml")))
+            Assert.All(UUIDs, Sub(u) Assert.NotNull(New LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.CLS_ReceivedComprobanteDAO().GetComprobante(u)))
+            Assert.Equal({"a.xml", "b.xml"}, IO.Directory.GetFiles(IO.Path.Combine(Folder, "Procesados")).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
         End Using
     End Sub
 
