@@ -1,4 +1,6 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 
 ''' <summary>The pending-to-send comprobantes screen (xFEC510010) over the comprobante books.</summary>
 Public Class xFEC510010Tests
@@ -23,6 +25,46 @@ Public Class xFEC510010Tests
             Assert.Equal("empleado@example.com", Pendiente("Nombre_Impreso"))
             Assert.DoesNotContain(Rows, Function(r) CInt(r("Folio")) = Folio + 1)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' F34: two unsent invoices of the month, stamped from their operations, are listed; Enviar mails both to their clients,
+    ''' once their type has its report (xFEC530120), and marks them received, and Envíos varios marks checked ones sent.
+    ''' </summary>
+    <Fact>
+    Public Sub CheckedInvoicesAreMailedAndMarkedReceived()
+        Dim Issued = xFEC540011Tests.IssueTwo()
+        Dim Serie = New CLS_SerieBAL().GetSeriesBySerie(Issued(0).FolioSeries)
+        For Each Comprobante In Issued
+            Comprobante.OperationBookId = Serie.BookId
+            Comprobante.OperationId = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", Comprobante.ReceptorRfc), New CLS_FieldValues("IsGenerated", 1)}, Nothing)
+            Call New CLS_ComprobanteBAL().Save(Comprobante)
+        Next
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Dim Tipo = Tipos.GetTipoComprobante(Serie.OperationType)
+        Dim Report = Tipo.ReportType
+        Tipo.ReportType = "Por Omisión"
+        Tipos.SaveReportLayout(Tipo, CType(Nothing, Byte()))
+        Try
+            Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As Form = FacturakStart.OpenScreen("xFEC510010")
+                Screen.Show()
+                Dim Listed = CType(CType(Screen.Controls.Find("gcDatos", True).Single(), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
+                Dim Rows = Issued.Select(Function(c) Listed.Single(Function(r) r("UUID").ToString() = c.UUID)).ToList()
+                Dim Selection = CType(Screen.GetType().GetField("MySelections", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                Rows.ForEach(Sub(r) Selection.SelectRow(Listed.IndexOf(r), True))
+                CType(xFoliosTests.Part(Screen, "bbiEnviarComprobante"), DevExpress.XtraBars.BarItem).PerformClick()
+                Assert.Equal("El comprobante ha sido enviado!", Answers.Texts.Last())
+                Assert.All(Rows, Sub(r) Assert.Equal(1, CInt(r("Cliente_Recibio"))))
+                Assert.All(Issued, Sub(c) Assert.NotEmpty(xFEP150010Tests.MailTo(c.Email)))
+                Rows.ForEach(Sub(r) Selection.SelectRow(Listed.IndexOf(r), True))
+                CType(xFoliosTests.Part(Screen, "bbiEnviosVarios"), DevExpress.XtraBars.BarItem).PerformClick()
+                Assert.Equal("Los comprobantes han sido marcados como enviados!", Answers.Texts.Last())
+            End Using
+            Assert.All(Issued, Sub(c) Assert.True(New CLS_ComprobanteBAL().GetComprobante(c.UUID).IsSent))
+        Finally
+            Tipo.ReportType = Report
+            Tipos.SaveReportLayout(Tipo, CType(Nothing, Byte()))
+        End Try
     End Sub
 
 End Class
