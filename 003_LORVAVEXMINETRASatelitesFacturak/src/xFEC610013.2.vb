@@ -27,4 +27,9 @@ Partial Public Class xFEC610013
 
     Private Columns As eImportColumns
 
+    ''' <summary>The ribbon's buttons follow the list (RefreshButtons) as its files load or change, as the validator's do.</summary>
+    Private Sub XtraGridImportCFD_DataSourceChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles XtraGridImportCFD.DataSourceChanged
+        Me.RefreshButtons()
+    End Sub
+
 End Class

@@ -1,25 +1,31 @@
-''' <summary>The import of CFD files with acknowledgements (xFEC610013) as the start opens it.</summary>
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+
+''' <summary>The import of CFD files with acknowledgements (xFEC610013) as the start opens it, over a folder of received CFDIs.</summary>
 Public Class xFEC610013Tests
 
-    ''' <summary>F41: the files of the import folder are listed on opening and "Validar" asks the SAT stand-in for each UUID; one it never stamped is "No Encontrado" and fails.</summary>
+    ''' <summary>
+    ''' F41: the files of the import folder are listed on opening; "Guardar" validates them against the SAT stand-in (the broken one fails),
+    ''' "Acuse Factura" imports the valid ones into the received-CFD book and "Acuse Recepción" mails their supplier.
+    ''' </summary>
     <Fact>
-    Public Sub ValidateAsksTheSatForEachLoadedFile()
-        Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "xFEC610013Tests", Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(Folder)
-        Dim UUID As String = Guid.NewGuid().ToString().ToUpperInvariant()
-        IO.File.WriteAllText(IO.Path.Combine(Folder, "c.xml"),
-            "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" Version=""3.3"" Serie=""Q"" Folio=""3"" " &
-            "Fecha=""2026-03-02T10:00:00"" SubTotal=""10.00"" Moneda=""MXN"" Total=""11.60"" TipoDeComprobante=""I""><cfdi:Emisor Rfc=""AAA010101AAA"" Nombre=""Proveedor""/>" &
-            "<cfdi:Receptor Rfc=""XAXX010101000"" Nombre=""Empresa""/><cfdi:Complemento><tfd:TimbreFiscalDigital Version=""1.1"" UUID=""" & UUID & """ FechaTimbrado=""2026-03-02T10:01:00""/></cfdi:Complemento></cfdi:Comprobante>")
+    Public Sub ValidatedFilesAreImportedAndAcknowledgedToTheSupplier()
+        Dim Folder As String = Nothing
+        Dim UUIDs As String() = CLS_ImportCFDTests.ImportFolder(Folder)
         Using Answers As New xFoliosTests.Answers, Import As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC610013"})
+            Dim Address As String = CLS_ImportCFDTests.SupplierWithTemplate()
             gGeneralConfig.ImportInputDirectory = Folder
+            gGeneralConfig.ImportedDirectory = IO.Path.Combine(Folder, "Importados")
+            gGeneralConfig.ValidateXMLforWebService = False
+            CType(Import, xFEC610013).CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Recibido
             Import.Show()
-            CType(xFoliosTests.Part(Import, "BarButtonItemValidate"), DevExpress.XtraBars.BarItem).PerformClick()
-            Dim Grid = CType(xFoliosTests.Part(Import, "XtraGridImportCFD"), XtraImportCFDGrid)
-            Dim Row As DataRow = CType(Grid.ValidatedFilesGridControl.DataSource, DataTable).Rows.Cast(Of DataRow)().Single()
-            Assert.Equal(UUID, Row("UUID"))
-            Assert.Equal("No Encontrado", Row("Estado"))
-            Assert.True(CBool(Row("AnyFailValidation")))
+            Dim Files = CType(CType(xFoliosTests.Part(Import, "XtraGridImportCFD"), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
+            Assert.Equal(3, Files.Rows.Count)
+            CType(xFoliosTests.Part(Import, "BarButtonItemImport"), DevExpress.XtraBars.BarItem).PerformClick()
+            Assert.Equal({"Vigente", "Vigente", ""}, Files.Rows.Cast(Of DataRow)().OrderBy(Function(r) r("FileName")).Select(Function(r) r("Estado").ToString()).ToArray())
+            CType(xFoliosTests.Part(Import, "BarButtonItemAcuse"), DevExpress.XtraBars.BarItem).PerformClick()
+            Assert.All(UUIDs, Sub(u) Assert.NotNull(New LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.CLS_ReceivedComprobanteDAO().GetComprobante(u)))
+            CType(xFoliosTests.Part(Import, "BarButtonItemAcknowledgment"), DevExpress.XtraBars.BarItem).PerformClick()
+            Assert.Equal(2, xFEP150010Tests.MailTo(Address).Count)
         End Using
     End Sub
 

@@ -276,7 +276,7 @@ Namespace BusinessLayer.Interfaces
             Row("AnyFailMessage") = If(Success, String.Empty, Message)
         End Sub
 
-        ''' <summary>Valida ante el SAT (por el servicio de Facturak) cada fila aún no verificada.</summary>
+        ''' <summary>Valida ante el SAT (por el servicio de Facturak) cada fila aún no verificada y relaciona cada una con su proveedor.</summary>
         Public Sub ValidateSATRequirements()
             For Each row As DataRow In ImportCFDXMLTable.Select(ImportCFDXMLBAL.FieldsNames.VERIFIED & " = False AND Estatus = 0")
                 JoinColumns(row)
@@ -305,6 +305,7 @@ Namespace BusinessLayer.Interfaces
                 row("EstatusFinal") = valid : row("ResultadoValidacion") = row("Validaciones")
                 row("CFDsInfo") = valid : row("CFDsCancelados") = Not valid : row("SendEmail") = True
             Next
+            LoadSupplierInfo()
         End Sub
 
         ''' <summary>Copia a la carpeta de importados (por dirección) cada CFD validado que no se ha importado; cuántos copió.</summary>
