@@ -3,39 +3,45 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Interfaces
 ''' <summary>The document validation tray program (xFEP150010) as the start opens it.</summary>
 Public Class xFEP150010Tests
 
-    ''' <summary>T01: "Importar archivos" validates the files of the import folder against the SAT stand-in and mails the results to the configured address.</summary>
+    ''' <summary>
+    ''' T01: "Importar archivos" validates the files of the import folder against the SAT stand-in (the broken one fails), mails the results
+    ''' to the files' supplier and to the configured address, and moves the CFDs read to Procesados.
+    ''' </summary>
     <Fact>
     Public Sub ImportValidatesTheFolderAndMailsTheResults()
-        Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "xFEP150010Tests", Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(Folder)
-        Dim UUID As String = Guid.NewGuid().ToString().ToUpperInvariant()
-        IO.File.WriteAllText(IO.Path.Combine(Folder, "c.xml"),
-            "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" Version=""3.3"" Serie=""Q"" Folio=""3"" " &
-            "Fecha=""2026-03-02T10:00:00"" SubTotal=""10.00"" Moneda=""MXN"" Total=""11.60"" TipoDeComprobante=""I""><cfdi:Emisor Rfc=""AAA010101AAA"" Nombre=""Proveedor""/>" &
-            "<cfdi:Receptor Rfc=""XAXX010101000"" Nombre=""Empresa""/><cfdi:Complemento><tfd:TimbreFiscalDigital Version=""1.1"" UUID=""" & UUID & """ FechaTimbrado=""2026-03-02T10:01:00""/></cfdi:Complemento></cfdi:Comprobante>")
+        Dim Folder As String = Nothing
+        Dim UUIDs As String() = CLS_ImportCFDTests.ImportFolder(Folder)
         Dim Address As String = Guid.NewGuid().ToString("N") & "@example.com"
         Using Answers As New xFoliosTests.Answers, Tray As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEP150010"})
+            Dim Supplier As String = CLS_ImportCFDTests.SupplierWithTemplate()
             Dim Configuration As New CLS_InterfaseBetaConfigBAL()
             Dim Saved = Configuration.LoadConfiguration()
-            Dim Changed = If(Configuration.LoadConfiguration(), New LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Interfaces.CLS_InterfaseBetaConfigInfo())
+            Dim Changed = Configuration.LoadConfiguration()
             Changed.ImportPath = Folder
             Changed.AutoStart = False
             Changed.CloseWhenFinish = False
             Changed.SendResultEmail = True
+            Changed.SendResultsToSuppliers = True
             Changed.EmailForResults = Address
             Configuration.Save(Changed)
             Try
                 Tray.Show()
-                ' The window system activates the shown window; Xvfb has no window manager to do it.
-                GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Tray, {EventArgs.Empty})
-                CType(xFoliosTests.Part(Tray, "BarLargeButtonImportFiles"), DevExpress.XtraBars.BarItem).PerformClick()
+                ' The window manager activates the shown window, which sets the tray up.
                 Dim Grid = CType(xFoliosTests.Part(Tray, "XtraImportCFDGrid"), XtraImportCFDGrid)
-                Dim Row As DataRow = CType(Grid.ValidatedFilesGridControl.DataSource, DataTable).Rows.Cast(Of DataRow)().Single()
-                Assert.Equal(UUID, Row("UUID"))
-                Assert.Equal("No Encontrado", Row("Estado"))
-                Assert.Single(xFEP150010Tests.MailTo(Address))
+                For i As Integer = 1 To 50
+                    If Grid.ValidatedFilesGridControl.DataSource IsNot Nothing Then Exit For
+                    Threading.Thread.Sleep(100)
+                    Application.DoEvents()
+                Next
+                CType(xFoliosTests.Part(Tray, "BarLargeButtonImportFiles"), DevExpress.XtraBars.BarItem).PerformClick()
+                Dim Rows = CType(Grid.ValidatedFilesGridControl.DataSource, DataTable).Rows.Cast(Of DataRow)().OrderBy(Function(r) r("FileName")).ToList()
+                Assert.Equal({"Vigente", "Vigente", ""}, Rows.Select(Function(r) r("Estado").ToString()).ToArray())
+                Assert.Equal(UUIDs, Rows.Take(2).Select(Function(r) r("UUID").ToString()).ToArray())
+                Assert.Equal(2, MailTo(Supplier).Count)
+                Assert.Single(MailTo(Address))
+                Assert.Equal({"a.xml", "b.xml"}, IO.Directory.GetFiles(IO.Path.Combine(Folder, "Procesados")).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
             Finally
-                If Saved IsNot Nothing Then Configuration.Save(Saved)
+                Configuration.Save(Saved)
             End Try
         End Using
     End Sub
