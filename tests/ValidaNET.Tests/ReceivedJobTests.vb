@@ -38,8 +38,13 @@ Public Class ReceivedJobTests
     Public Sub ConnectorListsTheReceivedCfdsWithTheSuppliersKey()
         Dim Id As Integer = JobTests.NewReceived()
         Functions.InsertinBook("eSupplier", New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "EKU9003173C9"), New CLS_FieldValues("ClaveProveedor", "P-0042")}, Nothing)
+        ' The query names the company (the company data that the user enters first).
+        Dim Compania As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL()
+        If Compania.GetCompaniaInfo() Is Nothing Then Compania.Save(New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo With {.Rfc = "URE180429TM6", .RazonSocial = "UNIVERSIDAD ROBOTICA ESPAÑOLA"})
         Dim Rows As DataTable = Nothing
         Run({"admin", "admin", "82"}, Sub(Window)
+                                          If Window.Name <> "xFEC820010" OrElse Rows IsNot Nothing Then Return
+                                          Rows = New DataTable()
                                           CType(Window.Controls.Find("DateEditTo", True).Single(), DevExpress.XtraEditors.DateEdit).DateTime = Today.AddDays(1)
                                           Window.Controls.OfType(Of DevExpress.XtraBars.Ribbon.RibbonControl)().Single().Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Name = "BarButtonItemQuery").PerformClick()
                                           Rows = CType(CType(Window.Controls.Find("GridControlReceived", True).Single(), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
