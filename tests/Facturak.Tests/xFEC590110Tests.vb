@@ -43,22 +43,23 @@ Public Class xFEC590110Tests
         End Using
     End Sub
 
-    ''' <summary>F12: an income operation is offered relation 03 only, with its description in the notes (message boxes of its load are answered).</summary>
+    ''' <summary>F12: an income operation is offered relation 03 only, with its description in the notes; the screen's pending operations load with its fields.</summary>
     <Fact>
     Public Sub RelatedDocumentsOfAnIncomeOperationOfferTheReturnRelation()
-        Dim Answer As New Timer With {.Interval = 200}
-        AddHandler Answer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList().ForEach(Sub(f) f.Close())
-        Answer.Start()
-        Try
+        Using Answers As New xFoliosTests.Answers
+            FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+            Dim Tipos As New CLS_TipoComprobanteBAL
+            Tipos.VerifyDefaultCFDTypes()
+            FC210010Tests.OperationsSerie("REL", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
             Using Screen As Form = Picker("xFEC590010", TipoOperacion.Ingreso, TypeCFD.Ingreso, 1)
                 Dim Relacion = Find(Of DevExpress.XtraEditors.LookUpEdit)(Screen, "lpeTipoRelacion")
                 Assert.Equal({"03"}, CType(Relacion.Properties.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) r("CFDI_ID").ToString()).ToArray())
                 Assert.Equal("03", Relacion.EditValue)
                 Assert.StartsWith("Devolución", Find(Of Control)(Screen, "txtNotes").Text)
             End Using
-        Finally
-            Answer.Dispose()
-        End Try
+            ' Its fields (LibroId, r5.rfc, co.Saldo…) name columns the operations' books don't have: they load empty.
+            Assert.DoesNotContain(Answers.Texts, Function(t) t.Contains("Unknown column 'LibroId'"))
+        End Using
     End Sub
 
 End Class

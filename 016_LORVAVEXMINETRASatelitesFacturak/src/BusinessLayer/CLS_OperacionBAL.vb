@@ -61,7 +61,7 @@ Namespace BusinessLayer
         Public Function GetOperacionesPendientesTable(ByVal CamposExtra As String, ByVal SeriesId As List(Of Integer)) As DataTable
             Dim SkipSeriesId As List(Of Integer) = Nothing
             If SeriesId IsNot Nothing Then SkipSeriesId = New CLS_SerieBAL().GetSeriesComprobantes().Select(Function(s) s.Id).Where(Function(id) Not SeriesId.Contains(id)).ToList()
-            Dim Lista As DataTable = m_OperacionDAO.GetOperacionesTable(False, If(CamposExtra, ""), SkipSeriesId)
+            Dim Lista As DataTable = m_OperacionDAO.GetOperacionesTable(False, CamposDeLaUnion(CamposExtra, SkipSeriesId), SkipSeriesId)
             If Lista Is Nothing Then Return Nothing
             For i As Integer = 0 To NombresDeLista.GetUpperBound(0)
                 If Not Lista.Columns.Contains(NombresDeLista(i, 0)) Then Lista.Columns.Add(NombresDeLista(i, 0), Lista.Columns(NombresDeLista(i, 1)).DataType, "[" & NombresDeLista(i, 1) & "]")
@@ -76,6 +76,32 @@ Namespace BusinessLayer
             {"Receptor", "RazonSocial"}, {"Receptor.RazonSocial", "RazonSocial"}, {"Nombre_Cte", "RazonSocial"}, {"Num_Cte", "RFC"}, {"Total", "TotalaPagar"},
             {"Importe_MN", "TotalaPagar"}, {"Import_MN", "TOT_Importe"}, {"Estatus", "IsGenerated"}, {"Proveedor", "RazonSocial"}, {"Identificacion", "RFC"},
             {"FechaComprobante", "FHA_ALTA"}, {"TotalComercial", "TOT_Importe"}, {"TotalImpuesto", "IVACalculado"}}
+
+        ''' <summary>Las columnas que la unión de los libros de operaciones ya trae.</summary>
+        Private Shared ReadOnly ColumnasDeLaUnion As String() = {"NUM_DOC", "FHA_ALTA", "USUARIO", "ULTIMOUSR", "RFC", "RazonSocial", "Municipio", "Estado", "ExpedidoEn", "TOT_Importe",
+            "IVACalculado", "TotalaPagar", "NoControl", "IsGenerated", "BookId", "Moneda", "Paridad", "Departamento", "Serie", "Huesped", "Habitacion", "Referencia", "Observaciones9"}
+
+        ''' <summary>
+        ''' Los campos extra como los toma la unión de los libros de operaciones de las series: un campo simple ("campo" o
+        ''' "alias.campo") por su nombre cuando todos esos libros lo tienen, vacío (NULL) con su nombre cuando alguno no; los que
+        ''' la unión ya trae se omiten; las expresiones quedan como vienen.
+        ''' </summary>
+        Private Shared Function CamposDeLaUnion(ByVal CamposExtra As String, ByVal SkipSeriesId As List(Of Integer)) As String
+            If String.IsNullOrWhiteSpace(CamposExtra) Then Return ""
+            Dim Libros As List(Of DataTable) = New CLS_SerieBAL().GetSeriesComprobantes().Where(Function(s) SkipSeriesId Is Nothing OrElse Not SkipSeriesId.Contains(s.Id)).
+                Select(Function(s) New CoreFoundation.eBook.BusinessLayer.CLS_Book().GetBook(s.BookId)).Where(Function(b) b IsNot Nothing).
+                Select(Function(b) CoreFoundation.eBook.EntityObjects.MOD_Funciones.GetHeaderTableSchema(b.Name)).Where(Function(t) t IsNot Nothing).ToList()
+            Dim Campos As New List(Of String)
+            For Each Campo As String In Text.RegularExpressions.Regex.Split(CamposExtra, ",(?![^(]*\))")
+                Dim Simple As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(Campo.Trim(), "^(\w+\.)?(\w+)$")
+                If Not Simple.Success Then
+                    Campos.Add(Campo)
+                ElseIf Not ColumnasDeLaUnion.Contains(Simple.Groups(2).Value, StringComparer.OrdinalIgnoreCase) Then
+                    Campos.Add(If(Libros.All(Function(t) t.Columns.Contains(Simple.Groups(2).Value)), Simple.Groups(2).Value, "NULL as " & Simple.Groups(2).Value))
+                End If
+            Next
+            Return String.Join(",", Campos)
+        End Function
 
         ''' <summary>Las operaciones pendientes de las series y sucursales del usuario.</summary>
         Public Function GetOperacionesPendientesTablePorUsuario() As DataTable
