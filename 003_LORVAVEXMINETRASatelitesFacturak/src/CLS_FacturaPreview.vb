@@ -140,6 +140,7 @@ Public Class CLS_FacturaPreview
                 Dim _ReportDataSource As DataSet = (New CLS_ComprobanteBAL).GetReportDataSource(
                     ComprobanteInfo, SerieInfo)
                 If _ReportDataSource IsNot Nothing AndAlso _ReportDataSource.Tables.Count > 0 Then
+                    _ReportDataSource.WriteXml(_xmlPath)
 
                     Dim _PrintTemplate As String = String.Empty
                     If _TipoComprobanteInfo IsNot Nothing Then

@@ -23,4 +23,15 @@ Public Class CLS_FacturaPreviewTests
         IO.File.Delete(Source)
     End Sub
 
+    ''' <summary>F68: "Imprimir Reporte de Facturas" of the issued invoices' list previews the checked comprobante with its own data, each of two in turn.</summary>
+    <Fact>
+    Public Sub PreviewOfTheCheckedComprobanteShowsItsData()
+        For Each Comprobante In xFEC540011Tests.IssueTwo()
+            Dim Shown As New List(Of String)
+            xFEC540011Tests.OnChecked({Comprobante}, Sub(Preview) Shown.AddRange(Preview.Controls.OfType(Of DataGridView)().Single().Rows.Cast(Of DataGridViewRow)().SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)()).Select(Function(c) CStr(c.Value))),
+                                     Sub(Screen, Answers) xFEC540011Tests.Click(Screen, "Imprimir Reporte de Facturas"))
+            Assert.Contains(Comprobante.UUID, Shown)
+        Next
+    End Sub
+
 End Class

@@ -66,7 +66,7 @@ namespace DevExpress.XtraPrinting
             bar.Items.Add(save); bar.Items.Add(close);
             if (tables.Count > 0)
             {
-                var t = tables[0];
+                var t = this.tables.Find(x => x.Headers.Count > 0) ?? tables[0]; // a report with no bands: its first data table
                 foreach (var h in t.Headers) grid.Columns.Add("c" + grid.Columns.Count, h);
                 if (grid.Columns.Count > 0) foreach (var r in t.Rows) grid.Rows.Add(r);
             }
