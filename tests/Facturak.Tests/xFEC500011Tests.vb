@@ -26,6 +26,7 @@ Public Class xFEC500011Tests
                 Dim View = CType(CType(xFoliosTests.Part(Screen, "grdOperaciones"), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
                 Assert.Equal("Público en general", View.GetRowCellValue(Row, "Receptor.RazonSocial"))
                 Assert.Equal(Operacion, CInt(View.GetRowCellValue(Row, "Folio")))
+                Assert.Equal("FACTURAS", View.GetRowCellValue(Row, "Tipo"))
                 CType(xFoliosTests.Part(Screen, "miDeleteOperacion"), DevExpress.XtraBars.BarItem).PerformClick()
                 Assert.Equal("Debe marcar al menos un registro del grid para cancelarlo", Answers.Texts.Single())
                 ' Desmarcar factura marks the checked operation in its book before it goes to the ERP interface.
