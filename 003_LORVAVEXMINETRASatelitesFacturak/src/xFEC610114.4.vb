@@ -346,7 +346,7 @@ Partial Public Class xFEC610114
                     Application.DoEvents()
                     ' fileName is this iteration's FISFILE. It is assigned before the per-row Try,
                     ' so it is always set here.
-                    Call UpdaterdtGridData(dv.Table, fileName)
+                    Call UpdaterdtGridData(New DataRow() {oDRF}.CopyToDataTable(), fileName)
                 End Try
             End While
 

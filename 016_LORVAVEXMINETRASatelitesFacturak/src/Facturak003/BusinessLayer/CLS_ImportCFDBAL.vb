@@ -156,6 +156,12 @@ Namespace BusinessLayer.Interfaces
                 For Each name As String In {"EntityId", "CFDsInvalidos", "CFDsTotal"}
                     .Add(name, GetType(Integer)).DefaultValue = 0
                 Next
+                ' Las columnas con que lee la lista la importación archivo por archivo (xFEC610114): archivo, serie, folio, emisor, comprobante, fechas, mensajes y errores.
+                For Each name As String In {"FISFILE", "ARTIC", "FILE", "ACNUM", "ACCOUNT", "ACTCR", "ARPRC", "RFC", "RAZON_SOCIAL", "FECHA_EMISION", "FechaFactura", "FECHA_VALIDACION", "ACMEMO",
+                                            "ERRin", "TIPO", "REFERENCIA", "NO_CERTIFICADO", "ERROR_VALIDACION", "MSG_VALIDACION", "ERROR_IMPORTACION", "ZGUARDATA", "IDValInterna"}
+                    .Add(name, GetType(String))
+                Next
+                .Add("ACTIC", GetType(Integer))
             End With
             ProgressTable = New DataTable("Progress")
             For Each name As String In {"Value", "Max", "MaxValue", "MaximumValue", "ActualValue", "Progress", "Tamaño"}
@@ -168,10 +174,10 @@ Namespace BusinessLayer.Interfaces
         End Sub
 
         ''' <summary>Los nombres con que las pantallas escriben y leen un mismo dato de la fila (ruta, archivo, texto, emisor, receptor, fecha).</summary>
-        Private Shared ReadOnly SameColumns As String()() = {New String() {TableColumns.ImportCFDXMLColumns.sPath, "SourceFileName"}, New String() {TableColumns.ImportCFDXMLColumns.sXMLFile, "FileName"},
-            New String() {DBFieldsColumns.ImportCFDXMLColumns.Xml, "TextFile", "FileReadedBinary"}, New String() {ImportCFDXMLBAL.FieldsNames.RfcEmisor, "RfcProveedor", "SuppliersFiscalKey"},
-            New String() {ImportCFDXMLBAL.FieldsNames.RAZONSOCIALEMISOR, "NombreProveedor", "SuppliersBusinessName"}, New String() {"RfcReceptor", "RfcCliente", "CustomersFiscalKey"},
-            New String() {"NombreReceptor", "NombreCliente", "CustomersBusinessName"}, New String() {"FechaEmision", "FechaComprobante"}}
+        Private Shared ReadOnly SameColumns As String()() = {New String() {TableColumns.ImportCFDXMLColumns.sPath, "SourceFileName", "FISFILE"}, New String() {TableColumns.ImportCFDXMLColumns.sXMLFile, "FileName", "ARTIC", "FILE"},
+            New String() {DBFieldsColumns.ImportCFDXMLColumns.Xml, "TextFile", "FileReadedBinary"}, New String() {ImportCFDXMLBAL.FieldsNames.RfcEmisor, "RfcProveedor", "SuppliersFiscalKey", "ARPRC", "RFC"},
+            New String() {ImportCFDXMLBAL.FieldsNames.RAZONSOCIALEMISOR, "NombreProveedor", "SuppliersBusinessName", "RAZON_SOCIAL"}, New String() {"RfcReceptor", "RfcCliente", "CustomersFiscalKey"},
+            New String() {"NombreReceptor", "NombreCliente", "CustomersBusinessName"}, New String() {"FechaEmision", "FechaComprobante", "FECHA_EMISION"}, New String() {"Serie", "ACNUM"}, New String() {"Folio", "ACCOUNT"}, New String() {"ComprobanteId", "ACTCR"}}
 
         ''' <summary>Llena cada nombre vacío de un dato con el primero de sus nombres que lo tiene.</summary>
         Protected Shared Sub JoinColumns(ByVal Row As DataRow)
@@ -330,6 +336,7 @@ Namespace BusinessLayer.Interfaces
             File.WriteAllText(target, Row(DBFieldsColumns.ImportCFDXMLColumns.Xml).ToString(), System.Text.Encoding.UTF8)
             Row(ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE) = target
             If CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Recibido Then Row("ComprobanteId") = SaveReceived(Row)
+            JoinColumns(Row)
             SetVerificationStatus(Row, 5, True, String.Format("Importado ({0})", Origen))
             Return True
         End Function
