@@ -3,12 +3,11 @@ Namespace BusinessLayer
     Partial Public Class CLS_ComprobanteBAL
 
         ''' <summary>
-        ''' El comprobante del UUID dado en el almacén nombrado: "Guardata", los comprobantes recibidos que se guardan
-        ''' (libro eFact_ReceivedCFD); cualquier otro, los emitidos. Nothing si no está.
+        ''' El comprobante del UUID dado en el libro nombrado (CLS_ComprobanteDAO.GetComprobante); "Guardata", el libro de los
+        ''' comprobantes de proveedores recibidos, es eFact_ReceivedCFD. Nothing si no está.
         ''' </summary>
-        Public Function GetComprobante(ByVal UUID As String, ByVal Almacen As String) As CLS_ComprobanteInfo
-            If Almacen = "Guardata" Then Return New DataLayer.CLS_ReceivedComprobanteDAO().GetComprobante(UUID)
-            Return GetComprobante(UUID)
+        Public Function GetComprobante(ByVal UUID As String, ByVal BookName As String) As CLS_ComprobanteInfo
+            Return DAO().GetComprobante(UUID, If(BookName = "Guardata", DataLayer.CLS_ReceivedComprobanteDAO.BookName, BookName))
         End Function
 
     End Class
