@@ -3,12 +3,12 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Interfase
 ''' <summary>The interface folder monitor (xFEC650010) as the start opens it.</summary>
 Public Class xFEC650010Tests
 
-    ''' <summary>F46: once started, a file created in the interface's input folder beside its _IMP.csv and _DET.csv is queued in FacturakFiles.</summary>
+    ''' <summary>F46: once started, each file created in the interface's input folder beside its _IMP.csv and _DET.csv is queued in FacturakFiles; a file without them is not.</summary>
     <Fact>
-    Public Sub StartedMonitorQueuesTheFileCreatedInTheInputFolder()
+    Public Sub StartedMonitorQueuesTheFilesCreatedInTheInputFolder()
         Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "xFEC650010Tests", Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(Folder)
-        Dim Name As String = "N" & Guid.NewGuid().ToString("N").Substring(0, 12)
+        Dim Names As String() = {"N" & Guid.NewGuid().ToString("N").Substring(0, 12), "N" & Guid.NewGuid().ToString("N").Substring(0, 12), "N" & Guid.NewGuid().ToString("N").Substring(0, 12)}
         Using Answers As New xFoliosTests.Answers, Monitor As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC650010"})
             Dim Configuration As New CLS_ConfiguracionBAL()
             Dim Settings = Configuration.LoadConfiguracionInterfase()
@@ -16,17 +16,26 @@ Public Class xFEC650010Tests
             Configuration.Save(Settings)
             Monitor.Show()
             CType(xFoliosTests.Part(Monitor, "btnCargarArchivos"), DevExpress.XtraBars.BarItem).PerformClick()
-            IO.File.WriteAllText(IO.Path.Combine(Folder, Name & "_IMP.csv"), "1")
-            IO.File.WriteAllText(IO.Path.Combine(Folder, Name & "_DET.csv"), "1")
-            IO.File.WriteAllText(IO.Path.Combine(Folder, Name & ".txt"), "1")
+            For Each Name As String In Names.Take(2)
+                IO.File.WriteAllText(IO.Path.Combine(Folder, Name & "_IMP.csv"), "1")
+                IO.File.WriteAllText(IO.Path.Combine(Folder, Name & "_DET.csv"), "1")
+            Next
+            For Each Name As String In Names
+                IO.File.WriteAllText(IO.Path.Combine(Folder, Name & ".txt"), "1")
+            Next
             Dim Queued As DataTable = Nothing
+            Dim Query As String = String.Format("select fileName, fileNameEnc from FacturakFiles where fileName in ('{0}', '{1}', '{2}')", Names(0), Names(1), Names(2))
             For i As Integer = 1 To 50
                 Threading.Thread.Sleep(100)
                 Application.DoEvents()
-                Queued = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(String.Format("select fileNameEnc from FacturakFiles where fileName = '{0}'", Name), LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
-                If Queued.Rows.Count > 0 Then Exit For
+                Queued = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(Query, LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
+                If Queued.Rows.Count >= 2 Then Exit For
             Next
-            Assert.Equal(IO.Path.Combine(Folder, Name & "_IMP.csv"), Queued.Rows.Cast(Of DataRow)().Single()("fileNameEnc"))
+            Threading.Thread.Sleep(300)
+            Application.DoEvents()
+            Queued = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(Query, LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
+            Assert.Equal(Names.Take(2).Select(Function(n) IO.Path.Combine(Folder, n & "_IMP.csv")).OrderBy(Function(f) f).ToArray(),
+                         Queued.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("fileNameEnc"))).OrderBy(Function(f) f).ToArray())
             CType(xFoliosTests.Part(Monitor, "btnIniciarServicio"), DevExpress.XtraBars.BarItem).PerformClick()
             Assert.Contains("Detenido el servicio", Answers.Texts)
         End Using
