@@ -36,8 +36,15 @@ Public Class xFEC840011Tests
         Return New CLS_Template_Fields With {.SectionType = Section, .FieldType = Type, .FieldName = Name, .Description = Name, .Length = 100}
     End Function
 
-    ''' <summary>The book of the name with at least the fields given.</summary>
+    ''' <summary>The book of the name with at least the fields given (the fixed invoices' one created first as the program creates it).</summary>
     Friend Shared Function Book(ByVal Name As String, ByVal ParamArray Fields() As CLS_Template_Fields) As CLS_BookInfo
+        If Name = CLS_FacturasFijasBAL.BookName AndAlso New CLS_SerieBAL().GetSeriesBySerie("FIJAS") Is Nothing Then
+            ' The fixed invoices' book as the program creates it: on the template of the first invoice series' book.
+            Dim Tipos As New CLS_TipoComprobanteBAL
+            Tipos.VerifyDefaultCFDTypes()
+            FC210010Tests.OperationsSerie("FIJAS", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+            Call New CLS_FacturasFijasBAL().VerifyFacturasFijas()
+        End If
         Dim Collection As New CLS_Template_Field_Collection()
         For Each f In Fields
             Collection.Add(f)

@@ -26,18 +26,17 @@ Public Class xRALVONEXTests
         Assert.Equal({CLS_FacturasFijasBAL.BookName, CStr(Number)}, {CStr(Saved.Rows(0)("Libro")), CStr(Saved.Rows(0)("Num_Doc"))})
     End Sub
 
-    ''' <summary>F18: Copiar Factura copies the checked fixed invoice into the book of the series chosen, with an internal order, and renews its due date by its status.</summary>
+    ''' <summary>F18: Copiar Factura copies the checked fixed invoice into the book of the series chosen (the invoice series whose template the fixed invoices' book was created on), with an internal order, and renews its due date by its status.</summary>
     <Fact>
     Public Sub CopiedFixedInvoiceLandsInTheSeriesBookAndIsRenewed()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Fijas As CLS_BookInfo = xFEC840011Tests.Book(CLS_FacturasFijasBAL.BookName, xFEC840011Tests.Field("E"c, "NUMERO", "NumDocto"), xFEC840011Tests.Field("E"c, "TEXTO", "Status"),
             xFEC840011Tests.Field("E"c, "TEXTO", "RFC"), xFEC840011Tests.Field("E"c, "FECHA", "Fecha"), xFEC840011Tests.Field("E"c, "FECHA", "FecVen"),
             xFEC840011Tests.Field("E"c, "TEXTO", "PlazoCredito"), xFEC840011Tests.Field("E"c, "NUMERO", "PedidoFolio"))
-        Dim Name As String = "FIJ" & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper()
-        Dim Target As Integer = CreateBookOnlyWithFixedFields("eFact_S" & Name & "09", "Serie " & Name, False, Fijas.TemplateId, [GLOBAL].CONFIG.SystemConnectionString)
-        Call New CLS_OperacionDAO().CheckFields("eFact_S" & Name & "09")
-        Dim Serie As New CLS_SerieInfo With {.Serie = Name, .BookId = Target, .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}
-        Serie.Id = New CLS_SerieBAL().Save(Serie, False)
+        ' The invoice series whose book's template the fixed invoices' book shares.
+        Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeries().First(Function(s) If(New CLS_Book().GetBook(s.BookId)?.TemplateId = Fijas.TemplateId, False))
+        Dim Target As Integer = Serie.BookId
+        Dim Before As Integer = New CLS_BookDataset(Target).HeaderTable.Rows.Count
         Dim Number As Integer = xFEC840011Tests.Document(Fijas, {"Status", "T-Trimestral"}, {"RFC", "XAXX010101000"}, {"FecVen", #1/31/2099#})
 
         Using Screen As New Forms.xRALVONEX, Answers As New xFEC840011Tests.ScreenAnswers(Sub(Dialog) CObj(Dialog).LookUpEdit.EditValue = Serie.Id)
@@ -49,7 +48,9 @@ Public Class xRALVONEXTests
             xFEC840011Tests.Ribbon(Screen, "Copiar Factura").PerformClick()
             Assert.Contains("Se registraron 1 documentos satisfactoriamente", Answers.Texts)
         End Using
-        Assert.Equal("XAXX010101000", CStr(New CLS_BookDataset(Target).HeaderTable.Rows.Cast(Of DataRow).Single()("RFC")))
+        Dim Copies As DataTable = New CLS_BookDataset(Target).HeaderTable
+        Assert.Equal(Before + 1, Copies.Rows.Count)
+        Assert.Equal("XAXX010101000", CStr(Copies.Rows.Cast(Of DataRow).OrderBy(Function(r) CInt(r("NUM_DOC"))).Last()("RFC")))
         Dim Renewed As New CLS_Book_Document(Fijas)
         Renewed.SetNumDocto(Number)
         Assert.Equal(#4/30/2099#, CDate(Renewed.dtEnc.Rows(0)("FecVen")).Date)
