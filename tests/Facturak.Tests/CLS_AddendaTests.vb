@@ -1,4 +1,7 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 
 ''' <summary>The addenda editor of an operation (CLS_Addenda.PerformAddendaEditForm).</summary>
 Public Class CLS_AddendaTests
@@ -12,6 +15,42 @@ Public Class CLS_AddendaTests
             Assert.Single(Answers.Texts)
             Assert.Empty(Application.OpenForms.OfType(Of LORVAVEX.MINETRA.WinForms.eBook.xEBC110014)())
         End Using
+    End Sub
+
+    ''' <summary>F60: "Editar addenda" of the operations administration opens the addenda book configured for the customer's RFC on the checked operation's addenda: the one captured for it, or a new one.</summary>
+    <Fact>
+    Public Sub AddendaEditorOpensOnTheCheckedOperationsAddenda()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("ADN", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        ' The customer's addenda, as the user designs its book and configures it for the RFC.
+        xFED140010Tests.VerifyBook("AddendaCliente", "OperationId:NUMERO", "OperationBookId:NUMERO", "NumeroProveedor:TEXTO")
+        Dim AddendaBook As Integer = New CLS_Book().GetId("AddendaCliente")
+        Dim Rfc As String = "ADN" & (Now.Ticks Mod 1000000000).ToString("000000000")
+        Functions.InsertinBook(CLS_AddendaBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("Rfc", Rfc), New CLS_FieldValues("AddendaBookId", AddendaBook)}, Nothing)
+        Dim Operations As Integer() = Enumerable.Range(1, 2).Select(Function(i) Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", Rfc), New CLS_FieldValues("RazonSocial", "Cliente"), New CLS_FieldValues("IsGenerated", 0)}, Nothing)).ToArray()
+        Dim Captured As Integer = Functions.InsertinBook(AddendaBook, New List(Of CLS_FieldValues) From {New CLS_FieldValues("OperationId", Operations(0)), New CLS_FieldValues("OperationBookId", Serie.BookId), New CLS_FieldValues("NumeroProveedor", "123")}, Nothing)
+        Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "ADN")}, Nothing)
+        Try
+            For Each Expected In {New With {.Operation = Operations(0), .Document = Captured}, New With {.Operation = Operations(1), .Document = 0}}
+                Dim Opened As New List(Of LORVAVEX.MINETRA.WinForms.eBook.xEBC110014)
+                Using Screen As Form = FacturakStart.OpenScreen("xFEC500011"), Answers As New xFEC840011Tests.ScreenAnswers(Sub(Editor) Opened.Add(CType(Editor, LORVAVEX.MINETRA.WinForms.eBook.xEBC110014)))
+                    Screen.Show()
+                    Dim Listed = CType(CType(xFoliosTests.Part(Screen, "grdOperaciones"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
+                    Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Selection.SelectRow(Listed.FindIndex(Function(r) CStr(r("Serie")) = "ADN" AndAlso CInt(r("IDCFDI")) = Expected.Operation), True)
+                    CType(xFoliosTests.Part(Screen, "miEditAddenda"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                End Using
+                Assert.Equal(AddendaBook, Opened.Single().BookId)
+                Assert.Equal(Expected.Document, Opened.Single().DocumentNumber)
+            Next
+        Finally
+            Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
+            Document.SetNumDocto(Assignment)
+            Document.Delete()
+        End Try
     End Sub
 
 End Class

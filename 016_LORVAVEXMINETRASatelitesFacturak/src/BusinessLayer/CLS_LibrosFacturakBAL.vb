@@ -30,6 +30,7 @@ Namespace BusinessLayer
                              "CtaBancoOrden", "CtaClienteOrden"}},
             {"Seguros", {"Cve_Movto", "Forma_Pago"}},
             {CLS_RequestTemplateBAL.BookName, {"#TRec", "#Regimen", "#Date_DSC"}},
+            {CLS_AddendaBAL.BookName, {"Rfc", "#TipoComprobante", "#AddendaBookId", "#AdddendaViewId", "AddendaType", "#IsAddendaGeneral"}},
             {"Bitácora CFDI", {"ClienteMinetra", "Cliente", "Nombre Cliente", "Tabla Cliente", "Emisor", "PDF", "XML", "TipoDocumento", "FolioInterno", "@Fecha", "Usuario", "Estatus"}}}
 
         ''' <summary>Las estructuras de los libros de Facturak.</summary>
