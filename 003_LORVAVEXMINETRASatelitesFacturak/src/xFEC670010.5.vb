@@ -38,7 +38,7 @@ Partial Public Class xFEC670010
         Dim Editors As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .FlowDirection = FlowDirection.TopDown, .AutoScroll = True}
         Page.Controls.Add(Editors)
         XtraTabControl1.TabPages.Add(Page)
-        R.Properties.Caption = "Uso CFDI" : T.Properties.Caption = "Uso concepto" : ia.Properties.Caption = "Proceso de importación de prefacturas"
+        R.Properties.Caption = "Uso CFDI" : T.Properties.Caption = "Uso concepto" : ia.Properties.Caption = "Importar prefacturas"
         For Each Editor In {New With {.Caption = "Versión CFD", .Control = CType(cboCFDVersion, Control)}, New With {.Caption = "Proceso de importación de prefacturas", .Control = CType(V, Control)},
                             New With {.Caption = "PSE CFDI", .Control = CType(cboPSECFDI, Control)}, New With {.Caption = "", .Control = CType(R, Control)},
                             New With {.Caption = "", .Control = CType(T, Control)}, New With {.Caption = "", .Control = CType(ia, Control)}}
