@@ -31,9 +31,9 @@ Public Module ValidaNETStart
     ''' </summary>
     Public Function Start(ByVal e As ApplicationServices.StartupEventArgs) As Boolean
         [GLOBAL].CONFIG.Read()
-        If e.CommandLine.Count = 0 Then Return True
         Dim Code As String = If(e.CommandLine.Count > 2, e.CommandLine(2).Trim(), String.Empty)
-        Dim Usuario As New CLS_USUARIO With {.Login = e.CommandLine(0).Trim(), .Password = If(e.CommandLine.Count > 1, e.CommandLine(1).Trim(), String.Empty)}
+        Dim Usuario As New CLS_USUARIO With {.Login = If(e.CommandLine.Count > 0, e.CommandLine(0).Trim(), String.Empty), .Password = If(e.CommandLine.Count > 1, e.CommandLine(1).Trim(), String.Empty)}
+        If Usuario.Login = "" AndAlso Code = "" Then Return True
         If Not login_(Usuario) Then
             If String.IsNullOrEmpty(Usuario.Login) Then Return False
             Throw New Exception("Usuario o contraseña incorrectos.")
