@@ -12,31 +12,34 @@ Public Class JobTests
         Call New CLS_ChkValidaNet().ExecuteAssemblyBookStructure()
     End Sub
 
-    ''' <summary>A supplier's CFDI 4.0 of 116 pesos to the company, stamped at the PAC, in the received book; its document number.</summary>
-    Friend Shared Function NewReceived(Optional ByVal Folio As Integer = 1) As Integer
+    ''' <summary>A supplier's CFDI 4.0 of 116 pesos to the company, stamped at the PAC.</summary>
+    Private Shared Function StampedCfdi(ByVal Folio As Integer) As String
         Dim Proveedor As New Csd("EKU9003173C9")
         Dim c As New CFDLib.Entities.Cfd33.Comprobante With {.Serie = "P", .Folio = CStr(Folio), .Fecha = Now.AddMinutes(-5), .FormaPago = "03", .SubTotal = 100D, .Total = 116D,
             .TipoDeComprobante = CFDLib.Entities.Cfd33.Enums.c_TipoDeComprobante.I, .MetodoPago = "PUE", .LugarExpedicion = "20000", .Exportacion = "01",
             .Emisor = New CFDLib.Entities.Cfd33.ComprobanteEmisor With {.Rfc = "EKU9003173C9", .Nombre = "ESCUELA KEMPER URGATE", .RegimenFiscal = "601"},
             .Receptor = New CFDLib.Entities.Cfd33.ComprobanteReceptor With {.Rfc = "URE180429TM6", .Nombre = "UNIVERSIDAD ROBOTICA ESPAÑOLA", .DomicilioFiscalReceptor = "86991", .RegimenFiscalReceptor = "601", .UsoCFDI = "G03"}}
         c.Conceptos.Add(New CFDLib.Entities.Cfd33.ComprobanteConcepto With {.ClaveProdServ = "01010101", .Cantidad = 1, .ClaveUnidad = "E48", .Descripcion = "Servicio", .ValorUnitario = 100D, .Importe = 100D, .ObjetoImp = "01"})
+        Return New CFDLib.Bussines.FacturaHandler().InvoiceOneTimbraCFDI(False, "demo", "demo", New CFDLib.CFD40().GeneraCFDI(c, Proveedor.Cer, Proveedor.Key, Csd.Password))
+    End Function
+
+    ''' <summary>A supplier's CFDI 4.0 of 116 pesos to the company, stamped at the PAC, in the received book; its document number.</summary>
+    Friend Shared Function NewReceived(Optional ByVal Folio As Integer = 1) As Integer
         Dim Handler As New CFDLib.Bussines.FacturaHandler()
-        Dim Xml As String = Handler.InvoiceOneTimbraCFDI(False, "demo", "demo", New CFDLib.CFD40().GeneraCFDI(c, Proveedor.Cer, Proveedor.Key, Csd.Password))
+        Dim Xml As String = StampedCfdi(Folio)
         Return Functions.InsertinBook("eFact_ReceivedCFD", New List(Of CLS_FieldValues) From {
             New CLS_FieldValues("UUID", Handler.GetTimbreFiscalDigital(Xml).UUID), New CLS_FieldValues("EmisorRFC", "EKU9003173C9"), New CLS_FieldValues("ReceptorRfc", "URE180429TM6"),
             New CLS_FieldValues("FolioSeries", "P"), New CLS_FieldValues("FolioNumber", Folio), New CLS_FieldValues("Total", 116D),
             New CLS_FieldValues("InvoiceDate", Now.ToString("yyyy-MM-dd HH:mm:ss")), New CLS_FieldValues("CFDXML", Xml)}, Nothing)
     End Function
 
-    ''' <summary>A folder holding one received CFDI (3.3) with a UUID that the SAT stand-in never stamped.</summary>
+    ''' <summary>A folder holding two received CFDI 4.0 stamped at the PAC (a.xml, b.xml) and a broken file (c.xml).</summary>
     Private Shared Function FolderWithACfdi() As String
         Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "ValidaNET.Tests", Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(Folder)
-        IO.File.WriteAllText(IO.Path.Combine(Folder, "a.xml"),
-            "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" Version=""3.3"" Serie=""R"" Folio=""9"" " &
-            "Fecha=""2026-03-02T10:00:00"" FormaPago=""03"" MetodoPago=""PUE"" SubTotal=""100.00"" Moneda=""MXN"" Total=""116.00"" TipoDeComprobante=""I"">" &
-            "<cfdi:Emisor Rfc=""AAA010101AAA"" Nombre=""Proveedor""/><cfdi:Receptor Rfc=""XAXX010101000"" Nombre=""Empresa"" UsoCFDI=""G03""/>" &
-            "<cfdi:Complemento><tfd:TimbreFiscalDigital Version=""1.1"" UUID=""" & Guid.NewGuid().ToString().ToUpperInvariant() & """ FechaTimbrado=""2026-03-02T10:01:00""/></cfdi:Complemento></cfdi:Comprobante>")
+        IO.File.WriteAllText(IO.Path.Combine(Folder, "a.xml"), StampedCfdi(1))
+        IO.File.WriteAllText(IO.Path.Combine(Folder, "b.xml"), StampedCfdi(2))
+        IO.File.WriteAllText(IO.Path.Combine(Folder, "c.xml"), "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/4"" Version=""4.0""")
         Return Folder
     End Function
 
@@ -130,8 +133,8 @@ Public Class JobTests
                                        End Sub, {"admin", "admin", "PerformReceiveCFDsClick", "1", Folder},
                                        Sub(Window) If Window.Name = "xFEC610014" Then Files = CType(CType(Window.Controls.Find("XtraImportCFDGrid1", True).Single(), LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable).Copy())
         Assert.Equal("xFEC610014|Importación de CFDs", Seen.First())
-        Assert.Equal(1, Files.Rows.Count)
-        Assert.Equal(4, CInt(Files.Rows(0)("Estatus")))
+        Dim Received As New LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.CLS_ReceivedComprobanteDAO()
+        Assert.Equal({"a.xml", "b.xml"}, Files.Rows.Cast(Of DataRow)().Where(Function(r) Received.GetComprobante(r("UUID").ToString()) IsNot Nothing).Select(Function(r) r("FileName").ToString()).OrderBy(Function(f) f).ToArray())
     End Sub
 
     <Fact>
