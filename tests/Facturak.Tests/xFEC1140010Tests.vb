@@ -42,7 +42,7 @@ Public Class xFEC1140010Tests
         Assert.Empty(Payments.GetComplementoByPrepago(Serie.BookId, OperationId))
     End Sub
 
-    ''' <summary>F19: the ticked prepayment is generated as the payment CFDI of its operation's series, stamped by the PAC; the operation is generated with its UUID, the series' folio consumed, the payment linked to the comprobante and posted, and the receipt mailed to the customer.</summary>
+    ''' <summary>F19: the ticked prepayment is generated as the payment CFDI of its operation's series, stamped by the PAC; the operation is generated with its UUID, the series' folio consumed, the payment linked to the comprobante and posted, and the receipt mailed to the customer; the duplicate receipts' screen (F22) lists it.</summary>
     <Fact>
     Public Sub GeneratedPrepaymentIsStampedAsItsPaymentReceipt()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -85,6 +85,16 @@ Public Class xFEC1140010Tests
                 Assert.Equal(PaymentId, CInt(Payments.GetComplementoByNumDocP(Comprobante.Id, Comprobante.ComprobanteBookId)))
                 Assert.Equal(1, New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("ePoliza", String.Format("CveCtaContable = '1105-{0}'", Rfc)).HeaderTable.Rows.Count)
                 Assert.Single(xFEP150010Tests.MailTo(Rfc.ToLower() & "@example.com"))
+                ' F22: the duplicate payment receipts (xFEC1000110) list the stamped receipt of the payment's date, still valid at the SAT.
+                Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As Form = FacturakStart.OpenScreen("xFEC1000110")
+                    Screen.Show()
+                    CType(xFoliosTests.Part(Screen, "dtpFechaInicio"), DevExpress.XtraEditors.DateEdit).EditValue = #3/9/2026#
+                    CType(xFoliosTests.Part(Screen, "dtpFechaFin"), DevExpress.XtraEditors.DateEdit).EditValue = #3/9/2026#
+                    CType(xFoliosTests.Part(Screen, "efecRefrescaBoton"), Button).PerformClick()
+                    Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                    Dim Receipts = CType(CType(xFoliosTests.Part(Screen, "grdComprobantes"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+                    Assert.False(CBool(Receipts.Select(String.Format("UUID = '{0}'", Comprobante.UUID)).Single()("Duplicar")))
+                End Using
             End Sub)
         Finally
             gSystemConfig.AutomaticSendToMailPagos = Mailing
