@@ -37,4 +37,58 @@ Public Class xCUS010010Tests
         End Using
     End Sub
 
+    ''' <summary>F40: "Proceso Automático" validates the folder, imports the valid CFDIs, mails the results to their supplier and to the administrator, and closes the session.</summary>
+    <Fact>
+    Public Sub AutomaticProcessImportsMailsAndClosesTheSession()
+        Dim Folder As String = Nothing
+        Dim UUIDs As String() = CLS_ImportCFDTests.ImportFolder(Folder)
+        Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xCUS010010"})
+            Dim Address As String = CLS_ImportCFDTests.SupplierWithTemplate()
+            Dim Administrator As String = Guid.NewGuid().ToString("N") & "@example.com"
+            Dim Configuration As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Interfaces.CLS_InterfaseBetaConfigBAL()
+            Dim Saved = Configuration.LoadConfiguration()
+            Dim Changed = Configuration.LoadConfiguration()
+            Changed.EmailForResults = Administrator
+            Changed.CloseWhenFinish = False
+            Configuration.Save(Changed)
+            Try
+                gGeneralConfig.ImportInputDirectory = Folder
+                gGeneralConfig.ImportedDirectory = IO.Path.Combine(Folder, "Importados")
+                gGeneralConfig.ValidateXMLforWebService = False
+                CType(Screen, xCUS010010).CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Recibidos
+                Screen.Show()
+                CType(xFoliosTests.Part(Screen, "m_buttonShowValidationResults"), DevExpress.XtraBars.BarItem).PerformClick()
+                Assert.All(UUIDs, Sub(u) Assert.NotNull(New LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.CLS_ReceivedComprobanteDAO().GetComprobante(u)))
+                Assert.Equal(2, xFEP150010Tests.MailTo(Address).Count)
+                Assert.Single(xFEP150010Tests.MailTo(Administrator))
+                Assert.Equal({"a.xml", "b.xml"}, IO.Directory.GetFiles(IO.Path.Combine(Folder, "Procesados")).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
+            Finally
+                Configuration.Save(Saved)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>F40: with the rejected ones shown, "Eliminar Inválidos" deletes the checked invalid file of the screen's list.</summary>
+    <Fact>
+    Public Sub DeleteInvalidWorksOnTheCheckedRowsOfTheList()
+        Dim Folder As String = Nothing
+        CLS_ImportCFDTests.ImportFolder(Folder)
+        Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xCUS010010"})
+            gGeneralConfig.ImportInputDirectory = Folder
+            gGeneralConfig.ValidateXMLforWebService = False
+            Screen.Show()
+            CType(xFoliosTests.Part(Screen, "ImportStatusComboBoxEdit"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = LORVAVEX.MINETRA.Satelites.Facturak.FacturakService.eImportStatusCFD.Rechazado
+            CType(xFoliosTests.Part(Screen, "RefreshSimpleButton"), Button).PerformClick()
+            CType(xFoliosTests.Part(Screen, "m_buttonValidateCFDs"), DevExpress.XtraBars.BarItem).PerformClick()
+            Dim Files = CType(CType(xFoliosTests.Part(Screen, "ImportCFDGrid"), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
+            Dim Broken As DataRow = Files.Rows.Cast(Of DataRow)().Single(Function(r) Not CBool(r("EstatusFinal")))
+            Dim Id As Integer = CInt(Broken("ImportCFDId"))
+            Dim Selection = CType(Screen.GetType().GetField("m_CheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+            Selection.SelectRow(Files.Rows.IndexOf(Broken), True)
+            CType(xFoliosTests.Part(Screen, "m_buttonDeleteInvalidCFDs"), DevExpress.XtraBars.BarItem).PerformClick()
+            Assert.Contains("Proceso de eliminación de Archivos Inválidos finalizado con éxito", Answers.Texts)
+            Assert.Equal(-Id, CInt(Broken("ImportCFDId")))
+        End Using
+    End Sub
+
 End Class
