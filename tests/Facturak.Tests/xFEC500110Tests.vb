@@ -26,6 +26,7 @@ Public Class xFEC500110Tests
                     Assert.True(Grid.Visible)
                     Assert.Empty(Answers.Texts)
                     Assert.Empty(xFEC501010Tests.Listed(Grid, "GFI", Other))
+                    Assert.Equal("FACTURAS", xFEC501010Tests.Listed(Grid, "GFI", Sent).Single()("Desc_Tipo_MM"))
                     Dim Selection = CType(Screen.GetType().GetField("Marcador", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
                     Selection.SelectRow(CType(Grid.DataSource, DataView).Cast(Of DataRowView)().ToList().IndexOf(xFEC501010Tests.Listed(Grid, "GFI", Sent).Single()), True)
                     CType(xFoliosTests.Part(Screen, "bbtnEliminarEvento"), DevExpress.XtraBars.BarItem).PerformClick()

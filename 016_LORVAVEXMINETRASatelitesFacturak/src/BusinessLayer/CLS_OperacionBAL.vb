@@ -66,13 +66,14 @@ Namespace BusinessLayer
             For i As Integer = 0 To NombresDeLista.GetUpperBound(0)
                 If Not Lista.Columns.Contains(NombresDeLista(i, 0)) Then Lista.Columns.Add(NombresDeLista(i, 0), Lista.Columns(NombresDeLista(i, 1)).DataType, "[" & NombresDeLista(i, 1) & "]")
             Next
-            ' Tipo: el tipo de comprobante de la serie de cada operación; Emisor.RazonSocial: la empresa que las emite.
+            ' Tipo (y Desc_Tipo_MM): el tipo de comprobante de la serie de cada operación; Emisor.RazonSocial: la empresa que las emite.
             Dim Tipos As Dictionary(Of String, String) = New CLS_SerieBAL().GetSeriesComprobantes().GroupBy(Function(s) s.Serie.Trim()).
                 ToDictionary(Function(g) g.Key, Function(g) New CLS_TipoComprobanteBAL().GetTipoComprobante(g.First().OperationType)?.Descripcion)
             If Not Lista.Columns.Contains("Tipo") Then Lista.Columns.Add("Tipo", GetType(String))
             For Each Row As DataRow In Lista.Rows
                 If Tipos.ContainsKey(CStr(Row("Serie")).Trim()) Then Row("Tipo") = Tipos(CStr(Row("Serie")).Trim())
             Next
+            If Not Lista.Columns.Contains("Desc_Tipo_MM") Then Lista.Columns.Add("Desc_Tipo_MM", GetType(String), "[Tipo]")
             If Not Lista.Columns.Contains("Emisor.RazonSocial") Then Lista.Columns.Add(New DataColumn("Emisor.RazonSocial", GetType(String)) With {.DefaultValue = New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo()?.RazonSocial})
             ' Timbrado: la generación marca aquí la operación que timbró.
             If Not Lista.Columns.Contains("Timbrado") Then Lista.Columns.Add(New DataColumn("Timbrado", GetType(Integer)) With {.DefaultValue = 0})
