@@ -84,10 +84,11 @@ Partial Public Class xFEC540112
         mOperationField = If(mFieldOperation, String.Empty)
     End Sub
 
-    ''' <summary>The rows of the comprobantes and of their payments are coloured by their cancellation state.</summary>
+    ''' <summary>The rows of the comprobantes and of their payments are coloured by their cancellation state; the screen's actions are joined.</summary>
     Private Sub ConfigureGrids()
         AddHandler GridView1.RowStyle, AddressOf gvwComprobantes_RowStyle
         AddHandler GridView2.RowStyle, AddressOf gvwComprobantesPagos_RowStyle
+        JoinActions()
     End Sub
 
     ''' <summary>The list filters as it is typed into its filter row.</summary>

@@ -33,13 +33,8 @@ Public Class xFEC510010Tests
     ''' </summary>
     <Fact>
     Public Sub CheckedInvoicesAreMailedAndMarkedReceived()
-        Dim Issued = xFEC540011Tests.IssueTwo()
+        Dim Issued = FromOperations(xFEC540011Tests.IssueTwo())
         Dim Serie = New CLS_SerieBAL().GetSeriesBySerie(Issued(0).FolioSeries)
-        For Each Comprobante In Issued
-            Comprobante.OperationBookId = Serie.BookId
-            Comprobante.OperationId = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", Comprobante.ReceptorRfc), New CLS_FieldValues("IsGenerated", 1)}, Nothing)
-            Call New CLS_ComprobanteBAL().Save(Comprobante)
-        Next
         Dim Tipos As New CLS_TipoComprobanteBAL
         Dim Tipo = Tipos.GetTipoComprobante(Serie.OperationType)
         Dim Report = Tipo.ReportType
@@ -66,5 +61,16 @@ Public Class xFEC510010Tests
             Tipos.SaveReportLayout(Tipo, CType(Nothing, Byte()))
         End Try
     End Sub
+
+    ''' <summary>The comprobantes, each stamped from an operation of its series (generated), as the stamping leaves them.</summary>
+    Friend Shared Function FromOperations(ByVal Issued As List(Of CLS_ComprobanteInfo)) As List(Of CLS_ComprobanteInfo)
+        Dim Serie = New CLS_SerieBAL().GetSeriesBySerie(Issued(0).FolioSeries)
+        For Each Comprobante In Issued
+            Comprobante.OperationBookId = Serie.BookId
+            Comprobante.OperationId = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", Comprobante.ReceptorRfc), New CLS_FieldValues("IsGenerated", 1)}, Nothing)
+            Call New CLS_ComprobanteBAL().Save(Comprobante)
+        Next
+        Return Issued
+    End Function
 
 End Class
