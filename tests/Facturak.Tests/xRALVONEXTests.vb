@@ -6,7 +6,7 @@ Imports LORVAVEX.PROCNASA
 ''' <summary>The fixed invoices (xRALVONEX) on the database stand-in.</summary>
 Public Class xRALVONEXTests
 
-    ''' <summary>F18: Observaciones opens the notes of the focused fixed invoice, and the note written is stored on it.</summary>
+    ''' <summary>F18: the fixed invoices show their date of issue; Observaciones opens the notes of the focused one, and the note written is stored on it.</summary>
     <Fact>
     Public Sub NoteWrittenOnTheFocusedFixedInvoiceIsStored()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -20,6 +20,7 @@ Public Class xRALVONEXTests
             Application.DoEvents()
             Dim View = CType(CType(Screen.Controls.Find("FacturaGridControl", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
             View.FocusedRowHandle = Enumerable.Range(0, View.DataRowCount).Single(Function(h) CInt(View.GetDataRow(h)("NUM_DOC")) = Number)
+            Assert.Equal(Today, CDate(View.GetRowCellValue(View.FocusedRowHandle, "FechaEmision")).Date)
             xFEC840011Tests.Ribbon(Screen, "Observaciones").PerformClick()
         End Using
         Dim Saved As DataTable = DataAccess.SqlHelper.ExecuteDatatable(String.Format("SELECT Libro, Num_Doc FROM eBookNotas WHERE Nota = '{0}'", Note), [GLOBAL].CONFIG.SystemConnectionString)

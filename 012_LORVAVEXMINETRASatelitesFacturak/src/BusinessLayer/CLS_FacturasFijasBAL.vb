@@ -54,7 +54,15 @@ Partial Public Class CLS_FacturasFijasBAL
             If String.IsNullOrEmpty(table) Then Return New DataTable()
             Sql = String.Format("select * from {0} where NUM_DOC > 0", table)
         End If
-        Return DataLayer.QueryTable(cnx, Sql)
+        Dim Facturas As DataTable = DataLayer.QueryTable(cnx, Sql)
+        For i As Integer = 0 To NombresDeRejilla.GetUpperBound(0)
+            If Facturas.Columns.Contains(NombresDeRejilla(i, 1)) AndAlso Not Facturas.Columns.Contains(NombresDeRejilla(i, 0)) Then Facturas.Columns.Add(NombresDeRejilla(i, 0), Facturas.Columns(NombresDeRejilla(i, 1)).DataType, "[" & NombresDeRejilla(i, 1) & "]")
+        Next
+        Return Facturas
     End Function
+
+    ''' <summary>Los nombres con los que la rejilla de facturas fijas (xRALVONEX) lee las columnas de su libro.</summary>
+    Private Shared ReadOnly NombresDeRejilla As String(,) = {{"FechaEmision", "FHA_ALTA"}, {"CveMoneda", "Moneda"}, {"CveUsuario", "USUARIO"}, {"Total", "TotalaPagar"},
+        {"Subtotal", "TOT_Importe"}, {"Impuesto", "IVACalculado"}, {"TipoCambio", "Paridad"}}
 End Class
 End Namespace
