@@ -1,6 +1,10 @@
 Imports System.Configuration
 Imports LORVAVEX.PROCNASA.DataAccess
 Imports LORVAVEX.MINETRA.Satelites.Facturak
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.ModEnums
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 
 ''' <summary>
 ''' Interfaz de archivos de ventas: un archivo de su formato ([cfd], [receptor], [impuesto_trasladado] y un [concepto] por
@@ -143,5 +147,111 @@ Public Class InterfaseTests
             IO.Directory.Delete(folder, True)
         End Try
     End Sub
+
+    ''' <summary>Navision: dos XML de factura quedan como operaciones de la serie de su configuración (libro NavisionCfg, capturado en la configuración) y pasan a la carpeta de salida del mes; el que no es una factura no deja operación y se reporta.</summary>
+    <Fact>
+    Public Sub LosXMLDeNavisionBuenosQuedanComoOperacionYElMaloSeReporta()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "FacturakCoreTests", Guid.NewGuid().ToString("N"))
+        Dim control As String = "N" & Now.ToString("HHmmssff")
+        Dim serie As CLS_SerieInfo = SerieConLibro("NAV")
+        Dim config = New List(Of CLS_FieldValues) From {New CLS_FieldValues("SucursalId", Sucursal(), FieldType.decimal_data), New CLS_FieldValues("Serie", serie.Serie),
+            New CLS_FieldValues("DirectorioDeEntrada", IO.Path.Combine(folder, "entrada")), New CLS_FieldValues("DirectorioDeSalida", IO.Path.Combine(folder, "salida")),
+            New CLS_FieldValues("FormaPago", "Pago en una sola exhibición"), New CLS_FieldValues("CondicionesPago", "30 Dias"), New CLS_FieldValues("MetodoPago", "Efectivo")}
+        Call New CLS_Book().VerifyBookStruct(Interfaces.CLS_XMLNavisionBAL.GetBookStructure("Facturak"), False)
+        Dim id As Integer = New Interfaces.CLS_XMLNavisionBAL().GetDocumentId()
+        If id > 0 Then Functions.UpdateinBook(Interfaces.CLS_XMLNavisionBAL.BookName, config, Nothing, id) Else Functions.InsertinBook(Interfaces.CLS_XMLNavisionBAL.BookName, config, Nothing)
+        IO.Directory.CreateDirectory(IO.Path.Combine(folder, "entrada"))
+        For Each n In {"1", "2"}
+            IO.File.WriteAllText(IO.Path.Combine(folder, "entrada", "F" & n & ".xml"),
+                "<Document><Invoice><currencyID>MXN</currencyID><referencenumber>" & control & n & "</referencenumber><sellToPersonalaccountID>C" & n & "</sellToPersonalaccountID>" &
+                "<Lines><quantity>1</quantity><Type>Servicio</Type><accountID>A1</accountID><amountForeignCurrency>100</amountForeignCurrency></Lines>" &
+                "<Lines><quantity>2</quantity><Type>Servicio</Type><accountID>A2</accountID><amountForeignCurrency>50.5</amountForeignCurrency></Lines></Invoice></Document>")
+        Next
+        IO.File.WriteAllText(IO.Path.Combine(folder, "entrada", "F3.xml"), "<Document><Pedido><referencenumber>" & control & "3</referencenumber></Pedido></Document>")
+        Try
+            Dim info = New Interfaces.CLS_XMLNavisionBAL().LoadGeneralConfiguracion()
+            For Each archivo In IO.Directory.GetFiles(IO.Path.Combine(folder, "entrada"), "*.xml").OrderBy(Function(f) f)
+                Call New Interfaces.CLS_XMLNavisionBAL().ImportXMLMGARZA(New IO.FileInfo(archivo), info)
+            Next
+
+            Dim operaciones As DataTable = New CLS_BookDataset(serie.BookId, String.Format("NoControl like '{0}%'", control)).HeaderTable
+            Assert.Equal({control & "1", control & "2"}, operaciones.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("NoControl"))).OrderBy(Function(c) c).ToArray())
+            Assert.Equal(150.5D, CDec(operaciones.Rows(0)("TotalaPagar")))
+            Assert.True(IO.File.Exists(IO.Path.Combine(folder, "salida", Format(Now, "_yyyyMM"), serie.Serie, "F1.xml")))
+            Assert.True(IO.File.Exists(IO.Path.Combine(folder, "entrada", "F3.xml")))
+            Assert.Contains(EntityObjects.MOD_Interfase.Mensajes, Function(m) m.Contains("ErrorImportacion: F3.xml"))
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    ''' <summary>OnQ (PMS actual): dos archivos CSV del front desk (sin encabezado, un cargo por renglón) quedan como pre-facturas de la serie de su configuración (libro GalbedexOnQCfg), con los conceptos del catálogo eProduct, y pasan a Procesados; el que trae un importe que no es número no deja pre-factura y se queda.</summary>
+    <Fact>
+    Public Sub LosCSVDeOnQBuenosQuedanComoPreFacturaYElMaloSeQueda()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "FacturakCoreTests", Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        Dim control As String = "Q" & Now.ToString("HHmmssff")
+        Dim serie As CLS_SerieInfo = SerieConLibro("ONQ")
+        Call New CLS_Book().VerifyBookStruct(Interfaces.CLS_GalbedexOnQBAL.GetBookStructure("Facturak"), False)
+        Dim config = New List(Of CLS_FieldValues) From {New CLS_FieldValues("Serie", serie.Serie), New CLS_FieldValues("DirectorioDeEntrada", folder),
+            New CLS_FieldValues("IVAPorcentaje", 16D, FieldType.decimal_data), New CLS_FieldValues("ISHPorcentaje", 3D, FieldType.decimal_data),
+            New CLS_FieldValues("TipoInterfaz", 0D, FieldType.decimal_data), New CLS_FieldValues("FacturaMasDeUnaRazon", 0D, FieldType.decimal_data), New CLS_FieldValues("TipoBusqueda", 0D, FieldType.decimal_data)}
+        Dim id As Integer = New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId()
+        If id > 0 Then Functions.UpdateinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, config, Nothing, id) Else Functions.InsertinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, config, Nothing)
+        ' El catálogo del usuario: la habitación (el cargo incluye IVA) y el impuesto sobre hospedaje.
+        Dim productos As DataTable = New CLS_BookDataset("eProduct").HeaderTable
+        For Each p In {New With {.Codigo = "HABONQ", .Clave = "HAB", .TipoCuenta = 1D}, New With {.Codigo = "ISHONQ", .Clave = "ISH", .TipoCuenta = 0D}}
+            If productos.Select(String.Format("CodigoProducto = '{0}'", p.Codigo)).Length = 0 Then
+                Functions.InsertinBook("eProduct", New List(Of CLS_FieldValues) From {New CLS_FieldValues("CodigoProducto", p.Codigo), New CLS_FieldValues("Clave", p.Clave), New CLS_FieldValues("Descripcion", p.Codigo),
+                                       New CLS_FieldValues("TipoCuenta", p.TipoCuenta, FieldType.decimal_data), New CLS_FieldValues("GeneraISH", 1D, FieldType.decimal_data)}, Nothing)
+            End If
+        Next
+        ' Renglón: huésped (5), llegada (7) y salida (11), número de control (33), fecha, concepto e importe del cargo (53, 55, 56), orden (71).
+        Dim cargo = Function(n As String, concepto As String, importe As String)
+                        Dim c = Enumerable.Repeat("", 72).ToArray()
+                        c(5) = "HUESPED " & n : c(7) = "3/12/2026" : c(11) = "5/12/2026" : c(33) = control & n : c(53) = "4/12/2026" : c(55) = concepto : c(56) = importe : c(71) = "R" & n
+                        Return String.Join(",", c)
+                    End Function
+        IO.Directory.CreateDirectory(folder)
+        For Each n In {"1", "2"}
+            IO.File.WriteAllLines(folder & "F" & n & ".csv", {cargo(n, "HABONQ SENCILLA", "1160"), cargo(n, "ISHONQ", "30"), cargo(n, "LAVANDERIA", "50")})
+        Next
+        IO.File.WriteAllLines(folder & "F3.csv", {cargo("3", "HABONQ SENCILLA", "mil")})
+        Try
+            For Each n In {"1", "2"}
+                Call New Interfaces.CLS_GalbedexOnQBAL().GetDataXLS(New IO.FileInfo(folder & "F" & n & ".csv"))
+            Next
+            Assert.Throws(Of Exception)(Function() New Interfaces.CLS_GalbedexOnQBAL().GetDataXLS(New IO.FileInfo(folder & "F3.csv")))
+
+            Dim operaciones As DataTable = New CLS_BookDataset(serie.BookId, String.Format("NoControl like '{0}%'", control)).HeaderTable
+            Assert.Equal({control & "1", control & "2"}, operaciones.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("NoControl"))).OrderBy(Function(c) c).ToArray())
+            ' Habitación 1000 + IVA 160, lavandería 50, ISH 30.
+            Assert.Equal(1240D, CDec(operaciones.Rows(0)("TotalaPagar")))
+            Assert.True(IO.File.Exists(folder & "Procesados" & IO.Path.DirectorySeparatorChar & "F1.csv"))
+            Assert.True(IO.File.Exists(folder & "F3.csv"))
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    ''' <summary>La serie de facturas Nombre y su libro de operaciones eFact_S(Nombre)09, que el usuario diseña y la serie toma al darse de alta (con la configuración general cargada, como al iniciar el programa).</summary>
+    Private Shared Function SerieConLibro(ByVal Nombre As String) As CLS_SerieInfo
+        Dim libro As String = "eFact_S" & Nombre & "09"
+        If gGeneralConfig Is Nothing Then gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+        Dim plantilla As New CLS_Template With {.Description = libro, .Fields = New CLS_Template_Field_Collection From {
+            New CLS_Template_Fields With {.SectionType = "E"c, .FieldName = "RFC", .Description = "RFC", .FieldType = "TEXTO", .Length = 20},
+            New CLS_Template_Fields With {.SectionType = "D"c, .FieldName = "Descripcion", .Description = "Descripcion", .FieldType = "TEXTO", .Length = 250}}}
+        Call New CLS_Book().VerifyBookStruct(New CLS_BookStructure("Facturak", New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_BookInfo With {.Name = libro, .Description = libro, .ActualFolio = 1, .InitialFolio = 1}, libro, plantilla), False)
+        Call New CLS_OperacionDAO().CheckFields(libro)
+        Dim tipos As New CLS_TipoComprobanteBAL
+        If New CLS_SerieBAL().GetSeriesBySerie(Nombre) Is Nothing Then Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = Nombre, .OperationType = tipos.GetTiposComprobante().First(Function(t) t.Descripcion = "FACTURAS").Id, .Active = True, .FirstFolio = 1, .LastFolio = 1000, .NextFolio = 1}, True)
+        Return New CLS_SerieBAL().GetSeriesBySerie(Nombre)
+    End Function
+
+    ''' <summary>La sucursal que el usuario dio de alta (la primera); si no hay, se da de alta una.</summary>
+    Private Shared Function Sucursal() As Integer
+        Dim sucursales = New CLS_SucursalBAL().GetSucursales()
+        If sucursales.Count > 0 Then Return sucursales(0).Id
+        Return Functions.InsertinBook("eFact_Sucursales", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Nombre", "Matriz"), New CLS_FieldValues("RFC", "EKU9003173C9"), New CLS_FieldValues("CodigoPostal", "64000")}, Nothing)
+    End Function
 
 End Class

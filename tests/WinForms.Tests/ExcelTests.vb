@@ -40,16 +40,16 @@ Public Class ExcelTests
     End Sub
 
     <Fact>
-    Public Sub CsvKeepsQuotedCommasAndRenamesRepeatedHeaders()
+    Public Sub CsvKeepsQuotedCommasAndEveryLineIsARow()
         Dim FileName As String = Path.Combine(Folder, "pagos.csv")
-        File.WriteAllText(FileName, "RFC,Nombre,Nombre" & vbCrLf & "AAA010101AAA,""Lopez, Juan"",X" & vbCrLf & "BBB020202BBB" & vbCrLf)
+        File.WriteAllText(FileName, "BBB020202BBB" & vbCrLf & "AAA010101AAA,""Lopez, Juan"",X" & vbCrLf)
 
         Dim Table As DataTable = CLS_Excel.GetCSVFileData(FileName)
 
-        Assert.Equal({"RFC", "Nombre", "Nombre2"}, Table.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName))
-        Assert.Equal("Lopez, Juan", Table.Rows(0)("Nombre"))
-        Assert.Equal("BBB020202BBB", Table.Rows(1)("RFC"))
-        Assert.True(IsDBNull(Table.Rows(1)("Nombre")))
+        Assert.Equal({"F1", "F2", "F3"}, Table.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName))
+        Assert.Equal("BBB020202BBB", Table.Rows(0)("F1"))
+        Assert.True(IsDBNull(Table.Rows(0)("F2")))
+        Assert.Equal("Lopez, Juan", Table.Rows(1)("F2"))
     End Sub
 
 End Class

@@ -63,8 +63,8 @@ Namespace BusinessLayer
         Public Property IsCancelledonSAT As Boolean
         Public Property IsEspecial As Boolean
         Public Property IsGenerated As Boolean
-        Public Property ISHImporte As Boolean
-        Public Property ISHPorciento As Boolean
+        Public Property ISHImporte As Decimal
+        Public Property ISHPorciento As Decimal
         Public Property IsPaid As Boolean
         Public Property IsrRetenido As Boolean
         Public Property IvaRetenido As Decimal

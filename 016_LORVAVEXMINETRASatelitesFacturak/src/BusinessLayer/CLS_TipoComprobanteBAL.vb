@@ -44,10 +44,11 @@ Namespace BusinessLayer
             Return m_DAO.GetTiposComprobante().FirstOrDefault(Function(t) t.Id = Id)
         End Function
 
-        ''' <summary>El primer tipo emitido cuya clave (I, E, T, N, P) es la dada.</summary>
+        ''' <summary>El primer tipo emitido cuya clave (I, E, T, N, P) es la dada, o cuyo nombre empieza por ella (F, la de las interfaces: FACTURAS).</summary>
         Public Function GetTipoComprobanteByClave(ByVal Clave As String) As CLS_TipoComprobanteInfo
             Return m_DAO.GetTiposComprobante().FirstOrDefault(Function(t) t.CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Emitido AndAlso
-                                                                  String.Equals(CLS_TipoComprobanteDAO.Clave(t.TipoCfd), Clave, StringComparison.OrdinalIgnoreCase))
+                                                                  (String.Equals(CLS_TipoComprobanteDAO.Clave(t.TipoCfd), Clave, StringComparison.OrdinalIgnoreCase) OrElse
+                                                                   t.Descripcion.StartsWith(Clave, StringComparison.OrdinalIgnoreCase)))
         End Function
 
         Public Function FindBy(ByVal Info As CLS_TipoComprobanteInfo) As List(Of CLS_TipoComprobanteInfo)

@@ -39,7 +39,7 @@ Namespace DataLayer.Interfaces
                 .ImprimirFactura = CInt(Val(If(Column(row, "ImprimirFactura"), 0))),
                 .AgruparDetalle = CInt(Val(If(Column(row, "AgruparDetalle"), 0))),
                 .EditarDetalle = CInt(Val(If(Column(row, "EditarDetalle"), 0))),
-                .TipoCuenta = CStr(If(Column(row, "TipoCuenta"), ""))}
+                .TipoCuenta = CStr(Val(If(Column(row, "TipoCuenta"), 0)))}
             CLS_GalbedexOnQInfo.IVA = CDec(Val(If(Column(row, "IVAPorcentaje"), 0)))
             CLS_GalbedexOnQInfo.DirectorioDeSalida = CStr(If(Column(row, "DirectorioDeSalida"), ""))
             Return info

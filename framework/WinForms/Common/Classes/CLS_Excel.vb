@@ -8,7 +8,7 @@ Namespace LORVAVEX.MINETRA.WinForms.Common.Classes
     ''' <summary>
     ''' Spreadsheet files of the screens: a grid's visible columns and rows, or a DataTable, are
     ''' written as an Office Open XML workbook (one sheet, first row the headers), and the reads
-    ''' bring a workbook or a CSV file back as DataTables whose first row gives the column names.
+    ''' bring a workbook back as DataTables whose first row gives the column names, and a CSV file as rows of columns F1, F2…
     ''' </summary>
     Partial Public Class CLS_Excel
 
@@ -59,23 +59,18 @@ Namespace LORVAVEX.MINETRA.WinForms.Common.Classes
             Return ReadWorkbook(FileName)
         End Function
 
-        ''' <summary>Reads a comma separated file; the first line names the columns.</summary>
+        ''' <summary>Reads a comma separated file with no header line (the front-desk exports): every line is a row, the columns are F1, F2… as its readers name them.</summary>
         Public Shared Function GetCSVFileData(ByVal FileName As String) As DataTable
             Dim Table As New DataTable(Path.GetFileNameWithoutExtension(FileName))
             Using Parser As New FileIO.TextFieldParser(FileName, Text.Encoding.Default)
                 Parser.SetDelimiters(",")
                 Parser.HasFieldsEnclosedInQuotes = True
-                If Parser.EndOfData Then Return Table
-                For Each Header As String In Parser.ReadFields()
-                    Table.Columns.Add(UniqueName(Table, Header.Trim()))
-                Next
                 While Not Parser.EndOfData
                     Dim Fields() As String = Parser.ReadFields()
-                    Dim Row As DataRow = Table.NewRow()
-                    For i As Integer = 0 To Math.Min(Fields.Length, Table.Columns.Count) - 1
-                        Row(i) = Fields(i)
-                    Next
-                    Table.Rows.Add(Row)
+                    While Table.Columns.Count < Fields.Length
+                        Table.Columns.Add("F" & (Table.Columns.Count + 1))
+                    End While
+                    Table.Rows.Add(Fields)
                 End While
             End Using
             Return Table
