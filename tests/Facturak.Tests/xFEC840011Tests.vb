@@ -6,7 +6,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The billing cut (xFEC840011) on the database stand-in.</summary>
 Public Class xFEC840011Tests
 
-    ''' <summary>F17: Aplicar copies each checked document of the catalogue into the book of the series chosen and renews its validity by its expedition type.</summary>
+    ''' <summary>F17: the catalogue's documents show their invoice fields; Aplicar copies each checked document of the catalogue into the book of the series chosen and renews its validity by its expedition type.</summary>
     <Fact>
     Public Sub ApplyCopiesTheCheckedDocumentAndRenewsItsValidity()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -14,7 +14,7 @@ Public Class xFEC840011Tests
         Dim Catalogue As CLS_BookInfo = New CLS_Book().GetBook("HEC740007")
         Dim Serie As New CLS_SerieInfo With {.Serie = "CORTE" & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper(), .BookId = Catalogue.Id, .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}
         Serie.Id = New CLS_SerieBAL().Save(Serie, False)
-        Dim Number As Integer = Document(Catalogue, {"FechaAVigencia", #1/31/2099#}, {"TipoExpedicion", "0"})
+        Dim Number As Integer = Document(Catalogue, {"FechaAVigencia", #1/31/2099#}, {"TipoExpedicion", "0"}, {"FolioFactura", "F-77"})
         Dim Before As Integer = New CLS_BookDataset(Catalogue.Id).HeaderTable.Rows.Count
 
         Using Screen As New Forms.xFEC840011, Answers As New ScreenAnswers(Sub(Dialog) If TypeOf Dialog Is LORVAVEX.PROCNASA.Forms.Generic.xFrmSimpleLookUpSelector Then CType(Dialog, LORVAVEX.PROCNASA.Forms.Generic.xFrmSimpleLookUpSelector).LookUpEdit.EditValue = Serie.Id)
@@ -22,7 +22,9 @@ Public Class xFEC840011Tests
             Application.DoEvents()
             Dim View = CType(CType(Screen.Controls.Find("GridControl1", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
             Dim Checks = CType(Field(Screen, "cgSelection"), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-            Checks.SelectRow(Enumerable.Range(0, View.DataRowCount).Single(Function(h) CInt(View.GetDataRow(h)("NUM_DOC")) = Number), True)
+            Dim Handle As Integer = Enumerable.Range(0, View.DataRowCount).Single(Function(h) CInt(View.GetDataRow(h)("NUM_DOC")) = Number)
+            Assert.Equal("F-77", View.GetRowCellValue(Handle, "FolioFactura"))
+            Checks.SelectRow(Handle, True)
             Ribbon(Screen, "Aplicar").PerformClick()
             Assert.Contains("Se actualizaron los datos para 1 documentos", Answers.Texts)
         End Using
