@@ -4,7 +4,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 Public Class xFEC610013Tests
 
     ''' <summary>
-    ''' F41: the files of the import folder are listed on opening; "Guardar" validates them against the SAT stand-in (the broken one fails),
+    ''' F41: the files of the import folder are listed on opening with their issuer; "Guardar" validates them against the SAT stand-in (the broken one fails),
     ''' "Acuse Factura" imports the valid ones into the received-CFD book and "Acuse Recepción" mails their supplier.
     ''' </summary>
     <Fact>
@@ -20,6 +20,8 @@ Public Class xFEC610013Tests
             Import.Show()
             Dim Files = CType(CType(xFoliosTests.Part(Import, "XtraGridImportCFD"), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
             Assert.Equal(3, Files.Rows.Count)
+            ' The list's columns show each CFDI's issuer.
+            Assert.Equal(2, Files.Select("RFC_Emisor = 'URE180429TM6' AND RazonSocial_Emisor = 'UNIVERSIDAD ROBOTICA ESPAÑOLA'").Length)
             CType(xFoliosTests.Part(Import, "BarButtonItemImport"), DevExpress.XtraBars.BarItem).PerformClick()
             Assert.Equal({"Vigente", "Vigente", ""}, Files.Rows.Cast(Of DataRow)().OrderBy(Function(r) r("FileName")).Select(Function(r) r("Estado").ToString()).ToArray())
             CType(xFoliosTests.Part(Import, "BarButtonItemAcuse"), DevExpress.XtraBars.BarItem).PerformClick()

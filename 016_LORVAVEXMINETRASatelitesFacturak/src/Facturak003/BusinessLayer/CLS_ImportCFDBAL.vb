@@ -162,6 +162,15 @@ Namespace BusinessLayer.Interfaces
                     .Add(name, GetType(String))
                 Next
                 .Add("ACTIC", GetType(Integer))
+                ' Las columnas que muestra la lista de archivos (XtraImportCFDGrid), con el dato de la fila que nombran.
+                For Each shown As String() In {New String() {"Archivo", TableColumns.ImportCFDXMLColumns.sXMLFile}, New String() {"RFC_Emisor", ImportCFDXMLBAL.FieldsNames.RfcEmisor},
+                                               New String() {"RazonSocial_Emisor", ImportCFDXMLBAL.FieldsNames.RAZONSOCIALEMISOR}, New String() {"Nombre_Emisor", ImportCFDXMLBAL.FieldsNames.RAZONSOCIALEMISOR},
+                                               New String() {"emisorNombre", ImportCFDXMLBAL.FieldsNames.RAZONSOCIALEMISOR}, New String() {"RFC_Receptor", "RfcReceptor"},
+                                               New String() {"Razón_Social_Receptor", "NombreReceptor"}, New String() {"receptorNombre", "NombreReceptor"}, New String() {"versionCFD", "Version"},
+                                               New String() {"fecha", "FechaEmision"}, New String() {"forma_pago", "FormaPago"}, New String() {"MSG_Importacion", "Validaciones"},
+                                               New String() {"ERRORES", "AnyFailValidation"}, New String() {"VALIDACIONOK", ImportCFDXMLBAL.FieldsNames.VERIFIED}}
+                    .Add(shown(0), .Item(shown(1)).DataType, String.Format("[{0}]", shown(1)))
+                Next
             End With
             ProgressTable = New DataTable("Progress")
             For Each name As String In {"Value", "Max", "MaxValue", "MaximumValue", "ActualValue", "Progress", "Tamaño"}
