@@ -58,8 +58,7 @@ Public Class xFoliosTests
     ''' <summary>F54: the folio request wizard shows what it asks for and stays short of its result while the licence server refuses the request.</summary>
     <Fact>
     Public Sub FolioRequestStaysShortOfItsResultWhileTheLicenceServerRefusesIt()
-        SignIn()
-        Using Wizard As New xFEC240110, Answers As New Answers
+        Using Wizard As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC240110"}), Answers As New Answers
             Wizard.Show()
             Part(Wizard, "txtLastFolio").EditValue = "77"
             Part(Wizard, "txtFolioFinal").EditValue = "2026"
