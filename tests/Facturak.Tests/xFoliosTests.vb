@@ -38,9 +38,8 @@ Public Class xFoliosTests
     ''' <summary>F53: a series read from a folio file is not added while the licence server refuses its key, and the refusal is reported.</summary>
     <Fact>
     Public Sub SeriesFromAFolioFileIsNotAddedWhileTheLicenceServerRefusesItsKey()
-        SignIn()
         Call New CLS_TipoComprobanteBAL().VerifyDefaultCFDTypes()
-        Using Screen As New Controls.xFEC270010, Answers As New Answers
+        Using Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:Controls.xFEC270010"}), Answers As New Answers
             Screen.Show()
             ' The types' list starts on type 1 and the series' summary names it.
             Dim Tipo As String = New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Id = 1).Descripcion
