@@ -37,9 +37,40 @@ Partial Public Class xFEC540111
         Cu.SelectedIndex = 0
     End Sub
 
-    ''' <summary>The grid opens with its first column sorted, the most recent comprobantes first.</summary>
+    ''' <summary>
+    ''' The grid shows the comprobantes' columns, the most recent first: its designer's columns are those of a products
+    ''' screen, so they give way to the list's (the check marks stay).
+    ''' </summary>
     Private Sub LoadEstatusCfdi()
-        If gvwProductosExistencias.Columns.Count > 0 Then gvwProductosExistencias.Columns(0).SortOrder = DevExpress.Data.ColumnSortOrder.Descending
+        For Each Columna In gvwProductosExistencias.Columns.Cast(Of DevExpress.XtraGrid.Columns.GridColumn)().Where(Function(c) c.FieldName <> "CheckMarkSelection").ToList()
+            gvwProductosExistencias.Columns.Remove(Columna)
+        Next
+        For Each Campo As String() In {({"InvoiceDate", "Fecha"}), ({"FolioSeries", "Serie"}), ({"FolioNumber", "Folio"}), ({"UUID", "Folio fiscal"}), ({"ReceptorRFC", "RFC"}),
+                                       ({"ReceptorName", "Cliente"}), ({"Total", "Total"}), ({ColumnasConsulta.EstatusCancelacion, "Estatus de cancelación"})}
+            gvwProductosExistencias.Columns.AddVisible(Campo(0), Campo(1))
+        Next
+        gvwProductosExistencias.Columns("InvoiceDate").SortOrder = DevExpress.Data.ColumnSortOrder.Descending
+        AgregarAcciones()
+    End Sub
+
+    ''' <summary>
+    ''' The parts' names for the checked rows and the invoice routines point at the screen's own, and the actions its
+    ''' designer gives no item get one in an actions group.
+    ''' </summary>
+    Private Sub AgregarAcciones()
+        mGCFirmadas = _mGridCheckMarksSelections
+        mOperationDAL = New CLS_Invoices()
+        Dim Grupo As New DevExpress.XtraBars.Ribbon.RibbonPageGroup("Acciones")
+        RibbonPage1.Groups.Add(Grupo)
+        For Each Accion In New Dictionary(Of String, DevExpress.XtraBars.ItemClickEventHandler) From {
+            {"Ver XML", AddressOf barbtmExportarDeEtsXML_ItemClick}, {"Ver PDF", AddressOf barbtmExportarDeEtsPDF_ItemClick},
+            {"Imprimir PDF", AddressOf ExportarPDF_ItemClick}, {"Exportar Word", AddressOf ExportarWord_ItemClick},
+            {"Generar complementos de pago", AddressOf GenerarComplementosPago_ItemClick}}
+            Dim Item As New DevExpress.XtraBars.BarButtonItem With {.Caption = Accion.Key}
+            AddHandler Item.ItemClick, Accion.Value
+            RibbonControl.Items.Add(Item)
+            Grupo.ItemLinks.Add(Item)
+        Next
     End Sub
 
     ''' <summary>The leading key of an item of the period list ("number - month").</summary>
