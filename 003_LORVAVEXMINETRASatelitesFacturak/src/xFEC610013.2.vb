@@ -32,4 +32,9 @@ Partial Public Class xFEC610013
         Me.RefreshButtons()
     End Sub
 
+    ''' <summary>The check marks of the list, whose checked rows "Importar Facturak" takes, as the other import screens make them on loading.</summary>
+    Private Sub CreateCheckMarksSelection(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Me.CheckMarksSelectionGrid Is Nothing Then Me.CheckMarksSelectionGrid = New LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection(Me.XtraGridImportCFD.ValidateFilesGridView)
+    End Sub
+
 End Class

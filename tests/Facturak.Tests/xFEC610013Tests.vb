@@ -31,4 +31,29 @@ Public Class xFEC610013Tests
         End Using
     End Sub
 
+    ''' <summary>F41: with the imported status shown, "Importar Facturak" moves the imported copy of the checked file to Eliminados.</summary>
+    <Fact>
+    Public Sub ImportFacturakTakesTheCheckedImportedFile()
+        Dim Folder As String = Nothing
+        CLS_ImportCFDTests.ImportFolder(Folder)
+        Using Answers As New xFoliosTests.Answers, Import As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC610013"})
+            gGeneralConfig.ImportInputDirectory = Folder
+            gGeneralConfig.ImportedDirectory = IO.Path.Combine(Folder, "Importados")
+            gGeneralConfig.ValidateXMLforWebService = False
+            Import.Show()
+            CType(xFoliosTests.Part(Import, "ComboBoxStatus"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = LORVAVEX.MINETRA.Satelites.Facturak.FacturakService.eImportStatusCFD.ImportedPrevalidateStatusCode
+            CType(xFoliosTests.Part(Import, "SimpleButton1"), Button).PerformClick()
+            CType(xFoliosTests.Part(Import, "BarButtonItemImport"), DevExpress.XtraBars.BarItem).PerformClick()
+            CType(xFoliosTests.Part(Import, "BarButtonItemAcuse"), DevExpress.XtraBars.BarItem).PerformClick()
+            Dim Files = CType(CType(xFoliosTests.Part(Import, "XtraGridImportCFD"), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
+            Dim Imported As DataRow = Files.Rows.Cast(Of DataRow)().First(Function(r) CBool(r("Verified")))
+            Dim Copy As String = CStr(Imported("ImgAuthFile"))
+            Dim Selection = CType(Import.GetType().GetField("CheckMarksSelectionGrid", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Import), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+            Selection.SelectRow(Files.Rows.IndexOf(Imported), True)
+            CType(xFoliosTests.Part(Import, "BarButtonItemSendAll"), DevExpress.XtraBars.BarItem).PerformClick()
+            Assert.Contains("Los registros han sido actualizados satisfactoriamente", Answers.Texts)
+            Assert.True(IO.File.Exists(IO.Path.Combine(IO.Path.GetDirectoryName(Copy), "Eliminados", IO.Path.GetFileName(Copy))))
+        End Using
+    End Sub
+
 End Class
