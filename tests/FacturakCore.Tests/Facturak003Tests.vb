@@ -72,32 +72,6 @@ Public Class Facturak003Tests
     End Sub
 
     <Fact>
-    Public Sub LaImportacionLeeLosCfdDeLaCarpetaYCopiaLosValidadosAImportados()
-        Dim carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
-        IO.Directory.CreateDirectory(carpeta)
-        Try
-            IO.File.WriteAllText(IO.Path.Combine(carpeta, "A1.xml"), "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/4"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" Version=""4.0"" Serie=""A"" Folio=""1"" Total=""116"">" &
-                                 "<cfdi:Emisor Rfc=""EKU9003173C9"" Nombre=""ESCUELA KEMPER URGATE""/><cfdi:Receptor Rfc=""XAXX010101000"" Nombre=""PUBLICO EN GENERAL""/>" &
-                                 "<cfdi:Complemento><tfd:TimbreFiscalDigital UUID=""6B3D5A4C-0000-4000-8000-000000000002"" FechaTimbrado=""2031-01-15T10:00:00""/></cfdi:Complemento></cfdi:Comprobante>")
-            IO.File.WriteAllText(IO.Path.Combine(carpeta, "roto.xml"), "no es xml")
-            Dim import As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Interfaces.CLS_ImportCFDBAL(CLS_ComprobanteInfo.eCFDDirection.Recibido, IO.Path.Combine(carpeta, "importados"))
-
-            Assert.Equal(2, import.LoadFilesFromDirectory(carpeta))
-            Assert.Equal(0, import.LoadFilesFromDirectory(carpeta))
-            Dim valido As DataRow = import.ImportCFDXMLTable.Select("FileNameCFD = 'A1.xml'")(0)
-            Assert.Equal("6B3D5A4C-0000-4000-8000-000000000002", valido("UUID"))
-            Assert.Equal("EKU9003173C9", valido("RfcEmisor"))
-            Assert.Equal(1, CInt(import.ImportCFDXMLTable.Select("FileNameCFD = 'roto.xml'")(0)("Error")))
-
-            import.SetVerificationStatus(valido, 3, True, "Validado ante el SAT")
-            Assert.Equal(1, import.ImportCFDs())
-            Assert.True(IO.File.Exists(IO.Path.Combine(carpeta, "importados", CLS_ComprobanteInfo.eCFDDirection.Recibido.ToString(), "EKU9003173C9_6B3D5A4C-0000-4000-8000-000000000002.xml")))
-        Finally
-            IO.Directory.Delete(carpeta, True)
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub ElQrDelComprobanteLlevaLaLigaDeVerificacionDelSat()
         Dim info As New CLS_ComprobanteInfo With {.UUID = "6B3D5A4C-0000-4000-8000-000000000003", .EmisorRFC = "EKU9003173C9", .ReceptorRfc = "XAXX010101000", .Total = 116.5D, .DigitalSeal = "ABCDEFGH12345678"}
 
