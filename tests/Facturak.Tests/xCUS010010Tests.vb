@@ -22,6 +22,7 @@ Public Class xCUS010010Tests
             Screen.Show()
             CType(xFoliosTests.Part(Screen, "RefreshSimpleButton"), Button).PerformClick()
             CType(xFoliosTests.Part(Screen, "RefreshSimpleButton"), Button).PerformClick()
+            Assert.Empty(Answers.Texts)
             Dim Files = CType(CType(xFoliosTests.Part(Screen, "ImportCFDGrid"), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
             Assert.Equal(3, Files.Rows.Count)
             CType(xFoliosTests.Part(Screen, "m_buttonValidateCFDs"), DevExpress.XtraBars.BarItem).PerformClick()
