@@ -43,7 +43,10 @@ Public Class xFEC670011Tests
     <Fact>
     Public Sub AccountingWizardStaysOnTheSerialKeyPageWhileTheLicenceServerRefusesIt()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Company = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo()
+        ' The company's data, as the user types them in the company's screen before the setup.
+        Dim Companies As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL()
+        Dim Company = If(Companies.GetCompaniaInfo(), New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo With {.Rfc = "EKU9003173C9", .RazonSocial = "ESCUELA KEMPER URGATE"})
+        Companies.Save(Company)
         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC114010")
             Screen.Show()
             Application.DoEvents()
