@@ -14,6 +14,7 @@ Public Class xFEC540011Tests
         Dim Shown As New List(Of Form)
         OnChecked({Issued}, AddressOf Shown.Add,
             Sub(Screen, Answers)
+                Assert.Equal("CFDI Emitidos del Año " & Now.Year, Screen.Text)
                 Dim View = CType(xFoliosTests.Part(Screen, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView)
                 Dim Handle = View.GetRowHandle(Listed(Screen).Rows.IndexOf(Row(Screen, Issued)))
                 Assert.Equal(Issued.UUID, View.GetRowCellDisplayText(Handle, CType(xFoliosTests.Part(Screen, "dgcCFDDocumentoFolioMaterializado"), DevExpress.XtraGrid.Columns.GridColumn)))

@@ -58,7 +58,7 @@ Public Class xFEC540112Tests
             Click("Cancelar", Rows)
             Assert.Equal("Seleccione sólo una factura para cancelar.", Answers.Texts.Last())
             Click("Cancelar", Rows.Take(1))
-            Assert.IsType(Of Forms.xFEC830010)(Shown.Last())
+            Assert.True(TypeOf Shown.Last() Is Forms.xFEC830010, String.Join("|", Answers.Texts))
             Assert.True(New CLS_ComprobanteBAL().GetComprobante(Issued(0).UUID).IsCancelled, String.Join("|", Answers.Texts))
             Assert.DoesNotContain(Answers.Texts, Function(t) t.StartsWith("No se pudo cancelar"))
         End Using
