@@ -29,4 +29,22 @@ Public Class xFER130010Tests
         End Using
     End Sub
 
+    ''' <summary>A user's series assigned after the book's assignments were all deleted in the book's editor (which keeps them under numbers of zero or less) is kept and listed.</summary>
+    <Fact>
+    Public Sub SeriesAssignedAfterTheBooksDocumentsWereDeletedIsKept()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Book = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().GetBook(CLS_UserSerieBAL.BookName)
+        For Each Assignment In New CLS_UserSerieBAL().GetUserSerie("")
+            Dim Document As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book_Document(Book)
+            Document.SetNumDocto(Assignment.Id)
+            Document.Delete()
+        Next
+        Try
+            Call New CLS_UserSerieBAL().Save(New LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.CLS_UserSerieInfo With {.Usuario = "admin", .Serie = "USRS"})
+            Assert.Equal({"USRS"}, New CLS_UserSerieBAL().GetUserSerie("WHERE [Usuario]='admin'").Select(Function(u) u.Serie))
+        Finally
+            Call New CLS_UserSerieBAL().DeleteByUser("WHERE [Usuario]='admin'")
+        End Try
+    End Sub
+
 End Class
