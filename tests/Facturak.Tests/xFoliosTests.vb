@@ -57,6 +57,10 @@ Public Class xFoliosTests
     ''' <summary>F54: the folio request wizard shows what it asks for and stays short of its result while the licence server refuses the request.</summary>
     <Fact>
     Public Sub FolioRequestStaysShortOfItsResultWhileTheLicenceServerRefusesIt()
+        SignIn()
+        ' The company's data, as the user types them in the company's screen: the wizard asks folios for its RFC.
+        Dim Companies As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL()
+        Companies.Save(If(Companies.GetCompaniaInfo(), New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo With {.Rfc = "EKU9003173C9", .RazonSocial = "ESCUELA KEMPER URGATE"}))
         Using Wizard As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC240110"}), Answers As New Answers
             Wizard.Show()
             Part(Wizard, "txtLastFolio").EditValue = "77"
