@@ -35,7 +35,7 @@ Namespace BusinessLayer
             {CLS_AddendaBAL.BookName, {"Rfc", "#TipoComprobante", "#AddendaBookId", "#AdddendaViewId", "AddendaType", "#IsAddendaGeneral"}},
             {"Bitácora CFDI", {"ClienteMinetra", "Cliente", "Nombre Cliente", "Tabla Cliente", "Emisor", "PDF", "XML", "TipoDocumento", "FolioInterno", "@Fecha", "Usuario", "Estatus"}}}
 
-        ''' <summary>Las estructuras de los libros de Facturak.</summary>
+        ''' <summary>Las estructuras de los libros de Facturak, con el de los tipos de addenda.</summary>
         Public Shared Function GetBookStructures(ByVal AssemblyName As String) As List(Of CLS_BookStructure)
             Dim result As New List(Of CLS_BookStructure)
             For Each libro In Libros
@@ -49,16 +49,18 @@ Namespace BusinessLayer
                 result.Add(New CLS_BookStructure(AssemblyName, New CLS_BookInfo With {.Name = libro.Key, .Description = libro.Key, .Status = 0}, libro.Key,
                                                  New CLS_Template With {.Version = "1.0.0.0", .Description = libro.Key, .Fields = campos}))
             Next
+            result.Add(New CLS_AddendaTypeBAL().GetBookStructure(AssemblyName))
             Return result
         End Function
 
         ''' <summary>
-        ''' Después de crear los libros: los campos de las sucursales, los libros de pagos, el renglón del IVA (impuesto 2) y
+        ''' Después de crear los libros: los campos de las sucursales, los libros de pagos, los tipos de addenda, el renglón del IVA (impuesto 2) y
         ''' los componentes que lista la configuración de la ventana de recibidas (xFEC100010).
         ''' </summary>
         Public Shared Sub VerifyDefaultData()
             Call New CLS_SucursalDAO().CheckFields()
             Complementos.CLS_RecepcionPagosBAL.VerificaLibrosDePago()
+            CLS_AddendaTypeBAL.VerifyData()
             If New CLS_BookDataset("spd_Impuesto_Select", "tin_ImpuestoId = 2").HeaderTable.Rows.Count = 0 Then
                 Functions.InsertinBook("spd_Impuesto_Select", New List(Of CLS_FieldValues) From {
                     New CLS_FieldValues("tin_ImpuestoId", 2D, CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.decimal_data), New CLS_FieldValues("TasaOCuota", "0.16"),
