@@ -25,8 +25,9 @@ Public Class xFEC540112Tests
     End Sub
 
     ''' <summary>
-    ''' F28: the grid shows the list's columns; on two checked comprobantes its actions export a PDF of each to the folder chosen
-    ''' and refuse to cancel both at once; one checked is cancelled in its book, its operation updated.
+    ''' F28: the grid shows the list's columns; on two checked comprobantes its actions export a PDF of each to the folder chosen,
+    ''' stop the sales policy at a client with no accounting account and refuse to cancel both at once; one checked is
+    ''' cancelled in its book, its operation updated.
     ''' </summary>
     <Fact>
     Public Sub ActionsRunOnTheCheckedComprobantes()
@@ -55,6 +56,8 @@ Public Class xFEC540112Tests
                         End Sub
             Click("Exportar PDF", Rows)
             Assert.Equal(Issued.Select(Function(c) c.FolioSeries & c.FolioNumber & ".pdf").OrderBy(Function(f) f), IO.Directory.GetFiles(Folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(f) f))
+            Click("Póliza de venta", Rows)
+            Assert.Contains("No se tiene capturada la cuenta contable", Answers.Texts.Last())
             Click("Cancelar", Rows)
             Assert.Equal("Seleccione sólo una factura para cancelar.", Answers.Texts.Last())
             Click("Cancelar", Rows.Take(1))
