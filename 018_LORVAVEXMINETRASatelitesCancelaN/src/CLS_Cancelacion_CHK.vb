@@ -75,6 +75,8 @@ Public Class CLS_Cancelacion_CHK
             Dim _SerieBAL As New Facturak.BusinessLayer.CLS_FoliosControlBAL
             _SerieBAL.SetFoliosControl()
 
+            ' The operations books of the series get their fields (CLS_OperacionDAO.CheckFields) by the general configuration.
+            If gGeneralConfig Is Nothing Then gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
             Facturak.BusinessLayer.CLS_CancelacionCFDI.VerifySeriesCancelacionEmitidas()
             Facturak.BusinessLayer.CLS_CancelacionCFDI.VerifySeriesCancelacionRecibidas()
             Facturak.BusinessLayer.CLS_CancelacionCFDI.VerifyMailTemplate()

@@ -3,10 +3,8 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The choice of document type and series to issue (FC210010).</summary>
 Public Class FC210010Tests
 
-    ''' <summary>Series Serie of the given type with its book of operations, holding the columns that the operations and the pending list use.</summary>
+    ''' <summary>Series Serie of the given type, saved with its book of operations as a series added from its folio file is.</summary>
     Friend Shared Function OperationsSerie(ByVal Serie As String, ByVal Tipo As Integer) As CLS_SerieInfo
-        xFED140010Tests.VerifyBook("eFact_S" & Serie & "09", {"Departamento", "Observaciones9", "Paridad:NUMERO", "IsGenerated:NUMERO"}.Select(Function(f) If(f.Contains(":"), f, f & ":TEXTO")).ToArray())
-        Call New CLS_OperacionDAO().CheckFields("eFact_S" & Serie & "09")
         Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = Serie, .OperationType = Tipo, .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}, True)
         Return New CLS_SerieBAL().GetSeriesBySerie(Serie)
     End Function

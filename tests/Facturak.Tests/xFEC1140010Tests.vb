@@ -9,13 +9,6 @@ Public Class xFEC1140010Tests
     <Fact>
     Public Sub DeletedPrepaymentLeavesTheListWithItsPayments()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Fields As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Template_Field_Collection
-        For Each Name As String In {"RFC", "RazonSocial", "FolioNumber", "NodeOrden", "IsGenerated"}
-            Fields.Add(New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Template_Fields With {.FieldName = Name, .Description = Name, .FieldType = "TEXTO", .Length = 100, .SectionType = "E"c})
-        Next
-        Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().VerifyBookStruct(New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookStructure("Facturak",
-            New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_BookInfo With {.Name = "eFact_SPREP09", .Description = "Serie PREP", .ActualFolio = 1, .InitialFolio = 1},
-            "Operaciones de la serie PREP", New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Template With {.Description = "eFact_SPREP09", .Fields = Fields}), False)
         Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "PREP", .Active = True, .FirstFolio = 1, .LastFolio = 50, .NextFolio = 1}, True)
         Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie("PREP")
         Dim OperationId As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.InsertinBook(Serie.BookId, New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {

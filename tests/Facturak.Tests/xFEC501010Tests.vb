@@ -16,10 +16,8 @@ Public Class xFEC501010Tests
         Call New CLS_Book().VerifyBookStruct(New CLS_BookStructure("Facturak", New CLS_BookInfo With {.Name = Name, .Description = Name, .ActualFolio = 1, .InitialFolio = 1}, Name, Template), False)
     End Sub
 
-    ''' <summary>A pending operation (IsGenerated 0) of series Serie (an invoice series), whose book has the columns that the pending list reads and Extra (which every series' book gets), with the header values given.</summary>
+    ''' <summary>A pending operation (IsGenerated 0) of series Serie (an invoice series, saved with its book), whose book has Extra (which every series' book gets), with the header values given.</summary>
     Friend Shared Function PendingOperation(ByVal Serie As String, ByVal Extra As String, ByVal ParamArray Values() As CLS_FieldValues) As Integer
-        VerifyBook("eFact_S" & Serie & "09", {"RFC", "RazonSocial", "Municipio", "Estado", "ExpedidoEn", "NoControl", "Moneda", "Departamento", "Observaciones2", "Observaciones3", "NodeOrden",
-                   "Observaciones9", Extra}.Select(Function(f) f & ":TEXTO").Concat({"TOT_Importe:NUMERO", "IVACalculado:NUMERO", "TotalaPagar:NUMERO", "Paridad:NUMERO", "IsGenerated:NUMERO"}).ToArray())
         ' The series and general configuration books, as the installation creates them.
         For Each Installed As CLS_BookStructure In {New CLS_SerieBAL().GetSeriesBookStructure("Facturak"), New CLS_GeneralConfigBAL().GetBookStructure("Facturak")}
             Call New CLS_Book().VerifyBookStruct(Installed, False)

@@ -233,15 +233,9 @@ Public Class InterfaseTests
         End Try
     End Sub
 
-    ''' <summary>La serie de facturas Nombre y su libro de operaciones eFact_S(Nombre)09, que el usuario diseña y la serie toma al darse de alta (con la configuración general cargada, como al iniciar el programa).</summary>
+    ''' <summary>La serie de facturas Nombre, dada de alta con su libro de operaciones eFact_S(Nombre)09 (con la configuración general cargada, como al iniciar el programa).</summary>
     Private Shared Function SerieConLibro(ByVal Nombre As String) As CLS_SerieInfo
-        Dim libro As String = "eFact_S" & Nombre & "09"
         If gGeneralConfig Is Nothing Then gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
-        Dim plantilla As New CLS_Template With {.Description = libro, .Fields = New CLS_Template_Field_Collection From {
-            New CLS_Template_Fields With {.SectionType = "E"c, .FieldName = "RFC", .Description = "RFC", .FieldType = "TEXTO", .Length = 20},
-            New CLS_Template_Fields With {.SectionType = "D"c, .FieldName = "Descripcion", .Description = "Descripcion", .FieldType = "TEXTO", .Length = 250}}}
-        Call New CLS_Book().VerifyBookStruct(New CLS_BookStructure("Facturak", New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_BookInfo With {.Name = libro, .Description = libro, .ActualFolio = 1, .InitialFolio = 1}, libro, plantilla), False)
-        Call New CLS_OperacionDAO().CheckFields(libro)
         Dim tipos As New CLS_TipoComprobanteBAL
         If New CLS_SerieBAL().GetSeriesBySerie(Nombre) Is Nothing Then Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = Nombre, .OperationType = tipos.GetTiposComprobante().First(Function(t) t.Descripcion = "FACTURAS").Id, .Active = True, .FirstFolio = 1, .LastFolio = 1000, .NextFolio = 1}, True)
         Return New CLS_SerieBAL().GetSeriesBySerie(Nombre)

@@ -81,7 +81,7 @@ Namespace BusinessLayer
 
         ''' <summary>
         ''' Da de alta o actualiza la serie. Con CreateBook, la serie nueva toma el libro de operaciones
-        ''' eFact_S&lt;serie&gt;09 cuando ya existe. Devuelve el Id de la serie.
+        ''' eFact_S&lt;serie&gt;09, que se crea con los campos de las operaciones cuando no existe. Devuelve el Id de la serie.
         ''' </summary>
         Public Function Save(ByVal SerieInfo As CLS_SerieInfo, ByVal CreateBook As Boolean) As Integer
             If SerieInfo Is Nothing OrElse String.IsNullOrWhiteSpace(SerieInfo.Serie) Then Throw New Exception("La serie no tiene nombre.")
@@ -95,7 +95,12 @@ Namespace BusinessLayer
                 If SerieInfo.NextFolio <= 0 Then SerieInfo.NextFolio = existing.NextFolio
             End If
             If SerieInfo.BookId <= 0 AndAlso CreateBook Then
-                SerieInfo.BookId = DataLayer.BookId(ConnectionString, String.Format("eFact_S{0}09", SerieInfo.Serie))
+                Dim BookName As String = String.Format("eFact_S{0}09", SerieInfo.Serie)
+                SerieInfo.BookId = DataLayer.BookId(ConnectionString, BookName)
+                If SerieInfo.BookId <= 0 Then
+                    SerieInfo.BookId = MOD_Funciones.CreateBook(BookName, "Operaciones de la serie " & SerieInfo.Serie, True, False, 370, ConnectionString)
+                    Call New CLS_OperacionDAO With {.ConnectionString = ConnectionString}.CheckFields(BookName)
+                End If
             End If
             Return m_DAO.Save(SerieInfo)
         End Function
