@@ -51,7 +51,7 @@ Partial Class xFEC790010
         Me.GridControl2.MainView = Me.GridView1
         Me.WpDownload.Controls.AddRange(New Control() {Me.txtTotal, Me.txtUsed, Me.txtAvailable, Me.GridControl2})
 
-        Dim Order As BaseWizardPage() = {Me.xWizardPage1, Me.WizardPage1, Me.WpGeneralConfig, Me.xWizardPage_03_Certificado, Me.WpSymbolics,
+        Dim Order As BaseWizardPage() = {Me.xWizardPage1, Me.WizardPage1, Me.xWizardPage_02_Descripción, Me.WpGeneralConfig, Me.xWizardPage_03_Certificado, Me.WpSymbolics,
             Me.xWizardPage_06_Importar, Me.xWizardPage_05_Paginas, Me.xWizardPage_04_Serie, Me.WpCFDI40, Me.WpPAC, Me.WpDownload,
             Me.xWizardPage_08_Series, Me.xWizardPage_09_Empresas_Alternas, Me.xWizardPage_10_NuevaEmpresa, Me.xWizardPage_07_Final}
         For Each Page As BaseWizardPage In Order
@@ -65,6 +65,8 @@ Partial Class xFEC790010
         AddHandler Me.WpSymbolics.PageValidating, AddressOf WizardPage4_PageValidating
         AddHandler Me.xWizardPage_04_Serie.PageCommit, AddressOf ExecuteStep
         AddHandler Me.WizardExpedir.SelectedPageChanged, AddressOf WzConfiguration_SelectedPageChanged
+        ' The certificates page shown after the CSD page lists the certificate just saved.
+        AddHandler Me.WizardExpedir.SelectedPageChanged, Sub() If Me.WizardExpedir.SelectedPage Is Me.xWizardPage_06_Importar Then Me.xAgregarCertificados1.LoadCertificates()
         AddHandler Me.WizardExpedir.FinishClick, AddressOf ProcessEmisorData
         AddHandler Me.bxBtnAceptarCertificadoDigital.Click, AddressOf Page4Next_Click
         AddHandler Me.xBtnBuscarCSD.Click, AddressOf DeleteCertificate_Click

@@ -11,7 +11,10 @@ Public Class xFEC790010Tests
             Screen.Show()
             Application.DoEvents()
             Dim Wizard = CType(xFoliosTests.Part(Screen, "WizardExpedir"), DevExpress.XtraWizard.WizardControl)
-            Wizard.SelectedPage = xFoliosTests.Part(Screen, "WpGeneralConfig")
+            Wizard.SetNextPage()
+            Wizard.SetNextPage()
+            Wizard.SetNextPage()
+            Assert.Same(xFoliosTests.Part(Screen, "WpGeneralConfig"), Wizard.SelectedPage)
             xFoliosTests.Part(Screen, "CmbCFDIVersion").SelectedItem = "CFDI40"
             xFoliosTests.Part(Screen, "CFDIAmbiente").Checked = False
             xFoliosTests.Part(Screen, "CmbRegimenFiscal").Text = "612"
@@ -42,7 +45,7 @@ Public Class xFEC790010Tests
         End Try
     End Sub
 
-    ''' <summary>Adds the CSD through the assistant's certificate page as the user does, with its files written to a folder, and gives the messages its Siguiente shows.</summary>
+    ''' <summary>Adds the CSD through the assistant as the user does (Siguiente from its first page to the certificates page, Agregar), with its files written to a folder, and gives the messages its Siguiente shows.</summary>
     Friend Shared Function AddCertificate(ByVal Csd As CLS_CertificadoInfo, Optional ByVal Password As String = Nothing) As List(Of String)
         Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(Folder)
@@ -52,7 +55,9 @@ Public Class xFEC790010Tests
             Screen.Show()
             Application.DoEvents()
             Dim Wizard = CType(xFoliosTests.Part(Screen, "WizardExpedir"), DevExpress.XtraWizard.WizardControl)
-            Wizard.SelectedPage = xFoliosTests.Part(Screen, "xWizardPage_03_Certificado")
+            Do Until Wizard.SelectedPage Is xFoliosTests.Part(Screen, "xWizardPage_03_Certificado")
+                Assert.True(Wizard.SetNextPage(), Wizard.SelectedPage.Name & ": " & String.Join(" ", Answers.Texts))
+            Loop
             xFoliosTests.Part(Screen, "bxBtnAceptarCertificadoDigital").PerformClick()
             Dim Files = xFoliosTests.Part(Screen, "eBookWizardPageFinishControl1")
             xFoliosTests.Part(Files, "bteKeyFile").EditValue = IO.Path.Combine(Folder, "csd.key")

@@ -42,10 +42,10 @@ Namespace LORVAVEX.MINETRA.WinForms.eBook.Controls
             Me.HeaderPanel.ResumeLayout()
         End Sub
 
-        ''' <summary>True when every required header field has a value.</summary>
+        ''' <summary>True when every required header field has a value (a header with no book loaded has none missing).</summary>
         Public ReadOnly Property DataIsValid As Boolean
             Get
-                Dim Valid As Boolean = Me.objDocumentUI IsNot Nothing AndAlso Me.objDocumentUI.DataIsValid()
+                Dim Valid As Boolean = Me.objDocumentUI Is Nothing OrElse Me.objDocumentUI.DataIsValid()
                 If Not Valid AndAlso Me.ProgramMessageStaticBarItem IsNot Nothing Then Me.ProgramMessageStaticBarItem.Caption = "Faltan datos obligatorios del documento."
                 Return Valid
             End Get
