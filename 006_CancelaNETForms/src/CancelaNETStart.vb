@@ -27,7 +27,7 @@ Public Module CancelaNETStart
 
     Public ReadOnly Screens As New List(Of CancelaNETScreen) From {
         New CancelaNETScreen With {.Code = "A", .Caption = "Configuración General", .Open = Function(Extra) New CancelacionConfigForm()},
-        New CancelaNETScreen With {.Code = "F", .Caption = "Certificados", .Open = Function(Extra) LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.FacturakStart.OpenScreen("Controls.xCertificados")},
+        New CancelaNETScreen With {.Code = "F", .Caption = "Certificados", .Open = Function(Extra) CertificatesScreen()},
         New CancelaNETScreen With {.Code = "H", .Caption = "Series/Folios", .Open = Function(Extra) BookScreen(CLS_SerieDAO.BookName)},
         New CancelaNETScreen With {.Code = "G", .Caption = "Control de Folios", .Open = Function(Extra) BookScreen(CLS_FoliosControlBAL.BookName)},
         New CancelaNETScreen With {.Code = "CFGA", .Caption = "Configuración Multiempresa", .Open = Function(Extra) New LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.Forms.xFEC140010()},
@@ -49,6 +49,16 @@ Public Module CancelaNETStart
         If Not BookId > 0 Then Throw New Exception(String.Format("No se encuentra el book {0}; ejecute la verificación de tablas (CHK).", BookName))
         Dim DocumentNumber As Integer = If(Document Is Nothing, 0, Document())
         Return New xEBC110014 With {.BookId = BookId, .DocumentNumber = DocumentNumber, .OnlyOneDocument = DocumentNumber > 0}
+    End Function
+
+    ''' <summary>
+    ''' Facturak's configuration assistant (xFEC790010) on its certificates page: the certificates list with its actions, Agregar
+    ''' (the CSD page: the KEY and CER files and the key's password, saved with Siguiente) and the removal of the focused one.
+    ''' </summary>
+    Private Function CertificatesScreen() As Form
+        Dim Assistant As Form = LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.FacturakStart.OpenScreen("xFEC790010")
+        CType(Assistant.Controls.Find("WizardExpedir", True).Single(), DevExpress.XtraWizard.WizardControl).SelectedPage = CType(Assistant.Controls.Find("xWizardPage_03_Certificado", True).Single(), DevExpress.XtraWizard.BaseWizardPage)
+        Return Assistant
     End Function
 
     ''' <summary>

@@ -43,34 +43,50 @@ Public Class StartTests
     End Sub
 
     ''' <summary>
-    ''' F (and its legacy code AD): Facturak's certificates control with the saved certificates; the active certificate is read
-    ''' from its row alone, so a row typed into the book itself (file paths where the certificate and key go) doesn't stop it.
+    ''' F (and its legacy code AD): Facturak's configuration assistant on its certificates page, where Agregar leads to the CSD
+    ''' page and Siguiente saves the certificate from its KEY and CER files; the active certificate is read from its row alone,
+    ''' so a row typed into the book itself (file paths where the certificate and key go) doesn't stop it.
     ''' </summary>
     <Fact>
     Public Sub CertificatesOpenFacturaksCertificatesAndTheActiveOneIsRead()
         LORVAVEX.PROCNASA.GLOBAL.CONFIG.Read()
         Call New LORVAVEX.MINETRA.Satelites.CancelaNET.BusinessLayer.CLS_Cancelacion_CHK().ExecuteAssemblyBookStructure()
         Dim Certificados As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoBAL()
-        Dim Tecleado As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook(LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoBAL.BookName,
-            New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Data", "/home/csd/empresa.cer"),
-                New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("KeyData", "/home/csd/empresa.key"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Active", 0)}, Nothing)
         Dim Propio As New Csd("URE180429TM6")
-        Dim Id As Integer = Certificados.Save(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo With {.CetificateFileBytes = Propio.Cer, .KeyFileBytes = Propio.Key, .Password = Csd.Password})
+        Dim Folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        IO.File.WriteAllBytes(IO.Path.Combine(Folder, "csd.key"), Propio.Key)
+        IO.File.WriteAllBytes(IO.Path.Combine(Folder, "csd.cer"), Propio.Cer)
+        Dim Tecleado As Integer = 0
+        Dim Before As Integer() = Certificados.GetCertificadosTable().Rows.Cast(Of DataRow)().Select(Function(r) CInt(r("CertificadoId"))).ToArray()
         Try
-            Assert.NotNull(Certificados.GetCertificadoActivo(Now))
-            Certificados.Delete(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo With {.Id = Tecleado})
-            Tecleado = 0
-            For Each Code As String In {"F", "AD"}
+            For Each Code As String In {"AD", "F"}
                 Using Answers As New MessageAnswers(), Screen As Form = CancelaNETStart.OpenScreen(Code, "")
                     Screen.Show()
                     Application.DoEvents()
-                    Dim Control = Assert.IsType(Of LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.Controls.xCertificados)(Screen.Controls(0))
-                    Assert.Single(Control.dt.Select("CertificadoId = " & Id))
+                    Dim Part = Function(Name As String) Screen.Controls.Find(Name, True).Single()
+                    Dim Wizard = CType(Part("WizardExpedir"), DevExpress.XtraWizard.WizardControl)
+                    Assert.Same(Part("xWizardPage_03_Certificado"), Wizard.SelectedPage)
+                    If Code = "AD" Then Continue For
+                    CType(Part("bxBtnAceptarCertificadoDigital"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                    CType(Part("bteKeyFile"), DevExpress.XtraEditors.BaseEdit).EditValue = IO.Path.Combine(Folder, "csd.key")
+                    CType(Part("bteCertFile"), DevExpress.XtraEditors.BaseEdit).EditValue = IO.Path.Combine(Folder, "csd.cer")
+                    Part("txtLlaveCertificado").Text = Csd.Password
+                    Answers.Texts.Clear()
+                    Wizard.SetNextPage()
+                    Application.DoEvents()
+                    Assert.Empty(Answers.Texts)
                 End Using
             Next
+            Assert.Single(Certificados.GetCertificadosTable().Rows.Cast(Of DataRow)().Where(Function(r) Not Before.Contains(CInt(r("CertificadoId")))))
+            Tecleado = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook(LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoBAL.BookName,
+                New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Data", "/home/csd/empresa.cer"),
+                    New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("KeyData", "/home/csd/empresa.key"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Active", 0)}, Nothing)
+            Assert.NotNull(Certificados.GetCertificadoActivo(Now))
         Finally
-            Certificados.Delete(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo With {.Id = Id})
             If Tecleado > 0 Then Certificados.Delete(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo With {.Id = Tecleado})
+            For Each Row As DataRow In Certificados.GetCertificadosTable().Rows
+                If Not Before.Contains(CInt(Row("CertificadoId"))) Then Certificados.Delete(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo With {.Id = CInt(Row("CertificadoId"))})
+            Next
         End Try
     End Sub
 
