@@ -187,7 +187,11 @@ Partial Public Class CLS_OperacionDAO
         New String() {"TOT_Importe", "decimal(18,6)"}, New String() {"TotalaPagar", "decimal(18,6)"}, New String() {"IVACalculado", "decimal(18,6)"}, New String() {"Observaciones", "nvarchar(1000)"},
         New String() {"Observaciones2", "nvarchar(1000)"}, New String() {"Observaciones3", "nvarchar(1000)"}, New String() {"Observaciones4", "nvarchar(1000)"}, New String() {"Observaciones9", "nvarchar(1000)"}, New String() {"Departamento", "nvarchar(250)"},
         New String() {"IsGenerated", "int"}, New String() {"DesGenerado", "int"}, New String() {"UUID", "nvarchar(50)"}, New String() {"FolioSerie", "nvarchar(50)"}, New String() {"FolioNumber", "nvarchar(50)"},
-        New String() {"ExtraNumerico7", "decimal(18,6)"}, New String() {"ExtraNumerico8", "decimal(18,6)"}, New String() {"ExtraNumerico9", "decimal(18,6)"}}
+        New String() {"ExtraNumerico7", "decimal(18,6)"}, New String() {"ExtraNumerico8", "decimal(18,6)"}, New String() {"ExtraNumerico9", "decimal(18,6)"},
+        New String() {"IsCancelled", "int"}, New String() {"CancelledOn", "datetime"}, New String() {"IsCancelledonSAT", "int"}, New String() {"CancelledOnSAT", "datetime"},
+        New String() {"FolioFiscalOrig", "nvarchar(50)"}, New String() {"SerieFolioFiscalOrig", "nvarchar(50)"}, New String() {"FechaFolioFiscalOrig", "datetime"},
+        New String() {"MontoFolioFiscalOrig", "decimal(18,6)"}, New String() {"ComprobanteBookId", "int"}, New String() {"ComprobanteId", "int"}, New String() {"FechaTimbrado", "datetime"},
+        New String() {"InvoiceDate", "datetime"}, New String() {"cxcFolioPoliza", "nvarchar(50)"}, New String() {"cxcFolioPolizaCanc", "nvarchar(50)"}}
 
     ''' <summary>Agrega a la tabla de encabezado del libro las columnas de operación que le falten. Devuelve cuántas agregó.</summary>
     Private Function CheckFieldsHeader(ByVal BookName As String, ByVal TemplateId As Integer) As Integer

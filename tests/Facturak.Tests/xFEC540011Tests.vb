@@ -64,7 +64,7 @@ Public Class xFEC540011Tests
         OnChecked(Issued, Sub(Box) CType(Box.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box), FolderBrowserDialog).SelectedPath = Folder,
             Sub(Screen, Answers)
                 Click(Screen, "Exportar PDF")
-                Assert.Equal(Issued.Select(Function(c) c.FolioSeries & c.FolioNumber & ".pdf"), IO.Directory.GetFiles(Folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(f) f))
+                Assert.Equal(Issued.Select(Function(c) c.FolioSeries & c.FolioNumber & ".pdf").OrderBy(Function(f) f), IO.Directory.GetFiles(Folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(f) f))
             End Sub)
         OnChecked(Issued, Nothing,
             Sub(Screen, Answers)

@@ -39,6 +39,28 @@ Public Class xFEC540110Tests
         End Try
     End Sub
 
+    ''' <summary>F26: Copiar operación copies the operation of each ticked comprobante into its series' book as a new, unissued one.</summary>
+    <Fact>
+    Public Sub CopyMakesANewOperationOfEachTickedComprobante()
+        Dim Issued = xFEC510010Tests.FromOperations(xFEC540011Tests.IssueTwo())
+        Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(Issued(0).FolioSeries)
+        Dim Operations = Function() New CLS_BookDataset(Serie.BookId, "NUM_DOC > 0").HeaderTable.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r("NUM_DOC"))).ToList()
+        Dim Before = Operations()
+        Using Screen As Form = FacturakStart.OpenScreen("xFEC540110"), Answers As New xFEC840011Tests.ScreenAnswers()
+            Screen.Show()
+            CType(Member(Screen, "Lista_Meses"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = Today.Month - 1
+            CType(Member(Screen, "Minetra_ButtonConsultar"), Button).PerformClick()
+            Dim Rows = CType(CType(Member(Screen, "BardeSinTEspacios1"), DevExpress.XtraGrid.GridControl).DataSource, DataTable).DefaultView.Cast(Of DataRowView)().ToList()
+            Dim Selection = CType(Screen.GetType().GetField("Va", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+            Issued.ForEach(Sub(c) Selection.SelectRow(Rows.FindIndex(Function(r) r("lectfiscal_UUID").ToString() = c.UUID), True))
+            CType(Member(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Copiar operación").PerformClick()
+            Assert.Contains("copiado", Answers.Texts.Single())
+        End Using
+        Dim Copies = Operations().Except(Before).ToList()
+        Assert.Equal(2, Copies.Count)
+        Assert.All(Copies, Sub(c) Assert.False(New CLS_OperacionBAL().GetOperacion(Serie, c).IsGenerated))
+    End Sub
+
     ''' <summary>F26: the detail button shows the ticked comprobante of the list in the CFDI viewer.</summary>
     <Fact>
     Public Sub TheDetailButtonShowsTheTickedComprobante()
