@@ -199,8 +199,8 @@ Public Class xFEC530130
     End Function
 
     ''' <summary>
-    ''' Attaches the layout only when an attachment record exists for the template type and id.
-    ''' Otherwise it returns without saving or showing a message.
+    ''' Attaches the layout to the template type and id: a new attachment, or in place of the file the record already
+    ''' holds once the user confirms.
     ''' </summary>
     Private Function SaveFile(ByVal Layout As CLS_ReportInfo, ByVal templateType As String, ByVal id As Integer) As Integer
         Try
