@@ -19,6 +19,7 @@ Public Class xCertificadosTests
             Dim Ids As Integer() = {CInt(First("CertificadoId")), CInt(Second("CertificadoId"))}
             Try
                 Assert.Equal("ESCUELA KEMPER URGATE", View.GetRowCellDisplayText(Control.dt.Rows.IndexOf(First), "CompaniaNombre"))
+                Assert.Equal(CDate(First("FechaVencimiento")).ToString("d"), View.GetRowCellDisplayText(Control.dt.Rows.IndexOf(First), "FechaVencimiento"))
                 View.FocusedRowHandle = Control.dt.Rows.IndexOf(First)
                 CType(Control.Controls.Find("Activar / Desactivar", True).Single(), DevExpress.XtraEditors.SimpleButton).PerformClick()
                 Assert.False(Certificates.GetCertificado(Ids(0)).Active)

@@ -96,7 +96,7 @@ Partial Class xCertificados
         'GridColumn4
         '
         Me.GridColumn4.Caption = "Fecha Vencimiento"
-        Me.GridColumn4.DisplayFormat.FormatString = """n2"""
+        Me.GridColumn4.DisplayFormat.FormatString = "d"
         Me.GridColumn4.DisplayFormat.FormatType = DevExpress.Utils.FormatType.DateTime
         Me.GridColumn4.FieldName = "FechaVencimiento"
         Me.GridColumn4.Name = "GridColumn4"
