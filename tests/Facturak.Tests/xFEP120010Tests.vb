@@ -25,44 +25,64 @@ Public Class xFEP120010Tests
     End Sub
 
     ''' <summary>
-    ''' F35: Enviar of the pending-to-send screen (xFEC510010) hands each checked comprobante of a client with the Soriana
-    ''' addenda (a type the installation registers) to the special customer's sender, whose dialog, validated, keeps the
-    ''' receipt service's reply for each.
+    ''' F35: two operations of a client with the Soriana addenda (a type the installation registers), stamped by the batch
+    ''' stamping screen (xFEC500010), are sent with Enviar of the pending-to-send screen (xFEC510010) through the special
+    ''' customer's sender, whose dialog, validated, gets the receipt service's acceptance: each comprobante is marked sent
+    ''' with that constancy.
     ''' </summary>
     <Fact>
-    Public Sub SpecialCustomersComprobantesGoThroughItsSender()
-        Dim Rfc As String = "SOR" & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpperInvariant() & "AB1"
-        Dim Issued = xFEC510010Tests.FromOperations(xFEC540011Tests.IssueTwo())
-        Dim Comprobantes As New CLS_ComprobanteBAL
-        For Each Comprobante In Issued
-            Comprobante.ReceptorRfc = Rfc
-            Comprobantes.Save(Comprobante)
-        Next
+    Public Sub StampedComprobantesOfTheSpecialCustomerAreReceived()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("SRN", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        Dim Rfc As String = "SOR" & (Now.Ticks Mod 1000000).ToString("000000") & "AB1"
+        Dim Folios = Enumerable.Range(1, 2).Select(Function(i) Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {
+            New CLS_FieldValues("RFC", Rfc), New CLS_FieldValues("RazonSocial", "TIENDAS SORIANA"), New CLS_FieldValues("CodigoPostal", "64000"), New CLS_FieldValues("IsGenerated", 0),
+            New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE")},
+            New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", i), New CLS_FieldValues("ValorUnitario", 50),
+                                                                                             New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("IVA", 16)}})).ToList()
+        Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "SRN")}, Nothing)
         Functions.InsertinBook(CLS_AddendaBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("Rfc", Rfc), New CLS_FieldValues("AddendaType", "Soriana")}, Nothing)
-        ' Each sender's dialog is validated and closed as the user does, its messages answered.
-        Dim Texts As New List(Of String), Seen As New HashSet(Of Form)
-        Using Ticker As New Timer With {.Interval = 100, .Enabled = True}, Screen As Form = FacturakStart.OpenScreen("xFEC510010")
-            AddHandler Ticker.Tick, Sub()
-                                        For Each Box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso Seen.Add(f)).ToList()
-                                            If Box.GetType().Name = "MessageBoxForm" Then
-                                                Texts.Add(CStr(Box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box)))
-                                                Box.DialogResult = DialogResult.Yes
-                                            Else
-                                                Box.BeginInvoke(Sub()
-                                                                    CType(xFoliosTests.Part(Box, "bbiValidar"), DevExpress.XtraBars.BarItem).PerformClick()
-                                                                    Box.Close()
-                                                                End Sub)
-                                            End If
-                                        Next
-                                    End Sub
-            Screen.Show()
-            Dim Listed = CType(CType(Screen.Controls.Find("gcDatos", True).Single(), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
-            Dim Selection = CType(Screen.GetType().GetField("MySelections", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-            Issued.ForEach(Sub(c) Selection.SelectRow(Listed.FindIndex(Function(r) r("UUID").ToString() = c.UUID), True))
-            CType(xFoliosTests.Part(Screen, "bbiEnviarComprobante"), DevExpress.XtraBars.BarItem).PerformClick()
-        End Using
-        Assert.Equal(2, Texts.Where(Function(t) t.Contains("no está timbrado")).Count())
-        Assert.All(Issued, Sub(c) Assert.Contains("Codigo_2", Comprobantes.GetComprobante(c.UUID).ReceptorResponse))
+        Dim Texts As New List(Of String), Uuids As List(Of String) = Nothing
+        xFEC500010Tests.WithStamping(
+            Sub()
+                Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
+                    Screen.Show()
+                    Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
+                    Dim Selection = CType(Screen.GetType().GetField("mGridSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Folios.ForEach(Sub(f) Selection.SelectRow(Pending.FindIndex(Function(r) CStr(r("Serie")) = "SRN" AndAlso CInt(r("Folio")) = f), True))
+                    CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.Equal("La transacción finalizó.", String.Join("|", Answers.Texts))
+                End Using
+                Uuids = Folios.Select(Function(f) New CLS_OperacionBAL().GetOperacion(Serie, f).UUID).ToList()
+                ' Each sender's dialog is validated as the user does, its messages answered.
+                Dim Seen As New HashSet(Of Form)
+                Using Ticker As New Timer With {.Interval = 100, .Enabled = True}, Screen As Form = FacturakStart.OpenScreen("xFEC510010")
+                    AddHandler Ticker.Tick, Sub()
+                                                For Each Box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso Seen.Add(f)).ToList()
+                                                    If Box.GetType().Name = "MessageBoxForm" Then
+                                                        Texts.Add(CStr(Box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box)))
+                                                        Box.DialogResult = DialogResult.Yes
+                                                    Else
+                                                        Box.BeginInvoke(Sub() CType(xFoliosTests.Part(Box, "bbiValidar"), DevExpress.XtraBars.BarItem).PerformClick())
+                                                    End If
+                                                Next
+                                            End Sub
+                    Screen.Show()
+                    Dim Listed = CType(CType(Screen.Controls.Find("gcDatos", True).Single(), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
+                    Dim Selection = CType(Screen.GetType().GetField("MySelections", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Uuids.ForEach(Sub(u) Selection.SelectRow(Listed.FindIndex(Function(r) r("UUID").ToString() = u), True))
+                    CType(xFoliosTests.Part(Screen, "bbiEnviarComprobante"), DevExpress.XtraBars.BarItem).PerformClick()
+                End Using
+            End Sub)
+        Assert.Equal(2, Texts.Where(Function(t) t = "El CFDI se recepcionó satisfactoriamente.").Count())
+        Assert.Equal("El comprobante ha sido enviado!", Texts.Last())
+        For Each Uuid In Uuids
+            Dim Sent As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante(Uuid)
+            Assert.True(Sent.IsSent)
+            Assert.Contains("Codigo_0", Sent.ReceptorResponse)
+        Next
     End Sub
 
 End Class
