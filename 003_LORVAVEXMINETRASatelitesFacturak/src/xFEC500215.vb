@@ -47,6 +47,7 @@ Public Class xFEC500215
 
             Dim OperacionBAL As New CLS_OperacionBAL() With {.ConnectionString = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString}
             OperacionBAL.Delete(OperationInfo.BookId, OperationInfo.Id)
+            OperationInfo.Id = 0
             OperacionBAL.Save(OperationInfo.Serie, OperationInfo)
             OperacionBAL.Save(Nueva.Serie, Nueva)
             DialogResult = DialogResult.OK

@@ -64,6 +64,108 @@ Public Class xFEC500210Tests
             End Sub, OnQ:=False)
     End Sub
 
+    ''' <summary>F03 in the Micros import mode (3): Importar Micros reads the tickets (.tck) of the OnQ configuration's input folder into pre-invoices of its series, with their lines, and moves each to Procesados; a ticket whose total doesn't add up goes to Error.</summary>
+    <Fact>
+    Public Sub MicrosTicketsAreImported()
+        WithPreInvoices("PFM",
+            Sub(Serie)
+                Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+                IO.Directory.CreateDirectory(Folder)
+                Dim Ticket As String = (Now.Ticks Mod 100000000).ToString()
+                IO.File.WriteAllLines(Folder & "1001.tck", {"T|" & Ticket & "||7|||||||174.00", "I||||||16||||24.00", "M||||||2|50.00|100.00|16.00|||Hospedaje", "M||||||1|50.00|50.00|8.00|||Desayuno"})
+                IO.File.WriteAllLines(Folder & "1002.tck", {"T|1002||7|||||||99.00", "I||||||16||||8.00", "M||||||1|50.00|50.00|8.00|||Desayuno"})
+                Dim Config = xFEC500213Tests.OnQConfig()
+                OnQValues(New CLS_FieldValues("Serie", "PFM"), New CLS_FieldValues("DirectorioDeEntrada", Folder))
+                Try
+                    Using Screen As Form = FacturakStart.OpenScreen("xFEC500210"), Answers As New xFEC840011Tests.ScreenAnswers()
+                        Screen.Show()
+                        Application.DoEvents()
+                        CType(xFoliosTests.Part(Screen, "bbtnImportMicrosPOS"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Assert.Equal("Total de Facturas Importadas: 1", String.Join("|", Answers.Texts))
+                        Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                        Dim Row As DataRowView = Pending.Cast(Of DataRowView)().Single(Function(r) CStr(r("Serie")) = "PFM" AndAlso CStr(r("NoControl")).Trim() = "7-" & Ticket)
+                        Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, CInt(Row("NUM_DOC")))
+                        Assert.Equal({"Hospedaje", "Desayuno"}, Operacion.Detalle.Select(Function(d) d.Descripcion.Trim()).ToArray())
+                        Assert.Equal(174D, CDec(Operacion.TotalImporte))
+                    End Using
+                Finally
+                    OnQValues(New CLS_FieldValues("Serie", Config.Serie), New CLS_FieldValues("DirectorioDeEntrada", Config.DirectorioDeEntrada))
+                End Try
+                Assert.True(IO.File.Exists(Folder & "Procesados" & IO.Path.DirectorySeparatorChar & "1001.tck"))
+                Assert.True(IO.File.Exists(Folder & "Error" & IO.Path.DirectorySeparatorChar & "1002.tck"))
+            End Sub, Mode:=3)
+    End Sub
+
+    ''' <summary>F03 Dividir: a pre-invoice with no reference is not split; one with its reference is split by the lines chosen in the split dialog into two pre-invoices of the series with that reference, each with its own lines and totals.</summary>
+    <Fact>
+    Public Sub CheckedPreInvoiceIsSplit()
+        WithPreInvoices("PFD",
+            Sub(Serie)
+                Dim Plain As Integer = PreInvoice(Serie, "")
+                Dim Reference As String = "R" & Guid.NewGuid().ToString("N").Substring(0, 8)
+                Dim Folio As Integer = PreInvoice(Serie, "", New CLS_FieldValues("NoDeOrden", Reference))
+                Dim Split As Action(Of Form) = Sub(Box)
+                                                    Dim View = CType(xFoliosTests.Part(Box, "DetalleGridView"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                                    View.ClearSelection()
+                                                    View.SelectRow(1)
+                                                    CType(xFoliosTests.Part(Box, "DividirSimpleButton"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                End Sub
+                Using Screen As Form = FacturakStart.OpenScreen("xFEC500210"), Answers As New xFEC840011Tests.ScreenAnswers(Split)
+                    Screen.Show()
+                    Application.DoEvents()
+                    Check(Screen, "PFD", Plain, True)
+                    CType(xFoliosTests.Part(Screen, "DividirBarLargeButtonItem"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.Equal("Para dividir una cuenta se requiere caprurar Referencia(NoControl).", String.Join("|", Answers.Texts))
+                    Check(Screen, "PFD", Plain, False)
+                    Check(Screen, "PFD", Folio, True)
+                    CType(xFoliosTests.Part(Screen, "DividirBarLargeButtonItem"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Dim Parts = Listed(Screen).Where(Function(r) CStr(r("Serie")) = "PFD" AndAlso r("Referencia").ToString().Trim() = Reference).Select(Function(r) New CLS_OperacionBAL().GetOperacion(Serie, CInt(r("NUM_DOC")))).ToList()
+                    Assert.Equal({"Desayuno", "Hospedaje"}, Parts.Select(Function(o) String.Join(",", o.Detalle.Select(Function(d) d.Descripcion.Trim()))).OrderBy(Function(d) d).ToArray())
+                    Assert.Equal({34.8D, 116D}, Parts.Select(Function(o) CDec(o.TotalImporte)).OrderBy(Function(t) t).ToArray())
+                End Using
+            End Sub)
+    End Sub
+
+    ''' <summary>F03 Agrupar: one checked pre-invoice is not grouped; two are joined into one pre-invoice of the series, referenced as a group, holding the lines of both under their references, and leave the list.</summary>
+    <Fact>
+    Public Sub CheckedPreInvoicesAreGrouped()
+        WithPreInvoices("PFG",
+            Sub(Serie)
+                Dim First As Integer = PreInvoice(Serie, "", New CLS_FieldValues("NoDeOrden", "R1"))
+                Dim Second As Integer = PreInvoice(Serie, "", New CLS_FieldValues("NoDeOrden", "R2"))
+                Using Screen As Form = FacturakStart.OpenScreen("xFEC500210"), Answers As New xFEC840011Tests.ScreenAnswers()
+                    Screen.Show()
+                    Application.DoEvents()
+                    Check(Screen, "PFG", First, True)
+                    CType(xFoliosTests.Part(Screen, "AgruparBarLargeButtonItem"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.Equal("Favor de seleccionar mas de una Pre-factura para Agrupar", String.Join("|", Answers.Texts))
+                    Check(Screen, "PFG", Second, True)
+                    CType(xFoliosTests.Part(Screen, "AgruparBarLargeButtonItem"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Dim Rows = Listed(Screen).Where(Function(r) CStr(r("Serie")) = "PFG").ToList()
+                    Assert.DoesNotContain(Rows, Function(r) CInt(r("NUM_DOC")) = First OrElse CInt(r("NUM_DOC")) = Second)
+                    Dim Group As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, Rows.Where(Function(r) r("Referencia").ToString().StartsWith("Grupo")).Max(Function(r) CInt(r("NUM_DOC"))))
+                    Assert.Equal({"R1 - Hospedaje", "R1 - Desayuno", "R2 - Hospedaje", "R2 - Desayuno"}, Group.Detalle.Select(Function(d) d.Descripcion.Trim()).ToArray())
+                    Assert.Equal(301.6D, CDec(Group.TotalImporte))
+                End Using
+            End Sub)
+    End Sub
+
+    ''' <summary>The rows the screen lists.</summary>
+    Private Shared Function Listed(ByVal Screen As Form) As List(Of DataRowView)
+        Return CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
+    End Function
+
+    ''' <summary>Checks or unchecks the listed pre-invoice of the series.</summary>
+    Private Shared Sub Check(ByVal Screen As Form, ByVal Name As String, ByVal Folio As Integer, ByVal Value As Boolean)
+        Dim Selection = CType(Screen.GetType().GetField("TempGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+        Selection.SelectRow(Listed(Screen).FindIndex(Function(r) CStr(r("Serie")) = Name AndAlso CInt(r("NUM_DOC")) = Folio), Value)
+    End Sub
+
+    ''' <summary>Sets values of the OnQ configuration's document.</summary>
+    Private Shared Sub OnQValues(ByVal ParamArray Values() As CLS_FieldValues)
+        Functions.UpdateinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, Values.ToList(), Nothing, New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId(), LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
+    End Sub
+
     ''' <summary>Opens the screen, checks a new pre-invoice of the series and presses its Generar Factura.</summary>
     Friend Shared Sub GeneratesCheckedPreInvoice(ByVal Name As String, ByVal Open As Func(Of Form))
         WithPreInvoices(Name,
@@ -83,7 +185,7 @@ Public Class xFEC500210Tests
     End Sub
 
     ''' <summary>Runs Action with the invoices' series Name assigned to the user, in the OnQ import mode with Name as its tickets series (or in the installation's import mode), and ready to stamp.</summary>
-    Private Shared Sub WithPreInvoices(ByVal Name As String, ByVal Action As Action(Of CLS_SerieInfo), Optional ByVal OnQ As Boolean = True)
+    Private Shared Sub WithPreInvoices(ByVal Name As String, ByVal Action As Action(Of CLS_SerieInfo), Optional ByVal OnQ As Boolean = True, Optional ByVal Mode As Integer = 2)
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
@@ -91,7 +193,7 @@ Public Class xFEC500210Tests
         Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_ProductoBAL().SaveToFillCatalog({New With {.Clave = "HOSPEDAJE", .Descripcion = "Hospedaje"}})
         Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", Name)}, Nothing)
         Try
-            If OnQ Then xFEC500213Tests.WithOnQ(Sub() xFEC500010Tests.WithStamping(Sub() Action(Serie)), Name) Else xFEC500010Tests.WithStamping(Sub() Action(Serie))
+            If OnQ Then xFEC500213Tests.WithOnQ(Sub() xFEC500010Tests.WithStamping(Sub() Action(Serie)), Name, Mode) Else xFEC500010Tests.WithStamping(Sub() Action(Serie))
         Finally
             Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
             Document.SetNumDocto(Assignment)
@@ -99,13 +201,16 @@ Public Class xFEC500210Tests
         End Try
     End Sub
 
-    ''' <summary>A new pre-invoice of the series: a guest of Pachuca mailed at Address, with one line.</summary>
+    ''' <summary>A new pre-invoice of the series: a guest of Pachuca mailed at Address, with two lines.</summary>
     Private Shared Function PreInvoice(ByVal Serie As CLS_SerieInfo, ByVal Address As String, ByVal ParamArray Values() As CLS_FieldValues) As Integer
         Return Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues)(Values).Concat({New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "PUBLICO EN GENERAL"), New CLS_FieldValues("Email", Address),
                                       New CLS_FieldValues("CodigoPostal", "42501"), New CLS_FieldValues("Municipio", "Pachuca"), New CLS_FieldValues("Estado", "Hidalgo"),
-                                      New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE")}).ToList(),
+                                      New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE"),
+                                      New CLS_FieldValues("TOT_Importe", 130), New CLS_FieldValues("IVACalculado", 20.8), New CLS_FieldValues("TotalaPagar", 150.8)}).ToList(),
                                       New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 2), New CLS_FieldValues("ValorUnitario", 50),
-                                                                                                                     New CLS_FieldValues("Descripcion", "Hospedaje"), New CLS_FieldValues("IVA", 16)}})
+                                                                                                                     New CLS_FieldValues("Descripcion", "Hospedaje"), New CLS_FieldValues("Importe", 100), New CLS_FieldValues("IVA", 16)},
+                                                                                  New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 1), New CLS_FieldValues("ValorUnitario", 30),
+                                                                                                                     New CLS_FieldValues("Descripcion", "Desayuno"), New CLS_FieldValues("Importe", 30), New CLS_FieldValues("IVA", 16)}})
     End Function
 
     ''' <summary>Opens the screen, checks the pre-invoice and presses Generar Factura; the screen's messages. The pre-invoice has left the list.</summary>

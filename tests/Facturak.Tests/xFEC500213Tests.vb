@@ -56,12 +56,12 @@ Public Class xFEC500213Tests
         Return New Interfaces.CLS_GalbedexOnQBAL().LoadGeneralConfiguracion()
     End Function
 
-    ''' <summary>Runs Action in the OnQ import mode of the pre-invoices (ImportProcessPrefacturas = 2), the OnQ configuration book holding its document and, when given, Boletos as its tickets series (the one xFEC500213 lists); the mode and series loaded are given back afterwards.</summary>
-    Friend Shared Sub WithOnQ(ByVal Action As Action, Optional ByVal Boletos As String = Nothing)
+    ''' <summary>Runs Action in the OnQ import mode of the pre-invoices (ImportProcessPrefacturas = 2, or Mode), the OnQ configuration book holding its document and, when given, Boletos as its tickets series (the one xFEC500213 lists); the mode and series loaded are given back afterwards.</summary>
+    Friend Shared Sub WithOnQ(ByVal Action As Action, Optional ByVal Boletos As String = Nothing, Optional ByVal Mode As Integer = 2)
         Dim Tickets As String = OnQConfig().SerieBoletos
         Dim GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
         Dim Process As Integer = GeneralConfig.ImportProcessPrefacturas
-        GeneralConfig.ImportProcessPrefacturas = 2
+        GeneralConfig.ImportProcessPrefacturas = Mode
         Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
         Try
             If Boletos IsNot Nothing Then Functions.UpdateinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("SerieBoletos", Boletos)}, Nothing, New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId(), LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
