@@ -84,38 +84,45 @@ Public Class MonitorTests
     <Fact>
     Public Sub CycleTakesTheCustomersAnswersAndTheSuppliersRequestsAndMailsTheSummary()
         Dim Propia As New Csd(Empresa)
+        Dim Antes As Integer() = New CLS_CertificadoBAL().GetCertificadosTable().Rows.Cast(Of DataRow)().Select(Function(r) CInt(r("CertificadoId"))).ToArray()
         Call New CLS_CertificadoBAL().Save(New CLS_CertificadoInfo With {.CetificateFileBytes = Propia.Cer, .KeyFileBytes = Propia.Key, .Password = Csd.Password})
-        Dim Aceptada As CLS_ComprobanteInfo = FacturaACliente(Propia, "1")
-        Dim Rechazada As CLS_ComprobanteInfo = FacturaACliente(Propia, "2")
-        Assert.False(New CLS_ComprobanteBAL().GetComprobante(Aceptada.UUID).IsCancelled)
-        Dim Handler As New FacturaHandler()
-        Handler.InvoiceOneAceptaCancelacion(False, "demo", "demo", Cliente, {Aceptada.UUID}, Nothing, "")
-        Handler.InvoiceOneRechazaCancelacion(False, "demo", "demo", Cliente, {Rechazada.UUID}, Nothing, "")
-        Dim UUID As String = SolicitudDeProveedor()
-        Dim Monitor As String = "monitor" & Guid.NewGuid().ToString("N") & "@example.com"
-        Dim Ajustes As New LORVAVEX.MINETRA.Satelites.CancelaNET.EntityObjects.CLS_CancelacionConfig_Info()
-        Ajustes.GeneralConfig.SearchForClientCancellation = True
-        Ajustes.GeneralConfig.SearchForSupplierCancellation = True
-        Ajustes.GeneralConfig.AfterHour = 0
-        Ajustes.GeneralConfig.AdminEmail = Monitor
-        Ajustes.SaveToFile(String.Format("CancelacionConfig{0}.xml", CONFIG.ProjectCode))
+        Try
+            Dim Aceptada As CLS_ComprobanteInfo = FacturaACliente(Propia, "1")
+            Dim Rechazada As CLS_ComprobanteInfo = FacturaACliente(Propia, "2")
+            Assert.False(New CLS_ComprobanteBAL().GetComprobante(Aceptada.UUID).IsCancelled)
+            Dim Handler As New FacturaHandler()
+            Handler.InvoiceOneAceptaCancelacion(False, "demo", "demo", Cliente, {Aceptada.UUID}, Nothing, "")
+            Handler.InvoiceOneRechazaCancelacion(False, "demo", "demo", Cliente, {Rechazada.UUID}, Nothing, "")
+            Dim UUID As String = SolicitudDeProveedor()
+            Dim Monitor As String = "monitor" & Guid.NewGuid().ToString("N") & "@example.com"
+            Dim Ajustes As New LORVAVEX.MINETRA.Satelites.CancelaNET.EntityObjects.CLS_CancelacionConfig_Info()
+            Ajustes.GeneralConfig.SearchForClientCancellation = True
+            Ajustes.GeneralConfig.SearchForSupplierCancellation = True
+            Ajustes.GeneralConfig.AfterHour = 0
+            Ajustes.GeneralConfig.AdminEmail = Monitor
+            Ajustes.SaveToFile(String.Format("CancelacionConfig{0}.xml", CONFIG.ProjectCode))
 
-        Dim Mensajes As New List(Of String)
-        Using Answers As New MessageAnswers()
-            Assert.True(New CLS_Cancelacion_BAL().MonitorearCancelaciones(Mensajes), String.Join(vbLf, Mensajes))
-        End Using
+            Dim Mensajes As New List(Of String)
+            Using Answers As New MessageAnswers()
+                Assert.True(New CLS_Cancelacion_BAL().MonitorearCancelaciones(Mensajes), String.Join(vbLf, Mensajes))
+            End Using
 
-        Dim Cancelado As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante(Aceptada.UUID)
-        Assert.True(Cancelado.IsCancelled AndAlso Cancelado.isCancelledSAT, String.Join(vbLf, Mensajes))
-        Assert.Equal(CLS_ComprobanteInfo.eEstatusCancelacion.CanceladoConAceptacion, Cancelado.EstatusCancelacion)
-        Dim Vigente As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante(Rechazada.UUID)
-        Assert.False(Vigente.IsCancelled)
-        Assert.Equal(CLS_ComprobanteInfo.eEstatusCancelacion.SolicitudRechazada, Vigente.EstatusCancelacion)
-        Dim Solicitud As CLS_FacturasCancelacion_Info = New CLS_FacturasCancelacion_BAL().GetCancelacionInfo(UUID)
-        Assert.Equal(CInt(CLS_FacturasCancelacion_Info.eTipoCancelacion.Proveedor), Solicitud.Tipo)
-        Assert.Equal(CLS_ComprobanteInfo.eEstatusCancelacion.EnProceso, Solicitud.EstatusCancelacion)
-        Assert.Equal(Empresa, Solicitud.RFCReceptor)
-        Assert.Contains(MailFolder().GetFiles("*.eml"), Function(f) File.ReadAllText(f.FullName).Contains("X-Recipient: " & Monitor))
+            Dim Cancelado As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante(Aceptada.UUID)
+            Assert.True(Cancelado.IsCancelled AndAlso Cancelado.isCancelledSAT, String.Join(vbLf, Mensajes))
+            Assert.Equal(CLS_ComprobanteInfo.eEstatusCancelacion.CanceladoConAceptacion, Cancelado.EstatusCancelacion)
+            Dim Vigente As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante(Rechazada.UUID)
+            Assert.False(Vigente.IsCancelled)
+            Assert.Equal(CLS_ComprobanteInfo.eEstatusCancelacion.SolicitudRechazada, Vigente.EstatusCancelacion)
+            Dim Solicitud As CLS_FacturasCancelacion_Info = New CLS_FacturasCancelacion_BAL().GetCancelacionInfo(UUID)
+            Assert.Equal(CInt(CLS_FacturasCancelacion_Info.eTipoCancelacion.Proveedor), Solicitud.Tipo)
+            Assert.Equal(CLS_ComprobanteInfo.eEstatusCancelacion.EnProceso, Solicitud.EstatusCancelacion)
+            Assert.Equal(Empresa, Solicitud.RFCReceptor)
+            Assert.Contains(MailFolder().GetFiles("*.eml"), Function(f) File.ReadAllText(f.FullName).Contains("X-Recipient: " & Monitor))
+        Finally
+            For Each Row As DataRow In New CLS_CertificadoBAL().GetCertificadosTable().Rows
+                If Not Antes.Contains(CInt(Row("CertificadoId"))) Then Call New CLS_CertificadoBAL().Delete(New CLS_CertificadoInfo With {.Id = CInt(Row("CertificadoId"))})
+            Next
+        End Try
     End Sub
 
     Friend Shared Function MailFolder() As DirectoryInfo

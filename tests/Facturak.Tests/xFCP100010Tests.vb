@@ -54,7 +54,10 @@ Public Class xFCP100010Tests
                               Application.DoEvents()
                               Threading.Thread.Sleep(20)
                           Loop
-                          Return Logged(Monitor)
+                          Dim Done As List(Of String) = Logged(Monitor)
+                          ' The user stops the automatic process before closing the monitor.
+                          CType(xFoliosTests.Part(Monitor, "StartBarButtonItem"), DevExpress.XtraBars.BarItem).PerformClick()
+                          Return Done
                       End Using
                   End Function
 
@@ -64,6 +67,8 @@ Public Class xFCP100010Tests
                                          Assert.Contains(Done, Function(l) l.Contains("Cancelaciones pendientes por responder a proveedores:"))
                                          Assert.True(Done.Any(Function(l) l.Contains("El proceso se realizó correctamente!")), String.Join(vbLf, Done))
                                      End Sub)
+        Settings.AutomaticEnabled = False
+        Bal.SaveConfiguration(Settings)
     End Sub
 
 End Class

@@ -28,8 +28,13 @@ Public Class xFEC1160010Tests
         CLS_MultiCompanyConfigInfo.SaveConfig(Companies)
         Using Import As xFEC1160010 = CType(FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC1160010"}), xFEC1160010)
             Import.IsAutomatic = True
-            ' The automatic run closes the form when it ends, still inside its Load.
-            Assert.Throws(Of ObjectDisposedException)(Sub() Import.Show())
+            ' The automatic run starts once Load has returned and closes the form when it ends.
+            Import.Show()
+            Dim Limit As Date = Now.AddSeconds(30)
+            Do Until Import.IsDisposed OrElse Not Import.Visible OrElse Now > Limit
+                Application.DoEvents()
+            Loop
+            Assert.False(Import.Visible)
         End Using
         Dim Supplier = New CLS_SupplierBAL().GetEntityObjectByRfc(Rfc)
         Assert.Equal("Proveedor de hoja", Supplier.RazonSocial)
