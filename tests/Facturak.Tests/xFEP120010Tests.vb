@@ -42,10 +42,11 @@ Public Class xFEP120010Tests
             New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE")},
             New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", i), New CLS_FieldValues("ValorUnitario", 50),
                                                                                              New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("IVA", 16)}})).ToList()
-        Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "SRN")}, Nothing)
+        Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "SRN")}, Nothing)
         Functions.InsertinBook(CLS_AddendaBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("Rfc", Rfc), New CLS_FieldValues("AddendaType", "Soriana")}, Nothing)
         Dim Texts As New List(Of String), Uuids As List(Of String) = Nothing
-        xFEC500010Tests.WithStamping(
+        Try
+            xFEC500010Tests.WithStamping(
             Sub()
                 Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
                     Screen.Show()
@@ -76,6 +77,11 @@ Public Class xFEP120010Tests
                     CType(xFoliosTests.Part(Screen, "bbiEnviarComprobante"), DevExpress.XtraBars.BarItem).PerformClick()
                 End Using
             End Sub)
+        Finally
+            Dim Document As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book_Document(New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().GetBook("eFact_UserSerie"))
+            Document.SetNumDocto(Assignment)
+            Document.Delete()
+        End Try
         Assert.Equal(2, Texts.Where(Function(t) t = "El CFDI se recepcionó satisfactoriamente.").Count())
         Assert.Equal("El comprobante ha sido enviado!", Texts.Last())
         For Each Uuid In Uuids
