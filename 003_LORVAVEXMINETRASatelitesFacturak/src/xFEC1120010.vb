@@ -168,7 +168,7 @@ Public Class xFEC1120010
             MessageBox.Show("Indique el importe pagado de los documentos.", Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return
         End If
-        Pago.FechaPago = FechaPagoDateEdit.DateTime.ToString("dd/MM/yyyy")
+        Pago.FechaPago = FechaPagoDateEdit.DateTime.ToString("yyyy-MM-ddTHH:mm:ss")
         Pago.FormaDePagoP = FormaPagoTextEdit.Text.Trim()
         Pago.MonedaP = MonedaComboBoxEdit.Text.Trim()
         Pago.TipoCambioP = TipoCambioTextEdit.Text.Trim()

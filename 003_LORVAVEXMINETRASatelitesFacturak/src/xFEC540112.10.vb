@@ -6,7 +6,7 @@ Partial Public Class xFEC540112
     ''' The parts' names for the rows checked in the list and for the invoice routines point at the ones the screen builds;
     ''' the designer's grid shows the list's columns (its columns carry no field name), its period editors and load button get
     ''' their captions, and each of the screen's actions gets a captioned item in an actions group, as the designer's items
-    ''' carry no caption, name or handler.
+    ''' carry no caption, name or handler; the refresh that the sales policy clicks (BarBtnRefresh) lists the month again.
     ''' </summary>
     Private Sub JoinActions()
         Da = mCheckMarks : grdCheckMarks = mCheckMarks : _selectionManager = mCheckMarks
@@ -29,8 +29,9 @@ Partial Public Class xFEC540112
             {"Ver XML", AddressOf bbtnViewXML_ItemClick}, {"Ver PDF", AddressOf bbtnViewPDF_ItemClick}, {"Exportar a Excel", AddressOf bbtnToExcel_ItemClick},
             {"Exportar XML", AddressOf BtnGeneraXML}, {"Exportar PDF", AddressOf BtnGeneraPdf}, {"Exportar Word", AddressOf BtnGeneraWord},
             {"Enviar facturas", AddressOf BtnEnviaFacturas}, {"Vista previa", AddressOf BtnPrintPreview_ItemClick}, {"Cancelar", AddressOf mnOperation_ItemClick},
-            {"Póliza de venta", AddressOf BtnGeneraPolizaVenta}, {"Contabilizar", AddressOf Contabilizar}}
+            {"Póliza de venta", AddressOf BtnGeneraPolizaVenta}, {"Contabilizar", AddressOf Contabilizar}, {"Actualizar", AddressOf LoadData_Click}}
             Dim Item As New BarButtonItem With {.Caption = Accion.Key}
+            If Accion.Key = "Actualizar" Then BarBtnRefresh = Item
             AddHandler Item.ItemClick, Accion.Value
             RibbonControl.Items.Add(Item)
             Grupo.ItemLinks.Add(Item)

@@ -1,3 +1,5 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 
 ''' <summary>The sales register (xFEC540112): the invoices and payment receipts of a month.</summary>
@@ -26,18 +28,26 @@ Public Class xFEC540112Tests
 
     ''' <summary>
     ''' F28: the grid shows the list's columns; on two checked comprobantes its actions export a PDF of each to the folder chosen,
-    ''' stop the sales policy at a client with no accounting account and refuse to cancel both at once; one checked is
-    ''' cancelled in its book, its operation updated.
+    ''' stop the sales policy at a client with no accounting account and, once the client has one, stamp the payment of both
+    ''' posted invoices and post it in ePoliza (the bank charged, the client credited for each); they refuse to cancel both at
+    ''' once; one checked is cancelled in its book, its operation updated.
     ''' </summary>
     <Fact>
     Public Sub ActionsRunOnTheCheckedComprobantes()
-        Dim Issued = xFEC510010Tests.FromOperations(xFEC540011Tests.IssueTwo())
+        Dim Rfc As String = "VTA" & (Now.Ticks Mod 1000000).ToString("000000") & "AB1"
+        Dim Issued = xFEC540011Tests.IssueTwo()
+        Issued.ForEach(Sub(c) c.ReceptorRfc = Rfc)
+        xFEC510010Tests.FromOperations(Issued)
         Dim Folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(Folder)
         Dim Shown As New List(Of Form)
         Dim Fill = Sub(Box As Form)
                        Dim Dialog = TryCast(Box.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Box), FolderBrowserDialog)
                        If Dialog IsNot Nothing Then Dialog.SelectedPath = Folder
+                       If TypeOf Box Is xFEC1120010 Then
+                           xFoliosTests.Part(Box, "TxtCuentaMasterPago").Text = "1102-001"
+                           CType(xFoliosTests.Part(Box, "AceptarSimpleButton"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                       End If
                        Shown.Add(Box)
                    End Sub
         Using Answers As New xFEC840011Tests.ScreenAnswers(Fill), Screen As Form = FacturakStart.OpenScreen("xFEC540112")
@@ -58,6 +68,35 @@ Public Class xFEC540112Tests
             Assert.Equal(Issued.Select(Function(c) c.FolioSeries & c.FolioNumber & ".pdf").OrderBy(Function(f) f), IO.Directory.GetFiles(Folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(f) f))
             Click("Póliza de venta", Rows)
             Assert.Contains("No se tiene capturada la cuenta contable", Answers.Texts.Last())
+            ' The user gives the client its accounting account and fiscal data and turns on the automatic CxC posting from this
+            ' month (project variables CXCHoraAfec, the year, and CXCSegAfec, the month); the PPD invoices stand posted in the
+            ' client's account; the payment dialog gets the bank account.
+            Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.Client().Save(New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_ClientInfo With {
+                .RFC = Rfc, .RazonSocial = "VENTAS", .CveCtaContable = "1105-" & Rfc, .RegimenFiscalReceptor = "601", .UsoCFDI = "CP01", .CodigoPostal = "64000"})
+            For Each c In Issued
+                Functions.UpdateinBook(c.OperationBookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("FolioNumber", c.FolioNumber), New CLS_FieldValues("UUID", c.UUID), New CLS_FieldValues("cxcFolioPoliza", "7"),
+                                                                                             New CLS_FieldValues("MetododePago", "PPD"), New CLS_FieldValues("FormadePago", "03")}, Nothing, c.OperationId)
+                Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_PolizaBAL().Save({New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_PolizaInfo With {
+                    .CveCtaContable = "1105-" & Rfc, .NumReferencia = c.FolioNumber, .Cargo = c.Total, .CveBusqueda1 = "FAC"}})
+            Next
+            For Each Variable In {("CXCHoraAfec", Today.Year), ("CXCSegAfec", Today.Month)}
+                Functions.InsertinBook("iProjectVariables", New List(Of CLS_FieldValues) From {New CLS_FieldValues("ModuleId", "BDBan.Operacion"), New CLS_FieldValues("Name", Variable.Item1),
+                                                                                             New CLS_FieldValues("NumeroValue", Variable.Item2)}, Nothing)
+            Next
+            FC210010Tests.OperationsSerie("PAGV", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id)
+            gGeneralConfig.CxCContabilizaAutomatica = True
+            Try
+                xFEC500010Tests.WithStamping(Sub() Click("Póliza de venta", Rows))
+            Finally
+                gGeneralConfig.CxCContabilizaAutomatica = False
+            End Try
+            Assert.True(Answers.Texts.Last().StartsWith("La poliza '"), String.Join("|", Answers.Texts))
+            Dim Posted = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("ePoliza", String.Format("CveBusqueda1 = 'PAG' AND (CveCtaContable = '1105-{0}' OR ReferenciaMovto = 'PAGO {0}')", Rfc)).HeaderTable
+            Assert.Equal({"1102-001", "1105-" & Rfc, "1105-" & Rfc}, Posted.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("CveCtaContable"))).OrderBy(Function(a) a))
+            Assert.Equal({348D, 116D, 232D}, Posted.Rows.Cast(Of DataRow)().OrderBy(Function(r) CStr(r("CveCtaContable"))).ThenBy(Function(r) CDec(r("Credito"))).Select(Function(r) CDec(r("Cargo")) + CDec(r("Credito"))))
+            ' The receipt is suppressed afterwards, so that its payment stays out of the prepayments' payments, which share its operation numbers.
+            Dim Receipt = New CLS_ComprobanteBAL().GetComprobantesEmitidosTable(Now.Year, Now.Month).Select(String.Format("FolioSeries <> '{0}' AND ReceptorRFC = '{1}'", Issued(0).FolioSeries, Rfc)).Single()
+            Call New CLS_InvoicesPagos().SuprimirPago(CStr(Receipt("id")), False, Today)
             Click("Cancelar", Rows)
             Assert.Equal("Seleccione sólo una factura para cancelar.", Answers.Texts.Last())
             Click("Cancelar", Rows.Take(1))

@@ -26,6 +26,7 @@ Namespace BusinessLayer
             {CLS_LeyendasFiscalesBAL.BookName, {"#OperationId", "#SerieId", "Serie", "Leyenda"}},
             {"spd_Impuesto_Select", {"#tin_ImpuestoId", "TasaOCuota", "Articulo", "Nombre", "ClaveProdServ", "ClaveUnidad"}},
             {"PER040", {"Nombre"}},
+            {"iProjectVariables", {"ModuleId", "Name", "TextoValue", "#NumeroValue"}},
             {"FER130", {"Nombre"}},
             {"eConfigGral", {"CveCtaIva16", "CveCtaIvaTrasladado", "CveCtaIvaTrasladado16", "AfectaIVAenPagosCxC", "AfectaIVAenChequesCxP", "FacturasAPolizasDolares",
                              "CveCtaDolaresComplem", "CveCtaUtilidadPerdidaDolares", "CveCtaUtilidadUSD", "CveCtaPerdidaUSD", "CxCContabilizaCtasOrden", "CtaDevengarOrden",

@@ -302,9 +302,9 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer.InternalBooks
         Private ReadOnly Book As New CLS_BookEntity(Of CLS_ProjectVariableInfo)("iProjectVariables", "Variables del proyecto")
 
         ''' <summary>
-        ''' The variable of the module, the default one (module Default) when the module has none.
+        ''' The variable Name of the module, or of the default module when the module has none.
         ''' </summary>
-        Public Function GetProjectVariable(ByVal ModuleId As String, ByVal Name As String, ByVal DefaultModule As String) As CLS_ProjectVariableInfo
+        Public Function GetProjectVariable(ByVal ModuleId As String, ByVal DefaultModule As String, ByVal Name As String) As CLS_ProjectVariableInfo
             Return If(Book.FindFirst("ModuleId = @p0 AND Name = @p1", ModuleId, Name), Book.FindFirst("ModuleId = @p0 AND Name = @p1", DefaultModule, Name))
         End Function
 
