@@ -68,20 +68,60 @@ Public Class ReceivedJobTests
 
     <Fact>
     Public Sub ReceivedPaymentsListTheDocumentsOfTheRecpagSeries()
-        Dim Fields As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Template_Field_Collection From {
-            New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Template_Fields With {.FieldName = "UUID", .Description = "UUID", .FieldType = "TEXTO", .Length = 100, .SectionType = "E"c}}
-        Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().VerifyBookStruct(New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookStructure("Facturak",
-            New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.CLS_BookInfo With {.Name = "eFact_SRECPAG09", .Description = "Serie RECPAG", .ActualFolio = 1, .InitialFolio = 1},
-            "Operaciones de la serie RECPAG", New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Template With {.Description = "eFact_SRECPAG09", .Fields = Fields}), False)
+        ' The user adds the payments series RECPAG in Facturak (whose start holds the general configuration), saved with its operations book eFact_SRECPAG09.
+        If LORVAVEX.MINETRA.Satelites.Facturak.MOD_General.gGeneralConfig Is Nothing Then LORVAVEX.MINETRA.Satelites.Facturak.MOD_General.gGeneralConfig = LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+        Dim Pagos = New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS")
+        Call New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_SerieBAL().Save(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_SerieInfo With {.Serie = "RECPAG", .OperationType = Pagos.Id, .Active = True, .FirstFolio = 1, .LastFolio = 500, .NextFolio = 1}, True)
+        Dim BookId As Integer = New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_SerieBAL().GetSeriesBySerie("RECPAG").BookId
         Dim UUIDs = {Guid.NewGuid().ToString(), Guid.NewGuid().ToString()}
         For Each UUID As String In UUIDs
-            Functions.InsertinBook("eFact_SRECPAG09", New List(Of CLS_FieldValues) From {New CLS_FieldValues("UUID", UUID)}, Nothing)
+            Functions.InsertinBook(BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("UUID", UUID)}, Nothing)
         Next
         Run({"admin", "admin", "ShowPagosRecibidos"})
         Using List As Form = Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Name = "xEBC560013")
             Dim Rows = CType(CType(List.Controls.Find("SubsetGridControl", True).Single(), DevExpress.XtraGrid.GridControl).DataSource, DataTable).Rows.Cast(Of DataRow)()
             Assert.True(UUIDs.All(Function(u) Rows.Any(Function(r) CStr(r("UUID")) = u)))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReceivedPaymentsOfTheMonthExportToAWorkbook()
+        Dim Operaciones = {Guid.NewGuid().ToString("N"), Guid.NewGuid().ToString("N")}
+        For Each Operacion As String In Operaciones
+            Call New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Complementos.CLS_RecepcionPagosBAL().Save(New List(Of LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Complementos.CLS_Pago) From {
+                New LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Complementos.CLS_Pago With {.RFC = "EKU9003173C9", .FechaPago = Now.ToString("yyyy-MM-ddTHH:mm:ss"), .FormaDePagoP = "03", .MonedaP = "MXN", .Monto = "116.00", .NumOperacion = Operacion}})
+        Next
+        Dim Workbook As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xls")
+        ' The save dialog gets the workbook's name typed and accepted, as the user does.
+        Dim SaveAs As Action(Of Form) = Sub(Box)
+                                            Dim Dialog = TryCast(Box.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Box), FileDialog)
+                                            If Dialog Is Nothing Then Return
+                                            CType(GetType(FileDialog).GetField("fileNameComboBox", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dialog), ComboBox).Text = Workbook
+                                            CType(GetType(FileDialog).GetField("openSaveButton", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dialog), Button).PerformClick()
+                                        End Sub
+        Run({"admin", "admin", "ExportLinealRECPAG", Today.ToString("yyyy-MM-dd")}, SaveAs)
+        Dim Sheet = LORVAVEX.MINETRA.WinForms.Common.Classes.CLS_Excel.GetExcelData(Workbook).Tables(0)
+        Assert.True(Operaciones.All(Function(o) Sheet.Rows.Cast(Of DataRow)().Any(Function(r) r.ItemArray.Contains(o))))
+        ' A month without payments shows its message and asks for no workbook.
+        Assert.Equal(1, Run({"admin", "admin", "ExportLinealRECPAG", "2001-01-15"}, SaveAs).Count)
+    End Sub
+
+    <Fact>
+    Public Sub ReceivedPaymentXmlIsWrittenToTheFolderChosen()
+        Dim Recibido As Integer = JobTests.NewReceived()
+        ' The payment is saved and then tied to its CFDI, as the payment capture does.
+        Dim Pagos As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Complementos.CLS_RecepcionPagosBAL()
+        Dim Pago As Integer = Pagos.Save(New List(Of LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Complementos.CLS_Pago) From {
+            New LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Complementos.CLS_Pago With {.RFC = "EKU9003173C9", .FechaPago = Now.ToString("yyyy-MM-ddTHH:mm:ss"), .Monto = "116.00"}})
+        Pagos.UpdatePagoGen(Pago, Recibido, New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().GetId("eFact_ReceivedCFD"), 0)
+        Dim Folder As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "ValidaNET.Tests", Guid.NewGuid().ToString("N"))
+        ' Yes to the question, and the folder chosen in the folder dialog.
+        Run({"admin", "admin", "ExportarXMLRECPAG", CStr(Pago)}, Sub(Box)
+                                                                    Dim Owner = TryCast(Box.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Box), FolderBrowserDialog)
+                                                                    If Owner Is Nothing Then Box.DialogResult = DialogResult.Yes Else Owner.SelectedPath = Folder
+                                                                End Sub)
+        Dim Uuid As String = Query("select UUID from " & New LORVAVEX.MINETRA.CoreFoundation.eBook.DataLayer.CLS_MAESTRA().GetHeaderTableName("eFact_ReceivedCFD") & " where NUM_DOC = " & Recibido).Rows(0)(0).ToString()
+        Assert.Contains(Uuid, System.IO.File.ReadAllText(System.IO.Directory.GetFiles(Folder).Single()))
     End Sub
 
     ''' <summary>A certificate in PEM with the serial number given (20 digits, as the SAT numbers them).</summary>
