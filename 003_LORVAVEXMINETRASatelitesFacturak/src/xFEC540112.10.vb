@@ -4,7 +4,7 @@ Partial Public Class xFEC540112
 
     ''' <summary>
     ''' The parts' names for the rows checked in the list and for the invoice routines point at the ones the screen builds;
-    ''' the designer's grid shows the list's columns (its columns carry no field name), its period editors and load button get
+    ''' the designer's grid shows the list's columns (its columns carry no field name) beside the check marks, its period editors and load button get
     ''' their captions, and each of the screen's actions gets a captioned item in an actions group, as the designer's items
     ''' carry no caption, name or handler; the refresh that the sales policy clicks (BarBtnRefresh) lists the month again.
     ''' </summary>
@@ -19,7 +19,7 @@ Partial Public Class xFEC540112
             (GridColumn24, "IVA", "IVA"), (GridColumn25, "Total", "Total"), (GridColumn26, "isSent", "Enviado"), (GridColumn27, "isCancelled", "Cancelado")}
         For Each Columna As DevExpress.XtraGrid.Columns.GridColumn In GridView1.Columns
             Dim Dato = Columnas.FirstOrDefault(Function(c) c.Columna Is Columna)
-            Columna.Visible = Dato.Columna IsNot Nothing
+            Columna.Visible = Dato.Columna IsNot Nothing OrElse Columna Is mCheckMarks.CheckMarkColumn
             If Dato.Columna IsNot Nothing Then Columna.FieldName = Dato.Campo : Columna.Caption = Dato.Titulo
         Next
         LabelControl2.Text = "Año:" : LabelControl1.Text = "Mes:" : SimpleButton1.Text = "Mostrar"

@@ -27,7 +27,7 @@ Public Class xFEC540112Tests
     End Sub
 
     ''' <summary>
-    ''' F28: the grid shows the list's columns; on two checked comprobantes its actions export a PDF of each to the folder chosen,
+    ''' F28: the grid shows the list's columns beside its check marks; on two checked comprobantes its actions export a PDF of each to the folder chosen,
     ''' stop the sales policy at a client with no accounting account and, once the client has one, stamp the payment of both
     ''' posted invoices and post it in ePoliza (the bank charged, the client credited for each); they refuse to cancel both at
     ''' once; one checked is cancelled in its book, its operation updated.
@@ -58,6 +58,7 @@ Public Class xFEC540112Tests
             Dim View = CType(Member(Screen, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView)
             Assert.Equal(Issued(0).ReceptorName, View.GetRowCellDisplayText(View.GetRowHandle(Listed.Rows.IndexOf(Rows(0))), CType(Member(Screen, "GridColumn15"), DevExpress.XtraGrid.Columns.GridColumn)))
             Dim Selection = CType(Screen.GetType().GetField("mCheckMarks", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+            Assert.True(Selection.CheckMarkColumn.Visible)
             Dim Click = Sub(Caption As String, Checked As IEnumerable(Of DataRow))
                             For Each Row In Checked
                                 Selection.SelectRow(Listed.Rows.IndexOf(Row), True)
