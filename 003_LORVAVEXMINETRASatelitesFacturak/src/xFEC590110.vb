@@ -262,7 +262,7 @@ Partial Public Class xFEC590110
                         End If
                     Next
                 Else
-                    rie.Item("A Capitalizar") = "Pendiente de Factura"
+                    rie.Item("A Capitalizar") = 0
                     rie.Item(GridColumn_Cantidadf.FieldName) = rie.Item(GridColumn_ComprobanteProveedor.FieldName)
                 End If
 

@@ -77,6 +77,7 @@ Partial Public Class CLS_OperacionDAO
             .TotalIva = Number(Row, "IVACalculado") : .TotalImporte = Number(Row, "TotalaPagar")
             .Observaciones1 = Text(Row, "Observaciones") : .Observaciones2 = Text(Row, "Observaciones2") : .Observaciones3 = Text(Row, "Observaciones3")
             .Observaciones4 = Text(Row, "Observaciones4")
+            .UUIDCFDIRelacionado = Text(Row, "UUIDCFDIRelacionado") : .TipoRelacionCFDIRelacionado = Text(Row, "TipoRelacionCFDIRelacionado")
             .IsGenerated = Number(Row, "IsGenerated") <> 0 OrElse String.Equals(Text(Row, "IsGenerated"), "True", StringComparison.OrdinalIgnoreCase)
             .UUID = Text(Row, "UUID") : .FolioNumber = Column(Row, "FolioNumber")?.ToString()
             .cxcFolioPoliza = Text(Row, "cxcFolioPoliza") : .cxcFolioPolizaCanc = Text(Row, "cxcFolioPolizaCanc")
@@ -105,7 +106,8 @@ Partial Public Class CLS_OperacionDAO
                 New CLS_FieldValues("MotivoDescuento", .MotivoDescuento), New CLS_FieldValues("Descuento", .DescuentoImporte, n), New CLS_FieldValues("numIVA", .TasaIva, n),
                 New CLS_FieldValues("TOT_Importe", .Subtotal, n), New CLS_FieldValues("TotalaPagar", .TotalImporte, n), New CLS_FieldValues("IVACalculado", .TotalIva, n),
                 New CLS_FieldValues("Observaciones", .Observaciones1), New CLS_FieldValues("Observaciones2", .Observaciones2), New CLS_FieldValues("Observaciones3", .Observaciones3),
-                New CLS_FieldValues("Observaciones4", .Observaciones4)}
+                New CLS_FieldValues("Observaciones4", .Observaciones4), New CLS_FieldValues("UUIDCFDIRelacionado", .UUIDCFDIRelacionado),
+                New CLS_FieldValues("TipoRelacionCFDIRelacionado", .TipoRelacionCFDIRelacionado)}
         End With
     End Function
 
@@ -186,6 +188,7 @@ Partial Public Class CLS_OperacionDAO
         New String() {"NodeOrden", "nvarchar(100)"}, New String() {"MotivoDescuento", "nvarchar(250)"}, New String() {"Descuento", "decimal(18,6)"}, New String() {"numIVA", "decimal(18,6)"},
         New String() {"TOT_Importe", "decimal(18,6)"}, New String() {"TotalaPagar", "decimal(18,6)"}, New String() {"IVACalculado", "decimal(18,6)"}, New String() {"Observaciones", "nvarchar(1000)"},
         New String() {"Observaciones2", "nvarchar(1000)"}, New String() {"Observaciones3", "nvarchar(1000)"}, New String() {"Observaciones4", "nvarchar(1000)"}, New String() {"Observaciones9", "nvarchar(1000)"}, New String() {"Departamento", "nvarchar(250)"},
+        New String() {"UUIDCFDIRelacionado", "nvarchar(1000)"}, New String() {"TipoRelacionCFDIRelacionado", "nvarchar(10)"},
         New String() {"IsGenerated", "int"}, New String() {"DesGenerado", "int"}, New String() {"UUID", "nvarchar(50)"}, New String() {"FolioSerie", "nvarchar(50)"}, New String() {"FolioNumber", "nvarchar(50)"},
         New String() {"ExtraNumerico7", "decimal(18,6)"}, New String() {"ExtraNumerico8", "decimal(18,6)"}, New String() {"ExtraNumerico9", "decimal(18,6)"},
         New String() {"IsCancelled", "int"}, New String() {"CancelledOn", "datetime"}, New String() {"IsCancelledonSAT", "int"}, New String() {"CancelledOnSAT", "datetime"},

@@ -150,6 +150,65 @@ Public Class xFEC500210Tests
             End Sub)
     End Sub
 
+    ''' <summary>F03 Relacionar Anticipos: the dialog lists the guest's stamped advances, and the checked pre-invoice is related (07) to the two chosen with the amount applied from each; its CFDI, once generated, relates their UUIDs.</summary>
+    <Fact>
+    Public Sub CheckedPreInvoiceIsRelatedToTwoAdvances()
+        WithPreInvoices("PFI",
+            Sub(Serie)
+                Dim Tipo As CLS_TipoComprobanteInfo = New CLS_TipoComprobanteBAL().GetTiposComprobante().FirstOrDefault(Function(t) t.Descripcion = "ANTICIPOS")
+                If Tipo Is Nothing Then
+                    Tipo = New CLS_TipoComprobanteInfo With {.Descripcion = "ANTICIPOS", .TipoCfd = TypeCFD.Ingreso, .TipoOperacion = TipoOperacion.Anticipo, .CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Emitido}
+                    Call New DataLayer.CLS_TipoComprobanteDAO().Save(Tipo)
+                End If
+                Dim Anticipos As CLS_SerieInfo = FC210010Tests.OperationsSerie("PFAN", Tipo.Id)
+                Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "PFAN")}, Nothing)
+                Try
+                    Dim UUIDs As New List(Of String)
+                    For Each Advance As Integer In {PreInvoice(Anticipos, ""), PreInvoice(Anticipos, "")}
+                        Assert.Contains("CFDs generados correctamente", Generate(Function() FacturakStart.OpenScreen("xFEC500210"), "PFAN", Advance))
+                        UUIDs.Add(New CLS_OperacionBAL().GetOperacion(Anticipos, Advance).UUID)
+                    Next
+                    Dim Folio As Integer = PreInvoice(Serie, "")
+                    Dim Related As Boolean
+                    Dim Failure As String = ""
+                    Dim Relate As Action(Of Form) = Sub(Box)
+                                                        If Related OrElse CType(xFoliosTests.Part(Box, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource Is Nothing Then Return
+                                                        Related = True
+                                                        Try
+                                                        CType(xFoliosTests.Part(Box, "checkEditActive"), DevExpress.XtraEditors.LookUpEdit).EditValue = "07"
+                                                        Dim Advances = CType(CType(xFoliosTests.Part(Box, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+                                                        Dim Selection = CType(Box.GetType().GetField("gridCheck", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                                                        For Each Row As DataRow In Advances.Rows.Cast(Of DataRow)().Where(Function(r) UUIDs.Contains(r("Proveedor").ToString()))
+                                                            Row("A Capitalizar") = 50
+                                                            Selection.SelectRow(Advances.Rows.IndexOf(Row), True)
+                                                        Next
+                                                        CType(xFoliosTests.Part(Box, "BarButtonItem_VerDocumento"), DevExpress.XtraBars.BarItem).PerformClick()
+                                                        If Box.Visible Then Box.Close()
+                                                        Catch ex As Exception
+                                                            Failure = ex.ToString()
+                                                        End Try
+                                                    End Sub
+                    Using Screen As Form = FacturakStart.OpenScreen("xFEC500210"), Answers As New xFoliosTests.Answers, Picker As New Timer With {.Interval = 100, .Enabled = True}
+                        AddHandler Picker.Tick, Sub() Application.OpenForms.OfType(Of xFEC590110)().ToList().ForEach(Relate)
+                        Screen.Show()
+                        Application.DoEvents()
+                        Check(Screen, "PFI", Folio, True)
+                        CType(xFoliosTests.Part(Screen, "BarLargeButtonItem3"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Assert.True(Failure = "", Failure)
+                        Assert.Equal("Almacena la operación Id de Prefactura " & Folio, String.Join("|", Answers.Texts))
+                    End Using
+                    Assert.Contains("CFDs generados correctamente", Generate(Function() FacturakStart.OpenScreen("xFEC500210"), "PFI", Folio))
+                    Dim Xml As String = New CLS_ComprobanteBAL().GetComprobante(New CLS_OperacionBAL().GetOperacion(Serie, Folio).UUID).CFDXML
+                    Assert.Contains("<cfdi:CfdiRelacionados TipoRelacion=""07""", Xml)
+                    Assert.All(UUIDs, Sub(u) Assert.Contains(String.Format("<cfdi:CfdiRelacionado UUID=""{0}""", u), Xml))
+                Finally
+                    Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
+                    Document.SetNumDocto(Assignment)
+                    Document.Delete()
+                End Try
+            End Sub)
+    End Sub
+
     ''' <summary>The rows the screen lists.</summary>
     Private Shared Function Listed(ByVal Screen As Form) As List(Of DataRowView)
         Return CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()

@@ -27,8 +27,8 @@ Namespace BusinessLayer
         Normal = 0
         Ninguna = 0
         NONE = 0
+        INGRESOS = 0
         Ingreso = 1
-        INGRESOS = 1
         Factura = 1
         Egreso = 2
         NotaCredito = 2

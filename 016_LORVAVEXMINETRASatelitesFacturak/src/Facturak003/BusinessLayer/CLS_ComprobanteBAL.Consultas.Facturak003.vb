@@ -42,7 +42,13 @@ Namespace BusinessLayer
             Dim extra As String = If(Criteria, String.Empty).Trim()
             If extra.StartsWith("WHERE ", StringComparison.OrdinalIgnoreCase) Then extra = extra.Substring(6).Trim()
             If extra <> String.Empty Then condition &= String.Format(" and ({0})", extra)
-            Return EmitidosWhere(condition, ReceptorRfc)
+            ' El selector de anticipos (xFEC590110) lee el folio, el UUID y el importe de cada uno bajo los nombres de su grid.
+            Dim table As DataTable = EmitidosWhere(condition, ReceptorRfc)
+            For Each Name In {({"Folio", "FolioNumber"}), ({"Proveedor", "UUID"})}
+                If Not table.Columns.Contains(Name(0)) AndAlso table.Columns.Contains(Name(1)) Then table.Columns.Add(Name(0), table.Columns(Name(1)).DataType, "[" & Name(1) & "]")
+            Next
+            If table.Columns.Contains("Moneda") AndAlso table.Columns.Contains("Total") Then table.Rows.Cast(Of DataRow)().ToList().ForEach(Sub(r) r("Moneda") = r("Total"))
+            Return table
         End Function
 
         ''' <summary>

@@ -35,9 +35,10 @@ Namespace BusinessLayer
             Return m_DAO.GetDocumentosRelacionTable(OperationBookId, OperationId)
         End Function
 
-        ''' <summary>Las relaciones (anticipos aplicados) que apuntan al comprobante dado.</summary>
-        Public Function GetDocumentoRelacionTableAnticipos(ByVal ComprobanteBookId As Integer, ByVal ComprobanteId As Integer) As DataTable
-            Return m_DAO.GetDocumentosRelacionTableAnticipos(ComprobanteBookId, ComprobanteId)
+        ''' <summary>Las relaciones (anticipos aplicados) que apuntan al comprobante de la serie y folio dados, con su monto aplicado (A Capitalizar) y si se generaron (Estatus).</summary>
+        Public Function GetDocumentoRelacionTableAnticipos(ByVal FolioSeries As String, ByVal FolioNumber As String) As DataTable
+            Dim header As String = New CLS_MAESTRA With {.ConnectionString = ConnectionString}.GetHeaderTableName(CLS_DocumentoRelacionDAO.m_BookNamePrefix)
+            Return DataLayer.QueryTable(ConnectionString, String.Format("select *, Monto as [A Capitalizar], IsGenerated as Estatus from {0} where NUM_DOC > 0 and FolioSeries = @p0 and FolioNumber = @p1", header), FolioSeries, FolioNumber)
         End Function
 
         ''' <summary>Marca generadas las relaciones de la operación del comprobante y recalcula si sus comprobantes quedan cubiertos.</summary>
