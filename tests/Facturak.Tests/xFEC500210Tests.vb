@@ -150,7 +150,7 @@ Public Class xFEC500210Tests
             End Sub)
     End Sub
 
-    ''' <summary>F03 Relacionar Anticipos: the dialog lists the guest's stamped advances, and the checked pre-invoice is related (07) to the two chosen with the amount applied from each; its CFDI, once generated, relates their UUIDs.</summary>
+    ''' <summary>F03 Relacionar Anticipos: two checked pre-invoices are not related; for one, the dialog lists the guest's stamped advances, and the checked pre-invoice is related (07) to the two chosen with the amount applied from each; its CFDI, once generated, relates their UUIDs.</summary>
     <Fact>
     Public Sub CheckedPreInvoiceIsRelatedToTwoAdvances()
         WithPreInvoices("PFI",
@@ -168,7 +168,7 @@ Public Class xFEC500210Tests
                         Assert.Contains("CFDs generados correctamente", Generate(Function() FacturakStart.OpenScreen("xFEC500210"), "PFAN", Advance))
                         UUIDs.Add(New CLS_OperacionBAL().GetOperacion(Anticipos, Advance).UUID)
                     Next
-                    Dim Folio As Integer = PreInvoice(Serie, "")
+                    Dim Folio As Integer = PreInvoice(Serie, ""), Other As Integer = PreInvoice(Serie, "")
                     Dim Related As Boolean
                     Dim Failure As String = ""
                     Dim Relate As Action(Of Form) = Sub(Box)
@@ -192,10 +192,14 @@ Public Class xFEC500210Tests
                         AddHandler Picker.Tick, Sub() Application.OpenForms.OfType(Of xFEC590110)().ToList().ForEach(Relate)
                         Screen.Show()
                         Application.DoEvents()
+                        Check(Screen, "PFI", Other, True)
+                        Check(Screen, "PFI", Folio, True)
+                        CType(xFoliosTests.Part(Screen, "BarLargeButtonItem3"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Assert.StartsWith("Se ha seleccionado más de una Pre-Factura para Relacionar Documentos", Answers.Texts.Single())
                         Check(Screen, "PFI", Folio, True)
                         CType(xFoliosTests.Part(Screen, "BarLargeButtonItem3"), DevExpress.XtraBars.BarItem).PerformClick()
                         Assert.True(Failure = "", Failure)
-                        Assert.Equal("Almacena la operación Id de Prefactura " & Folio, String.Join("|", Answers.Texts))
+                        Assert.Equal("Almacena la operación Id de Prefactura " & Folio, Answers.Texts.Last())
                     End Using
                     Assert.Contains("CFDs generados correctamente", Generate(Function() FacturakStart.OpenScreen("xFEC500210"), "PFI", Folio))
                     Dim Xml As String = New CLS_ComprobanteBAL().GetComprobante(New CLS_OperacionBAL().GetOperacion(Serie, Folio).UUID).CFDXML
