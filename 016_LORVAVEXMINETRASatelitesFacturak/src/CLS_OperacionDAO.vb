@@ -190,9 +190,6 @@ Partial Public Class CLS_OperacionDAO
         End Try
     End Function
 
-    ''' <summary>
-    ''' The BookName parameter hides the shared BookName property inside this method.
-    ''' </summary>
     ''' <summary>True when the book exists and its header holds the operations' RFC and IsGenerated (a series created without a book, or on another book, has none).</summary>
     Public Function IsOperationsBook(ByVal BookId As Integer) As Boolean
         Dim Tabla As String = New CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA With {.ConnectionString = Me.ConnectionString}.GetHeaderTableName(BookId)
@@ -201,6 +198,9 @@ Partial Public Class CLS_OperacionDAO
         Return Columnas.Contains("RFC") AndAlso Columnas.Contains("IsGenerated")
     End Function
 
+    ''' <summary>
+    ''' The BookName parameter hides the shared BookName property inside this method.
+    ''' </summary>
     Public Overridable Function CheckFields(ByVal BookName As String) As Integer
         Try
 

@@ -146,6 +146,14 @@ Namespace DataLayer
             Return If(value Is Nothing OrElse IsDBNull(value), 0, CInt(value))
         End Function
 
+        ''' <summary>
+        ''' Lleva el folio del libro (FOLIO_ACT) hasta el documento que una sentencia nueva insertó con su número, para que el
+        ''' siguiente que numera el marco eBook (pantalla del libro, InsertinBook) tome el que sigue.
+        ''' </summary>
+        Public Sub KeepBookFolio(ByVal ConnectionString As String, ByVal BookName As String, ByVal NumDoc As Integer)
+            Execute(ConnectionString, "update dbCONF_BLOQ set FOLIO_ACT = @p0 where DES_BLOQ = @p1 and ESTATUS = 'A' and FOLIO_ACT < @p0", NumDoc, BookName)
+        End Sub
+
     End Module
 
 End Namespace

@@ -102,8 +102,7 @@ Namespace DataLayer
             Dim marks As String = String.Join("", names.Select(Function(n, i) String.Format("@p{0}, ", i)))
             values.Add(user) : values.Add(Id)
             Execute(ConnectionString, String.Format("insert into {0} ({1}USUARIO, ULTIMOUSR, FHA_ALTA, NUM_DOC) values ({2}@p{3}, @p{3}, getdate(), @p{4})", table, columns, marks, names.Count, names.Count + 1), values.ToArray())
-            ' The book's folio follows, so that a document added to the same book by the eBook framework (InsertinBook) takes the next number.
-            Execute(ConnectionString, "update dbCONF_BLOQ set FOLIO_ACT = @p0 where DES_BLOQ = @p1 and ESTATUS = 'A' and FOLIO_ACT < @p0", Id, BookName)
+            KeepBookFolio(ConnectionString, BookName, Id)
             Return Id
         End Function
 

@@ -81,8 +81,7 @@ Namespace DataLayer
             Dim id As Integer = ToInteger(Scalar(ConnectionString, String.Format("select isnull(max(NUM_DOC), 0) + 1 from {0}", table)))
             Execute(ConnectionString, String.Format("insert into {0} (NUM_DOC, Series, OperationType, RFC, BookId, Active, ApprovalNumber, ApprovalYear, FirstFolio, LastFolio, NextFolio, SerialKey, XmlFolios, OmitirFactura, IsRetencion, USUARIO, ULTIMOUSR, FHA_ALTA) values (@p15, @p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12, @p13, @p14, @p14, getdate())", table),
                     values.Concat({CObj(LORVAVEX.PROCNASA.[GLOBAL].gUsuario.Login), CObj(id)}).ToArray())
-            ' The book's folio follows, so that a series typed in the book screen takes the next number.
-            Execute(ConnectionString, "update dbCONF_BLOQ set FOLIO_ACT = @p0 where DES_BLOQ = @p1 and ESTATUS = 'A' and FOLIO_ACT < @p0", id, BookName)
+            KeepBookFolio(ConnectionString, BookName, id)
             Serie.Id = id
             Return id
         End Function
