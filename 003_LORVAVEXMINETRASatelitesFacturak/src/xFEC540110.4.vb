@@ -362,6 +362,7 @@ Partial Public Class xFEC540110
                     Next
 
                     dtRecepcionDePagos = (New CLS_RecepcionPagosBAL()).GetComprobantesByUUIDs(strError, CLS_ComprobanteInfo.eCFDDirection.Emitido)
+                    ConNombresDeLaPantalla(dtRecepcionDePagos)
                     ' Removal waits until the scan is done, because removing rows from dt.Rows
                     ' during its For Each would break the enumeration.
                     For Each rowAv As DataRow In _dvListaCo

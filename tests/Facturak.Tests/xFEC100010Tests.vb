@@ -32,7 +32,7 @@ Public Class xFEC100010Tests
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
         Dim Tipo As CLS_TipoComprobanteInfo = Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS")
-        Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "PDUP", .OperationType = Tipo.Id, .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}, False)
+        Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "PDUP", .OperationType = Tipo.Id, .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}, True)
         Dim Receipt As New CLS_ComprobanteInfo With {.FolioSeries = "PDUP", .FolioNumber = "7", .UUID = Guid.NewGuid().ToString().ToUpperInvariant(), .Version = "4.0", .OperationType = Tipo.Id,
                                                      .CFDXML = "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/4"" TipoDeComprobante=""P"" Total=""0""/>", .InvoiceDate = Today,
                                                      .ReceptorRfc = "XAXX010101000", .ReceptorName = "Cliente"}
