@@ -5,8 +5,10 @@ Namespace BusinessLayer
     Partial Public Class CLS_ComprobanteBAL
 
         ''' <summary>
-        ''' Los datos que se imprimen del comprobante: las tablas de su XML (Comprobante, Emisor, Receptor, Concepto…) y el
-        ''' encabezado y detalle de su operación en el libro de la serie (tablas Encabezado y Detalle).
+        ''' Los datos que se imprimen del comprobante: las tablas de su XML (Comprobante, Emisor, Receptor, Concepto…), el
+        ''' encabezado y detalle de su operación en el libro de la serie (tablas eFacturas_FacturaElectronica y
+        ''' eFacturas_FacturaElectronicaPercepcionesDeduccionesConceptos, con las columnas del libro aunque no haya operación)
+        ''' y su registro (DataTable1) y totales (Totales). Sin comprobante, las tablas van sin renglones: sus campos.
         ''' </summary>
         Public Function GetReportDataSource(ByVal ComprobanteInfo As CLS_ComprobanteInfo, ByVal SerieInfo As CLS_SerieInfo) As DataSet
             Dim info As CLS_ComprobanteInfo = ComprobanteInfo
@@ -18,12 +20,12 @@ Namespace BusinessLayer
                 End Using
             End If
             Dim bookId As Integer = If(SerieInfo IsNot Nothing AndAlso SerieInfo.BookId > 0, SerieInfo.BookId, info.OperationBookId)
-            If bookId > 0 AndAlso info.OperationId > 0 Then
+            If bookId > 0 Then
                 Dim book = New CLS_Book With {.ConnectionString = ConnectionString}.GetBook(bookId)
                 If book IsNot Nothing Then
                     Dim documento As New CLS_Book_Document(book) With {.ConnectionString = ConnectionString}
                     documento.SetNumDocto(info.OperationId)
-                    For Each pair In {Tuple.Create("Encabezado", documento.dtEnc), Tuple.Create("Detalle", documento.dtDet)}
+                    For Each pair In {Tuple.Create("eFacturas_FacturaElectronica", documento.dtEnc), Tuple.Create("eFacturas_FacturaElectronicaPercepcionesDeduccionesConceptos", documento.dtDet)}
                         If pair.Item2 Is Nothing OrElse ds.Tables.Contains(pair.Item1) Then Continue For
                         Dim table As DataTable = pair.Item2.Copy()
                         table.TableName = pair.Item1
@@ -31,8 +33,20 @@ Namespace BusinessLayer
                     Next
                 End If
             End If
+            AddRecordTable(ds, "DataTable1", info, "FolioSeries", "FolioNumber", "UUID", "InvoiceDate", "FechaTimbrado", "EmisorRFC", "EmisorName",
+                           "ReceptorRfc", "ReceptorName", "Email", "Version", "EstatusSAT", "IsCancelled")
+            AddRecordTable(ds, "Totales", info, "SubTotal", "Iva", "Total", "Moneda", "Paridad")
             Return ds
         End Function
+
+        ''' <summary>Una tabla con las propiedades nombradas del comprobante, y su renglón cuando el comprobante existe.</summary>
+        Private Shared Sub AddRecordTable(ByVal ds As DataSet, ByVal TableName As String, ByVal Info As CLS_ComprobanteInfo, ParamArray Names As String())
+            If ds.Tables.Contains(TableName) Then Return
+            Dim table As DataTable = ds.Tables.Add(TableName)
+            Dim props = Names.Select(Function(n) GetType(CLS_ComprobanteInfo).GetProperty(n)).ToList()
+            props.ForEach(Sub(p) table.Columns.Add(p.Name, p.PropertyType))
+            If Info.Id > 0 OrElse Not String.IsNullOrEmpty(Info.CFDXML) Then table.Rows.Add(props.Select(Function(p) p.GetValue(Info)).ToArray())
+        End Sub
 
     End Class
 

@@ -201,6 +201,8 @@ namespace DevExpress.XtraEditors
         public UserLookAndFeel LookAndFeel { get; } = new UserLookAndFeel();
         public IStyleController StyleController { get; set; }
         public object GetItemValue(int index) => index < 0 || index >= Items.Count ? null : string.IsNullOrEmpty(ValueMember) ? Items[index] : FilterItemOnProperty(Items[index], ValueMember);
+        /// <summary>An unbound list's value is its selected item, as DevExpress's is (.NET's gives none).</summary>
+        public new object SelectedValue { get => DataSource == null ? GetItemValue(SelectedIndex) : base.SelectedValue; set { if (DataSource == null) SelectedItem = value; else base.SelectedValue = value; } }
         /// <summary>A bound list selects its first item, as DevExpress's list (and .NET's, which Mono's doesn't follow) does.</summary>
         protected override void OnDataSourceChanged(EventArgs e) { base.OnDataSourceChanged(e); SelectFirst(); }
         protected override void OnDisplayMemberChanged(EventArgs e) { base.OnDisplayMemberChanged(e); SelectFirst(); }
