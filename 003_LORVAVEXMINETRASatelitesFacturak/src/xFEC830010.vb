@@ -242,10 +242,10 @@ Public Class xFEC830010
                         Dim mTable As DataTable = oDs.Tables("eFacturas_FacturaElectronica")
                         Dim ofield As String
                         For Each mColumn As DataColumn In mTable.Columns
-                            ' Each field is listed as
-                            ' "[eFacturas_FacturaElectronica].[ColumnName]". This text is what
-                            ' gets stored as RuleFieldName.
-                            ofield = String.Format("[{0}].[{1}]", mTable.TableName, mColumn.ColumnName)
+                            ' Each field is listed as "eFacturas_FacturaElectronica.ColumnName",
+                            ' the Table.Field form the print rules are matched by. This text is
+                            ' what gets stored as RuleFieldName.
+                            ofield = String.Format("{0}.{1}", mTable.TableName, mColumn.ColumnName)
                             Me.ListBoxControl1.Items.Add(ofield)
                         Next
 
@@ -253,7 +253,7 @@ Public Class xFEC830010
                         ' the catch below reports it. Fields already added stay in the list.
                         mTable = oDs.Tables("eFacturas_FacturaElectronicaPercepcionesDeduccionesConceptos")
                         For Each mColumn As DataColumn In mTable.Columns
-                            ofield = String.Format("[{0}].[{1}]", "eFacturas_FacturaElectronicaPercepcionesDeduccionesConceptos", mColumn.ColumnName)
+                            ofield = String.Format("{0}.{1}", "eFacturas_FacturaElectronicaPercepcionesDeduccionesConceptos", mColumn.ColumnName)
                             Me.ListBoxControl1.Items.Add(ofield)
                         Next
                     End If

@@ -36,7 +36,7 @@ Namespace BusinessLayer
             {CLS_AddendaBAL.BookName, {"Rfc", "#TipoComprobante", "#AddendaBookId", "#AdddendaViewId", "AddendaType", "#IsAddendaGeneral"}},
             {"Bitácora CFDI", {"ClienteMinetra", "Cliente", "Nombre Cliente", "Tabla Cliente", "Emisor", "PDF", "XML", "TipoDocumento", "FolioInterno", "@Fecha", "Usuario", "Estatus"}}}
 
-        ''' <summary>Las estructuras de los libros de Facturak, con el de los tipos de addenda.</summary>
+        ''' <summary>Las estructuras de los libros de Facturak, con el de los tipos de addenda y el de los formatos de impresión.</summary>
         Public Shared Function GetBookStructures(ByVal AssemblyName As String) As List(Of CLS_BookStructure)
             Dim result As New List(Of CLS_BookStructure)
             For Each libro In Libros
@@ -51,6 +51,7 @@ Namespace BusinessLayer
                                                  New CLS_Template With {.Version = "1.0.0.0", .Description = libro.Key, .Fields = campos}))
             Next
             result.Add(New CLS_AddendaTypeBAL().GetBookStructure(AssemblyName))
+            result.Add(New DataLayer.CLS_EntityBook(Of CLS_PrintTemplateInfo)(CLS_PrintTemplateBAL.BookName).GetStructure(AssemblyName, "Formatos de impresión"))
             Return result
         End Function
 

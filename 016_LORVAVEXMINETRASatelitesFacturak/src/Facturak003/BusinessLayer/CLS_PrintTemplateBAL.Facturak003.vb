@@ -4,7 +4,10 @@ Namespace BusinessLayer
 
     Partial Public Class CLS_PrintTemplateBAL
 
-        ''' <summary>Los formatos del libro, con su Id y el reporte guardado como texto (ReportStream).</summary>
+        ''' <summary>
+        ''' Los formatos del libro, con su Id y el reporte guardado como texto (ReportStream); las reglas de impresión
+        ''' (xFEC830010) los listan por TemplateName (su descripción) y guardan su TemplateId.
+        ''' </summary>
         Public Function GetPrintTemplatesTable() As DataTable
             Dim table As DataTable = m_Book.GetTable(Nothing)
             If table.Columns.Contains("NUM_DOC") AndAlso Not table.Columns.Contains("Id") Then table.Columns("NUM_DOC").ColumnName = "Id"
@@ -15,6 +18,10 @@ Namespace BusinessLayer
                         If TypeOf row("Report") Is Byte() Then row("ReportStream") = Text.Encoding.UTF8.GetString(CType(row("Report"), Byte()))
                     Next
                 End If
+            End If
+            If table.Columns.Contains("Id") AndAlso table.Columns.Contains("Descripcion") AndAlso Not table.Columns.Contains("TemplateId") Then
+                table.Columns.Add("TemplateId", table.Columns("Id").DataType, "Id")
+                table.Columns.Add("TemplateName", GetType(String), "Descripcion")
             End If
             Return table
         End Function
