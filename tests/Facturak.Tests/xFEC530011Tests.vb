@@ -11,8 +11,9 @@ Public Class xFEC530011Tests
             Dim View = CType(xFoliosTests.Part(Screen, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView)
             View.FocusedRowHandle = 0
             Dim Id As Integer = CInt(View.GetRowCellValue(0, "Id"))
-            Dim Design = xFoliosTests.Part(Screen, "RepositoryItemButtonEditDesign")
-            Design.GetType().GetMethod("RaiseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Design, {Design})
+            Dim Rows = CType(xFoliosTests.Part(Screen, "GridControl1"), Control).Controls.OfType(Of DataGridView)().Single()
+            Dim Design As Integer = Rows.Columns.OfType(Of DataGridViewButtonColumn)().First().Index
+            GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Rows, {New DataGridViewCellEventArgs(Design, 0)})
             Using Designer As xFERV00010 = Application.OpenForms.OfType(Of xFERV00010)().Single()
                 xFoliosTests.Part(Designer, "GuardarSimpleButton").PerformClick()
             End Using

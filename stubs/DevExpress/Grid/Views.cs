@@ -1028,6 +1028,7 @@ namespace DevExpress.XtraGrid.Views.Base
             var editor = be.CreateEditorFor();
             editor.EditValue = GetRowCellValue(e.RowIndex, c);
             be.RaiseButtonClick(editor, be.Buttons.Count > 0 ? (EditorButton)be.Buttons[0] : new EditorButton());
+            be.RaiseClick(editor);   // a click on the editor's button is a click on the editor too
         }
 
         // ---- hit test, layout, output ----
