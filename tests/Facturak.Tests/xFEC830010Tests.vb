@@ -25,6 +25,11 @@ Public Class xFEC830010Tests
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Key As String = Guid.NewGuid().ToString("N").Substring(0, 12).ToUpper()
         Dim Template As Integer = New CLS_PrintTemplateBAL().Save(New CLS_PrintTemplateInfo With {.Descripcion = "Formato " & Key, .ReportName = "Formato " & Key, .ReportType = "Factura"})
+        ' The screen lists the fields of the first series' operations book; other tests leave series without a book.
+        If New CLS_SerieBAL().GetSeriesBySerie("0RPT") Is Nothing Then
+            Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "0RPT", .Active = True, .FirstFolio = 1, .LastFolio = 50, .NextFolio = 1}, True)
+        End If
+        Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie("0RPT")
         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC830010")
             Screen.Show()
             CType(xFoliosTests.Part(Screen, "TextEdit1"), Control).Text = "Regla " & Key
@@ -46,15 +51,11 @@ Public Class xFEC830010Tests
         Dim Rule As CLS_RuleInfo = New CLS_PrintRuleBAL().GetPrintRuleList().Single(Function(r) r.Nombre = "Regla " & Key)
         Assert.Equal(Template, Rule.TemplateId)
         Assert.Equal("Formato " & Key, Rule.TemplateName)
-        If New CLS_SerieBAL().GetSeriesBySerie("RPT") Is Nothing Then
-            Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "RPT", .Active = True, .FirstFolio = 1, .LastFolio = 50, .NextFolio = 1}, True)
-        End If
-        Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie("RPT")
         Dim Comprobantes As New CLS_ComprobanteBAL
         Dim Chosen = Function(Name As String) As CLS_PrintTemplateInfo
                          Dim Operation As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {
                              New CLS_FieldValues("RFC", Key), New CLS_FieldValues("RazonSocial", Name)}, Nothing)
-                         Dim Info As New CLS_ComprobanteInfo With {.FolioSeries = "RPT", .OperationBookId = Serie.BookId, .OperationId = Operation}
+                         Dim Info As New CLS_ComprobanteInfo With {.FolioSeries = "0RPT", .OperationBookId = Serie.BookId, .OperationId = Operation}
                          Return Comprobantes.GetComprobantePrintRule(Info, Serie, Comprobantes.GetReportDataSource(Info, Serie))
                      End Function
         Assert.Equal(Template, Chosen("Cliente " & Key).Id)
