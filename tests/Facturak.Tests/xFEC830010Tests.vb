@@ -26,10 +26,12 @@ Public Class xFEC830010Tests
         Dim Key As String = Guid.NewGuid().ToString("N").Substring(0, 12).ToUpper()
         Dim Template As Integer = New CLS_PrintTemplateBAL().Save(New CLS_PrintTemplateInfo With {.Descripcion = "Formato " & Key, .ReportName = "Formato " & Key, .ReportType = "Factura"})
         ' The screen lists the fields of the first series' operations book; other tests leave series without a book.
-        If New CLS_SerieBAL().GetSeriesBySerie("0RPT") Is Nothing Then
-            Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "0RPT", .Active = True, .FirstFolio = 1, .LastFolio = 50, .NextFolio = 1}, True)
-        End If
         Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie("0RPT")
+        If Serie Is Nothing Then
+            Dim Tipos As New CLS_TipoComprobanteBAL
+            Tipos.VerifyDefaultCFDTypes()
+            Serie = FC210010Tests.OperationsSerie("0RPT", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        End If
         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC830010")
             Screen.Show()
             CType(xFoliosTests.Part(Screen, "TextEdit1"), Control).Text = "Regla " & Key
