@@ -133,13 +133,13 @@ Public Class xFEC540011Tests
 
     ''' <summary>
     ''' Two comprobantes issued today to clients with an e-mail, in a series of invoices that the list shows (one the user
-    ''' sees, as series assigned to users limit it, and no payments' series, which it leaves out), with its operations book.
+    ''' sees, as series assigned to users limit it, and no payments' series, which it leaves out).
     ''' </summary>
     Friend Shared Function IssueTwo() As List(Of CLS_ComprobanteInfo)
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Payments = New CLS_SerieBAL().GetSeriesPAG().Rows.Cast(Of DataRow)().Select(Function(r) r(CLS_Serie.Columns.Serie).ToString()).ToList()
         Dim Seen = New CLS_ComprobanteBAL().GetComprobantesEmitidosTable(Now.Year, Now.Month)
-        Dim Name = If(Seen?.Rows.Cast(Of DataRow)().Select(Function(r) r("FolioSeries").ToString()).FirstOrDefault(Function(x) x <> "" AndAlso Not Payments.Contains(x) AndAlso If(New CLS_SerieBAL().GetSeriesBySerie(x)?.BookId, 1) > 0), "EMI")
+        Dim Name = If(Seen?.Rows.Cast(Of DataRow)().Select(Function(r) r("FolioSeries").ToString()).FirstOrDefault(Function(x) x <> "" AndAlso Not Payments.Contains(x)), "EMI")
         Dim Serie = If(New CLS_SerieBAL().GetSeriesBySerie(Name), FC210010Tests.OperationsSerie(Name, New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id))
         Return Enumerable.Range(1, 2).Select(
             Function(i)

@@ -29,7 +29,7 @@ Public Class xFEC540112Tests
     ''' <summary>
     ''' F28: the grid shows the list's columns beside its check marks; on two checked comprobantes its actions export a PDF of each to the folder chosen,
     ''' stop the sales policy at a client with no accounting account and, once the client has one, stamp the payment of both
-    ''' posted invoices and post it in ePoliza (the bank charged, the client credited for each); they refuse to cancel both at
+    ''' posted invoices, post it in ePoliza (the bank charged, the client credited for each) and, with automatic sending on, mail it to the invoices' addresses (F64); they refuse to cancel both at
     ''' once; one checked is cancelled in its book, its operation updated.
     ''' </summary>
     <Fact>
@@ -86,10 +86,12 @@ Public Class xFEC540112Tests
             Next
             FC210010Tests.OperationsSerie("PAG", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id)
             gGeneralConfig.CxCContabilizaAutomatica = True
+            gGeneralConfig.SeEnviaAlGenerar = True
             Try
                 xFEC500010Tests.WithStamping(Sub() Click("Póliza de venta", Rows))
             Finally
                 gGeneralConfig.CxCContabilizaAutomatica = False
+                gGeneralConfig.SeEnviaAlGenerar = False
             End Try
             Assert.True(Answers.Texts.Last().StartsWith("La poliza '"), String.Join("|", Answers.Texts))
             Dim Posted = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("ePoliza", String.Format("CveBusqueda1 = 'PAG' AND (CveCtaContable = '1105-{0}' OR ReferenciaMovto = 'PAGO {0}')", Rfc)).HeaderTable
@@ -98,6 +100,10 @@ Public Class xFEC540112Tests
             ' The receipt is suppressed afterwards, so that its payment stays out of the prepayments' payments, which share its operation numbers.
             Dim Receipt = New CLS_ComprobanteBAL().GetComprobantesEmitidosTable(Now.Year, Now.Month).Select(String.Format("FolioSeries <> '{0}' AND ReceptorRFC = '{1}'", Issued(0).FolioSeries, Rfc)).Single()
             Call New CLS_InvoicesPagos().SuprimirPago(CStr(Receipt("id")), False, Today)
+            ' F64: with automatic sending on, the stamped receipt is mailed with its XML to both invoices' addresses.
+            For Each c In Issued
+                Assert.Contains(xFEP150010Tests.MailTo(c.Email), Function(m) m.Contains(String.Format("filename={0}{1}.xml", Receipt("FolioSeries"), Receipt("FolioNumber"))))
+            Next
             Click("Cancelar", Rows)
             Assert.Equal("Seleccione sólo una factura para cancelar.", Answers.Texts.Last())
             Click("Cancelar", Rows.Take(1))

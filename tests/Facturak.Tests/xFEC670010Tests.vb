@@ -8,6 +8,7 @@ Public Class xFEC670010Tests
     Public Sub ChosenVersionAndImportProcessAreSaved()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Configuration As New CLS_GeneralConfigBAL
+        Dim Previous = Configuration.GetGeneralConfig()
         Dim Before = Configuration.GetGeneralConfig()
         Before.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI33
         Before.ImportProcessPrefacturas = 0
@@ -31,6 +32,8 @@ Public Class xFEC670010Tests
         Assert.Equal(40, CInt(Saved.CFDVersion))
         Assert.Equal(2, CInt(Saved.ImportProcessPrefacturas))
         Assert.Equal(3, CInt(Saved.PSECFDI))
+        ' The installation's configuration again: the tests that stamp and import read it.
+        Configuration.Save(Previous)
     End Sub
 
 End Class

@@ -8,6 +8,7 @@ Public Class xFEC670011Tests
     Public Sub GeneralConfigurationShowsTheSavedSettingsAndSavesTheChosenVersionAndImportProcess()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Configuration As New CLS_GeneralConfigBAL
+        Dim Previous = Configuration.GetGeneralConfig()
         Dim Saved = Configuration.GetGeneralConfig()
         Saved.DirectorioLayers = "C:\Facturak\Layers"
         Saved.PaCUrl = "http://localhost/pac"
@@ -37,6 +38,8 @@ Public Class xFEC670011Tests
         Assert.Equal("C:\Facturak\Layers", Saved.DirectorioLayers)
         Assert.Equal(50, CInt(Saved.CFDVersion))
         Assert.Equal(1, CInt(Saved.ImportProcessPrefacturas))
+        ' The installation's configuration again: the tests that stamp read its CFD version.
+        Configuration.Save(Previous)
     End Sub
 
     ''' <summary>F51: the wizard opens with the company and licence it sets up, and stays on the serial key page while the licence server refuses the key.</summary>
