@@ -34,12 +34,15 @@ Public Class WizardTests
             Wizard.Show()
             SetPaths("CancelaNET", "")
             Dim Pages = CType(Field(Wizard, "_InstallWizardControl"), DevExpress.XtraWizard.WizardControl)
+            ' The wizard's checks run in its thread; each ends, as a user waits for it, before the next page and before the test's folder goes.
+            Dim Worker = Function() CType(Field(Field(Wizard, "CallBack"), "m_Worker"), Threading.Thread)
             Pages.SetNextPage()
-            WaitFor(Function() Pages.SelectedPageIndex > 0)
+            WaitFor(Function() Pages.SelectedPageIndex > 0 AndAlso Not Worker().IsAlive)
             If Pages.SelectedPageIndex = 1 Then Pages.SetNextPage()
             WaitFor(Function() Answers.Texts.Any(Function(x) x.Contains("Licencia no válida")))
             Assert.Null(CLS_Process.SatelliteInfo.URL)
             Assert.False(File.Exists(CLS_Process.PathFiles.DownloadFullFileName))
+            WaitFor(Function() Not Worker().IsAlive)
         End Using
     End Sub
 
