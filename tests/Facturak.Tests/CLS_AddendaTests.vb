@@ -31,26 +31,22 @@ Public Class CLS_AddendaTests
         Functions.InsertinBook(CLS_AddendaBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("Rfc", Rfc), New CLS_FieldValues("AddendaBookId", AddendaBook)}, Nothing)
         Dim Operations As Integer() = Enumerable.Range(1, 2).Select(Function(i) Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", Rfc), New CLS_FieldValues("RazonSocial", "Cliente"), New CLS_FieldValues("IsGenerated", 0)}, Nothing)).ToArray()
         Dim Captured As Integer = Functions.InsertinBook(AddendaBook, New List(Of CLS_FieldValues) From {New CLS_FieldValues("OperationId", Operations(0)), New CLS_FieldValues("OperationBookId", Serie.BookId), New CLS_FieldValues("NumeroProveedor", "123")}, Nothing)
-        Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "ADN")}, Nothing)
-        Try
-            For Each Expected In {New With {.Operation = Operations(0), .Document = Captured}, New With {.Operation = Operations(1), .Document = 0}}
-                Dim Opened As New List(Of LORVAVEX.MINETRA.WinForms.eBook.xEBC110014)
-                Using Screen As Form = FacturakStart.OpenScreen("xFEC500011"), Answers As New xFEC840011Tests.ScreenAnswers(Sub(Editor) Opened.Add(CType(Editor, LORVAVEX.MINETRA.WinForms.eBook.xEBC110014)))
-                    Screen.Show()
-                    Dim Listed = CType(CType(xFoliosTests.Part(Screen, "grdOperaciones"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
-                    Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                    Selection.SelectRow(Listed.FindIndex(Function(r) CStr(r("Serie")) = "ADN" AndAlso CInt(r("IDCFDI")) = Expected.Operation), True)
-                    CType(xFoliosTests.Part(Screen, "miEditAddenda"), DevExpress.XtraBars.BarItem).PerformClick()
-                    Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
-                End Using
-                Assert.Equal(AddendaBook, Opened.Single().BookId)
-                Assert.Equal(Expected.Document, Opened.Single().DocumentNumber)
-            Next
-        Finally
-            Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
-            Document.SetNumDocto(Assignment)
-            Document.Delete()
-        End Try
+        xFEC501010Tests.WithSerieOfUser("ADN",
+            Sub()
+                For Each Expected In {New With {.Operation = Operations(0), .Document = Captured}, New With {.Operation = Operations(1), .Document = 0}}
+                    Dim Opened As New List(Of LORVAVEX.MINETRA.WinForms.eBook.xEBC110014)
+                    Using Screen As Form = FacturakStart.OpenScreen("xFEC500011"), Answers As New xFEC840011Tests.ScreenAnswers(Sub(Editor) Opened.Add(CType(Editor, LORVAVEX.MINETRA.WinForms.eBook.xEBC110014)))
+                        Screen.Show()
+                        Dim Listed = CType(CType(xFoliosTests.Part(Screen, "grdOperaciones"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
+                        Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                        Selection.SelectRow(Listed.FindIndex(Function(r) CStr(r("Serie")) = "ADN" AndAlso CInt(r("IDCFDI")) = Expected.Operation), True)
+                        CType(xFoliosTests.Part(Screen, "miEditAddenda"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                    End Using
+                    Assert.Equal(AddendaBook, Opened.Single().BookId)
+                    Assert.Equal(Expected.Document, Opened.Single().DocumentNumber)
+                Next
+            End Sub)
     End Sub
 
 End Class

@@ -18,29 +18,25 @@ Public Class xFEC500010Tests
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("PRE", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
         Dim Folio As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "Público en general"),
                                                                                                   New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("TOT_Importe", 100), New CLS_FieldValues("TotalaPagar", 116)}, Nothing)
-        Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "PRE")}, Nothing)
-        Try
-            Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
-                Screen.Show()
-                Dim Grid = CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl)
-                Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
-                Dim Pending = CType(Grid.DataSource, DataView)
-                Dim Row As Integer = Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CStr(r("Serie")) = "PRE" AndAlso CInt(r("Folio")) = Folio)
-                Assert.True(Row >= 0)
-                Dim View = CType(Grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView)
-                Assert.Equal("Público en general", View.GetRowCellValue(Row, "Receptor"))
-                Assert.Equal(Today, CDate(View.GetRowCellValue(Row, "Fecha")).Date)
-                Dim Selection = CType(Screen.GetType().GetField("mGridSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                Selection.SelectRow(Row, True)
-                CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
-                Assert.Contains("No existen CERTIFICADOS", Answers.Texts.Single())
-                Assert.Equal(0, CInt(New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Folio).HeaderTable.Rows(0)("IsGenerated")))
-            End Using
-        Finally
-            Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
-            Document.SetNumDocto(Assignment)
-            Document.Delete()
-        End Try
+        xFEC501010Tests.WithSerieOfUser("PRE",
+            Sub()
+                Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
+                    Screen.Show()
+                    Dim Grid = CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl)
+                    Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                    Dim Pending = CType(Grid.DataSource, DataView)
+                    Dim Row As Integer = Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CStr(r("Serie")) = "PRE" AndAlso CInt(r("Folio")) = Folio)
+                    Assert.True(Row >= 0)
+                    Dim View = CType(Grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                    Assert.Equal("Público en general", View.GetRowCellValue(Row, "Receptor"))
+                    Assert.Equal(Today, CDate(View.GetRowCellValue(Row, "Fecha")).Date)
+                    Dim Selection = CType(Screen.GetType().GetField("mGridSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Selection.SelectRow(Row, True)
+                    CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.Contains("No existen CERTIFICADOS", Answers.Texts.Single())
+                    Assert.Equal(0, CInt(New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Folio).HeaderTable.Rows(0)("IsGenerated")))
+                End Using
+            End Sub)
     End Sub
 
     ''' <summary>A test CSD of the company's RFC: the certificate and its private key encrypted with the password, as the SAT hands them.</summary>
@@ -73,36 +69,32 @@ Public Class xFEC500010Tests
                                                                                                   New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE")},
                                                   New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 2), New CLS_FieldValues("ValorUnitario", 50),
                                                                                                                                  New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("IVA", 16)}})
-        Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "TIM")}, Nothing)
-        Try
-            WithStamping(Sub()
-                Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
-                    Screen.Show()
-                    Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
-                    Dim Selection = CType(Screen.GetType().GetField("mGridSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                    Selection.SelectRow(Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CStr(r("Serie")) = "TIM" AndAlso CInt(r("Folio")) = Folio), True)
-                    CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
-                    Assert.Equal("La transacción finalizó.", Answers.Texts.Single())
-                    Pending = CType(CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
-                    Assert.DoesNotContain(Pending.Cast(Of DataRowView)(), Function(r) CStr(r("Serie")) = "TIM" AndAlso CInt(r("Folio")) = Folio)
-                End Using
-                Dim Comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante("TIM", Folio)
-                Assert.Equal(New CLS_Book().GetId("eFact_Cfds" & Today.ToString("yyyyMM")), Comprobante.ComprobanteBookId)
-                Assert.Contains("<tfd:TimbreFiscalDigital ", Comprobante.CFDXML)
-                Assert.Contains(String.Format("UUID=""{0}""", Comprobante.UUID), Comprobante.CFDXML)
-                Assert.Equal(CStr(Serie.NextFolio), Comprobante.FolioNumber)
-                Assert.Equal(116D, CDec(Comprobante.Total))
-                Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, Folio)
-                Assert.True(Operacion.IsGenerated)
-                Assert.Equal(Comprobante.UUID, Operacion.UUID)
-                Assert.Equal(Comprobante.FolioNumber, Operacion.FolioNumber)
-                Assert.Equal(Serie.NextFolio + 1, New CLS_SerieBAL().GetSerie(Serie.Id).NextFolio)
+        xFEC501010Tests.WithSerieOfUser("TIM",
+            Sub()
+                WithStamping(Sub()
+                    Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
+                        Screen.Show()
+                        Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                        Dim Selection = CType(Screen.GetType().GetField("mGridSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                        Selection.SelectRow(Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CStr(r("Serie")) = "TIM" AndAlso CInt(r("Folio")) = Folio), True)
+                        CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Assert.Equal("La transacción finalizó.", Answers.Texts.Single())
+                        Pending = CType(CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                        Assert.DoesNotContain(Pending.Cast(Of DataRowView)(), Function(r) CStr(r("Serie")) = "TIM" AndAlso CInt(r("Folio")) = Folio)
+                    End Using
+                    Dim Comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante("TIM", Folio)
+                    Assert.Equal(New CLS_Book().GetId("eFact_Cfds" & Today.ToString("yyyyMM")), Comprobante.ComprobanteBookId)
+                    Assert.Contains("<tfd:TimbreFiscalDigital ", Comprobante.CFDXML)
+                    Assert.Contains(String.Format("UUID=""{0}""", Comprobante.UUID), Comprobante.CFDXML)
+                    Assert.Equal(CStr(Serie.NextFolio), Comprobante.FolioNumber)
+                    Assert.Equal(116D, CDec(Comprobante.Total))
+                    Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, Folio)
+                    Assert.True(Operacion.IsGenerated)
+                    Assert.Equal(Comprobante.UUID, Operacion.UUID)
+                    Assert.Equal(Comprobante.FolioNumber, Operacion.FolioNumber)
+                    Assert.Equal(Serie.NextFolio + 1, New CLS_SerieBAL().GetSerie(Serie.Id).NextFolio)
+                End Sub)
             End Sub)
-        Finally
-            Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
-            Document.SetNumDocto(Assignment)
-            Document.Delete()
-        End Try
     End Sub
 
     ''' <summary>Runs Action with the company's data, the SW PAC login and an active certificate of its RFC, as the installation leaves them for stamping; the certificate is deleted afterwards.</summary>

@@ -15,32 +15,28 @@ Public Class xFEC500011Tests
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("ADM", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
         Dim Operacion As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "Público en general"),
                                                                                                       New CLS_FieldValues("IsGenerated", 0)}, Nothing)
-        Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "ADM")}, Nothing)
-        Try
-            Using Screen As Form = FacturakStart.OpenScreen("xFEC500011"), Answers As New xFEC840011Tests.ScreenAnswers()
-                Screen.Show()
-                Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
-                Dim Listed = CType(CType(xFoliosTests.Part(Screen, "grdOperaciones"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
-                Dim Row As Integer = Listed.FindIndex(Function(r) CStr(r("Serie")) = "ADM" AndAlso CInt(r("IDCFDI")) = Operacion)
-                Assert.True(Row >= 0)
-                Dim View = CType(CType(xFoliosTests.Part(Screen, "grdOperaciones"), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
-                Assert.Equal("Público en general", View.GetRowCellValue(Row, "Receptor.RazonSocial"))
-                Assert.Equal(Operacion, CInt(View.GetRowCellValue(Row, "Folio")))
-                Assert.Equal("FACTURAS", View.GetRowCellValue(Row, "Tipo"))
-                CType(xFoliosTests.Part(Screen, "miDeleteOperacion"), DevExpress.XtraBars.BarItem).PerformClick()
-                Assert.Equal("Debe marcar al menos un registro del grid para cancelarlo", Answers.Texts.Single())
-                ' Desmarcar factura marks the checked operation in its book before it goes to the ERP interface.
-                Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                Selection.SelectRow(Row, True)
-                CType(xFoliosTests.Part(Screen, "miCancelarDocumento"), DevExpress.XtraBars.BarItem).PerformClick()
-                Assert.Equal(1, CInt(New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Operacion).HeaderTable.Rows(0)("DesGenerado")))
-                Assert.DoesNotContain(Answers.Texts, Function(t) t.Contains("DesGenerado"))
-            End Using
-        Finally
-            Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
-            Document.SetNumDocto(Assignment)
-            Document.Delete()
-        End Try
+        xFEC501010Tests.WithSerieOfUser("ADM",
+            Sub()
+                Using Screen As Form = FacturakStart.OpenScreen("xFEC500011"), Answers As New xFEC840011Tests.ScreenAnswers()
+                    Screen.Show()
+                    Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                    Dim Listed = CType(CType(xFoliosTests.Part(Screen, "grdOperaciones"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
+                    Dim Row As Integer = Listed.FindIndex(Function(r) CStr(r("Serie")) = "ADM" AndAlso CInt(r("IDCFDI")) = Operacion)
+                    Assert.True(Row >= 0)
+                    Dim View = CType(CType(xFoliosTests.Part(Screen, "grdOperaciones"), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                    Assert.Equal("Público en general", View.GetRowCellValue(Row, "Receptor.RazonSocial"))
+                    Assert.Equal(Operacion, CInt(View.GetRowCellValue(Row, "Folio")))
+                    Assert.Equal("FACTURAS", View.GetRowCellValue(Row, "Tipo"))
+                    CType(xFoliosTests.Part(Screen, "miDeleteOperacion"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.Equal("Debe marcar al menos un registro del grid para cancelarlo", Answers.Texts.Single())
+                    ' Desmarcar factura marks the checked operation in its book before it goes to the ERP interface.
+                    Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Selection.SelectRow(Row, True)
+                    CType(xFoliosTests.Part(Screen, "miCancelarDocumento"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.Equal(1, CInt(New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Operacion).HeaderTable.Rows(0)("DesGenerado")))
+                    Assert.DoesNotContain(Answers.Texts, Function(t) t.Contains("DesGenerado"))
+                End Using
+            End Sub)
     End Sub
 
 End Class

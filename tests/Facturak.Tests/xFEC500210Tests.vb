@@ -16,27 +16,23 @@ Public Class xFEC500210Tests
         Dim Folio As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "Huésped"),
                                                                                                   New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("TOT_Importe", 100), New CLS_FieldValues("TotalaPagar", 116)}, Nothing)
         Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_ProductoBAL().SaveToFillCatalog({New With {.Clave = "HOSPEDAJE", .Descripcion = "Hospedaje"}})
-        Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "PFH")}, Nothing)
-        Try
-            Using Screen As Form = FacturakStart.OpenScreen("xFEC500210"), Answers As New xFEC840011Tests.ScreenAnswers()
-                Screen.Show()
-                Application.DoEvents()
-                Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
-                Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
-                Dim Row As Integer = Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CStr(r("Serie")) = "PFH" AndAlso CInt(r("NUM_DOC")) = Folio)
-                Assert.True(Row >= 0)
-                Dim Selection = CType(Screen.GetType().GetField("TempGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                Selection.SelectRow(Row, True)
-                CType(xFoliosTests.Part(Screen, "DeleteBarLargeButtonItem"), DevExpress.XtraBars.BarItem).PerformClick()
-                Assert.Equal("¿Confirma que desea eliminar la pre-factura seleccionada?", String.Join("|", Answers.Texts))
-                Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
-                Assert.DoesNotContain(Pending.Cast(Of DataRowView)(), Function(r) CStr(r("Serie")) = "PFH" AndAlso CInt(r("NUM_DOC")) = Folio)
-            End Using
-        Finally
-            Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
-            Document.SetNumDocto(Assignment)
-            Document.Delete()
-        End Try
+        xFEC501010Tests.WithSerieOfUser("PFH",
+            Sub()
+                Using Screen As Form = FacturakStart.OpenScreen("xFEC500210"), Answers As New xFEC840011Tests.ScreenAnswers()
+                    Screen.Show()
+                    Application.DoEvents()
+                    Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                    Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                    Dim Row As Integer = Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CStr(r("Serie")) = "PFH" AndAlso CInt(r("NUM_DOC")) = Folio)
+                    Assert.True(Row >= 0)
+                    Dim Selection = CType(Screen.GetType().GetField("TempGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Selection.SelectRow(Row, True)
+                    CType(xFoliosTests.Part(Screen, "DeleteBarLargeButtonItem"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.Equal("¿Confirma que desea eliminar la pre-factura seleccionada?", String.Join("|", Answers.Texts))
+                    Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                    Assert.DoesNotContain(Pending.Cast(Of DataRowView)(), Function(r) CStr(r("Serie")) = "PFH" AndAlso CInt(r("NUM_DOC")) = Folio)
+                End Using
+            End Sub)
         Assert.Equal(0, New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Folio).HeaderTable.Rows.Count)
     End Sub
 
@@ -161,55 +157,51 @@ Public Class xFEC500210Tests
                     Call New DataLayer.CLS_TipoComprobanteDAO().Save(Tipo)
                 End If
                 Dim Anticipos As CLS_SerieInfo = FC210010Tests.OperationsSerie("PFAN", Tipo.Id)
-                Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "PFAN")}, Nothing)
-                Try
-                    Dim UUIDs As New List(Of String)
-                    For Each Advance As Integer In {PreInvoice(Anticipos, ""), PreInvoice(Anticipos, "")}
-                        Assert.Contains("CFDs generados correctamente", Generate(Function() FacturakStart.OpenScreen("xFEC500210"), "PFAN", Advance))
-                        UUIDs.Add(New CLS_OperacionBAL().GetOperacion(Anticipos, Advance).UUID)
-                    Next
-                    Dim Folio As Integer = PreInvoice(Serie, ""), Other As Integer = PreInvoice(Serie, "")
-                    Dim Related As Boolean
-                    Dim Failure As String = ""
-                    Dim Relate As Action(Of Form) = Sub(Box)
-                                                        If Related OrElse CType(xFoliosTests.Part(Box, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource Is Nothing Then Return
-                                                        Related = True
-                                                        Try
-                                                        CType(xFoliosTests.Part(Box, "checkEditActive"), DevExpress.XtraEditors.LookUpEdit).EditValue = "07"
-                                                        Dim Advances = CType(CType(xFoliosTests.Part(Box, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
-                                                        Dim Selection = CType(Box.GetType().GetField("gridCheck", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                                                        For Each Row As DataRow In Advances.Rows.Cast(Of DataRow)().Where(Function(r) UUIDs.Contains(r("Proveedor").ToString()))
-                                                            Row("A Capitalizar") = 50
-                                                            Selection.SelectRow(Advances.Rows.IndexOf(Row), True)
-                                                        Next
-                                                        CType(xFoliosTests.Part(Box, "BarButtonItem_VerDocumento"), DevExpress.XtraBars.BarItem).PerformClick()
-                                                        If Box.Visible Then Box.Close()
-                                                        Catch ex As Exception
-                                                            Failure = ex.ToString()
-                                                        End Try
-                                                    End Sub
-                    Using Screen As Form = FacturakStart.OpenScreen("xFEC500210"), Answers As New xFoliosTests.Answers, Picker As New Timer With {.Interval = 100, .Enabled = True}
-                        AddHandler Picker.Tick, Sub() Application.OpenForms.OfType(Of xFEC590110)().ToList().ForEach(Relate)
-                        Screen.Show()
-                        Application.DoEvents()
-                        Check(Screen, "PFI", Other, True)
-                        Check(Screen, "PFI", Folio, True)
-                        CType(xFoliosTests.Part(Screen, "BarLargeButtonItem3"), DevExpress.XtraBars.BarItem).PerformClick()
-                        Assert.StartsWith("Se ha seleccionado más de una Pre-Factura para Relacionar Documentos", Answers.Texts.Single())
-                        Check(Screen, "PFI", Folio, True)
-                        CType(xFoliosTests.Part(Screen, "BarLargeButtonItem3"), DevExpress.XtraBars.BarItem).PerformClick()
-                        Assert.True(Failure = "", Failure)
-                        Assert.Equal("Almacena la operación Id de Prefactura " & Folio, Answers.Texts.Last())
-                    End Using
-                    Assert.Contains("CFDs generados correctamente", Generate(Function() FacturakStart.OpenScreen("xFEC500210"), "PFI", Folio))
-                    Dim Xml As String = New CLS_ComprobanteBAL().GetComprobante(New CLS_OperacionBAL().GetOperacion(Serie, Folio).UUID).CFDXML
-                    Assert.Contains("<cfdi:CfdiRelacionados TipoRelacion=""07""", Xml)
-                    Assert.All(UUIDs, Sub(u) Assert.Contains(String.Format("<cfdi:CfdiRelacionado UUID=""{0}""", u), Xml))
-                Finally
-                    Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
-                    Document.SetNumDocto(Assignment)
-                    Document.Delete()
-                End Try
+                xFEC501010Tests.WithSerieOfUser("PFAN",
+                    Sub()
+                        Dim UUIDs As New List(Of String)
+                        For Each Advance As Integer In {PreInvoice(Anticipos, ""), PreInvoice(Anticipos, "")}
+                            Assert.Contains("CFDs generados correctamente", Generate(Function() FacturakStart.OpenScreen("xFEC500210"), "PFAN", Advance))
+                            UUIDs.Add(New CLS_OperacionBAL().GetOperacion(Anticipos, Advance).UUID)
+                        Next
+                        Dim Folio As Integer = PreInvoice(Serie, ""), Other As Integer = PreInvoice(Serie, "")
+                        Dim Related As Boolean
+                        Dim Failure As String = ""
+                        Dim Relate As Action(Of Form) = Sub(Box)
+                                                            If Related OrElse CType(xFoliosTests.Part(Box, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource Is Nothing Then Return
+                                                            Related = True
+                                                            Try
+                                                            CType(xFoliosTests.Part(Box, "checkEditActive"), DevExpress.XtraEditors.LookUpEdit).EditValue = "07"
+                                                            Dim Advances = CType(CType(xFoliosTests.Part(Box, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+                                                            Dim Selection = CType(Box.GetType().GetField("gridCheck", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                                                            For Each Row As DataRow In Advances.Rows.Cast(Of DataRow)().Where(Function(r) UUIDs.Contains(r("Proveedor").ToString()))
+                                                                Row("A Capitalizar") = 50
+                                                                Selection.SelectRow(Advances.Rows.IndexOf(Row), True)
+                                                            Next
+                                                            CType(xFoliosTests.Part(Box, "BarButtonItem_VerDocumento"), DevExpress.XtraBars.BarItem).PerformClick()
+                                                            If Box.Visible Then Box.Close()
+                                                            Catch ex As Exception
+                                                                Failure = ex.ToString()
+                                                            End Try
+                                                        End Sub
+                        Using Screen As Form = FacturakStart.OpenScreen("xFEC500210"), Answers As New xFoliosTests.Answers, Picker As New Timer With {.Interval = 100, .Enabled = True}
+                            AddHandler Picker.Tick, Sub() Application.OpenForms.OfType(Of xFEC590110)().ToList().ForEach(Relate)
+                            Screen.Show()
+                            Application.DoEvents()
+                            Check(Screen, "PFI", Other, True)
+                            Check(Screen, "PFI", Folio, True)
+                            CType(xFoliosTests.Part(Screen, "BarLargeButtonItem3"), DevExpress.XtraBars.BarItem).PerformClick()
+                            Assert.StartsWith("Se ha seleccionado más de una Pre-Factura para Relacionar Documentos", Answers.Texts.Single())
+                            Check(Screen, "PFI", Folio, True)
+                            CType(xFoliosTests.Part(Screen, "BarLargeButtonItem3"), DevExpress.XtraBars.BarItem).PerformClick()
+                            Assert.True(Failure = "", Failure)
+                            Assert.Equal("Almacena la operación Id de Prefactura " & Folio, Answers.Texts.Last())
+                        End Using
+                        Assert.Contains("CFDs generados correctamente", Generate(Function() FacturakStart.OpenScreen("xFEC500210"), "PFI", Folio))
+                        Dim Xml As String = New CLS_ComprobanteBAL().GetComprobante(New CLS_OperacionBAL().GetOperacion(Serie, Folio).UUID).CFDXML
+                        Assert.Contains("<cfdi:CfdiRelacionados TipoRelacion=""07""", Xml)
+                        Assert.All(UUIDs, Sub(u) Assert.Contains(String.Format("<cfdi:CfdiRelacionado UUID=""{0}""", u), Xml))
+                    End Sub)
             End Sub)
     End Sub
 
@@ -254,14 +246,10 @@ Public Class xFEC500210Tests
         Tipos.VerifyDefaultCFDTypes()
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie(Name, Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
         Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_ProductoBAL().SaveToFillCatalog({New With {.Clave = "HOSPEDAJE", .Descripcion = "Hospedaje"}})
-        Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", Name)}, Nothing)
-        Try
-            If OnQ Then xFEC500213Tests.WithOnQ(Sub() xFEC500010Tests.WithStamping(Sub() Action(Serie)), Name, Mode) Else xFEC500010Tests.WithStamping(Sub() Action(Serie))
-        Finally
-            Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
-            Document.SetNumDocto(Assignment)
-            Document.Delete()
-        End Try
+        xFEC501010Tests.WithSerieOfUser(Name,
+            Sub()
+                If OnQ Then xFEC500213Tests.WithOnQ(Sub() xFEC500010Tests.WithStamping(Sub() Action(Serie)), Name, Mode) Else xFEC500010Tests.WithStamping(Sub() Action(Serie))
+            End Sub)
     End Sub
 
     ''' <summary>A new pre-invoice of the series: a guest of Pachuca mailed at Address, with two lines.</summary>

@@ -20,29 +20,25 @@ Public Class xFEC500213Tests
         Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(Boletos)
         Call New CLS_OperacionDAO().CheckFields(New CLS_Book().GetBook(Serie.BookId).Name)
         Call New CLS_ProductoBAL().SaveToFillCatalog({New With {.Clave = "HOSPEDAJE", .Descripcion = "Hospedaje"}})
-        Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", Boletos)}, Nothing)
-        Try
-            WithOnQ(Sub()
-                Using Screen As New xFEC500213, Answers As New xFEC840011Tests.ScreenAnswers()
-                    Screen.Show()
-                    Application.DoEvents()
-                    Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
-                    Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
-                    Dim Row As Integer = Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("NUM_DOC")) = Folio)
-                    Assert.True(Row >= 0)
-                    Dim Selection = CType(Screen.GetType().GetField("TempGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                    Selection.SelectRow(Row, True)
-                    CType(xFoliosTests.Part(Screen, "DeleteBarLargeButtonItem"), DevExpress.XtraBars.BarItem).PerformClick()
-                    Assert.Equal("¿Confirma que desea eliminar la pre-factura seleccionada?", String.Join("|", Answers.Texts))
-                    Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
-                    Assert.DoesNotContain(Pending.Cast(Of DataRowView)(), Function(r) CInt(r("NUM_DOC")) = Folio)
-                End Using
+        xFEC501010Tests.WithSerieOfUser(Boletos,
+            Sub()
+                WithOnQ(Sub()
+                    Using Screen As New xFEC500213, Answers As New xFEC840011Tests.ScreenAnswers()
+                        Screen.Show()
+                        Application.DoEvents()
+                        Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                        Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                        Dim Row As Integer = Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("NUM_DOC")) = Folio)
+                        Assert.True(Row >= 0)
+                        Dim Selection = CType(Screen.GetType().GetField("TempGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                        Selection.SelectRow(Row, True)
+                        CType(xFoliosTests.Part(Screen, "DeleteBarLargeButtonItem"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Assert.Equal("¿Confirma que desea eliminar la pre-factura seleccionada?", String.Join("|", Answers.Texts))
+                        Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+                        Assert.DoesNotContain(Pending.Cast(Of DataRowView)(), Function(r) CInt(r("NUM_DOC")) = Folio)
+                    End Using
+                End Sub)
             End Sub)
-        Finally
-            Dim Document As New CLS_Book_Document(New CLS_Book().GetBook("eFact_UserSerie"))
-            Document.SetNumDocto(Assignment)
-            Document.Delete()
-        End Try
         Assert.Equal(0, New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Folio).HeaderTable.Rows.Count)
     End Sub
 

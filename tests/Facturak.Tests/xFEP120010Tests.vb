@@ -42,46 +42,42 @@ Public Class xFEP120010Tests
             New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE")},
             New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", i), New CLS_FieldValues("ValorUnitario", 50),
                                                                                              New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("IVA", 16)}})).ToList()
-        Dim Assignment As Integer = Functions.InsertinBook("eFact_UserSerie", New List(Of CLS_FieldValues) From {New CLS_FieldValues("AsignadoAUsuario", "admin"), New CLS_FieldValues("Serie", "SRN")}, Nothing)
         Functions.InsertinBook(CLS_AddendaBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("Rfc", Rfc), New CLS_FieldValues("AddendaType", "Soriana")}, Nothing)
         Dim Texts As New List(Of String), Uuids As List(Of String) = Nothing
-        Try
-            xFEC500010Tests.WithStamping(
+        xFEC501010Tests.WithSerieOfUser("SRN",
             Sub()
-                Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
-                    Screen.Show()
-                    Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
-                    Dim Selection = CType(Screen.GetType().GetField("mGridSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                    Folios.ForEach(Sub(f) Selection.SelectRow(Pending.FindIndex(Function(r) CStr(r("Serie")) = "SRN" AndAlso CInt(r("Folio")) = f), True))
-                    CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
-                    Assert.Equal("La transacción finalizó.", String.Join("|", Answers.Texts))
-                End Using
-                Uuids = Folios.Select(Function(f) New CLS_OperacionBAL().GetOperacion(Serie, f).UUID).ToList()
-                ' Each sender's dialog is validated as the user does, its messages answered.
-                Dim Seen As New HashSet(Of Form)
-                Using Ticker As New Timer With {.Interval = 100, .Enabled = True}, Screen As Form = FacturakStart.OpenScreen("xFEC510010")
-                    AddHandler Ticker.Tick, Sub()
-                                                For Each Box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso Seen.Add(f)).ToList()
-                                                    If Box.GetType().Name = "MessageBoxForm" Then
-                                                        Texts.Add(CStr(Box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box)))
-                                                        Box.DialogResult = DialogResult.Yes
-                                                    Else
-                                                        Box.BeginInvoke(Sub() CType(xFoliosTests.Part(Box, "bbiValidar"), DevExpress.XtraBars.BarItem).PerformClick())
-                                                    End If
-                                                Next
-                                            End Sub
-                    Screen.Show()
-                    Dim Listed = CType(CType(Screen.Controls.Find("gcDatos", True).Single(), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
-                    Dim Selection = CType(Screen.GetType().GetField("MySelections", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                    Uuids.ForEach(Sub(u) Selection.SelectRow(Listed.FindIndex(Function(r) r("UUID").ToString() = u), True))
-                    CType(xFoliosTests.Part(Screen, "bbiEnviarComprobante"), DevExpress.XtraBars.BarItem).PerformClick()
-                End Using
+                xFEC500010Tests.WithStamping(
+                Sub()
+                    Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
+                        Screen.Show()
+                        Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
+                        Dim Selection = CType(Screen.GetType().GetField("mGridSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                        Folios.ForEach(Sub(f) Selection.SelectRow(Pending.FindIndex(Function(r) CStr(r("Serie")) = "SRN" AndAlso CInt(r("Folio")) = f), True))
+                        CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Assert.Equal("La transacción finalizó.", String.Join("|", Answers.Texts))
+                    End Using
+                    Uuids = Folios.Select(Function(f) New CLS_OperacionBAL().GetOperacion(Serie, f).UUID).ToList()
+                    ' Each sender's dialog is validated as the user does, its messages answered.
+                    Dim Seen As New HashSet(Of Form)
+                    Using Ticker As New Timer With {.Interval = 100, .Enabled = True}, Screen As Form = FacturakStart.OpenScreen("xFEC510010")
+                        AddHandler Ticker.Tick, Sub()
+                                                    For Each Box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso Seen.Add(f)).ToList()
+                                                        If Box.GetType().Name = "MessageBoxForm" Then
+                                                            Texts.Add(CStr(Box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box)))
+                                                            Box.DialogResult = DialogResult.Yes
+                                                        Else
+                                                            Box.BeginInvoke(Sub() CType(xFoliosTests.Part(Box, "bbiValidar"), DevExpress.XtraBars.BarItem).PerformClick())
+                                                        End If
+                                                    Next
+                                                End Sub
+                        Screen.Show()
+                        Dim Listed = CType(CType(Screen.Controls.Find("gcDatos", True).Single(), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
+                        Dim Selection = CType(Screen.GetType().GetField("MySelections", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                        Uuids.ForEach(Sub(u) Selection.SelectRow(Listed.FindIndex(Function(r) r("UUID").ToString() = u), True))
+                        CType(xFoliosTests.Part(Screen, "bbiEnviarComprobante"), DevExpress.XtraBars.BarItem).PerformClick()
+                    End Using
+                End Sub)
             End Sub)
-        Finally
-            Dim Document As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book_Document(New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().GetBook("eFact_UserSerie"))
-            Document.SetNumDocto(Assignment)
-            Document.Delete()
-        End Try
         Assert.Equal(2, Texts.Where(Function(t) t = "El CFDI se recepcionó satisfactoriamente.").Count())
         Assert.Equal("El comprobante ha sido enviado!", Texts.Last())
         For Each Uuid In Uuids
