@@ -37,24 +37,7 @@ Public Class CLS_ImportCFDTests
     End Function
 
     ''' <summary>A supplier's throw-away CSD (self-signed certificate and its key encrypted with "12345678a").</summary>
-    Private Shared ReadOnly SupplierCsd As Tuple(Of Byte(), Byte()) = NewSupplierCsd()
-
-    Private Shared Function NewSupplierCsd() As Tuple(Of Byte(), Byte())
-        Dim Generator As New Org.BouncyCastle.Crypto.Generators.RsaKeyPairGenerator()
-        Generator.Init(New Org.BouncyCastle.Crypto.KeyGenerationParameters(New Org.BouncyCastle.Security.SecureRandom(), 2048))
-        Dim Pair = Generator.GenerateKeyPair()
-        Dim Builder As New Org.BouncyCastle.X509.X509V3CertificateGenerator()
-        Builder.SetSerialNumber(New Org.BouncyCastle.Math.BigInteger(1, Text.Encoding.ASCII.GetBytes("30001000000500003418")))
-        Builder.SetIssuerDN(New Org.BouncyCastle.Asn1.X509.X509Name("CN=AC de prueba"))
-        Builder.SetSubjectDN(New Org.BouncyCastle.Asn1.X509.X509Name("CN=UNIVERSIDAD ROBOTICA ESPANOLA,O=URE180429TM6"))
-        Builder.SetNotBefore(Date.UtcNow.AddDays(-1))
-        Builder.SetNotAfter(Date.UtcNow.AddYears(1))
-        Builder.SetPublicKey(Pair.Public)
-        Dim Certificate = Builder.Generate(New Org.BouncyCastle.Crypto.Operators.Asn1SignatureFactory("SHA256WithRSA", Pair.Private))
-        Dim Key = Org.BouncyCastle.Pkcs.EncryptedPrivateKeyInfoFactory.CreateEncryptedPrivateKeyInfo(Org.BouncyCastle.Asn1.Pkcs.PkcsObjectIdentifiers.PbeWithShaAnd3KeyTripleDesCbc,
-                                                                                                    "12345678a".ToCharArray(), New Byte(7) {1, 2, 3, 4, 5, 6, 7, 8}, 2048, Pair.Private)
-        Return Tuple.Create(Certificate.GetEncoded(), Key.GetEncoded())
-    End Function
+    Private Shared ReadOnly SupplierCsd As LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo = xFEC500010Tests.NewCsd("12345678a", "30001000000500003418", "CN=UNIVERSIDAD ROBOTICA ESPANOLA,O=URE180429TM6")
 
     ''' <summary>Writes into Folder, as Name, a CFDI 4.0 invoice of the supplier URE180429TM6 to the company EKU9003173C9 for Amount plus VAT, stamped by the PAC stand-in; its UUID.</summary>
     Friend Shared Function ReceivedCfdi(ByVal Folder As String, ByVal Name As String, ByVal Amount As Decimal) As String
@@ -69,7 +52,7 @@ Public Class CLS_ImportCFDTests
         Concepto.Traslados.Add(New CFDLib.Entities.Cfd33.Impuesto With {.Base = Amount, .Clave = "002", .TasaOCuota = 0.16D, .Importe = Iva})
         Comprobante.Conceptos.Add(Concepto)
         Comprobante.Impuestos.Traslados.Add(New CFDLib.Entities.Cfd33.Impuesto With {.Base = Amount, .Clave = "002", .TasaOCuota = 0.16D, .Importe = Iva})
-        Dim Stamped As String = New CFDLib.Bussines.FacturaHandler().InvoiceOneTimbraCFDI(False, "demo", "demo", New CFDLib.CFD40().GeneraCFDI(Comprobante, SupplierCsd.Item1, SupplierCsd.Item2, "12345678a"))
+        Dim Stamped As String = New CFDLib.Bussines.FacturaHandler().InvoiceOneTimbraCFDI(False, "demo", "demo", New CFDLib.CFD40().GeneraCFDI(Comprobante, SupplierCsd.CetificateFileBytes, SupplierCsd.KeyFileBytes, SupplierCsd.Password))
         IO.File.WriteAllText(IO.Path.Combine(Folder, Name), Stamped)
         Return New CFDLib.Bussines.FacturaHandler().GetTimbreFiscalDigital(Stamped).UUID
     End Function

@@ -39,15 +39,15 @@ Public Class xFEC500010Tests
             End Sub)
     End Sub
 
-    ''' <summary>A test CSD of the company's RFC: the certificate and its private key encrypted with the password, as the SAT hands them.</summary>
-    Friend Shared Function NewCsd(ByVal Password As String, Optional ByVal Serial As String = "30001000000500003417") As CLS_CertificadoInfo
+    ''' <summary>A test CSD, of the company's RFC unless another Subject is given: the certificate and its private key encrypted with the password, as the SAT hands them.</summary>
+    Friend Shared Function NewCsd(ByVal Password As String, Optional ByVal Serial As String = "30001000000500003417", Optional ByVal Subject As String = "CN=ESCUELA KEMPER URGATE,O=EKU9003173C9") As CLS_CertificadoInfo
         Dim Generator As New RsaKeyPairGenerator()
         Generator.Init(New KeyGenerationParameters(New SecureRandom(), 2048))
         Dim Pair As AsymmetricCipherKeyPair = Generator.GenerateKeyPair()
         Dim Builder As New Org.BouncyCastle.X509.X509V3CertificateGenerator()
         Builder.SetSerialNumber(New Org.BouncyCastle.Math.BigInteger(1, Text.Encoding.ASCII.GetBytes(Serial)))
         Builder.SetIssuerDN(New Org.BouncyCastle.Asn1.X509.X509Name("CN=AC de prueba"))
-        Builder.SetSubjectDN(New Org.BouncyCastle.Asn1.X509.X509Name("CN=ESCUELA KEMPER URGATE,O=EKU9003173C9"))
+        Builder.SetSubjectDN(New Org.BouncyCastle.Asn1.X509.X509Name(Subject))
         Builder.SetNotBefore(Date.UtcNow.AddDays(-1))
         Builder.SetNotAfter(Date.UtcNow.AddYears(1))
         Builder.SetPublicKey(Pair.Public)
