@@ -597,7 +597,7 @@ Public Class xCUS010010
     Public Sub InitData(ByVal Id As Integer)
         Try
             ClearButtonsStatusValidation()
-            Dim vImportStatus As String() = [Enum].GetNames(GetType(CLS_ComprobanteInfo.eCFDDirection))
+            Dim vImportStatus As String() = CLS_ComprobanteInfo.DirectionNames
             ImportDirectionComboBoxEdit.Properties.Items.Clear()
             For Each vStatus As String In vImportStatus
                 ImportDirectionComboBoxEdit.Properties.Items.Add(vStatus)

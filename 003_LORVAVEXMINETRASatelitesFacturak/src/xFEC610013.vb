@@ -720,7 +720,7 @@ Public Class xFEC610013
     ''' new table's rows.
     ''' </summary>
     Public Sub InitData(ByVal Id As Integer)
-        Dim enumDirection() As String = System.Enum.GetNames(GetType(CLS_ComprobanteInfo.eCFDDirection))
+        Dim enumDirection() As String = CLS_ComprobanteInfo.DirectionNames
         Dim I As Integer
         Dim E As String
         Try

@@ -214,7 +214,7 @@ Partial Public Class xFEC610015 : Inherits eBookGeneralRibbonForm
             ' Enum.GetNames returns the names ordered by value. Setting SelectedIndex to
             ' CFDDirection below only picks the right item while the enum values run 0, 1, 2
             ' without gaps.
-            types = System.Enum.GetNames(GetType(CLS_ComprobanteInfo.eCFDDirection))
+            types = CLS_ComprobanteInfo.DirectionNames
             CType(Me.ImportDirectionComboBoxEdit, DevExpress.XtraEditors.ComboBoxEdit).Properties.Items.Clear()
             For Each Thetype As String In types
                 CType(Me.ImportDirectionComboBoxEdit, DevExpress.XtraEditors.ComboBoxEdit).Properties.Items.Add(Thetype)

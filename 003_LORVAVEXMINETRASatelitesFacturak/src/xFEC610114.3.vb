@@ -365,7 +365,7 @@ Partial Public Class xFEC610114
 
 
             Dim sNames() As String
-            sNames = System.Enum.GetNames(GetType(CLS_ComprobanteInfo.eCFDDirection))
+            sNames = CLS_ComprobanteInfo.DirectionNames
 
             ' The items are rebuilt from the enum names in declaration order. Assigning
             ' CFDDirection as an index relies on the enum values being 0, 1, 2… in that order.

@@ -137,9 +137,8 @@ Partial Public Class xFEC670010
                         Me.ua = New LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo
                     End If
 
-                    ' This relies on item order matching enum values. For example, a stored value
-                    ' of 2 selects the third name added above.
-                    Me.cboCFDVersion.SelectedIndex = Me.ua.CFDVersion
+                    ' The version's names share its value, so the saved version is chosen by its name.
+                    Me.cboCFDVersion.EditValue = Me.ua.CFDVersion.ToString()
                     Me.V.SelectedIndex = Me.ua.ImportProcessPrefacturas
 
                     ' These bindings attach the editors to ua, so edits made on screen are written

@@ -82,9 +82,8 @@ Partial Public Class xFEC670010
     Private Sub Save()
         Try
             With ua
-                ' The stored values are combo indices, so reordering the combo items changes what
-                ' saved settings mean.
-                .CFDVersion = cboCFDVersion.SelectedIndex
+                ' The version is stored as the value of the name chosen; the other stored values are combo indices.
+                .CFDVersion = If(cboCFDVersion.SelectedIndex < 0, cboCFDVersion.SelectedIndex, [Enum].Parse(GetType(CLS_GeneralConfigInfo.eCFDVersion), cboCFDVersion.Text))
                 .ImportProcessPrefacturas = V.SelectedIndex
 
                 ' EndCurrentEdit pushes the value still being edited into the bound object.

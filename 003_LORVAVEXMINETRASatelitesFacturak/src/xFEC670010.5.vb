@@ -56,6 +56,12 @@ Partial Public Class xFEC670010
         Next
     End Sub
 
+    ''' <summary>The PSE editor starts from the saved PSE (the load stops at its first binding before it sets it).</summary>
+    Private Sub StartPSE(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        Dim Saved As CLS_GeneralConfigInfo = New CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
+        If Saved IsNot Nothing Then cboPSECFDI.EditValue = Saved.PSECFDI.ToString()
+    End Sub
+
     ''' <summary>The window's title.</summary>
     Private Function NameWindows() As String
         Return My.Resources.EasyInvoicingCaption

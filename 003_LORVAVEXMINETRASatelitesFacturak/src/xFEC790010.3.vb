@@ -37,6 +37,8 @@ Partial Public Class xFEC790010
     End Sub
 
     Private Sub ValidarDatosDeEjecucion()
+        ' The certificates' and series' controls load their tables when their pages show; the checks read them at the load.
+        xCtlAddCertificados1.LoadCertificates() : xFolios1.InitData()
         ' Primera ejecucion
         If xCtlAddCertificados1.dt.Rows.Count <= 0 Then
             ' On first run the certificate page is shown. Pa makes SaveSymbolicalCertificates

@@ -34,9 +34,9 @@ Public Class MonitorTests
         Info.Rfc = Empresa
         Info.RazonSocial = "UNIVERSIDAD ROBOTICA ESPAÑOLA"
         Compania.Save(Info)
-        ' The stand-ins take any login: the PAC's (SW) and the mail account's, which the notices ask for.
-        SqlHelper.ExecuteNonQuery(String.Format("UPDATE dbENC{0} SET Username = 'demo', Password = '{1}' WHERE PacCode = 'SW'",
-                                                New CLS_Book().GetId(CLS_ConfiguracionPacBAL.BookName), LORVAVEX.PROCNASA.BusinessLayer.CLS_Encryption.Encrypt("demo")), CONFIG.SystemConnectionString)
+        ' The stand-ins take any login: the PAC's (SW, as the PAC screen saves it) and the mail account's, which the notices ask for.
+        SqlHelper.ExecuteNonQuery(String.Format("UPDATE dbENC{0} SET Username = 'demo', Password = 'demo' WHERE PacCode = 'SW'",
+                                                New CLS_Book().GetId(CLS_ConfiguracionPacBAL.BookName)), CONFIG.SystemConnectionString)
         SqlHelper.ExecuteNonQuery("UPDATE dbConfiguracion SET SmtpPass = 'demo'", CONFIG.EstuderConnectionString)
         Directory.CreateDirectory(Folder)
         Environment.CurrentDirectory = Folder

@@ -103,9 +103,9 @@ Public Class xFEC500010Tests
         Dim Empresa = If(Compania.GetCompaniaInfo(), New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo())
         Empresa.Rfc = "EKU9003173C9" : Empresa.RazonSocial = "ESCUELA KEMPER URGATE" : Empresa.RegimenFiscal = "601" : Empresa.CodigoPostal = "42501"
         Compania.Save(Empresa)
-        ' The PAC stand-in takes any login of the SW provider.
-        LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteNonQuery(String.Format("UPDATE dbENC{0} SET Username = 'demo', Password = '{1}' WHERE PacCode = 'SW'", New CLS_Book().GetId(CLS_ConfiguracionPacBAL.BookName),
-                                                                             LORVAVEX.PROCNASA.BusinessLayer.CLS_Encryption.Encrypt("demo")), LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
+        ' The PAC stand-in takes any login of the SW provider, saved as the PAC screen saves it.
+        LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteNonQuery(String.Format("UPDATE dbENC{0} SET Username = 'demo', Password = 'demo' WHERE PacCode = 'SW'", New CLS_Book().GetId(CLS_ConfiguracionPacBAL.BookName)),
+                                                                             LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
         Dim Certificates As New CLS_CertificadoBAL()
         Assert.Empty(xFEC790010Tests.AddCertificate(NewCsd("12345678a")))
         Dim Certificate As Integer = CInt(Certificates.GetCertificadosTable().Select("NumeroSerie = '30001000000500003417'").Single()("CertificadoId"))

@@ -1,37 +1,48 @@
 Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak
 
 ''' <summary>The electronic-biller configuration (xFEC670010).</summary>
 Public Class xFEC670010Tests
 
-    ''' <summary>F49: the biller's CFD version, prefactura import process and PSE chosen on the screen's page are saved with its Grabar button.</summary>
+    ''' <summary>
+    ''' F49: the biller's CFD version chosen by name ("Cfd40"), prefactura import process and PSE are saved with its Grabar
+    ''' button; the editors start from the saved version and PSE, and with no version chosen Grabar asks for it and saves nothing.
+    ''' </summary>
     <Fact>
     Public Sub ChosenVersionAndImportProcessAreSaved()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Configuration As New CLS_GeneralConfigBAL
         Dim Previous = Configuration.GetGeneralConfig()
         Dim Before = Configuration.GetGeneralConfig()
-        Before.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI33
+        Before.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI33
         Before.ImportProcessPrefacturas = 0
-        Before.PSECFDI = 0
+        Before.PSECFDI = CLS_GeneralConfigInfo.ePSECFDI.SW
         Configuration.Save(Before)
         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC670010")
             Screen.Show()
             ' The window system activates the shown window; Xvfb has no window manager to do it.
             GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})
             Application.DoEvents()
-            CType(xFoliosTests.Part(Screen, "cboCFDVersion"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = 40
-            CType(xFoliosTests.Part(Screen, "V"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = 2
+            Dim Version = CType(xFoliosTests.Part(Screen, "cboCFDVersion"), DevExpress.XtraEditors.ComboBoxEdit)
             Dim PSE = CType(xFoliosTests.Part(Screen, "cboPSECFDI"), DevExpress.XtraEditors.ComboBoxEdit)
-            Assert.NotNull(PSE.FindForm())
-            PSE.SelectedIndex = 3
-            CType(GetType(xFEC670010).GetField("btnSave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevExpress.XtraBars.BarItem).PerformClick()
+            Assert.Equal(33, CInt([Enum].Parse(GetType(CLS_GeneralConfigInfo.eCFDVersion), Version.Text)))
+            Assert.Equal("SW", PSE.Text)
+            Dim Grabar = CType(GetType(xFEC670010).GetField("btnSave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevExpress.XtraBars.BarItem)
+            Version.SelectedIndex = -1
+            Grabar.PerformClick()
+            Application.DoEvents()
+            Assert.Contains("Debe indicar la versión del CFD.", Answers.Texts)
+            Assert.Equal(CLS_GeneralConfigInfo.eCFDVersion.CFDI33, Configuration.GetGeneralConfig().CFDVersion)
+            Version.Text = "Cfd40"
+            CType(xFoliosTests.Part(Screen, "V"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = 2
+            Grabar.PerformClick()
             Application.DoEvents()
             Assert.DoesNotContain(Answers.Texts, Function(t) t.StartsWith("Error al guardar"))
         End Using
         Dim Saved = Configuration.GetGeneralConfig()
-        Assert.Equal(40, CInt(Saved.CFDVersion))
+        Assert.Equal(CLS_GeneralConfigInfo.eCFDVersion.CFDI40, Saved.CFDVersion)
         Assert.Equal(2, CInt(Saved.ImportProcessPrefacturas))
-        Assert.Equal(3, CInt(Saved.PSECFDI))
+        Assert.Equal(CLS_GeneralConfigInfo.ePSECFDI.SW, Saved.PSECFDI)
         ' The installation's configuration again: the tests that stamp and import read it.
         Configuration.Save(Previous)
     End Sub

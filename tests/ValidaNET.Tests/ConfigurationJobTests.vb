@@ -18,12 +18,19 @@ Public Class ConfigurationJobTests
         Assert.Contains(Codes.Rows.Cast(Of DataRow)(), Function(r) CStr(r("Parameter")) = "CEA")
     End Sub
 
+    ''' <summary>AAL: the assistant edits the CFD book, and its load reads the certificates (none: the CSD page shows) before it stops at the series' hidden table name.</summary>
     <Fact>
     Public Sub GeneralAssistantEditsTheCfdBookOfTheInstallRoutine()
         Dim Header As Object = Nothing
-        Run({"admin", "admin", "AAL"}, Sub(Window) If Window.Name <> "" Then Header = Window.Controls.Find("BookHeaderXtraUserControl_01", True).Single())
+        Dim CsdPageShown As Boolean
+        Run({"admin", "admin", "AAL"}, Sub(Window)
+                                           If Window.Name = "" Then Return
+                                           Header = Window.Controls.Find("BookHeaderXtraUserControl_01", True).Single()
+                                           CsdPageShown = CBool(Window.GetType().GetField("Pa", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Window))
+                                       End Sub)
         Assert.Equal(New LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer.CLS_Book().GetId("CFD"), CInt(Header.BookId))
         Assert.True(CType(Header.BookDataset.HeaderTable, DataTable).Columns.Contains("book_id"))
+        Assert.Equal(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoBAL().GetCertificadosTable().Rows.Count = 0, CsdPageShown)
     End Sub
 
     <Fact>

@@ -5,7 +5,7 @@ Namespace BusinessLayer
 
         Public Const FT_TIPO_COMPROBANTE_EGRESO As String = "egreso"
 
-        ''' <summary>Sentido del comprobante; los nombres de cada grupo son sinónimos.</summary>
+        ''' <summary>Sentido del comprobante; los nombres de cada grupo son sinónimos, el primero es el que listan las pantallas.</summary>
         Public Enum eCFDDirection
             Emitido = 0
             Emitidos = 0
@@ -20,6 +20,13 @@ Namespace BusinessLayer
             Recibido_DBFiscal = 4
             IMPORT = 5
         End Enum
+
+        ''' <summary>El primer nombre de cada sentido, en el orden de sus valores: la lista de sentidos de las pantallas de importación, cuyo índice es el sentido.</summary>
+        Public Shared ReadOnly Property DirectionNames As String()
+            Get
+                Return GetType(eCFDDirection).GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static).GroupBy(Function(f) CInt(f.GetValue(Nothing))).OrderBy(Function(g) g.Key).Select(Function(g) g.First().Name).ToArray()
+            End Get
+        End Property
 
         ''' <summary>Estatus de la cancelación ante el SAT.</summary>
         Public Enum eEstatusCancelacion

@@ -9,7 +9,7 @@ Namespace BusinessLayer
 
         Public Const BookName As String = "eFact_ConfiguracionPacs"
 
-        ''' <summary>Columnas del libro de PAC: su clave (la del enumerado ePSECFDI), usuario y contraseña cifrada.</summary>
+        ''' <summary>Columnas del libro de PAC: su clave (la del enumerado ePSECFDI), usuario y contraseña, tal como las guarda la pantalla del PAC.</summary>
         Friend Class CLS_PacRow
             Public Property Id As Integer
             Public Property PacCode As String
@@ -61,12 +61,12 @@ Namespace BusinessLayer
     ''' <summary>Acceso a las credenciales del PAC con el que se timbra, consulta y cancela.</summary>
     Public Class CLS_PAC_BAL
 
-        ''' <summary>Usuario y contraseña (descifrada) del PAC dado; falla si no está configurado.</summary>
+        ''' <summary>Usuario y contraseña del PAC dado, tal como los guardó su pantalla; falla si no está configurado.</summary>
         Public Shared Function GetPacCredentials(ByVal Pac As CLS_GeneralConfigInfo.ePSECFDI) As EntityObjects.CLS_Credentials_Info
             Dim row As CLS_ConfiguracionPacBAL.CLS_PacRow = CLS_ConfiguracionPacBAL.Book().GetAll("PacCode = @p0", Pac.ToString()).FirstOrDefault()
             If row Is Nothing Then Throw New Exception(String.Format("No están configuradas las credenciales del PAC {0}.", Pac))
             Return New EntityObjects.CLS_Credentials_Info With {.PacCode = row.PacCode, .Username = row.Username,
-                                                                 .Password = PROCNASA.BusinessLayer.CLS_Encryption.Decrypt(If(row.Password, ""))}
+                                                                 .Password = If(row.Password, "")}
         End Function
 
     End Class
