@@ -42,6 +42,24 @@ Public Class xFEC670011Tests
         Configuration.Save(Previous)
     End Sub
 
+    ''' <summary>
+    ''' F51's catalogue step (the wizard's finish, behind its licence page): the SAT's catalogues are downloaded from the SAT's
+    ''' catalogue service into the books the CFDI screens read (payment forms and methods, uses of the CFDI…); a second
+    ''' download keeps each key once.
+    ''' </summary>
+    <Fact>
+    Public Sub SatCatalogueDownloadFillsTheCatalogueBooks()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Rows = Function(Book As String) LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(String.Format("select Clave, Descripcion from {0} where NUM_DOC > 0",
+                       New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().GetBook(Book).HeaderTableName), LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString).Rows.Cast(Of DataRow)().ToList()
+        Call New LORVAVEX.MINETRA.Satelites.Facturak.Business.CLS_CFDIMaster().DescargarCatalogosCfdi33(Nothing)
+        Call New LORVAVEX.MINETRA.Satelites.Facturak.Business.CLS_CFDIMaster().DescargarCatalogosCfdi33(Nothing)
+        Assert.Equal("Transferencia electrónica de fondos", Rows("CFDIFormaPago").Single(Function(r) CStr(r("Clave")).Trim() = "03")("Descripcion").ToString().Trim())
+        Assert.Equal({"PPD", "PUE"}, Rows("CFDIMetodoPago").Select(Function(r) CStr(r("Clave")).Trim()).OrderBy(Function(c) c))
+        Assert.Single(Rows("CFDIUsoCfdi"), Function(r) CStr(r("Clave")).Trim() = "G03")
+        Assert.Equal("Pieza", New LORVAVEX.MINETRA.Satelites.Facturak.Business.CLS_CFDIClaveUnidadBAL().GetNombre("H87"))
+    End Sub
+
     ''' <summary>F51: the wizard opens with the company and licence it sets up, and stays on the serial key page while the licence server refuses the key.</summary>
     <Fact>
     Public Sub AccountingWizardStaysOnTheSerialKeyPageWhileTheLicenceServerRefusesIt()
