@@ -195,6 +195,9 @@ namespace SqlServerStandIn
                 case BackupDatabaseStatement b:
                     Backup(b, tokens, scope);
                     return Flow.Normal;
+                case CreateDatabaseStatement d:
+                    CreateDatabase(d, tokens);
+                    return Flow.Normal;
                 case ProcedureStatementBody p when p is CreateProcedureStatement || p is AlterProcedureStatement || p is CreateOrAlterProcedureStatement:
                     StoreProcedure(p, tokens);
                     return Flow.Normal;
@@ -506,6 +509,21 @@ namespace SqlServerStandIn
             if (exit == 0) return;
             File.Delete(path);
             throw new StandInException(errors.Trim() + "\nBACKUP DATABASE is terminating abnormally.\nT-SQL: " + Text(b, tokens));
+        }
+
+        // ---- CREATE DATABASE ------------------------------------------------------------------------------
+
+        // framework CoreFoundation Catalogs.CreateDatabase (xFEC640110's "Crear base de datos"): "CREATE DATABASE [<db>]" on the
+        // master database. As SQL Server gives each new database its system catalog, the new one gets the stand-in's (shims.mariadb.sql).
+        private void CreateDatabase(CreateDatabaseStatement d, IList<TSqlParserToken> tokens)
+        {
+            string database = d.DatabaseName.Value, current = connection.Database;
+            Server("CREATE DATABASE " + TSqlTranslator.Quote(database) + " CHARACTER SET utf8mb4 COLLATE utf8mb4_general_ci", Text(d, tokens), out _);
+            string shims;
+            using (var stream = typeof(TSqlRunner).Assembly.GetManifestResourceStream("shims.mariadb.sql"))
+            using (var reader = new StreamReader(stream)) shims = reader.ReadToEnd();
+            try { Server("USE " + TSqlTranslator.Quote(database) + ";\n" + shims, Text(d, tokens), out _); }
+            finally { Server("USE " + TSqlTranslator.Quote(current), null, out _); }
         }
 
         // ---- the server -----------------------------------------------------------------------------------

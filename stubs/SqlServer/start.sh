@@ -61,3 +61,6 @@ for db in $DATABASES; do
   for f in "$root/database/$db"/*.sql "$here/seed/$db"/*.sql; do [ -f "$f" ] && files+=("$f"); done
   mono "$exe" "Data Source=127.0.0.1,$PORT;Initial Catalog=efact_$db;User ID=$USER_;Password=$PASS" "${files[@]}"
 done
+# SQL Server's master database, through which the programs create databases, with its system catalog.
+client -e "CREATE DATABASE IF NOT EXISTS master CHARACTER SET utf8mb4 COLLATE utf8mb4_general_ci"
+mono "$exe" "Data Source=127.0.0.1,$PORT;Initial Catalog=master;User ID=$USER_;Password=$PASS" "$here/shims.mariadb.sql"
