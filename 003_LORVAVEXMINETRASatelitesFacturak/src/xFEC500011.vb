@@ -125,7 +125,7 @@ Public Class xFEC500011
 
                         ' Ensures cnxTALVIZO is set before the interface DAO is built with it.
                         VerifyInterfaseConnection()
-                        Dim Folio As String = lDocumento.dtEnc.Rows(0)("Folio")
+                        Dim Folio As String = lDocumento.dtEnc.Rows(0)("NoControl")
                         Dim DAOInterfase As New LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.Interfaces.CLS_GenericSQLInterfaseDAO(cnxTALVIZO)
 
                         ' Only a return value of exactly 1 counts as success. Any other value

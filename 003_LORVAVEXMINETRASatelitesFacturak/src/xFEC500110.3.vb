@@ -30,10 +30,10 @@ Partial Public Class xFEC500110 : Inherits eBookGeneralRibbonForm
             Else
                 If Marcador.SelectedCount > 0 Then
                     ' Column 0 of the selected row is read as the operation number. Together
-                    ' with the Serie column, it identifies the operation through its
+                    ' with the SERIEFISCAL column, it identifies the operation through its
                     ' series.
                     Dim numeroOperacion As Integer = CInt((TryCast(Marcador.GetSelectedRow(0), DataRowView)(0)))
-                    Dim serieFiscal As String = CStr((TryCast(Marcador.GetSelectedRow(0), DataRowView)(CN_SERIE)))
+                    Dim serieFiscal As String = CStr((TryCast(Marcador.GetSelectedRow(0), DataRowView)("SERIEFISCAL")))
                     Dim serieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(serieFiscal)
                     Dim OperacionInfo As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(serieInfo, numeroOperacion)
 
@@ -100,7 +100,7 @@ Partial Public Class xFEC500110 : Inherits eBookGeneralRibbonForm
 
 
                     snum = CInt(CType(Marcador.GetSelectedRow(0), DataRowView)(0))
-                    sf = CStr(CType(Marcador.GetSelectedRow(0), DataRowView)(CN_SERIE))
+                    sf = CStr(CType(Marcador.GetSelectedRow(0), DataRowView)("SERIEFISCAL"))
                     ser = oblService.GetSeriesBySerie(sf)
                     tipocomp = TipoF.GetTipoComprobante(ser.OperationType)
 
@@ -150,7 +150,7 @@ Partial Public Class xFEC500110 : Inherits eBookGeneralRibbonForm
                     If Marcador IsNot Nothing AndAlso Marcador.SelectedCount > 0 Then
 
                         Dim numeroOperacion As Integer = CInt((TryCast(Marcador.GetSelectedRow(0), DataRowView)(0)))
-                        Dim serieFiscal As String = CStr((TryCast(Marcador.GetSelectedRow(0), DataRowView)(CN_SERIE)))
+                        Dim serieFiscal As String = CStr((TryCast(Marcador.GetSelectedRow(0), DataRowView)("SERIEFISCAL")))
                         Dim serieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(serieFiscal)
                         Dim tipoComprobanteInfo As CLS_TipoComprobanteInfo = New CLS_TipoComprobanteBAL().GetTipoComprobante(serieInfo.OperationType)
                         Dim operacionInfo As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(serieInfo, numeroOperacion)

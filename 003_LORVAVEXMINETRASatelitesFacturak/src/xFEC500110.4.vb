@@ -86,7 +86,7 @@ Partial Public Class xFEC500110
 
                     For i As Integer = 0 To Me.Marcador.SelectedCount - 1
 
-                        Dim folio As Integer = TryCast(Me.Marcador.GetSelectedRow(i), DataRowView)(CN_ID_OPERACION)
+                        Dim folio As Integer = TryCast(Me.Marcador.GetSelectedRow(i), DataRowView)("Folio")
                         Dim serie As String = TryCast(Me.Marcador.GetSelectedRow(i), DataRowView)("Serie")
                         Dim objSerieInfo As CLS_SerieInfo = ObjOperacionSerieBAL.GetSeriesBySerie(serie)
                         ' Series marked OmitirFactura show a message for each such row and are
@@ -370,8 +370,8 @@ Partial Public Class xFEC500110
                                         If Not comprobanteInfo Is Nothing Then
 
                                             ' Marking the grid row tells the view that this folio
-                                            ' now has its XML (the list's IsGenerated), before posting runs.
-                                            TryCast(Me.Marcador.GetSelectedRow(i), DataRowView)("IsGenerated") = 1
+                                            ' now has its XML, before posting runs.
+                                            TryCast(Me.Marcador.GetSelectedRow(i), DataRowView)("xmlAsignado") = 1
                                             If bContabiliza Then
                                                 If ObjInfoGeneral.idCxCProcesoDeContabilizacion = 0 Then
                                                     Dim Err As String = String.Empty

@@ -51,8 +51,8 @@ Partial Public Class xFEC500110
 
                 ' The id is read as Double and passed to the dialog as is, but truncated with CInt
                 ' for the operation lookup.
-                Dim id As Double = CType(TryCast(Marcador.GetSelectedRow(0), DataRowView).Item(CN_ID_OPERACION), Double)
-                Dim serie As String = CType(TryCast(Marcador.GetSelectedRow(0), DataRowView).Item(CN_SERIE), String)
+                Dim id As Double = CType(TryCast(Marcador.GetSelectedRow(0), DataRowView).Item(My.Resources.field_id), Double)
+                Dim serie As String = CType(TryCast(Marcador.GetSelectedRow(0), DataRowView).Item(My.Resources.field_Serie_Fecha), String)
                 Dim serieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(serie)
                 Dim operacion = New CLS_OperacionBAL().GetOperacion(serieInfo, CInt(id))
                 Dim tipocomprobante = New CLS_TipoComprobanteBAL(), TipoComprobanteInfo = New CLS_TipoComprobanteInfo
@@ -189,8 +189,8 @@ Partial Public Class xFEC500110
             _DataView = New DataView(_Operations)
             ' Only rows being sent or already sent to recurring invoicing are shown. Single quotes
             ' in ViewSeries are doubled to keep the filter expression valid. Like '*x' matches
-            ' Serie values that end with ViewSeries.
-            _DataView.RowFilter = "Estatus in ('Enviando a Facturas Fijas','Enviado a Facturas Fijas')" & IIf(ViewSeries <> String.Empty, String.Format(" and Serie Like '*{0}'", Replace(ViewSeries, "'", "''")), String.Empty)
+            ' Serie_Fecha values that end with ViewSeries.
+            _DataView.RowFilter = "Estatus in ('Enviando a Facturas Fijas','Enviado a Facturas Fijas')" & IIf(ViewSeries <> String.Empty, String.Format(" and Serie_Fecha Like '*{0}'", Replace(ViewSeries, "'", "''")), String.Empty)
             xtraGridComprasGenerarFiscales.DataSource = _DataView
             System.Windows.Forms.Application.DoEvents()
         Catch ex As Exception

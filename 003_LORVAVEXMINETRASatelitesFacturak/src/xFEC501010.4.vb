@@ -26,10 +26,10 @@ Partial Public Class xFEC501010
                     ' Lets the bar paint before the loop holds the UI thread.
                     Application.DoEvents()
                     For Row As Integer = 0 To ga.SelectedCount - 1
-                        ' Column 0 holds the operation ID and the Serie column the series name.
-                        ' The series is looked up to find the book the operation belongs to.
+                        ' Column 0 holds the operation ID and column 1 the series name. The
+                        ' series is looked up to find the book the operation belongs to.
                         Dim operationID As Double = CDbl((TryCast(ga.GetSelectedRow(Row), DataRowView))(0))
-                        Dim serieName As String = CStr((TryCast(ga.GetSelectedRow(Row), DataRowView))("Serie"))
+                        Dim serieName As String = CStr((TryCast(ga.GetSelectedRow(Row), DataRowView))(1))
                         Dim serieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(serieName)
                         Call New CLS_OperacionBAL().Delete(serieInfo.BookId, CInt(operationID))
                         Me.XtraProgressControl.PerformStep()
@@ -64,7 +64,7 @@ Partial Public Class xFEC501010
             End If
 
             Dim operationId As Integer = CInt((TryCast(ga.GetSelectedRow(0), DataRowView))(0))
-            Dim serie As String = CStr((TryCast(ga.GetSelectedRow(0), DataRowView))("Serie"))
+            Dim serie As String = CStr((TryCast(ga.GetSelectedRow(0), DataRowView))(1))
             ' The modal dialog is disposed once it closes.
             Using cancelProcess As New xFED100010
                 cancelProcess.OperationID = operationId
@@ -93,7 +93,7 @@ Partial Public Class xFEC501010
             End If
 
             Dim operationId As Integer = CInt((TryCast(ga.GetSelectedRow(0), DataRowView))(0))
-            Dim serie As String = CStr((TryCast(ga.GetSelectedRow(0), DataRowView))("Serie"))
+            Dim serie As String = CStr((TryCast(ga.GetSelectedRow(0), DataRowView))(1))
             Using cancelProcess As New xFED100010
                 cancelProcess.OperationID = operationId
                 cancelProcess.SerieName = serie

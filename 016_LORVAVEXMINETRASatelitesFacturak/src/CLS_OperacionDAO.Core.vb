@@ -76,7 +76,10 @@ Partial Public Class CLS_OperacionDAO
             .Subtotal = Number(Row, "TOT_Importe") : .DescuentoImporte = Number(Row, "Descuento") : .TasaIva = Number(Row, "numIVA")
             .TotalIva = Number(Row, "IVACalculado") : .TotalImporte = Number(Row, "TotalaPagar")
             .Observaciones1 = Text(Row, "Observaciones") : .Observaciones2 = Text(Row, "Observaciones2") : .Observaciones3 = Text(Row, "Observaciones3")
-            .Observaciones4 = Text(Row, "Observaciones4")
+            .Observaciones4 = Text(Row, "Observaciones4") : .Observaciones5 = Text(Row, "Observaciones5") : .NumCtaPago = Text(Row, "NumCtaPago")
+            .ISHImporte = Number(Row, "ISHimporte") : .ExtraNumerico1 = Number(Row, "ExtraNumerico1") : .ExtraNumerico2 = Number(Row, "ExtraNumerico2")
+            .ExtraNumerico3 = Number(Row, "ExtraNumerico3") : .PeriodicidadSAT = Text(Row, "PeriodicidadSAT") : .MesesSAT = Text(Row, "MesesSAT")
+            .AnioSAT = Text(Row, "AnioSAT") : .ExportacionSAT = Text(Row, "ExportacionSAT")
             .UUIDCFDIRelacionado = Text(Row, "UUIDCFDIRelacionado") : .TipoRelacionCFDIRelacionado = Text(Row, "TipoRelacionCFDIRelacionado")
             .IsGenerated = Number(Row, "IsGenerated") <> 0 OrElse String.Equals(Text(Row, "IsGenerated"), "True", StringComparison.OrdinalIgnoreCase)
             .UUID = Text(Row, "UUID") : .FolioNumber = Column(Row, "FolioNumber")?.ToString()
@@ -107,7 +110,11 @@ Partial Public Class CLS_OperacionDAO
                 New CLS_FieldValues("TOT_Importe", .Subtotal, n), New CLS_FieldValues("TotalaPagar", .TotalImporte, n), New CLS_FieldValues("IVACalculado", .TotalIva, n),
                 New CLS_FieldValues("Observaciones", .Observaciones1), New CLS_FieldValues("Observaciones2", .Observaciones2), New CLS_FieldValues("Observaciones3", .Observaciones3),
                 New CLS_FieldValues("Observaciones4", .Observaciones4), New CLS_FieldValues("UUIDCFDIRelacionado", .UUIDCFDIRelacionado),
-                New CLS_FieldValues("TipoRelacionCFDIRelacionado", .TipoRelacionCFDIRelacionado)}
+                New CLS_FieldValues("TipoRelacionCFDIRelacionado", .TipoRelacionCFDIRelacionado), New CLS_FieldValues("UsoCFDI", .UsoCFDI),
+                New CLS_FieldValues("RegimenFiscalReceptor", .Receptor.RegimenFiscalReceptor), New CLS_FieldValues("NumCtaPago", .NumCtaPago),
+                New CLS_FieldValues("Observaciones5", .Observaciones5), New CLS_FieldValues("ISHimporte", .ISHImporte, n), New CLS_FieldValues("ExtraNumerico1", .ExtraNumerico1, n),
+                New CLS_FieldValues("ExtraNumerico2", .ExtraNumerico2, n), New CLS_FieldValues("ExtraNumerico3", .ExtraNumerico3, n), New CLS_FieldValues("PeriodicidadSAT", .PeriodicidadSAT),
+                New CLS_FieldValues("MesesSAT", .MesesSAT), New CLS_FieldValues("AnioSAT", .AnioSAT), New CLS_FieldValues("ExportacionSAT", .ExportacionSAT)}
         End With
     End Function
 
@@ -194,7 +201,12 @@ Partial Public Class CLS_OperacionDAO
         New String() {"IsCancelled", "int"}, New String() {"CancelledOn", "datetime"}, New String() {"IsCancelledonSAT", "int"}, New String() {"CancelledOnSAT", "datetime"},
         New String() {"FolioFiscalOrig", "nvarchar(50)"}, New String() {"SerieFolioFiscalOrig", "nvarchar(50)"}, New String() {"FechaFolioFiscalOrig", "datetime"},
         New String() {"MontoFolioFiscalOrig", "decimal(18,6)"}, New String() {"ComprobanteBookId", "int"}, New String() {"ComprobanteId", "int"}, New String() {"FechaTimbrado", "datetime"},
-        New String() {"InvoiceDate", "datetime"}, New String() {"cxcFolioPoliza", "nvarchar(50)"}, New String() {"cxcFolioPolizaCanc", "nvarchar(50)"}}
+        New String() {"InvoiceDate", "datetime"}, New String() {"cxcFolioPoliza", "nvarchar(50)"}, New String() {"cxcFolioPolizaCanc", "nvarchar(50)"},
+        New String() {"UsoCFDI", "nvarchar(10)"}, New String() {"RegimenFiscalReceptor", "nvarchar(10)"}, New String() {"NumCtaPago", "nvarchar(50)"},
+        New String() {"Observaciones5", "nvarchar(1000)"}, New String() {"ISHimporte", "decimal(18,6)"}, New String() {"ExtraNumerico1", "decimal(18,6)"},
+        New String() {"ExtraNumerico2", "decimal(18,6)"}, New String() {"ExtraNumerico3", "decimal(18,6)"}, New String() {"PeriodicidadSAT", "nvarchar(10)"},
+        New String() {"MesesSAT", "nvarchar(10)"}, New String() {"AnioSAT", "nvarchar(10)"}, New String() {"ExportacionSAT", "nvarchar(10)"},
+        New String() {"Estatus", "nvarchar(100)"}, New String() {"Mostrar", "int"}, New String() {"fha_cambio", "datetime"}}
 
     ''' <summary>Agrega a la tabla de encabezado del libro las columnas de operación que le falten. Devuelve cuántas agregó.</summary>
     Private Function CheckFieldsHeader(ByVal BookName As String, ByVal TemplateId As Integer) As Integer

@@ -17,17 +17,17 @@ Public Class xFEC1130010Tests
         Return New CLS_SerieBAL().GetSeriesBySerie("AAPAG")
     End Function
 
-    ''' <summary>F20: the capture opens with the payment operation of its complement saved in the payments series, and adds the complement's payment rows.</summary>
+    ''' <summary>F20: the capture opens with the payment operation of its complement for the payments series, unsaved, and adds the complement's payment rows.</summary>
     <Fact>
     Public Sub CaptureOpensWithItsPaymentOperationAndAddsPayments()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Serie As CLS_SerieInfo = PaymentsSeries()
+        PaymentsSeries()
         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC1130010")
             Screen.Show()
             Application.DoEvents()
             Dim Operacion As CLS_OperacionInfo = CType(Screen, xFEC1130010).OperacionPago
-            Assert.True(Operacion.Id > 0)
-            Assert.Equal("AAPAG", New CLS_OperacionBAL().GetOperacion(Serie, Operacion.Id).FolioSerie)
+            ' Opening saves nothing: the payment operation is saved when its payment is stamped.
+            Assert.Equal({"AAPAG", "0"}, {Operacion.FolioSerie, CStr(Operacion.Id)})
             CType(xFoliosTests.Part(Screen, "bcConsultar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
             CType(xFoliosTests.Part(Screen, "bcConsultar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
             Dim Complementos = CType(CType(xFoliosTests.Part(Screen, "GridControl_DatosGeneralesComplemento"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)

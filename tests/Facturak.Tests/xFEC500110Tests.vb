@@ -11,8 +11,8 @@ Public Class xFEC500110Tests
     <Fact>
     Public Sub ListShowsOperationsSentToFixedInvoicesAndDeletesThem()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Sent As Integer = xFEC501010Tests.PendingOperation("GFI", "Estatus", New CLS_FieldValues("Estatus", "Enviando a Facturas Fijas"))
-        Dim Other As Integer = xFEC501010Tests.PendingOperation("GFI", "Estatus", New CLS_FieldValues("Estatus", "Pendiente"))
+        Dim Sent As Integer = xFEC501010Tests.PendingOperation("GFI", New CLS_FieldValues("Estatus", "Enviando a Facturas Fijas"))
+        Dim Other As Integer = xFEC501010Tests.PendingOperation("GFI", New CLS_FieldValues("Estatus", "Pendiente"))
         xFEC501010Tests.WithSerieOfUser("GFI",
             Sub()
                 Dim GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
@@ -37,32 +37,24 @@ Public Class xFEC500110Tests
             End Sub)
     End Sub
 
-    ''' <summary>F09: the checked operation being sent to the fixed invoices is generated: stamped by the PAC into the month's comprobante book, the operation generated with its UUID, and the list no longer shows it.</summary>
+    ''' <summary>F09, on an installation with no FieldsOperation: the checked operation being sent to the fixed invoices is generated: stamped by the PAC into the month's comprobante book, the operation generated with its UUID, and the list no longer shows it.</summary>
     <Fact>
     Public Sub CheckedOperationIsGeneratedAndStamped()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("GSA", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
-        xFED140010Tests.VerifyBook(New CLS_Book().GetBook(Serie.BookId).Name, "RegimenFiscalReceptor:TEXTO")
-        ' The list's union reads Estatus from every series' book.
-        For Each Book As CLS_BookInfo In New CLS_SerieBAL().GetSeriesComprobantes().Select(Function(x) New CLS_Book().GetBook(x.BookId)).Where(Function(b) b IsNot Nothing)
-            xFED140010Tests.VerifyBook(Book.Name, "Estatus:TEXTO")
-        Next
         If New CLS_ClienteBAL().GetClienteByRfc("XAXX010101000") Is Nothing Then Call New CLS_ClienteBAL().Save(New CLS_ClienteInfo With {.ClaveCliente = "PUBGRAL", .Rfc = "XAXX010101000", .RazonSocial = "PUBLICO EN GENERAL", .RegimenFiscalReceptor = "616", .UsoCFDI = "S01"})
         ' The insurance book whose first document tells the generation how it posts (installed with the accounting).
         If New CLS_BookDataset("Seguros", "NUM_DOC = 1").HeaderTable.Rows.Count = 0 Then Functions.InsertinBook("Seguros", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cve_Movto", "Definitivo")}, Nothing)
         Dim Folio As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "PUBLICO EN GENERAL"),
-                                                                                                  New CLS_FieldValues("RegimenFiscalReceptor", "616"), New CLS_FieldValues("CodigoPostal", "42501"), New CLS_FieldValues("IsGenerated", 0),
+                                                                                                  New CLS_FieldValues("CodigoPostal", "42501"), New CLS_FieldValues("IsGenerated", 0),
                                                                                                   New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE"),
                                                                                                   New CLS_FieldValues("Estatus", "Enviando a Facturas Fijas")},
                                                   New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 1), New CLS_FieldValues("ValorUnitario", 100),
                                                                                                                                  New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("IVA", 16)}})
         xFEC501010Tests.WithSerieOfUser("GSA",
             Sub()
-                Dim GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
-                GeneralConfig.FieldsOperation = "Estatus&Estatus"
-                Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
                 xFEC500010Tests.WithStamping(
                     Sub()
                         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC500110")
@@ -83,6 +75,9 @@ Public Class xFEC500110Tests
                         Assert.Equal(New CLS_Book().GetId("eFact_Cfds" & Today.ToString("yyyyMM")), Comprobante.ComprobanteBookId)
                         Assert.Equal(Comprobante.UUID, Operacion.UUID)
                         Assert.Contains(String.Format("UUID=""{0}""", Comprobante.UUID), Comprobante.CFDXML)
+                        ' The general public with no regime or use of its own is stamped with 616 and S01.
+                        Assert.Contains("RegimenFiscalReceptor=""616""", Comprobante.CFDXML)
+                        Assert.Contains("UsoCFDI=""S01""", Comprobante.CFDXML)
                         Assert.Equal(116D, CDec(Comprobante.Total))
                     End Sub)
             End Sub)

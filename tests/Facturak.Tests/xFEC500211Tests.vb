@@ -9,16 +9,6 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>The hotel pre-invoice edition (002's xFEC500211) over a pre-invoice of an OnQ series book, on the stand-in.</summary>
 Public Class xFEC500211Tests
 
-    ''' <summary>A book with the given header (E) and detail (D) fields, as name:type (TEXTO, NUMERO, FECHA).</summary>
-    Private Shared Sub VerifyBook(ByVal BookName As String, ByVal ParamArray Fields() As String)
-        Dim Template As New CLS_Template With {.Version = "1.0.0.0", .Description = BookName, .Fields = New CLS_Template_Field_Collection}
-        For Each Field As String In Fields
-            Dim Parts() As String = Field.Split(":"c)
-            Template.Fields.Add(New CLS_Template_Fields With {.SectionType = Parts(0)(0), .FieldName = Parts(1), .FieldType = Parts(2), .Description = Parts(1), .Length = 200, .Width = 100})
-        Next
-        Call New CLS_Book().VerifyBookStruct(New CLS_BookStructure("Facturak", New CLS_BookInfo With {.Name = BookName, .Description = BookName, .Status = 0}, BookName, Template), False)
-    End Sub
-
     ''' <summary>F06: the edited customer data of a pre-invoice are saved to its document, with the use of CFDI of a named customer, outside the OnQ import mode too.</summary>
     <Fact>
     Public Sub EditedPreInvoiceIsSavedToItsDocument()
@@ -31,23 +21,16 @@ Public Class xFEC500211Tests
         End If
         Dim Clientes As New CLS_ClienteBAL
         If Clientes.GetClienteByRfc("AAA010101AAA") Is Nothing Then Clientes.Save(New CLS_ClienteInfo With {.Rfc = "AAA010101AAA", .RazonSocial = "Huésped", .RegimenFiscalReceptor = "612"})
-        For Each Catalogo As String In {"CFDIMetodoPago", "CFDIFormaPago", "CFDIUsoCfdi"}
-            VerifyBook(Catalogo, "E:Clave:TEXTO", "E:Descripcion:TEXTO")
-        Next
-        Dim Texts As String() = {"RFC", "NombreComercial", "RazonSocial", "RegimenFiscalReceptor", "CondicionesPago", "UsoCFDI", "NumCtaPago", "Calle", "Colonia", "NoExterior",
-                                 "NoInterior", "Municipio", "Estado", "Pais", "CodigoPostal", "Observaciones", "Observaciones2", "Observaciones3", "Observaciones4", "Observaciones5",
-                                 "Email", "FormaDePago", "MetodoDePago", "ClaveCliente", "PeriodicidadSAT", "MesesSAT", "AnioSAT", "ExportacionSAT", "NoDeOrden"}
-        Dim Numbers As String() = {"ISHimporte", "TOT_Importe", "IVACalculado", "TotalAPagar", "ExtraNumerico1", "ExtraNumerico2", "ExtraNumerico3", "Descuento"}
-        VerifyBook("eFact_SHOTT09", Texts.Select(Function(f) "E:" & f & ":TEXTO").Concat(Numbers.Select(Function(f) "E:" & f & ":NUMERO")).Concat(
-                   {"E:fha_cambio:FECHA", "D:ClaveProdServ:TEXTO", "D:Descripcion:TEXTO", "D:ClaveUnidad:TEXTO", "D:ObjetoImpuesto:TEXTO", "D:Medida:TEXTO", "D:ObservacionesDET:TEXTO",
-                    "D:Cantidad:NUMERO", "D:ValorUnitario:NUMERO", "D:Importe:NUMERO", "D:ExtraNumericoDET1:NUMERO"}).ToArray())
-        Dim Header As New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "AAA010101AAA"), New CLS_FieldValues("RazonSocial", "Huésped"), New CLS_FieldValues("UsoCFDI", "S01"),
-                                                        New CLS_FieldValues("Observaciones4", "14/12/2026"), New CLS_FieldValues("Observaciones5", "15/12/2026")}
-        Header.AddRange(Numbers.Select(Function(f) New CLS_FieldValues(f, 0D, FieldType.decimal_data)))
-        Dim Detail As New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Descripcion", "Hospedaje"),
-                                                                 New CLS_FieldValues("Cantidad", 1D, FieldType.decimal_data), New CLS_FieldValues("Importe", 1000D, FieldType.decimal_data)}}
-        Dim NumDoc As Integer = Functions.InsertinBook("eFact_SHOTT09", Header, Detail, Connection)
-        Dim Book As CLS_BookInfo = New CLS_Book().GetBook("eFact_SHOTT09")
+        ' The hotel series saved with its operations book, and its guest's pre-invoice saved through the operations' business class.
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("HOTT", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        Dim PreFactura As New CLS_OperacionInfo With {.UsoCFDI = "S01", .Observaciones4 = "12/14/2026", .Observaciones5 = "12/15/2026"}
+        PreFactura.Receptor.Rfc = "AAA010101AAA"
+        PreFactura.Receptor.RazonSocial = "Huésped"
+        PreFactura.Detalle.Add(New LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.CLS_OperacionDetalleInfo With {.Descripcion = "Hospedaje", .Cantidad = 1, .ValorUnitario = 1000, .Importe = 1000})
+        Dim NumDoc As Integer = New CLS_OperacionBAL().Save(Serie, PreFactura)
+        Dim Book As CLS_BookInfo = New CLS_Book().GetBook(Serie.BookId)
 
         Dim GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
         Dim Process As Integer = GeneralConfig.ImportProcessPrefacturas

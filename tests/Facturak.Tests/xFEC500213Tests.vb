@@ -16,7 +16,7 @@ Public Class xFEC500213Tests
             Functions.UpdateinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, New List(Of CLS_FieldValues) From {New CLS_FieldValues("SerieBoletos", "PFB")}, Nothing, New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId(), Connection)
         End If
         Dim Boletos As String = New Interfaces.CLS_GalbedexOnQBAL().LoadGeneralConfiguracion().SerieBoletos.Trim()
-        Dim Folio As Integer = xFEC501010Tests.PendingOperation(Boletos, "Observaciones1")
+        Dim Folio As Integer = xFEC501010Tests.PendingOperation(Boletos)
         Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(Boletos)
         Call New CLS_OperacionDAO().CheckFields(New CLS_Book().GetBook(Serie.BookId).Name)
         Call New CLS_ProductoBAL().SaveToFillCatalog({New With {.Clave = "HOSPEDAJE", .Descripcion = "Hospedaje"}})

@@ -7,17 +7,8 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>The CFDI pending list (xFEC501010) over the pending operations of the series, on the stand-in.</summary>
 Public Class xFEC501010Tests
 
-    ''' <summary>A book of the given header fields, as name:type (TEXTO, NUMERO).</summary>
-    Private Shared Sub VerifyBook(ByVal Name As String, ByVal ParamArray Fields() As String)
-        Dim Template As New CLS_Template With {.Version = "1.0.0.0", .Description = Name, .Fields = New CLS_Template_Field_Collection}
-        For Each Field As String In Fields
-            Template.Fields.Add(New CLS_Template_Fields With {.SectionType = "E"c, .FieldName = Field.Split(":"c)(0), .Description = Field.Split(":"c)(0), .FieldType = Field.Split(":"c)(1), .Length = 200, .Width = 100})
-        Next
-        Call New CLS_Book().VerifyBookStruct(New CLS_BookStructure("Facturak", New CLS_BookInfo With {.Name = Name, .Description = Name, .ActualFolio = 1, .InitialFolio = 1}, Name, Template), False)
-    End Sub
-
-    ''' <summary>A pending operation (IsGenerated 0) of series Serie (an invoice series, saved with its book), whose book has Extra (which every series' book gets), with the header values given.</summary>
-    Friend Shared Function PendingOperation(ByVal Serie As String, ByVal Extra As String, ByVal ParamArray Values() As CLS_FieldValues) As Integer
+    ''' <summary>A pending operation (IsGenerated 0) of series Serie (an invoice series, saved with its book), with the header values given.</summary>
+    Friend Shared Function PendingOperation(ByVal Serie As String, ByVal ParamArray Values() As CLS_FieldValues) As Integer
         ' The series and general configuration books, as the installation creates them.
         For Each Installed As CLS_BookStructure In {New CLS_SerieBAL().GetSeriesBookStructure("Facturak"), New CLS_GeneralConfigBAL().GetBookStructure("Facturak")}
             Call New CLS_Book().VerifyBookStruct(Installed, False)
@@ -25,9 +16,6 @@ Public Class xFEC501010Tests
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
         If New CLS_SerieBAL().GetSeriesBySerie(Serie) Is Nothing Then Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = Serie, .OperationType = Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id, .Active = True, .FirstFolio = 1, .LastFolio = 50, .NextFolio = 1}, True)
-        For Each Book As CLS_BookInfo In New CLS_SerieBAL().GetSeriesComprobantes().Select(Function(x) New CLS_Book().GetBook(x.BookId)).Where(Function(b) b IsNot Nothing)
-            VerifyBook(Book.Name, Extra & ":TEXTO")
-        Next
         Dim Header As New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "Público en general"), New CLS_FieldValues("IsGenerated", "0")}
         Header.AddRange(Values)
         Return Functions.InsertinBook(New CLS_SerieBAL().GetSeriesBySerie(Serie).BookId, Header, Nothing)
@@ -54,17 +42,14 @@ Public Class xFEC501010Tests
         Return CType(Grid.DataSource, DataView).Cast(Of DataRowView)().Where(Function(r) CStr(r("Serie")) = Serie AndAlso CInt(r("NUM_DOC")) = NumDoc).ToList()
     End Function
 
-    ''' <summary>F10: the list shows the pending operations that aren't hidden (Mostrar 1), and its delete button takes the checked one out.</summary>
+    ''' <summary>F10: on an installation with no FieldsOperation, the list shows the pending operations that aren't hidden (Mostrar 1), and its delete button takes the checked one out.</summary>
     <Fact>
     Public Sub PendingListShowsAndDeletesOperations()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Shown As Integer = PendingOperation("PEN", "Mostrar", New CLS_FieldValues("Mostrar", "0"))
-        Dim Hidden As Integer = PendingOperation("PEN", "Mostrar", New CLS_FieldValues("Mostrar", "1"))
+        Dim Shown As Integer = PendingOperation("PEN")
+        Dim Hidden As Integer = PendingOperation("PEN", New CLS_FieldValues("Mostrar", 1D, LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.decimal_data))
         WithSerieOfUser("PEN",
             Sub()
-                Dim GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
-                GeneralConfig.FieldsOperation = "Mostrar&Mostrar"
-                Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
                 Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC501010")
                     Screen.Show()
                     Application.DoEvents()

@@ -28,6 +28,7 @@ Namespace BusinessLayer
             {"PER040", {"Nombre"}},
             {"iProjectVariables", {"ModuleId", "Name", "TextoValue", "#NumeroValue"}},
             {"FER130", {"Nombre"}},
+            {"CFDIMetodoPago", {"Clave", "Descripcion"}}, {"CFDIFormaPago", {"Clave", "Descripcion"}}, {"CFDIUsoCfdi", {"Clave", "Descripcion"}},
             {"eConfigGral", {"CveCtaIva16", "CveCtaIvaTrasladado", "CveCtaIvaTrasladado16", "AfectaIVAenPagosCxC", "AfectaIVAenChequesCxP", "FacturasAPolizasDolares",
                              "CveCtaDolaresComplem", "CveCtaUtilidadPerdidaDolares", "CveCtaUtilidadUSD", "CveCtaPerdidaUSD", "CxCContabilizaCtasOrden", "CtaDevengarOrden",
                              "CtaBancoOrden", "CtaClienteOrden"}},

@@ -17,6 +17,9 @@ Namespace BusinessLayer
             If OperacionInfo.Detalle Is Nothing OrElse OperacionInfo.Detalle.Count = 0 Then Throw New Exception("No se han indicado conceptos [DETALLE] para la factura.")
             Dim fecha As Date = If(OperacionInfo.InvoiceDate = Date.MinValue, Now, OperacionInfo.InvoiceDate)
             Dim moneda As String = If(String.IsNullOrEmpty(OperacionInfo.Moneda), "MXN", OperacionInfo.Moneda)
+            ' El público en general, sin régimen ni uso dados, lleva el 616 y el S01, como en xFEC500210 y xFEC500213.
+            Dim publico As Boolean = OperacionInfo.Receptor.Rfc = "XAXX010101000"
+            Dim uso As String = If(String.IsNullOrEmpty(OperacionInfo.UsoCFDI), OperacionInfo.Receptor.UsoCFDI, OperacionInfo.UsoCFDI)
             Dim c As New Comprobante With {
                 .Serie = SerieInfo.Serie, .Folio = CStr(SerieInfo.NextFolio),
                 .Fecha = New Date(fecha.Year, fecha.Month, fecha.Day, Now.Hour, Now.Minute, Now.Second),
@@ -30,9 +33,9 @@ Namespace BusinessLayer
                 .Receptor = New ComprobanteReceptor With {
                     .Rfc = OperacionInfo.Receptor.Rfc, .Nombre = OperacionInfo.Receptor.RazonSocial,
                     .DomicilioFiscalReceptor = If(String.IsNullOrEmpty(OperacionInfo.Receptor.CodigoPostal), OperacionInfo.Receptor.DomicilioFical.CodigoPostal, OperacionInfo.Receptor.CodigoPostal),
-                    .RegimenFiscalReceptor = OperacionInfo.Receptor.RegimenFiscalReceptor,
+                    .RegimenFiscalReceptor = If(publico AndAlso String.IsNullOrEmpty(OperacionInfo.Receptor.RegimenFiscalReceptor), "616", OperacionInfo.Receptor.RegimenFiscalReceptor),
                     .ResidenciaFiscal = NullIfEmpty(OperacionInfo.ResidenciaFiscal), .NumRegIdTrib = NullIfEmpty(OperacionInfo.NumRegIdTrib),
-                    .UsoCFDI = If(String.IsNullOrEmpty(OperacionInfo.UsoCFDI), OperacionInfo.Receptor.UsoCFDI, OperacionInfo.UsoCFDI)}}
+                    .UsoCFDI = If(publico AndAlso String.IsNullOrEmpty(uso), "S01", uso)}}
 
             If OperacionInfo.Receptor.Rfc = "XAXX010101000" AndAlso Not String.IsNullOrEmpty(OperacionInfo.PeriodicidadSAT) Then
                 c.InformacionGlobal = New ComprobanteInformacionGlobal With {.Periodicidad = OperacionInfo.PeriodicidadSAT, .Meses = OperacionInfo.MesesSAT, .Año = CInt(Val(OperacionInfo.AnioSAT))}

@@ -57,15 +57,22 @@ Namespace BusinessLayer
             Return m_OperacionDAO.UpdateStatusGenerado(OperacionInfo, OperacionInfo.UUID)
         End Function
 
-        ''' <summary>Las operaciones pendientes de las series dadas por su Id (Nothing: de todas), con las columnas extra.</summary>
+        ''' <summary>
+        ''' Las operaciones pendientes de las series dadas por su Id (Nothing: de todas), con las columnas extra, con Estatus y Mostrar
+        ''' de su libro (los que filtran las pantallas: Estatus, el estado en texto o, sin él, "0", pendiente; Mostrar, 0 si no lo tiene),
+        ''' y con la serie como segunda columna.
+        ''' </summary>
         Public Function GetOperacionesPendientesTable(ByVal CamposExtra As String, ByVal SeriesId As List(Of Integer)) As DataTable
             Dim SkipSeriesId As List(Of Integer) = Nothing
             If SeriesId IsNot Nothing Then SkipSeriesId = New CLS_SerieBAL().GetSeriesComprobantes().Select(Function(s) s.Id).Where(Function(id) Not SeriesId.Contains(id)).ToList()
-            Dim Lista As DataTable = m_OperacionDAO.GetOperacionesTable(False, CamposDeLaUnion(CamposExtra, SkipSeriesId), SkipSeriesId)
+            Dim Lista As DataTable = m_OperacionDAO.GetOperacionesTable(False, CamposDeLaUnion(CamposExtra & ",Estatus,Mostrar", SkipSeriesId), SkipSeriesId)
             If Lista Is Nothing Then Return Nothing
+            ConTipo(Lista, "Estatus", GetType(String), Function(r) If(String.IsNullOrEmpty(r("Estatus").ToString()), "0", r("Estatus").ToString()))
+            ConTipo(Lista, "Mostrar", GetType(Integer), Function(r) CInt(Val(r("Mostrar").ToString())))
             For i As Integer = 0 To NombresDeLista.GetUpperBound(0)
                 If Not Lista.Columns.Contains(NombresDeLista(i, 0)) Then Lista.Columns.Add(NombresDeLista(i, 0), Lista.Columns(NombresDeLista(i, 1)).DataType, "[" & NombresDeLista(i, 1) & "]")
             Next
+            Lista.Columns("Serie").SetOrdinal(1)
             ' Tipo (y Desc_Tipo_MM): el tipo de comprobante de la serie de cada operación; Emisor.RazonSocial: la empresa que las emite.
             Dim Tipos As Dictionary(Of String, String) = New CLS_SerieBAL().GetSeriesComprobantes().GroupBy(Function(s) s.Serie.Trim()).
                 ToDictionary(Function(g) g.Key, Function(g) New CLS_TipoComprobanteBAL().GetTipoComprobante(g.First().OperationType)?.Descripcion)
@@ -77,36 +84,56 @@ Namespace BusinessLayer
             If Not Lista.Columns.Contains("Emisor.RazonSocial") Then Lista.Columns.Add(New DataColumn("Emisor.RazonSocial", GetType(String)) With {.DefaultValue = New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo()?.RazonSocial})
             ' Timbrado: la generación marca aquí la operación que timbró.
             If Not Lista.Columns.Contains("Timbrado") Then Lista.Columns.Add(New DataColumn("Timbrado", GetType(Integer)) With {.DefaultValue = 0})
+            ' xmlAsignado: la generación de xFEC500110 marca aquí la operación que ya tiene su XML.
+            If Not Lista.Columns.Contains("xmlAsignado") Then Lista.Columns.Add(New DataColumn("xmlAsignado", GetType(Integer)) With {.DefaultValue = 0})
+            Lista.AcceptChanges()
             Return Lista
         End Function
 
         ''' <summary>Los nombres con los que las rejillas de las pantallas leen las columnas de la lista de operaciones pendientes.</summary>
         Private Shared ReadOnly NombresDeLista As String(,) = {{"Folio", "NUM_DOC"}, {"IDCFDI", "NUM_DOC"}, {"Folio_MM", "NUM_DOC"}, {"Fecha", "FHA_ALTA"}, {"InvoiceDate", "FHA_ALTA"},
             {"Receptor", "RazonSocial"}, {"Receptor.RazonSocial", "RazonSocial"}, {"Nombre_Cte", "RazonSocial"}, {"Num_Cte", "RFC"}, {"Total", "TotalaPagar"},
-            {"Importe_MN", "TotalaPagar"}, {"Import_MN", "TOT_Importe"}, {"Estatus", "IsGenerated"}, {"Proveedor", "RazonSocial"}, {"Identificacion", "RFC"},
-            {"FechaComprobante", "FHA_ALTA"}, {"TotalComercial", "TOT_Importe"}, {"TotalImpuesto", "IVACalculado"}}
+            {"Importe_MN", "TotalaPagar"}, {"Import_MN", "TOT_Importe"}, {"Proveedor", "RazonSocial"}, {"Identificacion", "RFC"},
+            {"FechaComprobante", "FHA_ALTA"}, {"TotalComercial", "TOT_Importe"}, {"TotalImpuesto", "IVACalculado"},
+            {"Id", "NUM_DOC"}, {"SERIEFISCAL", "Serie"}, {"Serie_Fecha", "Serie"}}
+
+        ''' <summary>Reemplaza, en su lugar, la columna Nombre de la lista por una del tipo dado con el valor que Valor da a cada renglón.</summary>
+        Private Shared Sub ConTipo(ByVal Lista As DataTable, ByVal Nombre As String, ByVal Tipo As Type, ByVal Valor As Func(Of DataRow, Object))
+            Dim Columna As New DataColumn(Nombre & "_", Tipo)
+            Lista.Columns.Add(Columna)
+            For Each Row As DataRow In Lista.Rows
+                Row(Columna) = Valor(Row)
+            Next
+            Columna.SetOrdinal(Lista.Columns(Nombre).Ordinal)
+            Lista.Columns.Remove(Nombre)
+            Columna.ColumnName = Nombre
+        End Sub
 
         ''' <summary>Las columnas que la unión de los libros de operaciones ya trae.</summary>
         Private Shared ReadOnly ColumnasDeLaUnion As String() = {"NUM_DOC", "FHA_ALTA", "USUARIO", "ULTIMOUSR", "RFC", "RazonSocial", "Municipio", "Estado", "ExpedidoEn", "TOT_Importe",
             "IVACalculado", "TotalaPagar", "NoControl", "IsGenerated", "BookId", "Moneda", "Paridad", "Departamento", "Serie", "Huesped", "Habitacion", "Referencia", "Observaciones9"}
 
         ''' <summary>
-        ''' Los campos extra como los toma la unión de los libros de operaciones de las series: un campo simple ("campo" o
-        ''' "alias.campo") por su nombre cuando todos esos libros lo tienen, vacío (NULL) con su nombre cuando alguno no; los que
-        ''' la unión ya trae se omiten; las expresiones quedan como vienen.
+        ''' Los campos extra como los toma la unión de los libros de operaciones de las series (los que la unión lee): un campo ("campo", "alias.campo",
+        ''' "[campo] as [nombre]" o "[nombre] = campo") con su nombre cuando todos esos libros lo tienen, vacío (NULL) con su nombre
+        ''' cuando alguno no; los nombres que la unión ya trae, o que ya se dieron, se omiten; las expresiones quedan como vienen.
         ''' </summary>
         Private Shared Function CamposDeLaUnion(ByVal CamposExtra As String, ByVal SkipSeriesId As List(Of Integer)) As String
             If String.IsNullOrWhiteSpace(CamposExtra) Then Return ""
             Dim Libros As List(Of DataTable) = New CLS_SerieBAL().GetSeriesComprobantes().Where(Function(s) SkipSeriesId Is Nothing OrElse Not SkipSeriesId.Contains(s.Id)).
-                Select(Function(s) New CoreFoundation.eBook.BusinessLayer.CLS_Book().GetBook(s.BookId)).Where(Function(b) b IsNot Nothing).
+                Where(Function(s) New CLS_OperacionDAO().IsOperationsBook(s.BookId)).Select(Function(s) New CoreFoundation.eBook.BusinessLayer.CLS_Book().GetBook(s.BookId)).
                 Select(Function(b) CoreFoundation.eBook.EntityObjects.MOD_Funciones.GetHeaderTableSchema(b.Name)).Where(Function(t) t IsNot Nothing).ToList()
             Dim Campos As New List(Of String)
-            For Each Campo As String In Text.RegularExpressions.Regex.Split(CamposExtra, ",(?![^(]*\))")
-                Dim Simple As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(Campo.Trim(), "^(\w+\.)?(\w+)$")
+            Dim Nombres As New List(Of String)(ColumnasDeLaUnion)
+            For Each Campo As String In Text.RegularExpressions.Regex.Split(CamposExtra, ",(?![^(]*\))").Where(Function(c) c.Trim() <> "")
+                Dim Simple As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(Campo.Trim(), "^(\w+\.)?\[?(?<f>\w+)\]?(\s+as\s+\[?(?<a>\w+)\]?)?$", Text.RegularExpressions.RegexOptions.IgnoreCase)
+                If Not Simple.Success Then Simple = Text.RegularExpressions.Regex.Match(Campo.Trim(), "^\[(?<a>\w+)\]\s*=\s*(\w+\.)?\[?(?<f>\w+)\]?$")
+                Dim Nombre As String = If(Simple.Groups("a").Success, Simple.Groups("a").Value, Simple.Groups("f").Value)
                 If Not Simple.Success Then
                     Campos.Add(Campo)
-                ElseIf Not ColumnasDeLaUnion.Contains(Simple.Groups(2).Value, StringComparer.OrdinalIgnoreCase) Then
-                    Campos.Add(If(Libros.All(Function(t) t.Columns.Contains(Simple.Groups(2).Value)), Simple.Groups(2).Value, "NULL as " & Simple.Groups(2).Value))
+                ElseIf Not Nombres.Contains(Nombre, StringComparer.OrdinalIgnoreCase) Then
+                    Nombres.Add(Nombre)
+                    Campos.Add(If(Libros.All(Function(t) t.Columns.Contains(Simple.Groups("f").Value)), Simple.Groups("f").Value & " as " & Nombre, "NULL as " & Nombre))
                 End If
             Next
             Return String.Join(",", Campos)

@@ -30,10 +30,10 @@ Namespace BusinessLayer.Complementos
         End Function
 
         ''' <summary>
-        ''' Crea y guarda la operación de un comprobante de pago (tipo P) en la serie de pagos dada o, sin ella, en la primera
+        ''' Crea la operación de un comprobante de pago (tipo P) en la serie de pagos dada o, sin ella, en la primera
         ''' serie de pagos: un solo concepto "Pago" (84111506, ACT, valor 0, no objeto de impuesto), moneda XXX, uso CP01,
         ''' expedido en ese código postal, para ese receptor; con el CFDI relacionado si se da su UUID (relación 04 si no
-        ''' se dice otra). Devuelve la operación con su Id.
+        ''' se dice otra). Se guarda al generarse su CFDI, o donde la guarda quien la pide.
         ''' </summary>
         Public Function CreateOperacionPago(ByVal CodigoPostal As String, ByVal Rfc As String, ByVal RazonSocial As String, ByVal ResidenciaFiscal As String,
                                             ByVal NumRegIdTrib As String, ByVal UUIDRelacionado As String, ByVal TipoRelacion As String,
@@ -71,7 +71,6 @@ Namespace BusinessLayer.Complementos
             operacion.Detalle.Add(New EntityObjects.CLS_OperacionDetalleInfo With {
                 .ClaveProdServ = "84111506", .Cantidad = 1, .ClaveUnidad = "ACT", .Descripcion = "Pago",
                 .ValorUnitario = 0, .Importe = 0, .ObjetoImp = "01"})
-            operacion.Id = New CLS_OperacionBAL().Save(serie, operacion)
             Return operacion
         End Function
 
@@ -163,7 +162,8 @@ Namespace BusinessLayer.Complementos
         ''' <summary>
         ''' Genera el CFDI 4.0 de pago (tipo P) de la operación de pago con el complemento de pagos dado: con el siguiente folio
         ''' de su serie, sellado (el complemento entra en la cadena original) con el certificado dado o el vigente, timbrado
-        ''' por el PAC y registrado en el libro de comprobantes; consume el folio y marca la operación como generada.
+        ''' por el PAC y registrado en el libro de comprobantes (la operación que aún no se ha guardado se guarda entonces en su
+        ''' serie); consume el folio y marca la operación como generada.
         ''' La addenda no entra al CFDI de pago. Devuelve el comprobante.
         ''' </summary>
         Public Function CreateCfdWithLorvavexLibrary2(ByVal OperacionInfo As CLS_OperacionInfo, ByVal Pagos As XElement, ByVal AddendaInfo As Object,
@@ -235,6 +235,7 @@ Namespace BusinessLayer.Complementos
             Dim handler As New CFDLib.Bussines.FacturaHandler()
             Dim timbrado As String = handler.InvoiceOneTimbraCFDI(gGeneralConfig IsNot Nothing AndAlso gGeneralConfig.CFDIEnProduccion, credenciales.Username, credenciales.Password, sellado)
             Dim timbre As CFDLib.Entities.TimbreFiscalDigitalEntity = handler.GetTimbreFiscalDigital(timbrado)
+            If OperacionInfo.Id <= 0 Then OperacionInfo.Id = New CLS_OperacionBAL().Save(serie, OperacionInfo)
 
             Dim comprobante As New CLS_ComprobanteInfo With {
                 .FolioSeries = serie.Serie, .FolioNumber = CStr(serie.NextFolio), .FolioApprovalNumber = serie.ApprovalNumber, .FolioApprovalYear = serie.ApprovalYear,
