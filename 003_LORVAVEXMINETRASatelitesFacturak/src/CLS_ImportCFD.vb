@@ -205,6 +205,7 @@ Public Class CLS_ImportCFD
                                     'Para ACUSAR el XML
                                     For Each rrow As DataRow In rows
                                         mCFDBuilder.SetVerificationStatus(rrow, 8, True, "Se ha enviado el acuse de recepción al proveedor.")
+                                        rrow(ImportCFDXMLBAL.FieldsNames.IDPROVEEDOR) = If(supplier.GetEntityObjectByRfc(RfcEmisor)?.Id, 0)
                                     Next
 
                                     Counter += 1

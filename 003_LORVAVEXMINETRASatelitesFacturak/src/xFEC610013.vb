@@ -762,6 +762,7 @@ Public Class xFEC610013
             End If
 
             'Agregamos los binddings script
+            Me.ProcessProgressControl.DataBindings.Clear()
             Me.ProcessProgressControl.DataBindings.Add("Value", Me.ImportCFDBAL.ProgressTable, "Value")
             Me.ProcessProgressControl.DataBindings.Add("Message", Me.ImportCFDBAL.ProgressTable, "Title")
             Me.ProcessProgressControl.DataBindings.Add("MaxValue", Me.ImportCFDBAL.ProgressTable, "MaxValue")

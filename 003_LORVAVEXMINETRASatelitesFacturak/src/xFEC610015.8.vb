@@ -24,6 +24,19 @@ Partial Class xFEC610015
         ViewProcessMessageBarButtonItem = VerLog
         PrinPreviewButtonItem = Adjuntar
         ReportsPrintBarButtonItem = xBarButtonItem22
+        mImportResults = New CLS_ImportCFD()
+        RibbonControl.Items.AddRange({SendResultsProviderBarButtonItem, SendFilesToAdministratorBarButtonItem})
+        RibbonPageGroup2.ItemLinks.Add(SendResultsProviderBarButtonItem)
+        RibbonPageGroup2.ItemLinks.Add(SendFilesToAdministratorBarButtonItem)
+        AddHandler ImportCFDGrid.ValidateFilesGridView.FocusedRowChanged, AddressOf ValidateFilesGridView_FocusedRowChanged
+    End Sub
+
+    Private Sub SendResultsProviderBarButtonItem_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles SendResultsProviderBarButtonItem.ItemClick
+        SendResultsToSuppliers(True)
+    End Sub
+
+    Private Sub SendFilesToAdministratorBarButtonItem_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles SendFilesToAdministratorBarButtonItem.ItemClick
+        ReSendFilesToAdministrator(True)
     End Sub
 
     Private ReadOnly Property ValidateFilesGridView As DevExpress.XtraGrid.Views.Grid.GridView

@@ -69,7 +69,7 @@ Partial Public Class xFEC610114
             End If
             Dim pacWarnings As String
             Dim fileName As String
-            Dim oOperation As String
+            Dim oOperation As CLS_OperacionInfo
             Dim dsData As DataSet
             Dim serieInfo As CLS_SerieInfo
             Dim contabiliza As Procesos.CLS_ContabilizaBAL

@@ -58,6 +58,7 @@ Public Module ValidaNETStart
             Case "CEA2" : PerformReceivedInvoices2(Nothing)
             Case "63" : Call New xFEC630010().ShowDialog()
             Case "63.12" : Call New xFEC630012().ShowDialog()
+            Case "xFEC610013" : Call New xFEC610013() With {.CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Recibidos}.ShowDialog()
             Case "61", "CDA" : PerformImportCfd(Nothing)
             Case "AAK" : PerformMenuGeneralConfigClick(Nothing)
             Case "AAK1" : PerformMenuGeneralvALIDANETConfigClick(Nothing)

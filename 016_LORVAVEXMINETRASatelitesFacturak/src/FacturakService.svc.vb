@@ -37,11 +37,11 @@ Public Class FacturakServiceProxy
         Row(column) = If(Value Is Nothing, DBNull.Value, Convert.ChangeType(Value, If(column.DataType Is GetType(Object), Value.GetType(), column.DataType), CultureInfo.InvariantCulture))
     End Sub
 
-    ''' <summary>The CFDI file of a row: the first value that names an existing XML file, alone or under Path.</summary>
+    ''' <summary>The CFDI file of a row: the first value that names an existing XML file, alone or under Path, or an existing file by its full path (the import screen that reads its folder file by file strips the extension).</summary>
     Private Shared Function FileOf(ByVal Row As DataRow, ByVal Path As String) As String
         For Each value As Object In Row.ItemArray
             Dim text As String = If(TypeOf value Is String, CStr(value).Trim(), "")
-            If Not text.EndsWith(".xml", StringComparison.OrdinalIgnoreCase) Then Continue For
+            If Not text.EndsWith(".xml", StringComparison.OrdinalIgnoreCase) AndAlso Not (text.IndexOfAny(IO.Path.GetInvalidPathChars()) < 0 AndAlso IO.Path.IsPathRooted(text)) Then Continue For
             If IO.File.Exists(text) Then Return text
             If Not String.IsNullOrEmpty(Path) AndAlso IO.File.Exists(IO.Path.Combine(Path, text)) Then Return IO.Path.Combine(Path, text)
         Next

@@ -5,7 +5,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Interfaces
 ''' <summary>The import's sending to suppliers (CLS_ImportCFD) on the files of an import folder.</summary>
 Public Class CLS_ImportCFDTests
 
-    ''' <summary>F66: the results of the files read from the import folder are mailed, with the template SUBMSGEXITO, to the address of their issuer in the suppliers' book.</summary>
+    ''' <summary>F66: the results of the files read from the import folder are mailed, with the template SUBMSGEXITO, to the address of their issuer in the suppliers' book, in one message that lists the issuer's files.</summary>
     <Fact>
     Public Sub ResultsAreMailedToTheSupplierOfEachIssuer()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -15,8 +15,10 @@ Public Class CLS_ImportCFDTests
         Dim Import As New CLS_ImportCFDBAL(LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ComprobanteInfo.eCFDDirection.Recibido, Folder, 0)
         Import.LoadFilesFromDirectory(Folder)
         Import.LoadSupplierInfo()
-        Assert.Equal(2, New CLS_ImportCFD().SendResultsToSuppliers(Import.ImportCFDXMLTable))
-        Assert.Equal(2, xFEP150010Tests.MailTo(Address).Count)
+        Assert.Equal(1, New CLS_ImportCFD().SendResultsToSuppliers(Import.ImportCFDXMLTable))
+        Dim Mail As String = Assert.Single(xFEP150010Tests.MailTo(Address))
+        Assert.Contains("<td>a.xml</td>", Mail)
+        Assert.Contains("<td>b.xml</td>", Mail)
     End Sub
 
     ''' <summary>The company's data, the import configuration, the supplier URE180429TM6 with a new address in the suppliers' book and the supplier's mail template SUBMSGEXITO, as the user captures them; the address.</summary>

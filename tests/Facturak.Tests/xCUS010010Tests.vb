@@ -31,7 +31,7 @@ Public Class xCUS010010Tests
             Dim Received As New LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.CLS_ReceivedComprobanteDAO()
             Assert.All(UUIDs, Sub(u) Assert.Equal("URE180429TM6", Received.GetComprobante(u).EmisorRFC))
             CType(xFoliosTests.Part(Screen, "m_buttonSendResults"), DevExpress.XtraBars.BarItem).PerformClick()
-            Assert.Equal(2, xFEP150010Tests.MailTo(Address).Count)
+            Assert.Single(xFEP150010Tests.MailTo(Address))
             CType(xFoliosTests.Part(Screen, "m_buttonCloseForm"), DevExpress.XtraBars.BarItem).PerformClick()
             Assert.Equal({"a.xml", "b.xml"}, IO.Directory.GetFiles(IO.Path.Combine(Folder, "Procesados")).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
             Assert.True(IO.File.Exists(IO.Path.Combine(Folder, "c.xml")))
@@ -60,7 +60,7 @@ Public Class xCUS010010Tests
                 Screen.Show()
                 CType(xFoliosTests.Part(Screen, "m_buttonShowValidationResults"), DevExpress.XtraBars.BarItem).PerformClick()
                 Assert.All(UUIDs, Sub(u) Assert.NotNull(New LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.CLS_ReceivedComprobanteDAO().GetComprobante(u)))
-                Assert.Equal(2, xFEP150010Tests.MailTo(Address).Count)
+                Assert.Single(xFEP150010Tests.MailTo(Address))
                 Assert.Single(xFEP150010Tests.MailTo(Administrator))
                 Assert.Equal({"a.xml", "b.xml"}, IO.Directory.GetFiles(IO.Path.Combine(Folder, "Procesados")).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
             Finally

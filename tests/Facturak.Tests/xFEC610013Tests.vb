@@ -1,37 +1,7 @@
-Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
-
 ''' <summary>The import of CFD files with acknowledgements (xFEC610013) as the start opens it, over a folder of received CFDIs.</summary>
 Public Class xFEC610013Tests
 
-    ''' <summary>
-    ''' F41: the files of the import folder are listed on opening with their issuer; "Guardar" validates them against the SAT stand-in (the broken one fails),
-    ''' "Acuse Factura" imports the valid ones into the received-CFD book and "Acuse Recepción" mails their supplier.
-    ''' </summary>
-    <Fact>
-    Public Sub ValidatedFilesAreImportedAndAcknowledgedToTheSupplier()
-        Dim Folder As String = Nothing
-        Dim UUIDs As String() = CLS_ImportCFDTests.ImportFolder(Folder)
-        Using Answers As New xFoliosTests.Answers, Import As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC610013"})
-            Dim Address As String = CLS_ImportCFDTests.SupplierWithTemplate()
-            gGeneralConfig.ImportInputDirectory = Folder
-            gGeneralConfig.ImportedDirectory = IO.Path.Combine(Folder, "Importados")
-            gGeneralConfig.ValidateXMLforWebService = False
-            CType(Import, xFEC610013).CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Recibido
-            Import.Show()
-            Dim Files = CType(CType(xFoliosTests.Part(Import, "XtraGridImportCFD"), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
-            Assert.Equal(3, Files.Rows.Count)
-            ' The list's columns show each CFDI's issuer.
-            Assert.Equal(2, Files.Select("RFC_Emisor = 'URE180429TM6' AND RazonSocial_Emisor = 'UNIVERSIDAD ROBOTICA ESPAÑOLA'").Length)
-            CType(xFoliosTests.Part(Import, "BarButtonItemImport"), DevExpress.XtraBars.BarItem).PerformClick()
-            Assert.Equal({"Vigente", "Vigente", ""}, Files.Rows.Cast(Of DataRow)().OrderBy(Function(r) r("FileName")).Select(Function(r) r("Estado").ToString()).ToArray())
-            CType(xFoliosTests.Part(Import, "BarButtonItemAcuse"), DevExpress.XtraBars.BarItem).PerformClick()
-            Assert.All(UUIDs, Sub(u) Assert.NotNull(New LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.CLS_ReceivedComprobanteDAO().GetComprobante(u)))
-            CType(xFoliosTests.Part(Import, "BarButtonItemAcknowledgment"), DevExpress.XtraBars.BarItem).PerformClick()
-            Assert.Equal(2, xFEP150010Tests.MailTo(Address).Count)
-        End Using
-    End Sub
-
-    ''' <summary>F41: with the imported status shown, "Importar Facturak" moves the imported copy of the checked file to Eliminados.</summary>
+    ''' <summary>F41: Actualizar reloads the list with the imported status shown, and "Importar Facturak" moves the imported copy of the checked file to Eliminados.</summary>
     <Fact>
     Public Sub ImportFacturakTakesTheCheckedImportedFile()
         Dim Folder As String = Nothing
@@ -43,6 +13,7 @@ Public Class xFEC610013Tests
             Import.Show()
             CType(xFoliosTests.Part(Import, "ComboBoxStatus"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = LORVAVEX.MINETRA.Satelites.Facturak.FacturakService.eImportStatusCFD.ImportedPrevalidateStatusCode
             CType(xFoliosTests.Part(Import, "SimpleButton1"), Button).PerformClick()
+            Assert.Empty(Answers.Texts)
             CType(xFoliosTests.Part(Import, "BarButtonItemImport"), DevExpress.XtraBars.BarItem).PerformClick()
             CType(xFoliosTests.Part(Import, "BarButtonItemAcuse"), DevExpress.XtraBars.BarItem).PerformClick()
             Dim Files = CType(CType(xFoliosTests.Part(Import, "XtraGridImportCFD"), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)

@@ -5,14 +5,14 @@ Public Class xFEC610015Tests
 
     ''' <summary>
     ''' F42: the folder's files are validated against the SAT stand-in (the broken one is rejected), Timbrar imports the valid ones into
-    ''' the received-CFD book, and closing moves the CFDs read to the folder's Procesados, leaving the broken file.
+    ''' the received-CFD book, "Enviar resultados a proveedores" mails their supplier once, and closing moves the CFDs read to the folder's Procesados, leaving the broken file.
     ''' </summary>
     <Fact>
     Public Sub ValidatedFilesAreImportedIntoTheReceivedBookAndMovedToProcessed()
         Dim Folder As String = Nothing
         Dim UUIDs As String() = CLS_ImportCFDTests.ImportFolder(Folder)
         Using Answers As New xFoliosTests.Answers, Console = CType(FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC610015"}), xFEC610015)
-            CLS_ImportCFDTests.SupplierWithTemplate()
+            Dim Address As String = CLS_ImportCFDTests.SupplierWithTemplate()
             gGeneralConfig.ValidateXMLforWebService = False
             gGeneralConfig.ImportedDirectory = IO.Path.Combine(Folder, "Importados")
             Console.Path = Folder
@@ -26,13 +26,15 @@ Public Class xFEC610015Tests
             Ribbon.Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Timbrar").PerformClick()
             Dim Received As New LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.CLS_ReceivedComprobanteDAO()
             Assert.Equal({116D, 290D}, UUIDs.Select(Function(u) CDec(Received.GetComprobante(u).Total)).ToArray())
+            Ribbon.Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Enviar resultados a proveedores").PerformClick()
+            Assert.Single(xFEP150010Tests.MailTo(Address))
             Console.Close()
             Assert.Equal({"a.xml", "b.xml"}, IO.Directory.GetFiles(IO.Path.Combine(Folder, "Procesados")).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
             Assert.True(IO.File.Exists(IO.Path.Combine(Folder, "c.xml")))
         End Using
     End Sub
 
-    ''' <summary>F42: "Importar de Pac" validates and imports the folder's CFDIs into the received-CFD book and moves them to Procesados.</summary>
+    ''' <summary>F42: "Importar de Pac" validates and imports the folder's CFDIs into the received-CFD book and moves them to Procesados, once.</summary>
     <Fact>
     Public Sub ImportFromPacImportsTheValidFilesIntoTheReceivedBook()
         Dim Folder As String = Nothing
@@ -46,6 +48,7 @@ Public Class xFEC610015Tests
             Console.Controls.Find("RibbonControl", True).OfType(Of DevExpress.XtraBars.Ribbon.RibbonControl)().Single().Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Importar de Pac").PerformClick()
             Assert.All(UUIDs, Sub(u) Assert.NotNull(New LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.CLS_ReceivedComprobanteDAO().GetComprobante(u)))
             Assert.Equal({"a.xml", "b.xml"}, IO.Directory.GetFiles(IO.Path.Combine(Folder, "Procesados")).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
+            Assert.False(IO.Directory.Exists(IO.Path.Combine(Folder, "Procesados", "Procesados")))
         End Using
     End Sub
 

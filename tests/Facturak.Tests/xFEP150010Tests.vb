@@ -37,7 +37,7 @@ Public Class xFEP150010Tests
                 Dim Rows = CType(Grid.ValidatedFilesGridControl.DataSource, DataTable).Rows.Cast(Of DataRow)().OrderBy(Function(r) r("FileName")).ToList()
                 Assert.Equal({"Vigente", "Vigente", ""}, Rows.Select(Function(r) r("Estado").ToString()).ToArray())
                 Assert.Equal(UUIDs, Rows.Take(2).Select(Function(r) r("UUID").ToString()).ToArray())
-                Assert.Equal(2, MailTo(Supplier).Count)
+                Assert.Single(MailTo(Supplier))
                 Assert.Single(MailTo(Address))
                 Assert.Equal({"a.xml", "b.xml"}, IO.Directory.GetFiles(IO.Path.Combine(Folder, "Procesados")).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
             Finally

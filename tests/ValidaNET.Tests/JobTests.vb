@@ -180,4 +180,49 @@ Public Class JobTests
         Assert.Equal(1, Listed)
     End Sub
 
+    ''' <summary>
+    ''' F41: the import with acknowledgements (xFEC610013) opens for received CFDs: Actualizar lists the import folder, Guardar validates it
+    ''' against the SAT, Acuse Factura imports the valid CFDIs into the received book and Acuse Recepción mails their supplier, once for both.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportWithAcknowledgementsMailsTheSupplierOfTheReceivedCfdsOnce()
+        Dim Folder As String = FolderWithACfdi()
+        Dim UUIDs = {"a.xml", "b.xml"}.Select(Function(f) New CFDLib.Bussines.FacturaHandler().GetTimbreFiscalDigital(IO.File.ReadAllText(IO.Path.Combine(Folder, f))).UUID).ToArray()
+        Dim Address As String = Guid.NewGuid().ToString("N") & "@example.com"
+        Dim Suppliers As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_SupplierBAL()
+        Dim Supplier = If(Suppliers.GetEntityObjectByRfc("EKU9003173C9"), New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_SupplierInfo With {.RFC = "EKU9003173C9", .RazonSocial = "ESCUELA KEMPER URGATE"})
+        Supplier.Email = Address
+        Suppliers.Save(Supplier)
+        Dim Templates As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_EmailTemplate()
+        If Templates.GetEmailTemplate("SUBMSGEXITO") Is Nothing Then Templates.Save(New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_EmailTemplateInfo With {.Name = "SUBMSGEXITO", .Subject = "Resultado de sus comprobantes", .Body = "<!--MODREP-->"})
+        Dim Compania As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL()
+        If Compania.GetCompaniaInfo() Is Nothing Then Compania.Save(New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo With {.Rfc = "URE180429TM6", .RazonSocial = "UNIVERSIDAD ROBOTICA ESPAÑOLA"})
+        Dim Import As Form = Nothing
+        Dim Drive As EventHandler = Sub(sender, e)
+                                        If Import IsNot Nothing Then Return
+                                        Import = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Name = "xFEC610013" AndAlso f.Visible)
+                                        If Import Is Nothing Then Return
+                                        With LORVAVEX.MINETRA.Satelites.Facturak.MOD_General.gGeneralConfig
+                                            .ImportInputDirectory = Folder : .ImportedDirectory = IO.Path.Combine(Folder, "Importados") : .ValidateXMLforWebService = False
+                                        End With
+                                        For Each Name As String In {"SimpleButton1", "BarButtonItemImport", "BarButtonItemAcuse", "BarButtonItemAcknowledgment"}
+                                            CallByName(Import.GetType().GetProperty(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Import), "PerformClick", CallType.Method)
+                                        Next
+                                        Import.Close()
+                                    End Sub
+        AddHandler Application.Idle, Drive
+        Try
+            Using Answers As New MessageAnswers()
+                ValidaNETStart.Start(New ApplicationServices.StartupEventArgs(New ObjectModel.ReadOnlyCollection(Of String)({"admin", "admin", "xFEC610013"})))
+            End Using
+        Finally
+            RemoveHandler Application.Idle, Drive
+        End Try
+        Dim Received As New LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.CLS_ReceivedComprobanteDAO()
+        Assert.All(UUIDs, Sub(u) Assert.NotNull(Received.GetComprobante(u)))
+        Dim Mail As String = Assert.Single(MailTo(Address))
+        Assert.Contains("<td>a.xml</td>", Mail)
+        Assert.Contains("<td>b.xml</td>", Mail)
+    End Sub
+
 End Class

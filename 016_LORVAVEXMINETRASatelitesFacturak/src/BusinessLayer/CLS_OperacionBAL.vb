@@ -39,10 +39,9 @@ Namespace BusinessLayer
             Return m_OperacionDAO.GetOperacion(serie, NumDoc)
         End Function
 
-        ''' <summary>El número de la operación de la serie con el folio dado, como texto; "0" cuando no hay.</summary>
-        Public Function GetOperacionByFolioNumber(ByVal SerieInfo As CLS_SerieInfo, ByVal FolioNumber As String) As String
-            Dim operacion As CLS_OperacionInfo = m_OperacionDAO.GetOperacionByField(SerieInfo, "FolioNumber", FolioNumber)
-            Return If(operacion Is Nothing, "0", CStr(operacion.Id))
+        ''' <summary>La operación de la serie con el folio dado (Nothing cuando no hay); leída como texto, su número ("0" cuando no hay).</summary>
+        Public Function GetOperacionByFolioNumber(ByVal SerieInfo As CLS_SerieInfo, ByVal FolioNumber As String) As CLS_OperacionInfo
+            Return m_OperacionDAO.GetOperacionByField(SerieInfo, "FolioNumber", FolioNumber)
         End Function
 
         Public Function GetOperacionByNumeroControl(ByVal SerieInfo As CLS_SerieInfo, ByVal OperacionInfo As CLS_OperacionInfo) As CLS_OperacionInfo

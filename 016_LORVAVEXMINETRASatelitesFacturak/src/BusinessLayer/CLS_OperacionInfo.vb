@@ -115,6 +115,11 @@ Namespace BusinessLayer
         Public Property UUIDCFDIRelacionado As String
         Public Property Version As String
 
+        ''' <summary>La operación leída como texto (como la leen quienes la buscan por folio): su número; "0" cuando no hay.</summary>
+        Public Shared Widening Operator CType(ByVal Operacion As CLS_OperacionInfo) As String
+            Return If(Operacion Is Nothing, "0", CStr(Operacion.Id))
+        End Operator
+
     End Class
 
 End Namespace

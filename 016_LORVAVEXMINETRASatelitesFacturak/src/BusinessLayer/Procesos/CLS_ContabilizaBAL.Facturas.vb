@@ -10,7 +10,7 @@ Namespace BusinessLayer.Procesos
         Public Function ObtenInfoFACTURA(ByVal Serie As String, ByVal Folio As Object) As CLS_Book_Document
             Dim serieInfo As CLS_SerieInfo = New CLS_SerieBAL With {.ConnectionString = ConnectionString}.GetSeriesBySerie(Serie)
             If serieInfo Is Nothing Then Throw New Exception(String.Format("No existe la serie [{0}].", Serie))
-            Dim id As Integer = CInt(New CLS_OperacionBAL With {.ConnectionString = ConnectionString}.GetOperacionByFolioNumber(serieInfo, CStr(Folio)))
+            Dim id As Integer = If(New CLS_OperacionBAL With {.ConnectionString = ConnectionString}.GetOperacionByFolioNumber(serieInfo, CStr(Folio))?.Id, 0)
             If id <= 0 Then Throw New Exception(String.Format("No existe la factura {0}-{1}.", Serie, Folio))
             Dim documento As New CLS_Book_Document(New CLS_Book With {.ConnectionString = ConnectionString}.GetBook(serieInfo.BookId)) With {.ConnectionString = ConnectionString}
             documento.SetNumDocto(id)

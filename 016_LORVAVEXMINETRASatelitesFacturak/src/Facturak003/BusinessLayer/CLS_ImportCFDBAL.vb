@@ -97,7 +97,8 @@ Namespace BusinessLayer.Interfaces
         Public Property ImportStatus As FacturakService.eImportStatusCFD
         ''' <summary>Carpeta donde quedan los CFD importados (la que da la pantalla).</summary>
         Public Property ProcessedDirectory As String = String.Empty
-        Public Property TempPath As String = IO.Path.GetTempPath()
+        ''' <summary>Carpeta de los importados cuando la pantalla no da ninguna: la del programa.</summary>
+        Public Property TempPath As String = AppDomain.CurrentDomain.BaseDirectory
         Public Property ValidarSoloEnSAT As Boolean = True
         Public Property ActivarFTP As Boolean
         Public ReadOnly Property ImportCFDXMLTable As DataTable
@@ -413,9 +414,9 @@ Namespace BusinessLayer.Interfaces
             ImportCFDXMLTable.AcceptChanges()
         End Sub
 
-        ''' <summary>Mueve a &lt;carpeta de origen&gt;\Procesados los CFD leídos con resultado (el archivo que no es un CFD se queda) y cierra la sesión.</summary>
+        ''' <summary>Mueve a &lt;carpeta de origen&gt;\Procesados los CFD leídos con resultado que aún no se movieron (el archivo que no es un CFD se queda) y cierra la sesión.</summary>
         Public Sub SaveAndFinishSesion()
-            For Each row As DataRow In ImportCFDXMLTable.Select("Estatus >= 3 AND " & ImportCFDXMLBAL.FieldsNames.UUID & " IS NOT NULL")
+            For Each row As DataRow In ImportCFDXMLTable.Select("Estatus >= 3 AND Procesado = False AND " & ImportCFDXMLBAL.FieldsNames.UUID & " IS NOT NULL")
                 Dim source As String = row(TableColumns.ImportCFDXMLColumns.sPath).ToString()
                 If Not File.Exists(source) Then Continue For
                 Dim folder As String = Path.Combine(Path.GetDirectoryName(source), "Procesados")
@@ -424,6 +425,7 @@ Namespace BusinessLayer.Interfaces
                 If File.Exists(target) Then File.Delete(target)
                 File.Move(source, target)
                 row(TableColumns.ImportCFDXMLColumns.sPath) = target
+                row("Procesado") = True
             Next
             Update()
         End Sub
