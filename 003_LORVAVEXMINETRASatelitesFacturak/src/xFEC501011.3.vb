@@ -120,10 +120,10 @@ Partial Public Class xFEC501011
         Dim vSeries As DataTable = vSeriesBAL.GetSeriesTable()
 
         If Not (vSeries Is Nothing) Then
-            Dim lResult As DataRow() = vSeries.Select(String.Format("IdSerie = {0}", vSerieId))
+            Dim lResult As DataRow() = vSeries.Select(String.Format("SerieReciboId = {0}", vSerieId))
 
             If Not (lResult Is Nothing) And lResult.Length > 0 Then
-                vSerieInfo = vSeriesBAL.GetSerie(CInt(lResult(0)("IdSerie")))
+                vSerieInfo = vSeriesBAL.GetSerie(CInt(lResult(0)("SerieReciboId")))
             End If
         End If
 

@@ -240,7 +240,7 @@ Public Class xFEC500210Tests
     End Sub
 
     ''' <summary>Runs Action with the invoices' series Name assigned to the user, in the OnQ import mode with Name as its tickets series (or in the installation's import mode), and ready to stamp.</summary>
-    Private Shared Sub WithPreInvoices(ByVal Name As String, ByVal Action As Action(Of CLS_SerieInfo), Optional ByVal OnQ As Boolean = True, Optional ByVal Mode As Integer = 2)
+    Friend Shared Sub WithPreInvoices(ByVal Name As String, ByVal Action As Action(Of CLS_SerieInfo), Optional ByVal OnQ As Boolean = True, Optional ByVal Mode As Integer = 2)
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
@@ -253,7 +253,7 @@ Public Class xFEC500210Tests
     End Sub
 
     ''' <summary>A new pre-invoice of the series: a guest of Pachuca mailed at Address, with two lines.</summary>
-    Private Shared Function PreInvoice(ByVal Serie As CLS_SerieInfo, ByVal Address As String, ByVal ParamArray Values() As CLS_FieldValues) As Integer
+    Friend Shared Function PreInvoice(ByVal Serie As CLS_SerieInfo, ByVal Address As String, ByVal ParamArray Values() As CLS_FieldValues) As Integer
         Return Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues)(Values).Concat({New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "PUBLICO EN GENERAL"), New CLS_FieldValues("Email", Address),
                                       New CLS_FieldValues("CodigoPostal", "42501"), New CLS_FieldValues("Municipio", "Pachuca"), New CLS_FieldValues("Estado", "Hidalgo"),
                                       New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE"),
@@ -265,7 +265,7 @@ Public Class xFEC500210Tests
     End Function
 
     ''' <summary>Opens the screen, checks the pre-invoice and presses Generar Factura; the screen's messages. The pre-invoice has left the list.</summary>
-    Private Shared Function Generate(ByVal Open As Func(Of Form), ByVal Name As String, ByVal Folio As Integer) As List(Of String)
+    Friend Shared Function Generate(ByVal Open As Func(Of Form), ByVal Name As String, ByVal Folio As Integer) As List(Of String)
         Using Screen As Form = Open(), Answers As New xFEC840011Tests.ScreenAnswers()
             Screen.Show()
             Application.DoEvents()

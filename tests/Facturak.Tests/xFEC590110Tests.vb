@@ -1,4 +1,6 @@
 Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 
 ''' <summary>The related-document pickers (xFEC590010, xFEC590110, xFEC590111) over the SAT relation types, for a new operation of a series.</summary>
 Public Class xFEC590110Tests
@@ -60,6 +62,53 @@ Public Class xFEC590110Tests
             ' Its fields (LibroId, r5.rfc, co.Saldo…) name columns the operations' books don't have: they load empty.
             Assert.DoesNotContain(Answers.Texts, Function(t) t.Contains("Unknown column 'LibroId'"))
         End Using
+    End Sub
+
+    ''' <summary>F12 without a SINF project chosen: a credit note relates two stamped invoices typed by series and folio (a folio not issued is reported); the list shows their series, folio and UUID, and Generar saves a pre-invoice of the note's series relating both UUIDs for their total.</summary>
+    <Fact>
+    Public Sub CreditNoteRelatesTwoStampedInvoices()
+        Dim Name As String = "NI" & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper()
+        xFEC500210Tests.WithPreInvoices(Name,
+            Sub(Serie)
+                Dim Clientes As New CLS_ClienteBAL
+                If Clientes.FindBy(New CLS_ClienteInfo With {.Rfc = "XIA190128J61"}).Count = 0 Then
+                    Clientes.Save(New CLS_ClienteInfo With {.Rfc = "XIA190128J61", .RazonSocial = "XENON INDUSTRIAL ARTICLES", .RegimenFiscalReceptor = "601", .CodigoPostal = "76343", .CveCtaContable = "1105-001"})
+                End If
+                If New CLS_SucursalDAO().GetSucursales().Count = 0 Then Functions.InsertinBook("eFact_Sucursales", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Nombre", "Matriz"), New CLS_FieldValues("Rfc", "EKU9003173C9")}, Nothing)
+                Dim Issued As New List(Of CLS_ComprobanteInfo)
+                For Each Folio In {xFEC500210Tests.PreInvoice(Serie, ""), xFEC500210Tests.PreInvoice(Serie, "")}
+                    Functions.UpdateinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XIA190128J61"), New CLS_FieldValues("RazonSocial", "XENON INDUSTRIAL ARTICLES")}, Nothing, Folio, LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
+                    Assert.Contains("CFDs generados correctamente", xFEC500210Tests.Generate(Function() FacturakStart.OpenScreen("xFEC500210"), Name, Folio))
+                    Issued.Add(New CLS_ComprobanteBAL().GetComprobante(New CLS_OperacionBAL().GetOperacion(Serie, Folio).UUID))
+                Next
+                Dim Notas As CLS_SerieInfo = FC210010Tests.OperationsSerie("PFNN", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "NOTAS DE CRÉDITO").Id)
+                Dim Config = gGeneralConfig
+                Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC590010")
+                    gGeneralConfig.IdSINFProject = 0
+                    Screen.GetType().GetProperty("SerieInfo").SetValue(Screen, Notas)
+                    Screen.Show()
+                    Application.DoEvents()
+                    For Each Typed In {New With {.Serie = Name, .Folio = "999999"}}.Concat(Issued.Select(Function(c) New With {.Serie = c.FolioSeries, .Folio = c.FolioNumber}))
+                        Find(Of Control)(Screen, "txtSerieDoc").Text = Typed.Serie
+                        Find(Of Control)(Screen, "txtFolio").Text = Typed.Folio
+                        CType(Find(Of Control)(Screen, "btnAdd"), Button).PerformClick()
+                    Next
+                    Assert.Equal(String.Format("No se encontró el comprobante con serie {0} y folio 999999.", Name), Answers.Texts(0))
+                    Answers.Texts.Clear()
+                    Dim View = CType(Find(Of DevExpress.XtraGrid.GridControl)(Screen, "gridOperations").MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                    Assert.Equal(Issued.Select(Function(c) c.FolioSeries & c.FolioNumber & c.UUID), Enumerable.Range(0, View.DataRowCount).Select(Function(h) CStr(View.GetRowCellValue(h, "FolioCFDI")) & CStr(View.GetRowCellValue(h, "Serie")) & CStr(View.GetRowCellValue(h, "Folio"))))
+                    Find(Of Control)(Screen, "txtParidad").Text = "1"
+                    Find(Of DevExpress.XtraEditors.CheckEdit)(Screen, "ckSumar").Checked = True
+                    CType(xFoliosTests.Part(Screen, "btnNewOperation"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Dim Id As Integer = CInt(Screen.GetType().GetProperty("IdPrefactura").GetValue(Screen))
+                    Assert.Equal(String.Format("El proceso ha creado la pre-fatura {0} , para que se genere el C.F.D, debe ser autorizar en el administrador de pre-factura.", Id), String.Join("|", Answers.Texts))
+                    Dim Nota As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Notas, Id)
+                    Assert.Equal(String.Join("|", Issued.Select(Function(c) c.UUID)), Nota.UUIDCFDIRelacionado)
+                    Assert.Equal(260D, Nota.Subtotal)
+                    Assert.Equal(Nota.Subtotal + Nota.TotalIva, Nota.TotalImporte)
+                End Using
+                gGeneralConfig = Config
+            End Sub)
     End Sub
 
 End Class

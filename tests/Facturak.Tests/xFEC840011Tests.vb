@@ -6,18 +6,15 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The billing cut (xFEC840011) on the database stand-in.</summary>
 Public Class xFEC840011Tests
 
-    ''' <summary>F17: the catalogue's documents show their invoice fields; Aplicar copies each checked document of the catalogue into the book of the series chosen and renews its validity by its expedition type.</summary>
+    ''' <summary>F17: the catalogue's documents show their invoice fields; Aplicar copies each checked document of the catalogue into the book of a user's series, chosen by its name, and renews its validity by its expedition type.</summary>
     <Fact>
     Public Sub ApplyCopiesTheCheckedDocumentAndRenewsItsValidity()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Book(CLS_FacturasFijasBAL.BookName, Field("E"c, "NUMERO", "NumDocto"))
         Dim Catalogue As CLS_BookInfo = New CLS_Book().GetBook("HEC740007")
-        Dim Serie As New CLS_SerieInfo With {.Serie = "CORTE" & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper(), .BookId = Catalogue.Id, .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}
-        Serie.Id = New CLS_SerieBAL().Save(Serie, False)
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("CORTE" & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper(), New CLS_TipoComprobanteBAL().GetTiposComprobante().First().Id)
         Dim Number As Integer = Document(Catalogue, {"FechaAVigencia", #1/31/2099#}, {"TipoExpedicion", "0"}, {"FolioFactura", "F-77"})
-        Dim Before As Integer = New CLS_BookDataset(Catalogue.Id).HeaderTable.Rows.Count
 
-        Using Screen As New Forms.xFEC840011, Answers As New ScreenAnswers(Sub(Dialog) If TypeOf Dialog Is LORVAVEX.PROCNASA.Forms.Generic.xFrmSimpleLookUpSelector Then CType(Dialog, LORVAVEX.PROCNASA.Forms.Generic.xFrmSimpleLookUpSelector).LookUpEdit.EditValue = Serie.Id)
+        Using Screen As New Forms.xFEC840011, Answers As New ScreenAnswers(Sub(Dialog) CObj(Dialog).LookUpEdit.EditValue = CObj(Dialog).LookUpEdit.Properties.GetKeyValueByDisplayText(Serie.Serie))
             Screen.Show()
             Application.DoEvents()
             Dim View = CType(CType(Screen.Controls.Find("GridControl1", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
@@ -28,34 +25,11 @@ Public Class xFEC840011Tests
             Ribbon(Screen, "Aplicar").PerformClick()
             Assert.Contains("Se actualizaron los datos para 1 documentos", Answers.Texts)
         End Using
-        Assert.Equal(Before + 1, New CLS_BookDataset(Catalogue.Id).HeaderTable.Rows.Count)
+        Assert.Equal(1, New CLS_BookDataset(Serie.BookId).HeaderTable.Rows.Count)
         Dim Renewed As New CLS_Book_Document(Catalogue)
         Renewed.SetNumDocto(Number)
         Assert.Equal(#2/28/2099#, CDate(Renewed.dtEnc.Rows(0)("FechaAVigencia")).Date)
     End Sub
-
-    Friend Shared Function Field(ByVal Section As Char, ByVal Type As String, ByVal Name As String) As CLS_Template_Fields
-        Return New CLS_Template_Fields With {.SectionType = Section, .FieldType = Type, .FieldName = Name, .Description = Name, .Length = 100}
-    End Function
-
-    ''' <summary>The book of the name with at least the fields given (the fixed invoices' one created first as the program creates it).</summary>
-    Friend Shared Function Book(ByVal Name As String, ByVal ParamArray Fields() As CLS_Template_Fields) As CLS_BookInfo
-        If Name = CLS_FacturasFijasBAL.BookName AndAlso New CLS_SerieBAL().GetSeriesBySerie("FIJAS") Is Nothing Then
-            ' The fixed invoices' book as the program creates it: on the template of the first invoice series' book.
-            Dim Tipos As New CLS_TipoComprobanteBAL
-            Tipos.VerifyDefaultCFDTypes()
-            FC210010Tests.OperationsSerie("FIJAS", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
-            Call New CLS_FacturasFijasBAL().VerifyFacturasFijas()
-        End If
-        Dim Collection As New CLS_Template_Field_Collection()
-        For Each f In Fields
-            Collection.Add(f)
-        Next
-        Dim Books As New CLS_Book()
-        Books.VerifyBookStruct(New CLS_BookStructure("Facturak", New CLS_BookInfo With {.Name = Name, .Description = Name}, Name,
-                                                     New CLS_Template With {.Version = "1.0.0.0", .Description = Name, .Fields = Collection}), False)
-        Return Books.GetBook(Name)
-    End Function
 
     ''' <summary>A new document of the book with the header values given and one detail row; its number, also written to NumDocto when the book has it.</summary>
     Friend Shared Function Document(ByVal Book As CLS_BookInfo, ByVal ParamArray Values()() As Object) As Integer

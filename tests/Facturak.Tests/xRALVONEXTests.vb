@@ -6,13 +6,17 @@ Imports LORVAVEX.PROCNASA
 ''' <summary>The fixed invoices (xRALVONEX) on the database stand-in.</summary>
 Public Class xRALVONEXTests
 
+    ''' <summary>The fixed invoices' book as the program creates it (on the template of the invoice series' book), with a new fixed invoice of the values given.</summary>
+    Private Shared Function FixedInvoice(ByVal ParamArray Values()() As Object) As Integer
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Call New CLS_FacturasFijasBAL().VerifyFacturasFijas()
+        Return xFEC840011Tests.Document(New CLS_Book().GetBook(CLS_FacturasFijasBAL.BookName), Values)
+    End Function
+
     ''' <summary>F18: the fixed invoices show their date of issue; Observaciones opens the notes of the focused one, and the note written is stored on it.</summary>
     <Fact>
     Public Sub NoteWrittenOnTheFocusedFixedInvoiceIsStored()
-        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        If New CLS_SerieBAL().GetSeries().Count = 0 Then Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "FIJA", .Active = True, .FirstFolio = 1, .LastFolio = 100, .NextFolio = 1}, False)
-        Dim Fijas As CLS_BookInfo = xFEC840011Tests.Book(CLS_FacturasFijasBAL.BookName, xFEC840011Tests.Field("E"c, "NUMERO", "NumDocto"), xFEC840011Tests.Field("E"c, "TEXTO", "Status"))
-        Dim Number As Integer = xFEC840011Tests.Document(Fijas, {"Status", "V-Vigente"})
+        Dim Number As Integer = FixedInvoice({"Status", "V-Vigente"})
         Dim Note As String = "Llamar al cliente " & Guid.NewGuid().ToString("N")
 
         Using Screen As New Forms.xRALVONEX, Answers As New xFEC840011Tests.ScreenAnswers(Sub(Dialog) Dialog.Controls.Find("NoteTextBox", True).Single().Text = Note)
@@ -27,20 +31,13 @@ Public Class xRALVONEXTests
         Assert.Equal({CLS_FacturasFijasBAL.BookName, CStr(Number)}, {CStr(Saved.Rows(0)("Libro")), CStr(Saved.Rows(0)("Num_Doc"))})
     End Sub
 
-    ''' <summary>F18: Copiar Factura copies the checked fixed invoice into the book of the series chosen (the invoice series whose template the fixed invoices' book was created on), with an internal order, and renews its due date by its status.</summary>
+    ''' <summary>F18: Copiar Factura copies the checked fixed invoice into the book of a user's series chosen by its name, with an internal order, and renews its due date by its status.</summary>
     <Fact>
     Public Sub CopiedFixedInvoiceLandsInTheSeriesBookAndIsRenewed()
-        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Fijas As CLS_BookInfo = xFEC840011Tests.Book(CLS_FacturasFijasBAL.BookName, xFEC840011Tests.Field("E"c, "NUMERO", "NumDocto"), xFEC840011Tests.Field("E"c, "TEXTO", "Status"),
-            xFEC840011Tests.Field("E"c, "TEXTO", "RFC"), xFEC840011Tests.Field("E"c, "FECHA", "Fecha"), xFEC840011Tests.Field("E"c, "FECHA", "FecVen"),
-            xFEC840011Tests.Field("E"c, "TEXTO", "PlazoCredito"), xFEC840011Tests.Field("E"c, "NUMERO", "PedidoFolio"))
-        ' The invoice series whose book's template the fixed invoices' book shares.
-        Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeries().First(Function(s) If(New CLS_Book().GetBook(s.BookId)?.TemplateId = Fijas.TemplateId, False))
-        Dim Target As Integer = Serie.BookId
-        Dim Before As Integer = New CLS_BookDataset(Target).HeaderTable.Rows.Count
-        Dim Number As Integer = xFEC840011Tests.Document(Fijas, {"Status", "T-Trimestral"}, {"RFC", "XAXX010101000"}, {"FecVen", #1/31/2099#})
+        Dim Number As Integer = FixedInvoice({"Status", "T-Trimestral"}, {"RFC", "XAXX010101000"}, {"FecVen", #1/31/2099#})
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("FIJ" & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper(), New CLS_TipoComprobanteBAL().GetTiposComprobante().First().Id)
 
-        Using Screen As New Forms.xRALVONEX, Answers As New xFEC840011Tests.ScreenAnswers(Sub(Dialog) CObj(Dialog).LookUpEdit.EditValue = Serie.Id)
+        Using Screen As New Forms.xRALVONEX, Answers As New xFEC840011Tests.ScreenAnswers(Sub(Dialog) CObj(Dialog).LookUpEdit.EditValue = CObj(Dialog).LookUpEdit.Properties.GetKeyValueByDisplayText(Serie.Serie))
             Screen.Show()
             Application.DoEvents()
             Dim View = CType(CType(Screen.Controls.Find("FacturaGridControl", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
@@ -49,10 +46,9 @@ Public Class xRALVONEXTests
             xFEC840011Tests.Ribbon(Screen, "Copiar Factura").PerformClick()
             Assert.Contains("Se registraron 1 documentos satisfactoriamente", Answers.Texts)
         End Using
-        Dim Copies As DataTable = New CLS_BookDataset(Target).HeaderTable
-        Assert.Equal(Before + 1, Copies.Rows.Count)
-        Assert.Equal("XAXX010101000", CStr(Copies.Rows.Cast(Of DataRow).OrderBy(Function(r) CInt(r("NUM_DOC"))).Last()("RFC")))
-        Dim Renewed As New CLS_Book_Document(Fijas)
+        Dim Copies As DataTable = New CLS_BookDataset(Serie.BookId).HeaderTable
+        Assert.Equal("XAXX010101000", CStr(Copies.Rows.Cast(Of DataRow).Single()("RFC")))
+        Dim Renewed As New CLS_Book_Document(New CLS_Book().GetBook(CLS_FacturasFijasBAL.BookName))
         Renewed.SetNumDocto(Number)
         Assert.Equal(#4/30/2099#, CDate(Renewed.dtEnc.Rows(0)("FecVen")).Date)
         Assert.True(CInt(Renewed.dtEnc.Rows(0)("PedidoFolio")) > 0)

@@ -20,7 +20,7 @@ Namespace BusinessLayer
                                                           "#IVA", "#Total", "UUID", "@FechaTimbrado", "Moneda", "#Paridad", "#OperationBookId", "#OperationId", "TipoRelacion", "#Monto", "#IsGenerated"}},
             {"HEC740007", {"#NumDocto", "@FechaAVigencia", "TipoExpedicion", "@FechaUltimaEdicion", "Folio", "FolioFactura", "@FechaFactura", "#MontoFactura", "#ImpuestoFactura",
                             "#RetencionFactura", "MonedaFactura", "TipoComprobanteFactura", "IdentificaFactura", "#CantidadPartidasFactura", "#ComprobanteCancelado",
-                            "@FechaOperacionComprobante", "D:NumDeEmpleado"}},
+                            "@FechaOperacionComprobante", "Status", "@Fecha", "@FecVen", "PlazoCredito", "#PedidoFolio", "@ProcDate", "D:NumDeEmpleado"}},
             {"eProduct", {"Code", "Clave", "Descripcion", "Medida", "#ValorUnitario", "ClaveProdServ", "ClaveUnidad", "ObjetoImpuesto", "CveCtaContable", "#Recurrente",
                           "CodigoProducto", "#TipoCuenta", "#GeneraISH"}},
             {CLS_LeyendasFiscalesBAL.BookName, {"#OperationId", "#SerieId", "Serie", "Leyenda"}},

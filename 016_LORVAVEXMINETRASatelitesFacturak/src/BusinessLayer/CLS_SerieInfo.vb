@@ -24,6 +24,19 @@ Namespace BusinessLayer
         Public Property TimbraFactura As String
         Public Property Folios As New List(Of EntityObjects.CLS_FoliosInfo)
 
+        ''' <summary>El Id y la serie bajo los nombres con que los selectores de series los leen (xRALVONEX: SerieId; xFEC840011: Folio).</summary>
+        Public ReadOnly Property SerieId As Integer
+            Get
+                Return Id
+            End Get
+        End Property
+
+        Public ReadOnly Property Folio As String
+            Get
+                Return Serie
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -25,6 +25,46 @@ Namespace BusinessObjects
         Public Property TipoRelacion As String
         Public Property IsGenerated As Boolean
 
+        ''' <summary>El UUID, la serie, el folio, la paridad, el saldo de CxC y el monto a aplicar bajo los nombres que lee la rejilla de xFEC590010.</summary>
+        Public ReadOnly Property Folio As String
+            Get
+                Return UUID
+            End Get
+        End Property
+
+        Public ReadOnly Property FolioCFDI As String
+            Get
+                Return FolioSeries
+            End Get
+        End Property
+
+        Public ReadOnly Property Serie As String
+            Get
+                Return FolioNumber
+            End Get
+        End Property
+
+        Public ReadOnly Property tipo_cambio As Decimal
+            Get
+                Return Paridad
+            End Get
+        End Property
+
+        Public ReadOnly Property cxcFolioPoliza As Decimal
+            Get
+                Return Saldo
+            End Get
+        End Property
+
+        Public Property AplicarPago As Decimal
+            Get
+                Return Monto
+            End Get
+            Set(ByVal value As Decimal)
+                Monto = value
+            End Set
+        End Property
+
         ''' <summary>Los nombres de las columnas de las tablas de relaciones que leen las pantallas.</summary>
         Public Enum Field
             OperationId

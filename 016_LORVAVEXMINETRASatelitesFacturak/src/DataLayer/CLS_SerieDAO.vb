@@ -38,7 +38,7 @@ Namespace DataLayer
         Public Function GetSeriesTable(ByVal Where As String, ByVal ParamArray Values As Object()) As DataTable
             Dim table As String = GetHeaderTableName()
             If String.IsNullOrEmpty(table) Then Return New DataTable()
-            Dim sql As String = String.Format("select f.NUM_DOC as Id, f.Series as Descripcion, f.NUM_DOC as IdSerie, f.Series as Serie, f.Series as SerieCBB, f.OperationType as IdTipoComprobante, f.BookId as IdComprobanteVigente, f.* from {0} f where f.NUM_DOC > 0", table)
+            Dim sql As String = String.Format("select f.NUM_DOC as Id, f.Series as Descripcion, f.NUM_DOC as IdSerie, f.NUM_DOC as SerieReciboId, f.Series as Serie, f.Series as SerieCBB, f.OperationType as IdTipoComprobante, f.BookId as IdComprobanteVigente, f.* from {0} f where f.NUM_DOC > 0", table)
             If Not String.IsNullOrEmpty(Where) Then sql &= " and " & Where
             Return QueryTable(ConnectionString, sql & " order by f.Series", Values)
         End Function
