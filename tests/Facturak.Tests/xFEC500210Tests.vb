@@ -122,13 +122,13 @@ Public Class xFEC500210Tests
             End Sub)
     End Sub
 
-    ''' <summary>F03 Agrupar: one checked pre-invoice is not grouped; two are joined into one pre-invoice of the series, referenced as a group, holding the lines of both under their references, and leave the list.</summary>
+    ''' <summary>F03 Agrupar: one checked pre-invoice is not grouped; two are joined into one pre-invoice of the series, referenced as a group, holding the lines of both under their references and the total of both with their ISH, and leave the list.</summary>
     <Fact>
     Public Sub CheckedPreInvoicesAreGrouped()
         WithPreInvoices("PFG",
             Sub(Serie)
-                Dim First As Integer = PreInvoice(Serie, "", New CLS_FieldValues("NoDeOrden", "R1"))
-                Dim Second As Integer = PreInvoice(Serie, "", New CLS_FieldValues("NoDeOrden", "R2"))
+                Dim First As Integer = PreInvoice(Serie, "", New CLS_FieldValues("NoDeOrden", "R1"), New CLS_FieldValues("ISHimporte", 3.9))
+                Dim Second As Integer = PreInvoice(Serie, "", New CLS_FieldValues("NoDeOrden", "R2"), New CLS_FieldValues("ISHimporte", 3.9))
                 Using Screen As Form = FacturakStart.OpenScreen("xFEC500210"), Answers As New xFEC840011Tests.ScreenAnswers()
                     Screen.Show()
                     Application.DoEvents()
@@ -141,7 +141,7 @@ Public Class xFEC500210Tests
                     Assert.DoesNotContain(Rows, Function(r) CInt(r("NUM_DOC")) = First OrElse CInt(r("NUM_DOC")) = Second)
                     Dim Group As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, Rows.Where(Function(r) r("Referencia").ToString().StartsWith("Grupo")).Max(Function(r) CInt(r("NUM_DOC"))))
                     Assert.Equal({"R1 - Hospedaje", "R1 - Desayuno", "R2 - Hospedaje", "R2 - Desayuno"}, Group.Detalle.Select(Function(d) d.Descripcion.Trim()).ToArray())
-                    Assert.Equal(301.6D, CDec(Group.TotalImporte))
+                    Assert.Equal(309.4D, CDec(Group.TotalImporte))
                 End Using
             End Sub)
     End Sub
