@@ -45,7 +45,6 @@ Public Class xFEC1130010Tests
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         PaymentsSeries()
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("BUSQ", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
-        xFED140010Tests.VerifyBook("eFact_SBUSQ09", "cxcFolioPoliza:TEXTO")
         Dim Rfc As String = "BUS" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
         Dim Cuenta As String = "1105-" & Rfc
         Call New Client().Save(New CLS_ClientInfo With {.RFC = Rfc, .RazonSocial = "Cliente de pagos", .CveCtaContable = Cuenta})
@@ -84,7 +83,6 @@ Public Class xFEC1130010Tests
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         PaymentsSeries()
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("NCPAG", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "NOTAS DE CRÉDITO").Id)
-        xFED140010Tests.VerifyBook("eFact_SNCPAG09", "cxcFolioPoliza:TEXTO")
         Dim Rfc As String = "NCP" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
         Call New Client().Save(New CLS_ClientInfo With {.RFC = Rfc, .RazonSocial = "Cliente de pagos", .CveCtaContable = "1105-" & Rfc})
         Dim Uuid As String = Guid.NewGuid().ToString().ToUpper()

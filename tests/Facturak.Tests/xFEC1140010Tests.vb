@@ -42,7 +42,6 @@ Public Class xFEC1140010Tests
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("PREG", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id)
-        xFED140010Tests.VerifyBook("eFact_SPREG09", "cxcFolioPoliza:TEXTO")
         Dim Rfc As String = "PRE" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
         Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.Client().Save(New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_ClientInfo With {.RFC = Rfc, .RazonSocial = "Cliente prepago", .CveCtaContable = "1105-" & Rfc})
         Dim Value = Function(Name As String, Given As Object) New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues(Name, Given)
