@@ -684,6 +684,8 @@ Public Class xFEC610013
     Public Sub New()
         MyBase.New()
         Me.InitializeComponent()
+        Me.Controls.Add(Me.LayoutControlTop)
+        Me.LayoutControlTop.BringToFront()
         Me.XtraGridImportCFD = New XtraImportCFDGrid With {.Dock = DockStyle.Fill}
         Me.Controls.Add(Me.XtraGridImportCFD)
         Me.XtraGridImportCFD.BringToFront()

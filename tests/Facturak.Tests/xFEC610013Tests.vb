@@ -1,7 +1,7 @@
 ''' <summary>The import of CFD files with acknowledgements (xFEC610013) as the start opens it, over a folder of received CFDIs.</summary>
 Public Class xFEC610013Tests
 
-    ''' <summary>F41: Actualizar reloads the list with the imported status shown, and "Importar Facturak" moves the imported copy of the checked file to Eliminados.</summary>
+    ''' <summary>F41: Recargar cambios reloads the list with the imported status shown, and "Importar Facturak" moves the imported copy of the checked file to Eliminados.</summary>
     <Fact>
     Public Sub ImportFacturakTakesTheCheckedImportedFile()
         Dim Folder As String = Nothing
