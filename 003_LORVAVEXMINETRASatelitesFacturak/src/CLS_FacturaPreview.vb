@@ -144,12 +144,12 @@ Public Class CLS_FacturaPreview
 
                     Dim _PrintTemplate As String = String.Empty
                     If _TipoComprobanteInfo IsNot Nothing Then
-                        _PrintTemplate = If(_TipoComprobanteInfo.Report Is Nothing, Nothing, System.Text.Encoding.UTF8.GetString(_TipoComprobanteInfo.Report))
+                        _PrintTemplate = _TipoComprobanteInfo.Report
                     End If
                     ' A print rule's layout wins over the invoice type's layout. With neither, the
                     ' built-in XtraReportFactura layout is used.
                     If PrintTemplateInfo IsNot Nothing Then
-                        _PrintTemplate = If(PrintTemplateInfo.Report Is Nothing, Nothing, System.Text.Encoding.UTF8.GetString(PrintTemplateInfo.Report))
+                        _PrintTemplate = PrintTemplateInfo.Report
                     End If
 
                     If Not String.IsNullOrWhiteSpace(_PrintTemplate) Then

@@ -88,7 +88,7 @@ Public Class xFEC1000110
                     _foliobo.Id = _id
                     _foliobo.ComprobanteBookId = _book
                     _foliobo.FolioSeries = _folioserie
-                    _foliobo = _factbal.GetComprobante2(_uuid, _book)
+                    _foliobo = _factbal.GetComprobante2(_uuid, CInt(_folio))
                     If _foliobo Is Nothing Then
                     Else
                         If _foliobo.Id > 0 Then
@@ -179,7 +179,8 @@ Public Class xFEC1000110
                                     Dim bookIds As Integer = TryCast(K.GetSelectedRow(i), DataRowView)("BookId")
                                     Dim _folio As String = TryCast(K.GetSelectedRow(i), DataRowView)("Serie")
                                     ' _serie holds the UUID column and _numero holds the Folio
-                                    ' column. GetComprobante2 takes the UUID and the book.
+                                    ' column. GetComprobante2 takes them as UUID, then folio
+                                    ' number.
                                     Dim _serie As String = TryCast(K.GetSelectedRow(i), DataRowView)("UUID")
                                     Dim _numero As String = TryCast(K.GetSelectedRow(i), DataRowView)("Folio")
                                     Dim _operationdate As Date = TryCast(K.GetSelectedRow(i), DataRowView)("FechaFacturacion")
@@ -190,7 +191,7 @@ Public Class xFEC1000110
                                     _comp.Id = _id
                                     _comp.ComprobanteBookId = bookIds
                                     _comp.FolioSeries = _folio
-                                    _comp = _bal.GetComprobante2(_serie, bookIds)
+                                    _comp = _bal.GetComprobante2(_serie, CInt(_numero))
                                     _comp.InvoiceDate = _operationdate
                                     Dim _oper As New CLS_OperacionInfo
 
@@ -280,7 +281,7 @@ Public Class xFEC1000110
             OperacionPago.Receptor.Rfc = p_comprobante.ReceptorRfc
             OperacionPago.Receptor.RazonSocial = p_comprobante.ReceptorName
 
-            Dim _cfdi = M.CreateCfdWithLorvavexLibrary2(OperacionPago, M.ConvertPagotoCFDPago(p_importesList), Nothing, Nothing)
+            Dim _cfdi = M.CreateCfdWithLorvavexLibrary2(OperacionPago, M.ConvertPagotoCFDPago(p_importesList), Nothing, p_comprobante)
 
             Return _cfdi
         Catch

@@ -46,10 +46,10 @@ Partial Public Class xFEC1130012
             .ProgramMessageBarStaticItem = ProgramMessageBarStaticItem
             }
 
-            Dim gvRowHandle = gvDoctoRelacionados.GetRowCellValue(gvFocusedRowIndex, "UniqueId")
+            Dim gvRowHandle = gvDoctoRelacionados.GetRowCellValue(gvFocusedRowIndex, ID_Pagos)
 
-            ' Ca keeps the "UniqueId" of the focused row. Ea copies it later, and rows with a higher
-            ' "UniqueId" are treated as later partial payments of the same documents.
+            ' Ca keeps the Id_Pagos of the focused row. Ea copies it later, and rows with a higher
+            ' Id_Pagos are treated as later partial payments of the same documents.
             Ca = CInt(gvRowHandle.ToString)
 
             If gvFocusedRowIndex >= 0 Then
@@ -256,22 +256,22 @@ Partial Public Class xFEC1130012
 
                                 For Each Dr As DataRow In DtDocRelacionados.Rows
                                     ' SavedFocus starts at the focused row and moves up one each
-                                    ' time "UniqueId" changes after the first match. This assumes
+                                    ' time Id_Pagos changes after the first match. This assumes
                                     ' each payment's rows are contiguous and in the same order as
                                     ' ProcPagos.
                                     If ParcialidadSaver > 0 Then
 
-                                        If ParcialidadSaver <> CInt(Dr("UniqueId")) Then
+                                        If ParcialidadSaver <> CInt(Dr(Id_Pagos)) Then
                                             SavedFocus += 1
-                                            ParcialidadSaver = Dr("UniqueId")
+                                            ParcialidadSaver = Dr(Id_Pagos)
                                         End If
 
                                     End If
 
-                                    ' Parcia is only set by the row whose "UniqueId" equals Ea.
+                                    ' Parcia is only set by the row whose Id_Pagos equals Ea.
                                     ' Later payments' rows rely on that row coming first, which is
                                     ' what the row-order comment below refers to.
-                                    If Dr("UniqueId") > Ea Then
+                                    If Dr(Id_Pagos) > Ea Then
                                         If Dr("IdDocumento") = NewPago.Documentos(m).IdDocumento Then
 
                                             If CDbl(DocRel.Documentos(m).ImpPagado) <> CDbl(NewPago.Documentos(m).ImpPagado) Then
@@ -290,12 +290,12 @@ Partial Public Class xFEC1130012
 
                                         End If
 
-                                    ElseIf Dr("UniqueId") = Ea Then
+                                    ElseIf Dr(Id_Pagos) = Ea Then
 
                                         If Dr("IdDocumento") = NewPago.Documentos(m).IdDocumento Then
 
                                             If CDbl(DocRel.Documentos(m).ImpPagado) <> CDbl(NewPago.Documentos(m).ImpPagado) Then
-                                                ParcialidadSaver = Dr("UniqueId")
+                                                ParcialidadSaver = Dr(Id_Pagos)
 
                                                 ' Parcia is the row's old amount minus the new paid
                                                 ' amount. For example, a row of 500 with a new
@@ -398,7 +398,7 @@ Partial Public Class xFEC1130012
                                 ' shifted by it.
                                 Parcia = 0
                                 For Each Dr As DataRow In DtDocRelacionados.Rows
-                                    If Dr("UniqueId") > Ea Then
+                                    If Dr(Id_Pagos) > Ea Then
                                         If Dr("IdDocumento") = D.IdDocumento Then
                                             ' One earlier partial payment is gone, so the
                                             ' partiality number of later ones drops by one.
@@ -408,18 +408,18 @@ Partial Public Class xFEC1130012
                                             Dr("ImpSaldoInsoluto") += Parcia
                                             ' Quitamos una
 
-                                            For i = 0 To ProcPagos(Dr("UniqueId") - 1).Documentos.Count
-                                                If ProcPagos(Dr("UniqueId") - 1).Documentos(i).IdDocumento = D.IdDocumento Then
-                                                    ProcPagos(Dr("UniqueId") - 1).Documentos(i).NumParcialidad = CInt(Dr("NumParcialidad"))
-                                                    ProcPagos(Dr("UniqueId") - 1).Documentos(i).ImpSaldoAnt = CDbl(Dr("ImpSaldoAnt"))
-                                                    ProcPagos(Dr("UniqueId") - 1).Documentos(i).ImpSaldoInsoluto = CDbl(Dr("ImpSaldoInsoluto"))
+                                            For i = 0 To ProcPagos(Dr(Id_Pagos) - 1).Documentos.Count
+                                                If ProcPagos(Dr(Id_Pagos) - 1).Documentos(i).IdDocumento = D.IdDocumento Then
+                                                    ProcPagos(Dr(Id_Pagos) - 1).Documentos(i).NumParcialidad = CInt(Dr("NumParcialidad"))
+                                                    ProcPagos(Dr(Id_Pagos) - 1).Documentos(i).ImpSaldoAnt = CDbl(Dr("ImpSaldoAnt"))
+                                                    ProcPagos(Dr(Id_Pagos) - 1).Documentos(i).ImpSaldoInsoluto = CDbl(Dr("ImpSaldoInsoluto"))
                                                     Exit For
                                                 End If
                                             Next
 
                                         End If
 
-                                    ElseIf Dr("UniqueId") = Ea Then
+                                    ElseIf Dr(Id_Pagos) = Ea Then
 
 
                                         If Dr("IdDocumento") = D.IdDocumento Then

@@ -26,6 +26,9 @@ Partial Public Class xFEC1130012
     Friend WithEvents BtnAgregarPago As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents bCrearComplemento_Electronico As DevExpress.XtraBars.BarButtonItem
 
+    ''' <summary>The column of the related documents that holds the id of their payment row.</summary>
+    Private Const Id_Pagos As String = "UniqueId"
+
     ''' <summary>The UniqueId of the payment being changed and of the payment whose later partialities follow it.</summary>
     Private Ca As Integer
     Private Ea As Integer

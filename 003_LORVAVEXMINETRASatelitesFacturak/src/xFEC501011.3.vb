@@ -61,20 +61,20 @@ Partial Public Class xFEC501011
         ' The branch and customer objects are only required for a new invoice; when editing,
         ' the saved invoice keeps its own issuer and receiver unless new ones are picked.
         If String.IsNullOrEmpty(cmbSerie.Text.Trim) OrElse ((vSucursal Is Nothing) AndAlso vFacturaId <= 0) Then
-            GetCFDIVentas0DxErrorProvider.SetError(cmbSerie, My.Resources.MessageRes._2)
+            GetCFDIVentas0DxErrorProvider.SetError(cmbSerie, MessageRes._2)
             cmbSerie.Focus()
             Return False
             'La clave del cliente debe ser obligatoria en modo ROUTER
         ElseIf String.IsNullOrEmpty((cmbCliente.Text.Trim)) OrElse ((vCliente Is Nothing) AndAlso vFacturaId <= 0) Then
-            GetCFDIVentas0DxErrorProvider.SetError(cmbCliente, My.Resources.MessageRes._3)
+            GetCFDIVentas0DxErrorProvider.SetError(cmbCliente, MessageRes._3)
             cmbCliente.Focus()
             Return False
         ElseIf String.IsNullOrEmpty(GetCFDIVentas0TextBox6.Text.Trim) OrElse ((vCliente Is Nothing) AndAlso vFacturaId <= 0) Then
-            GetCFDIVentas0DxErrorProvider.SetError(GetCFDIVentas0TextBox6, My.Resources.MessageRes._3)
+            GetCFDIVentas0DxErrorProvider.SetError(GetCFDIVentas0TextBox6, MessageRes._3)
             GetCFDIVentas0TextBox6.Focus()
             Return False
         ElseIf String.IsNullOrEmpty(GetCFDIVentas0TextBox18.Text.Trim) OrElse ((vCliente Is Nothing) AndAlso vFacturaId <= 0) Then
-            GetCFDIVentas0DxErrorProvider.SetError(GetCFDIVentas0TextBox18, My.Resources.MessageRes._3)
+            GetCFDIVentas0DxErrorProvider.SetError(GetCFDIVentas0TextBox18, MessageRes._3)
             GetCFDIVentas0TextBox18.Focus()
             Return False
         ElseIf String.IsNullOrEmpty(txtMonedaPago.Text.Trim) Then
@@ -90,18 +90,18 @@ Partial Public Class xFEC501011
             txtUsoCFDI.Focus()
             Return False
         ElseIf String.IsNullOrEmpty(txtTipoComprobante.Text.Trim) Then
-            GetCFDIVentas0DxErrorProvider.SetError(txtTipoComprobante, My.Resources.MessageRes._4)
+            GetCFDIVentas0DxErrorProvider.SetError(txtTipoComprobante, MessageRes._4)
             Return False
         ElseIf String.IsNullOrEmpty(txtImporte.Text.Trim) Then
-            GetCFDIVentas0DxErrorProvider.SetError(txtImporte, My.Resources.MessageRes._5)
+            GetCFDIVentas0DxErrorProvider.SetError(txtImporte, MessageRes._5)
             txtImporte.Focus()
             Return False
         ElseIf CDbl(txtImporte.Text.Trim) = 0 Then
-            GetCFDIVentas0DxErrorProvider.SetError(txtImporte, My.Resources.MessageRes._5)
+            GetCFDIVentas0DxErrorProvider.SetError(txtImporte, MessageRes._5)
             txtImporte.Focus()
             Return False
         ElseIf CDbl(txtImporte.Text.Trim) < 0 Then
-            GetCFDIVentas0DxErrorProvider.SetError(txtImporte, My.Resources.MessageRes._7)
+            GetCFDIVentas0DxErrorProvider.SetError(txtImporte, MessageRes._7)
             txtImporte.Focus()
             Return False
         End If
@@ -287,7 +287,7 @@ Partial Public Class xFEC501011
         Catch ex As Exception
             ' Any failure is rethrown as a plain Exception whose message includes the inner
             ' message.
-            Throw New Exception(String.Format(My.Resources.MessageRes._8, ex.Message))
+            Throw New Exception(String.Format(MessageRes._8, ex.Message))
         End Try
     End Function
 
@@ -372,7 +372,7 @@ Partial Public Class xFEC501011
             EvalueteTag(sender)
         Catch ex As Exception
 
-            MessageBox.Show(String.Format("Error al evaluar el control: {0}", ex), My.Application.Info.Description, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            MessageBox.Show(String.Format("Error al evaluar el control: {0}", ex), eBOOK.eBook.cnGeneralOptions, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 
@@ -381,7 +381,7 @@ Partial Public Class xFEC501011
             EvalueteTag(sender)
         Catch ex As Exception
 
-            MessageBox.Show(String.Format(My.Resources.MessageRes._201, ex), My.Application.Info.Description, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            MessageBox.Show(String.Format(MessageRes._201, ex), eBOOK.eBook.cnGeneralOptions, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 
@@ -398,7 +398,7 @@ Partial Public Class xFEC501011
 
         Catch ex As Exception
 
-            MessageBox.Show(String.Format("Ocurrió un error: {0}", ex.Message), My.Application.Info.Description, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            MessageBox.Show(String.Format("Ocurrió un error: {0}", ex.Message), eBOOK.eBook.cnGeneralOptions, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 
@@ -410,7 +410,7 @@ Partial Public Class xFEC501011
             ValidateTag(sender)
         Catch ex As Exception
 
-            MessageBox.Show(String.Format(My.Resources.MessageRes._209, ex.Message), My.Application.Info.Description, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            MessageBox.Show(String.Format(MessageRes._209, ex.Message), eBOOK.eBook.cnGeneralOptions, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 

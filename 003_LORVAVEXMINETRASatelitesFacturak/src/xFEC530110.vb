@@ -15,7 +15,7 @@ Public Class xFEC530110
         Me.TipoComprobante = TipoComprobante
         Dim Report As XtraReport
         If TipoComprobante IsNot Nothing AndAlso TipoComprobante.Report IsNot Nothing AndAlso TipoComprobante.Report.Length > 0 Then
-            Report = XtraReport.FromStream(New MemoryStream(TipoComprobante.Report), True)
+            Report = XtraReport.FromStream(New MemoryStream(System.Text.Encoding.UTF8.GetBytes(TipoComprobante.Report)), True)
         Else
             Report = New XtraReport()
         End If
@@ -28,7 +28,7 @@ Public Class xFEC530110
             Using Stream As New MemoryStream()
                 XrDesignPanel1.Report.SaveLayout(Stream)
                 Dim Info As New CLS_TipoComprobanteInfo With {.Id = TipoComprobante.Id, .ReportName = TipoComprobante.Descripcion, .ReportType = "Personalizado"}
-                Call New CLS_TipoComprobanteBAL().SaveReportLayout(Info, Stream.ToArray())
+                Call New CLS_TipoComprobanteBAL().SaveReportLayout(Info, System.Text.Encoding.UTF8.GetString(Stream.ToArray()))
             End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -27,7 +27,7 @@ Public Class xFEC530120
         End If
         Try
             Dim Info As New CLS_TipoComprobanteInfo With {.Id = CInt(TipoLookUpEdit.EditValue), .ReportName = IO.Path.GetFileNameWithoutExtension(ArchivoButtonEdit.Text), .ReportType = "Por Omisión"}
-            Call New CLS_TipoComprobanteBAL().SaveReportLayout(Info, IO.File.ReadAllBytes(ArchivoButtonEdit.Text))
+            Call New CLS_TipoComprobanteBAL().SaveReportLayout(Info, IO.File.ReadAllText(ArchivoButtonEdit.Text))
             DialogResult = DialogResult.OK
             Close()
         Catch ex As Exception

@@ -79,7 +79,7 @@ Public Class xFEC710011
                     .ReportName = String.Format(My.Resources.PrintTemplateName, arg)
                     ' Saved rows are always typed "Factura", whatever type the opened row had.
                     .ReportType = "Factura"
-                    .Report = System.Text.Encoding.UTF8.GetBytes(_Stream)
+                    .Report = _Stream
                 End With
                 PrintTemplateBAL.Save(TemplateInfo)
                 LoadPrintTemplates()

@@ -16,7 +16,7 @@ Public Class xFEC710111
     Protected Overrides Sub OnShown(ByVal e As EventArgs)
         MyBase.OnShown(e)
         Using Report As New DevExpress.XtraReports.UI.XtraReport With {.DisplayName = Template.Descripcion}
-            If Template.Report IsNot Nothing Then Report.LoadLayout(New IO.MemoryStream(Template.Report))
+            If Template.Report IsNot Nothing Then Report.LoadLayout(New IO.MemoryStream(System.Text.Encoding.UTF8.GetBytes(Template.Report)))
             DevExpress.XtraReports.UI.XtraReportPreviewExtensions.ShowPreviewDialog(Report)
         End Using
         Me.DialogResult = DialogResult.OK

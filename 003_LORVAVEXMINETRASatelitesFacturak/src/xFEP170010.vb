@@ -467,8 +467,7 @@ Partial Public Class xFEP170010
 
 
     ''' <summary>
-    ''' The name is lowered before matching, so case does not matter. Any name not listed returns 0,
-    ''' and BtnLoad_Click treats 0 as no month selected.
+    ''' The name is lowered before matching, so case does not matter. Any name not listed returns 0.
     ''' </summary>
     Private Function getTipoOperacion(nombre As String) As Integer
 

@@ -468,13 +468,6 @@ Module MOD_General
     End Sub
 
     Public Sub PerformFormatosDeImpresion(ByVal Parent As Form)
-        Dim FRM As New xFEC710011
-        If Parent IsNot Nothing Then
-            FRM.MdiParent = Parent
-            FRM.Show()
-        Else
-            FRM.ShowDialog()
-        End If
     End Sub
 
     Public Sub PerformSendCFD2Customer(ByVal Parent As Form)

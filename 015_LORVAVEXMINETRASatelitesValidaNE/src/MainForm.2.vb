@@ -57,8 +57,8 @@ Partial Public Class MainForm
 
 
                 ' A fresh user object is created before every login from load, so no values from
-                ' an earlier session reach login_; it carries the user of the command line, if any.
-                gUsuario = New CLS_USUARIO With {.Login = ValidaNETStart.Argument(0), .Password = ValidaNETStart.Argument(1)}
+                ' an earlier session reach login_.
+                gUsuario = New CLS_USUARIO
 
                 ' The load path does not check the Boolean result. A failed login has already
                 ' shown its message inside PerformLoginEvent.
@@ -258,7 +258,7 @@ Partial Public Class MainForm
         PerformReglasDeImpresionClick(Nothing)
     End Sub
     Private Sub FormatosImpresionBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles FormatosImpresionBButtonItm.ItemClick
-        PerformFormatosDeImpresion(Nothing)
+        Call New xFEC830010().PerformFormatosDeImpresion(Nothing)
     End Sub
 
     Private Sub FacturasRecibidas3BButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles FacturasRecibidas3BButtonItm.ItemClick

@@ -18,16 +18,8 @@ Public Module ValidaNETStart
     Public ReadOnly Property SateliteProductVersion As String = My.Application.Info.Version.ToString()
 
     ''' <summary>
-    ''' The argument at Index of the program's command line, or an empty string.
-    ''' </summary>
-    Public Function Argument(ByVal Index As Integer) As String
-        Dim Args = My.Application.CommandLineArgs
-        Return If(Args.Count > Index, Args(Index).Trim(), String.Empty)
-    End Function
-
-    ''' <summary>
     ''' Loads the configuration, signs in the user of the command line (a wrong one ends the start before MainForm,
-    ''' which signs the user in again) and, when a code is given, runs the code's job; True when MainForm is to open.
+    ''' whose sign-in on opening is then this user's) and, when a code is given, runs the code's job; True when MainForm is to open.
     ''' </summary>
     Public Function Start(ByVal e As ApplicationServices.StartupEventArgs) As Boolean
         [GLOBAL].CONFIG.Read()
@@ -66,7 +58,7 @@ Public Module ValidaNETStart
             Case "AAL" : Call New xFEC790010().ShowDialog()
             Case "AAJ", "RI", "70" : PerformReglasDeImpresionClick(Nothing)
             Case "AAJ2" : PerformReordenarReglasDeImpresionClick(Nothing)
-            Case "FI", "71" : PerformFormatosDeImpresion(Nothing)
+            Case "FI", "71" : Call New xFEC830010().PerformFormatosDeImpresion(Nothing)
             Case "BBA" : PerformMenuProveedoresClick()
             Case "DCV", "C" : ExecuteValidaNETChk()
             Case "82" : Call New xFEC820010().ShowDialog()

@@ -50,6 +50,26 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.MinetraLicenseService
             Return CType(Me.Invoke("GetTrainingSatellites", New Object() {})(0), Chk_Net.EntityObjects.CLS_TrainingSatelliteInfo())
         End Function
 
+        <SoapDocumentMethod("http://tempuri.org/IsValidSerialKey", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)>
+        Public Function IsValidSerialKey(ByVal Rfc As String, ByVal Serie As String, ByVal SerialKey As String) As Boolean
+            Return CType(Me.Invoke("IsValidSerialKey", New Object() {Rfc, Serie, SerialKey})(0), Boolean)
+        End Function
+
+        <SoapDocumentMethod("http://tempuri.org/SendFoliosRequest", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)>
+        Public Function SendFoliosRequest(ByVal Rfc As String, ByVal Serie As String, ByVal FirstFolio As Long, ByVal LastFolio As Long) As Integer
+            Return CType(Me.Invoke("SendFoliosRequest", New Object() {Rfc, Serie, FirstFolio, LastFolio})(0), Integer)
+        End Function
+
+        <SoapDocumentMethod("http://tempuri.org/DownloadFoliosFromSAT", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)>
+        Public Function DownloadFoliosFromSAT() As Boolean
+            Return CType(Me.Invoke("DownloadFoliosFromSAT", New Object() {})(0), Boolean)
+        End Function
+
+        <SoapDocumentMethod("http://tempuri.org/FoliosAreValidForSAT", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)>
+        Public Function FoliosAreValidForSAT(ByVal Rfc As String, ByVal ApprovalNumber As Integer, ByVal ApprovalYear As Integer, ByVal Serie As String, ByVal FirstFolio As Long) As String
+            Return CType(Me.Invoke("FoliosAreValidForSAT", New Object() {Rfc, ApprovalNumber, ApprovalYear, Serie, FirstFolio})(0), String)
+        End Function
+
         <SoapHeader("AuthSoapHdValue")>
         <SoapDocumentMethod("http://tempuri.org/SaveInfoCambioCFDI33", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)>
         Public Function SaveInfoCambioCFDI33(ByVal datos As String) As Integer

@@ -39,7 +39,7 @@ Public Class xFEC510010Tests
         Dim Tipo = Tipos.GetTipoComprobante(Serie.OperationType)
         Dim Report = Tipo.ReportType
         Tipo.ReportType = "Por Omisión"
-        Tipos.SaveReportLayout(Tipo, CType(Nothing, Byte()))
+        Tipos.SaveReportLayout(Tipo, Nothing)
         Try
             Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As Form = FacturakStart.OpenScreen("xFEC510010")
                 Screen.Show()
@@ -58,7 +58,7 @@ Public Class xFEC510010Tests
             Assert.All(Issued, Sub(c) Assert.True(New CLS_ComprobanteBAL().GetComprobante(c.UUID).IsSent))
         Finally
             Tipo.ReportType = Report
-            Tipos.SaveReportLayout(Tipo, CType(Nothing, Byte()))
+            Tipos.SaveReportLayout(Tipo, Nothing)
         End Try
     End Sub
 

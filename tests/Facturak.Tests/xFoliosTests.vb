@@ -45,13 +45,24 @@ Public Class xFoliosTests
             Dim Tipo As String = New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Id = 1).Descripcion
             Assert.Contains("Tipo de Comprobante: " & Tipo, CStr(Part(Part(Screen, "AgregarSerieFolios"), "MemoEdit1").Text))
             Part(Part(Screen, "AgregarSerieFolios"), "ButtonEdit1").Text = FolioFile("LICT")
-            Assert.Contains(Answers.Texts, Function(t) t.Contains("Licencia no válida"))
+            Assert.Contains(Answers.Texts, Function(t) t.Contains("Licencia no válida: el servicio rechaza la solicitud IsValidSerialKey"))
             Assert.Equal("LICT", CType(Part(Screen, "AgregarSerieFolios"), Controls.AgregarSerie_Folios).SerieInfo.Serie)
             Part(Screen, "GuardarSimpleButton").PerformClick()
             Application.DoEvents()
             Assert.Contains("Seleccione un archivo de folios válido.", Answers.Texts)
         End Using
         Assert.Null(New CLS_SerieBAL().GetSeriesBySerie("LICT"))
+    End Sub
+
+    ''' <summary>F53, F54: the folio request, the SAT download and the SAT folio check each ask the licence server, and its refusal is their answer.</summary>
+    <Fact>
+    Public Sub FolioRequestsAndChecksAnswerTheLicenceServersRefusal()
+        SignIn()
+        Dim Series As New CLS_SerieBAL
+        Dim Serie As New CLS_SerieInfo With {.Rfc = "AAA010101AAA", .Serie = "LICT", .SerialKey = "ABCD-1234", .FirstFolio = 1, .LastFolio = 100}
+        Assert.Contains("solicitud SendFoliosRequest", Assert.ThrowsAny(Of Exception)(Function() Series.SendFoliosRequest(Serie)).Message)
+        Assert.Contains("solicitud DownloadFoliosFromSAT", Assert.ThrowsAny(Of Exception)(Function() Series.DownloadFoliosFromSAT()).Message)
+        Assert.Contains("solicitud FoliosAreValidForSAT", Series.FoliosAreValidForSAT(Serie.Rfc, 77, 2026, Serie.Serie, Serie.FirstFolio))
     End Sub
 
     ''' <summary>F54: the folio request wizard shows what it asks for and stays short of its result while the licence server refuses the request.</summary>

@@ -161,11 +161,11 @@ Public Class JobTests
         Dim Seen As New List(Of String)
         Using Main As New MainForm()
             Dim Items = Main.Controls.OfType(Of DevExpress.XtraBars.Ribbon.RibbonControl)().Single().Items.Cast(Of DevExpress.XtraBars.BarItem)()
-            For Each Name As String In {"SuppliersBarButtonItem", "ConfigReglasImpresionBButtonItm", "FacturasRecibidas2BButtonItm"}
+            For Each Name As String In {"SuppliersBarButtonItem", "ConfigReglasImpresionBButtonItm", "FacturasRecibidas2BButtonItm", "FormatosImpresionBButtonItm"}
                 Seen.AddRange(Run(Sub() Items.Single(Function(i) i.Name = Name).PerformClick()))
             Next
         End Using
-        Assert.Equal({"xEBC110014|Proveedores", "xFEC710010|Reglas de Impresión", "xFEC630013|Facturas Recibidas"}, Seen)
+        Assert.Equal({"xEBC110014|Proveedores", "xFEC710010|Reglas de Impresión", "xFEC630013|Facturas Recibidas", "eBook General|Reporte de facturas"}, Seen)
     End Sub
 
     <Fact>

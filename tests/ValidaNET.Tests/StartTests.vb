@@ -17,6 +17,12 @@ Public Class StartTests
     Public Sub WithoutCodeMainFormOpensWithTheConfigurationRead()
         Assert.True(ValidaNETStart.Start(Args("admin", "admin")))
         Assert.Contains("efact_ebook", LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
+        ' MainForm signs in on opening: the user the start signed in, with no login dialog.
+        Using Main As New MainForm()
+            Main.Show()
+            Assert.Equal("admin", LORVAVEX.PROCNASA.GLOBAL.gUsuario.Login)
+            Assert.True(LORVAVEX.PROCNASA.GLOBAL.gUsuario.ID > 0)
+        End Using
     End Sub
 
     <Fact>

@@ -9,9 +9,12 @@ Namespace BusinessLayer
         ''' <summary>
         ''' Genera el CFDI 4.0 de la operación: con el siguiente folio de su serie (activa y con folios), sellado con el
         ''' certificado vigente, timbrado por el PAC, registrado en el libro de comprobantes del mes; consume el folio y
-        ''' marca la operación como generada. Devuelve el comprobante.
+        ''' marca la operación como generada. Devuelve el comprobante. Cada uno de esos cuatro pasos (timbrar, registrar, consumir
+        ''' el folio, marcar la operación) se hace salvo que su opción diga False; sin timbrar, el comprobante es el CFDI sellado.
         ''' </summary>
-        Public Function CreateCfdWithLorvavexLibrary2(ByVal OperacionInfo As CLS_OperacionInfo, Optional ByVal AddendaInfo As Object = Nothing) As CLS_ComprobanteInfo
+        Public Function CreateCfdWithLorvavexLibrary2(ByVal OperacionInfo As CLS_OperacionInfo, Optional ByVal AddendaInfo As Object = Nothing,
+                                                       Optional ByVal Timbrar As Boolean = True, Optional ByVal Registrar As Boolean = True,
+                                                       Optional ByVal ConsumirFolio As Boolean = True, Optional ByVal MarcarGenerada As Boolean = True) As CLS_ComprobanteInfo
             Dim serieBAL As New CLS_SerieBAL With {.ConnectionString = ConnectionString}
             Dim serie As CLS_SerieInfo = If(OperacionInfo.Serie, serieBAL.GetSeriesBySerie(OperacionInfo.FolioSerie))
             If serie Is Nothing Then Throw New Exception(String.Format("No existe la serie [{0}].", OperacionInfo.FolioSerie))
@@ -31,8 +34,8 @@ Namespace BusinessLayer
             Dim sellado As String = generador.GeneraCFDI(cfdi, certificado.CetificateFileBytes, certificado.KeyFileBytes, certificado.Password)
             Dim credenciales As EntityObjects.CLS_Credentials_Info = CLS_PAC_BAL.GetPacCredentials(CLS_GeneralConfigInfo.ePSECFDI.SW)
             Dim handler As New CFDLib.Bussines.FacturaHandler()
-            Dim timbrado As String = handler.InvoiceOneTimbraCFDI(gGeneralConfig IsNot Nothing AndAlso gGeneralConfig.CFDIEnProduccion, credenciales.Username, credenciales.Password, sellado)
-            Dim timbre As CFDLib.Entities.TimbreFiscalDigitalEntity = handler.GetTimbreFiscalDigital(timbrado)
+            Dim timbrado As String = If(Timbrar, handler.InvoiceOneTimbraCFDI(gGeneralConfig IsNot Nothing AndAlso gGeneralConfig.CFDIEnProduccion, credenciales.Username, credenciales.Password, sellado), sellado)
+            Dim timbre As CFDLib.Entities.TimbreFiscalDigitalEntity = If(Timbrar, handler.GetTimbreFiscalDigital(timbrado), New CFDLib.Entities.TimbreFiscalDigitalEntity())
 
             Dim comprobante As New CLS_ComprobanteInfo With {
                 .FolioSeries = serie.Serie, .FolioNumber = CStr(serie.NextFolio), .FolioApprovalNumber = serie.ApprovalNumber, .FolioApprovalYear = serie.ApprovalYear,
@@ -42,10 +45,11 @@ Namespace BusinessLayer
                 .Email = OperacionInfo.Receptor.Email, .SubTotal = cfdi.SubTotal, .Iva = If(cfdi.Impuestos?.TotalImpuestosTrasladados, 0D), .Total = cfdi.Total,
                 .Moneda = cfdi.Moneda, .Paridad = If(cfdi.TipoCambio, 1D), .OperationType = If(OperacionInfo.TipoComprobante?.Id, serie.OperationType),
                 .SerieId = serie.Id, .OperationId = OperacionInfo.Id, .OperationBookId = serie.BookId, .IDCliente = OperacionInfo.IDCliente}
-            If New CLS_ComprobanteBAL With {.ConnectionString = ConnectionString}.Save(comprobante, Date.MinValue) <= 0 Then
+            If Registrar AndAlso New CLS_ComprobanteBAL With {.ConnectionString = ConnectionString}.Save(comprobante, Date.MinValue) <= 0 Then
                 Throw New Exception("Problema al guardar [CFD] en Base de Datos. Contacte a su administrador de sistemas.")
             End If
-            serieBAL.SetNextFolio(serie)
+            If ConsumirFolio Then serieBAL.SetNextFolio(serie)
+            If Not MarcarGenerada Then Return comprobante
             OperacionInfo.IsGenerated = True
             OperacionInfo.UUID = timbre.UUID
             OperacionInfo.FolioSerie = comprobante.FolioSeries

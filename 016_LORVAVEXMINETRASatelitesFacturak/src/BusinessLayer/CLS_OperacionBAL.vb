@@ -29,6 +29,11 @@ Namespace BusinessLayer
             Return Save(OperacionInfo.Serie, OperacionInfo)
         End Function
 
+        ''' <summary>Guarda la operación en la serie dada, como Save; devuelve su Id.</summary>
+        Public Function SaveOperacion(ByVal SerieInfo As CLS_SerieInfo, ByVal OperacionInfo As CLS_OperacionInfo) As Integer
+            Return Save(SerieInfo, OperacionInfo)
+        End Function
+
         Public Function GetOperacion(ByVal SerieInfo As CLS_SerieInfo, ByVal NumDoc As Integer) As CLS_OperacionInfo
             Return m_OperacionDAO.GetOperacion(SerieInfo, NumDoc)
         End Function

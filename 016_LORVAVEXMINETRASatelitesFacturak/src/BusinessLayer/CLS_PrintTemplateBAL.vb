@@ -40,12 +40,12 @@ Namespace BusinessLayer
         End Function
 
         ''' <summary>Guarda en el formato su reporte, con su nombre y tipo (agrega al libro la columna del reporte cuando le falta).</summary>
-        Public Function SaveReportLayout(ByVal PrintTemplateInfo As CLS_PrintTemplateInfo, ByVal Report As Byte()) As Integer
+        Public Function SaveReportLayout(ByVal PrintTemplateInfo As CLS_PrintTemplateInfo, ByVal Report As String) As Integer
             PrintTemplateInfo.Report = Report
             Dim table As String = m_Book.TableName()
             If String.IsNullOrEmpty(table) Then Return 0
             If Not QueryTable(ConnectionString, String.Format("select * from {0} where 1 = 0", table)).Columns.Contains("Report") Then
-                Execute(ConnectionString, String.Format("alter table {0} add Report varbinary(max) null", table))
+                Execute(ConnectionString, String.Format("alter table {0} add Report nvarchar(max) null", table))
             End If
             Return Execute(ConnectionString, String.Format("update {0} set Report = @p0, ReportName = @p1, ReportType = @p2 where NUM_DOC = @p3", table), Report, PrintTemplateInfo.ReportName, PrintTemplateInfo.ReportType, PrintTemplateInfo.Id)
         End Function

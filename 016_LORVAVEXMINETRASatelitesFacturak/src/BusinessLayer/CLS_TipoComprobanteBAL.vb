@@ -40,8 +40,11 @@ Namespace BusinessLayer
             End Get
         End Property
 
+        ''' <summary>El tipo de comprobante con su diseño de reporte; Nothing si no existe.</summary>
         Public Function GetTipoComprobante(ByVal Id As Integer) As CLS_TipoComprobanteInfo
-            Return m_DAO.GetTiposComprobante().FirstOrDefault(Function(t) t.Id = Id)
+            Dim Info As CLS_TipoComprobanteInfo = m_DAO.GetTiposComprobante().FirstOrDefault(Function(t) t.Id = Id)
+            If Info IsNot Nothing Then Info.Report = m_DAO.GetReport(Id)
+            Return Info
         End Function
 
         ''' <summary>El primer tipo emitido cuya clave (I, E, T, N, P) es la dada, o cuyo nombre empieza por ella (F, la de las interfaces: FACTURAS).</summary>
@@ -56,7 +59,7 @@ Namespace BusinessLayer
         End Function
 
         ''' <summary>Guarda el diseño de reporte del tipo de comprobante.</summary>
-        Public Function SaveReportLayout(ByVal TipoComprobante As CLS_TipoComprobanteInfo, ByVal Report As Byte()) As Integer
+        Public Function SaveReportLayout(ByVal TipoComprobante As CLS_TipoComprobanteInfo, ByVal Report As String) As Integer
             TipoComprobante.Report = Report
             Return m_DAO.SaveReport(TipoComprobante)
         End Function
@@ -149,8 +152,14 @@ Namespace DataLayer
             Dim table As String = Book.TableName()
             If String.IsNullOrEmpty(table) Then Return
             If QueryTable(ConnectionString, String.Format("select * from {0} where 1 = 0", table)).Columns.Contains("Report") Then Return
-            Execute(ConnectionString, String.Format("alter table {0} add Report varbinary(max) null", table))
+            Execute(ConnectionString, String.Format("alter table {0} add Report nvarchar(max) null", table))
         End Sub
+
+        Friend Function GetReport(ByVal Id As Integer) As String
+            AddReportColumn()
+            Dim Value As Object = Scalar(ConnectionString, String.Format("select Report from {0} where NUM_DOC = @p0", Book.TableName()), Id)
+            Return If(Value Is Nothing OrElse IsDBNull(Value), Nothing, CStr(Value))
+        End Function
 
         Friend Function SaveReport(ByVal Info As CLS_TipoComprobanteInfo) As Integer
             AddReportColumn()

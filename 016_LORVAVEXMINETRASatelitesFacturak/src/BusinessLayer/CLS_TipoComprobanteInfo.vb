@@ -17,7 +17,7 @@ Namespace BusinessLayer
         Public Property IsRetencion As Boolean
         Public Property ReportType As String
         Public Property ReportName As String
-        Public Property Report As Byte()
+        Public Property Report As String
 
     End Class
 

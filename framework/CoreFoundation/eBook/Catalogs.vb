@@ -29,7 +29,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
         Public Property Descripcion As String = String.Empty
         Public Property ReportName As String = String.Empty
         Public Property ReportType As String = String.Empty
-        Public Property Report As Byte()
+        Public Property Report As String
     End Class
 
     ''' <summary>

@@ -11,22 +11,28 @@ Namespace LORVAVEX.PROCNASA
         ''' <summary>
         ''' Signs the user in against the users table (dbUSUARIOS) of the password database (CONFIG.PassConnectionString)
         ''' and fills Usuario and GLOBAL.gUsuario. A user that comes with its login (from the command line) is
-        ''' checked as it comes; one without asks for login and password until they are right or the dialog is
-        ''' cancelled.
+        ''' checked as it comes; one without is the user already signed in to this program (a main window that signs in
+        ''' on opening after its start did) or, before any, asks for login and password until they are right or the
+        ''' dialog is cancelled.
         ''' </summary>
         Public Function login_(ByRef Usuario As CLS_USUARIO) As Boolean
             If Usuario Is Nothing Then Usuario = New CLS_USUARIO()
+            If String.IsNullOrEmpty(Usuario.Login) AndAlso SignedIn IsNot Nothing Then Usuario.Login = SignedIn.Login : Usuario.Password = SignedIn.Password
             Dim Interactive As Boolean = String.IsNullOrEmpty(Usuario.Login)
             Do
                 If Interactive AndAlso Not LoginForm.Ask(Usuario) Then Return False
                 If SignIn(Usuario) Then
                     [GLOBAL].gUsuario = Usuario
+                    SignedIn = New CLS_USUARIO With {.Login = Usuario.Login, .Password = Usuario.Password}
                     Return True
                 End If
                 If Not Interactive Then Return False
                 MessageBox.Show("Usuario o contraseña incorrectos.", "Acceso", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Loop
         End Function
+
+        ''' <summary>The login and password of the last user signed in to this program.</summary>
+        Private SignedIn As CLS_USUARIO
 
         Private Function SignIn(ByVal Usuario As CLS_USUARIO) As Boolean
             Dim Parameters As New Hashtable From {{"@Login", Usuario.Login}}

@@ -85,7 +85,7 @@ Processing:
                     index = GetInfoFromFile(mFileInfo)
 
                     ' SetFolioNumber needs the customer key and the document type that
-                    ' GetInfoFromFile loaded. It also fills FileInfo.Serie, which Save
+                    ' GetInfoFromFile loaded. It also fills FileInfo.Serie, which SaveOperacion
                     ' and SetValuesToOperation (for BookId) depend on, so this order must be kept.
                     SetNewMensaje(mFileInfo, 888, True, "Obteniendo informacion de folios (2)")
                     'Le asignamos su serie y folio para finalizar la facturacion.
@@ -96,9 +96,9 @@ Processing:
                     SetNewMensaje(mFileInfo, 1, False, "Guardando información de documento (3)")
                     CLS_EventLog.WriteToEventLog("Guardando información de documento (3)", "InterfaseAlpha", EventLogEntryType.Information, "Application")
                     SetValuesToOperation(mFileInfo, mOperacionInfo)
-                    ' Save returns the new operation id, which the sealing, mailing and
+                    ' SaveOperacion returns the new operation id, which the sealing, mailing and
                     ' file record below all refer to.
-                    i = mOperacionBAL.Save(mSerie, mOperacionInfo)
+                    i = mOperacionBAL.SaveOperacion(mSerie, mOperacionInfo)
                     mOperacionInfo.Id = i
                     mOperacionInfo.Serie = mSerie
                     SetNewMensaje(mFileInfo, 1, True, "")
@@ -117,7 +117,7 @@ Processing:
                     CLS_EventLog.WriteToEventLog("Generando sello digital CFD (4)", "InterfaseAlpha", EventLogEntryType.Information, "Application")
 
                     mAddenda = GetAddendaToOperacion(mOperacionInfo)
-                    mCFDInfo = mOperacionBAL.CreateCfdWithLorvavexLibrary2(mOperacionInfo, mAddenda)
+                    mCFDInfo = mOperacionBAL.CreateCfdWithLorvavexLibrary2(mOperacionInfo, mAddenda, True, True, True, True)
                     SetNewMensaje(mFileInfo, 2, True, "")
 
                     SetNewMensaje(mFileInfo, 3, False, "Imprimiendo comprobante (5)")

@@ -14,15 +14,11 @@ Namespace BusinessLayer
             Return WithKeys(result)
         End Function
 
-        ''' <summary>El comprobante del UUID dado en el libro de clave dada; Nothing si no está en él.</summary>
-        Public Function GetComprobante2(ByVal UUID As String, ByVal BookId As Integer) As CLS_ComprobanteInfo
-            Dim table As String = New CLS_MAESTRA With {.ConnectionString = ConnectionString}.GetHeaderTableName(BookId)
-            If String.IsNullOrEmpty(table) Then Return Nothing
-            Dim rows As DataTable = DataLayer.QueryTable(ConnectionString, String.Format("select * from {0} where NUM_DOC > 0 and UUID = @p0", table), UUID)
+        ''' <summary>El comprobante emitido del UUID y el número de folio dados, de cualquier libro; Nothing si no está.</summary>
+        Public Function GetComprobante2(ByVal UUID As String, ByVal FolioNumber As Integer) As CLS_ComprobanteInfo
+            Dim rows As DataTable = EmitidosWhere("UUID = @p0 and FolioNumber = @p1", UUID, FolioNumber.ToString())
             If rows.Rows.Count = 0 Then Return Nothing
-            Dim info As CLS_ComprobanteInfo = DAO().GetComprobante(rows.Rows(0))
-            info.ComprobanteBookId = BookId
-            Return info
+            Return DAO().GetComprobante(rows.Rows(0))
         End Function
 
         ''' <summary>Los comprobantes emitidos al RFC dado, de todos los libros.</summary>

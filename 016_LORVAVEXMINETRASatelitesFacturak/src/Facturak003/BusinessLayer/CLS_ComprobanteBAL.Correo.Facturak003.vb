@@ -29,7 +29,7 @@ Namespace BusinessLayer
         ''' sobre los datos del comprobante. 1 cuando se envió, 0 si no.
         ''' </summary>
         Public Function SendByMailEx(ByVal Info As CLS_ComprobanteInfo, ByVal Report As DevExpress.XtraReports.UI.XtraReport, ByVal Template As CLS_PrintTemplateInfo) As Integer
-            If Template?.Report IsNot Nothing AndAlso Template.Report.Length > 0 Then Report.LoadLayout(New IO.MemoryStream(Template.Report))
+            If Template?.Report IsNot Nothing AndAlso Template.Report.Length > 0 Then Report.LoadLayout(New IO.MemoryStream(Text.Encoding.UTF8.GetBytes(Template.Report)))
             Report.DataSource = GetReportDataSource(Info, New CLS_SerieBAL With {.ConnectionString = ConnectionString}.GetSeriesBySerie(Info.FolioSeries))
             Dim pdf As String = IO.Path.Combine(TempPath, GetComprobanteOutputFileName(Info) & ".pdf")
             Report.ExportToPdf(pdf)

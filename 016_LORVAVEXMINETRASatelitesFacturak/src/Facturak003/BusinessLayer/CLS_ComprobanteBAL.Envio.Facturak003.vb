@@ -87,16 +87,10 @@ Namespace BusinessLayer
             result.Columns.Add("ReportFileBinary", GetType(String))
             result.Columns.Add("File", GetType(String))
             For Each row As DataRow In m_DAO.Book.GetTable(String.Empty).Rows
-                Dim layout As Object = DataLayer.Column(row, "Report")
                 result.Rows.Add(CInt(row("NUM_DOC")), DataLayer.Column(row, "TypeDescription"), DataLayer.Column(row, "ReportType"),
-                                If(TypeOf layout Is Byte(), Text.Encoding.UTF8.GetString(CType(layout, Byte())), Nothing), DataLayer.Column(row, "ReportName"))
+                                DataLayer.Column(row, "Report"), DataLayer.Column(row, "ReportName"))
             Next
             Return result
-        End Function
-
-        ''' <summary>Guarda el diseño de reporte (su XML) del tipo de comprobante.</summary>
-        Public Function SaveReportLayout(ByVal TipoComprobante As CLS_TipoComprobanteInfo, ByVal Layout As String) As Integer
-            Return SaveReportLayout(TipoComprobante, Text.Encoding.UTF8.GetBytes(If(Layout, String.Empty)))
         End Function
 
     End Class

@@ -124,8 +124,9 @@ Namespace BusinessLayer
             Return Nothing
         End Function
 
+        ''' <summary>El comprobante emitido del UUID dado, de cualquier libro de comprobantes; Nothing si no está.</summary>
         Public Function GetComprobanteByUUID(ByVal UUID As String) As CLS_ComprobanteInfo
-            Return DAO().GetComprobanteByUUID(New CLS_ComprobanteInfo With {.UUID = UUID})
+            Return DAO().GetComprobante(UUID)
         End Function
 
         ''' <summary>El nombre (sin extensión) de los archivos XML y PDF del comprobante: su serie y su folio.</summary>

@@ -13,11 +13,7 @@ Namespace BusinessLayer
             If table.Columns.Contains("NUM_DOC") AndAlso Not table.Columns.Contains("Id") Then table.Columns("NUM_DOC").ColumnName = "Id"
             If Not table.Columns.Contains("ReportStream") Then
                 table.Columns.Add("ReportStream", GetType(String))
-                If table.Columns.Contains("Report") Then
-                    For Each row As DataRow In table.Rows
-                        If TypeOf row("Report") Is Byte() Then row("ReportStream") = Text.Encoding.UTF8.GetString(CType(row("Report"), Byte()))
-                    Next
-                End If
+                If table.Columns.Contains("Report") Then table.Rows.Cast(Of DataRow)().ToList().ForEach(Sub(row) row("ReportStream") = row("Report"))
             End If
             If table.Columns.Contains("Id") AndAlso table.Columns.Contains("Descripcion") AndAlso Not table.Columns.Contains("TemplateId") Then
                 table.Columns.Add("TemplateId", table.Columns("Id").DataType, "Id")

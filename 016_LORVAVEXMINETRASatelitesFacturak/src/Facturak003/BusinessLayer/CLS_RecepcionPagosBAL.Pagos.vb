@@ -161,13 +161,14 @@ Namespace BusinessLayer.Complementos
 
         ''' <summary>
         ''' Genera el CFDI 4.0 de pago (tipo P) de la operación de pago con el complemento de pagos dado: con el siguiente folio
-        ''' de su serie, sellado (el complemento entra en la cadena original) con el certificado dado o el vigente, timbrado
+        ''' de su serie, sellado (el complemento entra en la cadena original) con el certificado vigente, timbrado
         ''' por el PAC y registrado en el libro de comprobantes (la operación que aún no se ha guardado se guarda entonces en su
         ''' serie); consume el folio y marca la operación como generada.
-        ''' La addenda no entra al CFDI de pago. Devuelve el comprobante.
+        ''' La addenda no entra al CFDI de pago. Con el comprobante que sustituye (un pago timbrado de nuevo), y sin otro CFDI
+        ''' relacionado en la operación, lo relaciona con la relación 04 (sustitución). Devuelve el comprobante.
         ''' </summary>
         Public Function CreateCfdWithLorvavexLibrary2(ByVal OperacionInfo As CLS_OperacionInfo, ByVal Pagos As XElement, ByVal AddendaInfo As Object,
-                                                       Optional ByVal CertificadoInfo As CLS_CertificadoInfo = Nothing) As CLS_ComprobanteInfo
+                                                       Optional ByVal ComprobanteSustituido As CLS_ComprobanteInfo = Nothing) As CLS_ComprobanteInfo
             If OperacionInfo Is Nothing Then Throw New ArgumentNullException(NameOf(OperacionInfo))
             If Pagos Is Nothing Then Throw New Exception("No se ha indicado el complemento de pagos.")
             Dim serieBAL As New CLS_SerieBAL
@@ -178,12 +179,16 @@ Namespace BusinessLayer.Complementos
             If serie.NextFolio > serie.LastFolio Then Throw New Exception(String.Format("No hay folios disponibles para la serie [{0}]. Favor de verificar su serie.", serie.Serie))
 
             Dim fecha As Date = If(OperacionInfo.InvoiceDate = Date.MinValue, Now, OperacionInfo.InvoiceDate)
-            Dim certificado As CLS_CertificadoInfo = If(CertificadoInfo, New CLS_CertificadoBAL().GetCertificadoActivo(fecha))
+            Dim certificado As CLS_CertificadoInfo = New CLS_CertificadoBAL().GetCertificadoActivo(fecha)
             If certificado Is Nothing Then Throw New Exception("No existen CERTIFICADOS disponibles para generar CFD. Favor de revisar sus certificados.")
             Dim compania As CLS_CompaniaInfo = New CLS_CompaniaBAL().GetCompaniaInfo()
             If compania Is Nothing Then Throw New Exception("No existen datos de la compañia. Favor de revisar su configuración.")
 
             If OperacionInfo.TipoComprobante Is Nothing Then OperacionInfo.TipoComprobante = New CLS_TipoComprobanteInfo With {.Id = serie.OperationType, .TipoCfd = TypeCFD.Pago}
+            If ComprobanteSustituido IsNot Nothing AndAlso String.IsNullOrEmpty(OperacionInfo.UUIDCFDIRelacionado) Then
+                OperacionInfo.UUIDCFDIRelacionado = ComprobanteSustituido.UUID
+                OperacionInfo.TipoRelacionCFDIRelacionado = "04"
+            End If
             Dim lugar As String = If(String.IsNullOrEmpty(OperacionInfo.ExpedidoEn?.CodigoPostal), compania.CodigoPostal, OperacionInfo.ExpedidoEn.CodigoPostal)
             Dim cfdi = CLS_OperacionBAL.BuildCfdi40(OperacionInfo, serie, compania.Rfc, compania.RazonSocial, compania.RegimenFiscal, lugar)
             ' El comprobante de pago no lleva forma ni método de pago, ni impuestos, y sus importes son cero en moneda XXX.

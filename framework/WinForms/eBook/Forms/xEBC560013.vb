@@ -33,7 +33,7 @@ Namespace LORVAVEX.MINETRA.WinForms.eBOOK.Forms
         Private Sub ShowRows()
             Try
                 Me.Cursor = Cursors.WaitCursor
-                Me.SubsetGridControl.DataSource = eBook.CLS_eBookElement.RunSubSet(m_SubsetId, 0)
+                Me.SubsetGridControl.DataSource = CLS_eBookElement.RunSubSet(m_SubsetId, 0)
             Catch ex As Exception
                 MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
