@@ -19,7 +19,7 @@ Public Class InstallRoutineTests
     End Sub
 
     Private Shared Function Menu(ByVal Caption As String) As DataRow()
-        Return SqlHelper.ExecuteDatatable(String.Format("SELECT * FROM dbdbfile01 WHERE ProgramCode = 'CancelaNet' AND OPCION01 = '{0}'", Caption), CONFIG.EstuderConnectionString).Rows.Cast(Of DataRow).ToArray()
+        Return New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject With {.ConnectionString = CONFIG.EstuderConnectionString}.ExecuteDatatable("SELECT * FROM dbdbfile01 WHERE ProgramCode = 'CancelaNet' AND OPCION01 = @Caption", New Hashtable From {{"@Caption", Caption}}).Rows.Cast(Of DataRow).ToArray()
     End Function
 
     Private Shared Function Ribbon() As DataTable

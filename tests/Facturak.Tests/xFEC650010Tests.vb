@@ -24,16 +24,17 @@ Public Class xFEC650010Tests
                 IO.File.WriteAllText(IO.Path.Combine(Folder, Name & ".txt"), "1")
             Next
             Dim Queued As DataTable = Nothing
-            Dim Query As String = String.Format("select fileName, fileNameEnc from FacturakFiles where fileName in ('{0}', '{1}', '{2}')", Names(0), Names(1), Names(2))
+            Dim Query As String = "select fileName, fileNameEnc from FacturakFiles where fileName in (@Name0, @Name1, @Name2)"
+            Dim Values As New Hashtable From {{"@Name0", Names(0)}, {"@Name1", Names(1)}, {"@Name2", Names(2)}}
             For i As Integer = 1 To 50
                 Threading.Thread.Sleep(100)
                 Application.DoEvents()
-                Queued = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(Query, LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
+                Queued = New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject().ExecuteDatatable(Query, Values)
                 If Queued.Rows.Count >= 2 Then Exit For
             Next
             Threading.Thread.Sleep(300)
             Application.DoEvents()
-            Queued = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(Query, LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
+            Queued = New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject().ExecuteDatatable(Query, Values)
             Assert.Equal(Names.Take(2).Select(Function(n) IO.Path.Combine(Folder, n & "_IMP.csv")).OrderBy(Function(f) f).ToArray(),
                          Queued.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("fileNameEnc"))).OrderBy(Function(f) f).ToArray())
             CType(xFoliosTests.Part(Monitor, "btnIniciarServicio"), DevExpress.XtraBars.BarItem).PerformClick()

@@ -10,11 +10,13 @@ Public Class xFEP170010Tests
     Public Sub MonthChosenIsDisconnectedIntoThePaymentBooks()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Cnx As String = [GLOBAL].CONFIG.SystemConnectionString
+        Dim Database As New CLS_BaseDataObject With {.ConnectionString = Cnx}
         Dim Waiting = Enumerable.Range(1, 2).Select(Function(i) New With {.Uuid = Guid.NewGuid().ToString().ToUpperInvariant(), .Operation = New Random().Next(100000, 999999) * 10 + i, .Monto = i * 116D}).ToList()
         For Each Comprobante In Waiting
             Dim Payments As String = String.Format("<Pagos><Pagos10Pago IdPago=""1"" FechaPago=""2025-03-10T10:00:00"" FormaDePagoP=""03"" MonedaP=""MXN"" Monto=""{1:0.00}""/>" &
                                                    "<DoctoRelacionado IdPago=""1"" IdDocumento=""{0}"" Serie=""A"" Folio=""5"" MonedaDR=""MXN"" NumParcialidad=""1"" ImpSaldoAnt=""{1:0.00}"" ImpPagado=""{1:0.00}"" ImpSaldoInsoluto=""0.00""/></Pagos>", Comprobante.Uuid, Comprobante.Monto)
-            DataAccess.SqlHelper.ExecuteNonQuery(String.Format("INSERT INTO ComprobantesEmitidosOperacion (Anio, Mes, SecuenciaId, SecuencialDelEmisor, IdDocumento, TipoDeComprobante) VALUES (2025, 3, '{0}', '{1}', '5', 'XAXX010101000')", Payments, Comprobante.Operation), Cnx)
+            Database.ExecuteNonQuery("INSERT INTO ComprobantesEmitidosOperacion (Anio, Mes, SecuenciaId, SecuencialDelEmisor, IdDocumento, TipoDeComprobante) VALUES (2025, 3, @Pagos, @Operacion, '5', 'XAXX010101000')",
+                                     New Hashtable From {{"@Pagos", Payments}, {"@Operacion", CStr(Comprobante.Operation)}})
         Next
 
         Using Screen As Form = FacturakStart.OpenScreen("xFEP170010"), Answers As New xFEC840011Tests.ScreenAnswers()
@@ -26,10 +28,10 @@ Public Class xFEP170010Tests
         End Using
         Dim Maestra As New CLS_MAESTRA() With {.ConnectionString = Cnx}
         For Each Comprobante In Waiting
-            Assert.Equal(0, CInt(DataAccess.SqlHelper.ExecuteScalar(String.Format("SELECT COUNT(*) FROM ComprobantesEmitidosOperacion WHERE SecuencialDelEmisor = '{0}'", Comprobante.Operation), Cnx)))
-            Dim Pago As DataRow = DataAccess.SqlHelper.ExecuteDatatable(String.Format("SELECT NUM_DOC, Monto FROM {0} WHERE OperacionId = {1}", Maestra.GetHeaderTableName("RecepcionPagosPago"), Comprobante.Operation), Cnx).Rows(0)
+            Assert.Equal(0, CInt(Database.ExecuteScalar("SELECT COUNT(*) FROM ComprobantesEmitidosOperacion WHERE SecuencialDelEmisor = @Operacion", New Hashtable From {{"@Operacion", CStr(Comprobante.Operation)}})))
+            Dim Pago As DataRow = Database.ExecuteDatatable(String.Format("SELECT NUM_DOC, Monto FROM {0} WHERE OperacionId = @Operacion", Maestra.GetHeaderTableName("RecepcionPagosPago")), New Hashtable From {{"@Operacion", Comprobante.Operation}}).Rows(0)
             Assert.Equal(Comprobante.Monto.ToString("0.00"), CStr(Pago("Monto")))
-            Dim Docto As DataRow = DataAccess.SqlHelper.ExecuteDatatable(String.Format("SELECT OperacionId, ImpPagado FROM {0} WHERE IdDocumento = '{1}'", Maestra.GetHeaderTableName("RecepcionPagosDoctoRelacionado"), Comprobante.Uuid), Cnx).Rows(0)
+            Dim Docto As DataRow = Database.ExecuteDatatable(String.Format("SELECT OperacionId, ImpPagado FROM {0} WHERE IdDocumento = @Uuid", Maestra.GetHeaderTableName("RecepcionPagosDoctoRelacionado")), New Hashtable From {{"@Uuid", Comprobante.Uuid}}).Rows(0)
             Assert.Equal({CInt(Pago("NUM_DOC")), Comprobante.Monto}, {CInt(Docto("OperacionId")), CDec(Docto("ImpPagado"))})
         Next
     End Sub

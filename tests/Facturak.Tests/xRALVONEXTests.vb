@@ -27,7 +27,7 @@ Public Class xRALVONEXTests
             Assert.Equal(Today, CDate(View.GetRowCellValue(View.FocusedRowHandle, "FechaEmision")).Date)
             xFEC840011Tests.Ribbon(Screen, "Observaciones").PerformClick()
         End Using
-        Dim Saved As DataTable = DataAccess.SqlHelper.ExecuteDatatable(String.Format("SELECT Libro, Num_Doc FROM eBookNotas WHERE Nota = '{0}'", Note), [GLOBAL].CONFIG.SystemConnectionString)
+        Dim Saved As DataTable = New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject().ExecuteDatatable("SELECT Libro, Num_Doc FROM eBookNotas WHERE Nota = @Nota", New Hashtable From {{"@Nota", Note}})
         Assert.Equal({CLS_FacturasFijasBAL.BookName, CStr(Number)}, {CStr(Saved.Rows(0)("Libro")), CStr(Saved.Rows(0)("Num_Doc"))})
     End Sub
 

@@ -23,7 +23,7 @@ Public Class ContabilizaTests
         Dim folio As Integer = contabiliza.ContabilizaPagoCxC("UUID-PAGO-1", "1105-777", 15, "1102-777", 1160, 160, Today)
 
         Dim tabla As String = New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA With {.ConnectionString = m_Connection}.GetHeaderTableName("ePoliza")
-        Dim movimientos As DataTable = SqlHelper.ExecuteDatatable(String.Format("select * from {0} where NUM_DOC > 0 and FolioPoliza = '{1}' and NumPoliza = '15' order by NumMovimiento", tabla, folio), m_Connection)
+        Dim movimientos As DataTable = Database(m_Connection).ExecuteDatatable(String.Format("select * from {0} where NUM_DOC > 0 and FolioPoliza = @p0 and NumPoliza = '15' order by NumMovimiento", tabla), Parameters(CStr(folio)))
         Assert.Equal({"1102-777", "1105-777", "2101-016", "2102-016"}, movimientos.Rows.Cast(Of DataRow).Select(Function(r) r("CveCtaContable").ToString().Trim()).ToArray())
         Assert.Equal({1160D, 0D, 160D, 0D}, movimientos.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("Cargo"))).ToArray())
         Assert.Equal({0D, 1160D, 0D, 160D}, movimientos.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("Credito"))).ToArray())

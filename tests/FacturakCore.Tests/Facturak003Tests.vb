@@ -11,24 +11,24 @@ Public Class Facturak003Tests
     Public Sub New()
         ' A month book of emitted comprobantes of its own, the active one of its name while the test runs.
         BookKey = CInt(SqlHelper.ExecuteScalar("select isnull(max(CVE_BLOQ), 0) + 1000 from dbconf_bloq", m_Connection))
-        SqlHelper.ExecuteNonQuery(String.Format("insert into dbconf_bloq (CVE_BLOQ, DES_BLOQ, DESCRIPCION, ESTATUS) values ({0}, 'eFact_Cfds203101', 'Comprobantes de prueba', 'A')", BookKey), m_Connection)
-        SqlHelper.ExecuteNonQuery(String.Format("insert into dbmaestra (CVE_BLOQ, TAB_ENC, TAB_DET) values ({0}, 'dbENC{0}', 'dbDET{0}')", BookKey), m_Connection)
+        Database(m_Connection).ExecuteNonQuery("insert into dbconf_bloq (CVE_BLOQ, DES_BLOQ, DESCRIPCION, ESTATUS) values (@p0, 'eFact_Cfds203101', 'Comprobantes de prueba', 'A')", Parameters(BookKey))
+        Database(m_Connection).ExecuteNonQuery("insert into dbmaestra (CVE_BLOQ, TAB_ENC, TAB_DET) values (@p0, @p1, @p2)", Parameters(BookKey, "dbENC" & BookKey, "dbDET" & BookKey))
         SqlHelper.ExecuteNonQuery(String.Format("create table dbENC{0} (NUM_DOC int not null primary key, CVE_BLOQ int not null default ({0}), FolioSeries nvarchar(50) null, FolioNumber nvarchar(50) null, " &
                                                 "UUID nvarchar(50) null, InvoiceDate datetime null, ReceptorRFC nvarchar(13) null, ReceptorName nvarchar(200) null, SubTotal float null, IVA float null, " &
                                                 "Total float null, IsCancelled int null, IsCancelledSAT int null)", BookKey), m_Connection)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        SqlHelper.ExecuteNonQuery(String.Format("delete from dbmaestra where CVE_BLOQ = {0}", BookKey), m_Connection)
-        SqlHelper.ExecuteNonQuery(String.Format("delete from dbconf_bloq where CVE_BLOQ = {0}", BookKey), m_Connection)
-        SqlHelper.ExecuteNonQuery(String.Format("IF EXISTS (SELECT name FROM sysobjects WHERE name = 'dbENC{0}') DROP TABLE dbENC{0}", BookKey), m_Connection)
+        Database(m_Connection).ExecuteNonQuery("delete from dbmaestra where CVE_BLOQ = @p0", Parameters(BookKey))
+        Database(m_Connection).ExecuteNonQuery("delete from dbconf_bloq where CVE_BLOQ = @p0", Parameters(BookKey))
+        Database(m_Connection).ExecuteNonQuery(String.Format("IF EXISTS (SELECT name FROM sysobjects WHERE name = @p0) DROP TABLE dbENC{0}", BookKey), Parameters("dbENC" & BookKey))
     End Sub
 
     <Fact>
     Public Sub SoloSeListanParaReintentarLosCanceladosQueElSatAunNoCancela()
         For Each row In {({1, "PEND-0001", 1, 0}), ({2, "CANC-0002", 1, 1}), ({3, "VIGE-0003", 0, 0})}
-            SqlHelper.ExecuteNonQuery(String.Format("insert into dbENC{0} (NUM_DOC, FolioSeries, FolioNumber, UUID, InvoiceDate, ReceptorRFC, Total, IsCancelled, IsCancelledSAT) " &
-                                                    "values ({1}, 'A', '{1}', '{2}', '2031-01-15', 'XAXX010101000', 116, {3}, {4})", BookKey, row(0), row(1), row(2), row(3)), m_Connection)
+            Database(m_Connection).ExecuteNonQuery(String.Format("insert into dbENC{0} (NUM_DOC, FolioSeries, FolioNumber, UUID, InvoiceDate, ReceptorRFC, Total, IsCancelled, IsCancelledSAT) " &
+                                                                 "values (@p0, 'A', @p1, @p2, '2031-01-15', 'XAXX010101000', 116, @p3, @p4)", BookKey), Parameters(row(0), CStr(row(0)), row(1), row(2), row(3)))
         Next
 
         Dim pendientes As DataRow() = New CLS_ComprobanteBAL With {.ConnectionString = m_Connection}.GetCFDIsCanceladosPdtesSATTable().Select(String.Format("ComprobanteBookId = {0}", BookKey))

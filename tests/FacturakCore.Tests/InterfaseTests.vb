@@ -31,12 +31,12 @@ Public Class InterfaseTests
             gSystemConfig.InputDirectory = folder
             Call New DataLayer.Interfaces.CLS_SoldeniaInterfaseSalesDAO(connection).ImportDocuments()
 
-            Dim operacion As DataTable = SqlHelper.ExecuteDatatable(String.Format("select * from InterfaseOperacion where NumeroControl = '{0}'", control), connection)
+            Dim operacion As DataTable = Database(connection).ExecuteDatatable("select * from InterfaseOperacion where NumeroControl = @p0", Parameters(control))
             Assert.Equal(1, operacion.Rows.Count)
             Assert.Equal("A", operacion.Rows(0)("FolioSerie"))
             Assert.Equal(348D, CDec(operacion.Rows(0)("TotalImporte")))
             Assert.Equal("XAXX010101000", operacion.Rows(0)("ReceptorRfc"))
-            Dim detalle As DataTable = SqlHelper.ExecuteDatatable(String.Format("select * from InterfaseOperacionDetalle where OperacionId = {0} order by Id", operacion.Rows(0)("Id")), connection)
+            Dim detalle As DataTable = Database(connection).ExecuteDatatable("select * from InterfaseOperacionDetalle where OperacionId = @p0 order by Id", Parameters(operacion.Rows(0)("Id")))
             Assert.Equal(2, detalle.Rows.Count)
             Assert.Equal("Producto dos", detalle.Rows(1)("Descripcion"))
             Assert.Equal(100D, CDec(detalle.Rows(1)("Importe")))
@@ -74,11 +74,11 @@ Public Class InterfaseTests
             gSystemConfig.InputDirectory = folder
             Call New DataLayer.Interfaces.CLS_TordeLixDAO(connection).ImportDocuments()
 
-            Dim operaciones As DataTable = SqlHelper.ExecuteDatatable(String.Format("select * from InterfaseOperacion where NumeroControl in ('{0}', '{1}', '{2}') order by NumeroControl", folio, folio + 1, folio + 2), connection)
+            Dim operaciones As DataTable = Database(connection).ExecuteDatatable("select * from InterfaseOperacion where NumeroControl in (@p0, @p1, @p2) order by NumeroControl", Parameters(CStr(folio), CStr(folio + 1), CStr(folio + 2)))
             Assert.Equal({CStr(folio), CStr(folio + 1)}, operaciones.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("NumeroControl"))).ToArray())
             Assert.Equal("SE", operaciones.Rows(0)("FolioSerie"))
             Assert.Equal(200D, CDec(operaciones.Rows(0)("Subtotal")))
-            Dim detalle As DataTable = SqlHelper.ExecuteDatatable(String.Format("select * from InterfaseOperacionDetalle where OperacionId = {0} order by Id", operaciones.Rows(0)("Id")), connection)
+            Dim detalle As DataTable = Database(connection).ExecuteDatatable("select * from InterfaseOperacionDetalle where OperacionId = @p0 order by Id", Parameters(operaciones.Rows(0)("Id")))
             Assert.Equal({"Producto uno", "Producto dos"}, detalle.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Descripcion"))).ToArray())
             Assert.Equal("", detalle.Rows(0)("FhaPedimento"))
             Assert.True(IO.File.Exists(IO.Path.Combine(folder, Format(Now, "_yyyyMM"), "Detail1.csv")))
@@ -135,9 +135,9 @@ Public Class InterfaseTests
             IO.File.WriteAllLines(IO.Path.Combine(folder, "P3.pag"), {pago("3")(0), pago("4")(0)})
             Call New DataLayer.Interfaces.CLS_FilesGenericDAO(connection).ImportDocuments()
 
-            Dim operaciones As DataTable = SqlHelper.ExecuteDatatable(String.Format("select NumeroControl, TotalImporte from InterfaseOperacion where NumeroControl like '{0}%' order by NumeroControl", control), connection)
+            Dim operaciones As DataTable = Database(connection).ExecuteDatatable("select NumeroControl, TotalImporte from InterfaseOperacion where NumeroControl like @p0 order by NumeroControl", Parameters(control & "%"))
             Assert.Equal({control & "1", control & "2"}, operaciones.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("NumeroControl"))).ToArray())
-            Dim pagos As DataTable = SqlHelper.ExecuteDatatable(String.Format("select NoDeControl, Monto from PagoEncabezado where NoDeControl like '{0}%' order by NoDeControl", control), connection)
+            Dim pagos As DataTable = Database(connection).ExecuteDatatable("select NoDeControl, Monto from PagoEncabezado where NoDeControl like @p0 order by NoDeControl", Parameters(control & "%"))
             Assert.Equal({control & "1", control & "2"}, pagos.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("NoDeControl"))).ToArray())
             Assert.Equal(116D, CDec(pagos.Rows(0)("Monto")))
             Assert.Contains(EntityObjects.MOD_Interfase.Mensajes, Function(m) m.Contains("ErrorImportacion:F3.dig"))
@@ -174,7 +174,7 @@ Public Class InterfaseTests
                 Call New Interfaces.CLS_XMLNavisionBAL().ImportXMLMGARZA(New IO.FileInfo(archivo), info)
             Next
 
-            Dim operaciones As DataTable = New CLS_BookDataset(serie.BookId, String.Format("NoControl like '{0}%'", control)).HeaderTable
+            Dim operaciones As DataTable = Database(Nothing).ExecuteDatatable(String.Format("select * from {0} where NUM_DOC > 0 and NoControl like @p0", New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA().GetHeaderTableName(serie.BookId)), Parameters(control & "%"))
             Assert.Equal({control & "1", control & "2"}, operaciones.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("NoControl"))).OrderBy(Function(c) c).ToArray())
             Assert.Equal(150.5D, CDec(operaciones.Rows(0)("TotalaPagar")))
             Assert.True(IO.File.Exists(IO.Path.Combine(folder, "salida", Format(Now, "_yyyyMM"), serie.Serie, "F1.xml")))
@@ -222,7 +222,7 @@ Public Class InterfaseTests
             Next
             Assert.Throws(Of Exception)(Function() New Interfaces.CLS_GalbedexOnQBAL().GetDataXLS(New IO.FileInfo(folder & "F3.csv")))
 
-            Dim operaciones As DataTable = New CLS_BookDataset(serie.BookId, String.Format("NoControl like '{0}%'", control)).HeaderTable
+            Dim operaciones As DataTable = Database(Nothing).ExecuteDatatable(String.Format("select * from {0} where NUM_DOC > 0 and NoControl like @p0", New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA().GetHeaderTableName(serie.BookId)), Parameters(control & "%"))
             Assert.Equal({control & "1", control & "2"}, operaciones.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("NoControl"))).OrderBy(Function(c) c).ToArray())
             ' Habitación 1000 + IVA 160, lavandería 50, ISH 30.
             Assert.Equal(1240D, CDec(operaciones.Rows(0)("TotalaPagar")))

@@ -12,8 +12,13 @@ Public Class SqlHelperTests
         CONFIG.Read()
     End Sub
 
+    ''' <summary>The statements on the users table, with the login as their parameter, through SqlHelper on the connection given.</summary>
+    Private Shared Function Users(ByVal ConnectionString As String) As LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject
+        Return New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject With {.ConnectionString = ConnectionString}
+    End Function
+
     Private Shared Function CountUsers(ByVal Login As String) As Integer
-        Return CInt(SqlHelper.ExecuteScalar(String.Format("SELECT COUNT(*) FROM dbUSUARIOS WHERE Login = '{0}'", Funciones.sqlEscape(Login)), CONFIG.PassConnectionString))
+        Return CInt(Users(CONFIG.PassConnectionString).ExecuteScalar("SELECT COUNT(*) FROM dbUSUARIOS WHERE Login = @Login", New Hashtable From {{"@Login", Login}}))
     End Function
 
     <Fact>
@@ -35,12 +40,12 @@ Public Class SqlHelperTests
         Dim Saved As String = CONFIG.EstuderConnectionString
         CONFIG.EstuderConnectionString = CONFIG.PassConnectionString
         Dim Login As String = "chk" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim Insert As String = String.Format("INSERT INTO dbUSUARIOS (Login, Password) VALUES ('{0}', 'x')", Login)
+        Dim Insert As String = "INSERT INTO dbUSUARIOS (Login, Password) VALUES (@Login, 'x')"
         Try
             Dim Connections As New CLS_CHKConnections()
             Connections.StartConnectionsAndTransactions()
             SqlHelper.CHKConnections = Connections
-            SqlHelper.ExecuteNonQuery(Insert, CONFIG.EstuderConnectionString)
+            Users(CONFIG.EstuderConnectionString).ExecuteNonQuery(Insert, New Hashtable From {{"@Login", Login}})
             Assert.Equal(1, CountUsers(Login))
             Connections.CloseWithRollBack()
             Assert.Null(SqlHelper.CHKConnections)
@@ -49,12 +54,12 @@ Public Class SqlHelperTests
             Connections = New CLS_CHKConnections()
             Connections.StartConnectionsAndTransactions()
             SqlHelper.CHKConnections = Connections
-            SqlHelper.ExecuteNonQuery(Insert, CONFIG.EstuderConnectionString)
+            Users(CONFIG.EstuderConnectionString).ExecuteNonQuery(Insert, New Hashtable From {{"@Login", Login}})
             Connections.CloseWithCommit()
             Assert.Equal(1, CountUsers(Login))
         Finally
             SqlHelper.CHKConnections = Nothing
-            SqlHelper.ExecuteNonQuery(String.Format("DELETE FROM dbUSUARIOS WHERE Login = '{0}'", Login), CONFIG.PassConnectionString)
+            Users(CONFIG.PassConnectionString).ExecuteNonQuery("DELETE FROM dbUSUARIOS WHERE Login = @Login", New Hashtable From {{"@Login", Login}})
             CONFIG.EstuderConnectionString = Saved
         End Try
     End Sub
@@ -78,12 +83,13 @@ Public Class SqlHelperTests
 
     <Fact>
     Public Sub SqlCommandWithTransactionKeepsOnlyWhatItCommits()
-        Dim Login As String = "tx" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim Insert As String = String.Format("INSERT INTO dbUSUARIOS (Login, Password) VALUES ('{0}', 'x')", Login)
+        ' The transaction's statements are text only: the login is the statements' own.
+        Dim Login As String = "fw-tx-user"
+        Dim Insert As String = "INSERT INTO dbUSUARIOS (Login, Password) VALUES ('fw-tx-user', 'x')"
         Try
             Using Work As New CLS_SqlCommandWithTransaction(CONFIG.PassConnectionString)
                 Work.ExecuteNonQuery(Insert)
-                Assert.Equal(1, Work.ExecuteDatable(String.Format("SELECT Id FROM dbUSUARIOS WHERE Login = '{0}'", Login)).Rows.Count)
+                Assert.Equal(1, Work.ExecuteDatable("SELECT Id FROM dbUSUARIOS WHERE Login = 'fw-tx-user'").Rows.Count)
             End Using
             Assert.Equal(0, CountUsers(Login))
             Using Work As New CLS_SqlCommandWithTransaction(CONFIG.PassConnectionString)
@@ -92,7 +98,7 @@ Public Class SqlHelperTests
             End Using
             Assert.Equal(1, CountUsers(Login))
         Finally
-            SqlHelper.ExecuteNonQuery(String.Format("DELETE FROM dbUSUARIOS WHERE Login = '{0}'", Login), CONFIG.PassConnectionString)
+            Users(CONFIG.PassConnectionString).ExecuteNonQuery("DELETE FROM dbUSUARIOS WHERE Login = @Login", New Hashtable From {{"@Login", Login}})
         End Try
     End Sub
 

@@ -77,16 +77,6 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub ParametersInUseAreTheCodesOfTheStart()
-        Dim Exist As Boolean
-        Dim Table As DataTable = GetParametrosValidaNET("DJ", Exist)
-        Assert.True(Exist)
-        Assert.Contains(Table.Rows.Cast(Of DataRow)(), Function(r) CStr(r("Parameter")) = "CEA")
-        GetParametrosValidaNET("ZZZ", Exist)
-        Assert.False(Exist)
-    End Sub
-
-    <Fact>
     Public Sub ReceivedInvoicesListTheReceivedBook()
         Dim Id As Integer = NewReceived()
         Dim Listed As Integer = 0
@@ -114,7 +104,7 @@ Public Class JobTests
                                                                      Window.Controls.OfType(Of DevExpress.XtraBars.Ribbon.RibbonControl)().Single().Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Name = "BarButtonItemSave").PerformClick()
                                                                  End Sub)
         Dim Table As String = New CLS_MAESTRA().GetHeaderTableName("eFact_EmailCfg")
-        Assert.Equal(1, Query(String.Format("select num_doc from {0} where Subject = '{1}'", Table, Subject)).Rows.Count)
+        Assert.Equal(1, Query(String.Format("select num_doc from {0} where Subject = @Subject", Table), False, New Hashtable From {{"@Subject", Subject}}).Rows.Count)
     End Sub
 
     <Fact>

@@ -120,7 +120,7 @@ Public Class ReceivedJobTests
                                                                     Dim Owner = TryCast(Box.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Box), FolderBrowserDialog)
                                                                     If Owner Is Nothing Then Box.DialogResult = DialogResult.Yes Else Owner.SelectedPath = Folder
                                                                 End Sub)
-        Dim Uuid As String = Query("select UUID from " & New LORVAVEX.MINETRA.CoreFoundation.eBook.DataLayer.CLS_MAESTRA().GetHeaderTableName("eFact_ReceivedCFD") & " where NUM_DOC = " & Recibido).Rows(0)(0).ToString()
+        Dim Uuid As String = Query("select UUID from " & New LORVAVEX.MINETRA.CoreFoundation.eBook.DataLayer.CLS_MAESTRA().GetHeaderTableName("eFact_ReceivedCFD") & " where NUM_DOC = @Id", False, New Hashtable From {{"@Id", Recibido}}).Rows(0)(0).ToString()
         Assert.Contains(Uuid, System.IO.File.ReadAllText(System.IO.Directory.GetFiles(Folder).Single()))
     End Sub
 
@@ -153,7 +153,7 @@ Public Class ReceivedJobTests
             ValidaNETStart.Start(New ApplicationServices.StartupEventArgs(New ObjectModel.ReadOnlyCollection(Of String)({"admin", "admin", "PerformDownloadCertificates"})))
             Assert.Contains("Se registraron los certificados correctamente.", Answers.Texts)
         End Using
-        Assert.Equal(2, Query(String.Format("select NoCertificado from SATsellos where NoCertificado in ('{0}', '{1}')", Serials(0), Serials(1))).Rows.Count)
+        Assert.Equal(2, Query("select NoCertificado from SATsellos where NoCertificado in (@Serial0, @Serial1)", False, New Hashtable From {{"@Serial0", Serials(0)}, {"@Serial1", Serials(1)}}).Rows.Count)
     End Sub
 
 End Class

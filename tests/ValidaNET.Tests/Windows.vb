@@ -29,10 +29,12 @@ Public Module Windows
         Return Seen
     End Function
 
-    Public Function Query(ByVal Sql As String, Optional ByVal Estuder As Boolean = False) As DataTable
+    Public Function Query(ByVal Sql As String, Optional ByVal Estuder As Boolean = False, Optional ByVal Parameters As Hashtable = Nothing) As DataTable
+        Dim Database As New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject
         With LORVAVEX.PROCNASA.GLOBAL.CONFIG
-            Return SqlHelper.ExecuteDatatable(Sql, If(Estuder, .EstuderConnectionString, .SystemConnectionString))
+            Database.ConnectionString = If(Estuder, .EstuderConnectionString, .SystemConnectionString)
         End With
+        Return Database.ExecuteDatatable(Sql, Parameters)
     End Function
 
 End Module

@@ -24,23 +24,6 @@ Public Class RibbonFormTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub WaitFormShowsTheDescriptionUntilClosed()
-        Using Screen As New xFEP170010()
-            Screen.Show()
-            Screen.ShowWaitForm()
-            Screen.SetWaitFormDescription("Consultando documento..")
-            Application.DoEvents()
-            Assert.True(Screen.IsSplashFormVisible)
-            Dim Wait = Application.OpenForms.OfType(Of LORVAVEX.MINETRA.WinForms.WaitForm1)().Single()
-            Assert.Equal("Consultando documento..", Wait.Controls.OfType(Of DevExpress.XtraWaitForm.ProgressPanel)().Single().Description)
-            Screen.CloseWaitForm()
-            Application.DoEvents()
-            Assert.False(Screen.IsSplashFormVisible)
-            Assert.Empty(Application.OpenForms.OfType(Of LORVAVEX.MINETRA.WinForms.WaitForm1)())
-        End Using
-    End Sub
-
     Private Shared Function StatusCaption(ByVal Screen As Form, ByVal Item As String) As String
         Dim Field = GetType(LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm).GetField("_" & Item, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Return DirectCast(Field.GetValue(Screen), BarStaticItem).Caption

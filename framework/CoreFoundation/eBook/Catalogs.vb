@@ -204,13 +204,6 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook
             End SyncLock
         End Sub
 
-        Public Function getVar(ByVal Name As String) As String
-            SyncLock Sessions
-                Dim Value As String = Nothing
-                Return If(Sessions.ContainsKey(SessionId) AndAlso Sessions(SessionId).TryGetValue(Name, Value), Value, Nothing)
-            End SyncLock
-        End Function
-
         Public Function getSessionId() As String
             Return SessionId
         End Function

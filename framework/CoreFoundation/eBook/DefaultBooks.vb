@@ -136,7 +136,6 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks
         Public Property RazonSocial As String = String.Empty
         Public Property Email As String = String.Empty
         Public Property ValInterna As String = String.Empty
-        Public Property RFCType As eRFCType
     End Class
 
     ''' <summary>

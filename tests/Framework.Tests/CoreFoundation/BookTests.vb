@@ -72,7 +72,7 @@ Public Class BookTests
         Assert.Equal(Id, Book.VerifyBookStruct(Newer, Existed))
 
         Assert.True(Existed)
-        Assert.Equal(1, New CLS_BaseDataObject().ExecuteDatatable(String.Format("SELECT CVE_BLOQ FROM dbCONF_BLOQ WHERE DES_BLOQ = '{0}'", BookName)).Rows.Count)
+        Assert.Equal(1, New CLS_BaseDataObject().ExecuteDatatable("SELECT CVE_BLOQ FROM dbCONF_BLOQ WHERE DES_BLOQ = @Name", New Hashtable From {{"@Name", BookName}}).Rows.Count)
         Assert.True(MOD_Funciones.GetHeaderTableSchema(BookName).Columns.Contains("Motivo"))
         Dim Template As New CLS_Template(Book.GetBook(BookName).TemplateId)
         Assert.Equal("1.0.0.1", Template.Version)

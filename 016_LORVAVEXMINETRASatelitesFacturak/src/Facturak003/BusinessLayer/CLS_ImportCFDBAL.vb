@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Xml
 Imports System.Xml.Serialization
 Imports LORVAVEX.MINETRA.CoreFoundation.Estuder.BusinessLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects
