@@ -62,6 +62,15 @@ Partial Public Class xFEC670010
         If Saved IsNot Nothing Then cboPSECFDI.EditValue = Saved.PSECFDI.ToString()
     End Sub
 
+    ''' <summary>
+    ''' That first binding, to a setting the configuration doesn't hold, hands the PSE editor the whole configuration when
+    ''' its page shows; the editor keeps showing the configuration's PSE.
+    ''' </summary>
+    Private Sub KeepPSE(ByVal sender As Object, ByVal e As EventArgs) Handles cboPSECFDI.EditValueChanged
+        Dim Configuration As CLS_GeneralConfigInfo = TryCast(cboPSECFDI.EditValue, CLS_GeneralConfigInfo)
+        If Configuration IsNot Nothing Then cboPSECFDI.EditValue = Configuration.PSECFDI.ToString()
+    End Sub
+
     ''' <summary>The window's title.</summary>
     Private Function NameWindows() As String
         Return My.Resources.EasyInvoicingCaption

@@ -26,6 +26,10 @@ Public Class xFEC670010Tests
             Dim Version = CType(xFoliosTests.Part(Screen, "cboCFDVersion"), DevExpress.XtraEditors.ComboBoxEdit)
             Dim PSE = CType(xFoliosTests.Part(Screen, "cboPSECFDI"), DevExpress.XtraEditors.ComboBoxEdit)
             Assert.Equal(33, CInt([Enum].Parse(GetType(CLS_GeneralConfigInfo.eCFDVersion), Version.Text)))
+            ' The user opens the page that holds the editors.
+            Dim Tabs = xFoliosTests.Part(Screen, "XtraTabControl1")
+            Tabs.SelectedTabPage = Tabs.TabPages(Tabs.TabPages.Count - 1)
+            Application.DoEvents()
             Assert.Equal("SW", PSE.Text)
             Dim Grabar = CType(GetType(xFEC670010).GetField("btnSave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevExpress.XtraBars.BarItem)
             Version.SelectedIndex = -1

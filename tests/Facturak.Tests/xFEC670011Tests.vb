@@ -43,6 +43,43 @@ Public Class xFEC670011Tests
     End Sub
 
     ''' <summary>
+    ''' F48 (T02's credentials): "PAC" opens the credentials of the configuration's PSE; the user and password typed and saved
+    ''' there are those the stamping and the monitor read, and "Credenciales PAC" finds them.
+    ''' </summary>
+    <Fact>
+    Public Sub PacScreenSavesTheCredentialsThatAreRead()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Configuration As New CLS_GeneralConfigBAL
+        Dim Previous = Configuration.GetGeneralConfig()
+        Dim Chosen = Configuration.GetGeneralConfig()
+        Chosen.PSECFDI = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.ePSECFDI.SW
+        Configuration.Save(Chosen)
+        Dim Typed = Sub(Editor As Form)
+                        Dim Header As Control = Editor.Controls.Find("HeaderPanel", True).Single()
+                        Header.Controls("Username").Controls.OfType(Of DevExpress.XtraEditors.TextEdit)().Single().Text = "usuario.sw"
+                        Header.Controls("Password").Controls.OfType(Of DevExpress.XtraEditors.TextEdit)().Single().Text = "Clave+1/="
+                        Editor.Controls.OfType(Of DevExpress.XtraBars.Ribbon.RibbonControl)().Single().Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Guardar").PerformClick()
+                    End Sub
+        Try
+            Using Answers As New xFEC840011Tests.ScreenAnswers(Typed), Screen As Form = FacturakStart.OpenScreen("xFEC670011")
+                Screen.Show()
+                GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})
+                Application.DoEvents()
+                Dim Ribbon = CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)()
+                Ribbon.Single(Function(i) i.Caption = "PAC").PerformClick()
+                Ribbon.Single(Function(i) i.Caption = "Credenciales PAC").PerformClick()
+                Application.DoEvents()
+                Assert.Equal({"Credenciales recuperadas de manera satisfactoria."}, Answers.Texts)
+            End Using
+            Dim Read = CLS_PAC_BAL.GetPacCredentials(Chosen.PSECFDI)
+            Assert.Equal("usuario.sw", Read.Username)
+            Assert.Equal("Clave+1/=", Read.Password)
+        Finally
+            Configuration.Save(Previous)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' F51's catalogue step (the wizard's finish, behind its licence page): the SAT's catalogues are downloaded from the SAT's
     ''' catalogue service into the books the CFDI screens read (payment forms and methods, uses of the CFDI…); a second
     ''' download keeps each key once.

@@ -25,11 +25,17 @@ Namespace BusinessLayer
             Return Book().GetStructure(AssemblyName, "Configuración de PACs")
         End Function
 
-        ''' <summary>El documento (renglón) de configuración que se abre para editar: el primero.</summary>
+        ''' <summary>
+        ''' El documento (renglón) de configuración que se abre para editar: el del PAC elegido en la configuración general
+        ''' (PSECFDI), cuyas credenciales lee CLS_PAC_BAL; el primero si ese PAC no tiene renglón.
+        ''' </summary>
         Public ReadOnly Property GetDocumentId As Integer
             Get
                 Dim table As DataTable = Book().GetTable("")
-                Return If(table.Rows.Count > 0, CInt(table.Rows(0)("NUM_DOC")), 0)
+                Dim pac As String = CLS_GeneralConfigBAL.LoadGeneralConfiguracion().PSECFDI.ToString()
+                Dim row As DataRow = table.Rows.Cast(Of DataRow)().FirstOrDefault(Function(r) String.Equals(r("PacCode").ToString().Trim(), pac, StringComparison.OrdinalIgnoreCase))
+                If row Is Nothing AndAlso table.Rows.Count > 0 Then row = table.Rows(0)
+                Return If(row Is Nothing, 0, CInt(row("NUM_DOC")))
             End Get
         End Property
 
