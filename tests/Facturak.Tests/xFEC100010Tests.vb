@@ -55,4 +55,49 @@ Public Class xFEC100010Tests
         End Using
     End Sub
 
+    ''' <summary>F22: the stamped receipt of an invoice's payment, issued again from the list, is a new payment CFDI that substitutes it (relation 04).</summary>
+    <Fact>
+    Public Sub ReceiptIssuedAgainSubstitutesTheListedOne()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Facturas As CLS_SerieInfo = FC210010Tests.OperationsSerie("RDUP", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        Dim Pagos As CLS_SerieInfo = FC210010Tests.OperationsSerie("RPAG", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id)
+        Dim Folio As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook(Facturas.BookId, New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {
+            New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("RFC", "XAXX010101000"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("RazonSocial", "PUBLICO EN GENERAL"),
+            New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("CodigoPostal", "42501"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("IsGenerated", 0),
+            New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("FormadePago", "01"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("MetododePago", "PPD")},
+            New List(Of List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues)) From {New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {
+                New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Cantidad", 1), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("ValorUnitario", 100),
+                New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Descripcion", "Servicio"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("IVA", 16)}})
+        xFEC500010Tests.WithStamping(
+            Sub()
+                Dim Operaciones As New CLS_OperacionBAL
+                Dim Operacion As CLS_OperacionInfo = Operaciones.GetOperacion(Facturas, Folio)
+                Dim Factura As CLS_ComprobanteInfo = Operaciones.CreateCfdWithLorvavexLibrary2(Operacion)
+                ' The invoice's payment, stamped as its payment receipt.
+                Dim Payments As New Complementos.CLS_RecepcionPagosBAL
+                Dim Payment As New EntityObjects.Complementos.CLS_Pago With {.FechaPago = Today.ToString("yyyy-MM-dd") & "T10:00:00", .FormaDePagoP = "03", .MonedaP = "MXN", .Monto = "116.00", .RFC = "XAXX010101000", .Version = "2.0"}
+                Payment.Documentos.Add(New EntityObjects.Complementos.CLS_DoctoRelacionado With {.IdDocumento = Factura.UUID, .Serie = "RDUP", .Folio = Factura.FolioNumber, .MonedaDR = "MXN",
+                                                                                              .NumParcialidad = "1", .ImpSaldoAnt = "116.00", .ImpPagado = "116.00", .ImpSaldoInsoluto = "0.00"})
+                Dim Pago As CLS_OperacionInfo = Payments.CreateOperacionPago("42501", "XAXX010101000", "PUBLICO EN GENERAL", "", "", "", "", Pagos, "", "616", "42501")
+                Dim Receipt As CLS_ComprobanteInfo = Payments.CreateCfdWithLorvavexLibrary2(Pago, Payments.ConvertPagotoCFDPago40(New List(Of EntityObjects.Complementos.CLS_Pago) From {Payment}), Nothing)
+                Payments.UpdatePagoGen(Payments.Save(New List(Of EntityObjects.Complementos.CLS_Pago) From {Payment}), Receipt.Id, Receipt.ComprobanteBookId, Pago.Id)
+
+                Using Screen As New xFEC1000110, Answers As New xFoliosTests.Answers
+                    Screen.Show()
+                    xFoliosTests.Part(Screen, "efecRefrescaBoton").PerformClick()
+                    Dim Receipts = CType(xFoliosTests.Part(Screen, "grdComprobantes").DataSource, DataTable)
+                    Dim Row As DataRow = Receipts.Select(String.Format("UUID = '{0}'", Receipt.UUID)).Single()
+                    Dim Selection = CType(Screen.GetType().GetField("K", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Selection.SelectRow(Receipts.Rows.IndexOf(Row), True)
+                    xFoliosTests.Part(Screen, "btnMarcarComprobantes").PerformClick()
+                    Assert.True(CBool(Row("Duplicar")), String.Join("|", Answers.Texts))
+                    Dim Xml As String = New CLS_ComprobanteBAL().GetComprobante(CStr(Row("UUID"))).CFDXML
+                    Assert.Contains("TipoRelacion=""04""", Xml)
+                    Assert.Contains(String.Format("<cfdi:CfdiRelacionado UUID=""{0}""", Receipt.UUID), Xml)
+                End Using
+            End Sub)
+    End Sub
+
 End Class
