@@ -361,7 +361,7 @@ Public Class xCNC280010
             If CompleteInstall = True Then Call DownloadVersion()
 
         Catch ex As Exception
-            Me.Close()
+            AddHandler Me.Shown, Sub() Me.Close()
             Throw New Exception($"FindSatellite: {ex.Message}")
         End Try
     End Sub
@@ -397,9 +397,9 @@ Public Class xCNC280010
                 myWebClient.DownloadFileAsync(New Uri(Classes.CLS_Process.SatelliteInfo.URL), Classes.CLS_Process.PathFiles.DownloadFullFileName)
 
                 completeEvent.Wait()
-
-                Me.Downloaded()
             End If
+
+            Me.Downloaded()
 
 
         Catch ex As Exception

@@ -43,6 +43,21 @@ Public Class WizardTests
             Assert.Null(CLS_Process.SatelliteInfo.URL)
             Assert.False(File.Exists(CLS_Process.PathFiles.DownloadFullFileName))
             WaitFor(Function() Not Worker().IsAlive)
+            ' The summary names the refusal, without the label's markup.
+            Pages.SetNextPage()
+            Dim Summary As String = CType(Field(Wizard, "_CompletationLabelControl"), DevExpress.XtraEditors.LabelControl).Text
+            Assert.Contains("Licencia no válida", Summary)
+            Assert.DoesNotContain("<size", Summary)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UpdateShowsTheRefusalOfTheProductsServiceAndCloses()
+        SetPaths("CancelaNET", "1.0")
+        Using Wizard As New xCNC280010 With {.SatelliteName = "CancelaNET", .SatelliteVersion = "2.0", .oldVersion = "1.0"}, Answers As New MessageAnswers()
+            Wizard.Show()
+            WaitFor(Function() Wizard.IsDisposed)
+            Assert.Contains("Licencia no válida", Answers.Texts.Single())
         End Using
     End Sub
 

@@ -52,11 +52,19 @@ Namespace Global.LORVAVEX.MINETRA.WinForms.Chk_Net.Classes
             Return {CONFIG.SystemConnectionString, CONFIG.EstuderConnectionString, CONFIG.PassConnectionString}.Where(Function(x) Not String.IsNullOrWhiteSpace(x))
         End Function
 
-        ''' <summary>What the products service gives to install the version of a satellite: its download, rules and files.</summary>
+        ''' <summary>
+        ''' What the products service gives to install the version of a satellite: its download, rules and files. Its refusal
+        ''' also goes to the process log, whose lines the wizards' summary shows.
+        ''' </summary>
         Public Shared Function GetURLBySatelliteVersion(ByVal Satellite As String, ByVal Version As String) As CLS_InstalacionInfo
-            Using Service As New ProductsService.ProductsService()
-                Return Service.GetURLBySatelliteVersion(Satellite, Version)
-            End Using
+            Try
+                Using Service As New ProductsService.ProductsService()
+                    Return Service.GetURLBySatelliteVersion(Satellite, Version)
+                End Using
+            Catch ex As Exception
+                CLS_Process.WriteOnLog($"[{Date.Now.ToLocalTime}] Buscar satélite: {ex.Message}")
+                Throw
+            End Try
         End Function
 
     End Class

@@ -43,8 +43,10 @@ namespace DevExpress.XtraEditors
         public string ToolTip { get => toolTip; set { toolTip = value ?? ""; Tips.Apply(this, superTip, ToolTipTitle, toolTip); } }
         public SuperToolTip SuperTip { get => superTip; set { superTip = value; Tips.Apply(this, superTip, ToolTipTitle, toolTip); } }
         public event HyperlinkClickEventHandler HyperlinkClick;
-        /// <summary>With AllowHtmlString the tags are not shown; an href link is raised through HyperlinkClick.</summary>
-        public override string Text { get => AllowHtmlString ? rawText : base.Text; set { rawText = value ?? ""; base.Text = AllowHtmlString ? Regex.Replace(rawText, "<[^>]*>", "") : rawText; } }
+        /// <summary>With AllowHtmlString the tags are not shown (a br breaks the line); an href link is raised through HyperlinkClick.</summary>
+        public override string Text { get => base.Text; set { rawText = value ?? ""; base.Text = AllowHtmlString ? Regex.Replace(Regex.Replace(rawText, "<br\\s*/?>", "\n", RegexOptions.IgnoreCase), "<[^>]*>", "") : rawText;
+                // Vertical: the width stays and the height takes the text's lines.
+                if (autoSizeMode == LabelAutoSizeMode.Vertical) Height = TextRenderer.MeasureText(base.Text, Font, new Size(Width, int.MaxValue), TextFormatFlags.WordBreak).Height + Padding.Vertical; } }
         protected override void OnClick(EventArgs e)
         {
             base.OnClick(e);
