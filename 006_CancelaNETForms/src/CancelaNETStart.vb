@@ -29,7 +29,7 @@ Public Module CancelaNETStart
         New CancelaNETScreen With {.Code = "A", .Caption = "Configuración General", .Open = Function(Extra) New CancelacionConfigForm()},
         New CancelaNETScreen With {.Code = "F", .Caption = "Certificados", .Open = Function(Extra) CertificatesScreen()},
         New CancelaNETScreen With {.Code = "H", .Caption = "Series/Folios", .Open = Function(Extra) BookScreen(CLS_SerieDAO.BookName)},
-        New CancelaNETScreen With {.Code = "G", .Caption = "Control de Folios", .Open = Function(Extra) BookScreen(CLS_FoliosControlBAL.BookName)},
+        New CancelaNETScreen With {.Code = "G", .Caption = "Control de Folios", .Open = Function(Extra) BookScreen(CLS_FoliosControlBAL.BookName, Function() New CLS_FoliosControlBAL().GetDocumentNumber())},
         New CancelaNETScreen With {.Code = "CFGA", .Caption = "Configuración Multiempresa", .Open = Function(Extra) New LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.Forms.xFEC140010()},
         New CancelaNETScreen With {.Code = "E", .Caption = "Datos de la Empresa", .Open = Function(Extra) BookScreen(CLS_CompaniaBAL.BookName, Function() New CLS_CompaniaBAL().GetDocumentNumber())},
         New CancelaNETScreen With {.Code = "PCAN", .Caption = "Cancelaciones Pendientes", .Extra = "1", .Open = Function(Extra) New LORVAVEX.MINETRA.Satelites.Facturak.eFacturasWinForms.Forms.InvoiceListForm With {.TipoPendiente = CInt(Val(Extra)),

@@ -43,6 +43,78 @@ Public Class StartTests
     End Sub
 
     ''' <summary>
+    ''' H: the series book on a new document; Guardar writes it, and the document after it, reached with Siguiente, is a new
+    ''' one that Guardar writes too, so two series go in without reopening the screen.
+    ''' </summary>
+    <Fact>
+    Public Sub SeriesBookSavesANewSeriesAndTheNextOneReachedWithSiguiente()
+        LORVAVEX.PROCNASA.GLOBAL.CONFIG.Read()
+        CancelaNETStart.OpenScreen("CHK", "")
+        Dim Series = {"H" & Now.ToString("HHmmssff"), "I" & Now.ToString("HHmmssff")}
+        Using Answers As New MessageAnswers(), Screen As Form = CancelaNETStart.OpenScreen("H", "")
+            Screen.Show()
+            Application.DoEvents()
+            For Each Serie As String In Series
+                Editor(Screen, "Series").Text = Serie
+                Click(Screen, "SaveBarButtonItem")
+                Click(Screen, "NextBarButtonItem")
+            Next
+            Assert.Empty(Answers.Texts)
+        End Using
+        Dim Book As New CLS_Book_Document(New CLS_Book().GetBook(LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.CLS_SerieDAO.BookName))
+        For Each Serie As String In Series
+            Dim Saved = New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_SerieBAL().GetSeriesBySerie(Serie)
+            Assert.NotNull(Saved)
+            Book.NumDocto = Saved.Id
+            Book.Delete()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' G (and its legacy code AE3): the folio control book on its own document; a text in a numeric field is refused with
+    ''' its message and nothing is saved, a number is saved.
+    ''' </summary>
+    <Fact>
+    Public Sub FolioControlOpensItsDocumentAndRefusesATextInANumber()
+        LORVAVEX.PROCNASA.GLOBAL.CONFIG.Read()
+        CancelaNETStart.OpenScreen("CHK", "")
+        Dim Control As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_FoliosControlBAL()
+        Dim Comprados As Integer = Control.GetFoliosControl().FoliosComprados
+        For Each Code As String In {"G", "AE3"}
+            Using Screen As Form = CancelaNETStart.OpenScreen(Code, "")
+                Screen.Show()
+                Application.DoEvents()
+                Assert.Equal(Control.GetDocumentNumber(), CType(Screen, xEBC110014).DocumentNumber)
+            End Using
+        Next
+        Using Answers As New MessageAnswers(), Screen As Form = CancelaNETStart.OpenScreen("G", "")
+            Screen.Show()
+            Application.DoEvents()
+            Editor(Screen, "FoliosComprados").Text = "abc"
+            Click(Screen, "SaveBarButtonItem")
+            Assert.Contains("no es un número", Answers.Texts.Single())
+            Assert.Equal(Comprados, Control.GetFoliosControl().FoliosComprados)
+            Editor(Screen, "FoliosComprados").Text = CStr(Comprados + 100)
+            Click(Screen, "SaveBarButtonItem")
+        End Using
+        Assert.Equal(Comprados + 100, Control.GetFoliosControl().FoliosComprados)
+        Dim Book As New CLS_Book_Document(New CLS_Book().GetBook(LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_FoliosControlBAL.BookName))
+        Book.SetNumDocto(Control.GetDocumentNumber())
+        Book.dtEnc.Rows(0)("FoliosComprados") = Comprados
+        Book.Update()
+    End Sub
+
+    ''' <summary>The editor of a header field of the book screen, where the user types.</summary>
+    Private Shared Function Editor(ByVal Screen As Form, ByVal Field As String) As DevExpress.XtraEditors.TextEdit
+        Return Screen.Controls.Find(Field, True).Single().Controls.OfType(Of DevExpress.XtraEditors.TextEdit)().Single()
+    End Function
+
+    Private Shared Sub Click(ByVal Screen As Form, ByVal Item As String)
+        CType(Screen.GetType().GetProperty(Item, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevExpress.XtraBars.BarItem).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
     ''' F (and its legacy code AD): Facturak's configuration assistant on its certificates page, where Agregar leads to the CSD
     ''' page and Siguiente saves the certificate from its KEY and CER files; the active certificate is read from its row alone,
     ''' so a row typed into the book itself (file paths where the certificate and key go) doesn't stop it.

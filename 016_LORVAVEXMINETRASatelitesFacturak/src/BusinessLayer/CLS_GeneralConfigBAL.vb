@@ -88,6 +88,12 @@ Namespace BusinessLayer
             If GetFoliosControl() Is Nothing Then m_Book.Save(New CLS_FoliosControlInfo, 0)
         End Sub
 
+        ''' <summary>El documento del control de folios en su libro (creado sin folios cuando falta).</summary>
+        Public Function GetDocumentNumber() As Integer
+            SetFoliosControl()
+            Return CInt(m_Book.GetTable("").Rows(0)("NUM_DOC"))
+        End Function
+
         Public Function GetBookStructure(ByVal AssemblyName As String) As CLS_BookStructure
             Return m_Book.GetStructure(AssemblyName, "Control de folios")
         End Function

@@ -28,12 +28,12 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
         End Property
 
         ''' <summary>
-        ''' Reads the document NumDoc of the book.
+        ''' Reads the document NumDoc of the book; a number with no document leaves a new one (NumDocto 0), which Save writes.
         ''' </summary>
         Public Sub SetNumDocto(ByVal NumDoc As Integer)
-            NumDocto = NumDoc
             dtEnc = Read(Book.HeaderTableName, NumDoc)
             dtDet = Read(Book.DetailTableName, NumDoc)
+            NumDocto = If(dtEnc.Rows.Count = 0, 0, NumDoc)
         End Sub
 
         Private Function Read(ByVal Table As String, ByVal NumDoc As Integer) As DataTable

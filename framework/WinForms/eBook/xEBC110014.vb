@@ -87,6 +87,11 @@ Namespace LORVAVEX.MINETRA.WinForms.eBook
             Try
                 bEnableEvents = False
                 Me.Validate()
+                ' A numeric field whose text is not a number is refused, as the save's other errors are shown.
+                For Each Numero In Me.HeaderPanel.Controls.OfType(Of CTRL_NUMERO)().Where(Function(n) n.txtField.Text.Trim() <> "" AndAlso Not IsNumeric(n.txtField.Text))
+                    Numero.txtField.Focus()
+                    Throw New Exception(String.Format("{0}: ""{1}"" no es un número.", Numero.lblField.Text, Numero.txtField.Text))
+                Next
                 Me.BindingContext(Me.BookDataset.dtEnc).EndCurrentEdit()
                 ' A document read is updated; a new one is written with the book's next number.
                 If Me.DocumentNumber > 0 Then
