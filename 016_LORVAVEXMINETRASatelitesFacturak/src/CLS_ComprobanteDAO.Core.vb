@@ -79,10 +79,15 @@ Partial Public Class CLS_ComprobanteDAO
         Return QueryTable(ConnectionString, String.Format("select * from {0} where 1 = 0", table))
     End Function
 
-    ''' <summary>Graba en el libro del comprobante su estado: enviado, cancelado (y cuándo), su estatus de cancelación y su acuse.</summary>
+    ''' <summary>
+    ''' Graba en el libro del comprobante su estado: enviado, cancelado (y cuándo), su estatus de cancelación y su acuse, y su
+    ''' estatus ante el SAT cuando el que llama lo dio (con la fecha dada, o la de ahora).
+    ''' </summary>
     Public Function UpdateStatusComprobante(ByVal Info As CLS_ComprobanteInfo) As Integer
         Dim table As String = New CLS_MAESTRA With {.ConnectionString = ConnectionString}.GetHeaderTableName(Info.ComprobanteBookId)
         If String.IsNullOrEmpty(table) Then Return 0
+        If Not String.IsNullOrEmpty(Info.EstatusSAT) Then Execute(ConnectionString, String.Format("update {0} set EstatusSAT = @p0, FechaActualizacionSAT = @p1 where NUM_DOC = @p2", table),
+                                                                  Info.EstatusSAT, If(Info.FechaActualizacionSAT = Date.MinValue, Now, Info.FechaActualizacionSAT), Info.Id)
         Return Execute(ConnectionString, String.Format("update {0} set IsSent = @p0, IsCancelled = @p1, CancelledOn = @p2, IsCancelledSAT = @p3, CancelledOnSAT = @p4, EstatusCancelacion = @p5, AcuseCancelado = @p6, FolioCancelacion = @p7 where NUM_DOC = @p8", table),
                        If(Info.IsSent, 1, 0), If(Info.IsCancelled, 1, 0), If(Info.CancelledOn = Date.MinValue, Nothing, CObj(Info.CancelledOn)), If(Info.isCancelledSAT, 1, 0),
                        If(Info.CancelledOnSAT = Date.MinValue, Nothing, CObj(Info.CancelledOnSAT)), CInt(Info.EstatusCancelacion), If(Info.AcuseCancelado, ""), CInt(Val(If(Info.FolioCancelacion, "0"))), Info.Id)

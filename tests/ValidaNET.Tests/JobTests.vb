@@ -93,6 +93,9 @@ Public Class JobTests
         Dim Id As Integer = NewReceived()
         Dim Seen = Run({"admin", "admin", "PerformValidaContraSATClick", CStr(Id)})
         Assert.Contains(Seen, Function(s) s.EndsWith("|Proceso Concluido"))
+        Dim Received As DataRow = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("eFact_ReceivedCFD", "NUM_DOC = " & Id).HeaderTable.Rows(0)
+        Assert.Equal("Vigente", Received("EstatusSAT"))
+        Assert.False(IsDBNull(Received("FechaActualizacionSAT")))
     End Sub
 
     <Fact>
