@@ -89,10 +89,12 @@ Public Class xFEC100010Tests
                     xFoliosTests.Part(Screen, "efecRefrescaBoton").PerformClick()
                     Dim Receipts = CType(xFoliosTests.Part(Screen, "grdComprobantes").DataSource, DataTable)
                     Dim Row As DataRow = Receipts.Select(String.Format("UUID = '{0}'", Receipt.UUID)).Single()
+                    Assert.False(CBool(Row("Duplicar")), String.Join("|", Answers.Texts))
                     Dim Selection = CType(Screen.GetType().GetField("K", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
                     Selection.SelectRow(Receipts.Rows.IndexOf(Row), True)
                     xFoliosTests.Part(Screen, "btnMarcarComprobantes").PerformClick()
                     Assert.True(CBool(Row("Duplicar")), String.Join("|", Answers.Texts))
+                    Assert.NotEqual(Receipt.UUID, CStr(Row("UUID")))
                     Dim Xml As String = New CLS_ComprobanteBAL().GetComprobante(CStr(Row("UUID"))).CFDXML
                     Assert.Contains("TipoRelacion=""04""", Xml)
                     Assert.Contains(String.Format("<cfdi:CfdiRelacionado UUID=""{0}""", Receipt.UUID), Xml)
