@@ -128,7 +128,7 @@ Public Class CLS_FacturaPreview
     Public Shared Sub ShowPreviewReportEx(ComprobanteInfo As CLS_ComprobanteInfo,
                                           SerieInfo As CLS_SerieInfo,
                                           PrintTemplateInfo As CLS_PrintTemplateInfo)
-        Dim _xmlPath As String = gSystemConfig.TempDirectory + "\comprobanteX.xml"
+        Dim _xmlPath As String = IO.Path.Combine(gSystemConfig.TempDirectory, "comprobanteX.xml")
 
         Dim _rptPath As String = gSystemConfig.TempDirectory
 
@@ -194,7 +194,7 @@ Public Class CLS_FacturaPreview
     ''' source.
     ''' </summary>
     Public Shared Sub ShowPreviewComprobanteEx(ByVal ComprobanteInfo As CLS_ComprobanteInfo)
-        Dim _xmlPath As String = gSystemConfig.TempDirectory + "\comprobanteX.xml"
+        Dim _xmlPath As String = IO.Path.Combine(gSystemConfig.TempDirectory, "comprobanteX.xml")
 
         Dim _rptPath As String = gSystemConfig.TempDirectory
 
@@ -321,7 +321,7 @@ Public Class CLS_FacturaPreview
                                                              "XML", _ComprobanteBookId, "CoDIEF")
                     If Not String.IsNullOrWhiteSpace(_FileName) Then
                         Dim _LogPath As String
-                        _LogPath = Environment.CurrentDirectory + "\Temp"
+                        _LogPath = IO.Path.Combine(Environment.CurrentDirectory, "Temp")
                         Dim _LogPathDir As New System.IO.DirectoryInfo(_LogPath)
                         If Not _LogPathDir.Exists Then
                             _LogPathDir.Create()
@@ -475,7 +475,7 @@ Public Class CLS_FacturaPreview
 
                 If Not String.IsNullOrWhiteSpace(_FileName) Then
 
-                    _glbl_LogPath = Environment.CurrentDirectory + "\Temp"
+                    _glbl_LogPath = IO.Path.Combine(Environment.CurrentDirectory, "Temp")
                     Dim _LogPathDir As New System.IO.DirectoryInfo(_glbl_LogPath)
                     If Not _LogPathDir.Exists Then
                         _LogPathDir.Create()
@@ -537,7 +537,7 @@ Public Class CLS_FacturaPreview
 
                 If Not String.IsNullOrWhiteSpace(_FileName) Then
                     Dim _LogPath As String
-                    _LogPath = Environment.CurrentDirectory + "\Temp"
+                    _LogPath = IO.Path.Combine(Environment.CurrentDirectory, "Temp")
                     Dim _LogPathDir As New System.IO.DirectoryInfo(_LogPath)
                     If Not _LogPathDir.Exists Then
                         _LogPathDir.Create()

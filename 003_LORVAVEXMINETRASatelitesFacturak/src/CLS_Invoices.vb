@@ -53,7 +53,7 @@ Public Class CLS_Invoices
             ' TempDirectory.
             gSystemConfig.ModuleName = "Factura Kontrolada CFD"
             gSystemConfig.ApplicationDirectory = String.Format("{0}", Application.StartupPath)
-            gSystemConfig.TempDirectory = Environment.CurrentDirectory & "\Temp\"
+            gSystemConfig.TempDirectory = Path.Combine(Environment.CurrentDirectory, "Temp") & Path.DirectorySeparatorChar
 
             If TempGridCheckMarksSelection.SelectedCount = 0 Then
                 MessageBox.Show("Seleccione un CFDI por favor.")
@@ -91,7 +91,7 @@ Public Class CLS_Invoices
         Try
             gSystemConfig.ModuleName = "Factura Kontrolada CFD"
             gSystemConfig.ApplicationDirectory = String.Format("{0}", Application.StartupPath)
-            gSystemConfig.TempDirectory = Environment.CurrentDirectory & "\Temp\"
+            gSystemConfig.TempDirectory = Path.Combine(Environment.CurrentDirectory, "Temp") & Path.DirectorySeparatorChar
 
             If TempGridCheckMarksSelection.SelectedCount = 0 Then
                 MessageBox.Show("Seleccione un CFDI por favor.")
@@ -991,7 +991,7 @@ Public Class CLS_Invoices
                         MessageBox.Show("Se ha producido un error: La ruta seleccionada no es válida.")
                         Exit Function
                     Else
-                        DireccionXml = DireccionXml & "\"
+                        DireccionXml = DireccionXml & Path.DirectorySeparatorChar
                     End If
 
                     For i = 0 To TempGridCheckMarksSelection.SelectedCount - 1
@@ -1060,7 +1060,7 @@ Public Class CLS_Invoices
                         MessageBox.Show("Se ha producido un error: La ruta seleccionada no es válida.")
                         Exit Function
                     Else
-                        DireccionXml = DireccionXml & "\"
+                        DireccionXml = DireccionXml & Path.DirectorySeparatorChar
                     End If
 
                     For i = 0 To TempGridCheckMarksSelection.SelectedCount - 1
@@ -1127,7 +1127,7 @@ Public Class CLS_Invoices
                         MessageBox.Show("Se ha producido un error: La ruta seleccionada no es válida.")
                         Exit Function
                     Else
-                        DireccionXml = DireccionXml & "\"
+                        DireccionXml = DireccionXml & Path.DirectorySeparatorChar
                     End If
 
                     For i = 0 To TempGridCheckMarksSelection.SelectedCount - 1
@@ -1220,7 +1220,7 @@ Public Class CLS_Invoices
                         MessageBox.Show("Se ha producido un error: La ruta seleccionada no es válida.")
                         Exit Function
                     Else
-                        DireccionPdf = DireccionPdf & "\"
+                        DireccionPdf = DireccionPdf & Path.DirectorySeparatorChar
                     End If
 
                     For i = 0 To TempGridCheckMarksSelection.SelectedCount - 1
@@ -1370,7 +1370,7 @@ Public Class CLS_Invoices
                         MessageBox.Show("Se ha producido un error: La ruta seleccionada no es válida.")
                         Exit Function
                     Else
-                        DireccionWord = DireccionWord & "\"
+                        DireccionWord = DireccionWord & Path.DirectorySeparatorChar
                     End If
 
                     For i = 0 To TempGridCheckMarksSelection.SelectedCount - 1
@@ -1521,7 +1521,7 @@ Public Class CLS_Invoices
                                             ' also clears the selection.
                                             Throw New Exception("No se encontró el reporte 'Formas Libres - Comprobante de Pago'")
                                         End If
-                                        Dim reportFolder As String = String.Format("{0}\Reportes\Formas_Libres\Comprobante_Facturas", Environment.CurrentDirectory)
+                                        Dim reportFolder As String = Path.Combine(Environment.CurrentDirectory, "Reportes", "Formas_Libres", "Comprobante_Facturas")
                                         ReportFileName = ReportBAL.GetRPTFilePath(reportFolder, l_ReportInfo.Id)
                                     Else
                                         ReportFileName = gSystemConfig.TempDirectory & ComprobanteBAL.LookForRPTPublished(ComprobanteInfo)
@@ -1591,7 +1591,7 @@ Public Class CLS_Invoices
         Dim filePath As String
         Try
             gSystemConfig.ApplicationDirectory = String.Format("{0}", Environment.CurrentDirectory)
-            gSystemConfig.TempDirectory = gSystemConfig.ApplicationDirectory & "\Temp\"
+            gSystemConfig.TempDirectory = Path.Combine(gSystemConfig.ApplicationDirectory, "Temp") & Path.DirectorySeparatorChar
             filePath = String.Format("{0}{1}.xml", gSystemConfig.TempDirectory, ParentForm.Name.ToLower)
             If File.Exists(filePath) Then
                 gv.RestoreLayoutFromXml(filePath)
@@ -1614,7 +1614,7 @@ Public Class CLS_Invoices
         Dim filePath As String
         Try
             gSystemConfig.ApplicationDirectory = String.Format("{0}", Environment.CurrentDirectory)
-            gSystemConfig.TempDirectory = gSystemConfig.ApplicationDirectory & "\Temp\"
+            gSystemConfig.TempDirectory = Path.Combine(gSystemConfig.ApplicationDirectory, "Temp") & Path.DirectorySeparatorChar
 
             If Not Directory.Exists(gSystemConfig.TempDirectory) Then
                 Directory.CreateDirectory(gSystemConfig.TempDirectory)

@@ -699,15 +699,15 @@ Public Class xFEC510010
         gSystemConfig.ApplicationDirectory = String.Format("{0}", Application.StartupPath)
         ' TempDirectory follows the working directory at the time of closing, not the application
         ' folder set above.
-        gSystemConfig.TempDirectory = Environment.CurrentDirectory & "\TEMP"
+        gSystemConfig.TempDirectory = IO.Path.Combine(Environment.CurrentDirectory, "Temp") & IO.Path.DirectorySeparatorChar
         Dim vxml As String
 
         Try
             If Not IO.Directory.Exists(gSystemConfig.TempDirectory) Then IO.Directory.CreateDirectory(gSystemConfig.TempDirectory)
 
-            ' For the form named xFEC510010 the file is "xfec510010gr1.xml" in the TEMP folder
+            ' For the form named xFEC510010 the file is "xfec510010gr1.xml" in the Temp folder
             ' under the current working directory.
-            vxml = String.Format("{0}\{1}gr1.xml", gSystemConfig.TempDirectory, ParentForm.Name.ToLower())
+            vxml = IO.Path.Combine(gSystemConfig.TempDirectory, ParentForm.Name.ToLower() & "gr1.xml")
 
             gv.SaveLayoutToXml(vxml)
 
@@ -725,7 +725,7 @@ Public Class xFEC510010
             ' This reads gSystemConfig.TempDirectory as it stands, and in this file only
             ' SaveDevexpressLayout assigns it. A missing file returns False and leaves the grid
             ' unchanged.
-            Dim vxml As String = String.Format("{0}\{1}gr1.xml", gSystemConfig.TempDirectory, ParentForm.Name.ToLower())
+            Dim vxml As String = IO.Path.Combine(gSystemConfig.TempDirectory, ParentForm.Name.ToLower() & "gr1.xml")
             If IO.File.Exists(vxml) Then
                 gv.RestoreLayoutFromXml(vxml)
                 Return True

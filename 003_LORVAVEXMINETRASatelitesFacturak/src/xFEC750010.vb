@@ -22,7 +22,7 @@ Public Class xFEC750010
 			MOD_General.gSystemConfig.ApplicationDirectory = String.Format("{0}", Application.StartupPath)
 			' This follows the current directory, not the startup path, so it can differ from
 			' ApplicationDirectory.
-			MOD_General.gSystemConfig.TempDirectory = Environment.CurrentDirectory + "\Temp"
+			MOD_General.gSystemConfig.TempDirectory = Path.Combine(Environment.CurrentDirectory, "Temp") & Path.DirectorySeparatorChar
 
 			Me.mXmlDocument = New XmlDocument
 			' Any text not starting with "<?" gets a UTF-8 declaration written back into

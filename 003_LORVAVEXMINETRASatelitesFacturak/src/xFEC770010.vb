@@ -26,7 +26,7 @@ Public Class xFEC770010
             gSystemConfig.ApplicationDirectory = String.Format("{0}", Application.StartupPath)
             ' The temp folder follows the current directory, which can differ from the startup
             ' path.
-            gSystemConfig.TempDirectory = Environment.CurrentDirectory & "\Temp"
+            gSystemConfig.TempDirectory = IO.Path.Combine(Environment.CurrentDirectory, "Temp") & IO.Path.DirectorySeparatorChar
 
             m_Xml = New XmlDocument()
             ' Trim is needed because an XML declaration must be the very first text, so

@@ -7,7 +7,7 @@ out=bin/Debug; pid=$out/FacturakServiceHost.pid
 if [ -f "$pid" ] && kill -0 "$(cat "$pid")" 2>/dev/null; then exit 0; fi
 [ -f "$out/FacturakServiceHost.exe" ] || env -u BUILD_SLOT dotnet build FacturakServiceHost.vbproj -nologo -v:q >/dev/null
 cd "$out"
-MONO_IOMAP=all nohup mono FacturakServiceHost.exe >FacturakServiceHost.log 2>&1 &
+LANG=es_MX.UTF-8 nohup mono FacturakServiceHost.exe >FacturakServiceHost.log 2>&1 &
 echo $! >FacturakServiceHost.pid
 for i in $(seq 1 100); do
   if (exec 3<>/dev/tcp/127.0.0.1/8085) 2>/dev/null; then exit 0; fi

@@ -1211,7 +1211,7 @@ Namespace DataLayer.Interfaces
                                                     ' position 5; every other version uses position 3.
                                                     ' The value is trimmed and placed under the dated
                                                     ' folder, so a series "A" lands in "_yyyyMM\A".
-                                                    Dim SerieFolder As String = IIf(digLineas(1) = "3.3", String.Format("{0}\{1}", DatedFolder, digLineas(5).Trim), String.Format("{0}\{1}", DatedFolder, digLineas(3).Trim))
+                                                    Dim SerieFolder As String = IIf(digLineas(1) = "3.3", Path.Combine(DatedFolder, digLineas(5).Trim), Path.Combine(DatedFolder, digLineas(3).Trim))
                                                     ' The series comes from the file, so it is checked
                                                     ' after path resolution. A value such as "..\x"
                                                     ' resolves outside the dated folder and is rejected
@@ -1662,7 +1662,7 @@ Namespace DataLayer.Interfaces
                                                     PagStreamFile.Dispose()
                                                     ' Payment files go to a fixed PAG subfolder of the
                                                     ' dated folder rather than a series folder.
-                                                    PreviousFolder = String.Format("{0}{1}\{2}", LORVAVEX.PROCNASA.Funciones.mod_path_(gSystemConfig.InputDirectory), Format(Now, "_yyyyMM"), "PAG")
+                                                    PreviousFolder = Path.Combine(LORVAVEX.PROCNASA.Funciones.mod_path_(gSystemConfig.InputDirectory) & Format(Now, "_yyyyMM"), "PAG")
                                                     'Create directory if not exsist
                                                     If Not Directory.Exists(PreviousFolder) Then
                                                         Directory.CreateDirectory(PreviousFolder)

@@ -48,7 +48,7 @@ Namespace DataLayer.Interfaces
                   ' The comparison ignores case, so both ".DIG" and ".dig" are taken.
                   If String.Compare(mFile.Extension, ".dig", True) = 0 Then
                     Dim mDigFile As String = mFile.FullName
-                    Dim mCPOFile As String = Replace(mFile.FullName, mFile.Extension, ".CPO")
+                    Dim mCPOFile As String = Replace(mFile.FullName, mFile.Extension, ".cpo")
                     Dim mCCEFile As String = Replace(mFile.FullName, mFile.Extension, ".com")
                     ' The header file and the line-item file must both exist; otherwise the file
                     ' goes to the error handler below. The .com file is optional.
@@ -345,7 +345,7 @@ Namespace DataLayer.Interfaces
                           ' "_yyyyMM" appended. Each raw series from field 3 gets a subfolder
                           ' inside it.
                           Dim mArchiveBase As String = String.Format("{0}{1}", mod_path_(gSystemConfig.InputDirectory), Format(Now, "_yyyyMM"))
-                          Dim mArchivePath As String = String.Format("{0}\{1}", mArchiveBase, mStringData(3).Trim)
+                          Dim mArchivePath As String = Path.Combine(mArchiveBase, mStringData(3).Trim)
                           ' A series that resolves outside the monthly folder, such as "..\x", is
                           ' rejected before any file is moved. An empty series resolves to the
                           ' monthly folder itself and is accepted.
