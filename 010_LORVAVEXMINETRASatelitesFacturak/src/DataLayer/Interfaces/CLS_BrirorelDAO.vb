@@ -188,7 +188,7 @@ Namespace DataLayer.Interfaces
 
                                             ' The archive folder is the input folder plus a
                                             ' "_yyyyMM" subfolder for the current month.
-                                            _path = String.Format("{0}{1}\{2}", mod_path_(gSystemConfig.InputDirectory), Format(Now, "_yyyyMM"), "")
+                                            _path = mod_path_(mod_path_(gSystemConfig.InputDirectory) & Format(Now, "_yyyyMM"))
                                             If Not System.IO.Directory.Exists(_path) Then
                                                 System.IO.Directory.CreateDirectory(_path)
                                             End If
@@ -228,7 +228,7 @@ Namespace DataLayer.Interfaces
                                 ' imported.
                                 Dim oFileInfoAddenda As System.IO.FileInfo = New System.IO.FileInfo(item)
 
-                                _path = String.Format("{0}{1}\{2}", mod_path_(gSystemConfig.InputDirectory), Format(Now, "_yyyyMM"), "")
+                                _path = mod_path_(mod_path_(gSystemConfig.InputDirectory) & Format(Now, "_yyyyMM"))
                                 If Not System.IO.Directory.Exists(_path) Then
                                     System.IO.Directory.CreateDirectory(_path)
                                 End If

@@ -1857,9 +1857,8 @@ Namespace DataLayer.Interfaces
                 Dim ParentDirectory As String = Directory.GetParent(gSystemConfig.OutputDirectory).FullName
                 ' Mid drops the last four characters, the dot and a three-letter extension, so
                 ' "FAC_000123.dig" becomes "FAC_000123.RES". The file goes in the parent of
-                ' OutputDirectory, not in OutputDirectory itself. VB strings do not escape
-                ' backslashes, so this path holds two separators in a row.
-                Dim newfilename As String = $"{ParentDirectory}\\{Mid(FileName, 1, FileName.Length - 4)}.RES"
+                ' OutputDirectory, not in OutputDirectory itself.
+                Dim newfilename As String = Path.Combine(ParentDirectory, $"{Mid(FileName, 1, FileName.Length - 4)}.RES")
                 ' Ensure that the target does not exist.
                 Dim fs1 As FileStream
                 ' An existing .RES is never overwritten; the first result written under a name

@@ -167,7 +167,7 @@ Public Class CLS_SoldeniaInterfaseSalesDAO
                                             ' input folder, then "_" and the current year and
                                             ' month as yyyyMM, then a subfolder "A". A new folder
                                             ' is created the first time in each month.
-                                            _inputDirectory = String.Format("{0}{1}\{2}", mod_path_(gSystemConfig.InputDirectory), Format(Now, "_yyyyMM"), "A")
+                                            _inputDirectory = IO.Path.Combine(mod_path_(gSystemConfig.InputDirectory) & Format(Now, "_yyyyMM"), "A")
                                             If Not IO.Directory.Exists(_inputDirectory) Then
                                                 IO.Directory.CreateDirectory(_inputDirectory)
                                             End If

@@ -201,7 +201,7 @@ Namespace DataLayer.Interfaces
                                                             ' The archive folder is the input path plus "_" and
                                                             ' the current year and month, then the serie, so
                                                             ' each serie gets its own monthly folder.
-                                                            mMoveToDirectory = String.Format("{0}{1}\{2}", mod_path_(gSystemConfig.InputDirectory), Format(DateAndTime.Now, "_yyyyMM"), mFolioSerie & "\")
+                                                            mMoveToDirectory = IO.Path.Combine(mod_path_(gSystemConfig.InputDirectory) & Format(DateAndTime.Now, "_yyyyMM"), mFolioSerie) & IO.Path.DirectorySeparatorChar
 
                                                             If Not IO.Directory.Exists(mMoveToDirectory) Then System.IO.Directory.CreateDirectory(mMoveToDirectory)
                                                             Dim mNewFile As String = IO.Path.Combine(mMoveToDirectory, mFile.Name)
@@ -491,7 +491,7 @@ Namespace DataLayer.Interfaces
 
                                                 ' The archive folder always ends in "A", even for
                                                 ' operations whose serie was set to "NC".
-                                                mMoveToDirectory = String.Format("{0}{1}\{2}", mod_path_(gSystemConfig.InputDirectory), Format(DateAndTime.Now, "_yyyyMM"), "A")
+                                                mMoveToDirectory = IO.Path.Combine(mod_path_(gSystemConfig.InputDirectory) & Format(DateAndTime.Now, "_yyyyMM"), "A")
 
                                                 If Not IO.Directory.Exists(mMoveToDirectory) Then System.IO.Directory.CreateDirectory(mMoveToDirectory)
                                                 Dim mNewFile As String = IO.Path.Combine(mMoveToDirectory, mFile.Name)

@@ -226,7 +226,7 @@ Namespace DataLayer.Interfaces
                                         'Guardar
                                         'Mover a directorio de procesados
                                         Dim mMonthDirectory As String = LORVAVEX.PROCNASA.Funciones.mod_path_(gSystemConfig.InputDirectory) & Format(Now, "_yyyyMM")
-                                        Dim mSerieDirectory As String = String.Format("{0}\{1}", mMonthDirectory, SerieTemp & "\")
+                                        Dim mSerieDirectory As String = IO.Path.Combine(mMonthDirectory, SerieTemp) & IO.Path.DirectorySeparatorChar
                                         ' Rejects a series that would resolve outside the month
                                         ' folder, such as one containing "..". An empty series
                                         ' resolves to the month folder itself and passes.

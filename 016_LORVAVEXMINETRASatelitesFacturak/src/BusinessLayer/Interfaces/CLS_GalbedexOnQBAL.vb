@@ -614,7 +614,7 @@ Namespace BusinessLayer.Interfaces
 
             ' This is plain concatenation, so DirectorioDeEntrada needs its trailing separator
             ' here.
-            Dim DirProcess As String = HamptomOnQConfigInfo.DirectorioDeEntrada & "Procesados\"
+            Dim DirProcess As String = HamptomOnQConfigInfo.DirectorioDeEntrada & "Procesados" & IO.Path.DirectorySeparatorChar
             If Not IO.Directory.Exists(DirProcess) Then IO.Directory.CreateDirectory(DirProcess)
             Dim FileToMove As String = IO.Path.Combine(DirProcess, fileInfo.Name)
             ' File.Move fails when the target exists, so an earlier copy with the same name is
@@ -958,7 +958,7 @@ Namespace BusinessLayer.Interfaces
                     End If
 
                     'SE TERMINO DE PROCESAR Y SE MUEVE EL ARCHIVO
-                    Dim DirProcess As String = Directorio & "Procesados\"
+                    Dim DirProcess As String = Directorio & "Procesados" & IO.Path.DirectorySeparatorChar
                     ' Directorio here is already the mod_path_ result. The file is moved only when
                     ' at least one line was built.
                     If Not IO.Directory.Exists(DirProcess) Then IO.Directory.CreateDirectory(DirProcess)
@@ -1494,7 +1494,7 @@ Namespace BusinessLayer.Interfaces
                     Prefactura.Save(Serie, dtPrefactura)
 
                     'SE TERMINO DE PROCESAR Y SE MUEVE EL ARCHIVO
-                    Dim DirProcess As String = Directorio & "Procesados\"
+                    Dim DirProcess As String = Directorio & "Procesados" & IO.Path.DirectorySeparatorChar
                     If Not IO.Directory.Exists(DirProcess) Then IO.Directory.CreateDirectory(DirProcess)
                     Dim FileToMove As String = IO.Path.Combine(DirProcess, fileInfo.Name)
                     If IO.File.Exists(FileToMove) Then
@@ -1946,7 +1946,7 @@ Namespace BusinessLayer.Interfaces
                 Dim DirProcess As String = ""
                 ' Processed folios go under DirectorioDeSalida, in a folder named "_yyyyMM" for
                 ' the current month and then a folder named after the series.
-                DirProcess = $"{Funciones.mod_path_(HamptomOnQConfigInfo.DirectorioDeSalida)}{Format(Now(), "_yyyyMM")}\{dtPrefactura.Serie.Serie + "\"}"
+                DirProcess = $"{Funciones.mod_path_(HamptomOnQConfigInfo.DirectorioDeSalida)}{Format(Now(), "_yyyyMM")}{IO.Path.DirectorySeparatorChar}{dtPrefactura.Serie.Serie + IO.Path.DirectorySeparatorChar}"
                 If Not IO.Directory.Exists(DirProcess) Then IO.Directory.CreateDirectory(DirProcess)
                 Dim FileToMove As String = IO.Path.Combine(DirProcess, fileInfo.Name)
 
@@ -1966,7 +1966,7 @@ Namespace BusinessLayer.Interfaces
                 Dim sErrorMessage As String = $"ErrorImportacion: {fileInfo.Name}: {ex.Message}"
                 Dim myexception = New CoreException(ex.Message, sErrorMessage)
 
-                CoreException.CoreException_MoverArchivosImportacion_AError(fileInfo.Name, $"{Funciones.mod_path_(HamptomOnQConfigInfo.DirectorioDeSalida)}\error")
+                CoreException.CoreException_MoverArchivosImportacion_AError(fileInfo.Name, $"{Funciones.mod_path_(HamptomOnQConfigInfo.DirectorioDeSalida)}error")
 
                 Dim BitacoraBO As New CoreFoundation.Estuder.BusinessLayer.CLS_Bitacora
 

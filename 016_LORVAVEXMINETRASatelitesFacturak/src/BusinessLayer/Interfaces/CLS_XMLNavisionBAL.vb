@@ -387,10 +387,10 @@ Public Class CLS_XMLNavisionBAL
             InfoFacBusiness.Save(InfoFactura.Serie, InfoFactura)
 
             ' Directorio final del archivo
-            Dim pathS As String = String.Format("{0}{1}\{2}",
+            Dim pathS As String = String.Format("{0}{1}{3}{2}",
                                                 mod_path_(NavisionConfigInfo.DirectorioSalida),
                                                 Format(Now, "_yyyyMM"),
-                                                InfoFactura.Serie.Serie & "\")
+                                                InfoFactura.Serie.Serie & IO.Path.DirectorySeparatorChar, IO.Path.DirectorySeparatorChar)
             ' The target is the output directory, then a "_yyyyMM" folder for the current month,
             ' then a folder named after the series. CreateDirectory also builds any missing parent
             ' folders.
@@ -409,7 +409,7 @@ Public Class CLS_XMLNavisionBAL
             ' caller moves on to the next file.
             Dim sError As String = String.Format("ErrorImportacion: {0}: {1}", fileInfo.Name, ex.Message)
             ex = New CoreException(ex.Message, sError)
-            CoreException.CoreException_MoverArchivosImportacion_AError(fileInfo.Name, String.Format("{0}\error", mod_path_(NavisionConfigInfo.DirectorioSalida)))
+            CoreException.CoreException_MoverArchivosImportacion_AError(fileInfo.Name, String.Format("{0}error", mod_path_(NavisionConfigInfo.DirectorioSalida)))
             MOD_Interfase.SetNewMensaje(sError)
         End Try
     End Sub

@@ -555,7 +555,7 @@ Namespace BusinessLayer.Interfase
                 sTargetPath = gSystemConfig.InputDirectory
                 ' The folder name is appended directly, so InputDirectory must end with a path
                 ' separator.
-                sTargetPath = sTargetPath & "error\"
+                sTargetPath = sTargetPath & "error" & IO.Path.DirectorySeparatorChar
                 If Not System.IO.Directory.Exists(sTargetPath) Then System.IO.Directory.CreateDirectory(sTargetPath)
 
                 'Mover archivos encabezado
@@ -630,7 +630,7 @@ Namespace BusinessLayer.Interfase
             sTargetPath = gSystemConfig.InputDirectory
             ' The path is InputDirectory, "_", the four-digit year and two-digit month of Fecha,
             ' then the series folder. For example, March 2024 and series A give "_202403\A\".
-            sTargetPath = sTargetPath & "_" & Format(Year(FileInfo.Fecha), "00##") & Format(Month(FileInfo.Fecha), "0#") & "\" & FileInfo.FolioSerie & "\"
+            sTargetPath = sTargetPath & "_" & Format(Year(FileInfo.Fecha), "00##") & Format(Month(FileInfo.Fecha), "0#") & IO.Path.DirectorySeparatorChar & FileInfo.FolioSerie & IO.Path.DirectorySeparatorChar
             If Not System.IO.Directory.Exists(sTargetPath) Then System.IO.Directory.CreateDirectory(sTargetPath)
 
             'Mover archivos encabezado

@@ -796,7 +796,7 @@ Processing:
             mDir = gSystemConfig.InputDirectory
 
             ' InputDirectory is joined by plain concatenation, so it must end with a backslash.
-            mDir = mDir & "error\"
+            mDir = mDir & "error" & IO.Path.DirectorySeparatorChar
 
             If Not Directory.Exists(mDir) Then Directory.CreateDirectory(mDir)
 
@@ -852,8 +852,8 @@ Processing:
 
             'Ensure sub_directory
             mDir = mDir & "_" & Format(Year(FileInfo.Fecha), "00##") & Format(Month(FileInfo.Fecha), "0#")
-            mDir = mDir & "\" & "_" & FileInfo.FolioSerie
-            mDir = mDir & "\"
+            mDir = mDir & IO.Path.DirectorySeparatorChar & "_" & FileInfo.FolioSerie
+            mDir = mDir & IO.Path.DirectorySeparatorChar
 
             If Not Directory.Exists(mDir) Then Directory.CreateDirectory(mDir)
 

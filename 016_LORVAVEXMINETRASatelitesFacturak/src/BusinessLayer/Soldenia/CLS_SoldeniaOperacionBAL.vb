@@ -241,7 +241,7 @@ Public Class CLS_SoldeniaOperacionBAL
                         Dim keyString As String
                         keyString = CertificadoInfo.ResultKeyFile
                         ' GeneraFacturaEx writes the generated XML to this file under TempPath.
-                        arrayString = TempPath & "\factura.xml"
+                        arrayString = IO.Path.Combine(TempPath, "factura.xml")
                         comprobante = CFD.GeneraFacturaEx(certificado, folios, facturaCFD, keyString, arrayString)
                         comprobante.Fecha = facturaCFD.Fecha
 
