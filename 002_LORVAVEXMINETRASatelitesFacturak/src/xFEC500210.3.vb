@@ -503,8 +503,8 @@ Partial Public Class xFEC500210
                     Dim sCadena As String = comprobarArchivo(oFileInfo)
                     ' If a file with the target name already exists, the source file is left in
                     ' place under its current name.
-                    If Not File.Exists(oFileInfo.Directory.FullName & "\" & sCadena) Then
-                        File.Copy(oFileInfo.FullName, oFileInfo.Directory.FullName & "\" & sCadena)
+                    If Not File.Exists(IO.Path.Combine(oFileInfo.Directory.FullName, sCadena)) Then
+                        File.Copy(oFileInfo.FullName, IO.Path.Combine(oFileInfo.Directory.FullName, sCadena))
                         File.Delete(oFileInfo.FullName)
                     End If
                 Next

@@ -201,7 +201,7 @@ Partial Public Class xFEC500210
 
                                 ' The folder name is appended as text, so Directorio must end with
                                 ' a path separator for Procesados to be a subfolder.
-                                Dim ProcessDirectory As String = String.Format("{0}Procesados\", Directorio)
+                                Dim ProcessDirectory As String = String.Format("{0}Procesados{1}", Directorio, IO.Path.DirectorySeparatorChar)
 
                                 If Not IO.Directory.Exists(ProcessDirectory) Then
                                     IO.Directory.CreateDirectory(ProcessDirectory)
@@ -218,7 +218,7 @@ Partial Public Class xFEC500210
 
                             Else
 
-                                Dim ProcessDirectory As String = String.Format("{0}Error\", Directorio)
+                                Dim ProcessDirectory As String = String.Format("{0}Error{1}", Directorio, IO.Path.DirectorySeparatorChar)
 
                                 If Not IO.Directory.Exists(ProcessDirectory) Then
                                     IO.Directory.CreateDirectory(ProcessDirectory)
@@ -299,8 +299,8 @@ Partial Public Class xFEC500210
                         ' belongs to another file, the original keeps its name and is still
                         ' imported.
                         Dim nameAux As String = comprobarArchivo(info)
-                        If Not System.IO.File.Exists(String.Format("{0}\{1}", info.Directory.FullName, nameAux)) Then
-                            System.IO.File.Copy(info.FullName, String.Format("{0}\{1}", info.Directory.FullName, nameAux))
+                        If Not System.IO.File.Exists(IO.Path.Combine(info.Directory.FullName, nameAux)) Then
+                            System.IO.File.Copy(info.FullName, IO.Path.Combine(info.Directory.FullName, nameAux))
                             System.IO.File.Delete(info.FullName)
                         End If
                     Next
@@ -471,8 +471,8 @@ Partial Public Class xFEC500210
                 For Each strFileName As String In Files
                     Dim info As New FileInfo(strFileName)
                     Dim nameAux As String = comprobarArchivo(info)
-                    If Not System.IO.File.Exists(String.Format("{0}\{1}", info.Directory.FullName, nameAux)) Then
-                        System.IO.File.Copy(info.FullName, String.Format("{0}\{1}", info.Directory.FullName, nameAux))
+                    If Not System.IO.File.Exists(IO.Path.Combine(info.Directory.FullName, nameAux)) Then
+                        System.IO.File.Copy(info.FullName, IO.Path.Combine(info.Directory.FullName, nameAux))
                         System.IO.File.Delete(info.FullName)
                     End If
                 Next

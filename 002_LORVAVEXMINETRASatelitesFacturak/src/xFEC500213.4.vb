@@ -237,8 +237,8 @@ Partial Public Class xFEC500213
                     ' from being copied onto itself and then deleted. If the cleaned name already
                     ' exists, the original file is left in place and is still imported under its
                     ' old name.
-                    If Not File.Exists(fi.Directory.FullName + "\" + nuevo_nombre) Then
-                        File.Copy(fi.FullName, fi.Directory.FullName + "\" + nuevo_nombre)
+                    If Not File.Exists(IO.Path.Combine(fi.Directory.FullName, nuevo_nombre)) Then
+                        File.Copy(fi.FullName, IO.Path.Combine(fi.Directory.FullName, nuevo_nombre))
                         File.Delete(fi.FullName)
                     End If
                 Next
@@ -341,8 +341,8 @@ Partial Public Class xFEC500213
                     Dim nuevo_nombre As String
                     nuevo_nombre = comprobarArchivo(fi)
 
-                    If Not File.Exists($"{fi.Directory.FullName}\{nuevo_nombre}") Then
-                        File.Copy(fi.FullName, $"{fi.Directory.FullName}\{nuevo_nombre}")
+                    If Not File.Exists(IO.Path.Combine(fi.Directory.FullName, nuevo_nombre)) Then
+                        File.Copy(fi.FullName, IO.Path.Combine(fi.Directory.FullName, nuevo_nombre))
                         File.Delete(fi.FullName)
                     End If
                 Next
@@ -537,8 +537,8 @@ Partial Public Class xFEC500213
                 Dim fi As New FileInfo(archivo)
                 Dim nuevo_nombre As String
                 nuevo_nombre = comprobarArchivo(fi)
-                If Not File.Exists($"{fi.Directory.FullName}\{nuevo_nombre}") Then
-                    File.Copy(fi.FullName, $"{fi.Directory.FullName}\{nuevo_nombre}")
+                If Not File.Exists(IO.Path.Combine(fi.Directory.FullName, nuevo_nombre)) Then
+                    File.Copy(fi.FullName, IO.Path.Combine(fi.Directory.FullName, nuevo_nombre))
                     File.Delete(fi.FullName)
                 End If
             Next

@@ -154,7 +154,7 @@ Public Class CLS_ImportCFD
                                                     ht.Add("VERIFICACIONESPAC", oXmlTable.Rows(0).Item("VERIFICACIONESPAC"))
                                                     ht.Add("VERIFICACIONESCDF", oXmlTable.Rows(0).Item("VERIFICACIONESCDF"))
 
-                                                    Dim PathTemp As String = String.Format("{0}\AutorizaCFDiTemp", Environment.CurrentDirectory)
+                                                    Dim PathTemp As String = IO.Path.Combine(Environment.CurrentDirectory, "AutorizaCFDiTemp")
 
                                                     If Not Directory.Exists(PathTemp) Then
                                                         Directory.CreateDirectory(PathTemp)
@@ -162,7 +162,7 @@ Public Class CLS_ImportCFD
 
                                                     Dim oRptLocation As String = oReportBal.GetRPTFilePath(PathTemp, oReportInfo.Id)
                                                     Dim xfilename As String = String.Format("AutCFDi_{0}.pdf", rowTable(ImportCFDXMLBAL.FieldsNames.IDIMPXML).ToString)
-                                                    Dim savePdfPath As String = String.Format("{0}\{1}", PathTemp, xfilename)
+                                                    Dim savePdfPath As String = IO.Path.Combine(PathTemp, xfilename)
 
                                                     Dim cryReportDoc As ReportDocument = LORVAVEX.MINETRA.WinForms.eBook.CLS_Report.LoadRPT(oRptLocation, ht, LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
 
@@ -439,7 +439,7 @@ Public Class CLS_ImportCFD
                                                     ht.Add("VERIFICACIONESPAC", oXmlTable.Rows(0).Item("VERIFICACIONESPAC"))
                                                     ht.Add("VERIFICACIONESCDF", oXmlTable.Rows(0).Item("VERIFICACIONESCDF"))
 
-                                                    Dim PathTemp As String = String.Format("{0}\AutorizaCFDiTemp", Environment.CurrentDirectory)
+                                                    Dim PathTemp As String = IO.Path.Combine(Environment.CurrentDirectory, "AutorizaCFDiTemp")
 
                                                     If Not Directory.Exists(PathTemp) Then
                                                         Directory.CreateDirectory(PathTemp)
@@ -447,7 +447,7 @@ Public Class CLS_ImportCFD
 
                                                     Dim oRptLocation As String = oReportBal.GetRPTFilePath(PathTemp, oReportInfo.Id)
                                                     Dim xfilename As String = String.Format("AutCFDi_{0}.pdf", rowTable(ImportCFDXMLBAL.FieldsNames.IDIMPXML).ToString)
-                                                    Dim savePdfPath As String = String.Format("{0}\{1}", PathTemp, xfilename)
+                                                    Dim savePdfPath As String = IO.Path.Combine(PathTemp, xfilename)
 
                                                     Dim cryReportDoc As ReportDocument = LORVAVEX.MINETRA.WinForms.eBook.CLS_Report.LoadRPT(oRptLocation, ht, LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
 

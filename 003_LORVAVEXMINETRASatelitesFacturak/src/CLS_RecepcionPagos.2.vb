@@ -165,7 +165,7 @@ Partial Public Class CLS_RecepcionPagos
                                 ' The balance lookup is skipped when SinSaldoContable.txt exists
                                 ' in the working directory. If the file check itself fails, the
                                 ' flag stays False and the lookup is skipped too.
-                                bConsultaSaldo = Not System.IO.File.Exists(String.Format("{0}\SinSaldoContable.txt", Environment.CurrentDirectory))
+                                bConsultaSaldo = Not System.IO.File.Exists(System.IO.Path.Combine(Environment.CurrentDirectory, "SinSaldoContable.txt"))
                             Catch
                             End Try
 

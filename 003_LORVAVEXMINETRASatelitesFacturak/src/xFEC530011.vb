@@ -128,8 +128,8 @@ Public Class xFEC530011
             ' XtraReportFactura below.
             Dim layoutString As String = CStr(IIf(IsDBNull(gridView.GetRowCellValue(gridView.FocusedRowHandle, "ReportFileBinary")) = False, gridView.GetRowCellValue(gridView.FocusedRowHandle, "ReportFileBinary"), String.Empty))
 
-            Dim DirectorioReports As String = String.Concat(gSystemConfig.ApplicationDirectory, "\FacturaXtra.xml")
-            Dim DirectorioTemp As String = String.Concat(gSystemConfig.TempDirectory, "\FacturaXtra.xml")
+            Dim DirectorioReports As String = IO.Path.Combine(gSystemConfig.ApplicationDirectory, "FacturaXtra.xml")
+            Dim DirectorioTemp As String = IO.Path.Combine(gSystemConfig.TempDirectory, "FacturaXtra.xml")
 
             'Si no existe el archivo se crea
 

@@ -273,7 +273,7 @@ Partial Public Class xFEC540011
                 ' The XML is saved to a backup folder under the current directory, named after the
                 ' UUID. An existing file is not overwritten, so the import reads that earlier
                 ' copy.
-                Dim PathArchivo As String = String.Format("{0}\{1}.xml", backupPath, _ComprobanteInfo.UUID)
+                Dim PathArchivo As String = System.IO.Path.Combine(backupPath, _ComprobanteInfo.UUID & ".xml")
                 If Not System.IO.File.Exists(PathArchivo) Then
                   XmlDoc.Save(PathArchivo)
                 End If

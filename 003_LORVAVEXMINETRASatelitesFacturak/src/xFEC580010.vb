@@ -525,8 +525,7 @@ Public Class xFEC580010
 
                 Dim strArchivo As String = String.Format("CFD_{0}{1}{2}.xml", strSerie, strFolio, strNumero)
 
-                strFileName = String.Format("{0}\{1}", _
-                                            strPath, _
+                strFileName = IO.Path.Combine(strPath, _
                                             strArchivo)
                 nCount += 1
             Loop While IO.File.Exists(strFileName)

@@ -517,7 +517,7 @@ Partial Class xFEC590010
                         ObjBAL.Save(objOperacionInfo)
                         ' The path is relative, so it is resolved against the process's
                         ' current directory, not the executable's folder.
-                        If System.IO.File.Exists("Libs\Polizas.ini") Then
+                        If System.IO.File.Exists(System.IO.Path.Combine("Libs", "Polizas.ini")) Then
                             Dim PolizasFile As New CoreFoundation.eBook.BusinessLayer.CLS_Book_Document(New CoreFoundation.eBOOK.BusinessLayer.CLS_Book().GetBook(objOperacionInfo.Serie.BookId))
                             PolizasFile.SetNumDocto(IdPrefactura)
 

@@ -277,7 +277,7 @@ Public Class xFEC600010
         Try
             ' For this form the file is "xfec600010.xml" in the temp directory, because the name
             ' is lowercased.
-            strArchivo = String.Format("{0}\{1}.xml", MOD_General.gSystemConfig.TempDirectory, ParentForm.Name.ToLower())
+            strArchivo = IO.Path.Combine(MOD_General.gSystemConfig.TempDirectory, ParentForm.Name.ToLower() & ".xml")
             If File.Exists(strArchivo) Then
                 gv.RestoreLayoutFromXml(strArchivo)
                 blnRestaurado = True

@@ -195,7 +195,7 @@ Partial Public Class xFEC610114
         Dim StringfilePath As String = String.Empty
 
         Try
-            StringfilePath = String.Format("{0}\_fData.xml", System.Environment.CurrentDirectory)
+            StringfilePath = System.IO.Path.Combine(System.Environment.CurrentDirectory, "_fData.xml")
             If (System.IO.File.Exists(StringfilePath) = False) Then
                 Dim writer As New StreamWriter(StringfilePath)
             End If

@@ -179,8 +179,8 @@ Public Class xFEC710011
                 Dim xR As DevExpress.XtraReports.UI.XtraReport
                 Dim vpath As String
                 Dim TempFile As String
-                vpath = gSystemConfig.ApplicationDirectory & "\xFEC710010.repx"
-                TempFile = gSystemConfig.TempDirectory & "\xFEC710010.repx"
+                vpath = IO.Path.Combine(gSystemConfig.ApplicationDirectory, "xFEC710010.repx")
+                TempFile = IO.Path.Combine(gSystemConfig.TempDirectory, "xFEC710010.repx")
                 If File.Exists(vpath) = True Then
 
                     If Not Directory.Exists(gSystemConfig.TempDirectory) Then

@@ -485,7 +485,7 @@ Public Class xCNC270010
 
                         Dim pipedserver As Process = New Process()
                         Using pipedserver
-                            Dim fileUtilPath = New FileInfo(String.Format("{0}\{1}", CLS_Process.PathFiles.MainPath, PathChk))
+                            Dim fileUtilPath = New FileInfo(IO.Path.Combine(CLS_Process.PathFiles.MainPath, PathChk))
                             procStartInfo.FileName = fileUtilPath.FullName
                             procStartInfo.WorkingDirectory = fileUtilPath.DirectoryName
                             procStartInfo.Arguments = ArgumentsChk
@@ -617,7 +617,7 @@ Public Class xCNC270010
 
     Public Sub ReturnToFolderDownloadedFiles(listFiles As List(Of String))
         For Each sFile As String In listFiles
-            Dim fileOriginPath As String = CLS_Process.PathFiles.MainPath & "\" & sFile
+            Dim fileOriginPath As String = IO.Path.Combine(CLS_Process.PathFiles.MainPath, sFile)
             Dim fileDestiniPath As String = CLS_Process.PathFiles.DownloadFullFolderName & sFile
             If File.Exists(fileOriginPath) Then
                 File.Move(fileOriginPath, fileDestiniPath)
@@ -715,7 +715,7 @@ Public Class xCNC270010
             CompletationLabelControl.Text = String.Format(CompletationLabelControl.Text, SatelliteName)
             'Define Main path
             CLS_Process.PathFiles.MainPath = Path.GetFullPath((Application.StartupPath))
-            CLS_Process.PathFiles.DownloadFullFolderName = $"{CLS_Process.PathFiles.MainPath}{"\\_VersionesMinetra\\Downloads\\"}"
+            CLS_Process.PathFiles.DownloadFullFolderName = IO.Path.Combine(CLS_Process.PathFiles.MainPath, "_VersionesMinetra", "Downloads") & IO.Path.DirectorySeparatorChar
             CLS_Process.PathFiles.DownloadFullFileName = $"{CLS_Process.PathFiles.DownloadFullFolderName}{SatelliteName}.zip"
 
             If String.IsNullOrEmpty(SatelliteName) OrElse String.IsNullOrEmpty(SatelliteVersion) Then Throw New Exception("No se recibieron el satelite y version a instalar.")

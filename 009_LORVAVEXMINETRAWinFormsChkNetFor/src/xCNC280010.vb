@@ -52,10 +52,10 @@ Public Class xCNC280010
             Me.CompletationLabelControl.Text = String.Format(Me.CompletationLabelControl.Text, SatelliteName)
 
             Classes.CLS_Process.PathFiles.MainPath = IO.Path.GetFullPath(Application.StartupPath)
-            Classes.CLS_Process.PathFiles.DownloadFullFolderName = $"{Classes.CLS_Process.PathFiles.MainPath}{"\\_VersionesMinetra\\Downloads\\"}"
+            Classes.CLS_Process.PathFiles.DownloadFullFolderName = IO.Path.Combine(Classes.CLS_Process.PathFiles.MainPath, "_VersionesMinetra", "Downloads") & IO.Path.DirectorySeparatorChar
             Classes.CLS_Process.PathFiles.DownloadFullFileName = $"{Classes.CLS_Process.PathFiles.DownloadFullFolderName}{SatelliteName}.zip"
-            Classes.CLS_Process.PathFiles.BackupFullFolderName = $"{Classes.CLS_Process.PathFiles.MainPath}{"\\_VersionesMinetra\\VersionAnterior\\BackUp_"}{SatelliteName}{oldVersion}"
-            Classes.CLS_Process.PathFiles.BackupFullFileName = $"{Classes.CLS_Process.PathFiles.MainPath}{"\\_VersionesMinetra\\VersionAnterior\\BackUp_"}{SatelliteName}{oldVersion}.zip"
+            Classes.CLS_Process.PathFiles.BackupFullFolderName = IO.Path.Combine(Classes.CLS_Process.PathFiles.MainPath, "_VersionesMinetra", "VersionAnterior", $"BackUp_{SatelliteName}{oldVersion}")
+            Classes.CLS_Process.PathFiles.BackupFullFileName = IO.Path.Combine(Classes.CLS_Process.PathFiles.MainPath, "_VersionesMinetra", "VersionAnterior", $"BackUp_{SatelliteName}{oldVersion}.zip")
 
             'Inizializamos el hilo secundario
             Me.CallBack = New PROCNASA.BackgroundTask.CLS_BackgroundCallBack
@@ -512,7 +512,7 @@ Public Class xCNC280010
             Try
                 If myProcess.Length Then
                     For j = 1 To myProcess.Length
-                        If IO.Path.GetFullPath(myProcess(j - 1).MainModule.FileName) = IO.Path.GetFullPath($"{Classes.CLS_Process.PathFiles.MainPath}\\{myProcess(0).ProcessName}.exe") Then
+                        If IO.Path.GetFullPath(myProcess(j - 1).MainModule.FileName) = IO.Path.GetFullPath(IO.Path.Combine(Classes.CLS_Process.PathFiles.MainPath, $"{myProcess(0).ProcessName}.exe")) Then
                             P = myProcess(j - 1)
                             Exit For
                         End If
@@ -859,7 +859,7 @@ Public Class xCNC280010
                         ParamAux = ParamAux.Replace("&PSS", Pss)
                         Dim myNPro As New Process
                         Using myNPro
-                            Dim FullFilePath As IO.FileInfo = New IO.FileInfo($"{Classes.CLS_Process.PathFiles.MainPath}\{NameChk}")
+                            Dim FullFilePath As IO.FileInfo = New IO.FileInfo(IO.Path.Combine(Classes.CLS_Process.PathFiles.MainPath, NameChk))
                             myProcess.FileName = FullFilePath.FullName
                             myProcess.WorkingDirectory = FullFilePath.DirectoryName
                             myProcess.Arguments = ParamAux
@@ -1047,7 +1047,7 @@ Public Class xCNC280010
         Dim SourceFile As String
         Dim TargetFile As String
         For Each FileItems In listFiles
-            SourceFile = Classes.CLS_Process.PathFiles.MainPath & "\" & FileItems
+            SourceFile = IO.Path.Combine(Classes.CLS_Process.PathFiles.MainPath, FileItems)
             TargetFile = Classes.CLS_Process.PathFiles.DownloadFullFolderName & FileItems
             If IO.File.Exists(SourceFile) Then
                 IO.File.Move(SourceFile, TargetFile)
@@ -1061,8 +1061,8 @@ Public Class xCNC280010
         Dim SourceFile As String
         Dim TargetFile As String
         For Each FileItems In listFiles
-            TargetFile = Classes.CLS_Process.PathFiles.MainPath & "\" & FileItems
-            SourceFile = Classes.CLS_Process.PathFiles.BackupFullFolderName & "\" & FileItems
+            TargetFile = IO.Path.Combine(Classes.CLS_Process.PathFiles.MainPath, FileItems)
+            SourceFile = IO.Path.Combine(Classes.CLS_Process.PathFiles.BackupFullFolderName, FileItems)
             If IO.File.Exists(SourceFile) AndAlso Not IO.File.Exists(TargetFile) Then
                 IO.File.Move(SourceFile, TargetFile)
             End If

@@ -774,7 +774,7 @@ Module MOD_General
         Dim FileRootParamValidaNET As String = String.Empty
         Try
 
-            FileRootParamValidaNET = $"{Application.StartupPath}\ParametrosValidaNET.xml"
+            FileRootParamValidaNET = IO.Path.Combine(Application.StartupPath, "ParametrosValidaNET.xml")
 
             Dim oStreamReader As StreamWriter
 

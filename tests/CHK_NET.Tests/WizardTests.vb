@@ -110,9 +110,9 @@ Public Class WizardTests
     ''' <summary>The paths that the wizards' Load gives, under this test's folder, and a new log as their search starts.</summary>
     Private Sub SetPaths(ByVal Satellite As String, ByVal OldVersion As String)
         CLS_Process.PathFiles.MainPath = MainPath
-        CLS_Process.PathFiles.DownloadFullFolderName = $"{MainPath}\_VersionesMinetra\Downloads\"
+        CLS_Process.PathFiles.DownloadFullFolderName = Path.Combine(MainPath, "_VersionesMinetra", "Downloads") & Path.DirectorySeparatorChar
         CLS_Process.PathFiles.DownloadFullFileName = $"{CLS_Process.PathFiles.DownloadFullFolderName}{Satellite}.zip"
-        CLS_Process.PathFiles.BackupFullFolderName = $"{MainPath}\_VersionesMinetra\VersionAnterior\BackUp_{Satellite}{OldVersion}"
+        CLS_Process.PathFiles.BackupFullFolderName = Path.Combine(MainPath, "_VersionesMinetra", "VersionAnterior", $"BackUp_{Satellite}{OldVersion}")
         CLS_Process.PathFiles.BackupFullFileName = $"{CLS_Process.PathFiles.BackupFullFolderName}.zip"
         CLS_Process.PathFiles._LogFullFileName = String.Empty
     End Sub
