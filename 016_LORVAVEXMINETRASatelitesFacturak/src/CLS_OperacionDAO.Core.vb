@@ -206,7 +206,8 @@ Partial Public Class CLS_OperacionDAO
         New String() {"Observaciones5", "nvarchar(1000)"}, New String() {"ISHimporte", "decimal(18,6)"}, New String() {"ExtraNumerico1", "decimal(18,6)"},
         New String() {"ExtraNumerico2", "decimal(18,6)"}, New String() {"ExtraNumerico3", "decimal(18,6)"}, New String() {"PeriodicidadSAT", "nvarchar(10)"},
         New String() {"MesesSAT", "nvarchar(10)"}, New String() {"AnioSAT", "nvarchar(10)"}, New String() {"ExportacionSAT", "nvarchar(10)"},
-        New String() {"Estatus", "nvarchar(100)"}, New String() {"Mostrar", "int"}, New String() {"fha_cambio", "datetime"}}
+        New String() {"Estatus", "nvarchar(100)"}, New String() {"Mostrar", "int"}, New String() {"fha_cambio", "datetime"},
+        New String() {"Fecha", "datetime"}, New String() {"Descripcion", "nvarchar(1000)"}, New String() {"IdCliente", "int"}, New String() {"RefClienteRfc", "nvarchar(20)"}}
 
     ''' <summary>Agrega a la tabla de encabezado del libro las columnas de operación que le falten. Devuelve cuántas agregó.</summary>
     Private Function CheckFieldsHeader(ByVal BookName As String, ByVal TemplateId As Integer) As Integer

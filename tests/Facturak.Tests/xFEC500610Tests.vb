@@ -3,23 +3,37 @@ Imports LORVAVEX.PROCNASA.DataAccess
 ''' <summary>The payroll receipts of a branch (Forms.xFEC500610), over vFec_ReciboNomina and its returns.</summary>
 Public Class xFEC500610Tests
 
-    ''' <summary>F15: the search of a branch lists its payroll receipts with the sum of their returns as the amount to invoice.</summary>
+    ''' <summary>F15: the search of a branch lists its payroll receipts, and Importar of two checked saves an invoice of the sum of each one's returns with VAT, its description and customer, in the screen's series.</summary>
     <Fact>
-    Public Sub SearchListsTheReceiptsOfTheBranchWithTheSumOfTheirReturns()
+    Public Sub ImportedReceiptsBecomeInvoices()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Connection As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
-        Dim Recibo As Integer = CInt(Now.Ticks Mod 100000000)
-        SqlHelper.ExecuteNonQuery(String.Format("INSERT INTO Doc_Enc (NumDocto, IdSucursal, IdCliente, Fecha, Descripcion, Recibe, TasaIva) VALUES ({0}, 1, 1, '2020-01-15', 'Anticipo', 'EMPLEADO', 16)", Recibo), Connection)
-        SqlHelper.ExecuteNonQuery(String.Format("INSERT INTO Doc_Det (NumDocto, Partida, Concepto, ImporteDev) VALUES ({0}, 1, 'Quincena', 300), ({0}, 2, 'Quincena', 200)", Recibo), Connection)
+        Dim Cliente As Integer = New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ClienteBAL().Save(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ClienteInfo With {.Rfc = "XAXX010101000", .RazonSocial = "EMPLEADO"})
+        If New LORVAVEX.MINETRA.Satelites.Facturak.CLS_SucursalDAO().GetSucursales().Count = 0 Then LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook("eFact_Sucursales", New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Nombre", "Matriz"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Rfc", "EKU9003173C9")}, Nothing)
+        Dim Recibos As New List(Of Integer)
+        For Each n In {1, 2}
+            Dim Recibo As Integer = CInt(Now.Ticks Mod 100000000) + n
+            SqlHelper.ExecuteNonQuery(String.Format("INSERT INTO Doc_Enc (NumDocto, IdSucursal, IdCliente, Fecha, Descripcion, Recibe, TasaIva) VALUES ({0}, 1, {1}, '2020-01-15', 'Anticipo', 'EMPLEADO', 16)", Recibo, Cliente), Connection)
+            SqlHelper.ExecuteNonQuery(String.Format("INSERT INTO Doc_Det (NumDocto, Partida, Concepto, ImporteDev) VALUES ({0}, 1, 'Quincena', 300), ({0}, 2, 'Quincena', {1})", Recibo, 100 * n), Connection)
+            Recibos.Add(Recibo)
+        Next
         Using Screen As Form = FacturakStart.OpenScreen("Forms.xFEC500610"), Answers As New xFEC840011Tests.ScreenAnswers()
             Screen.Show()
             CType(xFoliosTests.Part(Screen, "NoEditar_SucursalBarEditItem"), DevExpress.XtraBars.BarEditItem).EditValue = 1
             CType(xFoliosTests.Part(Screen, "VersionBarEditItem1"), DevExpress.XtraBars.BarEditItem).EditValue = Today
             CType(xFoliosTests.Part(Screen, "BuscarBarButtonItem1"), DevExpress.XtraBars.BarItem).PerformClick()
-            Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
             Dim Listed = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataSet).Tables("xFEC500610")
-            Assert.Equal(500D, CDec(Listed.Select("NumDocto = " & Recibo).Single()("DifImporteTotal")))
+            Dim Selection = CType(Screen.GetType().GetField("m_oGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+            For Each Recibo In Recibos
+                Selection.SelectRow(Listed.Rows.IndexOf(Listed.Select("NumDocto = " & Recibo).Single()), True)
+            Next
+            CType(xFoliosTests.Part(Screen, "ImportarBarButtonItem1"), DevExpress.XtraBars.BarItem).PerformClick()
+            Assert.Equal("Se generaron 2 facturas exitosamente.", String.Join("|", Answers.Texts))
         End Using
+        ' The screen's series is the second one, as its code gives it.
+        Dim Facturas As DataTable = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_SerieBAL().GetSerie(2).BookId, "IdCliente = " & Cliente).HeaderTable
+        Assert.Equal({464D, 580D}, Facturas.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("TotalaPagar"))).ToArray())
+        Assert.All(Facturas.Rows.Cast(Of DataRow), Sub(r) Assert.Equal({"Anticipo", "XAXX010101000"}, {CStr(r("Descripcion")), CStr(r("RefClienteRfc"))}))
     End Sub
 
 End Class
