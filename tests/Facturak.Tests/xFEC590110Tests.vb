@@ -82,7 +82,7 @@ Public Class xFEC590110Tests
                     Issued.Add(New CLS_ComprobanteBAL().GetComprobante(New CLS_OperacionBAL().GetOperacion(Serie, Folio).UUID))
                 Next
                 Dim Notas As CLS_SerieInfo = FC210010Tests.OperationsSerie("PFNN", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "NOTAS DE CRÉDITO").Id)
-                Dim Config = gGeneralConfig
+                Dim Sinf As Integer = gGeneralConfig.IdSINFProject
                 Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC590010")
                     gGeneralConfig.IdSINFProject = 0
                     Screen.GetType().GetProperty("SerieInfo").SetValue(Screen, Notas)
@@ -107,7 +107,7 @@ Public Class xFEC590110Tests
                     Assert.Equal(260D, Nota.Subtotal)
                     Assert.Equal(Nota.Subtotal + Nota.TotalIva, Nota.TotalImporte)
                 End Using
-                gGeneralConfig = Config
+                gGeneralConfig.IdSINFProject = Sinf
             End Sub)
     End Sub
 
