@@ -1022,6 +1022,10 @@ namespace DevExpress.XtraGrid.Views.Base
 
         void OnCellContentClick(object sender, DataGridViewCellEventArgs e)
         {
+            // A click on a check box is its tick at once: Mono's grid toggles the box after this event and leaves it
+            // uncommitted (not even marked dirty) until the cell is left, so a ribbon button would not see it.
+            if (e.RowIndex >= 0 && e.ColumnIndex >= 0 && dgv.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn)
+                dgv.BeginInvoke((Action)(() => { if (dgv.IsCurrentCellInEditMode) { dgv.NotifyCurrentCellDirty(true); dgv.EndEdit(); } }));
             var c = ColumnAt(e.ColumnIndex);
             if (e.RowIndex < 0 || !(c?.ColumnEdit is RepositoryItemButtonEdit be) || !(dgv.Columns[e.ColumnIndex] is DataGridViewButtonColumn)) return;
             FocusedRowHandle = e.RowIndex;
