@@ -117,7 +117,10 @@ Public Class MonitorTests
             Assert.Equal(CInt(CLS_FacturasCancelacion_Info.eTipoCancelacion.Proveedor), Solicitud.Tipo)
             Assert.Equal(CLS_ComprobanteInfo.eEstatusCancelacion.EnProceso, Solicitud.EstatusCancelacion)
             Assert.Equal(Empresa, Solicitud.RFCReceptor)
-            Assert.Contains(MailFolder().GetFiles("*.eml"), Function(f) File.ReadAllText(f.FullName).Contains("X-Recipient: " & Monitor))
+            ' The summary lists the supplier's request with its amount in pesos, as the users' culture writes it.
+            Dim Resumen As String = MailFolder().GetFiles("*.eml").Select(Function(f) File.ReadAllText(f.FullName)).Single(Function(m) m.Contains("X-Recipient: " & Monitor))
+            Dim Cuerpo As String = Text.Encoding.UTF8.GetString(Convert.FromBase64String(Resumen.Substring(Resumen.IndexOf(vbCrLf & vbCrLf)).Trim()))
+            Assert.Matches(UUID & "</td>\s*<td[^>]*>\$[\d,]+\.\d{2}</td>", Cuerpo)
         Finally
             For Each Row As DataRow In New CLS_CertificadoBAL().GetCertificadosTable().Rows
                 If Not Antes.Contains(CInt(Row("CertificadoId"))) Then Call New CLS_CertificadoBAL().Delete(New CLS_CertificadoInfo With {.Id = CInt(Row("CertificadoId"))})

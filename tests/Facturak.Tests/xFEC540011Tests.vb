@@ -55,16 +55,28 @@ Public Class xFEC540011Tests
             End Sub)
     End Sub
 
-    ''' <summary>F25: Exportar PDF writes the PDF of each checked comprobante in the folder chosen, Crear correo mails each to its client.</summary>
+    ''' <summary>F25: Exportar PDF and Exportar Word write the report of each checked comprobante in the folder chosen, after the XML viewer too; Crear correo mails each to its client.</summary>
     <Fact>
     Public Sub ExportAndMailActOnEachCheckedComprobante()
         Dim Issued = IssueTwo()
         Dim Folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(Folder)
-        OnChecked(Issued, Sub(Box) CType(Box.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box), FolderBrowserDialog).SelectedPath = Folder,
+        Dim Names = Issued.Select(Function(c) c.FolioSeries & c.FolioNumber & ".pdf").OrderBy(Function(f) f).ToList()
+        OnChecked(Issued, Sub(Box)
+                              Dim Owner = Box.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)
+                              If Owner IsNot Nothing Then CType(Owner.GetValue(Box), FolderBrowserDialog).SelectedPath = Folder
+                          End Sub,
             Sub(Screen, Answers)
+                ' The XML viewer, opened first on one of them, leaves the session's temp folder where the exports find their report (F63).
+                Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                Selection.SelectRow(Listed(Screen).Rows.IndexOf(Row(Screen, Issued(1))), False)
+                CType(xFoliosTests.Part(Screen, "rbiImprimirFactura"), DevExpress.XtraBars.BarItem).PerformClick()
+                Selection.SelectRow(Listed(Screen).Rows.IndexOf(Row(Screen, Issued(1))), True)
                 Click(Screen, "Exportar PDF")
-                Assert.Equal(Issued.Select(Function(c) c.FolioSeries & c.FolioNumber & ".pdf").OrderBy(Function(f) f), IO.Directory.GetFiles(Folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(f) f))
+                Assert.Equal(Names, IO.Directory.GetFiles(Folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(f) f))
+                Array.ForEach(IO.Directory.GetFiles(Folder), AddressOf IO.File.Delete)
+                Click(Screen, "Exportar Word")
+                Assert.Equal(Names, IO.Directory.GetFiles(Folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(f) f))
             End Sub)
         OnChecked(Issued, Nothing,
             Sub(Screen, Answers)
@@ -97,8 +109,6 @@ Public Class xFEC540011Tests
     ''' </summary>
     Friend Shared Sub OnChecked(ByVal Issued As IEnumerable(Of CLS_ComprobanteInfo), ByVal Fill As Action(Of Form), ByVal Action As Action(Of Form, xFEC840011Tests.ScreenAnswers))
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-MX")
         Dim Config = gGeneralConfig
         gGeneralConfig = New CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
         gGeneralConfig.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI32
@@ -114,7 +124,6 @@ Public Class xFEC540011Tests
                 Action(Screen, Answers)
             End Using
         Finally
-            Threading.Thread.CurrentThread.CurrentCulture = Culture
             gGeneralConfig = Config
         End Try
     End Sub

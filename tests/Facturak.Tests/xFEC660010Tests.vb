@@ -11,19 +11,13 @@ Public Class xFEC660010Tests
         Dim Issued As New CLS_ComprobanteInfo With {.FolioSeries = "MES", .FolioNumber = CStr(Now.Ticks Mod 1000000), .UUID = Guid.NewGuid().ToString().ToUpperInvariant(), .InvoiceDate = Now,
                                                     .Version = "4.0", .ReceptorRfc = "XAXX010101000", .ReceptorName = "Cliente del mes", .Total = 116D}
         Comprobantes.Save(Issued)
-        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-MX")
-        Try
-            Using Screen As Form = FacturakStart.OpenScreen("xFEC660010"), Answers As New xFEC840011Tests.ScreenAnswers()
-                GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})
-                CType(xFoliosTests.Part(Screen, "btn_Filter"), DevExpress.XtraBars.BarItem).PerformClick()
-                Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
-                Dim Listed = CType(CType(xFoliosTests.Part(Screen, "minetraGridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
-                Assert.Contains(Listed.Cast(Of DataRowView)(), Function(r) String.Equals(r("UUID").ToString(), Issued.UUID, StringComparison.OrdinalIgnoreCase))
-            End Using
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = Culture
-        End Try
+        Using Screen As Form = FacturakStart.OpenScreen("xFEC660010"), Answers As New xFEC840011Tests.ScreenAnswers()
+            GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})
+            CType(xFoliosTests.Part(Screen, "btn_Filter"), DevExpress.XtraBars.BarItem).PerformClick()
+            Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+            Dim Listed = CType(CType(xFoliosTests.Part(Screen, "minetraGridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+            Assert.Contains(Listed.Cast(Of DataRowView)(), Function(r) String.Equals(r("UUID").ToString(), Issued.UUID, StringComparison.OrdinalIgnoreCase))
+        End Using
     End Sub
 
 End Class

@@ -22,7 +22,10 @@ Public Class xFEP170010Tests
         Using Screen As Form = FacturakStart.OpenScreen("xFEP170010"), Answers As New xFEC840011Tests.ScreenAnswers()
             Screen.Show()
             CType(Screen.Controls.Find("spnAno", True).Single(), DevExpress.XtraEditors.SpinEdit).Value = 2025
-            Screen.Controls.Find("cboMes", True).Single().Text = "Marzo"
+            ' The month list starts on the current month, named as the users' culture names it.
+            Dim Mes = CType(Screen.Controls.Find("cboMes", True).Single(), DevExpress.XtraEditors.ComboBoxEdit)
+            Assert.Equal(Now.Month, Mes.Properties.Items.IndexOf(Mes.Text) + 1)
+            Mes.Text = "Marzo"
             CType(Screen.Controls.Find("btnLoad", True).Single(), DevExpress.XtraEditors.SimpleButton).PerformClick()
             Assert.Contains("La desconexión del mes Marzo del 2025 ha finalizado. ", Answers.Texts)
         End Using
