@@ -14,7 +14,7 @@ Public Class xFEC500011Tests
         Tipos.VerifyDefaultCFDTypes()
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("ADM", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
         Dim Operacion As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "Público en general"),
-                                                                                                      New CLS_FieldValues("IsGenerated", 0)}, Nothing)
+                                                                                                      New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("NoControl", "ERP-7")}, Nothing)
         xFEC501010Tests.WithSerieOfUser("ADM",
             Sub()
                 Using Screen As Form = FacturakStart.OpenScreen("xFEC500011"), Answers As New xFEC840011Tests.ScreenAnswers()
@@ -29,12 +29,12 @@ Public Class xFEC500011Tests
                     Assert.Equal("FACTURAS", View.GetRowCellValue(Row, "Tipo"))
                     CType(xFoliosTests.Part(Screen, "miDeleteOperacion"), DevExpress.XtraBars.BarItem).PerformClick()
                     Assert.Equal("Debe marcar al menos un registro del grid para cancelarlo", Answers.Texts.Single())
-                    ' Desmarcar factura marks the checked operation in its book before it goes to the ERP interface.
+                    ' Desmarcar factura marks the checked operation in its book before it goes, by its control number, to the ERP interface.
                     Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
                     Selection.SelectRow(Row, True)
                     CType(xFoliosTests.Part(Screen, "miCancelarDocumento"), DevExpress.XtraBars.BarItem).PerformClick()
                     Assert.Equal(1, CInt(New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Operacion).HeaderTable.Rows(0)("DesGenerado")))
-                    Assert.DoesNotContain(Answers.Texts, Function(t) t.Contains("DesGenerado"))
+                    Assert.DoesNotContain(Answers.Texts, Function(t) t.Contains("DesGenerado") OrElse t.Contains("does not belong"))
                 End Using
             End Sub)
     End Sub
