@@ -148,6 +148,35 @@ Public Class InterfaseTests
         End Try
     End Sub
 
+    ''' <summary>Fenmeren: un .dig con su .cpo de partidas queda como operación en la interfaz y ambos pasan a la carpeta del mes y su serie; un .dig sin .cpo se reporta.</summary>
+    <Fact>
+    Public Sub LosArchivosDeFenmerenQuedanEnLaInterfazYElQueNoTieneDetalleSeReporta()
+        Dim connection As String = Settings.Value("InterfaseConnectionString")
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "FacturakCoreTests", Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Dim control As String = "M" & Now.ToString("HHmmssff")
+        ' Encabezado: tipo, folio, serie, sucursal, forma y método de pago, moneda, control (12), receptor (16, 18), importes (34, 39-41).
+        Dim c = Enumerable.Repeat("", 53).ToArray()
+        c(1) = "FAC" : c(2) = "7" : c(3) = "A" : c(4) = "1" : c(6) = "01" : c(8) = "PUE" : c(10) = "MXN" : c(11) = "1" : c(12) = control
+        c(16) = "XAXX010101000" : c(18) = "PUBLICO EN GENERAL" : c(28) = "64000" : c(34) = "100" : c(39) = "16" : c(40) = "16" : c(41) = "116"
+        Dim previous As String = gSystemConfig.InputDirectory
+        Try
+            gSystemConfig.InputDirectory = folder
+            IO.File.WriteAllText(IO.Path.Combine(folder, "F1.dig"), String.Join("|", c))
+            IO.File.WriteAllText(IO.Path.Combine(folder, "F1.cpo"), "||1|PZA||P1|Producto|100|0|0|16|16|100|")
+            IO.File.WriteAllText(IO.Path.Combine(folder, "F2.dig"), String.Join("|", c))
+            Call New DataLayer.Interfaces.CLS_InterfaseFenmerenDAO(connection).ImportDocuments()
+
+            Dim operaciones As DataTable = Database(connection).ExecuteDatatable("select TotalImporte from InterfaseOperacion where NumeroControl = @p0", Parameters(control))
+            Assert.Equal(116D, CDec(operaciones.Rows.Cast(Of DataRow).Single()("TotalImporte")))
+            Assert.True(IO.File.Exists(IO.Path.Combine(folder, Format(Now, "_yyyyMM"), "A", "F1.dig")))
+            Assert.Contains(EntityObjects.MOD_Interfase.Mensajes, Function(m) m.Contains("ErrorImportacion:F2.dig:No encontré la tabla de detalle."))
+        Finally
+            gSystemConfig.InputDirectory = previous
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
     ''' <summary>Navision: dos XML de factura quedan como operaciones de la serie de su configuración (libro NavisionCfg, capturado en la configuración) y pasan a la carpeta de salida del mes; el que no es una factura no deja operación y se reporta.</summary>
     <Fact>
     Public Sub LosXMLDeNavisionBuenosQuedanComoOperacionYElMaloSeReporta()
