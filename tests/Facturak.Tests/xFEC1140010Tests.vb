@@ -35,7 +35,7 @@ Public Class xFEC1140010Tests
         Assert.Empty(Payments.GetComplementoByPrepago(Serie.BookId, OperationId))
     End Sub
 
-    ''' <summary>F19: the ticked prepayment is generated as the payment CFDI of its operation's series, stamped by the PAC; the operation is generated with its UUID, the series' folio consumed, the payment linked to the comprobante and posted, and the receipt mailed to the customer; the duplicate receipts' screen (F22) lists it.</summary>
+    ''' <summary>F19: the ticked prepayment is generated as the payment CFDI of its operation's series, stamped by the PAC; the operation is generated with its UUID, the series' folio consumed, the payment linked to the comprobante and posted, and the receipt mailed to the customer; the duplicate receipts' screen (F22) lists it and stamps its charge note.</summary>
     <Fact>
     Public Sub GeneratedPrepaymentIsStampedAsItsPaymentReceipt()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -49,15 +49,25 @@ Public Class xFEC1140010Tests
             Value("CodigoPostal", "42501"), Value("Email", Rfc.ToLower() & "@example.com"), Value("IsGenerated", 0)}.ToList(), New List(Of List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues)) From {{Value("Cantidad", 1), Value("Descripcion", "Pago")}.ToList()})
         Complementos.CLS_RecepcionPagosBAL.VerificaLibrosDePago()
         Dim PrepaymentId As Integer = New DataLayer.Complementos.CLS_RecepcionPagosDAO().Insert(New CLS_RecepcionPagosInfo With {.Version = "2.0", .OperacionId = OperationId, .OperacionBookId = Serie.BookId})
-        Dim Pago As New CLS_Pago With {.FechaPago = "2026-03-09T10:00:00", .FormaDePagoP = "03", .MonedaP = "MXN", .Monto = "116.00", .RFC = Rfc, .CuentaPago = "1102-001", .OperacionId = PrepaymentId}
-        Pago.Documentos.Add(New CLS_DoctoRelacionado With {.IdDocumento = Guid.NewGuid().ToString().ToUpper(), .Serie = "A", .Folio = "5", .MonedaDR = "MXN", .NumParcialidad = "1",
-                                                           .ImpSaldoAnt = "116.00", .ImpPagado = "116.00", .ImpSaldoInsoluto = "0.00"})
+        Dim Facturas As CLS_SerieInfo = FC210010Tests.OperationsSerie("PREF", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_ProductoBAL().SaveToFillCatalog({New With {.Clave = "HOSPEDAJE", .Descripcion = "Hospedaje"}})
         Dim Payments As New Complementos.CLS_RecepcionPagosBAL
-        Dim PaymentId As Integer = Payments.Save(New List(Of CLS_Pago) From {Pago})
+        Dim PaymentId As Integer
         Dim Mailing As Boolean = gSystemConfig.AutomaticSendToMailPagos
         gSystemConfig.AutomaticSendToMailPagos = True
         Try
             xFEC500010Tests.WithStamping(Sub()
+                ' The payment settles an invoice stamped from the pre-invoices' screen.
+                Dim Factura As CLS_ComprobanteInfo = Nothing
+                xFEC501010Tests.WithSerieOfUser("PREF", Sub()
+                                                            Dim Folio As Integer = xFEC500210Tests.PreInvoice(Facturas, "")
+                                                            Assert.Contains("CFDs generados correctamente", xFEC500210Tests.Generate(Function() FacturakStart.OpenScreen("xFEC500210"), "PREF", Folio))
+                                                            Factura = New CLS_ComprobanteBAL().GetComprobante(New CLS_OperacionBAL().GetOperacion(Facturas, Folio).UUID)
+                                                        End Sub)
+                Dim Pago As New CLS_Pago With {.FechaPago = "2026-03-09T10:00:00", .FormaDePagoP = "03", .MonedaP = "MXN", .Monto = "150.80", .RFC = Rfc, .CuentaPago = "1102-001", .OperacionId = PrepaymentId}
+                Pago.Documentos.Add(New CLS_DoctoRelacionado With {.IdDocumento = Factura.UUID, .Serie = Factura.FolioSeries, .Folio = Factura.FolioNumber, .MonedaDR = "MXN", .NumParcialidad = "1",
+                                                                   .ImpSaldoAnt = "150.80", .ImpPagado = "150.80", .ImpSaldoInsoluto = "0.00"})
+                PaymentId = Payments.Save(New List(Of CLS_Pago) From {Pago})
                 Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As Form = FacturakStart.OpenScreen("xFEC1140010")
                     Screen.Show()
                     Application.DoEvents()
@@ -85,7 +95,13 @@ Public Class xFEC1140010Tests
                     CType(xFoliosTests.Part(Screen, "efecRefrescaBoton"), Button).PerformClick()
                     Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
                     Dim Receipts = CType(CType(xFoliosTests.Part(Screen, "grdComprobantes"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
-                    Assert.False(CBool(Receipts.Select(String.Format("UUID = '{0}'", Comprobante.UUID)).Single()("Duplicar")))
+                    Dim Row As DataRow = Receipts.Select(String.Format("UUID = '{0}'", Comprobante.UUID)).Single()
+                    Assert.False(CBool(Row("Duplicar")))
+                    ' Duplicar stamps the charge note of the checked receipt, which takes the receipt's place in the list.
+                    CType(Screen.GetType().GetField("K", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection).SelectRow(Receipts.Rows.IndexOf(Row), True)
+                    CType(xFoliosTests.Part(Screen, "btnMarcarComprobantes"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.True(CBool(Row("Duplicar")), String.Join("|", Answers.Texts))
+                    Assert.Contains(String.Format("UUID=""{0}""", Row("UUID")), New CLS_ComprobanteBAL().GetComprobante(CStr(Row("UUID"))).CFDXML)
                 End Using
             End Sub)
         Finally
