@@ -49,6 +49,8 @@ Public Class xFEC1140010Tests
             Value("CodigoPostal", "42501"), Value("Email", Rfc.ToLower() & "@example.com"), Value("IsGenerated", 0)}.ToList(), New List(Of List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues)) From {{Value("Cantidad", 1), Value("Descripcion", "Pago")}.ToList()})
         Complementos.CLS_RecepcionPagosBAL.VerificaLibrosDePago()
         Dim PrepaymentId As Integer = New DataLayer.Complementos.CLS_RecepcionPagosDAO().Insert(New CLS_RecepcionPagosInfo With {.Version = "2.0", .OperacionId = OperationId, .OperacionBookId = Serie.BookId})
+        ' The payments series PAG, whose book the payment lookups of the month lists name, as the user keeps it beside this one.
+        If New CLS_SerieBAL().GetSeriesBySerie("PAG") Is Nothing Then FC210010Tests.OperationsSerie("PAG", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id)
         Dim Facturas As CLS_SerieInfo = FC210010Tests.OperationsSerie("PREF", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
         Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_ProductoBAL().SaveToFillCatalog({New With {.Clave = "HOSPEDAJE", .Descripcion = "Hospedaje"}})
         Dim Payments As New Complementos.CLS_RecepcionPagosBAL
