@@ -56,9 +56,12 @@ Partial Public Class xFEC540011
             Return cboReporte
         End Get
     End Property
-    Private ReadOnly Property cTE_MONTH As DevExpress.XtraEditors.ComboBoxEdit
+    ' The month of the period as its number (the designer's period editor holds the month's name).
+    Private ReadOnly mMonth As New DevExpress.XtraEditors.TextEdit
+    Private ReadOnly Property cTE_MONTH As DevExpress.XtraEditors.TextEdit
         Get
-            Return cboReporte
+            mMonth.Text = LeadingCero(cboReporte.Text)
+            Return mMonth
         End Get
     End Property
     Private ReadOnly Property SplashScreenManager As DevExpress.XtraSplashScreen.SplashScreenManager
@@ -174,8 +177,10 @@ Partial Public Class xFEC540011
     ' The relation the grid's detail level shows (its RelationName).
     Private Const DREL_COMPROBANTES_PAGOS As String = "Ver"
 
+    ' The product's code, as CHKNET elsewhere: it names neither project of FindProjectSinfGuardata, so the list takes the
+    ' accounting project's database found by the configuration.
     Private NotInheritable Class ProductCodes
-        Public Const PROYECTO_CFDI_FACTURAS_GUARDATA As String = "GUARDATA"
+        Public Const PROYECTO_CFDI_FACTURAS_GUARDATA As String = "CFDI_FACTURAS_GUARDATA"
     End Class
 
     ''' <summary>The book of this screen's module and the project variables of the month and year its copies take.</summary>

@@ -11,6 +11,8 @@ Partial Public Class xFEC540112
     Private Sub JoinActions()
         Da = mCheckMarks : grdCheckMarks = mCheckMarks : _selectionManager = mCheckMarks
         Fa = New CLS_Invoices : Invoices = Fa
+        ' The preview and the posting read the list's grid under the names of the designer's second half.
+        GridSuccessfulOrders = GridControl1 : GridView_Masters = GridView1
         Dim Columnas As New List(Of (Columna As DevExpress.XtraGrid.Columns.GridColumn, Campo As String, Titulo As String)) From {
             (GridColumn12, "FolioSeries", "Serie"), (GridColumn13, "FolioNumber", "Folio"), (GridColumn14, "UUID", "Folio fiscal"),
             (GridColumn15, "ReceptorName", "Cliente"), (GridColumn16, "ReceptorRFC", "RFC"), (GridColumn17, "Moneda", "Moneda"),

@@ -1,5 +1,7 @@
 Imports System.Reflection
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 
 ''' <summary>The issued invoices by year/month (xFEC540011).</summary>
 Public Class xFEC540011Tests
@@ -27,21 +29,42 @@ Public Class xFEC540011Tests
             End Sub)
     End Sub
 
-    ''' <summary>F25: Cancelar, with the reason given in its dialog, marks the checked comprobante cancelled in its book; two checked are refused.</summary>
+    ''' <summary>F25: Cancelar, with the reason given in its dialog, cancels the checked invoice at the PAC and marks it cancelled in its book; two checked are refused.</summary>
     <Fact>
-    Public Sub CancelMarksTheCheckedComprobanteCancelled()
-        Dim Issued = IssueTwo()
-        Dim Shown As New List(Of Form)
-        OnChecked(Issued, AddressOf Shown.Add,
-            Sub(Screen, Answers)
-                Click(Screen, "Cancelar")
-                Assert.Contains("Solo se puede cancelar un comprobante a la vez", Answers.Texts.Single())
-                Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                Selection.SelectRow(Listed(Screen).Rows.IndexOf(Row(Screen, Issued(0))), True)
-                Click(Screen, "Cancelar")
-                Assert.IsType(Of Forms.xFEC830010)(Shown.Single())
-                Assert.DoesNotContain(Answers.Texts, Function(t) t.Contains("NumFolio"))
-                Assert.True(New CLS_ComprobanteBAL().GetComprobante(Issued(0).UUID).IsCancelled, String.Join("|", Answers.Texts))
+    Public Sub CancelCancelsTheCheckedInvoiceAtThePac()
+        OnStamped(
+            Sub(Issued)
+                Dim Shown As New List(Of Form)
+                OnChecked(Issued, AddressOf Shown.Add,
+                    Sub(Screen, Answers)
+                        Click(Screen, "Cancelar")
+                        Assert.Contains("Solo se puede cancelar un comprobante a la vez", Answers.Texts.Single())
+                        Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                        Selection.SelectRow(Listed(Screen).Rows.IndexOf(Row(Screen, Issued(0))), True)
+                        Click(Screen, "Cancelar")
+                        Assert.IsType(Of Forms.xFEC830010)(Shown.Single())
+                        Assert.True(New CLS_ComprobanteBAL().GetComprobante(Issued(0).UUID).IsCancelled, String.Join("|", Answers.Texts))
+                    End Sub)
+                Dim Cancelled = New CLS_ComprobanteBAL().GetComprobante(Issued(0).UUID)
+                Assert.Equal("Cancelado", CLS_ComprobanteBAL.GetCfdiStatus(Cancelled.EmisorRFC, Cancelled.ReceptorRfc, Cancelled.Total, Cancelled.UUID).Estado)
+                Assert.Equal("Vigente", CLS_ComprobanteBAL.GetCfdiStatus(Issued(1).EmisorRFC, Issued(1).ReceptorRfc, Issued(1).Total, Issued(1).UUID).Estado)
+            End Sub)
+    End Sub
+
+    ''' <summary>F25: Copiar Documento takes one checked invoice of the month shown (its name, in the period list) and refuses two.</summary>
+    <Fact>
+    Public Sub CopyDocumentTakesOneInvoiceOfTheMonthShown()
+        OnStamped(
+            Sub(Issued)
+                OnChecked(Issued, Nothing,
+                    Sub(Screen, Answers)
+                        CType(xFoliosTests.Part(Screen, "bbtFacturaEstandarAgregarEditar"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Assert.Contains("sólo puede seleccionar un Comprobante", Answers.Texts.Last())
+                        Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                        Selection.SelectRow(Listed(Screen).Rows.IndexOf(Row(Screen, Issued(0))), True)
+                        CType(xFoliosTests.Part(Screen, "bbtFacturaEstandarAgregarEditar"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Assert.True(Answers.Texts.Count = 3, String.Join("|", Answers.Texts))
+                    End Sub)
             End Sub)
     End Sub
 
@@ -138,6 +161,40 @@ Public Class xFEC540011Tests
 
     Friend Shared Sub Click(ByVal Screen As Form, ByVal Caption As String)
         CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = Caption).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Runs Action on two invoices to the client of RFC Rfc in the user's series STA, stamped at the PAC from their pending
+    ''' operations by the stamping screen (xFEC500010), with the company's certificate still active.
+    ''' </summary>
+    Friend Shared Sub OnStamped(ByVal Action As Action(Of List(Of CLS_ComprobanteInfo)), Optional ByVal Rfc As String = "XAXX010101000")
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Serie = If(New CLS_SerieBAL().GetSeriesBySerie("STA"), FC210010Tests.OperationsSerie("STA", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id))
+        Dim Folios = Enumerable.Range(1, 2).Select(Function(i) Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {
+            New CLS_FieldValues("RFC", Rfc), New CLS_FieldValues("RazonSocial", "PUBLICO EN GENERAL"),
+            New CLS_FieldValues("CodigoPostal", "42501"), New CLS_FieldValues("IsGenerated", 0),
+            New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"),
+            New CLS_FieldValues("MetododePago", "PUE"), New CLS_FieldValues("TotalaPagar", 116 * i), New CLS_FieldValues("IVACalculado", 16 * i)},
+            New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {
+            New CLS_FieldValues("Cantidad", i), New CLS_FieldValues("ValorUnitario", 100), New CLS_FieldValues("Importe", 100 * i),
+            New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("Codigo", "SERVICIO"), New CLS_FieldValues("IVA", 16)}})).ToList()
+        xFEC501010Tests.WithSerieOfUser("STA",
+            Sub()
+                xFEC500010Tests.WithStamping(
+                    Sub()
+                        Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
+                            Screen.Show()
+                            Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
+                            Dim Selection = CType(Screen.GetType().GetField("mGridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                            Folios.ForEach(Sub(f) Selection.SelectRow(Pending.FindIndex(Function(r) CStr(r("Serie")) = "STA" AndAlso CInt(r("Folio")) = f), True))
+                            CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
+                            Assert.Equal("La transacción finalizó.", Answers.Texts.Single())
+                        End Using
+                        Action(Folios.Select(Function(f) New CLS_ComprobanteBAL().GetComprobante("STA", f)).ToList())
+                    End Sub)
+            End Sub)
     End Sub
 
     ''' <summary>

@@ -82,60 +82,50 @@ Public Class xFEC540110Tests
     End Sub
 
     ''' <summary>
-    ''' F26: with the cancellations posted automatically, the cancel button cancels the ticked invoice of the list and posts its
+    ''' F26: with the cancellations posted automatically, the cancel button cancels the ticked invoice of the list at the PAC and posts its
     ''' cancellation in the ePoliza book, found by the folio of its operation: the charge to the customer reversed.
     ''' </summary>
     <Fact>
     Public Sub TheCancelButtonPostsTheCancellationOfTheTickedInvoice()
-        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Tipos As New CLS_TipoComprobanteBAL
-        Tipos.VerifyDefaultCFDTypes()
-        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("CANP", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
-        xFED140010Tests.VerifyBook("eFact_SCANP09", "FolioNumber:TEXTO")
-        If New CLS_BookDataset("eConfigGral", "NUM_DOC = 1").HeaderTable.Rows.Count = 0 Then Functions.InsertinBook("eConfigGral", New List(Of CLS_FieldValues) From {New CLS_FieldValues("CveCtaIva16", "2101-016")}, Nothing)
         Dim Rfc As String = "CAN" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
-        Call New Client().Save(New CLS_ClientInfo With {.RFC = Rfc, .RazonSocial = "Cliente cancelado", .CveCtaContable = "1105-" & Rfc})
-        Dim Folio As String = CStr(Now.Ticks Mod 1000000)
-        Dim Operacion As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", Rfc), New CLS_FieldValues("FolioNumber", Folio),
-                                                         New CLS_FieldValues("TotalaPagar", 116D, FieldType.decimal_data), New CLS_FieldValues("IsGenerated", 1D, FieldType.decimal_data)}, Nothing)
-        Dim Uuid As String = Guid.NewGuid().ToString().ToUpper()
-        Dim Comprobantes As New CLS_ComprobanteBAL
-        Comprobantes.CreateComprobanteBook(Today.Year)
-        Comprobantes.Save(New CLS_ComprobanteInfo With {.FolioSeries = "CANP", .FolioNumber = Folio, .UUID = Uuid, .InvoiceDate = Today, .Version = "4.0", .ReceptorRfc = Rfc,
-                                                        .ReceptorName = "Cliente cancelado", .Total = 116D, .OperationBookId = Serie.BookId, .OperationId = Operacion})
-        Dim Configuration As New CLS_GeneralConfigBAL
-        Dim Config = Configuration.GetGeneralConfig()
-        Dim Before = New With {Config.CFDVersion, Config.CxCContabilizaAutomatica, Config.idCxCProcesoDeContabilizacion}
-        Config.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
-        Config.CxCContabilizaAutomatica = True
-        Config.idCxCProcesoDeContabilizacion = 0
-        Configuration.Save(Config)
-        Dim Shown As New List(Of Form)
-        Try
-            xFEC501010Tests.WithSerieOfUser("CANP", Sub()
-                                                        Using Screen As Form = FacturakStart.OpenScreen("xFEC540110"), Answers As New xFEC840011Tests.ScreenAnswers(AddressOf Shown.Add)
-                                                            Screen.Show()
-                                                            CType(Member(Screen, "Lista_Meses"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = Today.Month - 1
-                                                            CType(Member(Screen, "Minetra_ButtonConsultar"), Button).PerformClick()
-                                                            Dim Grid = CType(Member(Screen, "BardeSinTEspacios1"), DevExpress.XtraGrid.GridControl)
-                                                            Dim Rows = CType(Grid.DataSource, DataTable).DefaultView
-                                                            Dim Selection = CType(Screen.GetType().GetField("Va", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                                                            Selection.SelectRow(Rows.Cast(Of DataRowView)().ToList().FindIndex(Function(r) r("lectfiscal_UUID").ToString() = Uuid), True)
-                                                            CType(Member(Screen, "ButtonCancelar"), DevExpress.XtraBars.BarItem).PerformClick()
-                                                            Dim Posted = New CLS_BookDataset("ePoliza", String.Format("CveCtaContable = '1105-{0}'", Rfc)).HeaderTable
-                                                            Assert.IsType(Of Forms.xFEC830010)(Shown.Single())
-                                                            Assert.True(Posted.Rows.Count = 1, String.Join("|", Answers.Texts))
-                                                            Assert.Equal(1, CType(Grid.DataSource, DataTable).Select(String.Format("UUID = '{0}'", Uuid)).Single()("cancelado"))
-                                                            Assert.Equal({"CAN", Folio, "0", "116"}, {"CveBusqueda1", "NumReferencia", "Cargo", "Credito"}.Select(Function(c) Posted.Rows(0)(c).ToString().Trim()).Select(Function(v) If(IsNumeric(v), CDec(v).ToString("0"), v)).ToArray())
-                                                        End Using
-                                                    End Sub)
-        Finally
-            Config = Configuration.GetGeneralConfig()
-            Config.CFDVersion = Before.CFDVersion
-            Config.CxCContabilizaAutomatica = Before.CxCContabilizaAutomatica
-            Config.idCxCProcesoDeContabilizacion = Before.idCxCProcesoDeContabilizacion
-            Configuration.Save(Config)
-        End Try
+        xFEC540011Tests.OnStamped(
+            Sub(Issued)
+                If New CLS_BookDataset("eConfigGral", "NUM_DOC = 1").HeaderTable.Rows.Count = 0 Then Functions.InsertinBook("eConfigGral", New List(Of CLS_FieldValues) From {New CLS_FieldValues("CveCtaIva16", "2101-016")}, Nothing)
+                Call New Client().Save(New CLS_ClientInfo With {.RFC = Rfc, .RazonSocial = "Cliente cancelado", .CveCtaContable = "1105-" & Rfc})
+                If New CLS_ProductoBAL().GetProductoByClaveIdentificacion("SERVICIO") Is Nothing Then Functions.InsertinBook("eProduct", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Code", "SERVICIO"), New CLS_FieldValues("Clave", "SERVICIO"), New CLS_FieldValues("CveCtaContable", "4101-001")}, Nothing)
+                Dim Configuration As New CLS_GeneralConfigBAL
+                Dim Config = Configuration.GetGeneralConfig()
+                Dim Before = New With {Config.CFDVersion, Config.CxCContabilizaAutomatica, Config.idCxCProcesoDeContabilizacion}
+                Config.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
+                Config.CxCContabilizaAutomatica = True
+                Config.idCxCProcesoDeContabilizacion = 0
+                Configuration.Save(Config)
+                Dim Shown As New List(Of Form)
+                Try
+                    Using Screen As Form = FacturakStart.OpenScreen("xFEC540110"), Answers As New xFEC840011Tests.ScreenAnswers(AddressOf Shown.Add)
+                        Screen.Show()
+                        CType(Member(Screen, "Lista_Meses"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = Today.Month - 1
+                        CType(Member(Screen, "Minetra_ButtonConsultar"), Button).PerformClick()
+                        Dim Grid = CType(Member(Screen, "BardeSinTEspacios1"), DevExpress.XtraGrid.GridControl)
+                        Dim Rows = CType(Grid.DataSource, DataTable).DefaultView
+                        Dim Selection = CType(Screen.GetType().GetField("Va", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                        Selection.SelectRow(Rows.Cast(Of DataRowView)().ToList().FindIndex(Function(r) r("lectfiscal_UUID").ToString() = Issued(0).UUID), True)
+                        CType(Member(Screen, "ButtonCancelar"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Dim Posted = New CLS_BookDataset("ePoliza", String.Format("CveCtaContable = '1105-{0}'", Rfc)).HeaderTable
+                        Assert.IsType(Of Forms.xFEC830010)(Shown.Single())
+                        Assert.True(Posted.Rows.Count = 1, String.Join("|", Answers.Texts))
+                        Assert.Equal(1, CType(Grid.DataSource, DataTable).Select(String.Format("UUID = '{0}'", Issued(0).UUID)).Single()("cancelado"))
+                        Assert.Equal({"CAN", Issued(0).FolioNumber, "0", CDec(Issued(0).Total).ToString("0")}, {"CveBusqueda1", "NumReferencia", "Cargo", "Credito"}.Select(Function(c) Posted.Rows(0)(c).ToString().Trim()).Select(Function(v) If(IsNumeric(v), CDec(v).ToString("0"), v)).ToArray())
+                    End Using
+                Finally
+                    Config = Configuration.GetGeneralConfig()
+                    Config.CFDVersion = Before.CFDVersion
+                    Config.CxCContabilizaAutomatica = Before.CxCContabilizaAutomatica
+                    Config.idCxCProcesoDeContabilizacion = Before.idCxCProcesoDeContabilizacion
+                    Configuration.Save(Config)
+                End Try
+                Assert.Equal("Cancelado", CLS_ComprobanteBAL.GetCfdiStatus(Issued(0).EmisorRFC, Issued(0).ReceptorRfc, Issued(0).Total, Issued(0).UUID).Estado)
+            End Sub, Rfc)
     End Sub
 
 End Class

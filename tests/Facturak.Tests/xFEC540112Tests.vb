@@ -29,8 +29,7 @@ Public Class xFEC540112Tests
     ''' <summary>
     ''' F28: the grid shows the list's columns beside its check marks; on two checked comprobantes its actions export a PDF of each to the folder chosen,
     ''' stop the sales policy at a client with no accounting account and, once the client has one, stamp the payment of both
-    ''' posted invoices, post it in ePoliza (the bank charged, the client credited for each) and, with automatic sending on, mail it to the invoices' addresses (F64); they refuse to cancel both at
-    ''' once; one checked is cancelled in its book, its operation updated.
+    ''' posted invoices, post it in ePoliza (the bank charged, the client credited for each) and, with automatic sending on, mail it to the invoices' addresses (F64).
     ''' </summary>
     <Fact>
     Public Sub ActionsRunOnTheCheckedComprobantes()
@@ -104,13 +103,44 @@ Public Class xFEC540112Tests
             For Each c In Issued
                 Assert.Contains(xFEP150010Tests.MailTo(c.Email), Function(m) m.Contains(String.Format("filename={0}{1}.xml", Receipt("FolioSeries"), Receipt("FolioNumber"))))
             Next
-            Click("Cancelar", Rows)
-            Assert.Equal("Seleccione sólo una factura para cancelar.", Answers.Texts.Last())
-            Click("Cancelar", Rows.Take(1))
-            Assert.True(TypeOf Shown.Last() Is Forms.xFEC830010, String.Join("|", Answers.Texts))
-            Assert.True(New CLS_ComprobanteBAL().GetComprobante(Issued(0).UUID).IsCancelled, String.Join("|", Answers.Texts))
-            Assert.DoesNotContain(Answers.Texts, Function(t) t.StartsWith("No se pudo cancelar"))
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' F28: on the checked invoices of two stamped, Vista previa previews the list's grid and Contabilizar asks to go on; Cancelar
+    ''' refuses both at once and cancels one at the PAC, marking it cancelled in its book.
+    ''' </summary>
+    <Fact>
+    Public Sub PreviewPostingAndCancelActOnTheCheckedInvoices()
+        xFEC540011Tests.OnStamped(
+            Sub(Issued)
+                Dim Shown As New List(Of Form)
+                Using Answers As New xFEC840011Tests.ScreenAnswers(AddressOf Shown.Add), Screen As Form = FacturakStart.OpenScreen("xFEC540112")
+                    Screen.Show()
+                    CType(Member(Screen, "SimpleButton1"), Button).PerformClick()
+                    Dim Listed = CType(CType(Member(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+                    Dim Rows = Issued.Select(Function(c) Listed.Rows.Cast(Of DataRow)().Single(Function(r) r("UUID").ToString() = c.UUID)).ToList()
+                    Dim Selection = CType(Screen.GetType().GetField("mCheckMarks", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Dim Click = Sub(Caption As String, Checked As IEnumerable(Of DataRow))
+                                    Selection.ClearSelection()
+                                    For Each Row In Checked
+                                        Selection.SelectRow(Listed.Rows.IndexOf(Row), True)
+                                    Next
+                                    CType(Member(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = Caption).PerformClick()
+                                End Sub
+                    Click("Vista previa", Rows)
+                    Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                    Application.OpenForms.Cast(Of Form)().Single(Function(f) f.GetType().Name = "PreviewForm").Close()
+                    Click("Contabilizar", Rows)
+                    Assert.Equal("¿Desea Continuar con el proceso?", Answers.Texts.Single())
+                    Click("Cancelar", Rows)
+                    Assert.Equal("Seleccione sólo una factura para cancelar.", Answers.Texts.Last())
+                    Click("Cancelar", Rows.Take(1))
+                    Assert.True(TypeOf Shown.Last() Is Forms.xFEC830010, String.Join("|", Answers.Texts))
+                End Using
+                Assert.True(New CLS_ComprobanteBAL().GetComprobante(Issued(0).UUID).IsCancelled)
+                Assert.Equal("Cancelado", CLS_ComprobanteBAL.GetCfdiStatus(Issued(0).EmisorRFC, Issued(0).ReceptorRfc, Issued(0).Total, Issued(0).UUID).Estado)
+            End Sub)
     End Sub
 
 End Class

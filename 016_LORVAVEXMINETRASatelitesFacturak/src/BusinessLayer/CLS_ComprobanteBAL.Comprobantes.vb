@@ -136,9 +136,12 @@ Namespace BusinessLayer
             Return CancelaComprobante(Info, False, Nothing, EnviarAlSAT)
         End Function
 
-        ''' <summary>La cancelación con el motivo y el UUID que sustituye al comprobante, como la piden las pantallas.</summary>
-        Public Function CancelaComprobante(ByVal Info As CLS_ComprobanteInfo, ByVal Motivo As String, ByVal UUIDSustitucion As String, ByVal EnviarAlSAT As Boolean) As Integer
-            Return CancelaComprobante(Info, False, Motivo, EnviarAlSAT, If(String.IsNullOrEmpty(UUIDSustitucion), Nothing, UUIDSustitucion))
+        ''' <summary>
+        ''' La cancelación ante el PAC con el motivo y el UUID que sustituye al comprobante, como la piden las pantallas (EsPago:
+        ''' el comprobante es un recibo de pago, como en CancelaCFDIRetry).
+        ''' </summary>
+        Public Function CancelaComprobante(ByVal Info As CLS_ComprobanteInfo, ByVal Motivo As String, ByVal UUIDSustitucion As String, ByVal EsPago As Boolean) As Integer
+            Return CancelaComprobante(Info, EsPago, Motivo, True, If(String.IsNullOrEmpty(UUIDSustitucion), Nothing, UUIDSustitucion))
         End Function
 
     End Class
