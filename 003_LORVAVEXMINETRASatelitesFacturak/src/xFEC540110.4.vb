@@ -342,7 +342,7 @@ Partial Public Class xFEC540110
                         For Each rowAv As DataRow In _dtSeries.Rows()
                             ' Rows whose series is in the payment-series list are queued and later
                             ' dropped from the grid.
-                            If _filaActual.Item("ingresos_Serie").ToString() = rowAv.Item("Serie").ToString() Then                                ' Se añaden los documentos omitidos para borrarlos del datatable principal
+                            If _filaActual.Item("ingresos_Serie").ToString() = rowAv.Item("Serie_Serie").ToString() Then                                ' Se añaden los documentos omitidos para borrarlos del datatable principal
                                 _dvListaCo.Add(_filaActual)
                                 BlockedComprobantes = True
                             Else

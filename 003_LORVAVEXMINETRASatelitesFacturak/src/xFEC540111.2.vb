@@ -357,16 +357,16 @@ Partial Public Class xFEC540111
                     ' IF ALREADY IN THERE, IGNORE THE COMPROBANTE. OTHERWISE, ADD IT AS A NEW COMPROBANTE PAGO TO THE LIST.
                     Dim oListDeleted As New List(Of DataRow)
                     Dim wUUIDRefs As String = String.Empty
-                    ' Invoices whose FolioSeries equals any Serie of the payment
+                    ' Invoices whose TipoComprobante equals any SerieFacturak of the payment
                     ' series are queued for removal from the list. All other invoices have their
-                    ' UUID added to the reference list. For example, UUIDs 10 and 12 give
+                    ' IDComprobante added to the reference list. For example, IDs 10 and 12 give
                     ' "'10'^'12'".
                     For Each oDataRowCOMP As DataRow In wDataTable.Rows
                         ' The flag is rewritten on every pass and is left True only when a match
                         ' ends the loop early, so after the loop it tells whether the current
                         ' invoice was matched.
                         For Each oDataRowRENT As DataRow In oDataTableSeriesPAG.Rows
-                            If oDataRowCOMP("FolioSeries").ToString = oDataRowRENT("Serie").ToString Then
+                            If oDataRowCOMP("TipoComprobante").ToString = oDataRowRENT("SerieFacturak").ToString Then
                                 oListDeleted.Add(oDataRowCOMP)
                                 wFoundFlag = True
                                 Exit For
@@ -378,9 +378,9 @@ Partial Public Class xFEC540111
                             ' The first ID gets no "^" in front, so the separator only appears
                             ' between entries.
                             If String.IsNullOrEmpty(wUUIDRefs) Then
-                                wUUIDRefs = String.Format("'{0}'", oDataRowCOMP("UUID").ToString)
+                                wUUIDRefs = String.Format("'{0}'", oDataRowCOMP("IDComprobante").ToString)
                             Else
-                                wUUIDRefs &= String.Format("^'{0}'", oDataRowCOMP("UUID").ToString)
+                                wUUIDRefs &= String.Format("^'{0}'", oDataRowCOMP("IDComprobante").ToString)
                             End If
                         End If
                     Next
@@ -399,10 +399,10 @@ Partial Public Class xFEC540111
                     Next
 
                     ' When the receipts query returns a table without columns, this adds the key
-                    ' column so the relation below can still be built. It is text to match the
-                    ' invoice UUID column, which the relation requires.
+                    ' column so the relation below can still be built. It is Decimal to match the
+                    ' invoice IDComprobante column, which the relation requires.
                     If wDataTableRENT.Columns.Count = 0 Then
-                        wDataTableRENT.Columns.Add("UUID", Type.GetType("System.String"))
+                        wDataTableRENT.Columns.Add("IDComprobante", Type.GetType("System.Decimal"))
                     End If
 
                     If wDataTable.Columns.Contains("Industria") Then
@@ -428,7 +428,7 @@ Partial Public Class xFEC540111
                     oDataSet.Tables.Add(wDataTable)
                     oDataSet.Tables.Add(wDataTableRENT)
                     ' CREATES A RELATION BETWEEN THE TMP_TABLE AND TOP RECORDS
-                    Dim oDataRelation As DataRelation = New DataRelation("Relacion", wDataTable.Columns("UUID"), wDataTableRENT.Columns("UUID"), False)
+                    Dim oDataRelation As DataRelation = New DataRelation("Relacion", wDataTable.Columns("IDComprobante"), wDataTableRENT.Columns("IDComprobante"), False)
 
                     ' ADD THE DRRELATION OBTECT TO RELATIONS COLLECTIONS OF THE DATASET
                     oDataSet.Relations.Add(oDataRelation)

@@ -153,7 +153,7 @@ Partial Public Class xFEC570010
 
     ''' <summary>
     ''' The comprobante's number, book, series and folio under the names the screen's actions and CLS_Invoices read them
-    ''' from the list's rows.
+    ''' from the list's rows, and its folio fiscal also as Formato, which the cancel compares with it.
     ''' </summary>
     Private Shared Function WithListColumns(ByVal Table As DataTable) As DataTable
         If Table Is Nothing OrElse Not Table.Columns.Contains("NUM_DOC") Then Return Table
@@ -163,6 +163,7 @@ Partial Public Class xFEC570010
         If Not Table.Columns.Contains("bookid") Then Table.Columns.Add("bookid", GetType(Integer), "CVE_BLOQ")
         If Not Table.Columns.Contains(___SERIE) Then Table.Columns.Add(___SERIE, GetType(String), __complementoPago_serie)
         If Not Table.Columns.Contains("No. Folio") Then Table.Columns.Add("No. Folio", GetType(String), "FolioNumber")
+        If Not Table.Columns.Contains("Formato") AndAlso Table.Columns.Contains(_ID) Then Table.Columns.Add("Formato", GetType(String), _ID)
         ' The cancellation marks them in the row it cancels.
         For Each Mark In {New With {.Name = "cancelado", .Source = "IsCancelled"}, New With {.Name = "canceladoSAT", .Source = "IsCancelledSAT"}}
             If Table.Columns.Contains(Mark.Name) OrElse Not Table.Columns.Contains(Mark.Source) Then Continue For

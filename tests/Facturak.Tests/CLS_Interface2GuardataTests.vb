@@ -67,7 +67,10 @@ Public Class CLS_Interface2GuardataTests
         Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", UUID).IsCancelledInGuardata)
     End Sub
 
-    ''' <summary>F67: "Enviar a Guardata" of the issued invoices' list sends the checked invoices of the month to the Guardata project of the general configuration and marks each as sent in its book.</summary>
+    ''' <summary>
+    ''' F67: under a CFDI 4.0 configuration with a Guardata project chosen, "Enviar a Guardata" of the issued invoices' list sends two
+    ''' stamped 4.0 invoices checked to that project, with their transferred VAT, and marks each as sent in its book.
+    ''' </summary>
     <Fact>
     Public Sub CheckedInvoicesAreSentFromTheIssuedList()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -76,24 +79,27 @@ Public Class CLS_Interface2GuardataTests
         Dim Before As Integer = Config.IdGuardataProject
         Config.IdGuardataProject = New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_Project().DeserializeProjects().First().Id
         Configuration.Save(Config)
-        Dim Invoices = xFEC540011Tests.IssueTwo()
-        For Each Invoice In Invoices
-            Invoice.CFDXML = Stamped(Invoice.UUID, Invoice.FolioSeries, Invoice.FolioNumber)
-            Call New CLS_ComprobanteBAL().Save(Invoice)
-        Next
         Try
-            xFEC540011Tests.OnChecked(Invoices, Nothing,
-                Sub(Screen, Answers)
-                    ' The user clicks a row of the list: the current record.
-                    CType(xFoliosTests.Part(Screen, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView).FocusedRowHandle = 1
-                    xFEC540011Tests.Click(Screen, "Enviar a Guardata")
-                    Assert.Contains("Fueron enviados 2 comprobantes", Answers.Texts.Last())
+            xFEC540011Tests.OnStamped(
+                Sub(Invoices)
+                    xFEC540011Tests.OnChecked(Invoices, Nothing,
+                        Sub(Screen, Answers)
+                            ' The user clicks a row of the list: the current record.
+                            CType(xFoliosTests.Part(Screen, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView).FocusedRowHandle = 1
+                            xFEC540011Tests.Click(Screen, "Enviar a Guardata")
+                            Assert.Contains("Fueron enviados 2 comprobantes", Answers.Texts.Last())
+                        End Sub, LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40)
+                    Dim Guardata As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
+                    For Each Invoice In Invoices
+                        Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", Invoice.UUID).IsInGuardata)
+                        Dim Maestra = New Business.CLS_gMaestraBAL With {.ConnectionString = Guardata}.GetEntityObjectsByUUID(Invoice.UUID)
+                        Assert.Equal(CDec(Invoice.Iva), CDec(SqlTable(Guardata, "gTraslados", Maestra.Id).Rows.Cast(Of DataRow)().Single()("Importe")))
+                    Next
                 End Sub)
         Finally
             Config.IdGuardataProject = Before
             Configuration.Save(Config)
         End Try
-        Assert.All(Invoices, Sub(i) Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", i.UUID).IsInGuardata))
     End Sub
 
     Private Shared Function SqlTable(ByVal ConnectionString As String, ByVal Book As String, ByVal IdgMaestra As Integer) As DataTable

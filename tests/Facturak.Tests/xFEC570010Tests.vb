@@ -44,4 +44,52 @@ Public Class xFEC570010Tests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' F29: Cancelar on the client's list refuses two invoices at once and, on one of the configured version, reads the list's
+    ''' Formato, where it compares the folio fiscal as a number and stops.
+    ''' </summary>
+    <Fact>
+    Public Sub CancelReadsTheCheckedInvoiceOfTheList()
+        Dim Rfc As String = "CXC" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
+        Dim Configuration As New CLS_GeneralConfigBAL
+        Dim Config = Configuration.GetGeneralConfig()
+        Dim Before = Config.CFDVersion
+        Config.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
+        Configuration.Save(Config)
+        Try
+        xFEC540011Tests.OnStamped(
+            Sub(Issued)
+                Using Answers As New xFEC840011Tests.ScreenAnswers(Sub(Box) Return), Screen As Form = FacturakStart.OpenScreen("xFEC570010")
+                    Screen.GetType().GetProperty("RFCClient").SetValue(Screen, Rfc)
+                    Screen.Show()
+                    Dim Grid = CType(xFoliosTests.Part(Screen, "gridInvoices"), DevExpress.XtraGrid.GridControl)
+                    Dim Until As Date = Now.AddSeconds(60)
+                    While Grid.DataSource Is Nothing AndAlso Now < Until
+                        Application.DoEvents()
+                    End While
+                    Dim Invoices = CType(Grid.DataSource, DataTable)
+                    Dim Selection = CType(Screen.GetType().GetField("gridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Issued.ForEach(Sub(c) Selection.SelectRow(Invoices.Rows.IndexOf(Invoices.Select(String.Format("UUID = '{0}'", c.UUID)).Single()), True))
+                    Dim Cancel = CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Cancelar")
+                    Cancel.PerformClick()
+                    Assert.Single(Answers.Texts)
+                    ' The cancel lists the client's invoices again.
+                    While (Grid.DataSource Is Nothing OrElse Grid.DataSource Is Invoices) AndAlso Now < Until
+                        Application.DoEvents()
+                    End While
+                    Invoices = CType(Grid.DataSource, DataTable)
+                    Selection.SelectRow(Invoices.Rows.IndexOf(Invoices.Select(String.Format("UUID = '{0}'", Issued(0).UUID)).Single()), True)
+                    Cancel.PerformClick()
+                    While (Grid.DataSource Is Nothing OrElse Grid.DataSource Is Invoices) AndAlso Now < Until
+                        Application.DoEvents()
+                    End While
+                    Assert.True(Answers.Texts.Count = 2 AndAlso Not Answers.Texts.Last().Contains("Formato"), String.Join("|", Answers.Texts))
+                End Using
+            End Sub, Rfc)
+        Finally
+            Config.CFDVersion = Before
+            Configuration.Save(Config)
+        End Try
+    End Sub
+
 End Class

@@ -20,4 +20,27 @@ Public Class xFEC660010Tests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' F30: the button that rebuilds the operation from the XML takes the operation of the checked stamped invoice by the list's
+    ''' keys and reads its XML (where a CFDI 4.0, lacking the CFD's nodes it reads, stops); none checked is refused.
+    ''' </summary>
+    <Fact>
+    Public Sub RebuildTakesTheOperationOfTheCheckedInvoice()
+        xFEC540011Tests.OnStamped(
+            Sub(Issued)
+                Using Screen As Form = FacturakStart.OpenScreen("xFEC660010"), Answers As New xFEC840011Tests.ScreenAnswers()
+                    GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})
+                    CType(xFoliosTests.Part(Screen, "btn_Filter"), DevExpress.XtraBars.BarItem).PerformClick()
+                    CType(xFoliosTests.Part(Screen, "btn_UUID"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.Single(Answers.Texts)
+                    Dim Listed = CType(CType(xFoliosTests.Part(Screen, "minetraGridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
+                    Dim Selection = CType(Screen.GetType().GetField("GridCheckMarks", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.IgnoreCase).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Selection.SelectRow(Listed.FindIndex(Function(r) r("UUID").ToString() = Issued(0).UUID), True)
+                    CType(xFoliosTests.Part(Screen, "btn_UUID"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.Equal(2, Answers.Texts.Count)
+                    Assert.DoesNotContain("DataColumn", Answers.Texts.Last())
+                End Using
+            End Sub)
+    End Sub
+
 End Class

@@ -54,11 +54,11 @@ Namespace Business
             Return Child(Child(ReadXml(Row), "Impuestos"), If(Clase = "Traslado", "Traslados", "Retenciones"))?.Elements().Where(Function(x) x.Name.LocalName = Clase)
         End Function
 
-        ''' <summary>Los impuestos trasladados del XML del renglón, ligados al registro IdgMaestra.</summary>
+        ''' <summary>Los impuestos trasladados del XML del renglón, ligados al registro IdgMaestra, con la tasa que traiga (tasa en CFD 3.2, TasaOCuota en CFDI 3.3 y 4.0).</summary>
         Public Shared Function ImpuestosTrasladosComprobante(ByVal Row As DataRow, ByVal IdgMaestra As Integer, ByVal Version As String) As List(Of CLS_gTrasladosInfo)
             Return (From t In If(Impuestos(Row, "Traslado"), Enumerable.Empty(Of XElement)())
                     Select New CLS_gTrasladosInfo With {.IdgMaestra = IdgMaestra, .Impuesto = Attr(t, "Impuesto"), .TipoFactor = Attr(t, "TipoFactor"),
-                        .Tasa = Number(If(Version = "3.2", Attr(t, "tasa"), Attr(t, "TasaOCuota"))), .Importe = Number(Attr(t, "Importe"))}).ToList()
+                        .Tasa = Number(Attr(t, "tasa") & Attr(t, "TasaOCuota")), .Importe = Number(Attr(t, "Importe"))}).ToList()
         End Function
 
         ''' <summary>Los impuestos retenidos del XML del renglón, ligados al registro IdgMaestra.</summary>

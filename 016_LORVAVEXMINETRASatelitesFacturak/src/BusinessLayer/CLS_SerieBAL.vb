@@ -49,11 +49,15 @@ Namespace BusinessLayer
             Return info
         End Function
 
-        ''' <summary>Series de los comprobantes de pago (tipo de comprobante PAGOS): Id, Serie y BookId.</summary>
+        ''' <summary>Series de los comprobantes de pago (tipo de comprobante PAGOS): Id, Serie y BookId; la serie también como SerieFacturak y Serie_Serie, los nombres que leen las listas de xFEC540111 y xFEC540110.</summary>
         Public Function GetSeriesPAG() As DataTable
             Dim operType As String = HeaderTableName(ConnectionString, CLS_TipoComprobanteBAL.BookName)
-            If String.IsNullOrEmpty(operType) Then Return m_DAO.GetSeriesTable("1 = 0")
-            Return m_DAO.GetSeriesTable(String.Format("f.OperationType in (select NUM_DOC from {0} where TypeDescription = 'PAGOS' or CFDType = @p0)", operType), CInt(TypeCFD.Pago))
+            Dim table As DataTable = If(String.IsNullOrEmpty(operType), m_DAO.GetSeriesTable("1 = 0"),
+                m_DAO.GetSeriesTable(String.Format("f.OperationType in (select NUM_DOC from {0} where TypeDescription = 'PAGOS' or CFDType = @p0)", operType), CInt(TypeCFD.Pago)))
+            For Each Name As String In {"SerieFacturak", "Serie_Serie"}
+                If table.Columns.Contains("Serie") AndAlso Not table.Columns.Contains(Name) Then table.Columns.Add(Name, GetType(String), "Serie")
+            Next
+            Return table
         End Function
 
         ''' <summary>

@@ -21,15 +21,18 @@ Namespace EntityObjects.cfdv3_2
         Public Property Emisor As ComprobanteEmisor
         Public Property Receptor As ComprobanteReceptor
         <XmlArrayItem("Concepto")> Public Property Conceptos As New List(Of ComprobanteConcepto)
-        Public Property Impuestos As ComprobanteImpuestos
+        Public Property Impuestos As New ComprobanteImpuestos
         Public Property Complemento As New cfdv3_3.ComprobanteComplemento
 
         Private Shared ReadOnly Serializer As New XmlSerializer(GetType(Comprobante))
 
+        ''' <summary>El comprobante del XML; un CFDI 4.0 (esquema http://www.sat.gob.mx/cfd/4), que el envío a Guardata lee con este modelo, se lee con los mismos nodos.</summary>
         Public Shared Function Deserialize(ByVal Xml As String) As Comprobante
-            Using reader As New IO.StringReader(Xml)
-                Return CType(Serializer.Deserialize(reader), Comprobante)
-            End Using
+            Dim Root As Global.System.Xml.Linq.XElement = Global.System.Xml.Linq.XElement.Parse(Xml)
+            For Each Node In Root.DescendantsAndSelf().Where(Function(e) e.Name.NamespaceName = "http://www.sat.gob.mx/cfd/4")
+                Node.Name = Global.System.Xml.Linq.XName.Get(Node.Name.LocalName, "http://www.sat.gob.mx/cfd/3")
+            Next
+            Return CType(Serializer.Deserialize(Root.CreateReader()), Comprobante)
         End Function
 
         Public Shared Function LoadFromFile(ByVal FileName As String) As Comprobante

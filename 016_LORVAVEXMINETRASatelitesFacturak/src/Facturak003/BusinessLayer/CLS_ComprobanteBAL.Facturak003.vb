@@ -22,16 +22,25 @@ Namespace BusinessLayer
         ''' Las claves de cada comprobante también con los nombres que leen las pantallas: Id y ComprobanteId (su NUM_DOC)
         ''' y ComprobanteBookId (su libro, CVE_BLOQ), y sus marcas de cancelado, canceladoSAT y enviado, que la cancelación y el envío cambian; para
         ''' la captura de pagos, Serie y SerieFolio (FolioSeries), NumFolio (FolioNumber), ComprobanteCancelado (isCancelled), IDOperacion y BookIdOperacion (NUM_DOC, CVE_BLOQ) y Saldo
-        ''' Anterior (Saldo).
+        ''' Anterior (Saldo); para la reconstrucción de la operación (xFEC660010), OperacionId y TipoOperacionId (el libro de la operación y su
+        ''' número, en el orden en que los pasa a GetOperacionByComprobante); para la lista de xFEC540111, TipoComprobante (la serie, que compara
+        ''' con las series de pagos) e IDComprobante (NUM_DOC, decimal como la columna que la relación con sus pagos toma cuando no los hay).
         ''' </summary>
         Friend Shared Function WithKeys(ByVal Table As DataTable) As DataTable
             If Table Is Nothing Then Return Nothing
-            For Each Name In {({"Serie", "FolioSeries"}), ({"SerieFolio", "FolioSeries"}), ({"NumFolio", "FolioNumber"}), ({"ComprobanteCancelado", "isCancelled"}), ({"IDOperacion", "NUM_DOC"}), ({"BookIdOperacion", "CVE_BLOQ"}), ({"Saldo Anterior", "Saldo"})}
+            For Each Name In {({"Serie", "FolioSeries"}), ({"SerieFolio", "FolioSeries"}), ({"NumFolio", "FolioNumber"}), ({"ComprobanteCancelado", "isCancelled"}), ({"IDOperacion", "NUM_DOC"}), ({"BookIdOperacion", "CVE_BLOQ"}), ({"Saldo Anterior", "Saldo"}),
+                              ({"OperacionId", "OperationBookId"}), ({"TipoOperacionId", "OperationId"}), ({"TipoComprobante", "FolioSeries"})}
                 If Not Table.Columns.Contains(Name(0)) AndAlso Table.Columns.Contains(Name(1)) Then Table.Columns.Add(Name(0), Table.Columns(Name(1)).DataType, "[" & Name(1) & "]")
             Next
             If Not Table.Columns.Contains("Id") AndAlso Table.Columns.Contains("NUM_DOC") Then Table.Columns.Add("Id", GetType(Integer), "NUM_DOC")
             If Not Table.Columns.Contains("ComprobanteId") AndAlso Table.Columns.Contains("NUM_DOC") Then Table.Columns.Add("ComprobanteId", GetType(Integer), "NUM_DOC")
             If Not Table.Columns.Contains("ComprobanteBookId") AndAlso Table.Columns.Contains("CVE_BLOQ") Then Table.Columns.Add("ComprobanteBookId", GetType(Integer), "CVE_BLOQ")
+            If Not Table.Columns.Contains("IDComprobante") AndAlso Table.Columns.Contains("NUM_DOC") Then
+                Table.Columns.Add("IDComprobante", GetType(Decimal))
+                For Each Row As DataRow In Table.Rows
+                    Row("IDComprobante") = Row("NUM_DOC")
+                Next
+            End If
             For Each Mark In {New With {.Name = "cancelado", .Source = "isCancelled"}, New With {.Name = "canceladoSAT", .Source = "isCancelledSAT"}, New With {.Name = "enviado", .Source = "isSent"}}
                 If Table.Columns.Contains(Mark.Name) OrElse Not Table.Columns.Contains(Mark.Source) Then Continue For
                 Table.Columns.Add(Mark.Name, GetType(Integer))
@@ -61,7 +70,33 @@ Namespace BusinessLayer
                     Row("Saldo") = If(Cliente Is Nothing, 0D, New CLS_PolizaBAL().GetSaldoFactura(Cliente.CveCtaContable, Row("FolioNumber").ToString()))
                 Next
             End If
-            Return WithKeys(Table)
+            Return WithDocumentData(WithKeys(Table))
+        End Function
+
+        ''' <summary>
+        ''' Lo que la refacturación de xFEC540011 lee de cada comprobante de la lista: SerieId (su libro, con el que lo vuelve a leer),
+        ''' NumeroOrden (NoDeOrden), su Version, si es CFDI (timbrado) o CBB, y TotalConceptos, el total de sus conceptos con sus impuestos,
+        ''' que compara con su Total.
+        ''' </summary>
+        Private Function WithDocumentData(ByVal Table As DataTable) As DataTable
+            If Table Is Nothing OrElse Table.Columns.Contains("TotalConceptos") OrElse Not Table.Columns.Contains("CVE_BLOQ") Then Return Table
+            If Not Table.Columns.Contains("SerieId") Then Table.Columns.Add("SerieId", GetType(Integer), "CVE_BLOQ")
+            If Not Table.Columns.Contains("NumeroOrden") AndAlso Table.Columns.Contains("NoDeOrden") Then Table.Columns.Add("NumeroOrden", GetType(String), "NoDeOrden")
+            For Each Name In {"Version", "TotalConceptos", "ComprobanteCFDI", "ComprobanteCBB"}
+                If Not Table.Columns.Contains(Name) Then Table.Columns.Add(Name, If(Name = "Version", GetType(String), If(Name = "TotalConceptos", GetType(Decimal), GetType(Boolean))))
+            Next
+            Dim Importe = Function(e As XElement, Name As String) CDec(Val(If(e.Attribute(Name)?.Value, "0")))
+            For Each Row As DataRow In Table.Rows
+                Dim Info As CLS_ComprobanteInfo = GetComprobante(New CLS_ComprobanteInfo With {.Id = CInt(Row("NUM_DOC")), .ComprobanteBookId = CInt(Row("CVE_BLOQ"))})
+                Dim Xml As XElement = If(String.IsNullOrWhiteSpace(Info?.CFDXML), Nothing, XElement.Parse(Info.CFDXML.Trim()))
+                Row("Version") = If(Info?.Version, String.Empty)
+                Row("ComprobanteCFDI") = Not String.IsNullOrEmpty(Info?.UUID)
+                Row("ComprobanteCBB") = False
+                Row("TotalConceptos") = If(Xml Is Nothing, 0D, Xml.Descendants().Where(Function(e) e.Name.LocalName = "Concepto").Sum(
+                    Function(c) Importe(c, "Importe") - Importe(c, "Descuento") + c.Descendants().Where(Function(t) t.Name.LocalName = "Traslado").Sum(Function(t) Importe(t, "Importe")) -
+                                c.Descendants().Where(Function(r) r.Name.LocalName = "Retencion").Sum(Function(r) Importe(r, "Importe"))))
+            Next
+            Return Table
         End Function
 
         ''' <summary>Los comprobantes emitidos de la serie dada, de todos los libros de comprobantes.</summary>
@@ -75,7 +110,7 @@ Namespace BusinessLayer
 
         ''' <summary>Los comprobantes emitidos del mes dado, tomando las razones sociales de la base de eBook dada.</summary>
         Public Function GetComprobantesEmitidosTable33(ByVal Anio As Integer, ByVal Mes As Integer, ByVal BaseDatos As String) As DataTable
-            Return WithKeys(DAO().GetComprobantesEmitidosTable33(Anio, Mes, BaseDatos))
+            Return WithDocumentData(WithKeys(DAO().GetComprobantesEmitidosTable33(Anio, Mes, BaseDatos)))
         End Function
 
         ''' <summary>Los comprobantes emitidos del mes dado con los campos dados de la operación que generó cada uno.</summary>
