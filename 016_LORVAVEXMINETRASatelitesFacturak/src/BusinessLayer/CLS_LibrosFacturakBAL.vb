@@ -59,7 +59,7 @@ Namespace BusinessLayer
         End Function
 
         ''' <summary>
-        ''' Después de crear los libros: los campos de las sucursales, los libros de pagos, los tipos de addenda, el renglón del IVA (impuesto 2), los catálogos de formas y métodos de pago y
+        ''' Después de crear los libros: los campos de las sucursales, los libros de pagos, los tipos de addenda, el renglón del IVA (impuesto 2) y
         ''' los componentes que lista la configuración de la ventana de recibidas (xFEC100010).
         ''' </summary>
         Public Shared Sub VerifyDefaultData()
@@ -71,17 +71,6 @@ Namespace BusinessLayer
                     New CLS_FieldValues("tin_ImpuestoId", 2D, CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.decimal_data), New CLS_FieldValues("TasaOCuota", "0.16"),
                     New CLS_FieldValues("Articulo", "IVA"), New CLS_FieldValues("Nombre", "IVA"), New CLS_FieldValues("ClaveProdServ", "84111506"), New CLS_FieldValues("ClaveUnidad", "E48")}, Nothing)
             End If
-            ' Las claves de los catálogos del SAT de formas y métodos de pago (c_FormaPago, c_MetodoPago), que ayudan en el recibo (xFEC501011).
-            For Each Catalogo In {New With {.Libro = CLS_CatalogosDAO.m_BookNamePrefixFormaPago, .Claves = {"01|Efectivo", "02|Cheque nominativo", "03|Transferencia electrónica de fondos",
-                                      "04|Tarjeta de crédito", "05|Monedero electrónico", "06|Dinero electrónico", "08|Vales de despensa", "12|Dación en pago", "13|Pago por subrogación",
-                                      "14|Pago por consignación", "15|Condonación", "17|Compensación", "23|Novación", "24|Confusión", "25|Remisión de deuda", "26|Prescripción o caducidad",
-                                      "27|A satisfacción del acreedor", "28|Tarjeta de débito", "29|Tarjeta de servicios", "30|Aplicación de anticipos", "31|Intermediario pagos", "99|Por definir"}},
-                                  New With {.Libro = CLS_CatalogosDAO.m_BookNamePrefixMetodoPago, .Claves = {"PUE|Pago en una sola exhibición", "PPD|Pago en parcialidades o diferido"}}}
-                If New CLS_BookDataset(Catalogo.Libro, "NUM_DOC > 0").HeaderTable.Rows.Count > 0 Then Continue For
-                For Each Clave As String In Catalogo.Claves
-                    Functions.InsertinBook(Catalogo.Libro, New List(Of CLS_FieldValues) From {New CLS_FieldValues("Clave", Clave.Split("|"c)(0)), New CLS_FieldValues("Descripcion", Clave.Split("|"c)(1))}, Nothing)
-                Next
-            Next
             Dim formulario As New CLS_Configurar_Formulario_BAL
             If formulario.GetComponente("xFEC100010", "ControlInstancia").Rows.Count = 0 Then
                 For Each componente As String In {"Conceptos", "Impuestos", "Clientes", "Receptores", "Complementos de Pago"}
