@@ -9,7 +9,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 Public Class xFEC501011Tests
 
     ''' <summary>
-    ''' F11: a new receipt starts with the payment method PPD of the SAT's catalogue; one of a branch and a customer picked by their keys, of 116 with VAT, is worked out as 100 plus 16 and
+    ''' F11: once the SAT's catalogues are downloaded, a new receipt starts with the payment method PPD; one of a branch and a customer picked by their keys, of 116 with VAT, is worked out as 100 plus 16 and
     ''' Facturar saves it to the series' book with those amounts and the customer as receiver, then generates its CFDI: stamped
     ''' by the PAC into the month's comprobante book, the receipt generated with its UUID.
     ''' </summary>
@@ -23,12 +23,13 @@ Public Class xFEC501011Tests
         Tipos.VerifyDefaultCFDTypes()
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("RCB", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
 
+        Call New Business.CLS_CFDIMaster().DescargarCatalogosCfdi33(Nothing)
         xFEC500010Tests.WithStamping(
             Sub()
                 Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As New xFEC501011 With {.BookId = Serie.BookId}
                     Screen.Show()
                     Application.DoEvents()
-                    ' The payment method starts as PPD, a key of the installation's catalogue eFact_MetodoPago.
+                    ' The payment method starts as PPD, a key of the payment methods' catalogue eFact_MetodoPago that the SAT catalogue download fills.
                     Assert.Equal("PPD", xFoliosTests.Part(Screen, "GetCFDIVentas0TextBox16").Text)
                     Dim Leave As MethodInfo = GetType(xFEC501011).GetMethod("c_txtReciboSerieId_Leave", BindingFlags.NonPublic Or BindingFlags.Instance)
                     For Each Pick In {New With {.Editor = CType(GetType(xFEC501011).GetField("cmbSerie", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), Control), .Value = CStr(Sucursal)},

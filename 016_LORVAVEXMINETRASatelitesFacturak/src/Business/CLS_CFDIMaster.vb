@@ -22,7 +22,8 @@ Namespace Business
             New String() {"CFDIFormaPago", "c_FormaPago", "Formas de pago del SAT"}, New String() {"CFDIMetodoPago", "c_MetodoPago", "Métodos de pago del SAT"},
             New String() {"CFDIUsoCfdi", "c_UsoCFDI", "Usos del CFDI del SAT"}, New String() {"CFDIRegimenFiscal", "c_RegimenFiscal", "Regímenes fiscales del SAT"},
             New String() {"CFDIPeriodicidad", "c_Periodicidad", "Periodicidades del SAT"}, New String() {"CFDIExportacion", "c_Exportacion", "Claves de exportación del SAT"},
-            New String() {"CFDIClaveUnidad", "c_ClaveUnidad", "Claves de unidad del SAT"}}
+            New String() {"CFDIClaveUnidad", "c_ClaveUnidad", "Claves de unidad del SAT"}, New String() {CLS_CatalogosDAO.m_BookNamePrefixFormaPago, "c_FormaPago", "Formas de pago del SAT"},
+            New String() {CLS_CatalogosDAO.m_BookNamePrefixMetodoPago, "c_MetodoPago", "Métodos de pago del SAT"}}
 
         ''' <summary>
         ''' Downloads the SAT's catalogues from the SAT's catalogue service (the setting SatCatalogosUrl: one file per
