@@ -146,7 +146,7 @@ Partial Public Class CLS_OperacionDAO
         Return OperacionInfo.Id
     End Function
 
-    ''' <summary>Marca la operación como generada (con el UUID, la serie y el folio de su comprobante cuando se dan).</summary>
+    ''' <summary>Marca la operación como generada (con el UUID, la serie, el folio y la fecha de su comprobante cuando se dan).</summary>
     Public Function UpdateStatusGenerado(ByVal OperacionInfo As CLS_OperacionInfo, ByVal UUID As String) As Integer
         Dim header As String = New CLS_MAESTRA With {.ConnectionString = Me.ConnectionString}.GetHeaderTableName(OperacionInfo.BookId)
         If String.IsNullOrEmpty(header) Then Return 0
@@ -157,6 +157,10 @@ Partial Public Class CLS_OperacionDAO
                 Execute(Me.ConnectionString, String.Format("update {0} set {1} = @p0 where NUM_DOC = @p1", header, field(0)), field(1), OperacionInfo.Id)
             End If
         Next
+        ' La fecha de su comprobante, por la que las listas del mes de la 4.0 toman las operaciones generadas.
+        If OperacionInfo.InvoiceDate <> Date.MinValue AndAlso columns.Contains("InvoiceDate") Then
+            Execute(Me.ConnectionString, String.Format("update {0} set InvoiceDate = @p0 where NUM_DOC = @p1", header), OperacionInfo.InvoiceDate, OperacionInfo.Id)
+        End If
         Return result
     End Function
 

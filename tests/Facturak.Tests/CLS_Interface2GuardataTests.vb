@@ -68,8 +68,8 @@ Public Class CLS_Interface2GuardataTests
     End Sub
 
     ''' <summary>
-    ''' F67: under a CFDI 4.0 configuration with a Guardata project chosen, "Enviar a Guardata" of the issued invoices' list sends two
-    ''' stamped 4.0 invoices checked to that project, with their transferred VAT, and marks each as sent in its book.
+    ''' F67: with a Guardata project chosen, "Enviar a Guardata" of the issued invoices' list sends two stamped 4.0 invoices checked
+    ''' to that project, with their transferred VAT, and marks each as sent in its book.
     ''' </summary>
     <Fact>
     Public Sub CheckedInvoicesAreSentFromTheIssuedList()
@@ -88,7 +88,7 @@ Public Class CLS_Interface2GuardataTests
                             CType(xFoliosTests.Part(Screen, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView).FocusedRowHandle = 1
                             xFEC540011Tests.Click(Screen, "Enviar a Guardata")
                             Assert.Contains("Fueron enviados 2 comprobantes", Answers.Texts.Last())
-                        End Sub, LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40)
+                        End Sub)
                     Dim Guardata As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
                     For Each Invoice In Invoices
                         Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", Invoice.UUID).IsInGuardata)

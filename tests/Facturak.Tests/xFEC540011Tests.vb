@@ -126,16 +126,15 @@ Public Class xFEC540011Tests
     End Sub
 
     ''' <summary>
-    ''' Opens the screen as the start does, in a configuration of a CFDI version before 4.0 unless another is given (the list reads the comprobante
+    ''' Opens the screen as the start does, in a configuration of a CFDI version before 4.0 (the list reads the comprobante
     ''' books themselves there, where from 4.0 on it lists only the comprobantes of operations), lists the month, checks the
     ''' given comprobantes and runs the action, answering message boxes and filling other dialogs with Fill.
     ''' </summary>
-    Friend Shared Sub OnChecked(ByVal Issued As IEnumerable(Of CLS_ComprobanteInfo), ByVal Fill As Action(Of Form), ByVal Action As Action(Of Form, xFEC840011Tests.ScreenAnswers),
-                                Optional ByVal Version As LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI32)
+    Friend Shared Sub OnChecked(ByVal Issued As IEnumerable(Of CLS_ComprobanteInfo), ByVal Fill As Action(Of Form), ByVal Action As Action(Of Form, xFEC840011Tests.ScreenAnswers))
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Config = gGeneralConfig
         gGeneralConfig = New CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
-        gGeneralConfig.CFDVersion = Version
+        gGeneralConfig.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI32
         Try
             Using Answers As New xFEC840011Tests.ScreenAnswers(Fill), Screen As Form = FacturakStart.OpenScreen("xFEC540011")
                 Screen.Show()
