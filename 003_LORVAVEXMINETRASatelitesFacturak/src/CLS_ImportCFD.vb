@@ -621,10 +621,9 @@ Public Class CLS_ImportCFD
                                     .Item(ImportCFDXMLBAL.FieldsNames.BERROR) = False
                                     mCFDBuilder.MoveToDeleteFolder(.Item(ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE).ToString.Trim)
                                     Dim oldAuthFile As String = IO.Path.Combine(mCFDBuilder.ProcessedDirectory,
-                                                                                String.Format("{0}\{1}",
-                                                                                mCFDBuilder.CFDDirection.ToString, .Item(ImportCFDXMLBAL.FieldsNames.UUID).ToString))
-                                    .Item(ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE) = IO.Path.Combine(mCFDBuilder.ProcessedDirectory, String.Format("{0}\{1}",
-                                        mCFDBuilder.CFDDirection.ToString, .Item(ImportCFDXMLBAL.FieldsNames.UUID).ToString))
+                                                                                mCFDBuilder.CFDDirection.ToString, .Item(ImportCFDXMLBAL.FieldsNames.UUID).ToString)
+                                    .Item(ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE) = IO.Path.Combine(mCFDBuilder.ProcessedDirectory,
+                                        mCFDBuilder.CFDDirection.ToString, .Item(ImportCFDXMLBAL.FieldsNames.UUID).ToString)
                                 End With
                             Next
                         End If
@@ -662,10 +661,9 @@ Public Class CLS_ImportCFD
                                     .Item(ImportCFDXMLBAL.FieldsNames.BERROR) = False
                                     mCFDBuilder.MoveToDeleteFolder(.Item(ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE).ToString.Trim)
                                     Dim oldAuthFile As String = IO.Path.Combine(mCFDBuilder.ProcessedDirectory,
-                                                                                String.Format("{0}\{1}",
-                                                                                mCFDBuilder.CFDDirection.ToString, .Item(ImportCFDXMLBAL.FieldsNames.UUID).ToString))
-                                    .Item(ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE) = IO.Path.Combine(mCFDBuilder.ProcessedDirectory, String.Format("{0}\{1}",
-                                        mCFDBuilder.CFDDirection.ToString, .Item(ImportCFDXMLBAL.FieldsNames.UUID).ToString))
+                                                                                mCFDBuilder.CFDDirection.ToString, .Item(ImportCFDXMLBAL.FieldsNames.UUID).ToString)
+                                    .Item(ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE) = IO.Path.Combine(mCFDBuilder.ProcessedDirectory,
+                                        mCFDBuilder.CFDDirection.ToString, .Item(ImportCFDXMLBAL.FieldsNames.UUID).ToString)
                                 End With
                             Next
                         End If
