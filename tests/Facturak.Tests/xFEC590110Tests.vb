@@ -92,12 +92,14 @@ Public Class xFEC590110Tests
                         Find(Of Control)(Screen, "txtSerieDoc").Text = Typed.Serie
                         Find(Of Control)(Screen, "txtFolio").Text = Typed.Folio
                         CType(Find(Of Control)(Screen, "btnAdd"), Button).PerformClick()
+                        ' The first document sets the currency and empties Paridad, which the user types once.
+                        If Find(Of Control)(Screen, "txtParidad").Text = "" Then Find(Of Control)(Screen, "txtParidad").Text = "1"
                     Next
+                    Assert.Equal("1", Find(Of Control)(Screen, "txtParidad").Text)
                     Assert.Equal(String.Format("No se encontró el comprobante con serie {0} y folio 999999.", Name), Answers.Texts(0))
                     Answers.Texts.Clear()
                     Dim View = CType(Find(Of DevExpress.XtraGrid.GridControl)(Screen, "gridOperations").MainView, DevExpress.XtraGrid.Views.Grid.GridView)
                     Assert.Equal(Issued.Select(Function(c) c.FolioSeries & c.FolioNumber & c.UUID), Enumerable.Range(0, View.DataRowCount).Select(Function(h) CStr(View.GetRowCellValue(h, "FolioCFDI")) & CStr(View.GetRowCellValue(h, "Serie")) & CStr(View.GetRowCellValue(h, "Folio"))))
-                    Find(Of Control)(Screen, "txtParidad").Text = "1"
                     Find(Of DevExpress.XtraEditors.CheckEdit)(Screen, "ckSumar").Checked = True
                     CType(xFoliosTests.Part(Screen, "btnNewOperation"), DevExpress.XtraBars.BarItem).PerformClick()
                     Dim Id As Integer = CInt(Screen.GetType().GetProperty("IdPrefactura").GetValue(Screen))
