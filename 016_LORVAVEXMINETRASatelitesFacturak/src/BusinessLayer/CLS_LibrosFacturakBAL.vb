@@ -33,6 +33,8 @@ Namespace BusinessLayer
                              "CveCtaDolaresComplem", "CveCtaUtilidadPerdidaDolares", "CveCtaUtilidadUSD", "CveCtaPerdidaUSD", "CxCContabilizaCtasOrden", "CtaDevengarOrden",
                              "CtaBancoOrden", "CtaClienteOrden"}},
             {"Seguros", {"Cve_Movto", "Forma_Pago"}},
+            {"eClient", {"RFC", "CveCtaContable"}},
+            {"ePoliza", {"CveCtaContable", "NumReferencia", "#Cargo", "#Credito", "SerieReferencia"}},
             {CLS_CatalogosDAO.m_BookNamePrefixFormaPago, {"Clave", "Descripcion"}},
             {CLS_CatalogosDAO.m_BookNamePrefixMetodoPago, {"Clave", "Descripcion"}},
             {CLS_RequestTemplateBAL.BookName, {"#TRec", "#Regimen", "#Date_DSC"}},
