@@ -25,7 +25,7 @@ Public Class xFEC670010Tests
             Application.DoEvents()
             Dim Version = CType(xFoliosTests.Part(Screen, "cboCFDVersion"), DevExpress.XtraEditors.ComboBoxEdit)
             Dim PSE = CType(xFoliosTests.Part(Screen, "cboPSECFDI"), DevExpress.XtraEditors.ComboBoxEdit)
-            Assert.Equal(33, CInt([Enum].Parse(GetType(CLS_GeneralConfigInfo.eCFDVersion), Version.Text)))
+            Assert.Equal(CLS_GeneralConfigInfo.eCFDVersion.CFDI33, [Enum].Parse(GetType(CLS_GeneralConfigInfo.eCFDVersion), Version.Text))
             ' The user opens the page that holds the editors.
             Dim Tabs = xFoliosTests.Part(Screen, "XtraTabControl1")
             Tabs.SelectedTabPage = Tabs.TabPages(Tabs.TabPages.Count - 1)

@@ -28,7 +28,7 @@ Public Class xFEC670011Tests
             CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Catálogos SAT").PerformClick()
             Application.DoEvents()
             Assert.Equal({"¿Desea migrar la configuración a CFDI 4.0?", "Catalogos de SAT descargados de manera satisfactoria"}, Answers.Texts)
-            Assert.Equal(40, CInt(Configuration.GetGeneralConfig().CFDVersion))
+            Assert.Equal(LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40, Configuration.GetGeneralConfig().CFDVersion)
             Version.SelectedItem = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CINCO.ToString()
             CType(Screen.Controls.Find("cmbImportProcessPrefacturas", True).Single(), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = 1
             CType(GetType(xFEC670011).GetField("BarButtonItem1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevExpress.XtraBars.BarItem).PerformClick()
@@ -36,7 +36,7 @@ Public Class xFEC670011Tests
         End Using
         Saved = Configuration.GetGeneralConfig()
         Assert.Equal("C:\Facturak\Layers", Saved.DirectorioLayers)
-        Assert.Equal(50, CInt(Saved.CFDVersion))
+        Assert.Equal(LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CINCO, Saved.CFDVersion)
         Assert.Equal(1, CInt(Saved.ImportProcessPrefacturas))
         ' The installation's configuration again: the tests that stamp read its CFD version.
         Configuration.Save(Previous)

@@ -24,7 +24,7 @@ Public Class xFEC790010Tests
         End Using
         Dim Saved = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
         Assert.Equal("612", Saved.RegimenFiscal)
-        Assert.Equal(40, CInt(Saved.CFDVersion))
+        Assert.Equal(LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40, Saved.CFDVersion)
     End Sub
 
     ''' <summary>F52: the assistant's certificate page adds a CSD from its KEY and CER files and the key's password (Agregar, Siguiente); a wrong password is reported and saves nothing.</summary>

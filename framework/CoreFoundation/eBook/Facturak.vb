@@ -6,18 +6,19 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak
     Public Class CLS_GeneralConfigInfo
 
         ''' <summary>
-        ''' Versions of the CFDI; the names that the screens use for the same version share its value.
+        ''' Versions of the CFD: 0 none, 1 CFDI 3.0 and 3.2, 2 CFD 2.x, 3 CFDI 3.3, 4 CFDI 4.0, 5 version 5.0, as the screens
+        ''' compare the configured version; the names that the screens use for the same version share its value.
         ''' </summary>
         Public Enum eCFDVersion
             NoAplica = 0
-            CFDI22 = 22 : CFDVersion22 = 22 : ver20 = 22 : Version_2 = 22 : OFv2 = 22
-            cfdv30 = 30 : v3_0 = 30 : Version3 = 30
-            CFDI32 = 32 : Ver_32 = 32 : _3_2 = 32 : v3_2 = 32 : Ver_312 = 32 : Ver_314 = 32
-            CFDI33 = 33 : CFDI_33 = 33 : CFDI_Generacion_33 = 33 : CFD_33 = 33 : CFDv33 = 33 : Cfd33 = 33 : xCFD33 = 33 : ThirdThreeVersion = 33
-            Ver3_3 = 33 : Version33 = 33 : _3_3 = 33 : v33 = 33 : v3_3 = 33 : ver33 = 33
-            CFDI40 = 40 : CFD_40 = 40 : CFDI_Generacion_40 = 40 : CFDv40 = 40 : Cfd40 = 40 : V40 = 40 : v4 = 40 : Version4 = 40 : CUATRO = 40
-            Version40 = 40 : Version_4 = 40 : Version401 = 40 : CFDI = 40
-            Version5 = 50 : CINCO = 50
+            CFDI22 = 2 : CFDVersion22 = 2 : ver20 = 2 : Version_2 = 2 : OFv2 = 2
+            cfdv30 = 1 : v3_0 = 1 : Version3 = 1
+            CFDI32 = 1 : Ver_32 = 1 : _3_2 = 1 : v3_2 = 1 : Ver_312 = 1 : Ver_314 = 1
+            CFDI33 = 3 : CFDI_33 = 3 : CFDI_Generacion_33 = 3 : CFD_33 = 3 : CFDv33 = 3 : Cfd33 = 3 : xCFD33 = 3 : ThirdThreeVersion = 3
+            Ver3_3 = 3 : Version33 = 3 : _3_3 = 3 : v33 = 3 : v3_3 = 3 : ver33 = 3
+            CFDI40 = 4 : CFD_40 = 4 : CFDI_Generacion_40 = 4 : CFDv40 = 4 : Cfd40 = 4 : V40 = 4 : v4 = 4 : Version4 = 4 : CUATRO = 4
+            Version40 = 4 : Version_4 = 4 : Version401 = 4 : CFDI = 4
+            Version5 = 5 : CINCO = 5
             Todas = 99
         End Enum
 
