@@ -259,6 +259,8 @@ Partial Public Class CLS_ComprobanteDAO
 
                 n = "IDCliente" : f = "[" & n & "] int" : r = "Folio del cliente." : If Not tbl.Columns.Contains(n) Then str &= IIf(str.Trim = "", f, ", " & f)
                 CheckFieldinTemplate(fl, FieldType.Numero, n, HeaderId, r, 0) : fl += 1
+                n = "OpearationIdRefacturado" : f = "[" & n & "] int" : r = "Operación de la refactura." : If Not tbl.Columns.Contains(n) Then str &= IIf(str.Trim = "", f, ", " & f)
+                CheckFieldinTemplate(fl, FieldType.Numero, n, HeaderId, r, 0) : fl += 1
                 n = "AgrupacionId" : f = "[" & n & "] int" : r = "Id de la agrupación." : If Not tbl.Columns.Contains(n) Then str &= IIf(str.Trim = "", f, ", " & f)
                 ' Last entry; fl is not advanced after it.
                 CheckFieldinTemplate(fl, FieldType.Numero, n, HeaderId, r, 0)

@@ -62,6 +62,7 @@ Partial Public Class CLS_ComprobanteDAO
             .AcuseCancelado = If(Text(Row, "AcuseCancelado") = "", Nothing, Text(Row, "AcuseCancelado"))
             .EstadoPagado = CInt(Number(Row, "EstadoPagado")) : .EstatusCancelacion = CType(CInt(Number(Row, "EstatusCancelacion")), CLS_ComprobanteInfo.eEstatusCancelacion)
             .PSECFDICAN = CInt(Number(Row, "PSECFDICAN")) : .FolioCancelacion = CStr(CLng(Number(Row, "FolioCancelacion"))) : .IDCliente = CInt(Number(Row, "IDCliente"))
+            .OpearationIdRefacturado = CInt(Number(Row, "OpearationIdRefacturado"))
         End With
         Return info
     End Function

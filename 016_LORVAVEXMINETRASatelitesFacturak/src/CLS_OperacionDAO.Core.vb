@@ -205,7 +205,7 @@ Partial Public Class CLS_OperacionDAO
         New String() {"IsCancelled", "int"}, New String() {"CancelledOn", "datetime"}, New String() {"IsCancelledonSAT", "int"}, New String() {"CancelledOnSAT", "datetime"},
         New String() {"FolioFiscalOrig", "nvarchar(50)"}, New String() {"SerieFolioFiscalOrig", "nvarchar(50)"}, New String() {"FechaFolioFiscalOrig", "datetime"},
         New String() {"MontoFolioFiscalOrig", "decimal(18,6)"}, New String() {"ComprobanteBookId", "int"}, New String() {"ComprobanteId", "int"}, New String() {"FechaTimbrado", "datetime"},
-        New String() {"InvoiceDate", "datetime"}, New String() {"cxcFolioPoliza", "nvarchar(50)"}, New String() {"cxcFolioPolizaCanc", "nvarchar(50)"},
+        New String() {"InvoiceDate", "datetime"}, New String() {"cxcFolioPoliza", "nvarchar(50)"}, New String() {"cxcFolioPolizaCanc", "nvarchar(50)"}, New String() {"FHAFacturaOriginalRefact", "datetime"},
         New String() {"UsoCFDI", "nvarchar(10)"}, New String() {"RegimenFiscalReceptor", "nvarchar(10)"}, New String() {"NumCtaPago", "nvarchar(50)"},
         New String() {"Observaciones5", "nvarchar(1000)"}, New String() {"ISHimporte", "decimal(18,6)"}, New String() {"ExtraNumerico1", "decimal(18,6)"},
         New String() {"ExtraNumerico2", "decimal(18,6)"}, New String() {"ExtraNumerico3", "decimal(18,6)"}, New String() {"PeriodicidadSAT", "nvarchar(10)"},

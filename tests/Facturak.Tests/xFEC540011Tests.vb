@@ -51,9 +51,15 @@ Public Class xFEC540011Tests
             End Sub)
     End Sub
 
-    ''' <summary>F25: Copiar Documento takes one checked invoice of the month shown (its name, in the period list) and refuses two.</summary>
+    ''' <summary>
+    ''' F25: Copiar Documento, in a configuration of version 5.0, takes one checked 4.0 invoice of the month shown and refuses
+    ''' two; the invoice taken is reissued: its copy stamped as a new comprobante, and a second copy refused.
+    ''' </summary>
     <Fact>
-    Public Sub CopyDocumentTakesOneInvoiceOfTheMonthShown()
+    Public Sub CopyDocumentReissuesOneInvoiceOfTheMonthShown()
+        ' The invoices' customer, in the customers' book that the reissue reads.
+        Dim Customers As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.Client
+        If Customers.GetClient("XAXX010101000") Is Nothing Then Customers.Save(New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_ClientInfo With {.RFC = "XAXX010101000", .RazonSocial = "PUBLICO EN GENERAL"})
         OnStamped(
             Sub(Issued)
                 OnChecked(Issued, Nothing,
@@ -62,9 +68,17 @@ Public Class xFEC540011Tests
                         Assert.Contains("sólo puede seleccionar un Comprobante", Answers.Texts.Last())
                         Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
                         Selection.SelectRow(Listed(Screen).Rows.IndexOf(Row(Screen, Issued(0))), True)
+                        Dim Before = Listed(Screen).Rows.Cast(Of DataRow)().Select(Function(r) r("UUID").ToString()).ToList()
                         CType(xFoliosTests.Part(Screen, "bbtFacturaEstandarAgregarEditar"), DevExpress.XtraBars.BarItem).PerformClick()
-                        Assert.True(Answers.Texts.Count = 3, String.Join("|", Answers.Texts))
-                    End Sub)
+                        Assert.True(Answers.Texts.Count = 4 AndAlso Answers.Texts.Last().StartsWith("Se han generado"), String.Join("|", Answers.Texts))
+                        Dim Copy = New CLS_ComprobanteBAL().GetComprobante(Listed(Screen).Rows.Cast(Of DataRow)().Select(Function(r) r("UUID").ToString()).Except(Before).Single().ToUpperInvariant())
+                        Assert.Contains(String.Format("UUID=""{0}""", Copy.UUID), Copy.CFDXML)
+                        Assert.Equal(Issued(0).Total, Copy.Total)
+                        Selection.ClearSelection()
+                        Selection.SelectRow(Listed(Screen).Rows.IndexOf(Row(Screen, Copy)), True)
+                        CType(xFoliosTests.Part(Screen, "bbtFacturaEstandarAgregarEditar"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Assert.Contains("ya fue previamente refacturado", Answers.Texts.Last())
+                    End Sub, LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CINCO)
             End Sub)
     End Sub
 
@@ -130,11 +144,12 @@ Public Class xFEC540011Tests
     ''' books themselves there, where from 4.0 on it lists only the comprobantes of operations), lists the month, checks the
     ''' given comprobantes and runs the action, answering message boxes and filling other dialogs with Fill.
     ''' </summary>
-    Friend Shared Sub OnChecked(ByVal Issued As IEnumerable(Of CLS_ComprobanteInfo), ByVal Fill As Action(Of Form), ByVal Action As Action(Of Form, xFEC840011Tests.ScreenAnswers))
+    Friend Shared Sub OnChecked(ByVal Issued As IEnumerable(Of CLS_ComprobanteInfo), ByVal Fill As Action(Of Form), ByVal Action As Action(Of Form, xFEC840011Tests.ScreenAnswers),
+                                Optional ByVal Version As LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI32)
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Config = gGeneralConfig
         gGeneralConfig = New CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
-        gGeneralConfig.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI32
+        gGeneralConfig.CFDVersion = Version
         Try
             Using Answers As New xFEC840011Tests.ScreenAnswers(Fill), Screen As Form = FacturakStart.OpenScreen("xFEC540011")
                 Screen.Show()

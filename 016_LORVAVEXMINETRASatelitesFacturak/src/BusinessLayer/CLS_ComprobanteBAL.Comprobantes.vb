@@ -43,6 +43,7 @@ Namespace BusinessLayer
             Public Property AcuseCancelado As String
             Public Property ReceptorResponse As String
             Public Property IDCliente As Integer
+            Public Property OpearationIdRefacturado As Integer
         End Class
 
         Private m_ConnectionString As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
@@ -81,7 +82,8 @@ Namespace BusinessLayer
                 .CancelledOn = Info.CancelledOn, .EmisorRFC = Info.EmisorRFC, .EmisorName = Info.EmisorName, .ReceptorRFC = Info.ReceptorRfc,
                 .ReceptorName = Info.ReceptorName, .SubTotal = Info.SubTotal, .IVA = Info.Iva, .Total = Info.Total, .Moneda = Info.Moneda, .Paridad = Info.Paridad,
                 .IsCancelledSAT = If(Info.isCancelledSAT, 1, 0), .CancelledOnSAT = Info.CancelledOnSAT, .EstatusCancelacion = Info.EstatusCancelacion,
-                .AcuseCancelado = Info.AcuseCancelado, .IDCliente = Info.IDCliente, .ReceptorResponse = Info.ReceptorResponse}, Info.Id)
+                .AcuseCancelado = Info.AcuseCancelado, .IDCliente = Info.IDCliente, .ReceptorResponse = Info.ReceptorResponse,
+                .OpearationIdRefacturado = Info.OpearationIdRefacturado}, Info.Id)
             Info.ComprobanteBookId = DataLayer.BookId(ConnectionString, entity.BookName)
             Return Info.Id
         End Function

@@ -32,7 +32,7 @@ Namespace BusinessLayer
             {"eConfigGral", {"CveCtaIva16", "CveCtaIvaTrasladado", "CveCtaIvaTrasladado16", "AfectaIVAenPagosCxC", "AfectaIVAenChequesCxP", "FacturasAPolizasDolares",
                              "CveCtaDolaresComplem", "CveCtaUtilidadPerdidaDolares", "CveCtaUtilidadUSD", "CveCtaPerdidaUSD", "CxCContabilizaCtasOrden", "CtaDevengarOrden",
                              "CtaBancoOrden", "CtaClienteOrden"}},
-            {"Seguros", {"Cve_Movto", "Forma_Pago"}},
+            {"Seguros", {"Cve_Movto", "Forma_Pago"}}, {"xFEC540011", {"ArquitecturaSTR", "MetodoSTR"}},
             {"eClient", {"RFC", "CveCtaContable"}},
             {"ePoliza", {"CveCtaContable", "NumReferencia", "#Cargo", "#Credito", "SerieReferencia"}},
             {CLS_CatalogosDAO.m_BookNamePrefixFormaPago, {"Clave", "Descripcion"}},
@@ -61,11 +61,15 @@ Namespace BusinessLayer
         End Function
 
         ''' <summary>
-        ''' Después de crear los libros: los campos de las sucursales, los libros de pagos, los tipos de addenda, el renglón del IVA (impuesto 2) y
-        ''' los componentes que lista la configuración de la ventana de recibidas (xFEC100010).
+        ''' Después de crear los libros: los campos de las sucursales, los libros de pagos, los tipos de addenda, el renglón del IVA (impuesto 2),
+        ''' los componentes que lista la configuración de la ventana de recibidas (xFEC100010) y el documento 1 de la paramétrica de
+        ''' contabilización de las refacturas (xFEC540011), sin paramétrica.
         ''' </summary>
         Public Shared Sub VerifyDefaultData()
             Call New CLS_SucursalDAO().CheckFields()
+            If New CLS_BookDataset("xFEC540011", "NUM_DOC = 1").HeaderTable.Rows.Count = 0 Then
+                Functions.InsertinBook("xFEC540011", New List(Of CLS_FieldValues) From {New CLS_FieldValues("ArquitecturaSTR", ""), New CLS_FieldValues("MetodoSTR", "")}, Nothing)
+            End If
             Complementos.CLS_RecepcionPagosBAL.VerificaLibrosDePago()
             CLS_AddendaTypeBAL.VerifyData()
             If New CLS_BookDataset("spd_Impuesto_Select", "tin_ImpuestoId = 2").HeaderTable.Rows.Count = 0 Then
