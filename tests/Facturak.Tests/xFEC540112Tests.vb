@@ -10,10 +10,18 @@ Public Class xFEC540112Tests
         Return Screen.GetType().GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Screen)
     End Function
 
+    ''' <summary>The payments series PAG beside the invoices' ones, as the user keeps it: the month's payment lookups name its book.</summary>
+    Private Shared Sub KeepPaymentsSeries()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        If New CLS_SerieBAL().GetSeriesBySerie("PAG") Is Nothing Then FC210010Tests.OperationsSerie("PAG", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id)
+    End Sub
+
     ''' <summary>F28: the month's button lists the comprobantes issued that month, with their UUID as the key of their payments.</summary>
     <Fact>
     Public Sub TheMonthButtonListsTheComprobantesIssuedThatMonth()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        KeepPaymentsSeries()
         Dim Uuid As String = Guid.NewGuid().ToString().ToUpper()
         Call New CLS_ComprobanteBAL().Save(New CLS_ComprobanteInfo With {.FolioSeries = "RV", .FolioNumber = "7", .UUID = Uuid, .InvoiceDate = Today,
                                            .ReceptorRfc = "XAXX010101000", .ReceptorName = "PUBLICO EN GENERAL", .Total = 1160, .Email = "cliente@example.com"})
@@ -36,6 +44,7 @@ Public Class xFEC540112Tests
         Dim Rfc As String = "VTA" & (Now.Ticks Mod 1000000).ToString("000000") & "AB1"
         Dim Issued = xFEC540011Tests.IssueTwo()
         Issued.ForEach(Sub(c) c.ReceptorRfc = Rfc)
+        KeepPaymentsSeries()
         xFEC510010Tests.FromOperations(Issued)
         Dim Folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(Folder)
