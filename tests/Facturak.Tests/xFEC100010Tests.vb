@@ -62,7 +62,8 @@ Public Class xFEC100010Tests
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
         Dim Facturas As CLS_SerieInfo = FC210010Tests.OperationsSerie("RDUP", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
-        Dim Pagos As CLS_SerieInfo = FC210010Tests.OperationsSerie("RPAG", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id)
+        ' The payments series PAG, as the user keeps it: the month lists' payment lookups name its book.
+        Dim Pagos As CLS_SerieInfo = If(New CLS_SerieBAL().GetSeriesBySerie("PAG"), FC210010Tests.OperationsSerie("PAG", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id))
         Dim Folio As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook(Facturas.BookId, New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {
             New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("RFC", "XAXX010101000"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("RazonSocial", "PUBLICO EN GENERAL"),
             New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("CodigoPostal", "42501"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("IsGenerated", 0),
