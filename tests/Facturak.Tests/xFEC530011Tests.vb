@@ -11,16 +11,22 @@ Public Class xFEC530011Tests
             Dim View = CType(xFoliosTests.Part(Screen, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView)
             View.FocusedRowHandle = 0
             Dim Id As Integer = CInt(View.GetRowCellValue(0, "Id"))
-            Dim Rows = CType(xFoliosTests.Part(Screen, "GridControl1"), Control).Controls.OfType(Of DataGridView)().Single()
-            Dim Design As Integer = Rows.Columns.OfType(Of DataGridViewButtonColumn)().First().Index
-            GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Rows, {New DataGridViewCellEventArgs(Design, 0)})
-            Using Designer As xFERV00010 = Application.OpenForms.OfType(Of xFERV00010)().Single()
-                xFoliosTests.Part(Designer, "GuardarSimpleButton").PerformClick()
-            End Using
-            Dim Saved = New CLS_TipoComprobanteBAL().GetTiposComprobanteWithReportTable().Select("Id = " & Id).Single()
-            Assert.StartsWith("Reporte-", CStr(Saved("File")))
-            Assert.Equal("Por Omisión", Saved("ReportType"))
-            Assert.False(String.IsNullOrEmpty(CStr(Saved("ReportFileBinary"))))
+            ' The type's layout is put back afterwards: the previews of later tests print with the type's own layout.
+            Dim Before = New CLS_TipoComprobanteBAL().GetTipoComprobante(Id)
+            Try
+                Dim Rows = CType(xFoliosTests.Part(Screen, "GridControl1"), Control).Controls.OfType(Of DataGridView)().Single()
+                Dim Design As Integer = Rows.Columns.OfType(Of DataGridViewButtonColumn)().First().Index
+                GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Rows, {New DataGridViewCellEventArgs(Design, 0)})
+                Using Designer As xFERV00010 = Application.OpenForms.OfType(Of xFERV00010)().Single()
+                    xFoliosTests.Part(Designer, "GuardarSimpleButton").PerformClick()
+                End Using
+                Dim Saved = New CLS_TipoComprobanteBAL().GetTiposComprobanteWithReportTable().Select("Id = " & Id).Single()
+                Assert.StartsWith("Reporte-", CStr(Saved("File")))
+                Assert.Equal("Por Omisión", Saved("ReportType"))
+                Assert.False(String.IsNullOrEmpty(CStr(Saved("ReportFileBinary"))))
+            Finally
+                Call New CLS_TipoComprobanteBAL().SaveReportLayout(Before, If(Before.Report, String.Empty))
+            End Try
         End Using
     End Sub
 
