@@ -83,7 +83,8 @@ Public Class xFEC100010Tests
                                                                                               .NumParcialidad = "1", .ImpSaldoAnt = "116.00", .ImpPagado = "116.00", .ImpSaldoInsoluto = "0.00"})
                 Dim Pago As CLS_OperacionInfo = Payments.CreateOperacionPago("42501", "XAXX010101000", "PUBLICO EN GENERAL", "", "", "", "", Pagos, "", "616", "42501")
                 Dim Receipt As CLS_ComprobanteInfo = Payments.CreateCfdWithLorvavexLibrary2(Pago, Payments.ConvertPagotoCFDPago40(New List(Of EntityObjects.Complementos.CLS_Pago) From {Payment}), Nothing)
-                Payments.UpdatePagoGen(Payments.Save(New List(Of EntityObjects.Complementos.CLS_Pago) From {Payment}), Receipt.Id, Receipt.ComprobanteBookId, Pago.Id)
+                Dim PaymentId As Integer = Payments.Save(New List(Of EntityObjects.Complementos.CLS_Pago) From {Payment})
+                Payments.UpdatePagoGen(PaymentId, Receipt.Id, Receipt.ComprobanteBookId, Pago.Id)
 
                 Using Screen As New xFEC1000110, Answers As New xFoliosTests.Answers
                     Screen.Show()
@@ -100,6 +101,8 @@ Public Class xFEC100010Tests
                     Assert.Contains("TipoRelacion=""04""", Xml)
                     Assert.Contains(String.Format("<cfdi:CfdiRelacionado UUID=""{0}""", Receipt.UUID), Xml)
                 End Using
+                ' The payment is suppressed afterwards, so that it stays out of the prepayments' payments, which share its operation numbers.
+                Payments.SuprimirPago(PaymentId, False)
             End Sub)
     End Sub
 

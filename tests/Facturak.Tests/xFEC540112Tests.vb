@@ -92,7 +92,6 @@ Public Class xFEC540112Tests
                 Functions.InsertinBook("iProjectVariables", New List(Of CLS_FieldValues) From {New CLS_FieldValues("ModuleId", "BDBan.Operacion"), New CLS_FieldValues("Name", Variable.Item1),
                                                                                              New CLS_FieldValues("NumeroValue", Variable.Item2)}, Nothing)
             Next
-            FC210010Tests.OperationsSerie("PAG", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id)
             gGeneralConfig.CxCContabilizaAutomatica = True
             gGeneralConfig.SeEnviaAlGenerar = True
             Try

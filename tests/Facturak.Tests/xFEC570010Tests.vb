@@ -14,9 +14,11 @@ Public Class xFEC570010Tests
         ' The list goes by the client's RFC in the CFDI 4.0 configuration (the versions before 3.3 go by series).
         Dim Configuration As New CLS_GeneralConfigBAL
         Dim Config = Configuration.GetGeneralConfig()
+        Dim Before = Config.CFDVersion
         Config.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
         Configuration.Save(Config)
         gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+        Try
         Dim Uuid As String = Guid.NewGuid().ToString().ToUpper()
         Dim Rfc As String = "CXC" & Uuid.Substring(0, 6) & "AB1"
         Call New CLS_ComprobanteBAL().Save(New CLS_ComprobanteInfo With {.FolioSeries = "CX", .FolioNumber = "7", .UUID = Uuid, .InvoiceDate = Today,
@@ -42,6 +44,11 @@ Public Class xFEC570010Tests
             Assert.Equal(Uuid, Comprobante.UUID)
             Assert.Empty(Answers.Texts)
         End Using
+        Finally
+            Config.CFDVersion = Before
+            Configuration.Save(Config)
+            gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+        End Try
     End Sub
 
     ''' <summary>

@@ -22,7 +22,8 @@ Namespace BusinessLayer
             Public Property FechaTimbrado As Date
             Public Property OperationType As Integer
             Public Property SerieId As Integer
-            Public Property OperationBookId As Integer
+            ''' <summary>Nothing (NULL) for a comprobante with no operation, as the month lists' operation books expect.</summary>
+            Public Property OperationBookId As Integer?
             Public Property OperationId As Integer
             Public Property IsSent As Integer
             Public Property Email As String
@@ -77,7 +78,7 @@ Namespace BusinessLayer
                 .FolioSeries = Info.FolioSeries, .FolioNumber = CInt(Val(If(Info.FolioNumber, "0"))), .FolioApprovalNumber = Info.FolioApprovalNumber,
                 .FolioApprovalYear = Info.FolioApprovalYear, .CertificateSerialNumber = Info.CertificateSerialNumber, .OriginalString = Info.OriginalString,
                 .DigitalSeal = Info.DigitalSeal, .CFDXML = Info.CFDXML, .Version = Info.Version, .UUID = Info.UUID, .InvoiceDate = Info.InvoiceDate,
-                .FechaTimbrado = Info.FechaTimbrado, .OperationType = Info.OperationType, .SerieId = Info.SerieId, .OperationBookId = Info.OperationBookId,
+                .FechaTimbrado = Info.FechaTimbrado, .OperationType = Info.OperationType, .SerieId = Info.SerieId, .OperationBookId = If(Info.OperationBookId > 0, Info.OperationBookId, New Integer?()),
                 .OperationId = Info.OperationId, .IsSent = If(Info.IsSent, 1, 0), .Email = Info.Email, .IsCancelled = If(Info.IsCancelled, 1, 0),
                 .CancelledOn = Info.CancelledOn, .EmisorRFC = Info.EmisorRFC, .EmisorName = Info.EmisorName, .ReceptorRFC = Info.ReceptorRfc,
                 .ReceptorName = Info.ReceptorName, .SubTotal = Info.SubTotal, .IVA = Info.Iva, .Total = Info.Total, .Moneda = Info.Moneda, .Paridad = Info.Paridad,
