@@ -199,17 +199,22 @@ Public Class xFEC540011Tests
             Sub()
                 xFEC500010Tests.WithStamping(
                     Sub()
-                        Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
-                            Screen.Show()
-                            Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
-                            Dim Selection = CType(Screen.GetType().GetField("mGridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                            Folios.ForEach(Sub(f) Selection.SelectRow(Pending.FindIndex(Function(r) CStr(r("Serie")) = "STA" AndAlso CInt(r("Folio")) = f), True))
-                            CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
-                            Assert.Equal("La transacción finalizó.", Answers.Texts.Single())
-                        End Using
+                        StampOnScreen("STA", Folios)
                         Action(Folios.Select(Function(f) New CLS_ComprobanteBAL().GetComprobante("STA", f)).ToList())
                     End Sub)
             End Sub)
+    End Sub
+
+    ''' <summary>The pending operations Folios of series Serie, checked in the stamping screen (xFEC500010) and stamped with its button.</summary>
+    Friend Shared Sub StampOnScreen(ByVal Serie As String, ByVal Folios As List(Of Integer))
+        Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
+            Screen.Show()
+            Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
+            Dim Selection = CType(Screen.GetType().GetField("mGridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+            Folios.ForEach(Sub(f) Selection.SelectRow(Pending.FindIndex(Function(r) CStr(r("Serie")) = Serie AndAlso CInt(r("Folio")) = f), True))
+            CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
+            Assert.Equal("La transacción finalizó.", Answers.Texts.Single())
+        End Using
     End Sub
 
     ''' <summary>

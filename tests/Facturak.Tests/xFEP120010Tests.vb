@@ -48,14 +48,7 @@ Public Class xFEP120010Tests
             Sub()
                 xFEC500010Tests.WithStamping(
                 Sub()
-                    Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
-                        Screen.Show()
-                        Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridFacturas"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
-                        Dim Selection = CType(Screen.GetType().GetField("mGridSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                        Folios.ForEach(Sub(f) Selection.SelectRow(Pending.FindIndex(Function(r) CStr(r("Serie")) = "SRN" AndAlso CInt(r("Folio")) = f), True))
-                        CType(xFoliosTests.Part(Screen, "btnVistaPrevia"), DevExpress.XtraBars.BarItem).PerformClick()
-                        Assert.Equal("La transacción finalizó.", String.Join("|", Answers.Texts))
-                    End Using
+                    xFEC540011Tests.StampOnScreen("SRN", Folios)
                     Uuids = Folios.Select(Function(f) New CLS_OperacionBAL().GetOperacion(Serie, f).UUID).ToList()
                     ' Each sender's dialog is validated as the user does, its messages answered.
                     Dim Seen As New HashSet(Of Form)
