@@ -22,15 +22,7 @@ Public Class xFEC500210Tests
                     Screen.Show()
                     Application.DoEvents()
                     Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
-                    Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
-                    Dim Row As Integer = Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CStr(r("Serie")) = "PFH" AndAlso CInt(r("NUM_DOC")) = Folio)
-                    Assert.True(Row >= 0)
-                    Dim Selection = CType(Screen.GetType().GetField("TempGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                    Selection.SelectRow(Row, True)
-                    CType(xFoliosTests.Part(Screen, "DeleteBarLargeButtonItem"), DevExpress.XtraBars.BarItem).PerformClick()
-                    Assert.Equal("¿Confirma que desea eliminar la pre-factura seleccionada?", String.Join("|", Answers.Texts))
-                    Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
-                    Assert.DoesNotContain(Pending.Cast(Of DataRowView)(), Function(r) CStr(r("Serie")) = "PFH" AndAlso CInt(r("NUM_DOC")) = Folio)
+                    DeleteChecked(Screen, Answers, Function(r) CStr(r("Serie")) = "PFH" AndAlso CInt(r("NUM_DOC")) = Folio)
                 End Using
             End Sub)
         Assert.Equal(0, New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Folio).HeaderTable.Rows.Count)
@@ -279,5 +271,21 @@ Public Class xFEC500210Tests
             Return Answers.Texts
         End Using
     End Function
+
+    ''' <summary>
+    ''' Checks the pending pre-invoice Match of the screen's list, deletes it with the ribbon's button (its question
+    ''' answered) and checks that it leaves the list.
+    ''' </summary>
+    Friend Shared Sub DeleteChecked(ByVal Screen As Form, ByVal Answers As xFEC840011Tests.ScreenAnswers, ByVal Match As Func(Of DataRowView, Boolean))
+        Dim Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+        Dim Row As Integer = Pending.Cast(Of DataRowView)().ToList().FindIndex(Function(r) Match(r))
+        Assert.True(Row >= 0)
+        Dim Selection = CType(Screen.GetType().GetField("TempGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+        Selection.SelectRow(Row, True)
+        CType(xFoliosTests.Part(Screen, "DeleteBarLargeButtonItem"), DevExpress.XtraBars.BarItem).PerformClick()
+        Assert.Equal("¿Confirma que desea eliminar la pre-factura seleccionada?", String.Join("|", Answers.Texts))
+        Pending = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView)
+        Assert.DoesNotContain(Pending.Cast(Of DataRowView)(), Function(r) Match(r))
+    End Sub
 
 End Class
