@@ -242,7 +242,7 @@ Partial Public Class xFEC1130010
                                 If (String.IsNullOrEmpty(listaOperaciones(index).cxcFolioPoliza) OrElse listaOperaciones(index).cxcFolioPoliza = "0") Then
                                     Throw New Exception(String.Format("No se ha contabilizado la factura con folio: {0}", listaOperaciones(index).FolioNumber))
                                 ElseIf _saldo <= 0 Then
-                                    Throw New Exception("etiquetaCliente factura no tiene saldo pendiente por pagar.")
+                                    Throw New Exception("La factura no tiene saldo pendiente por pagar.")
                                 End If
 
                             Next

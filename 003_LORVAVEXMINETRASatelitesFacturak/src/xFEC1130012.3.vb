@@ -275,13 +275,13 @@ Partial Public Class xFEC1130012
                                         If Dr("IdDocumento") = NewPago.Documentos(m).IdDocumento Then
 
                                             If CDbl(DocRel.Documentos(m).ImpPagado) <> CDbl(NewPago.Documentos(m).ImpPagado) Then
-                                                Dr("ImpSaldoAnt") = CDbl(Dr("ImpSaldoAnt")) + Parcia
-                                                Dr("ImpSaldoInsoluto") = CDbl(Dr("ImpSaldoInsoluto")) + Parcia
+                                                Dr(gcSaldoAnt) = CDbl(Dr(gcSaldoAnt)) + Parcia
+                                                Dr(gcSaldoIns) = CDbl(Dr(gcSaldoIns)) + Parcia
 
                                                 For y = 0 To Me.ProcPagos(SavedFocus).Documentos.Count - 1
                                                     If Me.ProcPagos(SavedFocus).Documentos(y).IdDocumento = NewPago.Documentos(m).IdDocumento Then
-                                                        Me.ProcPagos(SavedFocus).Documentos(y).ImpSaldoAnt = CDbl(Dr("ImpSaldoAnt"))
-                                                        Me.ProcPagos(SavedFocus).Documentos(y).ImpSaldoInsoluto = CDbl(Dr("ImpSaldoInsoluto"))
+                                                        Me.ProcPagos(SavedFocus).Documentos(y).ImpSaldoAnt = CDbl(Dr(gcSaldoAnt))
+                                                        Me.ProcPagos(SavedFocus).Documentos(y).ImpSaldoInsoluto = CDbl(Dr(gcSaldoIns))
                                                         Exit For
                                                     End If
                                                 Next
@@ -302,16 +302,16 @@ Partial Public Class xFEC1130012
                                                 ' amount of 450 gives 50: this row's outstanding
                                                 ' balance rises by 50, and so do both balances on
                                                 ' later payments' rows.
-                                                Parcia = CDbl(Dr("ImpPagado")) - CDbl(NewPago.Documentos(m).ImpPagado) 'Por el ordenamiento de filas
+                                                Parcia = CDbl(Dr(gcImporte)) - CDbl(NewPago.Documentos(m).ImpPagado) 'Por el ordenamiento de filas
 
 
-                                                Dr("ImpPagado") = NewPago.Documentos(m).ImpPagado
-                                                Dr("ImpSaldoInsoluto") = CDbl(Dr("ImpSaldoInsoluto")) + Parcia
+                                                Dr(gcImporte) = NewPago.Documentos(m).ImpPagado
+                                                Dr(gcSaldoIns) = CDbl(Dr(gcSaldoIns)) + Parcia
 
                                                 For y = 0 To Me.ProcPagos(SavedFocus).Documentos.Count - 1
                                                     If Me.ProcPagos(SavedFocus).Documentos(y).IdDocumento = NewPago.Documentos(m).IdDocumento Then
-                                                        Me.ProcPagos(SavedFocus).Documentos(y).ImpSaldoAnt = CDbl(Dr("ImpSaldoAnt"))
-                                                        Me.ProcPagos(SavedFocus).Documentos(y).ImpSaldoInsoluto = CDbl(Dr("ImpSaldoInsoluto"))
+                                                        Me.ProcPagos(SavedFocus).Documentos(y).ImpSaldoAnt = CDbl(Dr(gcSaldoAnt))
+                                                        Me.ProcPagos(SavedFocus).Documentos(y).ImpSaldoInsoluto = CDbl(Dr(gcSaldoIns))
                                                         Exit For
                                                     End If
                                                 Next
@@ -402,17 +402,17 @@ Partial Public Class xFEC1130012
                                         If Dr("IdDocumento") = D.IdDocumento Then
                                             ' One earlier partial payment is gone, so the
                                             ' partiality number of later ones drops by one.
-                                            Dr("NumParcialidad") -= 1 'Por el ordenamiento de filas
-                                            Dr("ImpSaldoAnt") = CDbl(Dr("ImpSaldoAnt")) + Parcia
+                                            Dr(gcNumParcialidad) -= 1 'Por el ordenamiento de filas
+                                            Dr(gcSaldoAnt) = CDbl(Dr(gcSaldoAnt)) + Parcia
 
-                                            Dr("ImpSaldoInsoluto") += Parcia
+                                            Dr(gcSaldoIns) += Parcia
                                             ' Quitamos una
 
                                             For i = 0 To ProcPagos(Dr(Id_Pagos) - 1).Documentos.Count
                                                 If ProcPagos(Dr(Id_Pagos) - 1).Documentos(i).IdDocumento = D.IdDocumento Then
-                                                    ProcPagos(Dr(Id_Pagos) - 1).Documentos(i).NumParcialidad = CInt(Dr("NumParcialidad"))
-                                                    ProcPagos(Dr(Id_Pagos) - 1).Documentos(i).ImpSaldoAnt = CDbl(Dr("ImpSaldoAnt"))
-                                                    ProcPagos(Dr(Id_Pagos) - 1).Documentos(i).ImpSaldoInsoluto = CDbl(Dr("ImpSaldoInsoluto"))
+                                                    ProcPagos(Dr(Id_Pagos) - 1).Documentos(i).NumParcialidad = CInt(Dr(gcNumParcialidad))
+                                                    ProcPagos(Dr(Id_Pagos) - 1).Documentos(i).ImpSaldoAnt = CDbl(Dr(gcSaldoAnt))
+                                                    ProcPagos(Dr(Id_Pagos) - 1).Documentos(i).ImpSaldoInsoluto = CDbl(Dr(gcSaldoIns))
                                                     Exit For
                                                 End If
                                             Next
@@ -424,7 +424,7 @@ Partial Public Class xFEC1130012
 
                                         If Dr("IdDocumento") = D.IdDocumento Then
 
-                                            Parcia = Dr("ImpPagado")
+                                            Parcia = Dr(gcImporte)
                                             BorrarFila.Add(Dr)
 
                                             For i = 0 To ProcPagos(Ea - 1).Documentos.Count

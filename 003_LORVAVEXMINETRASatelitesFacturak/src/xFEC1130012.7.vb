@@ -28,6 +28,11 @@ Partial Public Class xFEC1130012
 
     ''' <summary>The column of the related documents that holds the id of their payment row.</summary>
     Private Const Id_Pagos As String = "UniqueId"
+    ''' <summary>The columns of the related documents with their balances, amount paid and partiality.</summary>
+    Private Const gcSaldoAnt As String = "ImpSaldoAnt"
+    Private Const gcSaldoIns As String = "ImpSaldoInsoluto"
+    Private Const gcImporte As String = "ImpPagado"
+    Private Const gcNumParcialidad As String = "NumParcialidad"
 
     ''' <summary>The UniqueId of the payment being changed and of the payment whose later partialities follow it.</summary>
     Private Ca As Integer

@@ -103,8 +103,9 @@ Public Class CLS_Interface2GuardataTests
     End Sub
 
     Private Shared Function SqlTable(ByVal ConnectionString As String, ByVal Book As String, ByVal IdgMaestra As Integer) As DataTable
-        Dim table As String = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar(String.Format("select m.tab_enc from dbconf_bloq b inner join dbmaestra m on b.cve_bloq = m.cve_bloq where b.des_bloq = '{0}'", Book), ConnectionString).ToString().Trim()
-        Return LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(String.Format("select * from {0} where IdgMaestra = {1}", table, IdgMaestra), ConnectionString)
+        Dim Database As New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject With {.ConnectionString = ConnectionString}
+        Dim table As String = Database.ExecuteScalar("select m.tab_enc from dbconf_bloq b inner join dbmaestra m on b.cve_bloq = m.cve_bloq where b.des_bloq = @Book", New Hashtable From {{"@Book", Book}}).ToString().Trim()
+        Return Database.ExecuteDatatable(String.Format("select * from {0} where IdgMaestra = @IdgMaestra", table), New Hashtable From {{"@IdgMaestra", IdgMaestra}})
     End Function
 
 End Class

@@ -53,7 +53,7 @@ Public Class xFEC500211Tests
             GeneralConfig.ImportProcessPrefacturas = Process
             Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
         End Try
-        Dim Saved As DataRow = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(String.Format("select RazonSocial, UsoCFDI from {0} where NUM_DOC = {1}", Book.HeaderTableName, NumDoc), Connection).Rows(0)
+        Dim Saved As DataRow = New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject With {.ConnectionString = Connection}.ExecuteDatatable(String.Format("select RazonSocial, UsoCFDI from {0} where NUM_DOC = @NumDoc", Book.HeaderTableName), New Hashtable From {{"@NumDoc", NumDoc}}).Rows(0)
         Assert.Equal({"Huésped Corregido", "G03"}, {CStr(Saved("RazonSocial")).Trim(), CStr(Saved("UsoCFDI")).Trim()})
         Assert.Equal("Huésped Corregido", Clientes.GetClienteByRfc("AAA010101AAA").RazonSocial)
     End Sub

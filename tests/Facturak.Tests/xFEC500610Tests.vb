@@ -1,5 +1,3 @@
-Imports LORVAVEX.PROCNASA.DataAccess
-
 ''' <summary>The payroll receipts of a branch (Forms.xFEC500610), over vFec_ReciboNomina and its returns.</summary>
 Public Class xFEC500610Tests
 
@@ -7,14 +5,15 @@ Public Class xFEC500610Tests
     <Fact>
     Public Sub ImportedReceiptsBecomeInvoices()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Connection As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
+        Dim Database As New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject With {.ConnectionString = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString}
         Dim Cliente As Integer = New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ClienteBAL().Save(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ClienteInfo With {.Rfc = "XAXX010101000", .RazonSocial = "EMPLEADO"})
         If New LORVAVEX.MINETRA.Satelites.Facturak.CLS_SucursalDAO().GetSucursales().Count = 0 Then LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook("eFact_Sucursales", New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Nombre", "Matriz"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Rfc", "EKU9003173C9")}, Nothing)
         Dim Recibos As New List(Of Integer)
         For Each n In {1, 2}
             Dim Recibo As Integer = CInt(Now.Ticks Mod 100000000) + n
-            SqlHelper.ExecuteNonQuery(String.Format("INSERT INTO Doc_Enc (NumDocto, IdSucursal, IdCliente, Fecha, Descripcion, Recibe, TasaIva) VALUES ({0}, 1, {1}, '2020-01-15', 'Anticipo', 'EMPLEADO', 16)", Recibo, Cliente), Connection)
-            SqlHelper.ExecuteNonQuery(String.Format("INSERT INTO Doc_Det (NumDocto, Partida, Concepto, ImporteDev) VALUES ({0}, 1, 'Quincena', 300), ({0}, 2, 'Quincena', {1})", Recibo, 100 * n), Connection)
+            Dim Values As New Hashtable From {{"@Recibo", Recibo}, {"@Cliente", Cliente}, {"@Importe", 100 * n}}
+            Database.ExecuteNonQuery("INSERT INTO Doc_Enc (NumDocto, IdSucursal, IdCliente, Fecha, Descripcion, Recibe, TasaIva) VALUES (@Recibo, 1, @Cliente, '2020-01-15', 'Anticipo', 'EMPLEADO', 16)", Values)
+            Database.ExecuteNonQuery("INSERT INTO Doc_Det (NumDocto, Partida, Concepto, ImporteDev) VALUES (@Recibo, 1, 'Quincena', 300), (@Recibo, 2, 'Quincena', @Importe)", Values)
             Recibos.Add(Recibo)
         Next
         Using Screen As Form = FacturakStart.OpenScreen("Forms.xFEC500610"), Answers As New xFEC840011Tests.ScreenAnswers()

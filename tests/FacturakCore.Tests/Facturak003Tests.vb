@@ -1,42 +1,36 @@
-Imports LORVAVEX.PROCNASA.DataAccess
 Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects
 
 ''' <summary>Reglas del núcleo en que descansan las pantallas de Facturak: comprobantes incompletos, cancelaciones pendientes ante el SAT y la empresa de un RFC.</summary>
 Public Class Facturak003Tests
     Implements IDisposable
 
-    Private ReadOnly BookKey As Integer
     Private ReadOnly m_Connection As String = Settings.Value("SystemConnectionString")
-
-    Public Sub New()
-        ' A month book of emitted comprobantes of its own, the active one of its name while the test runs.
-        BookKey = CInt(SqlHelper.ExecuteScalar("select isnull(max(CVE_BLOQ), 0) + 1000 from dbconf_bloq", m_Connection))
-        Database(m_Connection).ExecuteNonQuery("insert into dbconf_bloq (CVE_BLOQ, DES_BLOQ, DESCRIPCION, ESTATUS) values (@p0, 'eFact_Cfds203101', 'Comprobantes de prueba', 'A')", Parameters(BookKey))
-        Database(m_Connection).ExecuteNonQuery("insert into dbmaestra (CVE_BLOQ, TAB_ENC, TAB_DET) values (@p0, @p1, @p2)", Parameters(BookKey, "dbENC" & BookKey, "dbDET" & BookKey))
-        SqlHelper.ExecuteNonQuery(String.Format("create table dbENC{0} (NUM_DOC int not null primary key, CVE_BLOQ int not null default ({0}), FolioSeries nvarchar(50) null, FolioNumber nvarchar(50) null, " &
-                                                "UUID nvarchar(50) null, InvoiceDate datetime null, ReceptorRFC nvarchar(13) null, ReceptorName nvarchar(200) null, SubTotal float null, IVA float null, " &
-                                                "Total float null, IsCancelled int null, IsCancelledSAT int null)", BookKey), m_Connection)
-    End Sub
+    Private ReadOnly Saved As New List(Of CLS_ComprobanteInfo)
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Database(m_Connection).ExecuteNonQuery("delete from dbmaestra where CVE_BLOQ = @p0", Parameters(BookKey))
-        Database(m_Connection).ExecuteNonQuery("delete from dbconf_bloq where CVE_BLOQ = @p0", Parameters(BookKey))
-        Database(m_Connection).ExecuteNonQuery(String.Format("IF EXISTS (SELECT name FROM sysobjects WHERE name = @p0) DROP TABLE dbENC{0}", BookKey), Parameters("dbENC" & BookKey))
+        For Each Info In Saved
+            Dim table As String = New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA With {.ConnectionString = m_Connection}.GetHeaderTableName(Info.ComprobanteBookId)
+            Database(m_Connection).ExecuteNonQuery(String.Format("delete from {0} where NUM_DOC = @p0", table), Parameters(Info.Id))
+        Next
     End Sub
 
     <Fact>
     Public Sub SoloSeListanParaReintentarLosCanceladosQueElSatAunNoCancela()
-        For Each row In {({1, "PEND-0001", 1, 0}), ({2, "CANC-0002", 1, 1}), ({3, "VIGE-0003", 0, 0})}
-            Database(m_Connection).ExecuteNonQuery(String.Format("insert into dbENC{0} (NUM_DOC, FolioSeries, FolioNumber, UUID, InvoiceDate, ReceptorRFC, Total, IsCancelled, IsCancelledSAT) " &
-                                                                 "values (@p0, 'A', @p1, @p2, '2031-01-15', 'XAXX010101000', 116, @p3, @p4)", BookKey), Parameters(row(0), CStr(row(0)), row(1), row(2), row(3)))
+        ' Saved as the program saves them, in the month book of their date (eFact_Cfds203101, made with its year's books).
+        Dim Tag As String = Now.ToString("HHmmssfff")
+        For Each row In {({"PEND", True, False}), ({"CANC", True, True}), ({"VIGE", False, False})}
+            Dim Info As New CLS_ComprobanteInfo With {.FolioSeries = "A", .FolioNumber = "1", .UUID = row(0) & "-" & Tag, .InvoiceDate = New Date(2031, 1, 15),
+                .ReceptorRfc = "XAXX010101000", .Total = 116, .IsCancelled = row(1), .isCancelledSAT = row(2)}
+            Call New CLS_ComprobanteBAL With {.ConnectionString = m_Connection}.Save(Info)
+            Saved.Add(Info)
         Next
 
-        Dim pendientes As DataRow() = New CLS_ComprobanteBAL With {.ConnectionString = m_Connection}.GetCFDIsCanceladosPdtesSATTable().Select(String.Format("ComprobanteBookId = {0}", BookKey))
+        Dim pendientes As DataRow() = New CLS_ComprobanteBAL With {.ConnectionString = m_Connection}.GetCFDIsCanceladosPdtesSATTable().Select(String.Format("UUID like '%-{0}'", Tag))
 
         Dim pendiente As DataRow = Assert.Single(pendientes)
-        Assert.Equal("PEND-0001", pendiente("UUID").ToString())
-        Assert.Equal(1, CInt(pendiente("FolioComId")))
-        Assert.NotEqual(0, CInt(pendiente("ComprobanteBook")))
+        Assert.Equal("PEND-" & Tag, pendiente("UUID").ToString())
+        Assert.Equal(Saved(0).Id, CInt(pendiente("FolioComId")))
+        Assert.Equal(Saved(0).ComprobanteBookId, CInt(pendiente("ComprobanteBookId")))
     End Sub
 
     <Fact>

@@ -163,7 +163,7 @@ Public Class InterfaseTests
         Try
             gSystemConfig.InputDirectory = folder
             IO.File.WriteAllText(IO.Path.Combine(folder, "F1.dig"), String.Join("|", c))
-            IO.File.WriteAllText(IO.Path.Combine(folder, "F1.cpo"), "||1|PZA||P1|Producto|100|0|0|16|16|100|")
+            IO.File.WriteAllText(IO.Path.Combine(folder, "F1.CPO"), "||1|PZA||P1|Producto|100|0|0|16|16|100|")
             IO.File.WriteAllText(IO.Path.Combine(folder, "F2.dig"), String.Join("|", c))
             Call New DataLayer.Interfaces.CLS_InterfaseFenmerenDAO(connection).ImportDocuments()
 

@@ -48,7 +48,7 @@ Namespace DataLayer.Interfaces
                   ' The comparison ignores case, so both ".DIG" and ".dig" are taken.
                   If String.Compare(mFile.Extension, ".dig", True) = 0 Then
                     Dim mDigFile As String = mFile.FullName
-                    Dim mCPOFile As String = Replace(mFile.FullName, mFile.Extension, ".cpo")
+                    Dim mCPOFile As String = Replace(mFile.FullName, mFile.Extension, ".CPO")
                     Dim mCCEFile As String = Replace(mFile.FullName, mFile.Extension, ".com")
                     ' The header file and the line-item file must both exist; otherwise the file
                     ' goes to the error handler below. The .com file is optional.
