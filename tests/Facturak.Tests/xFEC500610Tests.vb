@@ -9,12 +9,13 @@ Public Class xFEC500610Tests
         Dim Cliente As Integer = New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ClienteBAL().Save(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ClienteInfo With {.Rfc = "XAXX010101000", .RazonSocial = "EMPLEADO"})
         If New LORVAVEX.MINETRA.Satelites.Facturak.CLS_SucursalDAO().GetSucursales().Count = 0 Then LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook("eFact_Sucursales", New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Nombre", "Matriz"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Rfc", "EKU9003173C9")}, Nothing)
         Dim Recibos As New List(Of Integer)
-        For Each n In {1, 2}
+        ' The third receipt is of another branch, up to the same date: branch 1's search leaves it out.
+        For Each n In {1, 2, 3}
             Dim Recibo As Integer = CInt(Now.Ticks Mod 100000000) + n
-            Dim Values As New Hashtable From {{"@Recibo", Recibo}, {"@Cliente", Cliente}, {"@Importe", 100 * n}}
-            Database.ExecuteNonQuery("INSERT INTO Doc_Enc (NumDocto, IdSucursal, IdCliente, Fecha, Descripcion, Recibe, TasaIva) VALUES (@Recibo, 1, @Cliente, '2020-01-15', 'Anticipo', 'EMPLEADO', 16)", Values)
+            Dim Values As New Hashtable From {{"@Recibo", Recibo}, {"@Cliente", Cliente}, {"@Importe", 100 * n}, {"@Sucursal", If(n = 3, 2, 1)}}
+            Database.ExecuteNonQuery("INSERT INTO Doc_Enc (NumDocto, IdSucursal, IdCliente, Fecha, Descripcion, Recibe, TasaIva) VALUES (@Recibo, @Sucursal, @Cliente, '2020-01-15', 'Anticipo', 'EMPLEADO', 16)", Values)
             Database.ExecuteNonQuery("INSERT INTO Doc_Det (NumDocto, Partida, Concepto, ImporteDev) VALUES (@Recibo, 1, 'Quincena', 300), (@Recibo, 2, 'Quincena', @Importe)", Values)
-            Recibos.Add(Recibo)
+            If n < 3 Then Recibos.Add(Recibo)
         Next
         Using Screen As Form = FacturakStart.OpenScreen("Forms.xFEC500610"), Answers As New xFEC840011Tests.ScreenAnswers()
             Screen.Show()
