@@ -27,6 +27,8 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
         Public Property BaseField As Integer
         ''' <summary>A FECHA field that holds an hour.</summary>
         Public Property HourType As Boolean
+        ''' <summary>Digits after the point of a NUMERO field's column (0 for a field of whole numbers).</summary>
+        Public Property Decimals As Integer = 6
 
         ''' <summary>
         ''' The SQL Server type of the column of the field.
@@ -34,7 +36,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
         Friend ReadOnly Property ColumnType As String
             Get
                 Select Case If(FieldType, String.Empty).Trim().ToUpperInvariant()
-                    Case "NUMERO" : Return "DECIMAL(18,6)"
+                    Case "NUMERO" : Return String.Format("DECIMAL(18,{0})", Decimals)
                     Case "FECHA" : Return "DATETIME"
                     Case "SINO" : Return "BIT"
                     Case Else : Return String.Format("NVARCHAR({0})", If(Length > 0 AndAlso Length <= 4000, CStr(Length), If(Length > 4000, "MAX", "255")))

@@ -360,7 +360,16 @@ Namespace BusinessLayer.Interfaces
             Dim timbre As CFDLib.Entities.TimbreFiscalDigitalEntity = New CFDLib.Bussines.FacturaHandler().GetTimbreFiscalDigital(document.OuterXml)
             Dim uuid As String = Row(ImportCFDXMLBAL.FieldsNames.UUID).ToString()
             Dim saved As DataTable = book.GetTable("UUID = @p0", uuid)
-            Return book.Save(New CLS_ComprobanteBAL.CLS_ComprobanteRow With {
+            ' Su operación, en la serie de los recibidos (RECIBIDOS, xFEC660010), por la que las solicitudes de cancelación del proveedor lo listan.
+            Dim serie As CLS_SerieInfo = SerieRecibidos()
+            Dim operacion As New CLS_OperacionInfo With {.Id = If(saved.Rows.Count = 0, 0, CInt(Val(saved.Rows(0)("OperationId").ToString()))), .FolioSerie = root.GetAttribute("Serie"),
+                .FolioNumber = root.GetAttribute("Folio"), .FechaFactura = CDate(root.GetAttribute("Fecha")), .InvoiceDate = CDate(root.GetAttribute("Fecha")), .UUID = uuid,
+                .Moneda = root.GetAttribute("Moneda"), .Subtotal = Val(root.GetAttribute("SubTotal")), .TotalIva = Val(Row("TotalImpuestosTrasladados").ToString()), .TotalImporte = Val(root.GetAttribute("Total"))}
+            operacion.Receptor.Rfc = Row("RfcReceptor").ToString() : operacion.Receptor.RazonSocial = Row("NombreReceptor").ToString()
+            Dim operaciones As New CLS_OperacionBAL()
+            operaciones.Save(serie, operacion)
+            operaciones.UpdateStatusGenerado(operacion)
+            Return book.Save(New CLS_ComprobanteBAL.CLS_ComprobanteRow With {.OperationType = serie.OperationType, .OperationBookId = serie.BookId, .OperationId = operacion.Id,
                 .FolioSeries = root.GetAttribute("Serie"), .FolioNumber = CInt(Val(root.GetAttribute("Folio"))), .CertificateSerialNumber = root.GetAttribute("NoCertificado"),
                 .DigitalSeal = root.GetAttribute("Sello"), .CFDXML = document.OuterXml, .Version = root.GetAttribute("Version"), .UUID = uuid,
                 .InvoiceDate = CDate(root.GetAttribute("Fecha")), .FechaTimbrado = If(timbre Is Nothing, Date.MinValue, timbre.FechaTimbrado),
@@ -368,6 +377,16 @@ Namespace BusinessLayer.Interfaces
                 .ReceptorRFC = Row("RfcReceptor").ToString(), .ReceptorName = Row("NombreReceptor").ToString(), .SubTotal = Val(root.GetAttribute("SubTotal")),
                 .IVA = Val(Row("TotalImpuestosTrasladados").ToString()), .Total = Val(root.GetAttribute("Total")), .Moneda = root.GetAttribute("Moneda"),
                 .Paridad = Val(root.GetAttribute("TipoCambio"))}, If(saved.Rows.Count = 0, 0, CInt(saved.Rows(0)("NUM_DOC"))))
+        End Function
+
+        ''' <summary>La serie de las operaciones de los CFD recibidos; la primera vez se crea con su libro, del tipo de los comprobantes recibidos.</summary>
+        Private Shared Function SerieRecibidos() As CLS_SerieInfo
+            Dim series As New CLS_SerieBAL()
+            If series.GetSeriesBySerie("RECIBIDOS") Is Nothing Then
+                Dim tipo As CLS_TipoComprobanteInfo = New CLS_TipoComprobanteBAL().FindBy(New CLS_TipoComprobanteInfo With {.CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Recibido})(0)
+                series.Save(New CLS_SerieInfo With {.Serie = "RECIBIDOS", .Rfc = String.Empty, .OperationType = tipo.Id}, True)
+            End If
+            Return series.GetSeriesBySerie("RECIBIDOS")
         End Function
 
         Public Function ImportCFD_MultiRFC(ByVal FilePath As String, ByVal FullName As String, ByVal Row As DataRow) As Boolean
