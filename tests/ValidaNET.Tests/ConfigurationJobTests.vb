@@ -18,6 +18,23 @@ Public Class ConfigurationJobTests
         Assert.Contains(Codes.Rows.Cast(Of DataRow)(), Function(r) CStr(r("Parameter")) = "CEA")
     End Sub
 
+    ''' <summary>V10 (AAJ2): the order set on the screen (Subir, Guardar) is the one saved and read back, the order the comprobantes' printing tries the rules in.</summary>
+    <Fact>
+    Public Sub PrintRuleOrderSetOnTheScreenIsSavedAndReadBack()
+        Dim Key As String = Guid.NewGuid().ToString("N")
+        For Each Name As String In {"A " & Key, "B " & Key}
+            Call New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_PrintRuleBAL().Save(New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_RuleInfo With {.Nombre = Name, .TemplateId = 1})
+        Next
+        Run({"admin", "admin", "AAJ2"}, Sub(Window)
+                                            Dim Part = Function(Name As String) Window.GetType().GetProperty(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Window)
+                                            Dim View = CType(Part("GridViewRules"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                            View.FocusedRowHandle = Enumerable.Range(0, View.RowCount).Single(Function(h) View.GetRowCellValue(h, "Nombre").ToString() = "B " & Key)
+                                            CType(Part("BarButtonItemUp"), DevExpress.XtraBars.BarItem).PerformClick()
+                                            CType(Part("BarButtonItemSave"), DevExpress.XtraBars.BarItem).PerformClick()
+                                        End Sub)
+        Assert.Equal({"B " & Key, "A " & Key}, New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_PrintRuleBAL().GetPrintRuleList().Select(Function(r) r.Nombre).Where(Function(n) n.EndsWith(Key)).ToArray())
+    End Sub
+
     ''' <summary>AAL: the assistant edits the CFD book, and its load reads the certificates (none: the CSD page shows) before it stops at the series' hidden table name.</summary>
     <Fact>
     Public Sub GeneralAssistantEditsTheCfdBookOfTheInstallRoutine()

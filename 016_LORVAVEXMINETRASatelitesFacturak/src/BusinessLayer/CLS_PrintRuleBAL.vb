@@ -21,18 +21,28 @@ Namespace BusinessLayer
             End Set
         End Property
 
-        ''' <summary>Las reglas guardadas, en el orden en que se dieron de alta.</summary>
+        ''' <summary>Ya grabó una regla: las siguientes que graba van cada una tras la anterior.</summary>
+        Private Grabo As Boolean
+
+        ''' <summary>Las reglas guardadas, en su orden (el de alta, o el que se grabó).</summary>
         Public Function GetPrintRuleList() As List(Of CLS_RuleInfo)
-            Return m_Book.GetAll("").Select(Function(row) ToRule(row)).ToList()
+            Return m_Book.GetAll("").OrderBy(Function(row) row.Orden).Select(Function(row) ToRule(row)).ToList()
         End Function
 
-        ''' <summary>Graba la regla (crea el libro la primera vez); una regla con el mismo nombre se reemplaza.</summary>
+        ''' <summary>
+        ''' Graba la regla (crea el libro la primera vez); una regla con el mismo nombre se reemplaza y conserva su lugar, salvo
+        ''' tras otra grabada por este objeto: al grabar una lista, las reglas quedan en el orden de la lista.
+        ''' </summary>
         Public Function Save(ByVal Rule As CLS_RuleInfo) As Integer
             Dim existing As CLS_PrintRuleRow = m_Book.GetAll("Nombre = @p0", Rule.Nombre).FirstOrDefault()
             Dim row As New CLS_PrintRuleRow With {.Nombre = Rule.Nombre, .TemplateId = Rule.TemplateId, .TemplateName = Rule.TemplateName,
                                                   .PrinterName = Rule.PrinterName, .Copias = Rule.Copias,
+                                                  .Orden = If(existing IsNot Nothing AndAlso Not Grabo, existing.Orden, m_Book.GetAll("").Select(Function(r) r.Orden).DefaultIfEmpty(0).Max() + 1),
                                                   .Condiciones = String.Join(vbLf, Rule.Rules.Select(Function(r) r.RuleFieldName & vbTab & r.RuleFieldValue))}
-            Return m_Book.SaveCreatingBook(row, If(existing Is Nothing, 0, existing.Id), "Reglas de impresión", "Condiciones")
+            Grabo = True
+            ' El libro, creado la primera vez o completado con las columnas que le falten (Orden).
+            m_Book.CreateBook("Reglas de impresión", "Condiciones")
+            Return m_Book.Save(row, If(existing Is Nothing, 0, existing.Id))
         End Function
 
         Private Shared Function ToRule(ByVal Row As CLS_PrintRuleRow) As CLS_RuleInfo
@@ -55,6 +65,7 @@ Namespace BusinessLayer
         Public Property PrinterName As String
         Public Property Copias As Integer
         Public Property Condiciones As String
+        Public Property Orden As Integer
     End Class
 
 End Namespace
