@@ -28,11 +28,12 @@ Public Class xFEC1170010
         CodigoComboBox.SelectedItem = _Config.CodeField
         ColumnaColumn.Items.AddRange(columns.ToArray())
 
-        ' One row for each field of the supplier that the load fills by name.
+        ' One row for each field of the supplier that the load fills by name; the RFC under strRFC, the name the load finds it by.
         For Each field As Reflection.PropertyInfo In GetType(CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_SupplierInfo).GetProperties()
             If field.Name = "Columnas" OrElse Not field.CanWrite Then Continue For
-            Dim bound As BindingField = _Config.BindingFieldsList.Find(Function(m) m.FieldName = field.Name)
-            CamposDataGridView.Rows.Add(field.Name, If(bound Is Nothing, String.Empty, bound.BindingFieldName))
+            Dim name As String = If(field.Name = "RFC", "strRFC", field.Name)
+            Dim bound As BindingField = _Config.BindingFieldsList.Find(Function(m) m.FieldName = name)
+            CamposDataGridView.Rows.Add(name, If(bound Is Nothing, String.Empty, bound.BindingFieldName))
         Next
     End Sub
 
@@ -44,6 +45,8 @@ Public Class xFEC1170010
         For Each row As DataGridViewRow In CamposDataGridView.Rows
             Dim column As String = If(CStr(row.Cells(1).Value), String.Empty)
             If column <> String.Empty Then _Config.BindingFieldsList.Add(New BindingField With {.FieldName = CStr(row.Cells(0).Value), .BindingFieldName = column})
+            ' The column of strRFC also fills the supplier's RFC.
+            If column <> String.Empty AndAlso CStr(row.Cells(0).Value) = "strRFC" Then _Config.BindingFieldsList.Add(New BindingField With {.FieldName = "RFC", .BindingFieldName = column})
         Next
         CLS_NHConfig_Info.SaveConfig(_Config)
         DialogResult = DialogResult.OK
