@@ -1,14 +1,17 @@
 ''' <summary>The import of CFD files with acknowledgements (xFEC610013) as the start opens it, over a folder of received CFDIs.</summary>
 Public Class xFEC610013Tests
 
-    ''' <summary>F41: Recargar cambios reloads the list with the imported status shown, and "Importar Facturak" moves the imported copy of the checked file to Eliminados.</summary>
+    ''' <summary>
+    ''' F41: Recargar cambios reloads the list with the imported status shown, and "Importar Facturak" moves the imported copy of the checked
+    ''' file to Eliminados and, with no imported folder configured, keeps its image under the program's folder, where the import copies.
+    ''' </summary>
     <Fact>
     Public Sub ImportFacturakTakesTheCheckedImportedFile()
         Dim Folder As String = Nothing
         CLS_ImportCFDTests.ImportFolder(Folder)
         Using Answers As New xFoliosTests.Answers, Import As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC610013"})
             gGeneralConfig.ImportInputDirectory = Folder
-            gGeneralConfig.ImportedDirectory = IO.Path.Combine(Folder, "Importados")
+            gGeneralConfig.ImportedDirectory = String.Empty
             gGeneralConfig.ValidateXMLforWebService = False
             Import.Show()
             CType(xFoliosTests.Part(Import, "ComboBoxStatus"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = LORVAVEX.MINETRA.Satelites.Facturak.FacturakService.eImportStatusCFD.ImportedPrevalidateStatusCode
@@ -24,6 +27,8 @@ Public Class xFEC610013Tests
             CType(xFoliosTests.Part(Import, "BarButtonItemSendAll"), DevExpress.XtraBars.BarItem).PerformClick()
             Assert.Contains("Los registros han sido actualizados satisfactoriamente", Answers.Texts)
             Assert.True(IO.File.Exists(IO.Path.Combine(IO.Path.GetDirectoryName(Copy), "Eliminados", IO.Path.GetFileName(Copy))))
+            Assert.StartsWith(AppDomain.CurrentDomain.BaseDirectory, Copy)
+            Assert.StartsWith(AppDomain.CurrentDomain.BaseDirectory, CStr(Imported("ImgAuthFile")))
         End Using
     End Sub
 

@@ -94,8 +94,16 @@ Namespace BusinessLayer.Interfaces
 
         Public Property CFDDirection As CLS_ComprobanteInfo.eCFDDirection
         Public Property ImportStatus As FacturakService.eImportStatusCFD
-        ''' <summary>Carpeta donde quedan los CFD importados (la que da la pantalla).</summary>
-        Public Property ProcessedDirectory As String = String.Empty
+        ''' <summary>Carpeta donde quedan los CFD importados: la que da la pantalla o, sin ella, TempPath.</summary>
+        Public Property ProcessedDirectory As String
+            Get
+                Return If(String.IsNullOrEmpty(_ProcessedDirectory), TempPath, _ProcessedDirectory)
+            End Get
+            Set(ByVal value As String)
+                _ProcessedDirectory = value
+            End Set
+        End Property
+        Private _ProcessedDirectory As String = String.Empty
         ''' <summary>Carpeta de los importados cuando la pantalla no da ninguna: la del programa.</summary>
         Public Property TempPath As String = AppDomain.CurrentDomain.BaseDirectory
         Public Property ValidarSoloEnSAT As Boolean = True
@@ -339,7 +347,7 @@ Namespace BusinessLayer.Interfaces
 
         ''' <summary>Guarda el XML de la fila como &lt;carpeta de importados&gt;\&lt;dirección&gt;\&lt;RFC emisor&gt;_&lt;UUID&gt;.xml.</summary>
         Public Overridable Function ImportCFD(ByVal UUID As String, ByVal RfcEmisor As String, ByVal Row As DataRow, ByVal Origen As String, ByVal IsInstalledNewHash As Boolean, ByVal Owner As Object) As Boolean
-            Dim folder As String = Path.Combine(If(String.IsNullOrEmpty(ProcessedDirectory), TempPath, ProcessedDirectory), CFDDirection.ToString())
+            Dim folder As String = Path.Combine(ProcessedDirectory, CFDDirection.ToString())
             Directory.CreateDirectory(folder)
             Dim target As String = Path.Combine(folder, String.Format("{0}_{1}.xml", RfcEmisor, If(String.IsNullOrEmpty(UUID), Row(ImportCFDXMLBAL.FieldsNames.IDIMPXML).ToString(), UUID)))
             File.WriteAllText(target, Row(DBFieldsColumns.ImportCFDXMLColumns.Xml).ToString(), System.Text.Encoding.UTF8)
@@ -379,12 +387,12 @@ Namespace BusinessLayer.Interfaces
                 .Paridad = Val(root.GetAttribute("TipoCambio"))}, If(saved.Rows.Count = 0, 0, CInt(saved.Rows(0)("NUM_DOC"))))
         End Function
 
-        ''' <summary>La serie de las operaciones de los CFD recibidos; la primera vez se crea con su libro, del tipo de los comprobantes recibidos.</summary>
+        ''' <summary>La serie de las operaciones de los CFD recibidos; la primera vez se crea con su libro, del tipo de los comprobantes recibidos y con los folios de las series de cancelación.</summary>
         Private Shared Function SerieRecibidos() As CLS_SerieInfo
             Dim series As New CLS_SerieBAL()
             If series.GetSeriesBySerie("RECIBIDOS") Is Nothing Then
                 Dim tipo As CLS_TipoComprobanteInfo = New CLS_TipoComprobanteBAL().FindBy(New CLS_TipoComprobanteInfo With {.CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Recibido})(0)
-                series.Save(New CLS_SerieInfo With {.Serie = "RECIBIDOS", .Rfc = String.Empty, .OperationType = tipo.Id}, True)
+                series.Save(New CLS_SerieInfo With {.Serie = "RECIBIDOS", .Rfc = String.Empty, .OperationType = tipo.Id, .FirstFolio = 1, .LastFolio = 1000000}, True)
             End If
             Return series.GetSeriesBySerie("RECIBIDOS")
         End Function
@@ -560,7 +568,7 @@ Namespace BusinessLayer.Interfaces
             If Row.Table.Columns.Contains(DBFieldsColumns.ImportCFDXMLColumns.Xml) AndAlso Not IsDBNull(Row(DBFieldsColumns.ImportCFDXMLColumns.Xml)) Then
                 Return MyBase.ImportCFD(If(Row.Table.Columns.Contains("UUID"), Row("UUID").ToString(), ""), If(Row.Table.Columns.Contains("RfcEmisor"), Row("RfcEmisor").ToString(), ""), Row, Origen, IsInstalledNewHash, Owner)
             End If
-            Dim folder As String = Path.Combine(If(String.IsNullOrEmpty(ProcessedDirectory), TempPath, ProcessedDirectory), CFDDirection.ToString())
+            Dim folder As String = Path.Combine(ProcessedDirectory, CFDDirection.ToString())
             Directory.CreateDirectory(folder)
             File.Copy(FileName, Path.Combine(folder, Path.GetFileName(FileName)), True)
             Return True
