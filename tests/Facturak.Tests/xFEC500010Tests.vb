@@ -57,15 +57,16 @@ Public Class xFEC500010Tests
         Return New CLS_CertificadoInfo With {.CetificateFileBytes = Certificate.GetEncoded(), .KeyFileBytes = Key.GetEncoded(), .Password = Password}
     End Function
 
-    ''' <summary>F01: a pending operation stamped with the company's active certificate is sealed, stamped by the PAC and recorded in the month's book; the operation is generated with the comprobante's UUID and folio, and the series' next folio advances.</summary>
+    ''' <summary>F01: a pending operation stamped with the company's active certificate is sealed, stamped by the PAC and recorded in the month's book, with the customer's use of CFDI, regime and postal code where the operation holds none; the operation is generated with the comprobante's UUID and folio, and the series' next folio advances.</summary>
     <Fact>
     Public Sub PendingOperationIsStampedWithTheActiveCertificate()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("TIM", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
-        Dim Folio As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "PUBLICO EN GENERAL"),
-                                                                                                  New CLS_FieldValues("CodigoPostal", "42501"), New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("numIVA", 16),
+        If New CLS_ClienteBAL().GetClienteByRfc("MOFY900516NL1") Is Nothing Then Call New CLS_ClienteBAL().Save(New CLS_ClienteInfo With {.Rfc = "MOFY900516NL1", .RazonSocial = "YESICA MORA FUENTES", .RegimenFiscalReceptor = "612", .UsoCFDI = "G03", .CodigoPostal = "62000"})
+        Dim Folio As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "MOFY900516NL1"), New CLS_FieldValues("RazonSocial", "YESICA MORA FUENTES"),
+                                                                                                  New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("numIVA", 16),
                                                                                                   New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE")},
                                                   New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 2), New CLS_FieldValues("ValorUnitario", 50),
                                                                                                                                  New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("IVA", 16)}})
@@ -86,6 +87,7 @@ Public Class xFEC500010Tests
                     Assert.Equal(New CLS_Book().GetId("eFact_Cfds" & Today.ToString("yyyyMM")), Comprobante.ComprobanteBookId)
                     Assert.Contains("<tfd:TimbreFiscalDigital ", Comprobante.CFDXML)
                     Assert.Contains(String.Format("UUID=""{0}""", Comprobante.UUID), Comprobante.CFDXML)
+                    Assert.Contains("DomicilioFiscalReceptor=""62000"" RegimenFiscalReceptor=""612"" UsoCFDI=""G03""", Comprobante.CFDXML)
                     Assert.Equal(CStr(Serie.NextFolio), Comprobante.FolioNumber)
                     Assert.Equal(116D, CDec(Comprobante.Total))
                     Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, Folio)

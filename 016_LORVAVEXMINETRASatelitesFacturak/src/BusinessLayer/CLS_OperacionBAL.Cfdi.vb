@@ -20,6 +20,17 @@ Namespace BusinessLayer
             ' El público en general, sin régimen ni uso dados, lleva el 616 y el S01, como en xFEC500210 y xFEC500213.
             Dim publico As Boolean = OperacionInfo.Receptor.Rfc = "XAXX010101000"
             Dim uso As String = If(String.IsNullOrEmpty(OperacionInfo.UsoCFDI), OperacionInfo.Receptor.UsoCFDI, OperacionInfo.UsoCFDI)
+            Dim cp As String = If(String.IsNullOrEmpty(OperacionInfo.Receptor.CodigoPostal), OperacionInfo.Receptor.DomicilioFical.CodigoPostal, OperacionInfo.Receptor.CodigoPostal)
+            Dim regimen As String = OperacionInfo.Receptor.RegimenFiscalReceptor
+            ' Lo que la operación no trae (uso, régimen, código postal) se toma del cliente en el catálogo de clientes.
+            If String.IsNullOrEmpty(uso) OrElse String.IsNullOrEmpty(regimen) OrElse String.IsNullOrEmpty(cp) Then
+                Dim cliente As CLS_ClienteInfo = New CLS_ClienteBAL().GetClienteByRfc(OperacionInfo.Receptor.Rfc, OperacionInfo.IDCliente)
+                If cliente IsNot Nothing Then
+                    If String.IsNullOrEmpty(uso) Then uso = cliente.UsoCFDI
+                    If String.IsNullOrEmpty(regimen) Then regimen = cliente.RegimenFiscalReceptor
+                    If String.IsNullOrEmpty(cp) Then cp = cliente.CodigoPostal
+                End If
+            End If
             Dim c As New Comprobante With {
                 .Serie = SerieInfo.Serie, .Folio = CStr(SerieInfo.NextFolio),
                 .Fecha = New Date(fecha.Year, fecha.Month, fecha.Day, Now.Hour, Now.Minute, Now.Second),
@@ -32,8 +43,8 @@ Namespace BusinessLayer
                 .Emisor = New ComprobanteEmisor With {.Rfc = EmisorRfc, .Nombre = EmisorNombre, .RegimenFiscal = RegimenFiscal},
                 .Receptor = New ComprobanteReceptor With {
                     .Rfc = OperacionInfo.Receptor.Rfc, .Nombre = OperacionInfo.Receptor.RazonSocial,
-                    .DomicilioFiscalReceptor = If(String.IsNullOrEmpty(OperacionInfo.Receptor.CodigoPostal), OperacionInfo.Receptor.DomicilioFical.CodigoPostal, OperacionInfo.Receptor.CodigoPostal),
-                    .RegimenFiscalReceptor = If(publico AndAlso String.IsNullOrEmpty(OperacionInfo.Receptor.RegimenFiscalReceptor), "616", OperacionInfo.Receptor.RegimenFiscalReceptor),
+                    .DomicilioFiscalReceptor = cp,
+                    .RegimenFiscalReceptor = If(publico AndAlso String.IsNullOrEmpty(regimen), "616", regimen),
                     .ResidenciaFiscal = NullIfEmpty(OperacionInfo.ResidenciaFiscal), .NumRegIdTrib = NullIfEmpty(OperacionInfo.NumRegIdTrib),
                     .UsoCFDI = If(publico AndAlso String.IsNullOrEmpty(uso), "S01", uso)}}
 
