@@ -113,4 +113,48 @@ Public Class xFEC590110Tests
             End Sub)
     End Sub
 
+    ''' <summary>F12: each invoice typed is listed with the balance of its own series and folio: two invoices of folio 1 in two series, each posted to the customer's account, show each its own total.</summary>
+    <Fact>
+    Public Sub TypedInvoicesShowTheBalanceOfTheirOwnSeries()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Names = {"SA", "SB"}.Select(Function(n) n & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper()).ToArray()
+        Dim Facturas As Integer = New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id
+        Dim Clientes As New CLS_ClienteBAL
+        If Clientes.FindBy(New CLS_ClienteInfo With {.Rfc = "XIA190128J61"}).Count = 0 Then
+            Clientes.Save(New CLS_ClienteInfo With {.Rfc = "XIA190128J61", .RazonSocial = "XENON INDUSTRIAL ARTICLES", .RegimenFiscalReceptor = "601", .CodigoPostal = "76343", .CveCtaContable = "1105-001"})
+        End If
+        If New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("eConfigGral", "NUM_DOC = 1").HeaderTable.Rows.Count = 0 Then Functions.InsertinBook("eConfigGral", New List(Of CLS_FieldValues) From {New CLS_FieldValues("CveCtaIva16", "2101-016")}, Nothing)
+        If New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_ProductoBAL().GetProductoByClaveIdentificacion("SERVICIO") Is Nothing Then Functions.InsertinBook("eProduct", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Code", "SERVICIO"), New CLS_FieldValues("Clave", "SERVICIO"), New CLS_FieldValues("CveCtaContable", "4101-001")}, Nothing)
+        If New CLS_SucursalDAO().GetSucursales().Count = 0 Then Functions.InsertinBook("eFact_Sucursales", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Nombre", "Matriz"), New CLS_FieldValues("Rfc", "EKU9003173C9")}, Nothing)
+        For i = 1 To 2
+            Functions.InsertinBook(FC210010Tests.OperationsSerie(Names(i - 1), Facturas).BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XIA190128J61"), New CLS_FieldValues("RazonSocial", "XENON INDUSTRIAL ARTICLES"),
+                New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "99"), New CLS_FieldValues("MetododePago", "PPD"), New CLS_FieldValues("TotalaPagar", 116 * i), New CLS_FieldValues("IVACalculado", 16 * i)},
+                New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", i), New CLS_FieldValues("ValorUnitario", 100), New CLS_FieldValues("Importe", 100 * i),
+                New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("Codigo", "SERVICIO"), New CLS_FieldValues("IVA", 16)}})
+        Next
+        Dim Sinf As Integer = gGeneralConfig.IdSINFProject
+        xFEC501010Tests.WithSerieOfUser(Names(0), Sub() xFEC501010Tests.WithSerieOfUser(Names(1), Sub() xFEC500010Tests.WithStamping(
+            Sub()
+                For Each Name In Names
+                    xFEC540011Tests.StampOnScreen(Name, New List(Of Integer) From {1})
+                    Call New Procesos.CLS_ContabilizaBAL().ContabilizaFactura("FC", New Procesos.CLS_ContabilizaBAL().ObtenInfoFACTURA(Name, 1))
+                Next
+                Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC590010")
+                    gGeneralConfig.IdSINFProject = 0
+                    Screen.GetType().GetProperty("SerieInfo").SetValue(Screen, FC210010Tests.OperationsSerie("PFNN", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "NOTAS DE CRÉDITO").Id))
+                    Screen.Show()
+                    Application.DoEvents()
+                    For Each Name In Names
+                        Find(Of Control)(Screen, "txtSerieDoc").Text = Name
+                        Find(Of Control)(Screen, "txtFolio").Text = "1"
+                        CType(Find(Of Control)(Screen, "btnAdd"), Button).PerformClick()
+                    Next
+                    Dim View = CType(Find(Of DevExpress.XtraGrid.GridControl)(Screen, "gridOperations").MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                    Assert.True(View.DataRowCount = 2, String.Join("|", Answers.Texts))
+                    Assert.Equal({116D, 232D}, Enumerable.Range(0, 2).Select(Function(h) CDec(View.GetRowCellValue(h, "Saldo"))))
+                End Using
+                gGeneralConfig.IdSINFProject = Sinf
+            End Sub)))
+    End Sub
+
 End Class

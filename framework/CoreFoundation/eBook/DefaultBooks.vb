@@ -175,6 +175,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks
         Public Property CveBusqueda1 As String = String.Empty
         Public Property CveBusqueda2 As String = String.Empty
         Public Property NumReferencia As String = String.Empty
+        Public Property SerieReferencia As String = String.Empty
         Public Property ReferenciaMovto As String = String.Empty
         Public Property CopaConceptoServicio As String = String.Empty
     End Class
@@ -382,10 +383,11 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
 
         ''' <summary>
         ''' Charges less credits of the account's movements that refer to the invoice's folio number (NumReferencia), given
-        ''' alone or after its series.
+        ''' alone or after its series (then only those of that series, SerieReferencia).
         ''' </summary>
         Public Function GetSaldoFactura(ByVal CveCtaContable As String, ByVal Folio As String, Optional ByVal FolioNumber As String = Nothing) As Decimal
-            Dim Movements = Book.FindAll("CveCtaContable = @p0 AND NumReferencia = @p1", CveCtaContable, If(FolioNumber, Folio))
+            Dim Movements = If(FolioNumber Is Nothing, Book.FindAll("CveCtaContable = @p0 AND NumReferencia = @p1", CveCtaContable, Folio),
+                               Book.FindAll("CveCtaContable = @p0 AND NumReferencia = @p1 AND SerieReferencia = @p2", CveCtaContable, FolioNumber, Folio))
             Return Movements.Sum(Function(m) m.Cargo - m.Credito)
         End Function
 

@@ -75,7 +75,7 @@ Namespace BusinessLayer.Procesos
                                  .AnioProceso = fecha.Year, .MesProceso = fecha.Month, .Estatus = "P", .EstatusDet = "0", .NumMovimiento = movimientos.Count + 1,
                                  .FechaMovto = Now, .CveCtaContable = cuenta, .CveDepartamento = "50", .Cargo = If(esCargo, importe * paridad, 0D),
                                  .Credito = If(esCargo, 0D, importe * paridad), .CveBusqueda1 = If(cancelada, "CAN", If(EsNota, "NC", "FAC")),
-                                 .CveBusqueda2 = referencia, .NumReferencia = texto(encabezado, "FolioNumber"), .ReferenciaMovto = concepto})
+                                 .CveBusqueda2 = referencia, .NumReferencia = texto(encabezado, "FolioNumber"), .SerieReferencia = texto(encabezado, "FolioSerie"), .ReferenciaMovto = concepto})
                          End Sub
 
             agrega(CveCtaCliente, numero(encabezado, "TotalaPagar"), True, "CLIENTE " & rfc)

@@ -61,6 +61,7 @@ Namespace BusinessLayer.Procesos
             Dim movimiento = MovimientoPagoCxC(CveCtaCliente, Cantidad, False, NumFactura, NumFacturaEncPol, Serie, FechaPoliza, FolioPoliza, IdCapturaPoliza, EsCancelacion,
                                                "CLIENTE PAGO DE FACTURA CXC " & UUID, If(NumMovimiento > 0, NumMovimiento, 2), ConceptoServicio, CveDepartamentoContable)
             movimiento.CveBusqueda2 = Serie & NumFactura
+            movimiento.SerieReferencia = Serie
             Return movimiento
         End Function
 

@@ -105,7 +105,7 @@ Namespace BusinessLayer.Complementos
                     .AnioProceso = Today.Year, .MesProceso = Today.Month, .Estatus = "P", .EstatusDet = "0", .NumMovimiento = movimientos.Count + 1,
                     .FechaMovto = Now, .CveCtaContable = texto(r, "CveCtaContable"), .CveDepartamento = texto(r, "CveDepartamento"),
                     .Cargo = CDec(Val(texto(r, "Credito"))), .Credito = CDec(Val(texto(r, "Cargo"))), .CveBusqueda1 = "CAN",
-                    .CveBusqueda2 = texto(r, "CveBusqueda2"), .NumReferencia = texto(r, "NumReferencia"), .ReferenciaMovto = texto(r, "ReferenciaMovto")})
+                    .CveBusqueda2 = texto(r, "CveBusqueda2"), .NumReferencia = texto(r, "NumReferencia"), .SerieReferencia = texto(r, "SerieReferencia"), .ReferenciaMovto = texto(r, "ReferenciaMovto")})
             Next
             polizas.Save(movimientos, Nothing)
             Return folio

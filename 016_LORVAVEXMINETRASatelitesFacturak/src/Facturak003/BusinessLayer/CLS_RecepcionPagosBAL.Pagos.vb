@@ -466,7 +466,7 @@ Namespace BusinessLayer.Complementos
                 Dim paridad As Decimal = If(String.IsNullOrEmpty(p.MonedaP) OrElse p.MonedaP = "MXN", 1D, Numero(p.TipoCambioP))
                 If paridad <= 0 Then paridad = 1D
                 Dim referencia As String = If(String.IsNullOrEmpty(p.NumOperacion), CStr(p.Id), p.NumOperacion)
-                Dim agrega = Sub(cuentaContable As String, importe As Decimal, cargo As Boolean, concepto As String, numReferencia As String)
+                Dim agrega = Sub(cuentaContable As String, importe As Decimal, cargo As Boolean, concepto As String, numReferencia As String, serieReferencia As String)
                                  If importe = 0 Then Return
                                  Dim esCargo As Boolean = cargo Xor Cancelacion
                                  movimientos.Add(New CLS_PolizaInfo With {
@@ -474,14 +474,14 @@ Namespace BusinessLayer.Complementos
                                      .AnioProceso = fecha.Year, .MesProceso = fecha.Month, .Estatus = "P", .EstatusDet = "0", .NumMovimiento = movimientos.Count + 1,
                                      .FechaMovto = Now, .CveCtaContable = cuentaContable, .CveDepartamento = "50", .Cargo = If(esCargo, Math.Round(importe * paridad, 2), 0D),
                                      .Credito = If(esCargo, 0D, Math.Round(importe * paridad, 2)), .CveBusqueda1 = If(Cancelacion, "CAN", "PAG"),
-                                     .CveBusqueda2 = referencia, .NumReferencia = numReferencia, .ReferenciaMovto = concepto})
+                                     .CveBusqueda2 = referencia, .NumReferencia = numReferencia, .SerieReferencia = serieReferencia, .ReferenciaMovto = concepto})
                              End Sub
-                agrega(cuentaBanco, Numero(p.Monto), True, "PAGO " & p.RFC, referencia)
+                agrega(cuentaBanco, Numero(p.Monto), True, "PAGO " & p.RFC, referencia, String.Empty)
                 If p.Documentos Is Nothing OrElse p.Documentos.Count = 0 Then
-                    agrega(cuentaCliente, Numero(p.Monto), False, "CLIENTE " & p.RFC, referencia)
+                    agrega(cuentaCliente, Numero(p.Monto), False, "CLIENTE " & p.RFC, referencia, String.Empty)
                 Else
                     For Each d As CLS_DoctoRelacionado In p.Documentos
-                        agrega(cuentaCliente, Numero(d.ImpPagado), False, String.Format("CLIENTE {0} {1}{2}", p.RFC, d.Serie, d.Folio), d.Folio)
+                        agrega(cuentaCliente, Numero(d.ImpPagado), False, String.Format("CLIENTE {0} {1}{2}", p.RFC, d.Serie, d.Folio), d.Folio, d.Serie)
                     Next
                 End If
             Next
