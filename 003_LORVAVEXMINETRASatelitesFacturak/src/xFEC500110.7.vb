@@ -29,6 +29,16 @@ Partial Public Class xFEC500110
         rbGrupoAcciones.ItemLinks.Add(ButtonEnviarAFacturasFijas)
     End Sub
 
+    ''' <summary>Editar opens the checked operation's editor; Agregar, its related documents.</summary>
+    Private Sub AddEditButtons(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        Editar = New BarButtonItem With {.Caption = "Editar"}
+        Agregar = New BarButtonItem With {.Caption = "Agregar"}
+        RibbonControl.Items.AddRange({Editar, Agregar})
+        RibbonPageGroup1.ItemLinks.AddRange({Editar, Agregar})
+        AddHandler Editar.ItemClick, AddressOf bbiModify_Click
+        AddHandler Agregar.ItemClick, AddressOf cmdEditaOperacionAuditar_Click
+    End Sub
+
     ''' <summary>Shows the list, which the screen opens hidden, with the pending operations read again.</summary>
     Private Sub ShowOperations(ByVal sender As Object, ByVal e As EventArgs) Handles btnAceptar.Click, bbtnActualizar.ItemClick, bbtnEventoInicio.ItemClick
         Marcador.ClearSelection()

@@ -83,4 +83,51 @@ Public Class xFEC500110Tests
             End Sub)
     End Sub
 
+    ''' <summary>F11: Editar opens the checked operation of a credit-note series in the receipt editor, with its receiver and amount.</summary>
+    <Fact>
+    Public Sub EditarOpensTheCheckedCreditNoteInTheReceiptEditor()
+        Dim Shown As String = OpenFromRibbon("NOTAS DE CRÉDITO", "Editar", Function(Editor) xFoliosTests.Part(Editor, "txtRazonSocial").Text & "|" & xFoliosTests.Part(Editor, "txtImporte").Text)
+        Assert.Equal("xFEC501011:Público en general|116", Shown)
+    End Sub
+
+    ''' <summary>F13: Agregar opens the advances of the checked operation of an invoice series, for its receiver and amount.</summary>
+    <Fact>
+    Public Sub AgregarOpensTheAdvancesOfTheCheckedOperation()
+        Dim Shown As String = OpenFromRibbon("FACTURAS", "Agregar", Function(Picker) xFoliosTests.Part(Picker, "TextEdit1").Text & "|" & xFoliosTests.Part(Picker, "TextEdit3").Text)
+        Assert.Equal("xFEC590110:XAXX010101000|116", Shown)
+    End Sub
+
+    ''' <summary>An operation of 116 being sent to the fixed invoices, in a new series of the comprobante type given, checked in the list, and the ribbon item of the caption clicked; the name of the dialog it opens and what Read reads of it.</summary>
+    Private Shared Function OpenFromRibbon(ByVal Tipo As String, ByVal Caption As String, ByVal Read As Func(Of Form, String)) As String
+        Dim Folio As Integer
+        Dim Serie As CLS_SerieInfo = SentOperation(Tipo, Folio)
+        Dim Shown As String = Nothing
+        xFEC501010Tests.WithSerieOfUser(Serie.Serie,
+            Sub()
+                Using Answers As New xFEC840011Tests.ScreenAnswers(Sub(Dialog) Shown = Dialog.GetType().Name & ":" & Read(Dialog)), Screen As Form = FacturakStart.OpenScreen("xFEC500110")
+                    Screen.Show()
+                    Application.DoEvents()
+                    Dim Grid = CType(xFoliosTests.Part(Screen, "xtraGridComprasGenerarFiscales"), DevExpress.XtraGrid.GridControl)
+                    CType(xFoliosTests.Part(Screen, "bbtnActualizar"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Dim Selection = CType(Screen.GetType().GetField("Marcador", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Selection.SelectRow(CType(Grid.DataSource, DataView).Cast(Of DataRowView)().ToList().IndexOf(xFEC501010Tests.Listed(Grid, Serie.Serie, Folio).Single()), True)
+                    xFEC840011Tests.Ribbon(Screen, Caption).PerformClick()
+                    Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+                End Using
+            End Sub)
+        Return Shown
+    End Function
+
+    ''' <summary>A new series of the comprobante type given with an operation of 116 to the general public being sent to the fixed invoices (Folio, its number).</summary>
+    Friend Shared Function SentOperation(ByVal Tipo As String, ByRef Folio As Integer) As CLS_SerieInfo
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("RB" & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper(), Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = Tipo).Id)
+        Folio = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "Público en general"), New CLS_FieldValues("IsGenerated", 0),
+                                                                                     New CLS_FieldValues("TotalaPagar", 116), New CLS_FieldValues("Estatus", "Enviando a Facturas Fijas")},
+                                       New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 1), New CLS_FieldValues("ValorUnitario", 100), New CLS_FieldValues("IVA", 16)}})
+        Return Serie
+    End Function
+
 End Class

@@ -22,15 +22,17 @@ Public Class xFEC590110Tests
         Return CType(Screen.Controls.Find(Name, True).Single(), T)
     End Function
 
-    ''' <summary>F14: a credit note relates its documents as relation 01, fixed, from the SAT list.</summary>
+    ''' <summary>F14, opened as the pending list opens it under its licences (the series of the checked operation and its number): the selector shows the operation's receiver and amount, and Relacionar saves it with no relations.</summary>
     <Fact>
-    Public Sub RelatedUuidSelectorFixesRelationOneForACreditNote()
-        Using Screen As Form = Picker("xFEC590111", TipoOperacion.NotaCredito, TypeCFD.Egreso)
-            Dim Relacion = Find(Of DevExpress.XtraEditors.LookUpEdit)(Screen, "LookUpEdit1")
-            Assert.Equal(7, CType(Relacion.Properties.DataSource, DataTable).Rows.Count)
-            Assert.Equal("01", Relacion.EditValue)
-            Assert.False(Relacion.Enabled)
-            Assert.Equal("01", Find(Of Control)(Screen, "MemoEdit1").Text)
+    Public Sub RelatedUuidSelectorOpensOnTheOperationAndSavesIt()
+        Dim Folio As Integer
+        Dim Serie As CLS_SerieInfo = xFEC500110Tests.SentOperation("NOTAS DE CRÉDITO", Folio)
+        Using Answers As New xFoliosTests.Answers, Screen As New xFEC590111 With {.SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(Serie.Serie), .OperationId = Folio}
+            Screen.Show()
+            Application.DoEvents()
+            Assert.Equal({"XAXX010101000", "116"}, {Find(Of Control)(Screen, "LabelControl6").Text, Find(Of Control)(Screen, "LabelControl7").Text})
+            CType(xFoliosTests.Part(Screen, "BarButtonItem5"), DevExpress.XtraBars.BarItem).PerformClick()
+            Assert.Equal(String.Format("Se relacionó correctamente el comprobante {0}.", Folio), Answers.Texts.Single())
         End Using
     End Sub
 

@@ -6,48 +6,57 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The billing cut (xFEC840011) on the database stand-in.</summary>
 Public Class xFEC840011Tests
 
-    ''' <summary>F17: the catalogue's documents show their invoice fields; Aplicar copies each checked document of the catalogue into the book of a user's series, chosen by its name, and renews its validity by its expedition type.</summary>
+    ''' <summary>F17: a document typed in the catalogue's book screen (Nuevo) shows its invoice fields; Aplicar copies each checked document of the catalogue, with its values, into the book of a user's series, chosen by its name, and renews its validity by its expedition type.</summary>
     <Fact>
     Public Sub ApplyCopiesTheCheckedDocumentAndRenewsItsValidity()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Catalogue As CLS_BookInfo = New CLS_Book().GetBook("HEC740007")
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("CORTE" & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper(), New CLS_TipoComprobanteBAL().GetTiposComprobante().First().Id)
-        Dim Number As Integer = Document(Catalogue, {"FechaAVigencia", #1/31/2099#}, {"TipoExpedicion", "0"}, {"FolioFactura", "F-77"})
-
-        Using Screen As New Forms.xFEC840011, Answers As New ScreenAnswers(Sub(Dialog) CObj(Dialog).LookUpEdit.EditValue = CObj(Dialog).LookUpEdit.Properties.GetKeyValueByDisplayText(Serie.Serie))
+        Dim Folio As String = "F-" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim Fill = Sub(Dialog As Form)
+                       If TypeOf Dialog Is LORVAVEX.MINETRA.WinForms.eBook.xEBC110014 Then
+                           Type(Dialog, {"FechaAVigencia", #1/31/2099#}, {"TipoExpedicion", "0"}, {"FolioFactura", Folio}, {"MontoFactura", 1160D})
+                       Else
+                           CObj(Dialog).LookUpEdit.EditValue = CObj(Dialog).LookUpEdit.Properties.GetKeyValueByDisplayText(Serie.Serie)
+                       End If
+                   End Sub
+        Dim Number As Integer
+        Using Screen As Form = FacturakStart.OpenScreen("Forms.xFEC840011"), Answers As New ScreenAnswers(Fill)
             Screen.Show()
             Application.DoEvents()
+            Ribbon(Screen, "Nuevo").PerformClick()
             Dim View = CType(CType(Screen.Controls.Find("GridControl1", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
             Dim Checks = CType(Field(Screen, "cgSelection"), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-            Dim Handle As Integer = Enumerable.Range(0, View.DataRowCount).Single(Function(h) CInt(View.GetDataRow(h)("NUM_DOC")) = Number)
-            Assert.Equal("F-77", View.GetRowCellValue(Handle, "FolioFactura"))
+            Dim Handle As Integer = Enumerable.Range(0, View.DataRowCount).Single(Function(h) Folio.Equals(View.GetRowCellValue(h, "FolioFactura")))
+            Number = CInt(View.GetDataRow(Handle)("NUM_DOC"))
             Checks.SelectRow(Handle, True)
             Ribbon(Screen, "Aplicar").PerformClick()
             Assert.Contains("Se actualizaron los datos para 1 documentos", Answers.Texts)
         End Using
-        Assert.Equal(1, New CLS_BookDataset(Serie.BookId).HeaderTable.Rows.Count)
-        Dim Renewed As New CLS_Book_Document(Catalogue)
+        Dim Copy As DataRow = New CLS_BookDataset(Serie.BookId).HeaderTable.Rows.Cast(Of DataRow).Single()
+        Assert.Equal({Folio, "1160"}, {CStr(Copy("FolioFactura")), CDec(Copy("MontoFactura")).ToString("0")})
+        Dim Renewed As New CLS_Book_Document(New CLS_Book().GetBook("HEC740007"))
         Renewed.SetNumDocto(Number)
         Assert.Equal(#2/28/2099#, CDate(Renewed.dtEnc.Rows(0)("FechaAVigencia")).Date)
     End Sub
 
-    ''' <summary>A new document of the book with the header values given and one detail row; its number, also written to NumDocto when the book has it.</summary>
+    ''' <summary>A new document of the book, typed in its book screen (xEBC110014) with the header values given; its number.</summary>
     Friend Shared Function Document(ByVal Book As CLS_BookInfo, ByVal ParamArray Values()() As Object) As Integer
-        Dim Doc As New CLS_Book_Document(Book)
-        Doc.SetNumDocto(0)
-        Doc.dtEnc.Rows.Add(Doc.dtEnc.NewRow())
-        For Each Value In Values
-            Doc.dtEnc.Rows(0)(CStr(Value(0))) = Value(1)
-        Next
-        Doc.dtDet.Rows.Add(Doc.dtDet.NewRow())
-        Dim Number As Integer = Doc.Save()
-        If Doc.dtEnc.Columns.Contains("NumDocto") Then
-            Doc.SetNumDocto(Number)
-            Doc.dtEnc.Rows(0)("NumDocto") = Number
-            Doc.Save()
-        End If
-        Return Number
+        Using Screen As New LORVAVEX.MINETRA.WinForms.eBook.xEBC110014 With {.BookId = Book.Id, .OnlyOneDocument = True}
+            Screen.Show()
+            Application.DoEvents()
+            Type(Screen, Values)
+            Return Screen.DocumentNumber
+        End Using
     End Function
+
+    ''' <summary>Types the header values given in the book screen shown and saves them with its Guardar.</summary>
+    Private Shared Sub Type(ByVal Screen As Form, ByVal ParamArray Values()() As Object)
+        Dim Header As Control = Screen.Controls.Find("HeaderPanel", True).Single()
+        For Each Value In Values
+            Header.Controls(CStr(Value(0))).Controls.OfType(Of DevExpress.XtraEditors.BaseEdit)().Single().EditValue = Value(1)
+        Next
+        Ribbon(Screen, "Guardar").PerformClick()
+    End Sub
 
     Friend Shared Function Field(ByVal Owner As Object, ByVal Name As String) As Object
         Return Owner.GetType().GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Owner)

@@ -6,7 +6,7 @@ Imports LORVAVEX.PROCNASA
 ''' <summary>The fixed invoices (xRALVONEX) on the database stand-in.</summary>
 Public Class xRALVONEXTests
 
-    ''' <summary>The fixed invoices' book as the program creates it (on the template of the invoice series' book), with a new fixed invoice of the values given.</summary>
+    ''' <summary>The fixed invoices' book as the program creates it (on the template of the invoice series' book), with a new fixed invoice of the values given, typed in its book screen.</summary>
     Private Shared Function FixedInvoice(ByVal ParamArray Values()() As Object) As Integer
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Call New CLS_FacturasFijasBAL().VerifyFacturasFijas()
@@ -31,10 +31,10 @@ Public Class xRALVONEXTests
         Assert.Equal({CLS_FacturasFijasBAL.BookName, CStr(Number)}, {CStr(Saved.Rows(0)("Libro")), CStr(Saved.Rows(0)("Num_Doc"))})
     End Sub
 
-    ''' <summary>F18: Copiar Factura copies the checked fixed invoice into the book of a user's series chosen by its name, with an internal order, and renews its due date by its status.</summary>
+    ''' <summary>F18: Copiar Factura copies the checked fixed invoice, with its values and its number, into the book of a user's series chosen by its name, with an internal order, and renews its due date by its status.</summary>
     <Fact>
     Public Sub CopiedFixedInvoiceLandsInTheSeriesBookAndIsRenewed()
-        Dim Number As Integer = FixedInvoice({"Status", "T-Trimestral"}, {"RFC", "XAXX010101000"}, {"FecVen", #1/31/2099#})
+        Dim Number As Integer = FixedInvoice({"Status", "T-Trimestral"}, {"FecVen", #1/31/2099#})
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("FIJ" & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper(), New CLS_TipoComprobanteBAL().GetTiposComprobante().First().Id)
 
         Using Screen As New Forms.xRALVONEX, Answers As New xFEC840011Tests.ScreenAnswers(Sub(Dialog) CObj(Dialog).LookUpEdit.EditValue = CObj(Dialog).LookUpEdit.Properties.GetKeyValueByDisplayText(Serie.Serie))
@@ -46,8 +46,9 @@ Public Class xRALVONEXTests
             xFEC840011Tests.Ribbon(Screen, "Copiar Factura").PerformClick()
             Assert.Contains("Se registraron 1 documentos satisfactoriamente", Answers.Texts)
         End Using
-        Dim Copies As DataTable = New CLS_BookDataset(Serie.BookId).HeaderTable
-        Assert.Equal("XAXX010101000", CStr(Copies.Rows.Cast(Of DataRow).Single()("RFC")))
+        Dim Copy As DataRow = New CLS_BookDataset(Serie.BookId).HeaderTable.Rows.Cast(Of DataRow).Single()
+        Assert.Equal("T-Trimestral", CStr(Copy("Status")))
+        Assert.Equal(CDec(Number), CDec(Copy("PlazoCredito")))
         Dim Renewed As New CLS_Book_Document(New CLS_Book().GetBook(CLS_FacturasFijasBAL.BookName))
         Renewed.SetNumDocto(Number)
         Assert.Equal(#4/30/2099#, CDate(Renewed.dtEnc.Rows(0)("FecVen")).Date)

@@ -42,13 +42,19 @@ Namespace Forms
             End Get
         End Property
 
-        ''' <summary>The layout of the view is kept in the temporary folder, one file per screen.</summary>
+        ''' <summary>The layout of the view is kept in the temporary folder, one file per screen; Nuevo and Abrir open a new or the focused document of the catalogue in its book screen.</summary>
         Private Sub JoinBillingCutActions(sender As Object, e As EventArgs) Handles MyBase.HandleCreated
             If m_sLayoutName IsNot Nothing Then Return
             m_sLayoutName = IO.Path.Combine(IO.Path.GetTempPath(), Name.ToLower() & ".xml")
             AddHandler BarButtonItem11.ItemClick, AddressOf xFEC61003_MassiveEdit
             AddHandler BarButtonItem15.ItemClick, AddressOf xFEC61003_FastEdit
             RibbonPageGroup6.ItemLinks.Add(splcmRenombrarFormatoImpresion)
+            PreviewBarButtonItem = New BarButtonItem With {.Caption = "Nuevo"}
+            OpenBarButtonItem = New BarButtonItem With {.Caption = "Abrir"}
+            RibbonControl.Items.AddRange({PreviewBarButtonItem, OpenBarButtonItem})
+            RibbonPageGroup6.ItemLinks.AddRange({PreviewBarButtonItem, OpenBarButtonItem})
+            AddHandler PreviewBarButtonItem.ItemClick, AddressOf Preview
+            AddHandler OpenBarButtonItem.ItemClick, AddressOf Abrir
         End Sub
 
         ''' <summary>Loads the documents of the catalogue book into the grid.</summary>

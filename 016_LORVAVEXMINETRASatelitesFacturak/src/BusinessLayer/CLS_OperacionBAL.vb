@@ -90,6 +90,7 @@ Namespace BusinessLayer
             If Not Lista.Columns.Contains("Timbrado") Then Lista.Columns.Add(New DataColumn("Timbrado", GetType(Integer)) With {.DefaultValue = 0})
             ' xmlAsignado: la generación de xFEC500110 marca aquí la operación que ya tiene su XML.
             If Not Lista.Columns.Contains("xmlAsignado") Then Lista.Columns.Add(New DataColumn("xmlAsignado", GetType(Integer)) With {.DefaultValue = 0})
+            ConUsuarioXML(Lista)
             Lista.AcceptChanges()
             Return Lista
         End Function
@@ -145,7 +146,13 @@ Namespace BusinessLayer
 
         ''' <summary>Las operaciones pendientes de las series y sucursales del usuario.</summary>
         Public Function GetOperacionesPendientesTablePorUsuario() As DataTable
-            Return m_OperacionDAO.GetOperacionesTable(False)
+            Return ConUsuarioXML(m_OperacionDAO.GetOperacionesTable(False))
+        End Function
+
+        ''' <summary>La lista con UsuarioXML, el usuario que dio el XML de la operación (vacío: ningún paso de la suite lo escribe), que lee la edición de xFEC500210.</summary>
+        Private Shared Function ConUsuarioXML(ByVal Lista As DataTable) As DataTable
+            If Lista IsNot Nothing AndAlso Not Lista.Columns.Contains("UsuarioXML") Then Lista.Columns.Add("UsuarioXML", GetType(String))
+            Return Lista
         End Function
 
     End Class

@@ -102,11 +102,11 @@ Namespace BusinessLayer
                 Dim BookName As String = String.Format("eFact_S{0}09", SerieInfo.Serie)
                 SerieInfo.BookId = DataLayer.BookId(ConnectionString, BookName)
                 If SerieInfo.BookId <= 0 Then
-                    ' Los libros de las series comparten la plantilla del libro de la factura electrónica (HEC740007), así el corte de facturación
-                    ' y las facturas fijas copian sus documentos a cualquier serie.
+                    ' Los libros de las series comparten la plantilla del libro de la factura electrónica (HEC740007), con sus campos, así el corte de
+                    ' facturación y las facturas fijas copian sus documentos, con sus valores, a cualquier serie.
                     Dim Factura = New CoreFoundation.eBook.BusinessLayer.CLS_Book With {.ConnectionString = ConnectionString}.GetBook("HEC740007")
                     SerieInfo.BookId = If(Factura Is Nothing, MOD_Funciones.CreateBook(BookName, "Operaciones de la serie " & SerieInfo.Serie, True, False, 370, ConnectionString),
-                                          MOD_Funciones.CreateBookOnlyWithFixedFields(BookName, "Operaciones de la serie " & SerieInfo.Serie, False, Factura.TemplateId, ConnectionString))
+                                          MOD_Funciones.CreateBook(BookName, "Operaciones de la serie " & SerieInfo.Serie, True, New CoreFoundation.eBook.BusinessLayer.CLS_Template(Factura.TemplateId), False, ConnectionString))
                     Call New CLS_OperacionDAO With {.ConnectionString = ConnectionString}.CheckFields(BookName)
                 End If
             End If

@@ -20,6 +20,19 @@ Namespace BusinessLayer
         Public Property Telefono As String
         Public Property LugarExpedicion As String
 
+        ''' <summary>El número y el nombre de la sucursal con los nombres que lee la lista de sucursales de la facturación masiva (xFEC810010).</summary>
+        Public ReadOnly Property Ruc As Integer
+            Get
+                Return Id
+            End Get
+        End Property
+
+        Public ReadOnly Property RazonSocial As String
+            Get
+                Return Nombre
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -82,6 +82,8 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
                 If Columns.Contains(Column.ColumnName) Then Values(Column.ColumnName) = Row(Column)
             Next
             Values("NUM_DOC") = NumDocto
+            ' A book with a NumDocto field holds there the number of each document written.
+            If Columns.Contains("NumDocto") Then Values("NumDocto") = NumDocto
             Values("CVE_BLOQ") = Book.Id
             Values("FHA_ALTA") = Now
             Values("USUARIO") = PROCNASA.[GLOBAL].CONFIG.Username
@@ -125,11 +127,10 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
         End Function
 
         ''' <summary>
-        ''' Copies the document read as a new document of the book BookId; its number there.
+        ''' Copies the document read, with the values given to it since, as a new document of the book BookId; its number there.
         ''' </summary>
         Public Function CopyDocumentTo(ByVal BookId As Integer) As Integer
-            Dim Target As New CLS_Book_Document(New CLS_Book() With {.ConnectionString = ConnectionString}.GetBook(BookId)) With {.ConnectionString = ConnectionString}
-            Target.ImportDocument(Book.Id, NumDocto)
+            Dim Target As New CLS_Book_Document(New CLS_Book() With {.ConnectionString = ConnectionString}.GetBook(BookId)) With {.ConnectionString = ConnectionString, .dtEnc = dtEnc.Copy(), .dtDet = dtDet?.Copy()}
             Return Target.Save()
         End Function
 

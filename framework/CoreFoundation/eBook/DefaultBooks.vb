@@ -452,14 +452,16 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer.DefaultBooks
         End Function
 
         ''' <summary>
-        ''' The customers for a help: NUM_DOC, RFC, RazonSocial, NombreComercial.
+        ''' The customers for a help: NUM_DOC (also as Numero, the customer's number that xFEC810010 reads), RFC, RazonSocial, NombreComercial.
         ''' </summary>
         Public Function GetSimpleHelpTable() As DataTable
             Dim Table = Book.GetTable()
             For Each Column In {"NUM_DOC", "RFC", "RazonSocial", "NombreComercial"}
                 If Not Table.Columns.Contains(Column) Then Table.Columns.Add(Column)
             Next
-            Return Table.DefaultView.ToTable(False, "NUM_DOC", "RFC", "RazonSocial", "NombreComercial")
+            Dim Help = Table.DefaultView.ToTable(False, "NUM_DOC", "RFC", "RazonSocial", "NombreComercial")
+            Help.Columns.Add("Numero", Help.Columns("NUM_DOC").DataType, "[NUM_DOC]")
+            Return Help
         End Function
 
         ''' <summary>
