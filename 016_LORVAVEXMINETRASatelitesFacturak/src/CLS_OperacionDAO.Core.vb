@@ -213,6 +213,11 @@ Partial Public Class CLS_OperacionDAO
         New String() {"Estatus", "nvarchar(100)"}, New String() {"Mostrar", "int"}, New String() {"fha_cambio", "datetime"},
         New String() {"Fecha", "datetime"}, New String() {"Descripcion", "nvarchar(1000)"}, New String() {"IdCliente", "int"}, New String() {"RefClienteRfc", "nvarchar(20)"}}
 
+    ''' <summary>Los campos de encabezado de una operación como campos de plantilla (# número, @ fecha), los que lleva la del libro de la factura electrónica (HEC740007).</summary>
+    Friend Shared Function CamposDePlantilla() As IEnumerable(Of String)
+        Return HeaderFields.Select(Function(f) If(f(1) = "datetime", "@", If(f(1) = "int" OrElse f(1).StartsWith("decimal"), "#", "")) & f(0))
+    End Function
+
     ''' <summary>Agrega a la tabla de encabezado del libro las columnas de operación que le falten. Devuelve cuántas agregó.</summary>
     Private Function CheckFieldsHeader(ByVal BookName As String, ByVal TemplateId As Integer) As Integer
         Dim schema As DataTable = CoreFoundation.eBook.EntityObjects.MOD_Funciones.GetHeaderTableSchema(BookName)

@@ -6,7 +6,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The billing cut (xFEC840011) on the database stand-in.</summary>
 Public Class xFEC840011Tests
 
-    ''' <summary>F17: a document typed in the catalogue's book screen (Nuevo) shows its invoice fields; Aplicar copies each checked document of the catalogue, with its values, into the book of a user's series, chosen by its name, and renews its validity by its expedition type.</summary>
+    ''' <summary>F17: a document typed in the catalogue's book screen (Nuevo) shows its invoice fields; Aplicar copies each checked document of the catalogue, with its values (its invoice's and its operation's), into the book of a user's series, chosen by its name, and renews its validity by its expedition type.</summary>
     <Fact>
     Public Sub ApplyCopiesTheCheckedDocumentAndRenewsItsValidity()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -14,7 +14,7 @@ Public Class xFEC840011Tests
         Dim Folio As String = "F-" & Guid.NewGuid().ToString("N").Substring(0, 6)
         Dim Fill = Sub(Dialog As Form)
                        If TypeOf Dialog Is LORVAVEX.MINETRA.WinForms.eBook.xEBC110014 Then
-                           Type(Dialog, {"FechaAVigencia", #1/31/2099#}, {"TipoExpedicion", "0"}, {"FolioFactura", Folio}, {"MontoFactura", 1160D})
+                           Type(Dialog, {"FechaAVigencia", #1/31/2099#}, {"TipoExpedicion", "0"}, {"FolioFactura", Folio}, {"MontoFactura", 1160D}, {"RFC", "XAXX010101000"}, {"RazonSocial", "Cliente del corte"}, {"TotalaPagar", 1160D})
                        Else
                            CObj(Dialog).LookUpEdit.EditValue = CObj(Dialog).LookUpEdit.Properties.GetKeyValueByDisplayText(Serie.Serie)
                        End If
@@ -33,7 +33,7 @@ Public Class xFEC840011Tests
             Assert.Contains("Se actualizaron los datos para 1 documentos", Answers.Texts)
         End Using
         Dim Copy As DataRow = New CLS_BookDataset(Serie.BookId).HeaderTable.Rows.Cast(Of DataRow).Single()
-        Assert.Equal({Folio, "1160"}, {CStr(Copy("FolioFactura")), CDec(Copy("MontoFactura")).ToString("0")})
+        Assert.Equal({Folio, "1160", "Cliente del corte", "1160"}, {CStr(Copy("FolioFactura")), CDec(Copy("MontoFactura")).ToString("0"), CStr(Copy("RazonSocial")), CDec(Copy("TotalaPagar")).ToString("0")})
         Dim Renewed As New CLS_Book_Document(New CLS_Book().GetBook("HEC740007"))
         Renewed.SetNumDocto(Number)
         Assert.Equal(#2/28/2099#, CDate(Renewed.dtEnc.Rows(0)("FechaAVigencia")).Date)

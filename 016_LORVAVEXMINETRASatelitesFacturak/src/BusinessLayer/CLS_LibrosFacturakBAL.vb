@@ -46,7 +46,8 @@ Namespace BusinessLayer
             Dim result As New List(Of CLS_BookStructure)
             For Each libro In Libros
                 Dim campos As New CLS_Template_Field_Collection
-                For Each campo As String In libro.Value
+                ' El libro de la factura electrónica lleva también los campos de las operaciones, cuya plantilla comparten los libros de las series.
+                For Each campo As String In If(libro.Key = "HEC740007", libro.Value.Concat(CLS_OperacionDAO.CamposDePlantilla()).GroupBy(Function(c) c.TrimStart("#"c, "@"c)).Select(Function(g) g.First()), libro.Value)
                     Dim nombre As String = campo.Replace("D:", "").TrimStart("#"c, "@"c)
                     campos.Add(New CLS_Template_Fields With {.SectionType = If(campo.StartsWith("D:"), "D"c, "E"c), .FieldName = nombre, .Description = nombre,
                                                            .FieldType = If(campo.StartsWith("#"), "NUMERO", If(campo.StartsWith("@"), "FECHA", "TEXTO")), .Length = 4001,
