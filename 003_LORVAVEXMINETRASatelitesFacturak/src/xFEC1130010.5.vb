@@ -50,10 +50,10 @@ Partial Public Class xFEC1130010
         AddHandler Me.BarButtonItem1.ItemClick, AddressOf BarButtonItem1_ItemClick
     End Sub
 
-    ''' <summary>The month list of the search and the complement's tables bound to their grids.</summary>
+    ''' <summary>The month list of the search (the designer's twelve items, named) and the complement's tables bound to their grids.</summary>
     Private Sub InitControls()
         For Mes As Integer = 1 To 12
-            Me.ComboBoxEditMes.Properties.Items.Add(MonthName(Mes))
+            Me.ComboBoxEditMes.Properties.Items(Mes - 1) = MonthName(Mes)
         Next
         Me.GridControl_DatosGeneralesComplemento.DataSource = Me.DtComplementos
         Me.GridControl_DocRelacionados.DataSource = Me.DtDocRelacionados

@@ -73,6 +73,8 @@ Partial Public Class xFEC610015
     Public Sub New()
         InitializeComponent()
         BindControls()
+        ' The designer puts its top panel in front of the list's panel: the list's panel in front fills what the ribbon and the top panel leave.
+        ClientPanel.BringToFront()
     End Sub
 
     'Descartar reemplazos de formulario despues de limpiar el componente

@@ -74,6 +74,8 @@ Partial Public Class xFEC610114
     Public Sub New()
         InitializeComponent()
         BindControls()
+        ' The designer adds the list behind its top panel: in front, it fills what the panel leaves.
+        ImportCFDGrid1.BringToFront()
     End Sub
 
     'Form overrides dispose to clean up the component list.

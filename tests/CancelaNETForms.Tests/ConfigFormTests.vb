@@ -42,6 +42,7 @@ Public Class ConfigFormTests
             Application.DoEvents()
             Assert.Equal("admin@example.com", Control(Screen, "AdminEmailTextEdit").Text)
             Assert.Equal(9D, Control(Screen, "TimeIntervalSpinEdit").Value)
+            Assert.True(ShowsText(Control(Screen, "TimeIntervalSpinEdit")))
             Assert.False(Control(Screen, "AutomaticEnabledCheckEdit").Checked)
             Screen.Close()
         End Using
@@ -91,6 +92,16 @@ Public Class ConfigFormTests
         Control(Screen, "OkSimpleButton").PerformClick()
         Application.DoEvents()
     End Sub
+
+    ''' <summary>Whether the screen shows dark text in the left half of the editor, inside its border (what a user reads of its value).</summary>
+    Private Shared Function ShowsText(ByVal Editor As Control) As Boolean
+        Editor.FindForm().Refresh()
+        Dim Area As Drawing.Rectangle = Editor.RectangleToScreen(New Drawing.Rectangle(3, 3, Editor.Width \ 2 - 3, Editor.Height - 6))
+        Using Shot As New Drawing.Bitmap(Area.Width, Area.Height), Canvas As Drawing.Graphics = Drawing.Graphics.FromImage(Shot)
+            Canvas.CopyFromScreen(Area.Location, Drawing.Point.Empty, Area.Size)
+            Return Enumerable.Range(0, Area.Width).Any(Function(x) Enumerable.Range(0, Area.Height).Any(Function(y) Shot.GetPixel(x, y).GetBrightness() < 0.4F))
+        End Using
+    End Function
 
     Private Shared Function Control(ByVal Screen As Form, ByVal Name As String) As Object
         Return Screen.GetType().GetProperty(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(Screen)

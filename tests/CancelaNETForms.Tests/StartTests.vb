@@ -165,17 +165,35 @@ Public Class StartTests
     <Fact>
     Public Sub MultiCompanyConfigurationOpensFacturaksScreenAndSavesIt()
         Dim FileName As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MultiEConfig.json")
+        LORVAVEX.PROCNASA.GLOBAL.CONFIG.Read()
         IO.File.Delete(FileName)
         Using Answers As New MessageAnswers(), Screen As Form = CancelaNETStart.OpenScreen("CFGA", "")
             Assert.Equal("xFEC140010", Screen.Name)
             Screen.Show()
             Application.DoEvents()
+            ' C05: an entry typed and saved with the mouse; the add button then opens the entry again under the mouse.
+            Dim Part = Function(Name As String) Screen.GetType().GetProperty(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen)
+            MouseClick(Part("SimpleButtonAgregarRubroConcepto"))
+            Part("LookUpEditEmpresaAviso").EditValue = New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_Project().DeserializeProjects().First().EbookDatabase
+            MouseClick(Part("TextEditConfiguracionDatos").Controls(0))
+            Part("TextEditConfiguracionDatos").Text = "AAA010101AAA"
+            MouseClick(Part("SimpleButtonGuardarAviso"))
+            MouseClick(Part("SimpleButtonAgregarRubroConcepto"))
+            Assert.False(Part("SplitContainerControl1").Collapsed)
             CType(Screen.GetType().GetProperty("ReporteTemplatesBarButtonItem_EC1400010", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevExpress.XtraBars.BarItem).PerformClick()
             Application.DoEvents()
             Assert.Equal({"Se guardó la configuración correctamente, cerrando ventana."}, Answers.Texts)
         End Using
         Assert.True(IO.File.Exists(FileName))
         IO.File.Delete(FileName)
+    End Sub
+
+    ''' <summary>A left click of the mouse on the control, as the window system hands it on (focus and validation first).</summary>
+    Private Shared Sub MouseClick(ByVal Target As Control)
+        For Each Msg As Integer In {&H201, &H202}
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Target, {Message.Create(Target.Handle, Msg, New IntPtr(If(Msg = &H201, 1, 0)), New IntPtr(&H50005))})
+        Next
+        Application.DoEvents()
     End Sub
 
     <Fact>

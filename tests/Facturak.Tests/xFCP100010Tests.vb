@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The cancellation monitor (xFCP100010, tray) as the start opens it.</summary>
 Public Class xFCP100010Tests
 
-    ''' <summary>F61: the monitor's "Configuración" opens its settings (xFCC100010), whose "Guardar" writes CancelacionConfig.xml; opened alone, they show it.</summary>
+    ''' <summary>F61: the monitor's "Configuración" opens its settings (xFCC100010), whose "Guardar" writes CancelacionConfig.xml; opened alone, they show it and refuse a daily hour already listed.</summary>
     <Fact>
     Public Sub SettingsOfTheMonitorAreSavedToItsFile()
         Dim Attempts As Integer = New Random().Next(4, 90)
@@ -30,6 +30,14 @@ Public Class xFCP100010Tests
             Application.DoEvents()
             Assert.Empty(Answers.Texts)
             Assert.Equal(CDec(Attempts), CDec(xFoliosTests.Part(Config, "AttempsSpinEdit").Value))
+            ' A daily hour is added once; the same hour again is refused.
+            Dim Hours = CType(CType(xFoliosTests.Part(Config, "HorasGridControl"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+            Dim Before As Integer = Hours.Rows.Count
+            xFoliosTests.Part(Config, "HoraDiariaTimeEdit").EditValue = Today.AddHours(6).AddMinutes(Attempts)
+            xFoliosTests.Part(Config, "AgregarSimpleButton").PerformClick()
+            xFoliosTests.Part(Config, "AgregarSimpleButton").PerformClick()
+            Assert.Equal(Before + 1, Hours.Rows.Count)
+            Assert.Equal({"La hora ya ha sido agregada!"}, Answers.Texts)
         End Using
     End Sub
 

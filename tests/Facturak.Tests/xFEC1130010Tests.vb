@@ -17,7 +17,7 @@ Public Class xFEC1130010Tests
         Return New CLS_SerieBAL().GetSeriesBySerie("AAPAG")
     End Function
 
-    ''' <summary>F20: the capture opens with the payment operation of its complement for the payments series, unsaved, and adds the complement's payment rows.</summary>
+    ''' <summary>F20: the capture opens with the month list naming the twelve months and the payment operation of its complement for the payments series, unsaved, and adds the complement's payment rows.</summary>
     <Fact>
     Public Sub CaptureOpensWithItsPaymentOperationAndAddsPayments()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -28,6 +28,7 @@ Public Class xFEC1130010Tests
             Dim Operacion As CLS_OperacionInfo = CType(Screen, xFEC1130010).OperacionPago
             ' Opening saves nothing: the payment operation is saved when its payment is stamped.
             Assert.Equal({"AAPAG", "0"}, {Operacion.FolioSerie, CStr(Operacion.Id)})
+            Assert.Equal(Enumerable.Range(1, 12).Select(Function(m) MonthName(m)).ToArray(), CType(xFoliosTests.Part(Screen, "ComboBoxEditMes"), DevExpress.XtraEditors.ComboBoxEdit).Properties.Items.Cast(Of String)().ToArray())
             CType(xFoliosTests.Part(Screen, "bcConsultar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
             CType(xFoliosTests.Part(Screen, "bcConsultar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
             Dim Complementos = CType(CType(xFoliosTests.Part(Screen, "GridControl_DatosGeneralesComplemento"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)

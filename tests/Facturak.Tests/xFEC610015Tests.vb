@@ -4,7 +4,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak
 Public Class xFEC610015Tests
 
     ''' <summary>
-    ''' F42: the folder's files are validated against the SAT stand-in (the broken one is rejected), Timbrar imports the valid ones into
+    ''' F42: the list shows under the top panel; the folder's files are validated against the SAT stand-in (the broken one is rejected), Timbrar imports the valid ones into
     ''' the received-CFD book, "Enviar resultados a proveedores" mails their supplier once, and closing moves the CFDs read to the folder's Procesados, leaving the broken file.
     ''' </summary>
     <Fact>
@@ -20,6 +20,8 @@ Public Class xFEC610015Tests
             Console.Show()
             Dim Files = CType(CType(Console.Controls.Find("XtraImportCFDGrid1", True)(0), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
             Assert.Equal(3, Files.Rows.Count)
+            Dim TopPanel As Control = Console.Controls.Find("LayoutControl1", True)(0), List As Control = Console.Controls.Find("XtraImportCFDGrid1", True)(0)
+            Assert.True(TopPanel.Parent.RectangleToScreen(TopPanel.Bounds).Bottom <= List.Parent.RectangleToScreen(List.Bounds).Top)
             Dim Ribbon = Console.Controls.Find("RibbonControl", True).OfType(Of DevExpress.XtraBars.Ribbon.RibbonControl)().Single()
             Ribbon.Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Ejecutar Proceso de Actualización").PerformClick()
             Assert.Equal({1, 1, 2}, Files.Rows.Cast(Of DataRow)().OrderBy(Function(r) r("FileName")).Select(Function(r) CInt(r("CFD_IMPORTSTATUS"))).ToArray())

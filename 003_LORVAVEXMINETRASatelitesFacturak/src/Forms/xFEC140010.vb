@@ -69,7 +69,7 @@ Public Class xFEC140010
                 errorStr = "Se espera una longitud de 12 o 13 carácteres"
             End If
             Dim cadena As String = "\s"
-            If Not Regex.Match(textBox.Text, cadena).Success Then
+            If Regex.Match(textBox.Text, cadena).Success Then
                 errorStr = "Se espera una longitud de 12 o 13 carácteres"
             End If
             If Not String.IsNullOrEmpty(errorStr) Then

@@ -102,11 +102,15 @@ namespace DevExpress.XtraBars
 
         public event ItemClickEventHandler ItemClick;
         public event ItemClickEventHandler ItemDoubleClick;
-        public virtual void PerformClick() => OnClick(null);
-        public virtual void PerformClick(BarItemLink link) => OnClick(link);
+        /// <summary>Fires the ItemClick events, as DevExpress documents it, whether or not the item is enabled; a user's click on a disabled item fires nothing.</summary>
+        public virtual void PerformClick() => RaiseItemClick(null);
+        public virtual void PerformClick(BarItemLink link) => RaiseItemClick(link);
         protected internal virtual void OnClick(BarItemLink link)
         {
-            if (!enabled) return;
+            if (enabled) RaiseItemClick(link);
+        }
+        void RaiseItemClick(BarItemLink link)
+        {
             var e = new ItemClickEventArgs(this, link);
             ItemClick?.Invoke(this, e);
             Manager?.RaiseItemClick(e);

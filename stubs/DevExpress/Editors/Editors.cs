@@ -433,7 +433,8 @@ namespace DevExpress.XtraEditors
             Spin.TextChanged += (s, e) => { if (lockUpdate == 0 && decimal.TryParse(Spin.Text, NumberStyles.Any, CultureInfo.CurrentCulture, out var d) && d >= Spin.Minimum && d <= Spin.Maximum) InnerChanged(d); };
         }
         protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemSpinEdit();
-        protected override Control CreateInner() => new NumericUpDown { Minimum = -Limit, Maximum = Limit, DecimalPlaces = 2, TextAlign = HorizontalAlignment.Right };
+        /// <summary>A standalone spin editor aligns its text as its appearance says, near by default (DevExpress's Far default is for in-place editors).</summary>
+        protected override Control CreateInner() => new NumericUpDown { Minimum = -Limit, Maximum = Limit, DecimalPlaces = 2 };
         public new RepositoryItemSpinEdit Properties => (RepositoryItemSpinEdit)base.Properties;
         NumericUpDown Spin => (NumericUpDown)Inner;
         protected override void ApplyProperties()

@@ -413,7 +413,8 @@ namespace DevExpress.XtraEditors.Repository
 
     public class RepositoryItemTimeEdit : RepositoryItemBaseSpinEdit
     {
-        public string TimeFormat => !string.IsNullOrEmpty(Mask.EditMask) ? Mask.EditMask : !DisplayFormat.IsEmpty ? DisplayFormat.FormatString : "HH:mm:ss";
+        /// <summary>The edit mask, else the display format, else DevExpress's default mask "T" (the culture's long time pattern).</summary>
+        public string TimeFormat => !string.IsNullOrEmpty(Mask.EditMask) ? Mask.EditMask : !DisplayFormat.IsEmpty ? DisplayFormat.FormatString : "T";
         public override BaseEdit CreateEditor() => new TimeEdit();
     }
 
