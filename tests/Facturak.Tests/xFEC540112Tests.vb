@@ -86,7 +86,7 @@ Public Class xFEC540112Tests
                 Functions.UpdateinBook(c.OperationBookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("FolioNumber", c.FolioNumber), New CLS_FieldValues("UUID", c.UUID), New CLS_FieldValues("cxcFolioPoliza", "7"),
                                                                                              New CLS_FieldValues("MetododePago", "PPD"), New CLS_FieldValues("FormadePago", "03")}, Nothing, c.OperationId)
                 Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_PolizaBAL().Save({New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_PolizaInfo With {
-                    .CveCtaContable = "1105-" & Rfc, .NumReferencia = c.FolioNumber, .Cargo = c.Total, .CveBusqueda1 = "FAC"}})
+                    .CveCtaContable = "1105-" & Rfc, .NumReferencia = c.FolioNumber, .SerieReferencia = c.FolioSeries, .Cargo = c.Total, .CveBusqueda1 = "FAC"}})
             Next
             For Each Variable In {("CXCHoraAfec", Today.Year), ("CXCSegAfec", Today.Month)}
                 Functions.InsertinBook("iProjectVariables", New List(Of CLS_FieldValues) From {New CLS_FieldValues("ModuleId", "BDBan.Operacion"), New CLS_FieldValues("Name", Variable.Item1),
