@@ -125,11 +125,12 @@ Partial Public Class xFEC540011
         End Get
     End Property
 
-    ' The columns the code reads by field name, the cancellation reasons' editor and the version editor that the
+    ' The columns the code reads by field name (the sent and SAT-cancelled marks under the list's names), the cancellation
+    ' reasons' editor and the version editor that the
     ' designer never created.
     Friend WithEvents colCFUUID As New DevExpress.XtraGrid.Columns.GridColumn With {.FieldName = "UUID"}
-    Friend WithEvents colMailSent As New DevExpress.XtraGrid.Columns.GridColumn With {.FieldName = "MailSent"}
-    Friend WithEvents colMailSentSAT As New DevExpress.XtraGrid.Columns.GridColumn With {.FieldName = "MailSentSAT"}
+    Friend WithEvents colMailSent As New DevExpress.XtraGrid.Columns.GridColumn With {.FieldName = "isSent"}
+    Friend WithEvents colMailSentSAT As New DevExpress.XtraGrid.Columns.GridColumn With {.FieldName = "isCancelledSAT"}
     Friend WithEvents riCPMotivoCancelacionLookUp As New DevExpress.XtraEditors.Repository.RepositoryItemLookUpEdit
     Friend WithEvents txtVersion As New DevExpress.XtraEditors.TextEdit
     Friend WithEvents riVersionLookup As New DevExpress.XtraEditors.LookUpEdit

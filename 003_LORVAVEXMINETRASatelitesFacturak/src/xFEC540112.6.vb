@@ -180,7 +180,7 @@ Partial Public Class xFEC540112
                     If Not SplashScreenManager1.IsSplashFormVisible Then SplashScreenManager1.ShowWaitForm()
                     SplashScreenManager1.SetWaitFormDescription("Filtrando documentos Sin Pagar")
 
-                    Dim dt As DataTable = Me.GridView_Masters.DataSource
+                    Dim dt As DataTable = Me.GridView_Masters.GridControl.DataSource
                     ' Matching rows are collected first, because removing from dt.Rows while
                     ' enumerating it would throw. The removal edits the grid's own table in place.
                     Dim pRows = dt.Select("cxc_FolioPoliza<>'28'")
@@ -240,7 +240,7 @@ Partial Public Class xFEC540112
                         _BookDataset = New CLS_BookDataset("ErrorsTable", "BookColumns", String.Empty, systemConnString)
 
 
-                        Dim dt As DataTable = Me.GridView_Masters.DataSource
+                        Dim dt As DataTable = Me.GridView_Masters.GridControl.DataSource
                         Me.SetProgramMessage("Generando Póliza de Contabilidad...")
 
                         ' Unless the unpaid filter was already applied, rows without folio '28'

@@ -58,24 +58,24 @@ Partial Public Class xFEC570010
             ' receipt handling.
             If (gGeneralConfig.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.v33 And comprobanteinfo.Version = "3.3") OrElse
                (gGeneralConfig.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.v40 And comprobanteinfo.Version = "4.0") Then
-                If CDec(TryCast(Me.gridSelection.GetSelectedRow(0), DataRowView).Item("Formato").ToString) <> CDec(IIf(Not TryCast(Me.gridSelection.GetSelectedRow(0), DataRowView).Item("UUID") = Nothing, TryCast(Me.gridSelection.GetSelectedRow(0), DataRowView).Item("UUID").ToString, 0)) Then
+                If CStr(TryCast(Me.gridSelection.GetSelectedRow(0), DataRowView).Item("Formato").ToString) <> CStr(IIf(Not TryCast(Me.gridSelection.GetSelectedRow(0), DataRowView).Item("UUID") = Nothing, TryCast(Me.gridSelection.GetSelectedRow(0), DataRowView).Item("UUID").ToString, 0)) Then
                     Dim pagobal As New BusinessLayer.Complementos.CLS_RecepcionPagosBAL
                     Dim result As DataTable = pagobal.GetComprobantesByUUID(TryCast(Me.gridSelection.GetSelectedRow(0), DataRowView).Item("UUID").ToString)
                     tableUUIDS = result
                     For Each rowPAGOS As DataRow In tableUUIDS.Rows
                         ' Receipts already in the cancelled status are skipped, so a second run
                         ' does not ask about them again.
-                        If Not tableUUIDS Is Nothing AndAlso tableUUIDS.Rows.Count > 0 AndAlso Not rowPAGOS.Item("IsCancelled").ToString().Trim() = Constantes.STATUS_PAGO_CANCELADO Then
+                        If Not tableUUIDS Is Nothing AndAlso tableUUIDS.Rows.Count > 0 AndAlso Not rowPAGOS.Item("pse_Estatus").ToString().Trim() = Constantes.STATUS_PAGO_CANCELADO Then
                             ' A receipt without a fiscal folio is cancelled here. One with a folio
                             ' must be cancelled first through its own process.
-                            If String.IsNullOrEmpty(rowPAGOS.Item("PUUID")) Then
+                            If String.IsNullOrEmpty(rowPAGOS.Item("fdcFolioFiscal")) Then
                                 Dim result1 As DialogResult = MessageBox.Show(Resources.Messages.Msg_Quiere_Cancelar_El_Pago, Resources.Messages.msgAviso, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                                 If result1 = DialogResult.Yes Then
                                     Dim invoicePagos As New CLS_InvoicesPagos
                                     ' Passed to Cancel so it knows receipts were cancelled on the
                                     ' way.
                                     folioPagosIncompletos = True
-                                    invoicePagos.CancelarPago(rowPAGOS.Item("idPago").ToString, False)
+                                    invoicePagos.CancelarPago(rowPAGOS.Item("fk_IdPago_Serial").ToString, False)
                                 Else
                                     ' Answering No stops the whole cancellation. Receipts
                                     ' cancelled earlier in this loop stay cancelled.

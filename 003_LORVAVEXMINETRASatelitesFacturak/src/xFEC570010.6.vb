@@ -153,7 +153,8 @@ Partial Public Class xFEC570010
 
     ''' <summary>
     ''' The comprobante's number, book, series and folio under the names the screen's actions and CLS_Invoices read them
-    ''' from the list's rows, and its folio fiscal also as Formato, which the cancel compares with it.
+    ''' from the list's rows, and as Formato its folio fiscal while no payment settles it (empty once one does), which the cancel
+    ''' compares with the folio fiscal to ask about its payments first.
     ''' </summary>
     Private Shared Function WithListColumns(ByVal Table As DataTable) As DataTable
         If Table Is Nothing OrElse Not Table.Columns.Contains("NUM_DOC") Then Return Table
@@ -163,7 +164,12 @@ Partial Public Class xFEC570010
         If Not Table.Columns.Contains("bookid") Then Table.Columns.Add("bookid", GetType(Integer), "CVE_BLOQ")
         If Not Table.Columns.Contains(___SERIE) Then Table.Columns.Add(___SERIE, GetType(String), __complementoPago_serie)
         If Not Table.Columns.Contains("No. Folio") Then Table.Columns.Add("No. Folio", GetType(String), "FolioNumber")
-        If Not Table.Columns.Contains("Formato") AndAlso Table.Columns.Contains(_ID) Then Table.Columns.Add("Formato", GetType(String), _ID)
+        If Not Table.Columns.Contains("Formato") AndAlso Table.Columns.Contains(_ID) Then
+            Table.Columns.Add("Formato", GetType(String))
+            For Each Row As DataRow In Table.Rows
+                Row("Formato") = If(New BusinessLayer.Complementos.CLS_RecepcionPagosBAL().GetComprobantesByUUID(Row(_ID).ToString()).Rows.Count = 0, Row(_ID), String.Empty)
+            Next
+        End If
         ' The cancellation marks them in the row it cancels.
         For Each Mark In {New With {.Name = "cancelado", .Source = "IsCancelled"}, New With {.Name = "canceladoSAT", .Source = "IsCancelledSAT"}}
             If Table.Columns.Contains(Mark.Name) OrElse Not Table.Columns.Contains(Mark.Source) Then Continue For

@@ -69,7 +69,7 @@ Public Class CLS_Interface2GuardataTests
 
     ''' <summary>
     ''' F67: with a Guardata project chosen, "Enviar a Guardata" of the issued invoices' list sends two stamped 4.0 invoices checked
-    ''' to that project, with their transferred VAT, and marks each as sent in its book.
+    ''' to that project, with their transferred VAT, with no error, marks each as sent in its book and the one cancelled at the SAT as cancelled in Guardata.
     ''' </summary>
     <Fact>
     Public Sub CheckedInvoicesAreSentFromTheIssuedList()
@@ -82,13 +82,16 @@ Public Class CLS_Interface2GuardataTests
         Try
             xFEC540011Tests.OnStamped(
                 Sub(Invoices)
+                    xFEC540011Tests.OnChecked(Invoices.Take(1), Sub(Box) Return, Sub(Screen, Answers) xFEC540011Tests.Click(Screen, "Cancelar"))
                     xFEC540011Tests.OnChecked(Invoices, Nothing,
                         Sub(Screen, Answers)
                             ' The user clicks a row of the list: the current record.
                             CType(xFoliosTests.Part(Screen, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView).FocusedRowHandle = 1
                             xFEC540011Tests.Click(Screen, "Enviar a Guardata")
-                            Assert.Contains("Fueron enviados 2 comprobantes", Answers.Texts.Last())
+                            Assert.True(Answers.Texts.Count = 2 AndAlso Answers.Texts.Last().Contains("Fueron enviados 2 comprobantes"), String.Join("|", Answers.Texts))
                         End Sub)
+                    Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", Invoices(0).UUID).IsCancelledInGuardata)
+                    Assert.False(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", Invoices(1).UUID).IsCancelledInGuardata)
                     Dim Guardata As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
                     For Each Invoice In Invoices
                         Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", Invoice.UUID).IsInGuardata)

@@ -52,6 +52,32 @@ Public Class xFEC540011Tests
     End Sub
 
     ''' <summary>
+    ''' F25: a cancel that the PAC refuses (signed with a newer certificate than the one that sealed the invoice) shows the PAC's
+    ''' error and leaves the invoice as it was, in its book and at the PAC.
+    ''' </summary>
+    <Fact>
+    Public Sub CancelThePacRefusesLeavesTheInvoiceAsItWas()
+        OnStamped(
+            Sub(Issued)
+                Assert.Empty(xFEC790010Tests.AddCertificate(xFEC500010Tests.NewCsd("12345678a", "30001000000500003009")))
+                Dim Certificates As New CLS_CertificadoBAL()
+                Try
+                    OnChecked(Issued.Take(1), Sub(Box) Return,
+                        Sub(Screen, Answers)
+                            Click(Screen, "Cancelar")
+                            Assert.Contains(Answers.Texts, Function(t) t.Contains("El PAC rechazó la cancelación") AndAlso t.Contains("Error 203"))
+                        End Sub)
+                Finally
+                    Certificates.Delete(New CLS_CertificadoInfo With {.Id = CInt(Certificates.GetCertificadosTable().Select("NumeroSerie = '30001000000500003009'").Single()("CertificadoId"))})
+                End Try
+                Dim Kept = New CLS_ComprobanteBAL().GetComprobante(Issued(0).UUID)
+                Assert.False(Kept.IsCancelled)
+                Assert.True(String.IsNullOrEmpty(Kept.AcuseCancelado))
+                Assert.Equal("Vigente", CLS_ComprobanteBAL.GetCfdiStatus(Kept.EmisorRFC, Kept.ReceptorRfc, Kept.Total, Kept.UUID).Estado)
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' F25: Copiar Documento, in a configuration of version 5.0, takes one checked 4.0 invoice of the month shown and refuses
     ''' two; the invoice taken is reissued: its copy stamped as a new comprobante, and a second copy refused.
     ''' </summary>

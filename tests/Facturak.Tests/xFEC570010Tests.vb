@@ -52,50 +52,66 @@ Public Class xFEC570010Tests
     End Sub
 
     ''' <summary>
-    ''' F29: Cancelar on the client's list refuses two invoices at once and, on one of the configured version, reads the list's
-    ''' Formato, where it compares the folio fiscal as a number and stops.
+    ''' F29: Cancelar on the client's list refuses two invoices at once; an invoice with a payment recorded first has that payment
+    ''' asked about (the user answers No, and it stays as it was), and one without is cancelled at the PAC with no question.
     ''' </summary>
     <Fact>
-    Public Sub CancelReadsTheCheckedInvoiceOfTheList()
+    Public Sub CancelAsksAboutThePaymentsThenCancelsAtThePac()
         Dim Rfc As String = "CXC" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
         Dim Configuration As New CLS_GeneralConfigBAL
         Dim Config = Configuration.GetGeneralConfig()
         Dim Before = Config.CFDVersion
         Config.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
         Configuration.Save(Config)
+        gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
         Try
         xFEC540011Tests.OnStamped(
             Sub(Issued)
+                ' The first invoice's payment, recorded and not yet stamped.
+                Dim Payment As New EntityObjects.Complementos.CLS_Pago With {.FechaPago = Now.ToString("s"), .FormaDePagoP = "03", .MonedaP = "MXN", .Monto = "116.00", .RFC = Rfc, .Version = "2.0"}
+                Payment.Documentos.Add(New EntityObjects.Complementos.CLS_DoctoRelacionado With {.IdDocumento = Issued(0).UUID, .Serie = Issued(0).FolioSeries, .Folio = Issued(0).FolioNumber,
+                                                                                             .MonedaDR = "MXN", .NumParcialidad = "1", .ImpSaldoAnt = "116.00", .ImpPagado = "116.00", .ImpSaldoInsoluto = "0.00"})
+                Call New Complementos.CLS_RecepcionPagosBAL().Save(New List(Of EntityObjects.Complementos.CLS_Pago) From {Payment})
                 Using Answers As New xFEC840011Tests.ScreenAnswers(Sub(Box) Return), Screen As Form = FacturakStart.OpenScreen("xFEC570010")
                     Screen.GetType().GetProperty("RFCClient").SetValue(Screen, Rfc)
                     Screen.Show()
                     Dim Grid = CType(xFoliosTests.Part(Screen, "gridInvoices"), DevExpress.XtraGrid.GridControl)
-                    Dim Until As Date = Now.AddSeconds(60)
-                    While Grid.DataSource Is Nothing AndAlso Now < Until
-                        Application.DoEvents()
-                    End While
-                    Dim Invoices = CType(Grid.DataSource, DataTable)
+                    Dim Until As Date = Now.AddSeconds(90)
+                    Dim Invoices As DataTable = Nothing
                     Dim Selection = CType(Screen.GetType().GetField("gridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                    Issued.ForEach(Sub(c) Selection.SelectRow(Invoices.Rows.IndexOf(Invoices.Select(String.Format("UUID = '{0}'", c.UUID)).Single()), True))
-                    Dim Cancel = CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Cancelar")
-                    Cancel.PerformClick()
+                    Dim Listed = Sub()
+                                     While (Grid.DataSource Is Nothing OrElse Grid.DataSource Is Invoices) AndAlso Now < Until
+                                         Application.DoEvents()
+                                     End While
+                                     Invoices = CType(Grid.DataSource, DataTable)
+                                 End Sub
+                    Listed()
+                    ' Each cancel lists the client's invoices again.
+                    Dim Cancel = Sub(Checked As IEnumerable(Of CLS_ComprobanteInfo))
+                                     For Each c In Checked
+                                         Selection.SelectRow(Invoices.Rows.IndexOf(Invoices.Select(String.Format("UUID = '{0}'", c.UUID)).Single()), True)
+                                     Next
+                                     CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Cancelar").PerformClick()
+                                     Listed()
+                                 End Sub
+                    Cancel(Issued)
                     Assert.Single(Answers.Texts)
-                    ' The cancel lists the client's invoices again.
-                    While (Grid.DataSource Is Nothing OrElse Grid.DataSource Is Invoices) AndAlso Now < Until
-                        Application.DoEvents()
-                    End While
-                    Invoices = CType(Grid.DataSource, DataTable)
-                    Selection.SelectRow(Invoices.Rows.IndexOf(Invoices.Select(String.Format("UUID = '{0}'", Issued(0).UUID)).Single()), True)
-                    Cancel.PerformClick()
-                    While (Grid.DataSource Is Nothing OrElse Grid.DataSource Is Invoices) AndAlso Now < Until
-                        Application.DoEvents()
-                    End While
-                    Assert.True(Answers.Texts.Count = 2 AndAlso Not Answers.Texts.Last().Contains("Formato"), String.Join("|", Answers.Texts))
+                    Answers.Answer = DialogResult.No
+                    Cancel(Issued.Take(1))
+                    Answers.Answer = DialogResult.Yes
+                    Assert.True(Answers.Texts.Count = 2 AndAlso Answers.Texts(1) = "¿Desea cancelar el pago?", String.Join("|", Answers.Texts))
+                    Cancel(Issued.Skip(1))
+                    Assert.DoesNotContain("¿Desea cancelar el pago?", Answers.Texts.Skip(2))
                 End Using
+                Assert.False(New CLS_ComprobanteBAL().GetComprobante(Issued(0).UUID).IsCancelled)
+                Assert.Equal("Vigente", CLS_ComprobanteBAL.GetCfdiStatus(Issued(0).EmisorRFC, Issued(0).ReceptorRfc, Issued(0).Total, Issued(0).UUID).Estado)
+                Assert.True(New CLS_ComprobanteBAL().GetComprobante(Issued(1).UUID).IsCancelled)
+                Assert.Equal("Cancelado", CLS_ComprobanteBAL.GetCfdiStatus(Issued(1).EmisorRFC, Issued(1).ReceptorRfc, Issued(1).Total, Issued(1).UUID).Estado)
             End Sub, Rfc)
         Finally
             Config.CFDVersion = Before
             Configuration.Save(Config)
+            gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
         End Try
     End Sub
 

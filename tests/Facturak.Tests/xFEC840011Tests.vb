@@ -71,6 +71,8 @@ Public Class xFEC840011Tests
         Implements IDisposable
 
         Public ReadOnly Texts As New List(Of String)
+        ''' <summary>The answer given to message boxes.</summary>
+        Public Answer As DialogResult = DialogResult.Yes
         Private ReadOnly Fill As Action(Of Form)
         Private ReadOnly Known As New HashSet(Of Form)
         Private WithEvents Ticker As New Timer With {.Interval = 100, .Enabled = True}
@@ -84,7 +86,7 @@ Public Class xFEC840011Tests
             For Each Box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso Not Known.Contains(x)).ToList()
                 If Box.GetType().Name = "MessageBoxForm" Then
                     Texts.Add(CStr(Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)))
-                    Box.DialogResult = DialogResult.Yes
+                    Box.DialogResult = Answer
                 ElseIf Fill IsNot Nothing Then
                     Fill(Box)
                     Box.DialogResult = DialogResult.OK

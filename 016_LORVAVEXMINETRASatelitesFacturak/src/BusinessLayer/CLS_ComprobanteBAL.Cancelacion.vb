@@ -26,9 +26,11 @@ Namespace BusinessLayer
         ''' Toma la respuesta del PAC a la cancelación del comprobante y el estado que éste da después. Cuando la cancelación
         ''' espera la aceptación del receptor (En proceso), la registra como solicitud pendiente en el libro de cancelaciones,
         ''' que sigue el monitor, y devuelve True: el comprobante guarda su estatus sin quedar cancelado. Si no, el comprobante
-        ''' lleva el acuse.
+        ''' lleva el acuse. Cuando el PAC rechaza la cancelación (su acuse da un código de error), el comprobante queda como
+        ''' estaba y el rechazo sale como error para la pantalla.
         ''' </summary>
         Private Function EnProceso(ByVal Info As CLS_ComprobanteInfo, ByVal Respuesta As CFDLib.Bussines.FacturaHandler.CfdiStatusInfo, ByVal Credenciales As EntityObjects.CLS_Credentials_Info) As Boolean
+            If Respuesta IsNot Nothing AndAlso If(Respuesta.EstatusCancelacion, "").StartsWith("Error") Then Throw New Exception(String.Format("El PAC rechazó la cancelación del comprobante {0}: {1}", Info.UUID, Respuesta.EstatusCancelacion))
             SetComprobanteEstatusCancelacion(Info, New CFDLib.Bussines.FacturaHandler().InvoiceOneConsultaCFDI(gGeneralConfig IsNot Nothing AndAlso gGeneralConfig.CFDIEnProduccion,
                                              Credenciales.Username, Credenciales.Password, Info.UUID, Info.EmisorRFC, Info.ReceptorRfc, Info.Total), Nothing)
             If Info.EstatusCancelacion <> CLS_ComprobanteInfo.eEstatusCancelacion.EnProceso Then

@@ -14,7 +14,7 @@ Namespace Business.Guardata
 
         ''' <summary>
         ''' Importa el XML del archivo. Devuelve vacío cuando lo importó; si no, el motivo. Un comprobante que el SAT da por
-        ''' cancelado se importa marcado cancelado y el mensaje lo dice.
+        ''' cancelado se importa marcado cancelado.
         ''' </summary>
         Public Function Start(ByVal Path As String) As String
             Try
@@ -52,7 +52,7 @@ Namespace Business.Guardata
                 Call New CLS_BitacoraBAL With {.ConnectionString = ConnectionString}.Save(New CLS_BitacoraInfo With {
                     .Evento = "Importación", .FileName = IO.Path.GetFileName(Path), .IdgMaestra = maestra.Id, .Origen = maestra.Origen,
                     .Modulo = My.Application.Info.AssemblyName, .XML = maestra.UUID, .FechaImportacion = Now.Date})
-                Return If(cancelado, "Comprobante cancelado ante el SAT", String.Empty)
+                Return String.Empty
             Catch ex As Exception
                 Return ex.Message
             End Try

@@ -24,12 +24,15 @@ Namespace BusinessLayer
         ''' la captura de pagos, Serie y SerieFolio (FolioSeries), NumFolio (FolioNumber), ComprobanteCancelado (isCancelled), IDOperacion y BookIdOperacion (NUM_DOC, CVE_BLOQ) y Saldo
         ''' Anterior (Saldo); para la reconstrucción de la operación (xFEC660010), OperacionId y TipoOperacionId (el libro de la operación y su
         ''' número, en el orden en que los pasa a GetOperacionByComprobante); para la lista de xFEC540111, TipoComprobante (la serie, que compara
-        ''' con las series de pagos) e IDComprobante (NUM_DOC, decimal como la columna que la relación con sus pagos toma cuando no los hay).
+        ''' con las series de pagos) e IDComprobante (NUM_DOC, decimal como la columna que la relación con sus pagos toma cuando no los hay);
+        ''' para xFEC540112, cxc_FolioPoliza (cxcFolioPoliza); para la lista de xFEC660010, FechaFactura (InvoiceDate), BiblioId (UUID),
+        ''' ClienteNombre (ReceptorName), UsuarioCaptura (USUARIO, quien lo capturó) y Total Iva (IVA).
         ''' </summary>
         Friend Shared Function WithKeys(ByVal Table As DataTable) As DataTable
             If Table Is Nothing Then Return Nothing
             For Each Name In {({"Serie", "FolioSeries"}), ({"SerieFolio", "FolioSeries"}), ({"NumFolio", "FolioNumber"}), ({"ComprobanteCancelado", "isCancelled"}), ({"IDOperacion", "NUM_DOC"}), ({"BookIdOperacion", "CVE_BLOQ"}), ({"Saldo Anterior", "Saldo"}),
-                              ({"OperacionId", "OperationBookId"}), ({"TipoOperacionId", "OperationId"}), ({"TipoComprobante", "FolioSeries"})}
+                              ({"OperacionId", "OperationBookId"}), ({"TipoOperacionId", "OperationId"}), ({"TipoComprobante", "FolioSeries"}), ({"cxc_FolioPoliza", "cxcFolioPoliza"}),
+                              ({"FechaFactura", "InvoiceDate"}), ({"BiblioId", "UUID"}), ({"ClienteNombre", "ReceptorName"}), ({"UsuarioCaptura", "USUARIO"}), ({"Total Iva", "IVA"})}
                 If Not Table.Columns.Contains(Name(0)) AndAlso Table.Columns.Contains(Name(1)) Then Table.Columns.Add(Name(0), Table.Columns(Name(1)).DataType, "[" & Name(1) & "]")
             Next
             If Not Table.Columns.Contains("Id") AndAlso Table.Columns.Contains("NUM_DOC") Then Table.Columns.Add("Id", GetType(Integer), "NUM_DOC")
@@ -189,8 +192,8 @@ Namespace BusinessLayer
         End Function
 
         ''' <summary>
-        ''' Lleva al comprobante emitido del mismo UUID el estatus de cancelación del dado (el que guarda Guardata). Devuelve
-        ''' los renglones cambiados.
+        ''' Lleva al comprobante emitido del mismo UUID el estatus de cancelación del dado (el que guarda Guardata), con su marca
+        ''' de cancelado en Guardata (IsCancelledInGuardata). Devuelve los renglones cambiados.
         ''' </summary>
         Public Function SetEstatusDeComprobanteRespectoAGuardata(ByVal Info As CLS_ComprobanteInfo) As Integer
             If Info Is Nothing OrElse String.IsNullOrEmpty(Info.UUID) Then Return 0
@@ -201,6 +204,8 @@ Namespace BusinessLayer
             emitido.isCancelledSAT = Info.isCancelledSAT
             emitido.CancelledOnSAT = Info.CancelledOnSAT
             emitido.EstatusCancelacion = Info.EstatusCancelacion
+            Dim table As String = New CLS_MAESTRA With {.ConnectionString = ConnectionString}.GetHeaderTableName(emitido.ComprobanteBookId)
+            DataLayer.Execute(ConnectionString, String.Format("update {0} set IsCancelledInGuardata = @p0 where NUM_DOC = @p1", table), If(Info.IsCancelledInGuardata, 1, 0), emitido.Id)
             Return DAO().UpdateStatusComprobante(emitido)
         End Function
 
