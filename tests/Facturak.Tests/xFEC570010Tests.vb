@@ -79,8 +79,9 @@ Public Class xFEC570010Tests
                     Dim Until As Date = Now.AddSeconds(90)
                     Dim Invoices As DataTable = Nothing
                     Dim Selection = CType(Screen.GetType().GetField("gridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    ' Until the list is loaded again and the screen's controls unlocked.
                     Dim Listed = Sub()
-                                     While (Grid.DataSource Is Nothing OrElse Grid.DataSource Is Invoices) AndAlso Now < Until
+                                     While (Grid.DataSource Is Nothing OrElse Grid.DataSource Is Invoices OrElse Not CBool(CallByName(Screen, "bEnableEvents", CallType.Get))) AndAlso Now < Until
                                          Application.DoEvents()
                                      End While
                                      Invoices = CType(Grid.DataSource, DataTable)
