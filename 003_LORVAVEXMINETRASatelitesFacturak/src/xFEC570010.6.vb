@@ -166,8 +166,9 @@ Partial Public Class xFEC570010
         If Not Table.Columns.Contains("No. Folio") Then Table.Columns.Add("No. Folio", GetType(String), "FolioNumber")
         If Not Table.Columns.Contains("Formato") AndAlso Table.Columns.Contains(_ID) Then
             Table.Columns.Add("Formato", GetType(String))
+            Dim Pagos As New BusinessLayer.Complementos.CLS_RecepcionPagosBAL()
             For Each Row As DataRow In Table.Rows
-                Row("Formato") = If(New BusinessLayer.Complementos.CLS_RecepcionPagosBAL().GetComprobantesByUUID(Row(_ID).ToString()).Rows.Count = 0, Row(_ID), String.Empty)
+                Row("Formato") = If(Pagos.GetComprobantesByUUID(Row(_ID).ToString()).Rows.Count = 0, Row(_ID), String.Empty)
             Next
         End If
         ' The cancellation marks them in the row it cancels.

@@ -40,9 +40,7 @@ Namespace BusinessLayer
                                                   .Orden = If(existing IsNot Nothing AndAlso Not Grabo, existing.Orden, m_Book.GetAll("").Select(Function(r) r.Orden).DefaultIfEmpty(0).Max() + 1),
                                                   .Condiciones = String.Join(vbLf, Rule.Rules.Select(Function(r) r.RuleFieldName & vbTab & r.RuleFieldValue))}
             Grabo = True
-            ' El libro, creado la primera vez o completado con las columnas que le falten (Orden).
-            m_Book.CreateBook("Reglas de impresión", "Condiciones")
-            Return m_Book.Save(row, If(existing Is Nothing, 0, existing.Id))
+            Return m_Book.SaveCreatingBook(row, If(existing Is Nothing, 0, existing.Id), "Reglas de impresión", "Condiciones")
         End Function
 
         Private Shared Function ToRule(ByVal Row As CLS_PrintRuleRow) As CLS_RuleInfo

@@ -390,11 +390,13 @@ Namespace BusinessLayer.Interfaces
         ''' <summary>La serie de las operaciones de los CFD recibidos; la primera vez se crea con su libro, del tipo de los comprobantes recibidos y con los folios de las series de cancelación.</summary>
         Private Shared Function SerieRecibidos() As CLS_SerieInfo
             Dim series As New CLS_SerieBAL()
-            If series.GetSeriesBySerie("RECIBIDOS") Is Nothing Then
+            Dim serie As CLS_SerieInfo = series.GetSeriesBySerie("RECIBIDOS")
+            If serie Is Nothing Then
                 Dim tipo As CLS_TipoComprobanteInfo = New CLS_TipoComprobanteBAL().FindBy(New CLS_TipoComprobanteInfo With {.CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Recibido})(0)
                 series.Save(New CLS_SerieInfo With {.Serie = "RECIBIDOS", .Rfc = String.Empty, .OperationType = tipo.Id, .FirstFolio = 1, .LastFolio = 1000000}, True)
+                serie = series.GetSeriesBySerie("RECIBIDOS")
             End If
-            Return series.GetSeriesBySerie("RECIBIDOS")
+            Return serie
         End Function
 
         Public Function ImportCFD_MultiRFC(ByVal FilePath As String, ByVal FullName As String, ByVal Row As DataRow) As Boolean
