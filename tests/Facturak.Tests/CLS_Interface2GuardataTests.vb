@@ -69,7 +69,8 @@ Public Class CLS_Interface2GuardataTests
 
     ''' <summary>
     ''' F67: with a Guardata project chosen, "Enviar a Guardata" of the issued invoices' list sends two stamped 4.0 invoices checked
-    ''' to that project, with their transferred VAT, with no error, marks each as sent in its book and the one cancelled at the SAT as cancelled in Guardata.
+    ''' to that project, with their transferred VAT, with no error, marks each as sent in its book and the one cancelled at the SAT as cancelled in Guardata,
+    ''' a mark that the list's "Verificar estatus SAT" keeps.
     ''' </summary>
     <Fact>
     Public Sub CheckedInvoicesAreSentFromTheIssuedList()
@@ -89,6 +90,11 @@ Public Class CLS_Interface2GuardataTests
                             CType(xFoliosTests.Part(Screen, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView).FocusedRowHandle = 1
                             xFEC540011Tests.Click(Screen, "Enviar a Guardata")
                             Assert.True(Answers.Texts.Count = 2 AndAlso Answers.Texts.Last().Contains("Fueron enviados 2 comprobantes"), String.Join("|", Answers.Texts))
+                        End Sub)
+                    xFEC540011Tests.OnChecked(Invoices, Nothing,
+                        Sub(Screen, Answers)
+                            xFEC540011Tests.Click(Screen, "Verificar estatus SAT")
+                            Assert.Contains("Comprobantes Cancelados: 1", Answers.Texts.Single())
                         End Sub)
                     Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", Invoices(0).UUID).IsCancelledInGuardata)
                     Assert.False(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", Invoices(1).UUID).IsCancelledInGuardata)

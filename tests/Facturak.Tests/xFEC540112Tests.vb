@@ -115,13 +115,23 @@ Public Class xFEC540112Tests
     End Sub
 
     ''' <summary>
-    ''' F28: on the checked invoices of two stamped, Vista previa previews the list's grid and Contabilizar asks to go on; Cancelar
+    ''' F28: on the checked invoices of two stamped, Vista previa previews the list's grid; Contabilizar asks to go on and, for the
+    ''' listed invoices whose CxC policy folio is 28, writes its workbook of movements (the bank charged, the client credited); Cancelar
     ''' refuses both at once and cancels one at the PAC, marking it cancelled in its book.
     ''' </summary>
     <Fact>
     Public Sub PreviewPostingAndCancelActOnTheCheckedInvoices()
+        Dim Rfc As String = "CON" & (Now.Ticks Mod 1000000).ToString("000000") & "AB1"
         xFEC540011Tests.OnStamped(
             Sub(Issued)
+                ' The user gives the client its accounting account and types the CxC policy folio 28 on the invoices' operations.
+                Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.Client().Save(New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_ClientInfo With {
+                    .RFC = Rfc, .RazonSocial = "CONTABLE", .CveCtaContable = "1105-" & Rfc})
+                For Each c In Issued
+                    Functions.UpdateinBook(c.OperationBookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("cxcFolioPoliza", "28")}, Nothing, c.OperationId)
+                Next
+                Dim Workbooks = Function() IO.Directory.GetFiles(Environment.CurrentDirectory, "Errores_*.xlsx")
+                Dim Before = Workbooks()
                 Dim Shown As New List(Of Form)
                 Using Answers As New xFEC840011Tests.ScreenAnswers(AddressOf Shown.Add), Screen As Form = FacturakStart.OpenScreen("xFEC540112")
                     Screen.Show()
@@ -139,8 +149,16 @@ Public Class xFEC540112Tests
                     Click("Vista previa", Rows)
                     Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
                     Application.OpenForms.Cast(Of Form)().Single(Function(f) f.GetType().Name = "PreviewForm").Close()
+                    Answers.Answer = DialogResult.OK
                     Click("Contabilizar", Rows)
-                    Assert.Equal("¿Desea Continuar con el proceso?", Answers.Texts.Single())
+                    Answers.Answer = DialogResult.Yes
+                    Assert.Equal("¿Desea Continuar con el proceso?", Answers.Texts.First())
+                    Dim Sheet = LORVAVEX.MINETRA.WinForms.Common.Classes.CLS_Excel.GetExcelData(Workbooks().Except(Before).Single()).Tables(0)
+                    For Each c In Issued
+                        Dim Movements = Sheet.Rows.Cast(Of DataRow)().Where(Function(r) r("NumReferencia").ToString() = c.UUID).ToList()
+                        Assert.Equal({0D, CDec(c.Total)}, Movements.Select(Function(r) CDec(Val(r("Cargo")))).OrderBy(Function(v) v))
+                        Assert.Contains(Movements, Function(r) r("CveCtaContable").ToString() = "1105-" & Rfc AndAlso CDec(Val(r("Credito"))) = c.Total)
+                    Next
                     Click("Cancelar", Rows)
                     Assert.Equal("Seleccione sólo una factura para cancelar.", Answers.Texts.Last())
                     Click("Cancelar", Rows.Take(1))
@@ -148,7 +166,7 @@ Public Class xFEC540112Tests
                 End Using
                 Assert.True(New CLS_ComprobanteBAL().GetComprobante(Issued(0).UUID).IsCancelled)
                 Assert.Equal("Cancelado", CLS_ComprobanteBAL.GetCfdiStatus(Issued(0).EmisorRFC, Issued(0).ReceptorRfc, Issued(0).Total, Issued(0).UUID).Estado)
-            End Sub)
+            End Sub, Rfc)
     End Sub
 
 End Class

@@ -34,9 +34,9 @@ Public Class xFEC830010
                 Throw New Exception("Inconsistencia: El Motivo de Cancelación No tiene Definido el Campo Obligado")
             End If
 
-            ' Only key "02" needs the replacing invoice's folio. Every other key passes without
+            ' Only key "01" needs the replacing invoice's folio. Every other key passes without
             ' looking at the folio text.
-            If Not TextEdit2.Tag.ToString.Equals("02") Then
+            If Not TextEdit2.Tag.ToString.Equals("01") Then
                 Return True
             Else
                 If String.IsNullOrEmpty(TextEdit2.Text.Trim) Then
@@ -88,9 +88,9 @@ Public Class xFEC830010
     Private Sub NewButton_ItemClick()
 
         TextEdit1.Text = "01"
-        ' Tag "02" makes the folio mandatory. The reason editor is locked so the caller's choice
+        ' Tag "01" makes the folio mandatory. The reason editor is locked so the caller's choice
         ' cannot be changed.
-        TextEdit2.Tag = "02"
+        TextEdit2.Tag = "01"
         TextEdit1.Enabled = False
 
         TextEdit2.Enabled = True
@@ -109,8 +109,8 @@ Public Class xFEC830010
             SetProgramMessage(eStandarMensajes.MSG_ESPERE_GRABAR)
 
             If ValidarDatos() Then
-                ' The folio is returned only for key "02". For other keys UUID is Nothing.
-                UUID = CStr(IIf(TextEdit2.Tag = "02", TextEdit2.Text.Trim, Nothing))
+                ' The folio is returned only for key "01". For other keys UUID is Nothing.
+                UUID = CStr(IIf(TextEdit2.Tag = "01", TextEdit2.Text.Trim, Nothing))
                 MotivoCancelacion = CStr(TextEdit2.Tag)
                 ' Setting DialogResult closes the modal dialog. On a failed check the exception
                 ' goes to the Catch below and the dialog stays open.
@@ -141,14 +141,14 @@ Public Class xFEC830010
                             TextEdit1.Text = drv.Item("Descripcion").ToString
 
                             TextEdit2.Tag = drv.Item("Clave").ToString
-                            ' The folio editor is enabled only for key "02".
-                            TextEdit2.Enabled = drv.Item("Clave").ToString.Equals("02")
+                            ' The folio editor is enabled only for key "01".
+                            TextEdit2.Enabled = drv.Item("Clave").ToString.Equals("01")
 
                             If TextEdit2.Enabled Then
                                 LayoutControlItem4.AppearanceItemCaption.ForeColor = Color.Red
                             Else
                                 LayoutControlItem4.AppearanceItemCaption.ForeColor = Color.Black
-                                ' Clears a folio typed for an earlier "02" choice.
+                                ' Clears a folio typed for an earlier "01" choice.
                                 TextEdit2.Text = String.Empty
                             End If
                         End If

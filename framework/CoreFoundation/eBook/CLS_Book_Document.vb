@@ -151,20 +151,20 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
         End Sub
 
         Public Sub New(ByVal Book As Object, ByVal Filter As String)
-            Me.New(Book, Filter, String.Empty, Nothing)
+            Me.New(Book, String.Empty, Filter, Nothing)
         End Sub
 
         ''' <summary>
-        ''' Filter is a condition on the columns of the header table, named FEDCFDI in it; OrderBy, its columns to sort by.
+        ''' Name names the table of the rows read (HeaderTable); Filter is a condition on the columns of the header table, named FEDCFDI in it.
         ''' </summary>
-        Public Sub New(ByVal Book As Object, ByVal Filter As String, ByVal OrderBy As String, ByVal ConnectionString As String)
+        Public Sub New(ByVal Book As Object, ByVal Name As String, ByVal Filter As String, ByVal ConnectionString As String)
             Connection = If(String.IsNullOrEmpty(ConnectionString), PROCNASA.[GLOBAL].CONFIG.SystemConnectionString, ConnectionString)
             Dim Maestra As New eBOOK.DataLayer.CLS_MAESTRA() With {.ConnectionString = Connection}
             TableName = If(TypeOf Book Is String AndAlso Not IsNumeric(Book), Maestra.GetHeaderTableName(CStr(Book)), Maestra.GetHeaderTableName(CInt(Book)))
             If String.IsNullOrEmpty(TableName) Then Throw New Exception(String.Format("No existe el libro {0}.", Book))
             BookKey = Book
-            HeaderTable = CLS_BaseDataObject.Query(String.Format("SELECT * FROM {0} FEDCFDI WHERE NUM_DOC > 0{1}{2}", TableName, If(String.IsNullOrWhiteSpace(Filter), "", " AND (" & Filter & ")"),
-                                                                 If(String.IsNullOrWhiteSpace(OrderBy), " ORDER BY NUM_DOC", " ORDER BY " & OrderBy)), Connection, Nothing)
+            HeaderTable = CLS_BaseDataObject.Query(String.Format("SELECT * FROM {0} FEDCFDI WHERE NUM_DOC > 0{1} ORDER BY NUM_DOC", TableName, If(String.IsNullOrWhiteSpace(Filter), "", " AND (" & Filter & ")")), Connection, Nothing)
+            If Not String.IsNullOrEmpty(Name) Then HeaderTable.TableName = Name
         End Sub
 
         ''' <summary>

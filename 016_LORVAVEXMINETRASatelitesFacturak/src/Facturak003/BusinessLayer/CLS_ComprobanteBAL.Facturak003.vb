@@ -192,8 +192,9 @@ Namespace BusinessLayer
         End Function
 
         ''' <summary>
-        ''' Lleva al comprobante emitido del mismo UUID el estatus de cancelación del dado (el que guarda Guardata), con su marca
-        ''' de cancelado en Guardata (IsCancelledInGuardata). Devuelve los renglones cambiados.
+        ''' Lleva al comprobante emitido del mismo UUID el estatus de cancelación del dado (el que guarda Guardata) y, cuando
+        ''' el dado la trae (el envío a Guardata), su marca de cancelado en Guardata (IsCancelledInGuardata), que ningún otro paso
+        ''' borra. Devuelve los renglones cambiados.
         ''' </summary>
         Public Function SetEstatusDeComprobanteRespectoAGuardata(ByVal Info As CLS_ComprobanteInfo) As Integer
             If Info Is Nothing OrElse String.IsNullOrEmpty(Info.UUID) Then Return 0
@@ -205,7 +206,7 @@ Namespace BusinessLayer
             emitido.CancelledOnSAT = Info.CancelledOnSAT
             emitido.EstatusCancelacion = Info.EstatusCancelacion
             Dim table As String = New CLS_MAESTRA With {.ConnectionString = ConnectionString}.GetHeaderTableName(emitido.ComprobanteBookId)
-            DataLayer.Execute(ConnectionString, String.Format("update {0} set IsCancelledInGuardata = @p0 where NUM_DOC = @p1", table), If(Info.IsCancelledInGuardata, 1, 0), emitido.Id)
+            If Info.IsCancelledInGuardata Then DataLayer.Execute(ConnectionString, String.Format("update {0} set IsCancelledInGuardata = 1 where NUM_DOC = @p0", table), emitido.Id)
             Return DAO().UpdateStatusComprobante(emitido)
         End Function
 
