@@ -171,20 +171,26 @@ Public Class StartTests
             Assert.Equal("xFEC140010", Screen.Name)
             Screen.Show()
             Application.DoEvents()
-            ' C05: an entry typed and saved with the mouse; the add button then opens the entry again under the mouse.
+            ' C05: two entries typed and saved with the mouse, each entry's panel scrolled to its end to reach Guardar (the second keeps the first's scroll).
             Dim Part = Function(Name As String) Screen.GetType().GetProperty(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen)
-            MouseClick(Part("SimpleButtonAgregarRubroConcepto"))
-            Part("LookUpEditEmpresaAviso").EditValue = New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_Project().DeserializeProjects().First().EbookDatabase
-            MouseClick(Part("TextEditConfiguracionDatos").Controls(0))
-            Part("TextEditConfiguracionDatos").Text = "AAA010101AAA"
-            MouseClick(Part("SimpleButtonGuardarAviso"))
-            MouseClick(Part("SimpleButtonAgregarRubroConcepto"))
-            Assert.False(Part("SplitContainerControl1").Collapsed)
+            For Each Rfc As String In {"AAA010101AAA", "BBB010101BB1"}
+                MouseClick(Part("SimpleButtonAgregarRubroConcepto"))
+                Assert.False(Part("SplitContainerControl1").Collapsed)
+                Part("LookUpEditEmpresaAviso").EditValue = New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_Project().DeserializeProjects().First().EbookDatabase
+                MouseClick(Part("TextEditConfiguracionDatos").Controls(0))
+                Part("TextEditConfiguracionDatos").Text = Rfc
+                Dim Panel As ScrollableControl = Part("LayoutControlAviso")
+                Panel.AutoScrollPosition = New Drawing.Point(0, Panel.DisplayRectangle.Height)
+                Application.DoEvents()
+                Dim Guardar As Control = Part("SimpleButtonGuardarAviso")
+                Assert.True(Panel.ClientRectangle.Contains(Guardar.Left + 5, Guardar.Top + 5), "Guardar lies outside the panel's scrolled view")
+                MouseClick(Guardar)
+            Next
             CType(Screen.GetType().GetProperty("ReporteTemplatesBarButtonItem_EC1400010", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevExpress.XtraBars.BarItem).PerformClick()
             Application.DoEvents()
             Assert.Equal({"Se guardó la configuración correctamente, cerrando ventana."}, Answers.Texts)
         End Using
-        Assert.True(IO.File.Exists(FileName))
+        Assert.Contains("BBB010101BB1", IO.File.ReadAllText(FileName))
         IO.File.Delete(FileName)
     End Sub
 

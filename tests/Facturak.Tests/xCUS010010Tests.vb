@@ -71,11 +71,13 @@ Public Class xCUS010010Tests
         End Using
     End Sub
 
-    ''' <summary>F40: with the rejected ones shown, "Eliminar Inválidos" deletes the checked invalid file of the screen's list.</summary>
+    ''' <summary>F40: with the rejected ones shown, "Eliminar Inválidos" moves the checked invalid files of the screen's list (a broken one and an altered one) to the folder's Eliminados; the reloaded list keeps the valid ones.</summary>
     <Fact>
     Public Sub DeleteInvalidWorksOnTheCheckedRowsOfTheList()
         Dim Folder As String = Nothing
         CLS_ImportCFDTests.ImportFolder(Folder)
+        Dim Altered As String = IO.File.ReadAllText(IO.Path.Combine(Folder, "a.xml"))
+        IO.File.WriteAllText(IO.Path.Combine(Folder, "d.xml"), New Text.RegularExpressions.Regex(" Total=""[^""]*""").Replace(Altered, " Total=""999.00""", 1))
         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xCUS010010"})
             gGeneralConfig.ImportInputDirectory = Folder
             gGeneralConfig.ValidateXMLforWebService = False
@@ -84,13 +86,17 @@ Public Class xCUS010010Tests
             CType(xFoliosTests.Part(Screen, "RefreshSimpleButton"), Button).PerformClick()
             CType(xFoliosTests.Part(Screen, "m_buttonValidateCFDs"), DevExpress.XtraBars.BarItem).PerformClick()
             Dim Files = CType(CType(xFoliosTests.Part(Screen, "ImportCFDGrid"), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
-            Dim Broken As DataRow = Files.Rows.Cast(Of DataRow)().Single(Function(r) Not CBool(r("EstatusFinal")))
-            Dim Id As Integer = CInt(Broken("ImportCFDId"))
+            Dim Invalid As DataRow() = Files.Rows.Cast(Of DataRow)().Where(Function(r) Not CBool(r("EstatusFinal"))).ToArray()
+            Assert.Equal({"c.xml", "d.xml"}, Invalid.Select(Function(r) CStr(r("FileName"))).OrderBy(Function(f) f).ToArray())
             Dim Selection = CType(Screen.GetType().GetField("m_CheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-            Selection.SelectRow(Files.Rows.IndexOf(Broken), True)
+            For Each Row As DataRow In Invalid
+                Selection.SelectRow(Files.Rows.IndexOf(Row), True)
+            Next
             CType(xFoliosTests.Part(Screen, "m_buttonDeleteInvalidCFDs"), DevExpress.XtraBars.BarItem).PerformClick()
             Assert.Contains("Proceso de eliminación de Archivos Inválidos finalizado con éxito", Answers.Texts)
-            Assert.Equal(-Id, CInt(Broken("ImportCFDId")))
+            Assert.Equal({"c.xml", "d.xml"}, IO.Directory.GetFiles(IO.Path.Combine(Folder, "Eliminados")).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
+            Dim Listed = CType(CType(xFoliosTests.Part(Screen, "ImportCFDGrid"), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
+            Assert.Equal({"a.xml", "b.xml"}, Listed.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("FileName"))).OrderBy(Function(f) f).ToArray())
         End Using
     End Sub
 

@@ -3,7 +3,8 @@ Public Class xFEC610013Tests
 
     ''' <summary>
     ''' F41: Recargar cambios reloads the list with the imported status shown, and "Importar Facturak" moves the imported copy of the checked
-    ''' file to Eliminados and, with no imported folder configured, keeps its image under the program's folder, where the import copies.
+    ''' file to Eliminados and, with no imported folder configured, keeps its image under the program's folder, where the import copies;
+    ''' a checked invalid file goes to its folder's Eliminados and is no longer listed.
     ''' </summary>
     <Fact>
     Public Sub ImportFacturakTakesTheCheckedImportedFile()
@@ -24,11 +25,16 @@ Public Class xFEC610013Tests
             Dim Copy As String = CStr(Imported("ImgAuthFile"))
             Dim Selection = CType(Import.GetType().GetField("CheckMarksSelectionGrid", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Import), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
             Selection.SelectRow(Files.Rows.IndexOf(Imported), True)
+            Selection.SelectRow(Files.Rows.IndexOf(Files.Rows.Cast(Of DataRow)().Single(Function(r) CStr(r("FileName")) = "c.xml")), True)
             CType(xFoliosTests.Part(Import, "BarButtonItemSendAll"), DevExpress.XtraBars.BarItem).PerformClick()
             Assert.Contains("Los registros han sido actualizados satisfactoriamente", Answers.Texts)
             Assert.True(IO.File.Exists(IO.Path.Combine(IO.Path.GetDirectoryName(Copy), "Eliminados", IO.Path.GetFileName(Copy))))
             Assert.StartsWith(AppDomain.CurrentDomain.BaseDirectory, Copy)
             Assert.StartsWith(AppDomain.CurrentDomain.BaseDirectory, CStr(Imported("ImgAuthFile")))
+            Assert.True(IO.File.Exists(IO.Path.Combine(Folder, "Eliminados", "c.xml")))
+            CType(xFoliosTests.Part(Import, "SimpleButton1"), Button).PerformClick()
+            Files = CType(CType(xFoliosTests.Part(Import, "XtraGridImportCFD"), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
+            Assert.Equal({"a.xml", "b.xml"}, Files.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("FileName"))).OrderBy(Function(f) f).ToArray())
         End Using
     End Sub
 

@@ -433,7 +433,7 @@ namespace DevExpress.XtraEditors
             Spin.TextChanged += (s, e) => { if (lockUpdate == 0 && decimal.TryParse(Spin.Text, NumberStyles.Any, CultureInfo.CurrentCulture, out var d) && d >= Spin.Minimum && d <= Spin.Maximum) InnerChanged(d); };
         }
         protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemSpinEdit();
-        /// <summary>A standalone spin editor aligns its text as its appearance says, near by default (DevExpress's Far default is for in-place editors).</summary>
+        /// <summary>The spin editor is a NumericUpDown: its text stays near, the control's default (the appearance's alignment is not applied).</summary>
         protected override Control CreateInner() => new NumericUpDown { Minimum = -Limit, Maximum = Limit, DecimalPlaces = 2 };
         public new RepositoryItemSpinEdit Properties => (RepositoryItemSpinEdit)base.Properties;
         NumericUpDown Spin => (NumericUpDown)Inner;

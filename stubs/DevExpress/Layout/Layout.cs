@@ -220,7 +220,7 @@ namespace DevExpress.XtraLayout
                 var itemAbs = new Point(origin.X + item.Location.X, origin.Y + item.Location.Y);
                 if (item is LayoutControlGroup sg) Walk(sg, itemAbs, false, r, b, dx, dy, v);
                 else if (item is LayoutControlItem li && li.Control != null) Place(li, r ? dx : 0, b ? dy : 0, v, g);
-                else if (item is SimpleLabelItem sl) Caption(sl, new Rectangle(itemAbs, item.Size), v);
+                else if (item is SimpleLabelItem sl) Caption(sl, new Rectangle(itemAbs + (Size)AutoScrollPosition, item.Size), v);
             }
         }
 
@@ -228,11 +228,13 @@ namespace DevExpress.XtraLayout
         {
             var c = item.Control;
             if (c.Parent != this && c.Parent != null && !(c.Parent is LayoutControl)) return;
-            if (!designBounds.TryGetValue(c, out var rect)) designBounds[c] = rect = c.Bounds;
+            // Design bounds are kept unscrolled; the control goes where the panel's scroll puts them, as the frames are drawn.
+            if (!designBounds.TryGetValue(c, out var rect)) { rect = c.Bounds; rect.Offset(-AutoScrollPosition.X, -AutoScrollPosition.Y); designBounds[c] = rect; }
             bool fixedSize = c is Button || c is CheckEdit || c is SimpleButton || c is LabelControl;
             var bounds = rect;
             if (dx > 0) { if (fixedSize) bounds.X += dx; else bounds.Width += dx; }
             if (dy > 0 && rect.Height > 30 && !fixedSize) bounds.Height += dy;
+            bounds.Offset(AutoScrollPosition);
             if (c.Bounds != bounds) c.Bounds = bounds;
             if (!visible) { if (c.Visible) { c.Visible = false; hidden.Add(c); } }
             else if (hidden.Remove(c)) c.Visible = true;

@@ -238,6 +238,8 @@ Namespace BusinessLayer.Interfaces
                 row("PathDirectoryOrigin") = InputDirectory
                 row(TableColumns.ImportCFDXMLColumns.sPath) = files(i)
                 row(TableColumns.ImportCFDXMLColumns.sXMLFile) = Path.GetFileName(files(i))
+                ' El archivo de la fila (el que mueve "Eliminar Inválidos") hasta que la importación lo cambia por su copia.
+                row(ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE) = files(i)
                 row(DBFieldsColumns.ImportCFDXMLColumns.Xml) = ReadTextFile(files(i))
                 row("FileReadedBinary") = row(DBFieldsColumns.ImportCFDXMLColumns.Xml)
                 row("TypeCFD") = CFDDirection.ToString()
@@ -452,6 +454,7 @@ Namespace BusinessLayer.Interfaces
                 Dim target As String = Path.Combine(folder, Path.GetFileName(source))
                 If File.Exists(target) Then File.Delete(target)
                 File.Move(source, target)
+                If row(ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE).ToString() = source Then row(ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE) = target
                 row(TableColumns.ImportCFDXMLColumns.sPath) = target
                 row("Procesado") = True
             Next
