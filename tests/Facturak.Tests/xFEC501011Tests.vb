@@ -31,13 +31,7 @@ Public Class xFEC501011Tests
                     Application.DoEvents()
                     ' The payment method starts as PPD, a key of the payment methods' catalogue eFact_MetodoPago that the SAT catalogue download fills.
                     Assert.Equal("PPD", xFoliosTests.Part(Screen, "GetCFDIVentas0TextBox16").Text)
-                    Dim Leave As MethodInfo = GetType(xFEC501011).GetMethod("c_txtReciboSerieId_Leave", BindingFlags.NonPublic Or BindingFlags.Instance)
-                    For Each Pick In {New With {.Editor = CType(GetType(xFEC501011).GetField("cmbSerie", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), Control), .Value = CStr(Sucursal)},
-                                      New With {.Editor = CType(xFoliosTests.Part(Screen, "cmbCliente"), Control), .Value = Clave}}
-                        Dim Editor As Control = Pick.Editor
-                        Editor.Text = Pick.Value
-                        Leave.Invoke(Screen, {Editor, EventArgs.Empty})
-                    Next
+                    Pick(Screen, Sucursal, Clave)
                     Assert.Equal("Cliente Recibo", xFoliosTests.Part(Screen, "txtRazonSocial").Text)
                     xFoliosTests.Part(Screen, "txtFormaPago").Text = "01"
                     xFoliosTests.Part(Screen, "txtImporte").Text = "116"
@@ -59,6 +53,48 @@ Public Class xFEC501011Tests
                     Assert.Equal(116D, CDec(Comprobante.Total))
                 End Using
             End Sub)
+    End Sub
+
+    ''' <summary>F11: a credit note of 116 opened as the pending list's Editar opens it, with 69.60 typed and worked out with VAT, is saved and stamped with its line rewritten: 60 plus 9.60.</summary>
+    <Fact>
+    Public Sub EditedCreditNoteIsStampedWithTheAmountTyped()
+        Dim Folio As Integer
+        Dim Serie As CLS_SerieInfo = xFEC500110Tests.SentOperation("NOTAS DE CRÉDITO", Folio)
+        Dim Clave As String = "N" & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
+        Call New CLS_ClienteBAL().Save(New CLS_ClienteInfo With {.ClaveCliente = Clave, .Rfc = "XAXX010101000", .RazonSocial = "Cliente Nota", .RegimenFiscalReceptor = "616", .UsoCFDI = "S01"})
+        xFEC500010Tests.WithStamping(
+            Sub()
+                Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As New xFEC501011 With {.BookId = Serie.BookId, .OnlyOneDocument = True, .DocumentNumber = Folio}
+                    Screen.Show()
+                    Application.DoEvents()
+                    Pick(Screen, Functions.InsertinBook("eFact_Sucursales", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Nombre", "Sucursal Notas"), New CLS_FieldValues("Rfc", "EKU9003173C9")}, Nothing), Clave)
+                    xFoliosTests.Part(Screen, "txtMonedaPago").Text = "MXN"
+                    xFoliosTests.Part(Screen, "txtFormaPago").Text = "01"
+                    xFoliosTests.Part(Screen, "txtImporte").Text = "69.60"
+                    CType(xFoliosTests.Part(Screen, "chkTasaIva"), DevExpress.XtraEditors.CheckEdit).Checked = True
+                    xFoliosTests.Part(Screen, "btnCalcular").PerformClick()
+                    Application.DoEvents()
+                    Assert.Equal({"60.00", "9.60", "69.60"}, {xFoliosTests.Part(Screen, "txtSubtotal").Text, xFoliosTests.Part(Screen, "txtIVA").Text, xFoliosTests.Part(Screen, "txtTotal").Text})
+                    xFoliosTests.Part(Screen, "btnFacturar").PerformClick()
+                    Application.DoEvents()
+                    Assert.Equal("La factura se ha generado y timbrado exitosamente.", Answers.Texts.Single())
+                End Using
+                Assert.Equal(60D, New CLS_OperacionBAL().GetOperacion(Serie, Folio).Detalle.Single().Importe)
+                Dim Comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante(Serie.Serie, Folio)
+                Assert.Contains("Importe=""60.00""", Comprobante.CFDXML)
+                Assert.Equal(69.6D, CDec(Comprobante.Total))
+            End Sub)
+    End Sub
+
+    ''' <summary>Picks the branch and the customer by their keys, as leaving their editors does.</summary>
+    Private Shared Sub Pick(ByVal Screen As xFEC501011, ByVal Sucursal As Integer, ByVal Clave As String)
+        Dim Leave As MethodInfo = GetType(xFEC501011).GetMethod("c_txtReciboSerieId_Leave", BindingFlags.NonPublic Or BindingFlags.Instance)
+        For Each Picked In {New With {.Editor = CType(GetType(xFEC501011).GetField("cmbSerie", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), Control), .Value = CStr(Sucursal)},
+                          New With {.Editor = CType(xFoliosTests.Part(Screen, "cmbCliente"), Control), .Value = Clave}}
+            Dim Editor As Control = Picked.Editor
+            Editor.Text = Picked.Value
+            Leave.Invoke(Screen, {Editor, EventArgs.Empty})
+        Next
     End Sub
 
 End Class

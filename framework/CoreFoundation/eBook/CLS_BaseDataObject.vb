@@ -196,7 +196,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 
     ''' <summary>
     ''' Writes a document of a book: InsertinBook adds the header (and detail) rows with the next document number of
-    ''' the book; UpdateinBook changes the header fields of a document.
+    ''' the book; UpdateinBook changes the header fields of a document, and its lines when lines are given.
     ''' </summary>
     Public Module Functions
 
@@ -233,22 +233,46 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
         End Function
 
         ''' <summary>
-        ''' Sets the header fields of the document NumDoc; the number of rows changed.
+        ''' Sets the header fields of the document NumDoc, and with Details its lines; the number of header rows changed.
         ''' </summary>
         Public Function UpdateinBook(ByVal Book As Object, ByVal Header As List(Of CLS_FieldValues), ByVal Details As List(Of List(Of CLS_FieldValues)), ByVal NumDoc As Integer, Optional ByVal ConnectionString As String = Nothing) As Integer
             Dim BookId As Integer = ResolveBook(Book, ConnectionString)
             If String.IsNullOrEmpty(ConnectionString) Then ConnectionString = PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
             Dim Fields = Header.Where(Function(f) Not IsFixed(f.FieldName)).ToList()
             Fields.Add(New CLS_FieldValues("ULTIMOUSR", PROCNASA.[GLOBAL].CONFIG.Username, FieldType.Texto))
+            Dim Maestra As New eBOOK.DataLayer.CLS_MAESTRA() With {.ConnectionString = ConnectionString}
+            Dim Result As Integer = UpdateRow(Maestra.GetHeaderTableName(BookId), Fields, ConnectionString, NumDoc)
+            If Details IsNot Nothing AndAlso Details.Count > 0 Then
+                ' Each line given rewrites the document's line in its place (its other columns stay); further lines are added, lines beyond them go.
+                Dim Table As String = Maestra.GetDetailTableName(BookId)
+                Dim Lines = CLS_BaseDataObject.Query(String.Format("SELECT NUM_REN FROM {0} WHERE NUM_DOC = @p0 ORDER BY NUM_REN", Table), ConnectionString, CLS_BaseDataObject.Params(NumDoc)).Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0))).ToList()
+                For Index As Integer = 0 To Details.Count - 1
+                    Dim LineFields = Details(Index).Where(Function(f) Not IsFixed(f.FieldName)).ToList()
+                    If Index >= Lines.Count Then
+                        InsertRow(Table, New List(Of CLS_FieldValues) From {New CLS_FieldValues("NUM_DOC", NumDoc, FieldType.Numero), New CLS_FieldValues("NUM_REN", If(Lines.Count = 0, 0, Lines.Max()) + Index - Lines.Count + 1, FieldType.Numero),
+                                                                          New CLS_FieldValues("CVE_BLOQ", BookId, FieldType.Numero)}.Concat(LineFields), ConnectionString)
+                    ElseIf LineFields.Count > 0 Then
+                        UpdateRow(Table, LineFields, ConnectionString, NumDoc, Lines(Index))
+                    End If
+                Next
+                For Each Line In Lines.Skip(Details.Count)
+                    CLS_BaseDataObject.Execute(String.Format("DELETE FROM {0} WHERE NUM_DOC = @p0 AND NUM_REN = @p1", Table), ConnectionString, CLS_BaseDataObject.Params(NumDoc, Line))
+                Next
+            End If
+            Return Result
+        End Function
+
+        ''' <summary>Sets the fields of the row NUM_DOC = Keys(0) (and NUM_REN = Keys(1)); the number of rows changed.</summary>
+        Private Function UpdateRow(ByVal Table As String, ByVal Fields As List(Of CLS_FieldValues), ByVal ConnectionString As String, ByVal ParamArray Keys() As Integer) As Integer
             Dim Values As New List(Of Object)
             Dim Sets As New List(Of String)
             For Each Field In Fields
                 Sets.Add(String.Format("[{0}] = @p{1}", Field.FieldName, Values.Count))
                 Values.Add(Field.DbValue)
             Next
-            Values.Add(NumDoc)
-            Dim Table As String = New eBOOK.DataLayer.CLS_MAESTRA() With {.ConnectionString = ConnectionString}.GetHeaderTableName(BookId)
-            Return CLS_BaseDataObject.Execute(String.Format("UPDATE {0} SET {1} WHERE NUM_DOC = @p{2}", Table, String.Join(", ", Sets), Values.Count - 1),
+            Dim Where = Keys.Select(Function(k, i) String.Format("{0} = @p{1}", If(i = 0, "NUM_DOC", "NUM_REN"), Values.Count + i)).ToList()
+            Values.AddRange(Keys.Cast(Of Object)())
+            Return CLS_BaseDataObject.Execute(String.Format("UPDATE {0} SET {1} WHERE {2}", Table, String.Join(", ", Sets), String.Join(" AND ", Where)),
                                               ConnectionString, CLS_BaseDataObject.Params(Values.ToArray()))
         End Function
 
