@@ -6,7 +6,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>The operations administration (xFEC500011).</summary>
 Public Class xFEC500011Tests
 
-    ''' <summary>F02: a pending operation of the user's series is listed by its number, under the names of its grid; cancelling asks first for a checked one, and Desmarcar factura marks the checked one in its book.</summary>
+    ''' <summary>F02: a pending operation of the user's series is listed by its number, under the names of its grid, while another is sent to the fixed invoices; cancelling asks first for a checked one, and Desmarcar factura marks the checked one in its book.</summary>
     <Fact>
     Public Sub PendingOperationIsListedAndCancellingAsksForACheckedOne()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -15,6 +15,9 @@ Public Class xFEC500011Tests
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("ADM", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
         Dim Operacion As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "Público en general"),
                                                                                                       New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("NoControl", "ERP-7")}, Nothing)
+        ' Another operation already sent to the fixed invoices, whose status is text: the list still loads, without it.
+        Dim Fija As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("IsGenerated", 0),
+                                                                                                  New CLS_FieldValues("Estatus", "Enviado a Facturas Fijas")}, Nothing)
         xFEC501010Tests.WithSerieOfUser("ADM",
             Sub()
                 Using Screen As Form = FacturakStart.OpenScreen("xFEC500011"), Answers As New xFEC840011Tests.ScreenAnswers()
@@ -23,6 +26,7 @@ Public Class xFEC500011Tests
                     Dim Listed = CType(CType(xFoliosTests.Part(Screen, "grdOperaciones"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
                     Dim Row As Integer = Listed.FindIndex(Function(r) CStr(r("Serie")) = "ADM" AndAlso CInt(r("IDCFDI")) = Operacion)
                     Assert.True(Row >= 0)
+                    Assert.DoesNotContain(Listed, Function(r) CStr(r("Serie")) = "ADM" AndAlso CInt(r("IDCFDI")) = Fija)
                     Dim View = CType(CType(xFoliosTests.Part(Screen, "grdOperaciones"), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
                     Assert.Equal("Público en general", View.GetRowCellValue(Row, "Receptor.RazonSocial"))
                     Assert.Equal(Operacion, CInt(View.GetRowCellValue(Row, "Folio")))

@@ -71,7 +71,9 @@ Namespace BusinessLayer
             If SeriesId IsNot Nothing Then SkipSeriesId = New CLS_SerieBAL().GetSeriesComprobantes().Select(Function(s) s.Id).Where(Function(id) Not SeriesId.Contains(id)).ToList()
             Dim Lista As DataTable = m_OperacionDAO.GetOperacionesTable(False, CamposDeLaUnion(CamposExtra & ",Estatus,Mostrar", SkipSeriesId), SkipSeriesId)
             If Lista Is Nothing Then Return Nothing
-            ConTipo(Lista, "Estatus", GetType(String), Function(r) If(String.IsNullOrEmpty(r("Estatus").ToString()), "0", r("Estatus").ToString()))
+            ' La lista pedida sin campos extra (String.Empty: xFEC500011, xFEC500010) filtra Estatus como número ("Estatus = 0"): en ella un estado que no es número (el de las facturas fijas) queda vacío.
+            Dim EstatusNumero As Boolean = CamposExtra IsNot Nothing AndAlso CamposExtra.Length = 0
+            ConTipo(Lista, "Estatus", GetType(String), Function(r) If(String.IsNullOrEmpty(r("Estatus").ToString()), "0", If(EstatusNumero AndAlso Not IsNumeric(r("Estatus")), DBNull.Value, r("Estatus").ToString())))
             ConTipo(Lista, "Mostrar", GetType(Integer), Function(r) CInt(Val(r("Mostrar").ToString())))
             For i As Integer = 0 To NombresDeLista.GetUpperBound(0)
                 If Not Lista.Columns.Contains(NombresDeLista(i, 0)) Then Lista.Columns.Add(NombresDeLista(i, 0), Lista.Columns(NombresDeLista(i, 1)).DataType, "[" & NombresDeLista(i, 1) & "]")
