@@ -6,20 +6,40 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The billing cut (xFEC840011) on the database stand-in.</summary>
 Public Class xFEC840011Tests
 
-    ''' <summary>F17: a document typed in the catalogue's book screen (Nuevo) shows its invoice fields; Aplicar copies each checked document of the catalogue, with its values (its invoice's and its operation's), into the book of a user's series, chosen by its name, and renews its validity by its expedition type.</summary>
+    ''' <summary>F17: a document typed in the catalogue's book screen (Nuevo) shows its invoice fields; Aplicar copies each checked document of the catalogue, with its values (its invoice's and its operation's), into the book of a user's series, chosen by its name, with its lines, and renews its validity by its expedition type.</summary>
     <Fact>
     Public Sub ApplyCopiesTheCheckedDocumentAndRenewsItsValidity()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("CORTE" & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper(), New CLS_TipoComprobanteBAL().GetTiposComprobante().First().Id)
         Dim Folio As String = "F-" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim Number As Integer
+        Dim Copy As DataRow = Apply(Serie, Folio, Number)
+        Assert.Equal({Folio, "1160", "Cliente del corte", "1160"}, {CStr(Copy("FolioFactura")), CDec(Copy("MontoFactura")).ToString("0"), CStr(Copy("RazonSocial")), CDec(Copy("TotalaPagar")).ToString("0")})
+        ' The line typed is copied with the document, as the operation's line.
+        Dim Line = New CLS_OperacionBAL().GetOperacion(Serie, CInt(Copy("NUM_DOC"))).Detalle.Single()
+        Assert.Equal({"Servicio del corte", "1000"}, {Line.Descripcion, Line.ValorUnitario.ToString("0")})
+        Dim Renewed As New CLS_Book_Document(New CLS_Book().GetBook("HEC740007"))
+        Renewed.SetNumDocto(Number)
+        Assert.Equal(#2/28/2099#, CDate(Renewed.dtEnc.Rows(0)("FechaAVigencia")).Date)
+    End Sub
+
+    ''' <summary>
+    ''' A document with the folio given, of 1160 to a customer, with a line of 1000 and 16% VAT, typed in the catalogue's book screen (Nuevo) and applied (Aplicar) to the
+    ''' series given; its copy's header row (Number, the document's number).
+    ''' </summary>
+    Friend Shared Function Apply(ByVal Serie As CLS_SerieInfo, ByVal Folio As String, ByRef Number As Integer) As DataRow
         Dim Fill = Sub(Dialog As Form)
                        If TypeOf Dialog Is LORVAVEX.MINETRA.WinForms.eBook.xEBC110014 Then
+                           Dim Lines = CType(CType(Dialog.Controls.Find("DetailGridControl", True).Single(), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+                           Lines.Rows.Add(Lines.NewRow())
+                           For Each Value As Object() In {New Object() {"Cantidad", 1D}, New Object() {"Descripcion", "Servicio del corte"}, New Object() {"ValorUnitario", 1000D}, New Object() {"Importe", 1000D}, New Object() {"IVA", 16D}}
+                               Lines.Rows(0)(CStr(Value(0))) = Value(1)
+                           Next
                            Type(Dialog, {"FechaAVigencia", #1/31/2099#}, {"TipoExpedicion", "0"}, {"FolioFactura", Folio}, {"MontoFactura", 1160D}, {"RFC", "XAXX010101000"}, {"RazonSocial", "Cliente del corte"}, {"TotalaPagar", 1160D})
                        Else
                            CObj(Dialog).LookUpEdit.EditValue = CObj(Dialog).LookUpEdit.Properties.GetKeyValueByDisplayText(Serie.Serie)
                        End If
                    End Sub
-        Dim Number As Integer
         Using Screen As Form = FacturakStart.OpenScreen("Forms.xFEC840011"), Answers As New ScreenAnswers(Fill)
             Screen.Show()
             Application.DoEvents()
@@ -32,12 +52,8 @@ Public Class xFEC840011Tests
             Ribbon(Screen, "Aplicar").PerformClick()
             Assert.Contains("Se actualizaron los datos para 1 documentos", Answers.Texts)
         End Using
-        Dim Copy As DataRow = New CLS_BookDataset(Serie.BookId).HeaderTable.Rows.Cast(Of DataRow).Single()
-        Assert.Equal({Folio, "1160", "Cliente del corte", "1160"}, {CStr(Copy("FolioFactura")), CDec(Copy("MontoFactura")).ToString("0"), CStr(Copy("RazonSocial")), CDec(Copy("TotalaPagar")).ToString("0")})
-        Dim Renewed As New CLS_Book_Document(New CLS_Book().GetBook("HEC740007"))
-        Renewed.SetNumDocto(Number)
-        Assert.Equal(#2/28/2099#, CDate(Renewed.dtEnc.Rows(0)("FechaAVigencia")).Date)
-    End Sub
+        Return New CLS_BookDataset(Serie.BookId).HeaderTable.Rows.Cast(Of DataRow).Single(Function(r) Folio.Equals(r("FolioFactura")))
+    End Function
 
     ''' <summary>A new document of the book, typed in its book screen (xEBC110014) with the header values given; its number.</summary>
     Friend Shared Function Document(ByVal Book As CLS_BookInfo, ByVal ParamArray Values()() As Object) As Integer

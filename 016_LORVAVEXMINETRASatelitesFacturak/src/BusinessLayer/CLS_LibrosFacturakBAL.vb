@@ -7,7 +7,7 @@ Namespace BusinessLayer
 
     ''' <summary>
     ''' Los libros que leen las pantallas de Facturak y que no crea otro paso de la instalación, con los campos de encabezado
-    ''' que sus lectores leen (# número, @ fecha, D: del detalle); la verificación de tablas (CHK) los crea y deja los datos
+    ''' que sus lectores leen (# número, @ fecha, D: del detalle, antes de # o @); la verificación de tablas (CHK) los crea y deja los datos
     ''' que esas pantallas dan por hechos.
     ''' </summary>
     Public NotInheritable Class CLS_LibrosFacturakBAL
@@ -20,7 +20,9 @@ Namespace BusinessLayer
                                                           "#IVA", "#Total", "UUID", "@FechaTimbrado", "Moneda", "#Paridad", "#OperationBookId", "#OperationId", "TipoRelacion", "#Monto", "#IsGenerated"}},
             {"HEC740007", {"#NumDocto", "@FechaAVigencia", "TipoExpedicion", "@FechaUltimaEdicion", "Folio", "FolioFactura", "@FechaFactura", "#MontoFactura", "#ImpuestoFactura",
                             "#RetencionFactura", "MonedaFactura", "TipoComprobanteFactura", "IdentificaFactura", "#CantidadPartidasFactura", "#ComprobanteCancelado",
-                            "@FechaOperacionComprobante", "Status", "@Fecha", "@FecVen", "PlazoCredito", "#PedidoFolio", "@ProcDate", "D:NumDeEmpleado"}},
+                            "@FechaOperacionComprobante", "Status", "@Fecha", "@FecVen", "PlazoCredito", "#PedidoFolio", "@ProcDate", "D:NumDeEmpleado",
+                            "D:ClaveProducto", "D:#Cantidad", "D:Medida", "D:Descripcion", "D:#ValorUnitario", "D:#Importe", "D:#IVA", "D:#Descuento", "D:ClaveProdServ",
+                            "D:ClaveUnidad", "D:ObjetoImp", "D:Codigo"}},
             {"eProduct", {"Code", "Clave", "Descripcion", "Medida", "#ValorUnitario", "ClaveProdServ", "ClaveUnidad", "ObjetoImpuesto", "CveCtaContable", "#Recurrente",
                           "CodigoProducto", "#TipoCuenta", "#GeneraISH"}},
             {CLS_LeyendasFiscalesBAL.BookName, {"#OperationId", "#SerieId", "Serie", "Leyenda"}},
@@ -48,9 +50,10 @@ Namespace BusinessLayer
                 Dim campos As New CLS_Template_Field_Collection
                 ' El libro de la factura electrónica lleva también los campos de las operaciones, cuya plantilla comparten los libros de las series.
                 For Each campo As String In If(libro.Key = "HEC740007", libro.Value.Concat(CLS_OperacionDAO.CamposDePlantilla()).GroupBy(Function(c) c.TrimStart("#"c, "@"c)).Select(Function(g) g.First()), libro.Value)
-                    Dim nombre As String = campo.Replace("D:", "").TrimStart("#"c, "@"c)
+                    Dim tipo As String = campo.Replace("D:", "")
+                    Dim nombre As String = tipo.TrimStart("#"c, "@"c)
                     campos.Add(New CLS_Template_Fields With {.SectionType = If(campo.StartsWith("D:"), "D"c, "E"c), .FieldName = nombre, .Description = nombre,
-                                                           .FieldType = If(campo.StartsWith("#"), "NUMERO", If(campo.StartsWith("@"), "FECHA", "TEXTO")), .Length = 4001,
+                                                           .FieldType = If(tipo.StartsWith("#"), "NUMERO", If(tipo.StartsWith("@"), "FECHA", "TEXTO")), .Length = 4001,
                                                            .Coord_X = 5, .Coord_Y = 5 + campos.Count * 21, .Width = 112, .TabIndex = campos.Count * 4})
                 Next
                 result.Add(New CLS_BookStructure(AssemblyName, New CLS_BookInfo With {.Name = libro.Key, .Description = libro.Key, .Status = 0}, libro.Key,

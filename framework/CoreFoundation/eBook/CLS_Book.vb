@@ -149,7 +149,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
             Dim Detail As String = "dbDET" & BookId
             CLS_BaseDataObject.Execute("INSERT INTO dbMAESTRA (CVE_BLOQ, TAB_ENC, TAB_DET) VALUES (@p0, @p1, @p2)", Connection, CLS_BaseDataObject.Params(BookId, Header, Detail))
             Dim Fields As IEnumerable(Of CLS_Template_Fields) = If(WithFields AndAlso Template.Fields IsNot Nothing, Template.Fields, New CLS_Template_Field_Collection()).
-                Where(Function(f) Not IsFixedColumn(f.FieldName)).GroupBy(Function(f) f.FieldName, StringComparer.OrdinalIgnoreCase).Select(Function(g) g.First())
+                Where(Function(f) Not IsFixedColumn(f.FieldName)).GroupBy(Function(f) If(f.SectionType = "D"c, "D:", "") & f.FieldName, StringComparer.OrdinalIgnoreCase).Select(Function(g) g.First())
             Dim Columns = Function(Section As Func(Of CLS_Template_Fields, Boolean)) String.Concat(Fields.Where(Section).Select(Function(f) String.Format(", [{0}] {1} NULL", f.FieldName, f.ColumnType)))
             CLS_BaseDataObject.Execute(String.Format("CREATE TABLE {0} (NUM_DOC INT NOT NULL PRIMARY KEY, CVE_BLOQ INT NOT NULL DEFAULT ({2}), FHA_ALTA DATETIME NULL, USUARIO NVARCHAR(50) NULL, ULTIMOUSR NVARCHAR(50) NULL{1})",
                                                      Header, Columns(Function(f) f.SectionType <> "D"c), BookId), Connection, Nothing)
