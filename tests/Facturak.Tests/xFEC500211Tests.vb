@@ -58,4 +58,25 @@ Public Class xFEC500211Tests
         Assert.Equal("Huésped Corregido", Clientes.GetClienteByRfc("AAA010101AAA").RazonSocial)
     End Sub
 
+    ''' <summary>F06: an operation copied by the billing cut's Aplicar, whose tip, other charges and lodging tax were never typed, is loaded and saved.</summary>
+    <Fact>
+    Public Sub CopiedOperationIsEditedAndSaved()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("COPH" & Guid.NewGuid().ToString("N").Substring(0, 3).ToUpper(), New CLS_TipoComprobanteBAL().GetTiposComprobante().First().Id)
+        Dim Number As Integer
+        Dim NumDoc As Integer = CInt(xFEC840011Tests.Apply(Serie, "H-" & Guid.NewGuid().ToString("N").Substring(0, 6), Number)("NUM_DOC"))
+        Using Screen As New xFEC500211 With {.OperationInfo = New CLS_OperacionInfo With {.BookId = Serie.BookId, .Id = NumDoc, .FolioSerie = Serie.Serie}}, Answers As New xFoliosTests.Answers
+            Screen.Show()
+            GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})
+            Application.DoEvents()
+            Assert.Equal("", String.Join("|", Answers.Texts))
+            Assert.Equal("Cliente del corte", xFoliosTests.Part(Screen, "TextEditRazonSocial").Text)
+            xFoliosTests.Part(Screen, "TextEditRazonSocial").Text = "Cliente del corte corregido"
+            xFoliosTests.Part(Screen, "SaveBarLargeButtonItem").PerformClick()
+            Application.DoEvents()
+            Assert.Contains("Información grabada correctamente.", Answers.Texts)
+        End Using
+        Assert.Equal("Cliente del corte corregido", New CLS_OperacionBAL().GetOperacion(Serie, NumDoc).Receptor.RazonSocial.Trim())
+    End Sub
+
 End Class
