@@ -30,10 +30,10 @@ Public Class xFEC840011Tests
     Friend Shared Function Apply(ByVal Serie As CLS_SerieInfo, ByVal Folio As String, ByRef Number As Integer) As DataRow
         Dim Fill = Sub(Dialog As Form)
                        If TypeOf Dialog Is LORVAVEX.MINETRA.WinForms.eBook.xEBC110014 Then
-                           Dim Lines = CType(CType(Dialog.Controls.Find("DetailGridControl", True).Single(), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
-                           Lines.Rows.Add(Lines.NewRow())
+                           ' The line is typed in the detail grid's new item row.
+                           Dim Lines = CType(CType(Dialog.Controls.Find("DetailGridControl", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
                            For Each Value As Object() In {New Object() {"Cantidad", 1D}, New Object() {"Descripcion", "Servicio del corte"}, New Object() {"ValorUnitario", 1000D}, New Object() {"Importe", 1000D}, New Object() {"IVA", 16D}}
-                               Lines.Rows(0)(CStr(Value(0))) = Value(1)
+                               Lines.SetRowCellValue(DevExpress.XtraGrid.GridControl.NewItemRowHandle, CStr(Value(0)), Value(1))
                            Next
                            Type(Dialog, {"FechaAVigencia", #1/31/2099#}, {"TipoExpedicion", "0"}, {"FolioFactura", Folio}, {"MontoFactura", 1160D}, {"RFC", "XAXX010101000"}, {"RazonSocial", "Cliente del corte"}, {"TotalaPagar", 1160D})
                        Else

@@ -102,6 +102,7 @@ Namespace LORVAVEX.MINETRA.WinForms.eBook
             Me.DetailGridView.GridControl = Me.DetailGridControl
             Me.DetailGridView.Name = "DetailGridView"
             Me.DetailGridView.OptionsView.ShowGroupPanel = False
+            Me.DetailGridView.OptionsView.NewItemRowPosition = DevExpress.XtraGrid.Views.Grid.NewItemRowPosition.Bottom
             '
             'xEBC110014
             '

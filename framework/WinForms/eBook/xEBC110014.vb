@@ -93,6 +93,7 @@ Namespace LORVAVEX.MINETRA.WinForms.eBook
                     Throw New Exception(String.Format("{0}: ""{1}"" no es un número.", Numero.lblField.Text, Numero.txtField.Text))
                 Next
                 Me.BindingContext(Me.BookDataset.dtEnc).EndCurrentEdit()
+                Me.DetailGridView.UpdateCurrentRow()
                 ' A document read is updated; a new one is written with the book's next number.
                 If Me.DocumentNumber > 0 Then
                     Me.BookDataset.Update()

@@ -172,6 +172,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event RowClickEventHandler RowClick;
 
         internal override bool IsEditable => OptionsBehavior.Editable && !OptionsBehavior.ReadOnly;
+        internal override bool NewItemRowShown => IsEditable && OptionsView.NewItemRowPosition != NewItemRowPosition.None;
         internal override bool MultiSelectEnabled => OptionsSelection.MultiSelect;
         internal override bool CheckBoxSelector => OptionsSelection.MultiSelect && OptionsSelection.MultiSelectMode == GridMultiSelectMode.CheckBoxRowSelect;
 

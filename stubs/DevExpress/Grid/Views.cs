@@ -361,6 +361,14 @@ namespace DevExpress.XtraGrid.Views.Base
 
         internal virtual bool CheckBoxSelector => false;
         internal virtual bool IsEditable => true;
+        /// <summary>A new item row (NewItemRowPosition) is shown: a row of the list not yet added, posted once a value is typed in it and the row is left.</summary>
+        internal virtual bool NewItemRowShown => false;
+        bool PendingIsBlank => NewItemRowShown && pendingNew is DataRowView v && v.Row.ItemArray.All(x => x == null || x is DBNull);
+        void EnsureNewItemRow()
+        {
+            if (!NewItemRowShown || pendingNew != null || !(list is IBindingList bl) || !bl.AllowNew) return;
+            pendingNew = bl.AddNew();
+        }
         internal virtual bool MultiSelectEnabled => false;
 
         /// <summary>Recreates the DataGridView columns from the view's columns and binds the list.</summary>
@@ -405,6 +413,7 @@ namespace DevExpress.XtraGrid.Views.Base
             SyncSelectionToGrid();
             SyncFocusToGrid();
             OnSummaryChanged();
+            EnsureNewItemRow();
         }
 
         DataGridViewColumn CreateDgvColumn(GridColumn c, Type fieldType)
@@ -684,7 +693,7 @@ namespace DevExpress.XtraGrid.Views.Base
             var prevCol = focusedColumn;
             focused = dgv.CurrentCell.RowIndex;
             focusedColumn = dgv.Columns[dgv.CurrentCell.ColumnIndex].Tag as GridColumn ?? focusedColumn;
-            if (pendingNew != null && focused != HandleOf(pendingNew)) UpdateCurrentRow();
+            if (pendingNew != null && focused != HandleOf(pendingNew) && !PendingIsBlank) UpdateCurrentRow();
             if (prev != FocusedRowHandle) FocusedRowChanged?.Invoke(this, new FocusedRowChangedEventArgs(prev, FocusedRowHandle));
             if (prevCol != focusedColumn) FocusedColumnChanged?.Invoke(this, new FocusedColumnChangedEventArgs(prevCol, focusedColumn));
         }
@@ -795,9 +804,10 @@ namespace DevExpress.XtraGrid.Views.Base
         public bool UpdateCurrentRow()
         {
             CloseEditor();
-            if (pendingNew != null) { var o = pendingNew; pendingNew = null; (o as IEditableObject)?.EndEdit(); }
-            else if (RowObject(focused) is DataRowView v && (v.IsEdit || v.IsNew)) v.EndEdit();
+            if (pendingNew != null && !PendingIsBlank) { var o = pendingNew; pendingNew = null; (o as IEditableObject)?.EndEdit(); }
+            else if (RowObject(focused) is DataRowView v && v != pendingNew && (v.IsEdit || v.IsNew)) v.EndEdit();
             EnsureGridRows();
+            EnsureNewItemRow();
             return true;
         }
         public void CancelUpdateCurrentRow() { if (pendingNew != null) { (pendingNew as IEditableObject)?.CancelEdit(); pendingNew = null; } dgv?.CancelEdit(); }
