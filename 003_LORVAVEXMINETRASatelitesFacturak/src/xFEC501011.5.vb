@@ -101,8 +101,9 @@ Partial Public Class xFEC501011
                           New With {.Caption = String.Empty, .Editor = CType(Me.chkTasaIsh, Control)}, New With {.Caption = String.Empty, .Editor = CType(Me.chkAplicar, Control)},
                           New With {.Caption = "Subtotal", .Editor = CType(Me.txtSubtotal, Control)}, New With {.Caption = "IVA", .Editor = CType(Me.txtIVA, Control)},
                           New With {.Caption = "Total", .Editor = CType(Me.txtTotal, Control)}}
-            Editors.Controls.Add(New Label With {.Text = Item.Caption, .AutoSize = True})
-            Editors.Controls.Add(Item.Editor)
+            ' Each caption and editor keep their cell, whatever the error provider adds beside an editor.
+            Editors.Controls.Add(New Label With {.Text = Item.Caption, .AutoSize = True}, 0, Editors.Controls.Count \ 2)
+            Editors.Controls.Add(Item.Editor, 1, Editors.Controls.Count \ 2)
         Next
         For Each Editor In {Me.cmbSerie, Me.cmbCliente, Me.GetCFDIVentas0TextBox16, Me.txtFormaPago}
             AddHandler Editor.ButtonClick, AddressOf c_txtReciboSerieId_ButtonClick
