@@ -131,9 +131,9 @@ Partial Public Class CLS_OperacionDAO
         Return Functions.InsertinBook(SerieInfo.BookId, HeaderValues(OperacionInfo), DetailValues(OperacionInfo), Me.ConnectionString)
     End Function
 
-    ''' <summary>Reescribe el encabezado y las partidas de la operación OperacionInfo.Id.</summary>
+    ''' <summary>Reescribe el encabezado y las partidas de la operación OperacionInfo.Id; devuelve su número (0 si no existe), como el alta.</summary>
     Public Overridable Function Update(ByVal SerieInfo As CLS_SerieInfo, ByVal OperacionInfo As CLS_OperacionInfo) As Integer
-        Return Functions.UpdateinBook(SerieInfo.BookId, HeaderValues(OperacionInfo), DetailValues(OperacionInfo), OperacionInfo.Id, Me.ConnectionString)
+        Return If(Functions.UpdateinBook(SerieInfo.BookId, HeaderValues(OperacionInfo), DetailValues(OperacionInfo), OperacionInfo.Id, Me.ConnectionString) > 0, OperacionInfo.Id, 0)
     End Function
 
     ''' <summary>Alta si la operación no tiene número, si no actualización; devuelve su número de documento.</summary>

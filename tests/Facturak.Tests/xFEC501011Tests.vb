@@ -55,11 +55,15 @@ Public Class xFEC501011Tests
             End Sub)
     End Sub
 
-    ''' <summary>F11: a credit note of 116 opened as the pending list's Editar opens it, with 69.60 typed and worked out with VAT, is saved and stamped with its line rewritten: 60 plus 9.60.</summary>
+    ''' <summary>F11: the second credit note of 116 of a series opened as the pending list's Editar opens it, with 69.60 typed and worked out with VAT, is saved and stamped with its line rewritten: 60 plus 9.60.</summary>
     <Fact>
     Public Sub EditedCreditNoteIsStampedWithTheAmountTyped()
-        Dim Folio As Integer
-        Dim Serie As CLS_SerieInfo = xFEC500110Tests.SentOperation("NOTAS DE CRÉDITO", Folio)
+        Dim Primera As Integer
+        Dim Serie As CLS_SerieInfo = xFEC500110Tests.SentOperation("NOTAS DE CRÉDITO", Primera)
+        ' The second credit note of the series is the one edited.
+        Dim Nota As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, Primera)
+        Nota.Id = 0
+        Dim Folio As Integer = New CLS_OperacionBAL().Save(Serie, Nota)
         Dim Clave As String = "N" & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
         Call New CLS_ClienteBAL().Save(New CLS_ClienteInfo With {.ClaveCliente = Clave, .Rfc = "XAXX010101000", .RazonSocial = "Cliente Nota", .RegimenFiscalReceptor = "616", .UsoCFDI = "S01"})
         xFEC500010Tests.WithStamping(
