@@ -107,6 +107,8 @@ Partial Class xFEC1120010
         'TxtRazonSocial
         '
         Me.TxtRazonSocial.Properties.ReadOnly = True
+        Me.TxtRazonSocial.Location = New System.Drawing.Point(165, 10)
+        Me.TxtRazonSocial.Size = New System.Drawing.Size(540, 20)
         Me.TxtRazonSocial.Name = "TxtRazonSocial"
         Me.TxtRazonSocial.TabIndex = 1
         '
@@ -114,10 +116,13 @@ Partial Class xFEC1120010
         '
         Me.TipoEntidad.Control = Me.TxtRazonSocial
         Me.TipoEntidad.Name = "TipoEntidad"
+        Me.TipoEntidad.TextSize = New System.Drawing.Size(150, 20)
         Me.TipoEntidad.Text = "Cliente"
         '
         'TxtNumRegIdTrib
         '
+        Me.TxtNumRegIdTrib.Location = New System.Drawing.Point(165, 166)
+        Me.TxtNumRegIdTrib.Size = New System.Drawing.Size(180, 20)
         Me.TxtNumRegIdTrib.Name = "TxtNumRegIdTrib"
         Me.TxtNumRegIdTrib.TabIndex = 2
         '
@@ -125,10 +130,13 @@ Partial Class xFEC1120010
         '
         Me.TipoEntidad0.Control = Me.TxtNumRegIdTrib
         Me.TipoEntidad0.Name = "TipoEntidad0"
+        Me.TipoEntidad0.TextSize = New System.Drawing.Size(150, 20)
         Me.TipoEntidad0.Text = "NumRegIdTrib"
         '
         'ResidenciaFiscalTextEdit
         '
+        Me.ResidenciaFiscalTextEdit.Location = New System.Drawing.Point(520, 166)
+        Me.ResidenciaFiscalTextEdit.Size = New System.Drawing.Size(185, 20)
         Me.ResidenciaFiscalTextEdit.Name = "ResidenciaFiscalTextEdit"
         Me.ResidenciaFiscalTextEdit.TabIndex = 3
         '
@@ -136,10 +144,13 @@ Partial Class xFEC1120010
         '
         Me.LciResidenciaFiscal.Control = Me.ResidenciaFiscalTextEdit
         Me.LciResidenciaFiscal.Name = "LciResidenciaFiscal"
+        Me.LciResidenciaFiscal.TextSize = New System.Drawing.Size(150, 20)
         Me.LciResidenciaFiscal.Text = "Residencia fiscal"
         '
         'FechaPagoDateEdit
         '
+        Me.FechaPagoDateEdit.Location = New System.Drawing.Point(165, 36)
+        Me.FechaPagoDateEdit.Size = New System.Drawing.Size(180, 20)
         Me.FechaPagoDateEdit.Name = "FechaPagoDateEdit"
         Me.FechaPagoDateEdit.TabIndex = 4
         '
@@ -147,10 +158,13 @@ Partial Class xFEC1120010
         '
         Me.lcFecha_Pago.Control = Me.FechaPagoDateEdit
         Me.lcFecha_Pago.Name = "lcFecha_Pago"
+        Me.lcFecha_Pago.TextSize = New System.Drawing.Size(150, 20)
         Me.lcFecha_Pago.Text = "Fecha de pago"
         '
         'FormaPagoTextEdit
         '
+        Me.FormaPagoTextEdit.Location = New System.Drawing.Point(520, 36)
+        Me.FormaPagoTextEdit.Size = New System.Drawing.Size(185, 20)
         Me.FormaPagoTextEdit.Name = "FormaPagoTextEdit"
         Me.FormaPagoTextEdit.TabIndex = 5
         '
@@ -158,10 +172,13 @@ Partial Class xFEC1120010
         '
         Me.LciFormaPago.Control = Me.FormaPagoTextEdit
         Me.LciFormaPago.Name = "LciFormaPago"
+        Me.LciFormaPago.TextSize = New System.Drawing.Size(150, 20)
         Me.LciFormaPago.Text = "Forma de pago"
         '
         'MonedaComboBoxEdit
         '
+        Me.MonedaComboBoxEdit.Location = New System.Drawing.Point(165, 62)
+        Me.MonedaComboBoxEdit.Size = New System.Drawing.Size(180, 20)
         Me.MonedaComboBoxEdit.Name = "MonedaComboBoxEdit"
         Me.MonedaComboBoxEdit.TabIndex = 6
         '
@@ -169,10 +186,13 @@ Partial Class xFEC1120010
         '
         Me.LciMoneda.Control = Me.MonedaComboBoxEdit
         Me.LciMoneda.Name = "LciMoneda"
+        Me.LciMoneda.TextSize = New System.Drawing.Size(150, 20)
         Me.LciMoneda.Text = "Moneda"
         '
         'TipoCambioTextEdit
         '
+        Me.TipoCambioTextEdit.Location = New System.Drawing.Point(520, 62)
+        Me.TipoCambioTextEdit.Size = New System.Drawing.Size(185, 20)
         Me.TipoCambioTextEdit.Name = "TipoCambioTextEdit"
         Me.TipoCambioTextEdit.TabIndex = 7
         '
@@ -180,10 +200,13 @@ Partial Class xFEC1120010
         '
         Me.LciTipoCambio.Control = Me.TipoCambioTextEdit
         Me.LciTipoCambio.Name = "LciTipoCambio"
+        Me.LciTipoCambio.TextSize = New System.Drawing.Size(150, 20)
         Me.LciTipoCambio.Text = "Tipo de cambio"
         '
         'NumOperacionTextEdit
         '
+        Me.NumOperacionTextEdit.Location = New System.Drawing.Point(165, 88)
+        Me.NumOperacionTextEdit.Size = New System.Drawing.Size(180, 20)
         Me.NumOperacionTextEdit.Name = "NumOperacionTextEdit"
         Me.NumOperacionTextEdit.TabIndex = 8
         '
@@ -191,10 +214,13 @@ Partial Class xFEC1120010
         '
         Me.LciNumOperacion.Control = Me.NumOperacionTextEdit
         Me.LciNumOperacion.Name = "LciNumOperacion"
+        Me.LciNumOperacion.TextSize = New System.Drawing.Size(150, 20)
         Me.LciNumOperacion.Text = "Número de operación"
         '
         'RfcEmisorCtaOrdTextEdit
         '
+        Me.RfcEmisorCtaOrdTextEdit.Location = New System.Drawing.Point(165, 114)
+        Me.RfcEmisorCtaOrdTextEdit.Size = New System.Drawing.Size(180, 20)
         Me.RfcEmisorCtaOrdTextEdit.Name = "RfcEmisorCtaOrdTextEdit"
         Me.RfcEmisorCtaOrdTextEdit.TabIndex = 9
         '
@@ -202,10 +228,13 @@ Partial Class xFEC1120010
         '
         Me.LciRfcEmisorCtaOrd.Control = Me.RfcEmisorCtaOrdTextEdit
         Me.LciRfcEmisorCtaOrd.Name = "LciRfcEmisorCtaOrd"
+        Me.LciRfcEmisorCtaOrd.TextSize = New System.Drawing.Size(150, 20)
         Me.LciRfcEmisorCtaOrd.Text = "RFC del banco ordenante"
         '
         'txtCuentaOrdenante
         '
+        Me.txtCuentaOrdenante.Location = New System.Drawing.Point(520, 114)
+        Me.txtCuentaOrdenante.Size = New System.Drawing.Size(185, 20)
         Me.txtCuentaOrdenante.Name = "txtCuentaOrdenante"
         Me.txtCuentaOrdenante.TabIndex = 10
         '
@@ -213,10 +242,13 @@ Partial Class xFEC1120010
         '
         Me.LciCtaOrdenante.Control = Me.txtCuentaOrdenante
         Me.LciCtaOrdenante.Name = "LciCtaOrdenante"
+        Me.LciCtaOrdenante.TextSize = New System.Drawing.Size(150, 20)
         Me.LciCtaOrdenante.Text = "Cuenta ordenante"
         '
         'RfcEmisorCtaBenTextEdit
         '
+        Me.RfcEmisorCtaBenTextEdit.Location = New System.Drawing.Point(165, 140)
+        Me.RfcEmisorCtaBenTextEdit.Size = New System.Drawing.Size(180, 20)
         Me.RfcEmisorCtaBenTextEdit.Name = "RfcEmisorCtaBenTextEdit"
         Me.RfcEmisorCtaBenTextEdit.TabIndex = 11
         '
@@ -224,10 +256,13 @@ Partial Class xFEC1120010
         '
         Me.LciRfcEmisorCtaBen.Control = Me.RfcEmisorCtaBenTextEdit
         Me.LciRfcEmisorCtaBen.Name = "LciRfcEmisorCtaBen"
+        Me.LciRfcEmisorCtaBen.TextSize = New System.Drawing.Size(150, 20)
         Me.LciRfcEmisorCtaBen.Text = "RFC del banco beneficiario"
         '
         'TxtCtaBeneficiario
         '
+        Me.TxtCtaBeneficiario.Location = New System.Drawing.Point(520, 140)
+        Me.TxtCtaBeneficiario.Size = New System.Drawing.Size(185, 20)
         Me.TxtCtaBeneficiario.Name = "TxtCtaBeneficiario"
         Me.TxtCtaBeneficiario.TabIndex = 12
         '
@@ -235,10 +270,13 @@ Partial Class xFEC1120010
         '
         Me.LciCtaBeneficiario.Control = Me.TxtCtaBeneficiario
         Me.LciCtaBeneficiario.Name = "LciCtaBeneficiario"
+        Me.LciCtaBeneficiario.TextSize = New System.Drawing.Size(150, 20)
         Me.LciCtaBeneficiario.Text = "Cuenta beneficiaria"
         '
         'TxtCuentaMasterPago
         '
+        Me.TxtCuentaMasterPago.Location = New System.Drawing.Point(520, 88)
+        Me.TxtCuentaMasterPago.Size = New System.Drawing.Size(185, 20)
         Me.TxtCuentaMasterPago.Name = "TxtCuentaMasterPago"
         Me.TxtCuentaMasterPago.TabIndex = 13
         '
@@ -246,10 +284,13 @@ Partial Class xFEC1120010
         '
         Me.LciCuentaPago.Control = Me.TxtCuentaMasterPago
         Me.LciCuentaPago.Name = "LciCuentaPago"
+        Me.LciCuentaPago.TextSize = New System.Drawing.Size(150, 20)
         Me.LciCuentaPago.Text = "Cuenta contable del pago"
         '
         'UUIDCFDIRelacionado
         '
+        Me.UUIDCFDIRelacionado.Location = New System.Drawing.Point(165, 192)
+        Me.UUIDCFDIRelacionado.Size = New System.Drawing.Size(180, 20)
         Me.UUIDCFDIRelacionado.Name = "UUIDCFDIRelacionado"
         Me.UUIDCFDIRelacionado.TabIndex = 14
         '
@@ -257,10 +298,13 @@ Partial Class xFEC1120010
         '
         Me.GroupControl1.Control = Me.UUIDCFDIRelacionado
         Me.GroupControl1.Name = "GroupControl1"
+        Me.GroupControl1.TextSize = New System.Drawing.Size(150, 20)
         Me.GroupControl1.Text = "UUID relacionado"
         '
         'TipoRelCFDIRelacionado
         '
+        Me.TipoRelCFDIRelacionado.Location = New System.Drawing.Point(520, 192)
+        Me.TipoRelCFDIRelacionado.Size = New System.Drawing.Size(185, 20)
         Me.TipoRelCFDIRelacionado.Name = "TipoRelCFDIRelacionado"
         Me.TipoRelCFDIRelacionado.TabIndex = 15
         '
@@ -268,12 +312,14 @@ Partial Class xFEC1120010
         '
         Me.LciTipoRel.Control = Me.TipoRelCFDIRelacionado
         Me.LciTipoRel.Name = "LciTipoRel"
+        Me.LciTipoRel.TextSize = New System.Drawing.Size(150, 20)
         Me.LciTipoRel.Text = "Tipo de relación"
         '
         'DocumentosGridControl
         '
         Me.DocumentosGridControl.MainView = Me.DocumentosGridView
-        Me.DocumentosGridControl.Size = New System.Drawing.Size(680, 200)
+        Me.DocumentosGridControl.Location = New System.Drawing.Point(10, 247)
+        Me.DocumentosGridControl.Size = New System.Drawing.Size(695, 290)
         Me.DocumentosGridControl.Name = "DocumentosGridControl"
         Me.DocumentosGridControl.TabIndex = 16
         '
@@ -281,11 +327,15 @@ Partial Class xFEC1120010
         '
         Me.gLayoutControl_DocumetosRelacionados.Control = Me.DocumentosGridControl
         Me.gLayoutControl_DocumetosRelacionados.Name = "gLayoutControl_DocumetosRelacionados"
+        Me.gLayoutControl_DocumetosRelacionados.TextSize = New System.Drawing.Size(150, 20)
+        Me.gLayoutControl_DocumetosRelacionados.TextLocation = DevExpress.Utils.Locations.Top
         Me.gLayoutControl_DocumetosRelacionados.Text = "Documentos relacionados"
         '
         'TxtImporte
         '
         Me.TxtImporte.Properties.ReadOnly = True
+        Me.TxtImporte.Location = New System.Drawing.Point(165, 547)
+        Me.TxtImporte.Size = New System.Drawing.Size(180, 20)
         Me.TxtImporte.Name = "TxtImporte"
         Me.TxtImporte.TabIndex = 17
         '
@@ -293,11 +343,14 @@ Partial Class xFEC1120010
         '
         Me.LciImporte.Control = Me.TxtImporte
         Me.LciImporte.Name = "LciImporte"
+        Me.LciImporte.TextSize = New System.Drawing.Size(150, 20)
         Me.LciImporte.Text = "Importe pagado"
         '
         'txtImpuesto
         '
         Me.txtImpuesto.Properties.ReadOnly = True
+        Me.txtImpuesto.Location = New System.Drawing.Point(520, 547)
+        Me.txtImpuesto.Size = New System.Drawing.Size(185, 20)
         Me.txtImpuesto.Name = "txtImpuesto"
         Me.txtImpuesto.TabIndex = 18
         '
@@ -305,11 +358,14 @@ Partial Class xFEC1120010
         '
         Me.LciImpuesto.Control = Me.txtImpuesto
         Me.LciImpuesto.Name = "LciImpuesto"
+        Me.LciImpuesto.TextSize = New System.Drawing.Size(150, 20)
         Me.LciImpuesto.Text = "Impuestos"
         '
         'AceptarSimpleButton
         '
         Me.AceptarSimpleButton.Text = "Aceptar"
+        Me.AceptarSimpleButton.Location = New System.Drawing.Point(520, 580)
+        Me.AceptarSimpleButton.Size = New System.Drawing.Size(90, 26)
         Me.AceptarSimpleButton.Name = "AceptarSimpleButton"
         Me.AceptarSimpleButton.TabIndex = 19
         '
@@ -323,6 +379,8 @@ Partial Class xFEC1120010
         'CancelarSimpleButton
         '
         Me.CancelarSimpleButton.Text = "Cancelar"
+        Me.CancelarSimpleButton.Location = New System.Drawing.Point(615, 580)
+        Me.CancelarSimpleButton.Size = New System.Drawing.Size(90, 26)
         Me.CancelarSimpleButton.Name = "CancelarSimpleButton"
         Me.CancelarSimpleButton.TabIndex = 20
         '

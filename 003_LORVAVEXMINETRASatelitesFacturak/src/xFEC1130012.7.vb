@@ -47,6 +47,11 @@ Partial Public Class xFEC1130012
         Me.GridControlDoctoRelacionados.MainView = Me.gvDoctoRelacionados
         Me.DGA_01.DataSource = Me.DtComplementos
         Me.GridControlDoctoRelacionados.DataSource = Me.DtDocRelacionados
+        ' The load (which follows this handler) makes the tables' columns: the grids show them once it is done.
+        AddHandler Me.Load, Sub()
+                                Me.gvPagos.PopulateColumns()
+                                Me.gvDoctoRelacionados.PopulateColumns()
+                            End Sub
 
         Me.TEProyecto = New TextEdit With {.Name = "TEProyecto"}
         Me.LUEReceptor = New TextEdit With {.Name = "LUEReceptor"}

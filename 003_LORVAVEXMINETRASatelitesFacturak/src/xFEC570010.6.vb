@@ -80,6 +80,12 @@ Partial Public Class xFEC570010
         Me.GridView1.GridControl = Me.GridControl1
         Me.gridInvoices = Me.GridControl1
         Me.Grl_DxLayout = Me.GridView1
+        ' The invoices' fields, beside the check marks that the load adds.
+        For Each Field In {({___SERIE, "Serie"}), ({"No. Folio", "Folio"}), ({_ID, "Folio fiscal"}), ({"InvoiceDate", "Fecha"}), ({"ReceptorRFC", "RFC"}),
+                           ({"ReceptorName", "Cliente"}), ({__subTotal_colName, "Subtotal"}), ({__impTrasl_colName, "IVA"}), ({_total_colName, "Total"}),
+                           ({_StatusCancelacion_Form, "Estatus de cancelación"}), ({"Formato", "Formato"})}
+            Me.GridView1.Columns.AddVisible(Field(0), Field(1))
+        Next
         AddHandler Me.GridView1.RowStyle, AddressOf GridView_RowStyle
 
         Me.PanelControl1 = New DevExpress.XtraEditors.PanelControl() With {.Dock = DockStyle.Top, .Height = 40}
@@ -153,8 +159,7 @@ Partial Public Class xFEC570010
 
     ''' <summary>
     ''' The comprobante's number, book, series and folio under the names the screen's actions and CLS_Invoices read them
-    ''' from the list's rows, and as Formato its folio fiscal while no payment settles it (empty once one does), which the cancel
-    ''' compares with the folio fiscal to ask about its payments first.
+    ''' from the list's rows, and Formato, empty, which the cancel compares with the folio fiscal to look up its payments first.
     ''' </summary>
     Private Shared Function WithListColumns(ByVal Table As DataTable) As DataTable
         If Table Is Nothing OrElse Not Table.Columns.Contains("NUM_DOC") Then Return Table
@@ -164,13 +169,7 @@ Partial Public Class xFEC570010
         If Not Table.Columns.Contains("bookid") Then Table.Columns.Add("bookid", GetType(Integer), "CVE_BLOQ")
         If Not Table.Columns.Contains(___SERIE) Then Table.Columns.Add(___SERIE, GetType(String), __complementoPago_serie)
         If Not Table.Columns.Contains("No. Folio") Then Table.Columns.Add("No. Folio", GetType(String), "FolioNumber")
-        If Not Table.Columns.Contains("Formato") AndAlso Table.Columns.Contains(_ID) Then
-            Table.Columns.Add("Formato", GetType(String))
-            Dim Pagos As New BusinessLayer.Complementos.CLS_RecepcionPagosBAL()
-            For Each Row As DataRow In Table.Rows
-                Row("Formato") = If(Pagos.GetComprobantesByUUID(Row(_ID).ToString()).Rows.Count = 0, Row(_ID), String.Empty)
-            Next
-        End If
+        If Not Table.Columns.Contains("Formato") Then Table.Columns.Add("Formato", GetType(String))
         ' The cancellation marks them in the row it cancels.
         For Each Mark In {New With {.Name = "cancelado", .Source = "IsCancelled"}, New With {.Name = "canceladoSAT", .Source = "IsCancelledSAT"}}
             If Table.Columns.Contains(Mark.Name) OrElse Not Table.Columns.Contains(Mark.Source) Then Continue For

@@ -23,6 +23,14 @@ Public Class ScreensTests
                 New EntityObjects.Complementos.CLS_DoctoRelacionado With {.IdDocumento = "A", .ImpSaldoAnt = "1000", .ImpPagado = "400"},
                 New EntityObjects.Complementos.CLS_DoctoRelacionado With {.IdDocumento = "B", .ImpSaldoAnt = "250.50", .ImpPagado = "250.50"}})
             Capture.Show()
+            ' Each editor, the documents and both buttons have a place of their own in the dialog, with their captions.
+            Dim Layout = Capture.Controls.Find("LayoutControl1", True)(0)
+            Dim Placed = Layout.Controls.Cast(Of Control)().Where(Function(c) c.Visible AndAlso Not TypeOf c Is Label).ToList()
+            Assert.Equal(20, Placed.Count)
+            For Each Placing In Placed
+                Assert.True(Layout.ClientRectangle.Contains(Placing.Bounds) AndAlso Placed.All(Function(o) o Is Placing OrElse Not o.Bounds.IntersectsWith(Placing.Bounds)), Placing.Name)
+            Next
+            Assert.Contains("Forma de pago", Layout.Controls.OfType(Of Label)().Where(Function(l) l.Visible).Select(Function(l) l.Text))
             CType(Capture.Controls.Find("AceptarSimpleButton", True)(0), Button).PerformClick()
             Assert.Equal(DialogResult.OK, Capture.DialogResult)
             Assert.Equal("650.50", Capture.Pago.Monto)

@@ -22,6 +22,9 @@ Public Class xFEC1130012Tests
             Assert.Equal("116.00", Pagos.Select("UniqueId = '1'").Single()("Monto"))
             Dim Documentos = CType(CType(xFoliosTests.Part(Screen, "GridControlDoctoRelacionados"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
             Assert.Equal("116.00", Documentos.Select(String.Format("UniqueId = '1' AND IdDocumento = '{0}'", Uuid)).Single()("ImpPagado"))
+            ' The grids show them.
+            Assert.True(CType(xFoliosTests.Part(Screen, "gvPagos"), DevExpress.XtraGrid.Views.Grid.GridView).Columns.ColumnByFieldName("Monto")?.Visible)
+            Assert.True(CType(xFoliosTests.Part(Screen, "gvDoctoRelacionados"), DevExpress.XtraGrid.Views.Grid.GridView).Columns.ColumnByFieldName("ImpPagado")?.Visible)
             Assert.Empty(Screen.Auto_OperacionList)
             Assert.Empty(Answers.Texts)
             ' Generar complemento looks among the documents for credit notes with a balance, and reads the payment's extra data, before it builds the payment.

@@ -222,28 +222,30 @@ Public Class xFEC540011Tests
     End Sub
 
     ''' <summary>
-    ''' Runs Action on two invoices to the client of RFC Rfc in the user's series STA, stamped at the PAC from their pending
-    ''' operations by the stamping screen (xFEC500010), with the company's certificate still active.
+    ''' Runs Action on two invoices (or comprobantes of another type, in series Name, paid by Metodo) to the client of RFC Rfc in
+    ''' the user's series, stamped at the PAC from their pending operations by the stamping screen (xFEC500010), with the
+    ''' company's certificate still active.
     ''' </summary>
-    Friend Shared Sub OnStamped(ByVal Action As Action(Of List(Of CLS_ComprobanteInfo)), Optional ByVal Rfc As String = "XAXX010101000")
+    Friend Shared Sub OnStamped(ByVal Action As Action(Of List(Of CLS_ComprobanteInfo)), Optional ByVal Rfc As String = "XAXX010101000",
+                                Optional ByVal Name As String = "STA", Optional ByVal Tipo As String = "FACTURAS", Optional ByVal Metodo As String = "PUE")
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
-        Dim Serie = If(New CLS_SerieBAL().GetSeriesBySerie("STA"), FC210010Tests.OperationsSerie("STA", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id))
+        Dim Serie = If(New CLS_SerieBAL().GetSeriesBySerie(Name), FC210010Tests.OperationsSerie(Name, Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = Tipo).Id))
         Dim Folios = Enumerable.Range(1, 2).Select(Function(i) Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {
             New CLS_FieldValues("RFC", Rfc), New CLS_FieldValues("RazonSocial", "PUBLICO EN GENERAL"),
             New CLS_FieldValues("CodigoPostal", "42501"), New CLS_FieldValues("IsGenerated", 0),
-            New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"),
-            New CLS_FieldValues("MetododePago", "PUE"), New CLS_FieldValues("TotalaPagar", 116 * i), New CLS_FieldValues("IVACalculado", 16 * i)},
+            New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", If(Metodo = "PPD", "99", "01")),
+            New CLS_FieldValues("MetododePago", Metodo), New CLS_FieldValues("TotalaPagar", 116 * i), New CLS_FieldValues("IVACalculado", 16 * i)},
             New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {
             New CLS_FieldValues("Cantidad", i), New CLS_FieldValues("ValorUnitario", 100), New CLS_FieldValues("Importe", 100 * i),
             New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("Codigo", "SERVICIO"), New CLS_FieldValues("IVA", 16)}})).ToList()
-        xFEC501010Tests.WithSerieOfUser("STA",
+        xFEC501010Tests.WithSerieOfUser(Name,
             Sub()
                 xFEC500010Tests.WithStamping(
                     Sub()
-                        StampOnScreen("STA", Folios)
-                        Action(Folios.Select(Function(f) New CLS_ComprobanteBAL().GetComprobante("STA", f)).ToList())
+                        StampOnScreen(Name, Folios)
+                        Action(Folios.Select(Function(f) New CLS_ComprobanteBAL().GetComprobante(Name, f)).ToList())
                     End Sub)
             End Sub)
     End Sub

@@ -11,7 +11,7 @@ Public Class xFEC540112Tests
     End Function
 
     ''' <summary>The payments series PAG beside the invoices' ones, as the user keeps it: the month's payment lookups name its book.</summary>
-    Private Shared Sub KeepPaymentsSeries()
+    Friend Shared Sub KeepPaymentsSeries()
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
         If New CLS_SerieBAL().GetSeriesBySerie("PAG") Is Nothing Then FC210010Tests.OperationsSerie("PAG", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id)
@@ -104,6 +104,10 @@ Public Class xFEC540112Tests
             Dim Posted = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("ePoliza", String.Format("CveBusqueda1 = 'PAG' AND (CveCtaContable = '1105-{0}' OR ReferenciaMovto = 'PAGO {0}')", Rfc)).HeaderTable
             Assert.Equal({"1102-001", "1105-" & Rfc, "1105-" & Rfc}, Posted.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("CveCtaContable"))).OrderBy(Function(a) a))
             Assert.Equal({348D, 116D, 232D}, Posted.Rows.Cast(Of DataRow)().OrderBy(Function(r) CStr(r("CveCtaContable"))).ThenBy(Function(r) CDec(r("Credito"))).Select(Function(r) CDec(r("Cargo")) + CDec(r("Credito"))))
+            ' The payment's documents are stored with it.
+            For Each c In Issued
+                Assert.Single(New Complementos.CLS_RecepcionPagosBAL().GetDocumentsByUUID(c.UUID))
+            Next
             ' The receipt is suppressed afterwards, so that its payment stays out of the prepayments' payments, which share its operation numbers.
             Dim Receipt = New CLS_ComprobanteBAL().GetComprobantesEmitidosTable(Now.Year, Now.Month).Select(String.Format("FolioSeries <> '{0}' AND ReceptorRFC = '{1}'", Issued(0).FolioSeries, Rfc)).Single()
             Call New CLS_InvoicesPagos().SuprimirPago(CStr(Receipt("id")), False, Today)

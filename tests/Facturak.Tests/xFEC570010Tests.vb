@@ -1,5 +1,9 @@
 Imports System.Reflection
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks
 Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 
 ''' <summary>The issued invoices with receivables (xFEC570010): the client's invoices listed for their actions.</summary>
 Public Class xFEC570010Tests
@@ -36,6 +40,10 @@ Public Class xFEC570010Tests
             Dim Invoices = CType(Grid.DataSource, DataTable)
             Assert.Equal(Uuid, Invoices.Rows.Cast(Of DataRow)().Single()("UUID").ToString())
             Assert.Equal(1160.0, CDbl(Invoices.Rows(0)("Total")))
+            ' The list shows the invoices' fields beside its check marks.
+            For Each Field In {"Serie", "No. Folio", "UUID", "InvoiceDate", "Total"}
+                Assert.True(CType(Grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView).Columns.ColumnByFieldName(Field)?.Visible, Field)
+            Next
 
             CType(Screen.GetType().GetField("gridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection).SelectRow(0, True)
             CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "XMLs").PerformClick()
@@ -109,6 +117,98 @@ Public Class xFEC570010Tests
                 Assert.True(New CLS_ComprobanteBAL().GetComprobante(Issued(1).UUID).IsCancelled)
                 Assert.Equal("Cancelado", CLS_ComprobanteBAL.GetCfdiStatus(Issued(1).EmisorRFC, Issued(1).ReceptorRfc, Issued(1).Total, Issued(1).UUID).Estado)
             End Sub, Rfc)
+        Finally
+            Config.CFDVersion = Before
+            Configuration.Save(Config)
+            gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' F21: with the SINF project set, Pagar todas on a client's two posted credit notes (PPD) opens the payment dialog, where
+    ''' the user pays part of the first, and the payment complement, whose Generar complemento stamps the payment with the postal
+    ''' code typed on it and stores its documents; a second payment of the first note is its part 2.
+    ''' </summary>
+    <Fact>
+    Public Sub PayAllStampsTheCreditNotesPaymentAndASecondPaymentIsPartTwo()
+        Dim Rfc As String = "PNC" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
+        Dim Configuration As New CLS_GeneralConfigBAL
+        Dim Config = Configuration.GetGeneralConfig()
+        Dim Before = Config.CFDVersion
+        Config.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
+        Configuration.Save(Config)
+        gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+        Try
+        xFEC540011Tests.OnStamped(
+            Sub(Notes)
+                xFEC540112Tests.KeepPaymentsSeries()
+                ' What the user keeps: the client's account and fiscal data, the SINF project (the program's own) and the notes posted in the client's account.
+                Call New Client().Save(New CLS_ClientInfo With {.RFC = Rfc, .RazonSocial = "CLIENTE NC", .CveCtaContable = "1105-" & Rfc, .RegimenFiscalReceptor = "601", .UsoCFDI = "CP01", .CodigoPostal = "64000"})
+                gGeneralConfig.IdSINFProject = CInt(LORVAVEX.PROCNASA.[GLOBAL].CONFIG.ProjectCode)
+                For Each c In Notes
+                    Functions.UpdateinBook(c.OperationBookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("cxcFolioPoliza", "7")}, Nothing, c.OperationId)
+                    Call New CLS_PolizaBAL().Save({New CLS_PolizaInfo With {.CveCtaContable = "1105-" & Rfc, .NumReferencia = c.FolioNumber, .SerieReferencia = c.FolioSeries, .Cargo = c.Total, .CveBusqueda1 = "FAC"}})
+                Next
+                Dim Pay = Sub(Checked As IEnumerable(Of CLS_ComprobanteInfo), Paid As String)
+                              Dim Fill = Sub(Box As Form)
+                                             If TypeOf Box Is xFEC1120010 Then
+                                                 xFoliosTests.Part(Box, "TxtCuentaMasterPago").Text = "1102-001"
+                                                 Dim Documents = CType(xFoliosTests.Part(Box, "DocumentosGridView"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                                 Documents.SetRowCellValue(0, "ImpPagado", Paid)
+                                                 ' The first payment of a note comes with its part number blank: the user types it.
+                                                 For Row As Integer = 0 To Documents.DataRowCount - 1
+                                                     If String.IsNullOrEmpty(CStr(Documents.GetRowCellValue(Row, "NumParcialidad"))) Then Documents.SetRowCellValue(Row, "NumParcialidad", "1")
+                                                 Next
+                                                 CType(xFoliosTests.Part(Box, "AceptarSimpleButton"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                             ElseIf TypeOf Box Is xFEC1130011 Then
+                                                 xFoliosTests.Part(Box, "TEProyecto").Text = "1"
+                                                 CType(xFoliosTests.Part(Box, "LUEReceptor"), DevExpress.XtraEditors.BaseEdit).EditValue = Rfc
+                                                 CType(xFoliosTests.Part(Box, "TEDomicilio"), DevExpress.XtraEditors.BaseEdit).EditValue = "64010"
+                                                 ' Its messages come while the dialog's own answer is given.
+                                                 Using Inner As New xFEC840011Tests.ScreenAnswers()
+                                                     CType(xFoliosTests.Part(Box, "bCrearComplemento_Electronico"), DevExpress.XtraBars.BarItem).PerformClick()
+                                                     Assert.True(Inner.Texts.Last().StartsWith("Se ha creado exitosamente una poliza de pago"), String.Join("|", Inner.Texts))
+                                                 End Using
+                                             End If
+                                         End Sub
+                              Using Answers As New xFEC840011Tests.ScreenAnswers(Fill), Screen As Form = FacturakStart.OpenScreen("xFEC570010")
+                                  Screen.GetType().GetProperty("RFCClient").SetValue(Screen, Rfc)
+                                  Screen.Show()
+                                  Dim Grid = CType(xFoliosTests.Part(Screen, "gridInvoices"), DevExpress.XtraGrid.GridControl)
+                                  Dim Invoices As DataTable = Nothing
+                                  ' Until the list is loaded (again, after the payment) and its loading thread done.
+                                  Dim Loading = Function() CType(GetType(LORVAVEX.PROCNASA.BackgroundTask.CLS_BackgroundCallBack).GetField("m_Worker", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(
+                                                    Screen.GetType().GetField("obgThreadConfig", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen)), Threading.Thread)?.IsAlive
+                                  Dim Listed = Sub()
+                                                   Dim Until As Date = Now.AddSeconds(60)
+                                                   While (Grid.DataSource Is Nothing OrElse Grid.DataSource Is Invoices OrElse Loading()) AndAlso Now < Until
+                                                       Application.DoEvents()
+                                                   End While
+                                                   Invoices = CType(Grid.DataSource, DataTable)
+                                               End Sub
+                                  Listed()
+                                  Dim Selection = CType(Screen.GetType().GetField("gridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                                  For Each c In Checked
+                                      Selection.SelectRow(Invoices.Rows.IndexOf(Invoices.Select(String.Format("UUID = '{0}'", c.UUID)).Single()), True)
+                                  Next
+                                  CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Pagar todas").PerformClick()
+                                  Listed()
+                              End Using
+                          End Sub
+                ' The stamped payment of a note's stored document of part Part: its receiver's postal code and the note's part, balances and amount paid.
+                Dim Payments As New Complementos.CLS_RecepcionPagosBAL
+                Dim Stamped = Function(Note As CLS_ComprobanteInfo, Part As String)
+                                  Dim Pago = Payments.GetComplementoByNumDoc(Payments.GetDocumentsByUUID(Note.UUID).Single(Function(d) d.NumParcialidad = Part).OperacionId)
+                                  Dim Xml = XDocument.Parse(New CLS_ComprobanteBAL().GetComprobanteByBookIdNum_Doc(Pago.ComprobanteId, Pago.ComprobanteBookId).CFDXML)
+                                  Dim Docto = Xml.Descendants().Single(Function(e) e.Name.LocalName = "DoctoRelacionado" AndAlso e.@IdDocumento = Note.UUID)
+                                  Return {Xml.Descendants().Single(Function(e) e.Name.LocalName = "Receptor").@DomicilioFiscalReceptor, Docto.@NumParcialidad, Docto.@ImpSaldoAnt, Docto.@ImpPagado, Docto.@ImpSaldoInsoluto}
+                              End Function
+                Pay(Notes, "50.00")
+                Assert.Equal({"64010", "1", "116.00", "50.00", "66.00"}, Stamped(Notes(0), "1"))
+                Assert.Equal({"64010", "1", "232.00", "232.00", "0.00"}, Stamped(Notes(1), "1"))
+                Pay(Notes.Take(1), "66.00")
+                Assert.Equal({"64010", "2", "66.00", "66.00", "0.00"}, Stamped(Notes(0), "2"))
+            End Sub, Rfc, "STN", "NOTAS DE CRÉDITO", "PPD")
         Finally
             Config.CFDVersion = Before
             Configuration.Save(Config)

@@ -44,6 +44,13 @@ Public Class CfdiTests
     End Sub
 
     <Fact>
+    Public Sub ElPublicoEnGeneralSinCodigoPostalLlevaElDelLugarDeExpedicion()
+        Dim op As CLS_OperacionInfo = Operacion()
+        op.Receptor.CodigoPostal = String.Empty
+        Assert.Equal("42501", CLS_OperacionBAL.BuildCfdi40(op, New CLS_SerieInfo With {.Serie = "A", .NextFolio = 1}, "EKU9003173C9", "EMPRESA", "601", "42501").Receptor.DomicilioFiscalReceptor)
+    End Sub
+
+    <Fact>
     Public Sub UnaOperacionSinPartidasNoSeFactura()
         Dim op As CLS_OperacionInfo = Operacion()
         op.Detalle.Clear()

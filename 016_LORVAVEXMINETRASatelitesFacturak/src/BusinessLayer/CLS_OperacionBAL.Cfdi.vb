@@ -17,7 +17,7 @@ Namespace BusinessLayer
             If OperacionInfo.Detalle Is Nothing OrElse OperacionInfo.Detalle.Count = 0 Then Throw New Exception("No se han indicado conceptos [DETALLE] para la factura.")
             Dim fecha As Date = If(OperacionInfo.InvoiceDate = Date.MinValue, Now, OperacionInfo.InvoiceDate)
             Dim moneda As String = If(String.IsNullOrEmpty(OperacionInfo.Moneda), "MXN", OperacionInfo.Moneda)
-            ' El público en general, sin régimen ni uso dados, lleva el 616 y el S01, como en xFEC500210 y xFEC500213.
+            ' El público en general, sin régimen ni uso dados, lleva el 616 y el S01, como en xFEC500210 y xFEC500213, y sin código postal el del lugar de expedición.
             Dim publico As Boolean = OperacionInfo.Receptor.Rfc = "XAXX010101000"
             Dim uso As String = If(String.IsNullOrEmpty(OperacionInfo.UsoCFDI), OperacionInfo.Receptor.UsoCFDI, OperacionInfo.UsoCFDI)
             Dim cp As String = If(String.IsNullOrEmpty(OperacionInfo.Receptor.CodigoPostal), OperacionInfo.Receptor.DomicilioFical.CodigoPostal, OperacionInfo.Receptor.CodigoPostal)
@@ -43,7 +43,7 @@ Namespace BusinessLayer
                 .Emisor = New ComprobanteEmisor With {.Rfc = EmisorRfc, .Nombre = EmisorNombre, .RegimenFiscal = RegimenFiscal},
                 .Receptor = New ComprobanteReceptor With {
                     .Rfc = OperacionInfo.Receptor.Rfc, .Nombre = OperacionInfo.Receptor.RazonSocial,
-                    .DomicilioFiscalReceptor = cp,
+                    .DomicilioFiscalReceptor = If(publico AndAlso String.IsNullOrEmpty(cp), LugarExpedicion, cp),
                     .RegimenFiscalReceptor = If(publico AndAlso String.IsNullOrEmpty(regimen), "616", regimen),
                     .ResidenciaFiscal = NullIfEmpty(OperacionInfo.ResidenciaFiscal), .NumRegIdTrib = NullIfEmpty(OperacionInfo.NumRegIdTrib),
                     .UsoCFDI = If(publico AndAlso String.IsNullOrEmpty(uso), "S01", uso)}}

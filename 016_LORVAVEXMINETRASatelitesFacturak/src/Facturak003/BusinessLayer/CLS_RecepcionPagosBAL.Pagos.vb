@@ -15,7 +15,8 @@ Namespace BusinessLayer.Complementos
 
         ''' <summary>
         ''' La operación de un comprobante de pago para el receptor de la operación dada (su sucursal, su receptor, su residencia
-        ''' fiscal y su registro tributario). Sin UUID relacionado, toma el UUIDCFDIRelacionado de la operación.
+        ''' fiscal y su registro tributario), con el código postal de su domicilio fiscal (el que captura el complemento) o, sin él, el del
+        ''' receptor. Sin UUID relacionado, toma el UUIDCFDIRelacionado de la operación.
         ''' </summary>
         Public Function CreateOperacionPago(ByVal OperacionInfo As CLS_OperacionInfo, ByVal UUIDRelacionado As String, ByVal TipoRelacion As String) As CLS_OperacionInfo
             If OperacionInfo Is Nothing Then Throw New ArgumentNullException(NameOf(OperacionInfo))
@@ -24,7 +25,7 @@ Namespace BusinessLayer.Complementos
             Dim operacion As CLS_OperacionInfo = CreateOperacionPago(OperacionInfo.ExpedidoEn?.CodigoPostal, receptor.Rfc, receptor.RazonSocial,
                                                                      OperacionInfo.ResidenciaFiscal, OperacionInfo.NumRegIdTrib, uuid, TipoRelacion, Nothing,
                                                                      receptor.Email, receptor.RegimenFiscalReceptor,
-                                                                     If(String.IsNullOrEmpty(receptor.CodigoPostal), receptor.DomicilioFical?.CodigoPostal, receptor.CodigoPostal))
+                                                                     If(String.IsNullOrEmpty(receptor.DomicilioFical?.CodigoPostal), receptor.CodigoPostal, receptor.DomicilioFical.CodigoPostal))
             operacion.IDCliente = OperacionInfo.IDCliente
             Return operacion
         End Function
@@ -274,10 +275,12 @@ Namespace BusinessLayer.Complementos
             If Pagos Is Nothing OrElse Pagos.Count = 0 Then Return 0
             VerificaLibrosDePago()
             For Each p As CLS_Pago In Pagos
-                If p.Id > 0 Then m_RecepcionPagosDAO.Update2(p) Else p.Id = m_RecepcionPagosDAO.Insert2(p)
+                ' The documents of a new payment are all new (their Id holds the operation of the invoice they pay).
+                Dim Nuevo As Boolean = p.Id <= 0
+                If Nuevo Then p.Id = m_RecepcionPagosDAO.Insert2(p) Else m_RecepcionPagosDAO.Update2(p)
                 For Each d As CLS_DoctoRelacionado In p.Documentos
                     d.OperacionId = p.Id
-                    If d.Id > 0 Then m_RecepcionPagosDAO.Update3(d) Else d.Id = m_RecepcionPagosDAO.Insert3(d)
+                    If d.Id > 0 AndAlso Not Nuevo Then m_RecepcionPagosDAO.Update3(d) Else d.Id = m_RecepcionPagosDAO.Insert3(d)
                 Next
                 If p.Impuestos IsNot Nothing Then
                     For Each i As CFDLib.CLS_Impuestos In p.Impuestos
