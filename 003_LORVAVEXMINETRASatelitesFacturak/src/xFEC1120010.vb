@@ -119,6 +119,8 @@ Public Class xFEC1120010
     End Sub
 
     Private Sub xFEC1120010_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        ' The caller's wait form, which it shows again once the payment is captured.
+        If SplashScreenManager3 IsNot Nothing AndAlso SplashScreenManager3.IsSplashFormVisible Then SplashScreenManager3.CloseWaitForm()
         If Monedas IsNot Nothing Then
             For Each Row As DataRow In Monedas.Rows
                 MonedaComboBoxEdit.Properties.Items.Add(Convert.ToString(Row(0)).Trim())

@@ -22,7 +22,12 @@ Public Class ScreensTests
             Capture.SetDocuments(New List(Of EntityObjects.Complementos.CLS_DoctoRelacionado) From {
                 New EntityObjects.Complementos.CLS_DoctoRelacionado With {.IdDocumento = "A", .ImpSaldoAnt = "1000", .ImpPagado = "400"},
                 New EntityObjects.Complementos.CLS_DoctoRelacionado With {.IdDocumento = "B", .ImpSaldoAnt = "250.50", .ImpPagado = "250.50"}})
+            ' The caller's wait form gives way to the dialog.
+            Dim Waiting As New DevExpress.XtraSplashScreen.SplashScreenManager(Capture, GetType(WaitForm1), True, True)
+            Waiting.ShowWaitForm()
+            Capture.SplashScreenManager3 = Waiting
             Capture.Show()
+            Assert.False(Waiting.IsSplashFormVisible)
             ' Each editor, the documents and both buttons have a place of their own in the dialog, with their captions.
             Dim Layout = Capture.Controls.Find("LayoutControl1", True)(0)
             Dim Placed = Layout.Controls.Cast(Of Control)().Where(Function(c) c.Visible AndAlso Not TypeOf c Is Label).ToList()
