@@ -20,6 +20,11 @@ Partial Public Class xFEC1130010
         Me.GridControl1 = New GridControl With {.Name = "GridControl1", .Dock = DockStyle.Fill}
         Me.GridView3 = New GridView(Me.GridControl1) With {.Name = "GridView3"}
         Me.GridControl1.MainView = Me.GridView3
+        ' The month's invoices' fields, beside the check marks that the load adds.
+        For Each Field In {({"Serie", "Serie"}), ({"FolioNumber", "Folio"}), ({"UUID", "Folio fiscal"}), ({"InvoiceDate", "Fecha"}), ({"ReceptorRFC", "RFC"}),
+                           ({"ReceptorName", "Cliente"}), ({"Total", "Total"}), ({"Saldo Anterior", "Saldo"})}
+            Me.GridView3.Columns.AddVisible(Field(0), Field(1))
+        Next
         Me.GridControl_DatosGeneralesComplemento = New GridControl With {.Name = "GridControl_DatosGeneralesComplemento", .Dock = DockStyle.Fill}
         Me.Grd_Partidas_CFDI_DatosGeneralesComplemento = New GridView(Me.GridControl_DatosGeneralesComplemento) With {.Name = "Grd_Partidas_CFDI_DatosGeneralesComplemento"}
         Me.GridControl_DatosGeneralesComplemento.MainView = Me.Grd_Partidas_CFDI_DatosGeneralesComplemento

@@ -71,6 +71,8 @@ Public Class xFEC1130010Tests
                                                         Dim Listed = CType(Grid.DataSource, DataTable).Select(String.Format("ReceptorRFC = '{0}'", Rfc))
                                                         Assert.Equal({Folios(0)}, Listed.Select(Function(r) CStr(r("FolioNumber"))).ToArray())
                                                         Assert.Equal(116D, CDec(Listed(0)("Saldo Anterior")))
+                                                        ' The list shows them beside its check marks.
+                                                        Assert.True(CType(Grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView).Columns.ColumnByFieldName("Saldo Anterior")?.Visible)
                                                     End Using
                                                 End Sub)
     End Sub
