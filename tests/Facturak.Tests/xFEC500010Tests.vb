@@ -40,7 +40,7 @@ Public Class xFEC500010Tests
     End Sub
 
     ''' <summary>A test CSD, of the company's RFC unless another Subject is given: the certificate and its private key encrypted with the password, as the SAT hands them.</summary>
-    Friend Shared Function NewCsd(ByVal Password As String, Optional ByVal Serial As String = "30001000000500003417", Optional ByVal Subject As String = "CN=ESCUELA KEMPER URGATE,O=EKU9003173C9") As CLS_CertificadoInfo
+    Friend Shared Function NewCsd(ByVal Password As String, Optional ByVal Serial As String = "30001000000500003417", Optional ByVal Subject As String = "CN=ESCUELA KEMPER URGATE,O=EKU9003173C9", Optional ByVal Years As Integer = 1) As CLS_CertificadoInfo
         Dim Generator As New RsaKeyPairGenerator()
         Generator.Init(New KeyGenerationParameters(New SecureRandom(), 2048))
         Dim Pair As AsymmetricCipherKeyPair = Generator.GenerateKeyPair()
@@ -49,7 +49,7 @@ Public Class xFEC500010Tests
         Builder.SetIssuerDN(New Org.BouncyCastle.Asn1.X509.X509Name("CN=AC de prueba"))
         Builder.SetSubjectDN(New Org.BouncyCastle.Asn1.X509.X509Name(Subject))
         Builder.SetNotBefore(Date.UtcNow.AddDays(-1))
-        Builder.SetNotAfter(Date.UtcNow.AddYears(1))
+        Builder.SetNotAfter(Date.UtcNow.AddYears(Years))
         Builder.SetPublicKey(Pair.Public)
         Dim Certificate = Builder.Generate(New Org.BouncyCastle.Crypto.Operators.Asn1SignatureFactory("SHA256WithRSA", Pair.Private))
         Dim Key = Org.BouncyCastle.Pkcs.EncryptedPrivateKeyInfoFactory.CreateEncryptedPrivateKeyInfo(Org.BouncyCastle.Asn1.Pkcs.PkcsObjectIdentifiers.PbeWithShaAnd3KeyTripleDesCbc,

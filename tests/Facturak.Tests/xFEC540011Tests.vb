@@ -76,7 +76,8 @@ Public Class xFEC540011Tests
     Public Sub CancelThePacRefusesLeavesTheInvoiceAsItWas()
         OnStamped(
             Sub(Issued)
-                Assert.Empty(xFEC790010Tests.AddCertificate(xFEC500010Tests.NewCsd("12345678a", "30001000000500003009")))
+                ' The other certificate, valid longer than the one that sealed the invoices, is the active one.
+                Assert.Empty(xFEC790010Tests.AddCertificate(xFEC500010Tests.NewCsd("12345678a", "30001000000500003009", Years:=2)))
                 Dim Certificates As New CLS_CertificadoBAL()
                 Try
                     OnChecked(Issued.Take(1), Sub(Box) Return,

@@ -208,6 +208,12 @@ Public Class xFEC570010Tests
                 Assert.Equal({"64010", "1", "232.00", "232.00", "0.00"}, Stamped(Notes(1), "1"))
                 Pay(Notes.Take(1), "66.00")
                 Assert.Equal({"64010", "2", "66.00", "66.00", "0.00"}, Stamped(Notes(0), "2"))
+                ' Its payments are marked deleted: the payments book keeps in OperacionId their operation's number, which another test's prepayment may also have.
+                Dim Database As New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject With {.ConnectionString = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString}
+                For Each Pago In Notes.SelectMany(Function(n) Payments.GetDocumentsByUUID(n.UUID)).Select(Function(d) d.OperacionId).Distinct().ToList()
+                    Database.ExecuteNonQuery(String.Format("UPDATE dbENC{0} SET NUM_DOC = NUM_DOC * -1 WHERE NUM_DOC = @Pago", New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().GetId(DataLayer.Complementos.CLS_RecepcionPagosDAO.BookName2)),
+                                             New Hashtable From {{"@Pago", Pago}})
+                Next
             End Sub, Rfc, "STN", "NOTAS DE CRÉDITO", "PPD")
         Finally
             Config.CFDVersion = Before
