@@ -16,13 +16,7 @@ Public Class xFEC570010Tests
     Public Sub ClientsInvoicesListedAndTheCheckedOnesXmlShown()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         ' The list goes by the client's RFC in the CFDI 4.0 configuration (the versions before 3.3 go by series).
-        Dim Configuration As New CLS_GeneralConfigBAL
-        Dim Config = Configuration.GetGeneralConfig()
-        Dim Before = Config.CFDVersion
-        Config.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
-        Configuration.Save(Config)
-        gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
-        Try
+        UnderCfdi40(Sub()
         Dim Uuid As String = Guid.NewGuid().ToString().ToUpper()
         Dim Rfc As String = "CXC" & Uuid.Substring(0, 6) & "AB1"
         Call New CLS_ComprobanteBAL().Save(New CLS_ComprobanteInfo With {.FolioSeries = "CX", .FolioNumber = "7", .UUID = Uuid, .InvoiceDate = Today,
@@ -52,11 +46,7 @@ Public Class xFEC570010Tests
             Assert.Equal(Uuid, Comprobante.UUID)
             Assert.Empty(Answers.Texts)
         End Using
-        Finally
-            Config.CFDVersion = Before
-            Configuration.Save(Config)
-            gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
-        End Try
+        End Sub)
     End Sub
 
     ''' <summary>
@@ -66,13 +56,7 @@ Public Class xFEC570010Tests
     <Fact>
     Public Sub CancelAsksAboutThePaymentsThenCancelsAtThePac()
         Dim Rfc As String = "CXC" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
-        Dim Configuration As New CLS_GeneralConfigBAL
-        Dim Config = Configuration.GetGeneralConfig()
-        Dim Before = Config.CFDVersion
-        Config.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
-        Configuration.Save(Config)
-        gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
-        Try
+        UnderCfdi40(Sub()
         xFEC540011Tests.OnStamped(
             Sub(Issued)
                 ' The first invoice's payment, recorded and not yet stamped.
@@ -117,11 +101,7 @@ Public Class xFEC570010Tests
                 Assert.True(New CLS_ComprobanteBAL().GetComprobante(Issued(1).UUID).IsCancelled)
                 Assert.Equal("Cancelado", CLS_ComprobanteBAL.GetCfdiStatus(Issued(1).EmisorRFC, Issued(1).ReceptorRfc, Issued(1).Total, Issued(1).UUID).Estado)
             End Sub, Rfc)
-        Finally
-            Config.CFDVersion = Before
-            Configuration.Save(Config)
-            gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
-        End Try
+        End Sub)
     End Sub
 
     ''' <summary>
@@ -132,13 +112,7 @@ Public Class xFEC570010Tests
     <Fact>
     Public Sub PayAllStampsTheCreditNotesPaymentAndASecondPaymentIsPartTwo()
         Dim Rfc As String = "PNC" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
-        Dim Configuration As New CLS_GeneralConfigBAL
-        Dim Config = Configuration.GetGeneralConfig()
-        Dim Before = Config.CFDVersion
-        Config.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
-        Configuration.Save(Config)
-        gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
-        Try
+        UnderCfdi40(Sub()
         xFEC540011Tests.OnStamped(
             Sub(Notes)
                 xFEC540112Tests.KeepPaymentsSeries()
@@ -215,6 +189,19 @@ Public Class xFEC570010Tests
                                              New Hashtable From {{"@Pago", Pago}})
                 Next
             End Sub, Rfc, "STN", "NOTAS DE CRÉDITO", "PPD")
+        End Sub)
+    End Sub
+
+    ''' <summary>Runs Action under a general configuration of CFDI 4.0, the version the screen's 4.0 lists and cancels take; the version kept is given back.</summary>
+    Private Shared Sub UnderCfdi40(ByVal Action As Action)
+        Dim Configuration As New CLS_GeneralConfigBAL
+        Dim Config = Configuration.GetGeneralConfig()
+        Dim Before = Config.CFDVersion
+        Config.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
+        Configuration.Save(Config)
+        gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+        Try
+            Action()
         Finally
             Config.CFDVersion = Before
             Configuration.Save(Config)
