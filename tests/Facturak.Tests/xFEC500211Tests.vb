@@ -37,18 +37,7 @@ Public Class xFEC500211Tests
         GeneralConfig.ImportProcessPrefacturas = 0
         Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
         Try
-            Using Screen As New xFEC500211 With {.OperationInfo = New CLS_OperacionInfo With {.BookId = Book.Id, .Id = NumDoc, .FolioSerie = "HOTT"}}, Answers As New xFoliosTests.Answers
-                Screen.Show()
-                ' The window manager of the test display does not activate windows: the form is told it is, as on screen.
-                GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})
-                Application.DoEvents()
-                Assert.Equal("", String.Join("|", Answers.Texts))
-                Assert.Equal("Huésped", xFoliosTests.Part(Screen, "TextEditRazonSocial").Text)
-                xFoliosTests.Part(Screen, "TextEditRazonSocial").Text = "Huésped Corregido"
-                xFoliosTests.Part(Screen, "SaveBarLargeButtonItem").PerformClick()
-                Application.DoEvents()
-                Assert.Contains("Información grabada correctamente.", Answers.Texts)
-            End Using
+            EditAndSave(Book.Id, NumDoc, "HOTT", "Huésped", "Huésped Corregido")
         Finally
             GeneralConfig.ImportProcessPrefacturas = Process
             Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
@@ -65,18 +54,24 @@ Public Class xFEC500211Tests
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("COPH" & Guid.NewGuid().ToString("N").Substring(0, 3).ToUpper(), New CLS_TipoComprobanteBAL().GetTiposComprobante().First().Id)
         Dim Number As Integer
         Dim NumDoc As Integer = CInt(xFEC840011Tests.Apply(Serie, "H-" & Guid.NewGuid().ToString("N").Substring(0, 6), Number)("NUM_DOC"))
-        Using Screen As New xFEC500211 With {.OperationInfo = New CLS_OperacionInfo With {.BookId = Serie.BookId, .Id = NumDoc, .FolioSerie = Serie.Serie}}, Answers As New xFoliosTests.Answers
+        EditAndSave(Serie.BookId, NumDoc, Serie.Serie, "Cliente del corte", "Cliente del corte corregido")
+        Assert.Equal("Cliente del corte corregido", New CLS_OperacionBAL().GetOperacion(Serie, NumDoc).Receptor.RazonSocial.Trim())
+    End Sub
+
+    ''' <summary>F06 opened on the operation NumDoc of the book BookId loads with no message and the receiver's name Shown, and saves the name Typed.</summary>
+    Private Shared Sub EditAndSave(ByVal BookId As Integer, ByVal NumDoc As Integer, ByVal Serie As String, ByVal Shown As String, ByVal Typed As String)
+        Using Screen As New xFEC500211 With {.OperationInfo = New CLS_OperacionInfo With {.BookId = BookId, .Id = NumDoc, .FolioSerie = Serie}}, Answers As New xFoliosTests.Answers
             Screen.Show()
+            ' The window manager of the test display does not activate windows: the form is told it is, as on screen.
             GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})
             Application.DoEvents()
             Assert.Equal("", String.Join("|", Answers.Texts))
-            Assert.Equal("Cliente del corte", xFoliosTests.Part(Screen, "TextEditRazonSocial").Text)
-            xFoliosTests.Part(Screen, "TextEditRazonSocial").Text = "Cliente del corte corregido"
+            Assert.Equal(Shown, xFoliosTests.Part(Screen, "TextEditRazonSocial").Text)
+            xFoliosTests.Part(Screen, "TextEditRazonSocial").Text = Typed
             xFoliosTests.Part(Screen, "SaveBarLargeButtonItem").PerformClick()
             Application.DoEvents()
             Assert.Contains("Información grabada correctamente.", Answers.Texts)
         End Using
-        Assert.Equal("Cliente del corte corregido", New CLS_OperacionBAL().GetOperacion(Serie, NumDoc).Receptor.RazonSocial.Trim())
     End Sub
 
 End Class

@@ -70,7 +70,6 @@ Public Class xFEC570010Tests
                     Dim Grid = CType(xFoliosTests.Part(Screen, "gridInvoices"), DevExpress.XtraGrid.GridControl)
                     Dim Until As Date = Now.AddSeconds(90)
                     Dim Invoices As DataTable = Nothing
-                    Dim Selection = CType(Screen.GetType().GetField("gridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
                     ' Until the list is loaded again and the screen's controls unlocked.
                     Dim Listed = Sub()
                                      While (Grid.DataSource Is Nothing OrElse Grid.DataSource Is Invoices OrElse Not CBool(CallByName(Screen, "bEnableEvents", CallType.Get))) AndAlso Now < Until
@@ -81,10 +80,7 @@ Public Class xFEC570010Tests
                     Listed()
                     ' Each cancel lists the client's invoices again.
                     Dim Cancel = Sub(Checked As IEnumerable(Of CLS_ComprobanteInfo))
-                                     For Each c In Checked
-                                         Selection.SelectRow(Invoices.Rows.IndexOf(Invoices.Select(String.Format("UUID = '{0}'", c.UUID)).Single()), True)
-                                     Next
-                                     CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Cancelar").PerformClick()
+                                     ClickOnChecked(Screen, Invoices, Checked, "Cancelar")
                                      Listed()
                                  End Sub
                     Cancel(Issued)
@@ -161,11 +157,7 @@ Public Class xFEC570010Tests
                                                    Invoices = CType(Grid.DataSource, DataTable)
                                                End Sub
                                   Listed()
-                                  Dim Selection = CType(Screen.GetType().GetField("gridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                                  For Each c In Checked
-                                      Selection.SelectRow(Invoices.Rows.IndexOf(Invoices.Select(String.Format("UUID = '{0}'", c.UUID)).Single()), True)
-                                  Next
-                                  CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Pagar todas").PerformClick()
+                                  ClickOnChecked(Screen, Invoices, Checked, "Pagar todas")
                                   Listed()
                               End Using
                           End Sub
@@ -190,6 +182,15 @@ Public Class xFEC570010Tests
                 Next
             End Sub, Rfc, "STN", "NOTAS DE CRÉDITO", "PPD")
         End Sub)
+    End Sub
+
+    ''' <summary>Checks the invoices Checked on the client's list Invoices of Screen and clicks its ribbon item Caption.</summary>
+    Private Shared Sub ClickOnChecked(ByVal Screen As Form, ByVal Invoices As DataTable, ByVal Checked As IEnumerable(Of CLS_ComprobanteInfo), ByVal Caption As String)
+        Dim Selection = CType(Screen.GetType().GetField("gridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+        For Each c In Checked
+            Selection.SelectRow(Invoices.Rows.IndexOf(Invoices.Select(String.Format("UUID = '{0}'", c.UUID)).Single()), True)
+        Next
+        CType(xFoliosTests.Part(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = Caption).PerformClick()
     End Sub
 
     ''' <summary>Runs Action under a general configuration of CFDI 4.0, the version the screen's 4.0 lists and cancels take; the version kept is given back.</summary>

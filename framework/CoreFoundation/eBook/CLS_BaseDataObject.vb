@@ -223,10 +223,7 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
                 Dim Line As Integer = 0
                 For Each Detail In Details
                     Line += 1
-                    Dim Keys As New List(Of CLS_FieldValues) From {
-                        New CLS_FieldValues("NUM_DOC", NumDoc, FieldType.Numero), New CLS_FieldValues("NUM_REN", Line, FieldType.Numero),
-                        New CLS_FieldValues("CVE_BLOQ", BookId, FieldType.Numero)}
-                    InsertRow(Maestra.GetDetailTableName(BookId), Keys.Concat(Detail.Where(Function(f) Not IsFixed(f.FieldName))), ConnectionString)
+                    InsertLine(Maestra.GetDetailTableName(BookId), BookId, NumDoc, Line, Detail, ConnectionString)
                 Next
             End If
             Return NumDoc
@@ -246,11 +243,12 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
                 ' Each line given rewrites the document's line in its place (its other columns stay); further lines are added, lines beyond them go.
                 Dim Table As String = Maestra.GetDetailTableName(BookId)
                 Dim Lines = CLS_BaseDataObject.Query(String.Format("SELECT NUM_REN FROM {0} WHERE NUM_DOC = @p0 ORDER BY NUM_REN", Table), ConnectionString, CLS_BaseDataObject.Params(NumDoc)).Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0))).ToList()
+                Dim Last As Integer = If(Lines.Count = 0, 0, Lines.Last())
                 For Index As Integer = 0 To Details.Count - 1
                     Dim LineFields = Details(Index).Where(Function(f) Not IsFixed(f.FieldName)).ToList()
                     If Index >= Lines.Count Then
-                        InsertRow(Table, New List(Of CLS_FieldValues) From {New CLS_FieldValues("NUM_DOC", NumDoc, FieldType.Numero), New CLS_FieldValues("NUM_REN", If(Lines.Count = 0, 0, Lines.Max()) + Index - Lines.Count + 1, FieldType.Numero),
-                                                                          New CLS_FieldValues("CVE_BLOQ", BookId, FieldType.Numero)}.Concat(LineFields), ConnectionString)
+                        Last += 1
+                        InsertLine(Table, BookId, NumDoc, Last, LineFields, ConnectionString)
                     ElseIf LineFields.Count > 0 Then
                         UpdateRow(Table, LineFields, ConnectionString, NumDoc, Lines(Index))
                     End If
@@ -288,6 +286,14 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
             End If
             Return CInt(Book)
         End Function
+
+        ''' <summary>Writes the line Line of the document NumDoc of the book BookId in its detail table Table.</summary>
+        Private Sub InsertLine(ByVal Table As String, ByVal BookId As Integer, ByVal NumDoc As Integer, ByVal Line As Integer, ByVal Fields As IEnumerable(Of CLS_FieldValues), ByVal ConnectionString As String)
+            Dim Keys As New List(Of CLS_FieldValues) From {
+                New CLS_FieldValues("NUM_DOC", NumDoc, FieldType.Numero), New CLS_FieldValues("NUM_REN", Line, FieldType.Numero),
+                New CLS_FieldValues("CVE_BLOQ", BookId, FieldType.Numero)}
+            InsertRow(Table, Keys.Concat(Fields.Where(Function(f) Not IsFixed(f.FieldName))), ConnectionString)
+        End Sub
 
         Private Sub InsertRow(ByVal Table As String, ByVal Fields As IEnumerable(Of CLS_FieldValues), ByVal ConnectionString As String)
             Dim List = Fields.ToList()
