@@ -259,7 +259,7 @@ Partial Public Class xFEC540111
                         SplashScreenManager1.ShowWaitForm()
                     End If
                     SplashScreenManager1.SetWaitFormDescription(MSG_ACTION_UPDATE_DATA)
-                    dt = DirectCast(gvwProductosExistencias.DataSource, DataTable)
+                    dt = DirectCast(gvwProductosExistencias.GridControl.DataSource, DataTable)
                     ' Select returns a separate array, so removing those rows from dt inside the
                     ' loop does not disturb the iteration.
                     Dim rows() As DataRow = dt.Select("statusCobro <> 'Pendiente'")
@@ -313,7 +313,7 @@ Partial Public Class xFEC540111
 
                         dsPagos = New CLS_BookDataset("PolizaDE", "Poliza", String.Empty, bookConnectionString)
 
-                        Dim polizaOrigenCXCInfo = DirectCast(gvwProductosExistencias.DataSource, DataTable)
+                        Dim polizaOrigenCXCInfo = DirectCast(gvwProductosExistencias.GridControl.DataSource, DataTable)
                         SetProgramMessage("Preparando Polizas")
                         ' When the grid has not been filtered yet, it still holds every collection
                         ' status, so the non-pending rows are dropped from the bound table here.

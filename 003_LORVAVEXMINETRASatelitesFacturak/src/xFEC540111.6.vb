@@ -55,17 +55,18 @@ Partial Public Class xFEC540111
 
     ''' <summary>
     ''' The parts' names for the checked rows and the invoice routines point at the screen's own, and the actions its
-    ''' designer gives no item get one in an actions group.
+    ''' designer gives no item (the payments' posting among them) get one in an actions group.
     ''' </summary>
     Private Sub AgregarAcciones()
         mGCFirmadas = _mGridCheckMarksSelections
+        checksel = _mGridCheckMarksSelections
         mOperationDAL = New CLS_Invoices()
         Dim Grupo As New DevExpress.XtraBars.Ribbon.RibbonPageGroup("Acciones")
         RibbonPage1.Groups.Add(Grupo)
         For Each Accion In New Dictionary(Of String, DevExpress.XtraBars.ItemClickEventHandler) From {
             {"Ver XML", AddressOf barbtmExportarDeEtsXML_ItemClick}, {"Ver PDF", AddressOf barbtmExportarDeEtsPDF_ItemClick},
             {"Imprimir PDF", AddressOf ExportarPDF_ItemClick}, {"Exportar Word", AddressOf ExportarWord_ItemClick},
-            {"Generar complementos de pago", AddressOf GenerarComplementosPago_ItemClick}}
+            {"Generar complementos de pago", AddressOf GenerarComplementosPago_ItemClick}, {"Contabilizar pagos", AddressOf btnGeneraPoliza_Click}}
             Dim Item As New DevExpress.XtraBars.BarButtonItem With {.Caption = Accion.Key}
             AddHandler Item.ItemClick, Accion.Value
             RibbonControl.Items.Add(Item)

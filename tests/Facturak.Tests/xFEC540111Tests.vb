@@ -39,4 +39,40 @@ Public Class xFEC540111Tests
         Assert.Equal(Issued.Select(Function(c) c.FolioSeries & c.FolioNumber & ".xml").OrderBy(Function(f) f), IO.Directory.GetFiles(Folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(f) f))
     End Sub
 
+    ''' <summary>
+    ''' F27: "Contabilizar pagos" of the Acciones group, confirmed, keeps the listed comprobantes whose collection is pending (a
+    ''' balance in the client's account) and writes their movements to its workbook, the configuration's bank account charged and
+    ''' the client's account credited with each total; it stops where it opens that workbook, asking nothing more.
+    ''' </summary>
+    <Fact>
+    Public Sub PostingThePaymentsWritesTheirMovementsToItsWorkbook()
+        Dim Rfc As String = "COB" & (Now.Ticks Mod 1000000).ToString("000000") & "AB1"
+        xFEC540011Tests.OnStamped(
+            Sub(Issued)
+                ' The user gives the client its accounting account; the invoices stand charged to it in ePoliza.
+                Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.Client().Save(New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_ClientInfo With {
+                    .RFC = Rfc, .RazonSocial = "COBRANZA", .CveCtaContable = "1105-" & Rfc})
+                For Each c In Issued
+                    Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_PolizaBAL().Save({New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_PolizaInfo With {
+                        .CveCtaContable = "1105-" & Rfc, .NumReferencia = c.FolioNumber, .SerieReferencia = c.FolioSeries, .Cargo = c.Total, .CveBusqueda1 = "FAC"}})
+                Next
+                xFEC540112Tests.KeepBankAccount()
+                Dim Workbooks = Function() IO.Directory.GetFiles(Environment.CurrentDirectory, "OperacionesGeneradas_*.xlsx")
+                Dim Before = Workbooks()
+                Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As Form = FacturakStart.OpenScreen("xFEC540111")
+                    Answers.Answer = DialogResult.OK
+                    Screen.Show()
+                    CType(Member(Screen, "spnNumero"), DevExpress.XtraEditors.SpinEdit).Value = Today.Year
+                    CType(Member(Screen, "cboAnos"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = Today.Month - 1
+                    CType(Member(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Contabilizar pagos").PerformClick()
+                    Assert.Equal({"¿Desea contabilizar los complementos de pago del listado?"}, Answers.Texts)
+                End Using
+                Dim Sheet = LORVAVEX.MINETRA.WinForms.Common.Classes.CLS_Excel.GetExcelData(Workbooks().Except(Before).Single()).Tables(0)
+                For Each c In Issued
+                    Assert.Equal({(xFEC540112Tests.BankAccount, c.Total, 0D), ("1105-" & Rfc, 0D, c.Total)},
+                                 Sheet.Rows.Cast(Of DataRow)().Where(Function(r) r("NumReferencia").ToString() = c.UUID).Select(Function(r) (r("CveCtaContable").ToString(), CDec(Val(r("Cargo"))), CDec(Val(r("Credito"))))).OrderBy(Function(m) m.Item2 = 0))
+                Next
+            End Sub, Rfc)
+    End Sub
+
 End Class

@@ -17,6 +17,14 @@ Public Class xFEC540112Tests
         If New CLS_SerieBAL().GetSeriesBySerie("PAG") Is Nothing Then FC210010Tests.OperationsSerie("PAG", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id)
     End Sub
 
+    ''' <summary>The bank account of the CxC postings, as the administrator captures it: CtaBancoOrden of document 1 of eConfigGral.</summary>
+    Friend Const BankAccount As String = "1102-BANCO-ORDEN"
+
+    Friend Shared Sub KeepBankAccount()
+        If New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("eConfigGral", "NUM_DOC = 1").HeaderTable.Rows.Count = 0 Then Functions.InsertinBook("eConfigGral", New List(Of CLS_FieldValues) From {New CLS_FieldValues("CveCtaIva16", "2101-016")}, Nothing)
+        Functions.UpdateinBook("eConfigGral", New List(Of CLS_FieldValues) From {New CLS_FieldValues("CtaBancoOrden", BankAccount)}, Nothing, 1)
+    End Sub
+
     ''' <summary>F28: the month's button lists the comprobantes issued that month, with their UUID as the key of their payments.</summary>
     <Fact>
     Public Sub TheMonthButtonListsTheComprobantesIssuedThatMonth()
@@ -120,7 +128,7 @@ Public Class xFEC540112Tests
 
     ''' <summary>
     ''' F28: on the checked invoices of two stamped, Vista previa previews the list's grid; Contabilizar asks to go on and, for the
-    ''' listed invoices whose CxC policy folio is 28, writes its workbook of movements (the bank charged, the client credited); Cancelar
+    ''' listed invoices whose CxC policy folio is 28, writes its workbook of movements (the configuration's bank account charged, the client credited); Cancelar
     ''' refuses both at once and cancels one at the PAC, marking it cancelled in its book.
     ''' </summary>
     <Fact>
@@ -134,6 +142,7 @@ Public Class xFEC540112Tests
                 For Each c In Issued
                     Functions.UpdateinBook(c.OperationBookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("cxcFolioPoliza", "28")}, Nothing, c.OperationId)
                 Next
+                KeepBankAccount()
                 Dim Workbooks = Function() IO.Directory.GetFiles(Environment.CurrentDirectory, "Errores_*.xlsx")
                 Dim Before = Workbooks()
                 Dim Shown As New List(Of Form)
@@ -161,6 +170,7 @@ Public Class xFEC540112Tests
                     For Each c In Issued
                         Dim Movements = Sheet.Rows.Cast(Of DataRow)().Where(Function(r) r("NumReferencia").ToString() = c.UUID).ToList()
                         Assert.Equal({0D, CDec(c.Total)}, Movements.Select(Function(r) CDec(Val(r("Cargo")))).OrderBy(Function(v) v))
+                        Assert.Contains(Movements, Function(r) r("CveCtaContable").ToString() = BankAccount AndAlso CDec(Val(r("Cargo"))) = c.Total)
                         Assert.Contains(Movements, Function(r) r("CveCtaContable").ToString() = "1105-" & Rfc AndAlso CDec(Val(r("Credito"))) = c.Total)
                     Next
                     Click("Cancelar", Rows)

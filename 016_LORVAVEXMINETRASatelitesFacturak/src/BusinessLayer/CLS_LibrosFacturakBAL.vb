@@ -75,10 +75,13 @@ Namespace BusinessLayer
                 Functions.InsertinBook("xFEC540011", New List(Of CLS_FieldValues) From {New CLS_FieldValues("ArquitecturaSTR", ""), New CLS_FieldValues("MetodoSTR", "")}, Nothing)
             End If
             Complementos.CLS_RecepcionPagosBAL.VerificaLibrosDePago()
-            ' Las pólizas que la contabilización del registro de ventas (xFEC540112) revisa y graba, en la plantilla de ePoliza.
-            If Not New CLS_Book().ChkifBookExists("ErrorsTable") Then
-                MOD_Funciones.CreateBook("ErrorsTable", "Pólizas de la contabilización", True, New CLS_Template(New CLS_Book().GetBook("ePoliza").TemplateId), False, LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
-            End If
+            ' Las pólizas que las contabilizaciones del registro de ventas (xFEC540112, ErrorsTable) y de los pagos del listado de
+            ' comprobantes (xFEC540111, PolizaDE) revisan y graban, en la plantilla de ePoliza.
+            For Each Libro In {"ErrorsTable", "PolizaDE"}
+                If Not New CLS_Book().ChkifBookExists(Libro) Then
+                    MOD_Funciones.CreateBook(Libro, "Pólizas de la contabilización", True, New CLS_Template(New CLS_Book().GetBook("ePoliza").TemplateId), False, LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
+                End If
+            Next
             CLS_AddendaTypeBAL.VerifyData()
             If New CLS_BookDataset("spd_Impuesto_Select", "tin_ImpuestoId = 2").HeaderTable.Rows.Count = 0 Then
                 Functions.InsertinBook("spd_Impuesto_Select", New List(Of CLS_FieldValues) From {

@@ -9,10 +9,11 @@ Namespace BusinessLayer.Procesos.Aldevia
         Public Property ConnectionString As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
 
         ''' <summary>
-        ''' La póliza del cobro de un renglón del listado (UUID, FolioSeries, FolioNumber, ReceptorRFC, Total y la cuenta de banco
-        ''' CtaBancoOrden): cargo al banco y abono a la cuenta contable del cliente del RFC por el total (al revés en una
-        ''' cancelación). Con Auxiliar, sus movimientos se agregan también a la tabla de Polizas para revisarlos antes de grabar.
-        ''' Folio es el de la póliza y avanza uno; Origen se anota como referencia del movimiento.
+        ''' La póliza del cobro de un renglón del listado (UUID, FolioSeries, FolioNumber, ReceptorRFC y Total): cargo a la cuenta
+        ''' de banco CtaBancoOrden del documento 1 de eConfigGral y abono a la cuenta contable del cliente del RFC por el total (al
+        ''' revés en una cancelación); la referencia de cada movimiento es la serie y folio del comprobante. Con Auxiliar, sus
+        ''' movimientos se agregan también a la tabla de Polizas para revisarlos antes de grabar. Folio es el de la póliza y avanza
+        ''' uno; Origen no se lee.
         ''' </summary>
         Public Function ContabilizaPFCxC_ALDEVIAPOLIZA_AUX(ByVal Polizas As CLS_BookDataset, ByVal Fecha As Date, ByRef Folio As Integer, ByVal Cobro As DataRow,
                                                           ByVal Origen As Object, ByVal Cancelacion As Boolean, ByVal Auxiliar As Boolean) As List(Of CLS_PolizaInfo)
@@ -22,14 +23,17 @@ Namespace BusinessLayer.Procesos.Aldevia
             If Cliente Is Nothing OrElse String.IsNullOrEmpty(Cliente.CveCtaContable) Then Throw New Exception(String.Format("No existe la cuenta contable del cliente con RFC {0}", Rfc))
             Dim Total As Decimal = CDec(Val(Valor("Total")))
             Dim Referencia As String = String.Format("{0}-{1}", Valor("FolioSeries"), Valor("FolioNumber"))
+            Dim Configuracion As New CLS_Book_Document(New CLS_Book With {.ConnectionString = ConnectionString}.GetBook("eConfigGral")) With {.ConnectionString = ConnectionString}
+            Configuracion.SetNumDocto(1)
+            If Configuracion.dtEnc Is Nothing OrElse Not Configuracion.dtEnc.Rows.Count > 0 Then Throw New Exception("No encontré el documento [1] en el book eConfigGral.")
             Folio += 1
             Dim NumPoliza As String = Folio.ToString()
             Dim Movimiento = Function(Numero As Integer, Cuenta As String, Cargo As Decimal, Credito As Decimal) New CLS_PolizaInfo With {
                 .FolioPoliza = NumPoliza, .NumPoliza = NumPoliza, .ReferPoliza = Referencia, .FechaPoliza = Fecha, .FechaMovto = Fecha,
                 .AnioProceso = Fecha.Year, .MesProceso = Fecha.Month, .NumMovimiento = Numero, .CveCtaContable = Cuenta, .Cargo = Cargo, .Credito = Credito,
-                .NumReferencia = Valor("UUID"), .ReferenciaMovto = If(Origen Is Nothing, String.Empty, Origen.ToString()), .CveBusqueda1 = Rfc}
+                .NumReferencia = Valor("UUID"), .ReferenciaMovto = Referencia, .CveBusqueda1 = Rfc}
             Dim Movimientos As New List(Of CLS_PolizaInfo) From {
-                Movimiento(1, Valor("CtaBancoOrden"), If(Cancelacion, 0D, Total), If(Cancelacion, Total, 0D)),
+                Movimiento(1, Configuracion.dtEnc.Rows(0)("CtaBancoOrden").ToString().Trim(), If(Cancelacion, 0D, Total), If(Cancelacion, Total, 0D)),
                 Movimiento(2, Cliente.CveCtaContable, If(Cancelacion, Total, 0D), If(Cancelacion, 0D, Total))}
             If Auxiliar AndAlso Polizas?.HeaderTable IsNot Nothing Then
                 For Each Poliza As CLS_PolizaInfo In Movimientos

@@ -24,7 +24,8 @@ Namespace BusinessLayer
         ''' la captura de pagos, Serie y SerieFolio (FolioSeries), NumFolio (FolioNumber), ComprobanteCancelado (isCancelled), IDOperacion y BookIdOperacion (NUM_DOC, CVE_BLOQ) y Saldo
         ''' Anterior (Saldo); para la reconstrucción de la operación (xFEC660010), OperacionId y TipoOperacionId (el libro de la operación y su
         ''' número, en el orden en que los pasa a GetOperacionByComprobante); para la lista de xFEC540111, TipoComprobante (la serie, que compara
-        ''' con las series de pagos) e IDComprobante (NUM_DOC, decimal como la columna que la relación con sus pagos toma cuando no los hay);
+        ''' con las series de pagos), IDComprobante (NUM_DOC, decimal como la columna que la relación con sus pagos toma cuando no los hay)
+        ''' y statusCobro, que su contabilización de pagos lee ('Pendiente' mientras tiene Saldo, 'Cobrado' sin él);
         ''' para xFEC540112, cxc_FolioPoliza (cxcFolioPoliza); para la lista de xFEC660010, FechaFactura (InvoiceDate), BiblioId (UUID),
         ''' ClienteNombre (ReceptorName), UsuarioCaptura (USUARIO, quien lo capturó) y Total Iva (IVA).
         ''' </summary>
@@ -44,6 +45,7 @@ Namespace BusinessLayer
                     Row("IDComprobante") = Row("NUM_DOC")
                 Next
             End If
+            If Not Table.Columns.Contains("statusCobro") AndAlso Table.Columns.Contains("Saldo") Then Table.Columns.Add("statusCobro", GetType(String), "IIF(Saldo > 0, 'Pendiente', 'Cobrado')")
             For Each Mark In {New With {.Name = "cancelado", .Source = "isCancelled"}, New With {.Name = "canceladoSAT", .Source = "isCancelledSAT"}, New With {.Name = "enviado", .Source = "isSent"}}
                 If Table.Columns.Contains(Mark.Name) OrElse Not Table.Columns.Contains(Mark.Source) Then Continue For
                 Table.Columns.Add(Mark.Name, GetType(Integer))
