@@ -15,8 +15,10 @@ Partial Public Class xFEC540111
         Public Const Estatus As String = "Estatus"
     End Class
 
-    ''' <summary>The years that can be chosen: from 2009, the first year of electronic invoices, to this one.</summary>
+    ''' <summary>The years that can be chosen with the spin buttons (the designer's editor is read-only): from 2009,
+    ''' the first year of electronic invoices, to this one.</summary>
     Private Sub LoadEjercicios()
+        spnNumero.Properties.ReadOnly = False
         spnNumero.Properties.MinValue = 2009
         spnNumero.Properties.MaxValue = Today.Year
     End Sub
