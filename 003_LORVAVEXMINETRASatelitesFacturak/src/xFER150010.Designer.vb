@@ -69,7 +69,7 @@ Partial Class xFER150010
         Me.Controls.Add(Me.UUIDLabelControl)
         Me.Name = "xFER150010"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.Text = "Documentos relacionados con el UUID"
+        Me.Text = "Complementos de pago del UUID"
         CType(Me.RelacionGridControl, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.RelacionGridView, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)

@@ -103,7 +103,9 @@ Public Class xFEC570010Tests
     ''' <summary>
     ''' F21: with the SINF project set, Pagar todas on a client's two posted credit notes (PPD) opens the payment dialog, where
     ''' the user pays part of the first, and the payment complement, whose Generar complemento stamps the payment with the postal
-    ''' code typed on it and stores its documents; a second payment of the first note is its part 2.
+    ''' code typed on it and stores its documents; a second payment of the first note is its part 2. Each note's balance is
+    ''' that of its own series, while an invoice of another series of the client has the first note's number; "Ver
+    ''' complementos de pago" on the first note lists its two payments.
     ''' </summary>
     <Fact>
     Public Sub PayAllStampsTheCreditNotesPaymentAndASecondPaymentIsPartTwo()
@@ -119,11 +121,38 @@ Public Class xFEC570010Tests
                     Functions.UpdateinBook(c.OperationBookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("cxcFolioPoliza", "7")}, Nothing, c.OperationId)
                     Call New CLS_PolizaBAL().Save({New CLS_PolizaInfo With {.CveCtaContable = "1105-" & Rfc, .NumReferencia = c.FolioNumber, .SerieReferencia = c.FolioSeries, .Cargo = c.Total, .CveBusqueda1 = "FAC"}})
                 Next
+                ' An invoice of series ISS of the same client, with the first note's number, posted too.
+                Call New CLS_PolizaBAL().Save({New CLS_PolizaInfo With {.CveCtaContable = "1105-" & Rfc, .NumReferencia = Notes(0).FolioNumber, .SerieReferencia = "ISS", .Cargo = 116, .CveBusqueda1 = "FAC"}})
+                ' Checks the notes Checked on the client's list and clicks its item Caption; Pagar todas lists the client's invoices again.
+                Dim OnList = Sub(Checked As IEnumerable(Of CLS_ComprobanteInfo), Caption As String, Fill As Action(Of Form))
+                                 Using Answers As New xFEC840011Tests.ScreenAnswers(Fill), Screen As Form = FacturakStart.OpenScreen("xFEC570010")
+                                     Screen.GetType().GetProperty("RFCClient").SetValue(Screen, Rfc)
+                                     Screen.Show()
+                                     Dim Grid = CType(xFoliosTests.Part(Screen, "gridInvoices"), DevExpress.XtraGrid.GridControl)
+                                     Dim Invoices As DataTable = Nothing
+                                     ' Until the list is loaded (again, after the payment) and its loading thread done.
+                                     Dim Loading = Function() CType(GetType(LORVAVEX.PROCNASA.BackgroundTask.CLS_BackgroundCallBack).GetField("m_Worker", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(
+                                                       Screen.GetType().GetField("obgThreadConfig", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen)), Threading.Thread)?.IsAlive
+                                     Dim Listed = Sub()
+                                                      Dim Until As Date = Now.AddSeconds(60)
+                                                      While (Grid.DataSource Is Nothing OrElse Grid.DataSource Is Invoices OrElse Loading()) AndAlso Now < Until
+                                                          Application.DoEvents()
+                                                      End While
+                                                      Invoices = CType(Grid.DataSource, DataTable)
+                                                  End Sub
+                                     Listed()
+                                     ClickOnChecked(Screen, Invoices, Checked, Caption)
+                                     If Caption = "Pagar todas" Then Listed()
+                                 End Using
+                             End Sub
+                ' The first note's balance shown in each payment dialog.
+                Dim Shown As New List(Of String)
                 Dim Pay = Sub(Checked As IEnumerable(Of CLS_ComprobanteInfo), Paid As String)
                               Dim Fill = Sub(Box As Form)
                                              If TypeOf Box Is xFEC1120010 Then
                                                  xFoliosTests.Part(Box, "TxtCuentaMasterPago").Text = "1102-001"
                                                  Dim Documents = CType(xFoliosTests.Part(Box, "DocumentosGridView"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                                 Shown.Add(CStr(Documents.GetRowCellValue(0, "ImpSaldoAnt")))
                                                  Documents.SetRowCellValue(0, "ImpPagado", Paid)
                                                  ' The first payment of a note comes with its part number blank: the user types it.
                                                  For Row As Integer = 0 To Documents.DataRowCount - 1
@@ -141,25 +170,7 @@ Public Class xFEC570010Tests
                                                  End Using
                                              End If
                                          End Sub
-                              Using Answers As New xFEC840011Tests.ScreenAnswers(Fill), Screen As Form = FacturakStart.OpenScreen("xFEC570010")
-                                  Screen.GetType().GetProperty("RFCClient").SetValue(Screen, Rfc)
-                                  Screen.Show()
-                                  Dim Grid = CType(xFoliosTests.Part(Screen, "gridInvoices"), DevExpress.XtraGrid.GridControl)
-                                  Dim Invoices As DataTable = Nothing
-                                  ' Until the list is loaded (again, after the payment) and its loading thread done.
-                                  Dim Loading = Function() CType(GetType(LORVAVEX.PROCNASA.BackgroundTask.CLS_BackgroundCallBack).GetField("m_Worker", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(
-                                                    Screen.GetType().GetField("obgThreadConfig", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen)), Threading.Thread)?.IsAlive
-                                  Dim Listed = Sub()
-                                                   Dim Until As Date = Now.AddSeconds(60)
-                                                   While (Grid.DataSource Is Nothing OrElse Grid.DataSource Is Invoices OrElse Loading()) AndAlso Now < Until
-                                                       Application.DoEvents()
-                                                   End While
-                                                   Invoices = CType(Grid.DataSource, DataTable)
-                                               End Sub
-                                  Listed()
-                                  ClickOnChecked(Screen, Invoices, Checked, "Pagar todas")
-                                  Listed()
-                              End Using
+                              OnList(Checked, "Pagar todas", Fill)
                           End Sub
                 ' The stamped payment of a note's stored document of part Part: its receiver's postal code and the note's part, balances and amount paid.
                 Dim Payments As New Complementos.CLS_RecepcionPagosBAL
@@ -174,6 +185,14 @@ Public Class xFEC570010Tests
                 Assert.Equal({"64010", "1", "232.00", "232.00", "0.00"}, Stamped(Notes(1), "1"))
                 Pay(Notes.Take(1), "66.00")
                 Assert.Equal({"64010", "2", "66.00", "66.00", "0.00"}, Stamped(Notes(0), "2"))
+                Assert.Equal({116.0, 66.0}, Shown.Select(Function(x) CDbl(x)))
+                ' The first note's payment complements: both payments, with their series, folio, date, amount paid and part.
+                Dim Complements As DataTable = Nothing
+                OnList(Notes.Take(1), "Ver complementos de pago", Sub(Box) Complements = CType(CType(xFoliosTests.Part(Box, "RelacionGridControl"), DevExpress.XtraGrid.GridControl).DataSource, DataTable))
+                Dim Receipts = Payments.GetDocumentsByUUID(Notes(0).UUID).Select(Function(d) Payments.GetComplementoByNumDoc(d.OperacionId)).Select(Function(p) New CLS_ComprobanteBAL().GetComprobanteByBookIdNum_Doc(p.ComprobanteId, p.ComprobanteBookId))
+                Assert.Equal(Receipts.Select(Function(c) c.FolioSeries & "-" & c.FolioNumber), Complements.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Serie")) & "-" & CStr(r("Folio"))))
+                Assert.Equal({"50.00|1", "66.00|2"}, Complements.Rows.Cast(Of DataRow)().Select(Function(r) CDbl(r("ImpPagado")).ToString("0.00") & "|" & CStr(r("NumParcialidad"))))
+                Assert.All(Complements.Rows.Cast(Of DataRow)(), Sub(r) Assert.Equal(Today, CDate(r("FechaPago")).Date))
                 ' Its payments are marked deleted: the payments book keeps in OperacionId their operation's number, which another test's prepayment may also have.
                 Dim Database As New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject With {.ConnectionString = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString}
                 For Each Pago In Notes.SelectMany(Function(n) Payments.GetDocumentsByUUID(n.UUID)).Select(Function(d) d.OperacionId).Distinct().ToList()

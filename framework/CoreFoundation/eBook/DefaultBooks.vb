@@ -343,11 +343,15 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
         End Sub
 
         ''' <summary>
-        ''' The policies (ePoliza) that the operations of the book given are posted to.
+        ''' The policies (ePoliza) that the operations of the book given are posted to, read for the series of that operation
+        ''' book (the series book efact_Folios: Series, BookId).
         ''' </summary>
         Public Sub New(ByVal OperationBookId As Integer)
             Me.New()
+            Serie = New CLS_BookEntity(Of Object)("efact_Folios", "Series").GetTable("BookId = @p0", OperationBookId).Rows.Cast(Of DataRow)().Select(Function(r) r("Series").ToString().Trim()).FirstOrDefault()
         End Sub
+
+        Private ReadOnly Serie As String
 
         Public Property ConnectionString As String
             Get
@@ -383,9 +387,11 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
 
         ''' <summary>
         ''' Charges less credits of the account's movements that refer to the invoice's folio number (NumReferencia), given
-        ''' alone or after its series (then only those of that series, SerieReferencia).
+        ''' alone or after its series (then only those of that series, SerieReferencia); given alone to the policies of an
+        ''' operation book, only those of that book's series.
         ''' </summary>
         Public Function GetSaldoFactura(ByVal CveCtaContable As String, ByVal Folio As String, Optional ByVal FolioNumber As String = Nothing) As Decimal
+            If FolioNumber Is Nothing AndAlso Serie IsNot Nothing Then Return GetSaldoFactura(CveCtaContable, Serie, Folio)
             Dim Movements = If(FolioNumber Is Nothing, Book.FindAll("CveCtaContable = @p0 AND NumReferencia = @p1", CveCtaContable, Folio),
                                Book.FindAll("CveCtaContable = @p0 AND NumReferencia = @p1 AND SerieReferencia = @p2", CveCtaContable, FolioNumber, Folio))
             Return Movements.Sum(Function(m) m.Cargo - m.Credito)
