@@ -8,7 +8,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Complementos
 ''' The grids and editors that the payment complement's code reads (its payments, their related documents, the
 ''' receptor, the project and the issuing branch) and its ribbon buttons, which its designer doesn't create; its
 ''' buttons and editors joined to their handlers; the related documents shown per payment; the receptor's data
-''' filled from the customer of its RFC.
+''' filled from the customer of its RFC once the RFC is entered (its editor left), not at each key.
 ''' </summary>
 Partial Public Class xFEC1130012
 
@@ -88,7 +88,7 @@ Partial Public Class xFEC1130012
 
         AddHandler Me.BtnAgregarPago.ItemClick, AddressOf BtnAgregarPago_ItemClick
         AddHandler Me.bCrearComplemento_Electronico.ItemClick, AddressOf bCrearComplemento_Electronico_ItemClick
-        AddHandler Me.LUEReceptor.EditValueChanged, AddressOf LKPReceptor_EditValueChanged
+        AddHandler Me.LUEReceptor.Validated, AddressOf LKPReceptor_EditValueChanged
         AddHandler Me.LKPReceptor.ButtonClick, AddressOf LKPReceptor_EditValueChanging
         AddHandler Me.txtSucursalID.ButtonClick, Sub(sender, e) BuscarSucursal(sender)
     End Sub

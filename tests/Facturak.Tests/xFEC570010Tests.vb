@@ -102,10 +102,10 @@ Public Class xFEC570010Tests
 
     ''' <summary>
     ''' F21: with the SINF project set, Pagar todas on a client's two posted credit notes (PPD) opens the payment dialog, where
-    ''' the user pays part of the first, and the payment complement, whose Generar complemento stamps the payment with the postal
-    ''' code typed on it and stores its documents; a second payment of the first note is its part 2. Each note's balance is
-    ''' that of its own series, while an invoice of another series of the client has the first note's number; "Ver
-    ''' complementos de pago" on the first note lists its two payments.
+    ''' the user pays part of the first, and the payment complement, where the RFC typed fills the receiver once, and whose
+    ''' Generar complemento stamps the payment with the postal code typed on it and stores its documents; a second payment of
+    ''' the first note is its part 2. Each note's balance is that of its own series, while an invoice of another series of the
+    ''' client has the first note's number; "Ver complementos de pago" on the first note lists its two payments.
     ''' </summary>
     <Fact>
     Public Sub PayAllStampsTheCreditNotesPaymentAndASecondPaymentIsPartTwo()
@@ -158,13 +158,27 @@ Public Class xFEC570010Tests
                                                  For Row As Integer = 0 To Documents.DataRowCount - 1
                                                      If String.IsNullOrEmpty(CStr(Documents.GetRowCellValue(Row, "NumParcialidad"))) Then Documents.SetRowCellValue(Row, "NumParcialidad", "1")
                                                  Next
+                                                 ' Each editor, the documents and both buttons have a place of their own in the dialog, with their captions.
+                                                 Dim Layout = Box.Controls.Find("LayoutControl1", True)(0)
+                                                 Dim Placed = Layout.Controls.Cast(Of Control)().Where(Function(c) c.Visible AndAlso Not TypeOf c Is Label).ToList()
+                                                 Assert.Equal(20, Placed.Count)
+                                                 For Each Placing In Placed
+                                                     Assert.True(Layout.ClientRectangle.Contains(Placing.Bounds) AndAlso Placed.All(Function(o) o Is Placing OrElse Not o.Bounds.IntersectsWith(Placing.Bounds)), Placing.Name)
+                                                 Next
+                                                 Assert.Contains("Forma de pago", Layout.Controls.OfType(Of Label)().Where(Function(l) l.Visible).Select(Function(l) l.Text))
                                                  CType(xFoliosTests.Part(Box, "AceptarSimpleButton"), DevExpress.XtraEditors.SimpleButton).PerformClick()
                                              ElseIf TypeOf Box Is xFEC1130011 Then
+                                                 ' The complement opens with the dialog's payment and its documents shown in its grids.
+                                                 Assert.True(CType(xFoliosTests.Part(Box, "gvPagos"), DevExpress.XtraGrid.Views.Grid.GridView).Columns.ColumnByFieldName("Monto")?.Visible)
+                                                 Assert.True(CType(xFoliosTests.Part(Box, "gvDoctoRelacionados"), DevExpress.XtraGrid.Views.Grid.GridView).Columns.ColumnByFieldName("ImpPagado")?.Visible)
                                                  xFoliosTests.Part(Box, "TEProyecto").Text = "1"
-                                                 CType(xFoliosTests.Part(Box, "LUEReceptor"), DevExpress.XtraEditors.BaseEdit).EditValue = Rfc
-                                                 CType(xFoliosTests.Part(Box, "TEDomicilio"), DevExpress.XtraEditors.BaseEdit).EditValue = "64010"
                                                  ' Its messages come while the dialog's own answer is given.
                                                  Using Inner As New xFEC840011Tests.ScreenAnswers()
+                                                     ' The RFC typed letter by letter is looked up once its editor is left: the client's name, and no message.
+                                                     xFEC1130012Tests.TypeRfc(Box, Rfc)
+                                                     Assert.Equal("CLIENTE NC", CType(xFoliosTests.Part(Box, "lkpRazonSocial"), DevExpress.XtraEditors.BaseEdit).EditValue)
+                                                     Assert.Empty(Inner.Texts)
+                                                     CType(xFoliosTests.Part(Box, "TEDomicilio"), DevExpress.XtraEditors.BaseEdit).EditValue = "64010"
                                                      CType(xFoliosTests.Part(Box, "bCrearComplemento_Electronico"), DevExpress.XtraBars.BarItem).PerformClick()
                                                      Assert.True(Inner.Texts.Last().StartsWith("Se ha creado exitosamente una poliza de pago"), String.Join("|", Inner.Texts))
                                                  End Using
@@ -172,19 +186,19 @@ Public Class xFEC570010Tests
                                          End Sub
                               OnList(Checked, "Pagar todas", Fill)
                           End Sub
-                ' The stamped payment of a note's stored document of part Part: its receiver's postal code and the note's part, balances and amount paid.
+                ' The stamped payment of a note's stored document of part Part: its receiver's postal code, the payment's amount and the note's part, balances and amount paid.
                 Dim Payments As New Complementos.CLS_RecepcionPagosBAL
                 Dim Stamped = Function(Note As CLS_ComprobanteInfo, Part As String)
                                   Dim Pago = Payments.GetComplementoByNumDoc(Payments.GetDocumentsByUUID(Note.UUID).Single(Function(d) d.NumParcialidad = Part).OperacionId)
                                   Dim Xml = XDocument.Parse(New CLS_ComprobanteBAL().GetComprobanteByBookIdNum_Doc(Pago.ComprobanteId, Pago.ComprobanteBookId).CFDXML)
                                   Dim Docto = Xml.Descendants().Single(Function(e) e.Name.LocalName = "DoctoRelacionado" AndAlso e.@IdDocumento = Note.UUID)
-                                  Return {Xml.Descendants().Single(Function(e) e.Name.LocalName = "Receptor").@DomicilioFiscalReceptor, Docto.@NumParcialidad, Docto.@ImpSaldoAnt, Docto.@ImpPagado, Docto.@ImpSaldoInsoluto}
+                                  Return {Xml.Descendants().Single(Function(e) e.Name.LocalName = "Receptor").@DomicilioFiscalReceptor, Docto.Parent.@Monto, Docto.@NumParcialidad, Docto.@ImpSaldoAnt, Docto.@ImpPagado, Docto.@ImpSaldoInsoluto}
                               End Function
                 Pay(Notes, "50.00")
-                Assert.Equal({"64010", "1", "116.00", "50.00", "66.00"}, Stamped(Notes(0), "1"))
-                Assert.Equal({"64010", "1", "232.00", "232.00", "0.00"}, Stamped(Notes(1), "1"))
+                Assert.Equal({"64010", "282.00", "1", "116.00", "50.00", "66.00"}, Stamped(Notes(0), "1"))
+                Assert.Equal({"64010", "282.00", "1", "232.00", "232.00", "0.00"}, Stamped(Notes(1), "1"))
                 Pay(Notes.Take(1), "66.00")
-                Assert.Equal({"64010", "2", "66.00", "66.00", "0.00"}, Stamped(Notes(0), "2"))
+                Assert.Equal({"64010", "66.00", "2", "66.00", "66.00", "0.00"}, Stamped(Notes(0), "2"))
                 Assert.Equal({116.0, 66.0}, Shown.Select(Function(x) CDbl(x)))
                 ' The first note's payment complements: both payments, with their series, folio, date, amount paid and part.
                 Dim Complements As DataTable = Nothing

@@ -99,11 +99,14 @@ Public Class xFEC840011Tests
         End Sub
 
         Private Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
-            For Each Box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso Not Known.Contains(x)).ToList()
+            Dim Boxes = Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso Not Known.Contains(x)).ToList()
+            For Each Box As Form In Boxes
                 If Box.GetType().Name = "MessageBoxForm" Then
                     Texts.Add(CStr(Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)))
                     Box.DialogResult = Answer
                 ElseIf Fill IsNot Nothing Then
+                    ' A box is filled once it is on top, as a user finds it: the messages of its load are answered first.
+                    If Box IsNot Boxes.Last() Then Continue For
                     Fill(Box)
                     Box.DialogResult = DialogResult.OK
                 End If
