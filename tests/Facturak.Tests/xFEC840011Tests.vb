@@ -6,7 +6,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The billing cut (xFEC840011) on the database stand-in.</summary>
 Public Class xFEC840011Tests
 
-    ''' <summary>F17: a document typed in the catalogue's book screen (Nuevo) shows its invoice fields; Aplicar copies each checked document of the catalogue, with its values (its invoice's and its operation's), into the book of a user's series, chosen by its name, with its lines, and renews its validity by its expedition type.</summary>
+    ''' <summary>F17: a document typed in the catalogue's book screen (Nuevo), two lines one after another, shows its invoice fields; Aplicar copies each checked document of the catalogue, with its values (its invoice's and its operation's), into the book of a user's series, chosen by its name, with its lines, and renews its validity by its expedition type.</summary>
     <Fact>
     Public Sub ApplyCopiesTheCheckedDocumentAndRenewsItsValidity()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -15,43 +15,63 @@ Public Class xFEC840011Tests
         Dim Number As Integer
         Dim Copy As DataRow = Apply(Serie, Folio, Number)
         Assert.Equal({Folio, "1160", "Cliente del corte", "1160"}, {CStr(Copy("FolioFactura")), CDec(Copy("MontoFactura")).ToString("0"), CStr(Copy("RazonSocial")), CDec(Copy("TotalaPagar")).ToString("0")})
-        ' The line typed is copied with the document, as the operation's line.
-        Dim Line = New CLS_OperacionBAL().GetOperacion(Serie, CInt(Copy("NUM_DOC"))).Detalle.Single()
-        Assert.Equal({"Servicio del corte", "1000"}, {Line.Descripcion, Line.ValorUnitario.ToString("0")})
+        ' The lines typed are copied with the document, as the operation's lines.
+        Dim Lines = New CLS_OperacionBAL().GetOperacion(Serie, CInt(Copy("NUM_DOC"))).Detalle
+        Assert.Equal({"Servicio del corte 600", "Segundo servicio 400"}, Lines.Select(Function(l) l.Descripcion & " " & l.ValorUnitario.ToString("0")))
         Dim Renewed As New CLS_Book_Document(New CLS_Book().GetBook("HEC740007"))
         Renewed.SetNumDocto(Number)
         Assert.Equal(#2/28/2099#, CDate(Renewed.dtEnc.Rows(0)("FechaAVigencia")).Date)
     End Sub
 
     ''' <summary>
-    ''' A document with the folio given, of 1160 to a customer, with a line of 1000 and 16% VAT, typed in the catalogue's book screen (Nuevo) and applied (Aplicar) to the
+    ''' A document with the folio given, of 1160 to a customer, with lines of 600 and 400 and 16% VAT, typed in the catalogue's book screen (Nuevo) and applied (Aplicar) to the
     ''' series given; its copy's header row (Number, the document's number).
     ''' </summary>
     Friend Shared Function Apply(ByVal Serie As CLS_SerieInfo, ByVal Folio As String, ByRef Number As Integer) As DataRow
+        Dim Posted As Integer
+        Dim Answers As ScreenAnswers = Nothing
         Dim Fill = Sub(Dialog As Form)
                        If TypeOf Dialog Is LORVAVEX.MINETRA.WinForms.eBook.xEBC110014 Then
-                           ' The line is typed in the detail grid's new item row.
-                           Dim Lines = CType(CType(Dialog.Controls.Find("DetailGridControl", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
-                           For Each Value As Object() In {New Object() {"Cantidad", 1D}, New Object() {"Descripcion", "Servicio del corte"}, New Object() {"ValorUnitario", 1000D}, New Object() {"Importe", 1000D}, New Object() {"IVA", 16D}}
-                               Lines.SetRowCellValue(DevExpress.XtraGrid.GridControl.NewItemRowHandle, CStr(Value(0)), Value(1))
-                           Next
-                           Type(Dialog, {"FechaAVigencia", #1/31/2099#}, {"TipoExpedicion", "0"}, {"FolioFactura", Folio}, {"MontoFactura", 1160D}, {"RFC", "XAXX010101000"}, {"RazonSocial", "Cliente del corte"}, {"TotalaPagar", 1160D})
+                           ' The lines are typed on the display's keyboard, in the detail grid's new item row from its
+                           ' Cantidad: Down posts the first and focuses a new item row, Home and Right lead to its Cantidad, Enter moves
+                           ' along the second and, on its last cell, posts it. The screen is saved once both are posted.
+                           Answers.Known.Add(Dialog)
+                           Dim Grid = CType(Dialog.Controls.Find("DetailGridControl", True).Single(), DevExpress.XtraGrid.GridControl)
+                           Dialog.Activate()
+                           Application.DoEvents()
+                           Dialog.ActiveControl = Grid.Controls.OfType(Of DataGridView)().Single()
+                           CType(Grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView).FocusedColumn = CType(Grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView).Columns.ColumnByFieldName("Cantidad")
+                           Dim Keys = Process.Start("sh", "-c ""xdotool type 1; xdotool key Tab; xdotool type pz; xdotool key Tab; xdotool type 'Servicio del corte'; xdotool key Tab; xdotool type 600; xdotool key Tab; xdotool type 600; xdotool key Tab; xdotool type 16; xdotool key Down Home Right Right; " &
+                                                    "xdotool type 1; xdotool key Return; xdotool type pz; xdotool key Return; xdotool type 'Segundo servicio'; xdotool key Return; xdotool type 400; xdotool key Return; xdotool type 400; xdotool key Return; xdotool type 16; xdotool key Return Return Return Return Return Return""")
+                           Dim Waits As Integer
+                           Dim Typed As New Timer With {.Interval = 100, .Enabled = True}
+                           AddHandler Typed.Tick, Sub()
+                                                      Posted = CType(Grid.DataSource, DataTable).Rows.Count
+                                                      Waits += 1
+                                                      If (Posted < 2 OrElse Not Keys.HasExited) AndAlso Waits < 100 Then Return
+                                                      Typed.Dispose()
+                                                      Type(Dialog, {"FechaAVigencia", #1/31/2099#}, {"TipoExpedicion", "0"}, {"FolioFactura", Folio}, {"MontoFactura", 1160D}, {"RFC", "XAXX010101000"}, {"RazonSocial", "Cliente del corte"}, {"TotalaPagar", 1160D})
+                                                  End Sub
                        Else
                            CObj(Dialog).LookUpEdit.EditValue = CObj(Dialog).LookUpEdit.Properties.GetKeyValueByDisplayText(Serie.Serie)
                        End If
                    End Sub
-        Using Screen As Form = FacturakStart.OpenScreen("Forms.xFEC840011"), Answers As New ScreenAnswers(Fill)
-            Screen.Show()
-            Application.DoEvents()
-            Ribbon(Screen, "Nuevo").PerformClick()
-            Dim View = CType(CType(Screen.Controls.Find("GridControl1", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
-            Dim Checks = CType(Field(Screen, "cgSelection"), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-            Dim Handle As Integer = Enumerable.Range(0, View.DataRowCount).Single(Function(h) Folio.Equals(View.GetRowCellValue(h, "FolioFactura")))
-            Number = CInt(View.GetDataRow(Handle)("NUM_DOC"))
-            Checks.SelectRow(Handle, True)
-            Ribbon(Screen, "Aplicar").PerformClick()
-            Assert.Contains("Se actualizaron los datos para 1 documentos", Answers.Texts)
+        Answers = New ScreenAnswers(Fill)
+        Using Answers
+            Using Screen As Form = FacturakStart.OpenScreen("Forms.xFEC840011")
+                Screen.Show()
+                Application.DoEvents()
+                Ribbon(Screen, "Nuevo").PerformClick()
+                Dim View = CType(CType(Screen.Controls.Find("GridControl1", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                Dim Checks = CType(Field(Screen, "cgSelection"), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                Dim Handle As Integer = Enumerable.Range(0, View.DataRowCount).Single(Function(h) Folio.Equals(View.GetRowCellValue(h, "FolioFactura")))
+                Number = CInt(View.GetDataRow(Handle)("NUM_DOC"))
+                Checks.SelectRow(Handle, True)
+                Ribbon(Screen, "Aplicar").PerformClick()
+                Assert.Contains("Se actualizaron los datos para 1 documentos", Answers.Texts)
+            End Using
         End Using
+        Assert.Equal(2, Posted)
         Return New CLS_BookDataset(Serie.BookId).HeaderTable.Rows.Cast(Of DataRow).Single(Function(r) Folio.Equals(r("FolioFactura")))
     End Function
 
@@ -90,7 +110,8 @@ Public Class xFEC840011Tests
         ''' <summary>The answer given to message boxes.</summary>
         Public Answer As DialogResult = DialogResult.Yes
         Private ReadOnly Fill As Action(Of Form)
-        Private ReadOnly Known As New HashSet(Of Form)
+        ''' <summary>The forms left alone: those open when it was made, and dialogs that Fill leaves to close themselves.</summary>
+        Public ReadOnly Known As New HashSet(Of Form)
         Private WithEvents Ticker As New Timer With {.Interval = 100, .Enabled = True}
 
         Public Sub New(Optional ByVal Fill As Action(Of Form) = Nothing)
@@ -108,6 +129,7 @@ Public Class xFEC840011Tests
                     ' A box is filled once it is on top, as a user finds it: the messages of its load are answered first.
                     If Box IsNot Boxes.Last() Then Continue For
                     Fill(Box)
+                    If Known.Contains(Box) Then Continue For
                     Box.DialogResult = DialogResult.OK
                 End If
                 Box.Close()

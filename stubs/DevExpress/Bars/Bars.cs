@@ -129,7 +129,8 @@ namespace DevExpress.XtraBars
         protected internal virtual ToolStripItem CreateToolStripItem(BarItemLink link, LinkHost host)
         {
             ToolStripItem t = host == LinkHost.Menu ? new ToolStripMenuItem() : (ToolStripItem)new ToolStripButton();
-            t.Click += (s, e) => OnClick(link);
+            // A link under the bar's overflow arrow closes its drop-down first, so that a dialog it opens is not covered.
+            t.Click += (s, e) => { if (t.IsOnOverflow) t.Owner.OverflowButton.HideDropDown(); OnClick(link); };
             t.DoubleClickEnabled = true; t.DoubleClick += (s, e) => OnDoubleClick(link);
             return t;
         }

@@ -16,13 +16,19 @@ namespace DevExpress.XtraGrid
 {
     public class ControlNavigator { public Padding Margin { get; set; } public bool Visible { get; set; } }
 
+    /// <summary>The hosted DataGridView: the main view takes first the keys that move between cells and rows.</summary>
+    sealed class ViewGrid : DataGridView
+    {
+        protected override bool ProcessDataGridViewKey(KeyEventArgs e) => (Parent is GridControl g && g.MainView is ColumnView v && v.ProcessNewItemRowKey(e.KeyData)) || base.ProcessDataGridViewKey(e);
+    }
+
     public class GridControl : UserControl, ISupportInitialize
     {
         public const int InvalidRowHandle = int.MinValue;
         public const int NewItemRowHandle = int.MinValue + 1;
         public const int AutoFilterRowHandle = int.MinValue + 2;
 
-        internal readonly DataGridView Grid = new DataGridView { Dock = DockStyle.Fill, BorderStyle = BorderStyle.None, BackgroundColor = SystemColors.Window, AllowUserToAddRows = false, AllowUserToResizeRows = false };
+        internal readonly DataGridView Grid = new ViewGrid { Dock = DockStyle.Fill, BorderStyle = BorderStyle.None, BackgroundColor = SystemColors.Window, AllowUserToAddRows = false, AllowUserToResizeRows = false };
         readonly ToolStrip findBar = new ToolStrip { Dock = DockStyle.Top, GripStyle = ToolStripGripStyle.Hidden, Visible = false };
         readonly ToolStripTextBox findBox = new ToolStripTextBox { Width = 250 };
         readonly Label caption = new Label { Dock = DockStyle.Top, Height = 20, Visible = false, TextAlign = ContentAlignment.MiddleCenter, Font = new Font(SystemFonts.DefaultFont, FontStyle.Bold) };

@@ -810,6 +810,25 @@ namespace DevExpress.XtraGrid.Views.Base
             EnsureNewItemRow();
             return true;
         }
+        /// <summary>
+        /// A key on the new item row, as the grid takes it there: Enter moves to the next cell; Down, and Enter or Tab on its
+        /// last cell, post the row once a value is typed in it and focus the new item row that follows.
+        /// </summary>
+        internal bool ProcessNewItemRowKey(Keys key)
+        {
+            if (dgv?.CurrentCell == null || pendingNew == null || focused != HandleOf(pendingNew)) return false;
+            var cells = dgv.Columns.Cast<DataGridViewColumn>().Where(c => c.Visible).OrderBy(c => c.DisplayIndex).ToList();
+            int at = cells.IndexOf(dgv.Columns[dgv.CurrentCell.ColumnIndex]);
+            bool lastCell = at == cells.Count - 1;
+            if (key == Keys.Enter && !lastCell) { PostEditor(); FocusedColumn = cells[at + 1].Tag as GridColumn; return true; }
+            if (key != Keys.Down && !(lastCell && (key == Keys.Enter || key == Keys.Tab))) return false;
+            PostEditor();
+            if (PendingIsBlank) return true;
+            UpdateCurrentRow();
+            FocusedRowHandle = GridControl.NewItemRowHandle;
+            if (key != Keys.Down) FocusedColumn = cells[0].Tag as GridColumn;
+            return true;
+        }
         public void CancelUpdateCurrentRow() { if (pendingNew != null) { (pendingNew as IEditableObject)?.CancelEdit(); pendingNew = null; } dgv?.CancelEdit(); }
         public bool PostEditor() { if (dgv != null && dgv.IsCurrentCellInEditMode) return dgv.EndEdit(); return true; }
         public void CloseEditor() => PostEditor();
