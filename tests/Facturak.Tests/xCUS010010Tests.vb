@@ -71,7 +71,7 @@ Public Class xCUS010010Tests
         End Using
     End Sub
 
-    ''' <summary>F40: with the rejected ones shown, "Eliminar Inválidos" moves the checked invalid files of the screen's list (a broken one and an altered one) to the folder's Eliminados; the reloaded list keeps the valid ones.</summary>
+    ''' <summary>F40: with the rejected ones shown, "Eliminar Inválidos" moves the checked invalid files that "Abrir Carpeta" listed (a broken one and an altered one) to the folder's Eliminados; the folder opened again lists the valid ones.</summary>
     <Fact>
     Public Sub DeleteInvalidWorksOnTheCheckedRowsOfTheList()
         Dim Folder As String = Nothing
@@ -79,11 +79,13 @@ Public Class xCUS010010Tests
         Dim Altered As String = IO.File.ReadAllText(IO.Path.Combine(Folder, "a.xml"))
         IO.File.WriteAllText(IO.Path.Combine(Folder, "d.xml"), New Text.RegularExpressions.Regex(" Total=""[^""]*""").Replace(Altered, " Total=""999.00""", 1))
         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xCUS010010"})
-            gGeneralConfig.ImportInputDirectory = Folder
+            gGeneralConfig.ImportInputDirectory = String.Empty
             gGeneralConfig.ValidateXMLforWebService = False
             Screen.Show()
             CType(xFoliosTests.Part(Screen, "ImportStatusComboBoxEdit"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = LORVAVEX.MINETRA.Satelites.Facturak.FacturakService.eImportStatusCFD.Rechazado
             CType(xFoliosTests.Part(Screen, "RefreshSimpleButton"), Button).PerformClick()
+            ' The folder that "Abrir Carpeta" loads once its dialog gives it.
+            CType(Screen, xCUS010010).LoadFilesFromDirectory(Folder)
             CType(xFoliosTests.Part(Screen, "m_buttonValidateCFDs"), DevExpress.XtraBars.BarItem).PerformClick()
             Dim Files = CType(CType(xFoliosTests.Part(Screen, "ImportCFDGrid"), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
             Dim Invalid As DataRow() = Files.Rows.Cast(Of DataRow)().Where(Function(r) Not CBool(r("EstatusFinal"))).ToArray()
@@ -95,6 +97,7 @@ Public Class xCUS010010Tests
             CType(xFoliosTests.Part(Screen, "m_buttonDeleteInvalidCFDs"), DevExpress.XtraBars.BarItem).PerformClick()
             Assert.Contains("Proceso de eliminación de Archivos Inválidos finalizado con éxito", Answers.Texts)
             Assert.Equal({"c.xml", "d.xml"}, IO.Directory.GetFiles(IO.Path.Combine(Folder, "Eliminados")).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
+            CType(Screen, xCUS010010).LoadFilesFromDirectory(Folder)
             Dim Listed = CType(CType(xFoliosTests.Part(Screen, "ImportCFDGrid"), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
             Assert.Equal({"a.xml", "b.xml"}, Listed.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("FileName"))).OrderBy(Function(f) f).ToArray())
         End Using

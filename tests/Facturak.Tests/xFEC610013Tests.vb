@@ -2,21 +2,23 @@
 Public Class xFEC610013Tests
 
     ''' <summary>
-    ''' F41: Recargar cambios reloads the list with the imported status shown, and "Importar Facturak" moves the imported copy of the checked
-    ''' file to Eliminados and, with no imported folder configured, keeps its image under the program's folder, where the import copies;
-    ''' a checked invalid file goes to its folder's Eliminados and is no longer listed.
+    ''' F41: with the imported status shown by Recargar cambios and the folder loaded by "Cargar Archivos", "Importar Facturak" moves the
+    ''' imported copy of the checked file to Eliminados and, with no imported folder configured, keeps its image under the program's folder,
+    ''' where the import copies; a checked invalid file goes to its folder's Eliminados and the folder loaded again no longer lists it.
     ''' </summary>
     <Fact>
     Public Sub ImportFacturakTakesTheCheckedImportedFile()
         Dim Folder As String = Nothing
         CLS_ImportCFDTests.ImportFolder(Folder)
         Using Answers As New xFoliosTests.Answers, Import As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC610013"})
-            gGeneralConfig.ImportInputDirectory = Folder
+            gGeneralConfig.ImportInputDirectory = String.Empty
             gGeneralConfig.ImportedDirectory = String.Empty
             gGeneralConfig.ValidateXMLforWebService = False
             Import.Show()
             CType(xFoliosTests.Part(Import, "ComboBoxStatus"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = LORVAVEX.MINETRA.Satelites.Facturak.FacturakService.eImportStatusCFD.ImportedPrevalidateStatusCode
             CType(xFoliosTests.Part(Import, "SimpleButton1"), Button).PerformClick()
+            ' The folder that "Cargar Archivos" loads once its dialog gives it.
+            CType(Import, xFEC610013).LoadFilesFromDirectory(Folder)
             Assert.Empty(Answers.Texts)
             CType(xFoliosTests.Part(Import, "BarButtonItemImport"), DevExpress.XtraBars.BarItem).PerformClick()
             CType(xFoliosTests.Part(Import, "BarButtonItemAcuse"), DevExpress.XtraBars.BarItem).PerformClick()
@@ -33,8 +35,9 @@ Public Class xFEC610013Tests
             Assert.StartsWith(AppDomain.CurrentDomain.BaseDirectory, CStr(Imported("ImgAuthFile")))
             Assert.True(IO.File.Exists(IO.Path.Combine(Folder, "Eliminados", "c.xml")))
             CType(xFoliosTests.Part(Import, "SimpleButton1"), Button).PerformClick()
+            CType(Import, xFEC610013).LoadFilesFromDirectory(Folder)
             Files = CType(CType(xFoliosTests.Part(Import, "XtraGridImportCFD"), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
-            Assert.Equal({"a.xml", "b.xml"}, Files.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("FileName"))).OrderBy(Function(f) f).ToArray())
+            Assert.Equal({"a.xml", "b.xml"}, Files.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("FileNameCFD"))).OrderBy(Function(f) f).ToArray())
         End Using
     End Sub
 

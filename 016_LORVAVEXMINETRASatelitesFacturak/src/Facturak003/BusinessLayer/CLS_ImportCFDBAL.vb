@@ -190,8 +190,8 @@ Namespace BusinessLayer.Interfaces
             ProgressTable.Rows.Add(ProgressTable.NewRow())
         End Sub
 
-        ''' <summary>Los nombres con que las pantallas escriben y leen un mismo dato de la fila (ruta, archivo, texto, emisor, receptor, fecha).</summary>
-        Private Shared ReadOnly SameColumns As String()() = {New String() {TableColumns.ImportCFDXMLColumns.sPath, "SourceFileName", "FISFILE"}, New String() {TableColumns.ImportCFDXMLColumns.sXMLFile, "FileName", "ARTIC", "FILE"},
+        ''' <summary>Los nombres con que las pantallas escriben y leen un mismo dato de la fila (ruta, también la imagen que mueve "Eliminar Inválidos" hasta que la importación la cambia por su copia; archivo, texto, emisor, receptor, fecha).</summary>
+        Private Shared ReadOnly SameColumns As String()() = {New String() {TableColumns.ImportCFDXMLColumns.sPath, "SourceFileName", "FISFILE", ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE}, New String() {TableColumns.ImportCFDXMLColumns.sXMLFile, "FileName", "ARTIC", "FILE"},
             New String() {DBFieldsColumns.ImportCFDXMLColumns.Xml, "TextFile", "FileReadedBinary"}, New String() {ImportCFDXMLBAL.FieldsNames.RfcEmisor, "RfcProveedor", "SuppliersFiscalKey", "ARPRC", "RFC"},
             New String() {ImportCFDXMLBAL.FieldsNames.RAZONSOCIALEMISOR, "NombreProveedor", "SuppliersBusinessName", "RAZON_SOCIAL"}, New String() {"RfcReceptor", "RfcCliente", "CustomersFiscalKey"},
             New String() {"NombreReceptor", "NombreCliente", "CustomersBusinessName"}, New String() {"FechaEmision", "FechaComprobante", "FECHA_EMISION"}, New String() {"Serie", "ACNUM"}, New String() {"Folio", "ACCOUNT"}, New String() {"ComprobanteId", "ACTCR"}}
@@ -238,8 +238,6 @@ Namespace BusinessLayer.Interfaces
                 row("PathDirectoryOrigin") = InputDirectory
                 row(TableColumns.ImportCFDXMLColumns.sPath) = files(i)
                 row(TableColumns.ImportCFDXMLColumns.sXMLFile) = Path.GetFileName(files(i))
-                ' El archivo de la fila (el que mueve "Eliminar Inválidos") hasta que la importación lo cambia por su copia.
-                row(ImportCFDXMLBAL.FieldsNames.IMG_AUTHFILE) = files(i)
                 row(DBFieldsColumns.ImportCFDXMLColumns.Xml) = ReadTextFile(files(i))
                 row("FileReadedBinary") = row(DBFieldsColumns.ImportCFDXMLColumns.Xml)
                 row("TypeCFD") = CFDDirection.ToString()
