@@ -6,7 +6,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The billing cut (xFEC840011) on the database stand-in.</summary>
 Public Class xFEC840011Tests
 
-    ''' <summary>F17: a document typed in the catalogue's book screen (Nuevo), two lines one after another, shows its invoice fields; Aplicar copies each checked document of the catalogue, with its values (its invoice's and its operation's), into the book of a user's series, chosen by its name, with its lines, and renews its validity by its expedition type.</summary>
+    ''' <summary>F17: a document typed in the catalogue's book screen (Nuevo), two lines one after another, its validity date and header fields below the visible area, shows its invoice fields; Aplicar copies each checked document of the catalogue, with its values (its invoice's and its operation's), into the book of a user's series, chosen by its name, with its lines, and renews its validity by its expedition type.</summary>
     <Fact>
     Public Sub ApplyCopiesTheCheckedDocumentAndRenewsItsValidity()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -29,6 +29,7 @@ Public Class xFEC840011Tests
     ''' </summary>
     Friend Shared Function Apply(ByVal Serie As CLS_SerieInfo, ByVal Folio As String, ByRef Number As Integer) As DataRow
         Dim Posted As Integer
+        Dim Shown As Boolean
         Dim Answers As ScreenAnswers = Nothing
         Dim Fill = Sub(Dialog As Form)
                        If TypeOf Dialog Is LORVAVEX.MINETRA.WinForms.eBook.xEBC110014 Then
@@ -43,14 +44,26 @@ Public Class xFEC840011Tests
                            CType(Grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView).FocusedColumn = CType(Grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView).Columns.ColumnByFieldName("Cantidad")
                            Dim Keys = Process.Start("sh", "-c ""xdotool type 1; xdotool key Tab; xdotool type pz; xdotool key Tab; xdotool type 'Servicio del corte'; xdotool key Tab; xdotool type 600; xdotool key Tab; xdotool type 600; xdotool key Tab; xdotool type 16; xdotool key Down Home Right Right; " &
                                                     "xdotool type 1; xdotool key Return; xdotool type pz; xdotool key Return; xdotool type 'Segundo servicio'; xdotool key Return; xdotool type 400; xdotool key Return; xdotool type 400; xdotool key Return; xdotool type 16; xdotool key Return Return Return Return Return Return""")
+                           ' Then the header: the validity date is typed in its empty editor, and from the RFC, below the panel's visible area, Tab leads
+                           ' to the business name, which the panel scrolls into view.
+                           Dim Header As Control = Dialog.Controls.Find("HeaderPanel", True).Single()
+                           Dim Editor = Function(Name As String) Header.Controls(Name).Controls.OfType(Of DevExpress.XtraEditors.BaseEdit)().Single()
+                           Dim Headers = New Queue(Of String())({New String() {"FechaAVigencia", "xdotool type 31/01/2099; xdotool key Tab; xdotool type 0"}, New String() {"RFC", "xdotool type XAXX010101000; xdotool key Tab Tab; xdotool type 'Cliente del corte'"}})
                            Dim Waits As Integer
                            Dim Typed As New Timer With {.Interval = 100, .Enabled = True}
                            AddHandler Typed.Tick, Sub()
                                                       Posted = CType(Grid.DataSource, DataTable).Rows.Count
                                                       Waits += 1
-                                                      If (Posted < 2 OrElse Not Keys.HasExited) AndAlso Waits < 100 Then Return
+                                                      If (Posted < 2 OrElse Not Keys.HasExited) AndAlso Waits < 300 Then Return
+                                                      If Headers.Count > 0 AndAlso Waits < 300 Then
+                                                          Dim Field = Headers.Dequeue()
+                                                          Editor(Field(0)).Focus()
+                                                          Keys = Process.Start("sh", "-c """ & Field(1) & """")
+                                                          Return
+                                                      End If
                                                       Typed.Dispose()
-                                                      Type(Dialog, {"FechaAVigencia", #1/31/2099#}, {"TipoExpedicion", "0"}, {"FolioFactura", Folio}, {"MontoFactura", 1160D}, {"RFC", "XAXX010101000"}, {"RazonSocial", "Cliente del corte"}, {"TotalaPagar", 1160D})
+                                                      Shown = Header.ClientRectangle.Contains(Header.Controls("RazonSocial").Bounds)
+                                                      Type(Dialog, {"FolioFactura", Folio}, {"MontoFactura", 1160D}, {"TotalaPagar", 1160D})
                                                   End Sub
                        Else
                            CObj(Dialog).LookUpEdit.EditValue = CObj(Dialog).LookUpEdit.Properties.GetKeyValueByDisplayText(Serie.Serie)
@@ -72,6 +85,7 @@ Public Class xFEC840011Tests
             End Using
         End Using
         Assert.Equal(2, Posted)
+        Assert.True(Shown)
         Return New CLS_BookDataset(Serie.BookId).HeaderTable.Rows.Cast(Of DataRow).Single(Function(r) Folio.Equals(r("FolioFactura")))
     End Function
 

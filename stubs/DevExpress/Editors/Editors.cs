@@ -123,6 +123,13 @@ namespace DevExpress.XtraEditors
         }
         protected override void OnCreateControl() { base.OnCreateControl(); ApplyProperties(); UpdateInner(); }
         protected override void OnGotFocus(EventArgs e) { base.OnGotFocus(e); if (Inner != null && Inner.CanFocus) Inner.Focus(); }
+        /// <summary>An editor entered is scrolled into view in its nearest auto-scrolling parent, as on .NET (Mono scrolls only the focus's own container).</summary>
+        protected override void OnEnter(EventArgs e)
+        {
+            base.OnEnter(e);
+            Control c = this;
+            for (var p = Parent; p != null; c = p, p = p.Parent) if (p is ScrollableControl s && s.AutoScroll) { s.ScrollControlIntoView(c); break; }
+        }
         /// <summary>Focus goes to the hosted control (the editor itself is not a tab stop, so Tab and Shift+Tab pass through it).</summary>
         public new bool Focus() => Inner != null && Inner.CanFocus ? Inner.Focus() : base.Focus();
         public virtual void SelectAll() { if (Inner is TextBoxBase t) t.SelectAll(); else if (Inner is ComboBox c) c.SelectAll(); }
@@ -369,7 +376,33 @@ namespace DevExpress.XtraEditors
         {
             Picker.ValueChanged += (s, e) => { if (lockUpdate == 0) { ApplyFormat(false); InnerChanged(HasTime ? Picker.Value : Picker.Value.Date); } };
             Picker.CloseUp += (s, e) => { if (IsNull(editValue)) { ApplyFormat(false); InnerChanged(HasTime ? Picker.Value : Picker.Value.Date); } };
-            Picker.KeyDown += (s, e) => { if ((e.KeyCode == Keys.Delete || e.KeyCode == Keys.Back) && !Properties.ReadOnly) EditValue = null; };
+            Picker.KeyDown += (s, e) => { if ((e.KeyCode == Keys.Delete || e.KeyCode == Keys.Back) && !Properties.ReadOnly) { typed = ""; EditValue = null; } };
+            // A date is typed whole as in DevExpress's masked editor ("31/01/2099" or "31012099"; Mono's picker edits only a part clicked, and no
+            // part of an empty date): the characters typed since the editor was entered become EditValue once they read as a date of its format.
+            Picker.Enter += (s, e) => typed = "";
+            Picker.KeyPress += (s, e) =>
+            {
+                if (Properties.ReadOnly || char.IsControl(e.KeyChar)) return;
+                typed += e.KeyChar;
+                var f = PickerFormat(Properties.DateFormat);
+                if (DateTime.TryParseExact(typed, new[] { f, new string(Array.FindAll(f.ToCharArray(), char.IsLetter)) }, CultureInfo.CurrentCulture, DateTimeStyles.None, out var d)) { typed = ""; EditValue = d; }
+            };
+            Picker.CalendarFont = calendarFont ?? (calendarFont = CalendarFontFor(Picker.CalendarFont));
+        }
+        string typed = "";
+        static Font calendarFont;
+        /// <summary>Mono's drop-down calendar draws a day only where its whole line fits the day's cell (the font's height): its font grows from the picker's until one does.</summary>
+        static Font CalendarFontFor(Font font)
+        {
+            using (var b = new Bitmap(1, 1)) using (var g = Graphics.FromImage(b)) using (var whole = new StringFormat { FormatFlags = StringFormatFlags.LineLimit })
+                for (var size = font.Size; size < 20; size += 0.25f)
+                {
+                    var f = new Font(font.FontFamily, size);
+                    g.MeasureString("30", f, new SizeF(100, f.Height), whole, out _, out var lines);
+                    if (lines > 0) return f;
+                    f.Dispose();
+                }
+            return font;
         }
         protected override RepositoryItem CreateRepositoryItem() => new RepositoryItemDateEdit();
         protected override Control CreateInner() => new DateTimePicker { Format = DateTimePickerFormat.Custom };
