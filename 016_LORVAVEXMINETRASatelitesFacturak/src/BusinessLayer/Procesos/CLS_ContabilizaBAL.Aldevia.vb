@@ -23,9 +23,12 @@ Namespace BusinessLayer.Procesos.Aldevia
             If Cliente Is Nothing OrElse String.IsNullOrEmpty(Cliente.CveCtaContable) Then Throw New Exception(String.Format("No existe la cuenta contable del cliente con RFC {0}", Rfc))
             Dim Total As Decimal = CDec(Val(Valor("Total")))
             Dim Referencia As String = String.Format("{0}-{1}", Valor("FolioSeries"), Valor("FolioNumber"))
-            Dim Configuracion As New CLS_Book_Document(New CLS_Book With {.ConnectionString = ConnectionString}.GetBook("eConfigGral")) With {.ConnectionString = ConnectionString}
-            Configuracion.SetNumDocto(1)
-            If Configuracion.dtEnc Is Nothing OrElse Not Configuracion.dtEnc.Rows.Count > 0 Then Throw New Exception("No encontré el documento [1] en el book eConfigGral.")
+            If CuentaBanco Is Nothing Then
+                Dim Configuracion As New CLS_Book_Document(New CLS_Book With {.ConnectionString = ConnectionString}.GetBook("eConfigGral")) With {.ConnectionString = ConnectionString}
+                Configuracion.SetNumDocto(1)
+                If Configuracion.dtEnc Is Nothing OrElse Not Configuracion.dtEnc.Rows.Count > 0 Then Throw New Exception("No encontré el documento [1] en el book eConfigGral.")
+                CuentaBanco = Configuracion.dtEnc.Rows(0)("CtaBancoOrden").ToString().Trim()
+            End If
             Folio += 1
             Dim NumPoliza As String = Folio.ToString()
             Dim Movimiento = Function(Numero As Integer, Cuenta As String, Cargo As Decimal, Credito As Decimal) New CLS_PolizaInfo With {
@@ -33,7 +36,7 @@ Namespace BusinessLayer.Procesos.Aldevia
                 .AnioProceso = Fecha.Year, .MesProceso = Fecha.Month, .NumMovimiento = Numero, .CveCtaContable = Cuenta, .Cargo = Cargo, .Credito = Credito,
                 .NumReferencia = Valor("UUID"), .ReferenciaMovto = Referencia, .CveBusqueda1 = Rfc}
             Dim Movimientos As New List(Of CLS_PolizaInfo) From {
-                Movimiento(1, Configuracion.dtEnc.Rows(0)("CtaBancoOrden").ToString().Trim(), If(Cancelacion, 0D, Total), If(Cancelacion, Total, 0D)),
+                Movimiento(1, CuentaBanco, If(Cancelacion, 0D, Total), If(Cancelacion, Total, 0D)),
                 Movimiento(2, Cliente.CveCtaContable, If(Cancelacion, Total, 0D), If(Cancelacion, 0D, Total))}
             If Auxiliar AndAlso Polizas?.HeaderTable IsNot Nothing Then
                 For Each Poliza As CLS_PolizaInfo In Movimientos
@@ -46,6 +49,9 @@ Namespace BusinessLayer.Procesos.Aldevia
             End If
             Return Movimientos
         End Function
+
+        ''' <summary>La cuenta de banco CtaBancoOrden del documento 1 de eConfigGral, leída con el primer cobro que se contabiliza.</summary>
+        Private CuentaBanco As String
 
         ''' <summary>El departamento (Departamento del encabezado) de la última factura leída por ObtenInfoFACTURA.</summary>
         Public Property DepartamentoFactura As String = String.Empty
