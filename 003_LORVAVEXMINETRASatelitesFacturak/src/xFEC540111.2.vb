@@ -416,6 +416,16 @@ Partial Public Class xFEC540111
                         Next
                     End If
 
+                    ' The list's "Estatus de cancelación" column: the text of each comprobante's cancellation status.
+                    If wDataTable.Columns.Contains(ColumnasConsulta.CancelacionEstatus) Then
+                        If Not wDataTable.Columns.Contains(ColumnasConsulta.EstatusCancelacion) Then wDataTable.Columns.Add(ColumnasConsulta.EstatusCancelacion, GetType(String))
+                        For Each oRow As DataRow In wDataTable.Rows
+                            If Not IsDBNull(oRow(ColumnasConsulta.CancelacionEstatus)) Then
+                                oRow(ColumnasConsulta.EstatusCancelacion) = CLS_CancelacionCFDI.GetEstatusCancelacion(CType(oRow(ColumnasConsulta.CancelacionEstatus), CLS_ComprobanteInfo.eEstatusCancelacion))
+                            End If
+                        Next
+                    End If
+
                     ' These names must stay as they are, because the grid's data source is looked
                     ' up below as Tables("Comprobantes").
                     wDataTable.TableName = "Comprobantes"

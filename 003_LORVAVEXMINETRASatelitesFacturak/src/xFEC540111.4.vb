@@ -259,7 +259,7 @@ Partial Public Class xFEC540111
                         SplashScreenManager1.ShowWaitForm()
                     End If
                     SplashScreenManager1.SetWaitFormDescription(MSG_ACTION_UPDATE_DATA)
-                    dt = DirectCast(gvwProductosExistencias.GridControl.DataSource, DataTable)
+                    dt = DirectCast(GridView1.DataSource, DataTable)
                     ' Select returns a separate array, so removing those rows from dt inside the
                     ' loop does not disturb the iteration.
                     Dim rows() As DataRow = dt.Select("statusCobro <> 'Pendiente'")

@@ -97,8 +97,8 @@ Public Class xFEC1130010Tests
         Comprobantes.CreateComprobanteBook(Today.Year)
         Comprobantes.Save(New CLS_ComprobanteInfo With {.FolioSeries = "NCPAG", .FolioNumber = CStr(Operacion), .UUID = Uuid, .InvoiceDate = Today, .ReceptorRfc = Rfc,
                                                         .ReceptorName = "Cliente de pagos", .Total = 116D, .OperationBookId = Serie.BookId, .OperationId = Operacion})
-        Call New CLS_PolizaBAL().Save({New CLS_PolizaInfo With {.CveCtaContable = "1105-" & Rfc, .NumReferencia = CStr(Operacion), .SerieReferencia = "NCPAG", .Cargo = 116D, .CveBusqueda1 = "FAC"},
-                                       New CLS_PolizaInfo With {.CveCtaContable = "1105-" & Rfc, .NumReferencia = CStr(Operacion), .SerieReferencia = "NCPAG", .Credito = 16D, .CveBusqueda1 = "PAG"}})
+        Call New CLS_PolizaBAL().Save({New CLS_PolizaInfo With {.CveCtaContable = "1105-" & Rfc, .NumReferencia = CStr(Operacion), .Cargo = 116D, .CveBusqueda1 = "FAC"},
+                                       New CLS_PolizaInfo With {.CveCtaContable = "1105-" & Rfc, .NumReferencia = CStr(Operacion), .Credito = 16D, .CveBusqueda1 = "PAG"}})
 
         xFEC501010Tests.WithSerieOfUser("NCPAG", Sub()
                                                      Using Answers As New xFEC840011Tests.ScreenAnswers(Sub(Dialog) CType(xFoliosTests.Part(Dialog, "AceptarSimpleButton"), DevExpress.XtraEditors.SimpleButton).PerformClick()),

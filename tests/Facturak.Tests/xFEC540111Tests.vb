@@ -10,14 +10,14 @@ Public Class xFEC540111Tests
 
     ''' <summary>
     ''' F27: choosing a period lists the comprobantes of the year and period, keyed by UUID for their payments, in the list's
-    ''' columns; its XML button writes the XML of each checked comprobante in the folder chosen.
+    ''' columns, a cancelled one with its cancellation status; its XML button writes the XML of each checked comprobante in the folder chosen.
     ''' </summary>
     <Fact>
     Public Sub ChoosingAPeriodListsItsComprobantes()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Uuid As String = Guid.NewGuid().ToString().ToUpper()
         Call New CLS_ComprobanteBAL().Save(New CLS_ComprobanteInfo With {.FolioSeries = "CP", .FolioNumber = "3", .UUID = Uuid, .InvoiceDate = Today,
-                                           .ReceptorRfc = "XAXX010101000", .ReceptorName = "PUBLICO EN GENERAL", .Total = 580})
+                                           .ReceptorRfc = "XAXX010101000", .ReceptorName = "PUBLICO EN GENERAL", .Total = 580, .EstatusCancelacion = CLS_ComprobanteInfo.eEstatusCancelacion.Cancelado})
         Dim Issued = xFEC540011Tests.IssueTwo()
         Dim Folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(Folder)
@@ -32,6 +32,8 @@ Public Class xFEC540111Tests
             Dim View = CType(Member(Screen, "gvwProductosExistencias"), DevExpress.XtraGrid.Views.Grid.GridView)
             Dim Checked = Issued.Select(Function(c) Comprobantes.Rows.IndexOf(Comprobantes.Rows.Cast(Of DataRow)().Single(Function(r) r("UUID").ToString() = c.UUID))).ToList()
             Assert.Equal(Issued(0).ReceptorName, View.GetRowCellDisplayText(View.GetRowHandle(Checked(0)), "ReceptorName"))
+            Dim Cancelado = Comprobantes.Rows.IndexOf(Comprobantes.Rows.Cast(Of DataRow)().Single(Function(r) r("UUID").ToString() = Uuid))
+            Assert.Equal("Cancelado", View.GetRowCellDisplayText(View.GetRowHandle(Cancelado), "TextoEstatusCancelacion"))
             Dim Selection = CType(Screen.GetType().GetField("_mGridCheckMarksSelections", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
             Checked.ForEach(Sub(i) Selection.SelectRow(i, True))
             CType(Member(Screen, "stiGeneralXML"), DevExpress.XtraBars.BarItem).PerformClick()
@@ -41,8 +43,9 @@ Public Class xFEC540111Tests
 
     ''' <summary>
     ''' F27: "Contabilizar pagos" of the Acciones group, confirmed, keeps the listed comprobantes whose collection is pending (a
-    ''' balance in the client's account) and writes their movements to its workbook, the configuration's bank account charged and
-    ''' the client's account credited with each total; it stops where it opens that workbook, asking nothing more.
+    ''' balance in the client's account, in the comprobante's series) and writes their movements to its workbook, the configuration's
+    ''' bank account charged and the client's account credited with each total; it stops where it opens that workbook, asking
+    ''' nothing more. A comprobante paid in its series is left out, though another series' document of its number has a balance.
     ''' </summary>
     <Fact>
     Public Sub PostingThePaymentsWritesTheirMovementsToItsWorkbook()
@@ -56,6 +59,10 @@ Public Class xFEC540111Tests
                     Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_PolizaBAL().Save({New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_PolizaInfo With {
                         .CveCtaContable = "1105-" & Rfc, .NumReferencia = c.FolioNumber, .SerieReferencia = c.FolioSeries, .Cargo = c.Total, .CveBusqueda1 = "FAC"}})
                 Next
+                Dim Paid = Issued(1)
+                Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_PolizaBAL().Save({
+                    New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_PolizaInfo With {.CveCtaContable = "1105-" & Rfc, .NumReferencia = Paid.FolioNumber, .SerieReferencia = Paid.FolioSeries, .Credito = Paid.Total, .CveBusqueda1 = "PAG"},
+                    New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_PolizaInfo With {.CveCtaContable = "1105-" & Rfc, .NumReferencia = Paid.FolioNumber, .SerieReferencia = "OTRA", .Cargo = 50D, .CveBusqueda1 = "FAC"}})
                 xFEC540112Tests.KeepBankAccount()
                 Dim Workbooks = Function() IO.Directory.GetFiles(Environment.CurrentDirectory, "OperacionesGeneradas_*.xlsx")
                 Dim Before = Workbooks()
@@ -68,10 +75,10 @@ Public Class xFEC540111Tests
                     Assert.Equal({"¿Desea contabilizar los complementos de pago del listado?"}, Answers.Texts)
                 End Using
                 Dim Sheet = LORVAVEX.MINETRA.WinForms.Common.Classes.CLS_Excel.GetExcelData(Workbooks().Except(Before).Single()).Tables(0)
-                For Each c In Issued
-                    Assert.Equal({(xFEC540112Tests.BankAccount, c.Total, 0D), ("1105-" & Rfc, 0D, c.Total)},
-                                 Sheet.Rows.Cast(Of DataRow)().Where(Function(r) r("NumReferencia").ToString() = c.UUID).Select(Function(r) (r("CveCtaContable").ToString(), CDec(Val(r("Cargo"))), CDec(Val(r("Credito"))))).OrderBy(Function(m) m.Item2 = 0))
-                Next
+                Assert.DoesNotContain(Sheet.Rows.Cast(Of DataRow)(), Function(r) r("NumReferencia").ToString() = Paid.UUID)
+                Dim Pending = Issued(0)
+                Assert.Equal({(xFEC540112Tests.BankAccount, Pending.Total, 0D), ("1105-" & Rfc, 0D, Pending.Total)},
+                             Sheet.Rows.Cast(Of DataRow)().Where(Function(r) r("NumReferencia").ToString() = Pending.UUID).Select(Function(r) (r("CveCtaContable").ToString(), CDec(Val(r("Cargo"))), CDec(Val(r("Credito"))))).OrderBy(Function(m) m.Item2 = 0))
             End Sub, Rfc)
     End Sub
 

@@ -387,13 +387,13 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
 
         ''' <summary>
         ''' Charges less credits of the account's movements that refer to the invoice's folio number (NumReferencia), given
-        ''' alone or after its series (then only those of that series, SerieReferencia); given alone to the policies of an
-        ''' operation book, only those of that book's series.
+        ''' alone or after its series (then those of that series, SerieReferencia, and those with no or an empty series); given
+        ''' alone to the policies of an operation book, read in that book's series.
         ''' </summary>
         Public Function GetSaldoFactura(ByVal CveCtaContable As String, ByVal Folio As String, Optional ByVal FolioNumber As String = Nothing) As Decimal
             If FolioNumber Is Nothing AndAlso Serie IsNot Nothing Then Return GetSaldoFactura(CveCtaContable, Serie, Folio)
             Dim Movements = If(FolioNumber Is Nothing, Book.FindAll("CveCtaContable = @p0 AND NumReferencia = @p1", CveCtaContable, Folio),
-                               Book.FindAll("CveCtaContable = @p0 AND NumReferencia = @p1 AND SerieReferencia = @p2", CveCtaContable, FolioNumber, Folio))
+                               Book.FindAll("CveCtaContable = @p0 AND NumReferencia = @p1 AND (SerieReferencia IS NULL OR SerieReferencia = '' OR SerieReferencia = @p2)", CveCtaContable, FolioNumber, Folio))
             Return Movements.Sum(Function(m) m.Cargo - m.Credito)
         End Function
 

@@ -59,7 +59,7 @@ Namespace BusinessLayer
         ''' <summary>
         ''' Los comprobantes emitidos en el mes dado (de las series del usuario cuando las tiene asignadas), con lo que la
         ''' consulta de CFDI 3.3 toma también: el folio de la póliza CxC de su operación (cxcFolioPoliza) y su saldo en la
-        ''' cuenta contable del cliente (Saldo).
+        ''' cuenta contable del cliente, en su serie (Saldo).
         ''' </summary>
         Public Function GetComprobantesEmitidosTable(ByVal Anio As Integer, ByVal Mes As Integer) As DataTable
             Dim Table As DataTable = DAO().GetComprobantesEmitidosTable(Anio, Mes)
@@ -72,7 +72,7 @@ Namespace BusinessLayer
                         Operaciones.GetOperacionByComprobante(Nothing, CInt(Row("OperationBookId")), CInt(Row("OperationId"))))
                     Row("cxcFolioPoliza") = CInt(Val(Operacion?.cxcFolioPoliza))
                     Dim Cliente = New Client().GetClient(Row("ReceptorRFC").ToString())
-                    Row("Saldo") = If(Cliente Is Nothing, 0D, New CLS_PolizaBAL().GetSaldoFactura(Cliente.CveCtaContable, Row("FolioNumber").ToString()))
+                    Row("Saldo") = If(Cliente Is Nothing, 0D, New CLS_PolizaBAL().GetSaldoFactura(Cliente.CveCtaContable, Row("FolioSeries").ToString(), Row("FolioNumber").ToString()))
                 Next
             End If
             Return WithDocumentData(WithKeys(Table))
@@ -81,10 +81,12 @@ Namespace BusinessLayer
         ''' <summary>
         ''' Lo que la refacturación de xFEC540011 lee de cada comprobante de la lista: SerieId (su libro, con el que lo vuelve a leer),
         ''' NumeroOrden (NoDeOrden), su Version, si es CFDI (timbrado) o CBB, y TotalConceptos, el total de sus conceptos con sus impuestos,
-        ''' que compara con su Total.
+        ''' que compara con su Total; y, cuando la consulta no lo trae, su EstatusCancelacion, que la lista de xFEC540111 muestra.
         ''' </summary>
         Private Function WithDocumentData(ByVal Table As DataTable) As DataTable
             If Table Is Nothing OrElse Table.Columns.Contains("TotalConceptos") OrElse Not Table.Columns.Contains("CVE_BLOQ") Then Return Table
+            Dim SinEstatus As Boolean = Not Table.Columns.Contains("EstatusCancelacion")
+            If SinEstatus Then Table.Columns.Add("EstatusCancelacion", GetType(Integer))
             If Not Table.Columns.Contains("SerieId") Then Table.Columns.Add("SerieId", GetType(Integer), "CVE_BLOQ")
             If Not Table.Columns.Contains("NumeroOrden") AndAlso Table.Columns.Contains("NoDeOrden") Then Table.Columns.Add("NumeroOrden", GetType(String), "NoDeOrden")
             For Each Name In {"Version", "TotalConceptos", "ComprobanteCFDI", "ComprobanteCBB"}
@@ -95,6 +97,7 @@ Namespace BusinessLayer
                 Dim Info As CLS_ComprobanteInfo = GetComprobante(New CLS_ComprobanteInfo With {.Id = CInt(Row("NUM_DOC")), .ComprobanteBookId = CInt(Row("CVE_BLOQ"))})
                 Dim Xml As XElement = If(String.IsNullOrWhiteSpace(Info?.CFDXML), Nothing, XElement.Parse(Info.CFDXML.Trim()))
                 Row("Version") = If(Info?.Version, String.Empty)
+                If SinEstatus AndAlso Info IsNot Nothing Then Row("EstatusCancelacion") = CInt(Info.EstatusCancelacion)
                 Row("ComprobanteCFDI") = Not String.IsNullOrEmpty(Info?.UUID)
                 Row("ComprobanteCBB") = False
                 Row("TotalConceptos") = If(Xml Is Nothing, 0D, Xml.Descendants().Where(Function(e) e.Name.LocalName = "Concepto").Sum(
