@@ -34,6 +34,7 @@ Namespace LORVAVEX.MINETRA.WinForms
             Me.BookGridView.GridControl = Me.BookGridControl
             Me.BookGridView.Name = "BookGridView"
             Me.BookGridView.OptionsView.ShowGroupPanel = False
+            Me.BookGridView.OptionsView.NewItemRowPosition = DevExpress.XtraGrid.Views.Grid.NewItemRowPosition.Bottom
             '
             'TabularBookXtraUserControl
             '

@@ -43,11 +43,12 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub UnknownOptionOpensTheListSayingSo()
+    Public Sub UnknownOptionOpensTheListSayingSoAndAPropertyTheScreenLacksIsRefused()
         Using Screen As Form = FacturakStart.OpenScreen("xNOEXISTE")
             Assert.IsType(Of FacturakScreensForm)(Screen)
             Assert.Contains("xNOEXISTE", Screen.Controls.Find("MessageLabel", False).Single().Text)
         End Using
+        Assert.Contains("Seria=CAPF", Assert.Throws(Of ArgumentException)(Function() FacturakStart.OpenScreen("xFEC130110", "Seria=CAPF")).Message)
     End Sub
 
 End Class

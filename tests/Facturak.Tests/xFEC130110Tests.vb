@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The pre-invoice read from a text file with IVA retention (xFEC130110).</summary>
 Public Class xFEC130110Tests
 
-    ''' <summary>F08: the amounts of the file up to its second separator are saved as an operation of the series, with the retention of their total as its last line.</summary>
+    ''' <summary>F08, opened as the start opens it with its series: the amounts of the file up to its second separator are saved as an operation of the series, with the retention of their total as its last line.</summary>
     <Fact>
     Public Sub FileAmountsAreSavedAsAnOperationWithTheRetention()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -14,7 +14,7 @@ Public Class xFEC130110Tests
         Dim Archivo As String = IO.Path.GetTempFileName()
         IO.File.WriteAllLines(Archivo, {"CONCEPTO".PadRight(49) & "IMPORTE", "Honorarios".PadRight(49) & "1000.00", "Viaticos".PadRight(49) & "500.00",
                                         "".PadRight(49) & "------", "".PadRight(49) & "------", "Nota".PadRight(49) & "99.00"})
-        Using Screen As New Dalvatix.eFacturasWinForms.xFEC130110 With {.Serie = "TXT"}, Answers As New xFEC840011Tests.ScreenAnswers()
+        Using Screen = CType(FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC130110", "Serie=TXT"}), Dalvatix.eFacturasWinForms.xFEC130110), Answers As New xFEC840011Tests.ScreenAnswers()
             Screen.Show()
             CType(xFoliosTests.Part(Screen, "btnsel_ArchivoTexto"), Control).Text = Archivo
             CType(xFoliosTests.Part(Screen, "se_Retencion"), DevExpress.XtraEditors.BaseEdit).EditValue = 0.04D

@@ -6,27 +6,31 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' The start of Facturak: Facturak -l:&lt;user&gt; -p:&lt;password&gt; -opcion:&lt;code&gt; (as the program restarts itself,
 ''' xFEC540011) or Facturak &lt;user&gt; &lt;password&gt; &lt;code&gt; (a menu row). Option 0, or none, is "Más módulos de
 ''' Facturación", the list of the program's screens; any other code is the class name of a screen (xFEC540011,
-''' Forms.xFCP100010).
+''' Forms.xFCP100010), followed by the screen's properties as Name=Value (Facturak admin admin xFED140010 SerieName=CAPF
+''' OperationID=4).
 ''' </summary>
 Public Module FacturakStart
 
     ''' <summary>
-    ''' The user, password and option of the command line, in either form; empty where not given.
+    ''' The user, password and option of the command line, in either form, empty where not given; then the arguments
+    ''' that follow the option (the screen's properties, Name=Value).
     ''' </summary>
     Public Function ReadArguments(ByVal CommandLine As IList(Of String)) As String()
         Dim Names As String() = {"-l:", "-p:", "-opcion:"}
-        Dim Values As String() = {String.Empty, String.Empty, String.Empty}
+        Dim Values As New List(Of String) From {String.Empty, String.Empty, String.Empty}
         Dim Position As Integer = 0
         For Each Argument As String In CommandLine
             Dim Named As Integer = Array.FindIndex(Names, Function(Name) Argument.StartsWith(Name, StringComparison.OrdinalIgnoreCase))
             If Named >= 0 Then
                 Values(Named) = Argument.Substring(Names(Named).Length).Trim()
-            ElseIf Position < Values.Length Then
+            ElseIf Values(2).Length > 0 Then
+                Values.Add(Argument.Trim())
+            ElseIf Position < Names.Length Then
                 Values(Position) = Argument.Trim()
                 Position += 1
             End If
         Next
-        Return Values
+        Return Values.ToArray()
     End Function
 
     ''' <summary>
@@ -45,7 +49,7 @@ Public Module FacturakStart
             Throw New Exception("Usuario o contraseña incorrectos.")
         End If
         gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
-        Return OpenScreen(Arguments(2))
+        Return OpenScreen(Arguments(2), Arguments.Skip(3).ToArray())
     End Function
 
     ''' <summary>
@@ -64,13 +68,13 @@ Public Module FacturakStart
 
     ''' <summary>
     ''' The screen of the option: the list of screens for 0 or none, and for a code that names no screen (the list
-    ''' then says so); else the screen of that class name.
+    ''' then says so); else the screen of that class name, with the properties given (Name=Value).
     ''' </summary>
-    Public Function OpenScreen(ByVal Code As String) As Form
+    Public Function OpenScreen(ByVal Code As String, ByVal ParamArray Properties As String()) As Form
         If String.IsNullOrEmpty(Code) OrElse Code = "0" Then Return New FacturakScreensForm()
         Dim Screen As Type = ScreenType(Code)
         If Screen Is Nothing Then Return New FacturakScreensForm(String.Format("La opción {0} no existe en Facturak.", Code))
-        Return CreateScreen(Screen)
+        Return CreateScreen(Screen, Properties)
     End Function
 
     ''' <summary>
@@ -107,15 +111,22 @@ Public Module FacturakStart
     End Function
 
     ''' <summary>
-    ''' A new screen of the type: the form itself, or a form holding the user control.
+    ''' A new screen of the type, each property given as Name=Value set to its value (text converted to the property's
+    ''' type): the form itself, or a form holding the user control. A property the screen doesn't have throws.
     ''' </summary>
-    Public Function CreateScreen(ByVal Screen As Type) As Form
+    Public Function CreateScreen(ByVal Screen As Type, ByVal ParamArray Properties As String()) As Form
         Dim Instance As Object
         Try
             Instance = Activator.CreateInstance(Screen)
         Catch ex As Reflection.TargetInvocationException When ex.InnerException IsNot Nothing
             Throw ex.InnerException
         End Try
+        For Each Setting As String In Properties
+            Dim Pair As String() = Setting.Split({"="c}, 2)
+            Dim [Property] As Reflection.PropertyInfo = Screen.GetProperty(Pair(0).Trim(), Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.IgnoreCase)
+            If [Property] Is Nothing OrElse Pair.Length < 2 Then Throw New ArgumentException(String.Format("La pantalla {0} no tiene la propiedad {1}.", ScreenName(Screen), Setting))
+            [Property].SetValue(Instance, CTypeDynamic(Pair(1).Trim(), [Property].PropertyType))
+        Next
         If TypeOf Instance Is Form Then Return CType(Instance, Form)
         Dim Content As Control = CType(Instance, Control)
         Dim Host As New Form With {.Text = If(Caption(Screen), ScreenName(Screen)), .ClientSize = Content.Size, .StartPosition = FormStartPosition.CenterScreen}
