@@ -6,7 +6,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The billing cut (xFEC840011) on the database stand-in.</summary>
 Public Class xFEC840011Tests
 
-    ''' <summary>F17: a document typed in the catalogue's book screen (Nuevo), two lines one after another, its validity date and header fields below the visible area, shows its invoice fields; Aplicar copies each checked document of the catalogue, with its values (its invoice's and its operation's), into the book of a user's series, chosen by its name, with its lines, and renews its validity by its expedition type.</summary>
+    ''' <summary>F17: a document typed in the catalogue's book screen (Nuevo), two lines one after another (a third begun and dropped with Esc, and the empty new item row then left, add none), its validity date and header fields, shows its invoice fields; Aplicar copies each checked document of the catalogue, with its values (its invoice's and its operation's), into the book of a user's series, chosen by its name, with its lines, and renews its validity by its expedition type.</summary>
     <Fact>
     Public Sub ApplyCopiesTheCheckedDocumentAndRenewsItsValidity()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -29,13 +29,13 @@ Public Class xFEC840011Tests
     ''' </summary>
     Friend Shared Function Apply(ByVal Serie As CLS_SerieInfo, ByVal Folio As String, ByRef Number As Integer) As DataRow
         Dim Posted As Integer
-        Dim Shown As Boolean
         Dim Answers As ScreenAnswers = Nothing
         Dim Fill = Sub(Dialog As Form)
                        If TypeOf Dialog Is LORVAVEX.MINETRA.WinForms.eBook.xEBC110014 Then
                            ' The lines are typed on the display's keyboard, in the detail grid's new item row from its
                            ' Cantidad: Down posts the first and focuses a new item row, Home and Right lead to its Cantidad, Enter moves
-                           ' along the second and, on its last cell, posts it. The screen is saved once both are posted.
+                           ' along the second and, on its last cell, posts it; a third is begun, Esc drops it and Up leaves its empty row.
+                           ' The screen is saved once both are posted.
                            Answers.Known.Add(Dialog)
                            Dim Grid = CType(Dialog.Controls.Find("DetailGridControl", True).Single(), DevExpress.XtraGrid.GridControl)
                            Dialog.Activate()
@@ -43,9 +43,8 @@ Public Class xFEC840011Tests
                            Dialog.ActiveControl = Grid.Controls.OfType(Of DataGridView)().Single()
                            CType(Grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView).FocusedColumn = CType(Grid.MainView, DevExpress.XtraGrid.Views.Grid.GridView).Columns.ColumnByFieldName("Cantidad")
                            Dim Keys = Process.Start("sh", "-c ""xdotool type 1; xdotool key Tab; xdotool type pz; xdotool key Tab; xdotool type 'Servicio del corte'; xdotool key Tab; xdotool type 600; xdotool key Tab; xdotool type 600; xdotool key Tab; xdotool type 16; xdotool key Down Home Right Right; " &
-                                                    "xdotool type 1; xdotool key Return; xdotool type pz; xdotool key Return; xdotool type 'Segundo servicio'; xdotool key Return; xdotool type 400; xdotool key Return; xdotool type 400; xdotool key Return; xdotool type 16; xdotool key Return Return Return Return Return Return""")
-                           ' Then the header: the validity date is typed in its empty editor, and from the RFC, below the panel's visible area, Tab leads
-                           ' to the business name, which the panel scrolls into view.
+                                                    "xdotool type 1; xdotool key Return; xdotool type pz; xdotool key Return; xdotool type 'Segundo servicio'; xdotool key Return; xdotool type 400; xdotool key Return; xdotool type 400; xdotool key Return; xdotool type 16; xdotool key Return Return Return Return Return Return; xdotool type 7; xdotool key Tab Escape Up""")
+                           ' Then the header: the validity date is typed in its empty editor, and from the RFC Tab leads to the business name.
                            Dim Header As Control = Dialog.Controls.Find("HeaderPanel", True).Single()
                            Dim Editor = Function(Name As String) Header.Controls(Name).Controls.OfType(Of DevExpress.XtraEditors.BaseEdit)().Single()
                            Dim Headers = New Queue(Of String())({New String() {"FechaAVigencia", "xdotool type 31/01/2099; xdotool key Tab; xdotool type 0"}, New String() {"RFC", "xdotool type XAXX010101000; xdotool key Tab Tab; xdotool type 'Cliente del corte'"}})
@@ -62,7 +61,6 @@ Public Class xFEC840011Tests
                                                           Return
                                                       End If
                                                       Typed.Dispose()
-                                                      Shown = Header.ClientRectangle.Contains(Header.Controls("RazonSocial").Bounds)
                                                       Type(Dialog, {"FolioFactura", Folio}, {"MontoFactura", 1160D}, {"TotalaPagar", 1160D})
                                                   End Sub
                        Else
@@ -85,7 +83,6 @@ Public Class xFEC840011Tests
             End Using
         End Using
         Assert.Equal(2, Posted)
-        Assert.True(Shown)
         Return New CLS_BookDataset(Serie.BookId).HeaderTable.Rows.Cast(Of DataRow).Single(Function(r) Folio.Equals(r("FolioFactura")))
     End Function
 

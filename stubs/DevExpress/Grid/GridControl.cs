@@ -20,6 +20,15 @@ namespace DevExpress.XtraGrid
     sealed class ViewGrid : DataGridView
     {
         protected override bool ProcessDataGridViewKey(KeyEventArgs e) => (Parent is GridControl g && g.MainView is ColumnView v && v.ProcessNewItemRowKey(e.KeyData)) || base.ProcessDataGridViewKey(e);
+        /// <summary>Mono's grid takes Esc as a dialog key: with an editor open it closes the editor, dropping its text, and the grid keeps the focus (Mono's leaves it nowhere).</summary>
+        protected override bool ProcessDialogKey(Keys keyData)
+        {
+            if (keyData != Keys.Escape) return base.ProcessDialogKey(keyData);
+            if (!IsCurrentCellInEditMode) return (Parent is GridControl g && g.MainView is ColumnView v && v.ProcessNewItemRowKey(keyData)) || base.ProcessDialogKey(keyData);
+            bool done = base.ProcessDialogKey(keyData);
+            Focus();
+            return done;
+        }
     }
 
     public class GridControl : UserControl, ISupportInitialize

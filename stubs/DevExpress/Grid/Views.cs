@@ -693,9 +693,21 @@ namespace DevExpress.XtraGrid.Views.Base
             var prevCol = focusedColumn;
             focused = dgv.CurrentCell.RowIndex;
             focusedColumn = dgv.Columns[dgv.CurrentCell.ColumnIndex].Tag as GridColumn ?? focusedColumn;
-            if (pendingNew != null && focused != HandleOf(pendingNew) && !PendingIsBlank) UpdateCurrentRow();
+            if (pendingNew != null && focused != HandleOf(pendingNew)) dgv.BeginInvoke((Action)LeaveNewItemRow);
             if (prev != FocusedRowHandle) FocusedRowChanged?.Invoke(this, new FocusedRowChangedEventArgs(prev, FocusedRowHandle));
             if (prevCol != focusedColumn) FocusedColumnChanged?.Invoke(this, new FocusedColumnChangedEventArgs(prevCol, focusedColumn));
+        }
+
+        /// <summary>
+        /// The new item row left for another row is posted, or dropped when nothing was typed in it (its binding ended its edit), once the grid
+        /// has moved to that row: rows added or removed while it moves leave it with a row of no cells.
+        /// </summary>
+        void LeaveNewItemRow()
+        {
+            if (pendingNew == null || focused == HandleOf(pendingNew)) return;
+            var column = focusedColumn;
+            if (PendingIsBlank) CancelUpdateCurrentRow(); else UpdateCurrentRow();
+            FocusedColumn = column;
         }
 
         // ---- selection ----
@@ -812,7 +824,8 @@ namespace DevExpress.XtraGrid.Views.Base
         }
         /// <summary>
         /// A key on the new item row, as the grid takes it there: Enter moves to the next cell; Down, and Enter or Tab on its
-        /// last cell, post the row once a value is typed in it and focus the new item row that follows.
+        /// last cell, post the row once a value is typed in it and focus the new item row that follows; Esc with no editor open
+        /// drops the values typed in it.
         /// </summary>
         internal bool ProcessNewItemRowKey(Keys key)
         {
@@ -820,6 +833,7 @@ namespace DevExpress.XtraGrid.Views.Base
             var cells = dgv.Columns.Cast<DataGridViewColumn>().Where(c => c.Visible).OrderBy(c => c.DisplayIndex).ToList();
             int at = cells.IndexOf(dgv.Columns[dgv.CurrentCell.ColumnIndex]);
             bool lastCell = at == cells.Count - 1;
+            if (key == Keys.Escape && !IsEditing) { var column = FocusedColumn; CancelUpdateCurrentRow(); FocusedRowHandle = GridControl.NewItemRowHandle; FocusedColumn = column; return true; }
             if (key == Keys.Enter && !lastCell) { PostEditor(); FocusedColumn = cells[at + 1].Tag as GridColumn; return true; }
             if (key != Keys.Down && !(lastCell && (key == Keys.Enter || key == Keys.Tab))) return false;
             PostEditor();
@@ -829,7 +843,16 @@ namespace DevExpress.XtraGrid.Views.Base
             if (key != Keys.Down) FocusedColumn = cells[0].Tag as GridColumn;
             return true;
         }
-        public void CancelUpdateCurrentRow() { if (pendingNew != null) { (pendingNew as IEditableObject)?.CancelEdit(); pendingNew = null; } dgv?.CancelEdit(); }
+        /// <summary>Drops the new item row's values, and the row itself where the binding already added it to its table, leaving an empty new item row.</summary>
+        public void CancelUpdateCurrentRow()
+        {
+            if (pendingNew is DataRowView v && !v.IsNew) v.Row.Delete();
+            else (pendingNew as IEditableObject)?.CancelEdit();
+            pendingNew = null;
+            dgv?.CancelEdit();
+            EnsureGridRows();
+            EnsureNewItemRow();
+        }
         public bool PostEditor() { if (dgv != null && dgv.IsCurrentCellInEditMode) return dgv.EndEdit(); return true; }
         public void CloseEditor() => PostEditor();
         public void HideEditor() { dgv?.CancelEdit(); dgv?.EndEdit(); }
