@@ -118,7 +118,8 @@ namespace DevExpress.XtraEditors
             var a = properties.Appearance;
             if (a.Options.UseBackColor && !a.BackColor.IsEmpty) Inner.BackColor = a.BackColor;
             if (a.Options.UseForeColor && !a.ForeColor.IsEmpty) Inner.ForeColor = a.ForeColor;
-            if (a.Font != null || a.FontStyleDelta != FontStyle.Regular) Inner.Font = a.GetFont(Font);
+            // Mono shrinks a docked multiline box whose font is set until its parent lays it out again.
+            if (a.Font != null || a.FontStyleDelta != FontStyle.Regular) { Inner.Font = a.GetFont(Font); PerformLayout(); }
             if (!properties.Enabled) Enabled = false;
         }
         protected override void OnCreateControl() { base.OnCreateControl(); ApplyProperties(); UpdateInner(); }
