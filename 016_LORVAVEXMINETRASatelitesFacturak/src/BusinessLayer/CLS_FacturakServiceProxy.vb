@@ -28,7 +28,8 @@ Namespace BusinessLayer
             Dim address As EndpointAddress = ConfiguredAddress()
             Dim binding As New BasicHttpBinding With {.MaxReceivedMessageSize = Integer.MaxValue}
             Using factory As New ChannelFactory(Of IFacturakServiceProxy)(binding, address)
-                Return Action(factory.CreateChannel())
+                ' La llamada espera su respuesta fuera del hilo de la pantalla (ver CLS_ComprobanteBAL.GetCfdiStatus).
+                Return Task.Run(Function() Action(factory.CreateChannel())).GetAwaiter().GetResult()
             End Using
         End Function
 

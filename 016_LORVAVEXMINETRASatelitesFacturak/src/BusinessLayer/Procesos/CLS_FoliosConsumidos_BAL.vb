@@ -34,7 +34,7 @@ Namespace BusinessLayer.Procesos
 
         ''' <summary>Registra un folio consumido y lo suma al control de folios.</summary>
         Public Function CreateNewObject(ByVal Rfc As String, ByVal RazonSocial As String, ByVal Tipo As String, ByVal Concepto As String) As EntityObjects.CLS_FoliosConsumidos_Info
-            Dim id As Integer = m_Book.Save(New CLS_FolioConsumidoRow With {.Rfc = Rfc, .RazonSocial = RazonSocial, .Tipo = Tipo, .Concepto = Concepto, .Fecha = Now}, 0)
+            Dim id As Integer = m_Book.SaveCreatingBook(New CLS_FolioConsumidoRow With {.Rfc = Rfc, .RazonSocial = RazonSocial, .Tipo = Tipo, .Concepto = Concepto, .Fecha = Now}, 0, "Folios consumidos")
             Dim control As String = DataLayer.HeaderTableName(ConnectionString, CLS_FoliosControlBAL.BookName)
             If Not String.IsNullOrEmpty(control) Then Execute(ConnectionString, String.Format("update {0} set FolioConsumidos = isnull(FolioConsumidos, 0) + 1 where NUM_DOC > 0", control))
             Return New EntityObjects.CLS_FoliosConsumidos_Info With {.Id = id}
