@@ -43,10 +43,24 @@ Public Class xFCP100010Tests
 
     ''' <summary>
     ''' T02: at a daily hour gone by since its last check, the started monitor runs the cancellation engine's cycle (the customers'
-    ''' answers and the suppliers' requests) and logs its steps.
+    ''' answers and the suppliers' requests) and logs its steps; in CFD 3.3 mode the query to the PAC records its consumed folio
+    ''' (book eFact_FoliosConsumidos, created by the first one) with the PAC that answered.
     ''' </summary>
     <Fact>
     Public Sub DailyHourRunsTheCancellationEnginesCycle()
+        Dim Configuration As New CLS_GeneralConfigBAL
+        Dim Previous = Configuration.GetGeneralConfig()
+        Dim Mode33 = Configuration.GetGeneralConfig()
+        Mode33.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI33
+        Configuration.Save(Mode33)
+        ' The folio control's document, as its screen (CancelaNET G) creates it when opened.
+        Call New CLS_FoliosControlBAL().GetDocumentNumber()
+        Dim Consumed = Function() As DataRow()
+                           Dim Book As Integer = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().GetId(Procesos.CLS_FoliosConsumidos_BAL.BookName)
+                           If Not Book > 0 Then Return {}
+                           Return LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(String.Format("select * from dbENC{0} where NUM_DOC > 0 order by NUM_DOC", Book), LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString).Select()
+                       End Function
+        Dim Before As Integer = Consumed().Length
         Dim Bal As New CLS_CancelacionConfig_BAL()
         Dim Settings = Bal.LoadConfiguration()
         Settings.DailyHour = Now.AddMinutes(-1).ToString("HH:mm:ss")
@@ -69,14 +83,20 @@ Public Class xFCP100010Tests
                       End Using
                   End Function
 
-        xFEC500010Tests.WithStamping(Sub()
-                                         Dim Done As List(Of String) = Run()
-                                         Assert.Contains(Done, Function(l) l.Contains("Cancelaciones pendientes por respuesta de clientes:"))
-                                         Assert.Contains(Done, Function(l) l.Contains("Cancelaciones pendientes por responder a proveedores:"))
-                                         Assert.True(Done.Any(Function(l) l.Contains("El proceso se realizó correctamente!")), String.Join(vbLf, Done))
-                                     End Sub)
-        Settings.AutomaticEnabled = False
-        Bal.SaveConfiguration(Settings)
+        Try
+            xFEC500010Tests.WithStamping(Sub()
+                                             Dim Done As List(Of String) = Run()
+                                             Assert.Contains(Done, Function(l) l.Contains("Cancelaciones pendientes por respuesta de clientes:"))
+                                             Assert.Contains(Done, Function(l) l.Contains("Cancelaciones pendientes por responder a proveedores:"))
+                                             Assert.True(Done.Any(Function(l) l.Contains("El proceso se realizó correctamente!")), String.Join(vbLf, Done))
+                                         End Sub)
+        Finally
+            Settings.AutomaticEnabled = False
+            Bal.SaveConfiguration(Settings)
+            Configuration.Save(Previous)
+        End Try
+        Dim Recorded = Consumed().Skip(Before).ToList()
+        Assert.Contains(Recorded, Function(r) r("Tipo").ToString() = "CONSULTA" AndAlso r("Concepto").ToString() = "CANCELACIONES_PENDIENTES" AndAlso r("PAC").ToString() = "SW")
     End Sub
 
 End Class
