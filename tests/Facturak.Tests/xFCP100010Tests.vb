@@ -53,10 +53,13 @@ Public Class xFCP100010Tests
         Dim Mode33 = Configuration.GetGeneralConfig()
         Mode33.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI33
         Configuration.Save(Mode33)
-        ' The folio control's document, as its screen (CancelaNET G) creates it when opened.
+        ' The folio control's document with folios bought, as its screen (CancelaNET G) creates it and saves what the user types.
         Call New CLS_FoliosControlBAL().GetDocumentNumber()
+        Dim Books As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book()
+        LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteNonQuery(String.Format("UPDATE dbENC{0} SET FoliosComprados = isnull(FolioConsumidos, 0) + 10", Books.GetId(CLS_FoliosControlBAL.BookName)),
+                                                               LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
         Dim Consumed = Function() As DataRow()
-                           Dim Book As Integer = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().GetId(Procesos.CLS_FoliosConsumidos_BAL.BookName)
+                           Dim Book As Integer = Books.GetId(Procesos.CLS_FoliosConsumidos_BAL.BookName)
                            If Not Book > 0 Then Return {}
                            Return LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(String.Format("select * from dbENC{0} where NUM_DOC > 0 order by NUM_DOC", Book), LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString).Select()
                        End Function
@@ -69,6 +72,8 @@ Public Class xFCP100010Tests
         Dim Logged = Function(Monitor As Form) CType(xFoliosTests.Part(Monitor, "LogListView"), ListView).Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToList()
         Dim Run = Function() As List(Of String)
                       IO.File.Delete(IO.Path.Combine(Environment.CurrentDirectory, "MonitoreoFacturas.date"))
+                      ' The day's log, which the monitor shows again when it starts, holds the earlier runs' lines.
+                      IO.File.Delete(IO.Path.Combine(Environment.CurrentDirectory, "LOG", Now.ToString("yyyyMMdd") & ".txt"))
                       Using Answers As New xFoliosTests.Answers, Monitor As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFCP100010"})
                           Monitor.Show()
                           Dim Limit As Date = Now.AddSeconds(60)
