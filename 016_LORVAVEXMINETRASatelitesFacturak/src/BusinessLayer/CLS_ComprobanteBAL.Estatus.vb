@@ -13,9 +13,7 @@ Namespace BusinessLayer
                                                     System.Security.SecurityElement.Escape(If(ReceptorRfc, "").Trim()),
                                                     Total.ToString("0.000000", CultureInfo.InvariantCulture), If(UUID, "").Trim())
             Using sat As New ConsultaCFDI.ConsultaCFDIServiceClient
-                ' La consulta espera su respuesta fuera del hilo de la pantalla: en él, el cliente WCF de Mono puede dejar la
-                ' respuesta en la cola de mensajes de la pantalla, que la espera misma bloquea, hasta su tiempo límite.
-                Dim acuse As ConsultaCFDI.Acuse = Task.Run(Function() sat.Consulta(expresion)).GetAwaiter().GetResult()
+                Dim acuse As ConsultaCFDI.Acuse = sat.Consulta(expresion)
                 If acuse Is Nothing Then Return New EntityObjects.CLS_CfdiStatusInfo With {.Estado = "No Encontrado"}
                 Return New EntityObjects.CLS_CfdiStatusInfo With {.Estado = If(acuse.Estado, "").Trim(), .EsCancelable = If(acuse.EsCancelable, "").Trim(),
                                                                   .EstatusCancelacion = If(acuse.EstatusCancelacion, "").Trim()}

@@ -28,7 +28,7 @@ Namespace BusinessLayer
             Dim address As EndpointAddress = ConfiguredAddress()
             Dim binding As New BasicHttpBinding With {.MaxReceivedMessageSize = Integer.MaxValue}
             Using factory As New ChannelFactory(Of IFacturakServiceProxy)(binding, address)
-                ' La llamada espera su respuesta fuera del hilo de la pantalla (ver CLS_ComprobanteBAL.GetCfdiStatus).
+                ' La llamada espera su respuesta fuera del hilo de la pantalla (ver ConsultaCFDI.ConsultaCFDIServiceClient.Consulta).
                 Return Task.Run(Function() Action(factory.CreateChannel())).GetAwaiter().GetResult()
             End Using
         End Function

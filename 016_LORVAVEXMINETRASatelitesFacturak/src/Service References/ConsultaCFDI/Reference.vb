@@ -37,8 +37,13 @@ Namespace ConsultaCFDI
             MyBase.New(New BasicHttpBinding(If(address.Uri.Scheme = Uri.UriSchemeHttps, BasicHttpSecurityMode.Transport, BasicHttpSecurityMode.None)), address)
         End Sub
 
+        ''' <summary>
+        ''' The query waits for its answer off the caller's thread: on a screen's thread, Mono's WCF client can leave the
+        ''' answer in that screen's message queue, which the wait itself blocks, until its timeout.
+        ''' </summary>
         Public Function Consulta(ByVal expresionImpresa As String) As Acuse Implements IConsultaCFDIService.Consulta
-            Return MyBase.Channel.Consulta(expresionImpresa)
+            Dim Canal As IConsultaCFDIService = MyBase.Channel
+            Return Task.Run(Function() Canal.Consulta(expresionImpresa)).GetAwaiter().GetResult()
         End Function
 
         ''' <summary>
