@@ -8,7 +8,8 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Complementos
 ''' The grids and editors that the payment complement's code reads (its payments, their related documents, the
 ''' receptor, the project and the issuing branch) and its ribbon buttons, which its designer doesn't create; its
 ''' buttons and editors joined to their handlers; the related documents shown per payment; the receptor's data
-''' filled from the customer of its RFC once the RFC is entered (its editor left), not at each key.
+''' filled from the customer of its RFC once the RFC is entered (its editor left), not at each key, and cleared when the
+''' RFC changes.
 ''' </summary>
 Partial Public Class xFEC1130012
 
@@ -89,6 +90,13 @@ Partial Public Class xFEC1130012
         AddHandler Me.BtnAgregarPago.ItemClick, AddressOf BtnAgregarPago_ItemClick
         AddHandler Me.bCrearComplemento_Electronico.ItemClick, AddressOf bCrearComplemento_Electronico_ItemClick
         AddHandler Me.LUEReceptor.Validated, AddressOf LKPReceptor_EditValueChanged
+        ' A change of the RFC clears the receptor's data filled for the previous one, until the new one is looked up.
+        AddHandler Me.LUEReceptor.EditValueChanged, Sub()
+                                                        Me.lkpRazonSocial.EditValue = Nothing
+                                                        Me.LKPReceptor.EditValue = Nothing
+                                                        Me.TEDomicilio.EditValue = Nothing
+                                                        Me.txtRegimenFiscalReceptor.EditValue = Nothing
+                                                    End Sub
         AddHandler Me.LKPReceptor.ButtonClick, AddressOf LKPReceptor_EditValueChanging
         AddHandler Me.txtSucursalID.ButtonClick, Sub(sender, e) BuscarSucursal(sender)
     End Sub
@@ -103,8 +111,9 @@ Partial Public Class xFEC1130012
         Next
     End Sub
 
-    ''' <summary>Fills the receptor's name, postal code and fiscal regime from the customer of the RFC captured.</summary>
+    ''' <summary>Fills the receptor's name, postal code and fiscal regime from the customer of the RFC captured, if any.</summary>
     Private Sub LUEReceptor_EditValueChanged(ByVal sender As Object)
+        If String.IsNullOrEmpty(CStr(Me.LUEReceptor.EditValue)) Then Exit Sub
         Dim Cliente = New Client().GetClient(CStr(Me.LUEReceptor.EditValue))
         If Cliente Is Nothing Then Throw New Exception(CStr(Me.LUEReceptor.EditValue))
         Me.lkpRazonSocial.EditValue = Cliente.RazonSocial
