@@ -50,7 +50,7 @@ Public Class xFEC1140010Tests
         Complementos.CLS_RecepcionPagosBAL.VerificaLibrosDePago()
         Dim PrepaymentId As Integer = New DataLayer.Complementos.CLS_RecepcionPagosDAO().Insert(New CLS_RecepcionPagosInfo With {.Version = "2.0", .OperacionId = OperationId, .OperacionBookId = Serie.BookId})
         ' The payments series PAG, whose book the payment lookups of the month lists name, as the user keeps it beside this one.
-        If New CLS_SerieBAL().GetSeriesBySerie("PAG") Is Nothing Then FC210010Tests.OperationsSerie("PAG", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id)
+        Dim Pagos As CLS_SerieInfo = If(New CLS_SerieBAL().GetSeriesBySerie("PAG"), FC210010Tests.OperationsSerie("PAG", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id))
         Dim Facturas As CLS_SerieInfo = FC210010Tests.OperationsSerie("PREF", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
         Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_ProductoBAL().SaveToFillCatalog({New With {.Clave = "HOSPEDAJE", .Descripcion = "Hospedaje"}})
         Dim Payments As New Complementos.CLS_RecepcionPagosBAL
@@ -66,6 +66,14 @@ Public Class xFEC1140010Tests
                                                             Assert.Contains("CFDs generados correctamente", xFEC500210Tests.Generate(Function() FacturakStart.OpenScreen("xFEC500210"), "PREF", Folio))
                                                             Factura = New CLS_ComprobanteBAL().GetComprobante(New CLS_OperacionBAL().GetOperacion(Facturas, Folio).UUID)
                                                         End Sub)
+                ' A payment of the invoice that the complement (F21) stamped first, its operation's number, kept in the same column as the prepayment's, the prepayment's.
+                Dim Stamped As New CLS_Pago With {.FechaPago = "2026-03-09T09:00:00", .FormaDePagoP = "03", .MonedaP = "MXN", .Monto = "40.00", .RFC = Rfc, .CuentaPago = "1102-001"}
+                Stamped.Documentos.Add(New CLS_DoctoRelacionado With {.IdDocumento = Factura.UUID, .Serie = Factura.FolioSeries, .Folio = Factura.FolioNumber, .MonedaDR = "MXN", .NumParcialidad = "1",
+                                                                      .ImpSaldoAnt = "150.80", .ImpPagado = "40.00", .ImpSaldoInsoluto = "110.80"})
+                Dim Receipt As CLS_ComprobanteInfo = Payments.CreateCfdWithLorvavexLibrary2(Payments.CreateOperacionPago("42501", Rfc, "Cliente prepago", "", "", "", "", Pagos, "", "616", "42501"),
+                                                                                           Payments.ConvertPagotoCFDPago(New List(Of CLS_Pago) From {Stamped}), Nothing)
+                Dim StampedId As Integer = Payments.Save(New List(Of CLS_Pago) From {Stamped})
+                Payments.UpdatePagoGen(StampedId, Receipt.Id, Receipt.ComprobanteBookId, PrepaymentId)
                 Dim Pago As New CLS_Pago With {.FechaPago = "2026-03-09T10:00:00", .FormaDePagoP = "03", .MonedaP = "MXN", .Monto = "150.80", .RFC = Rfc, .CuentaPago = "1102-001", .OperacionId = PrepaymentId}
                 Pago.Documentos.Add(New CLS_DoctoRelacionado With {.IdDocumento = Factura.UUID, .Serie = Factura.FolioSeries, .Folio = Factura.FolioNumber, .MonedaDR = "MXN", .NumParcialidad = "1",
                                                                    .ImpSaldoAnt = "150.80", .ImpPagado = "150.80", .ImpSaldoInsoluto = "0.00"})
@@ -82,12 +90,14 @@ Public Class xFEC1140010Tests
                 Dim Comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante("PREG", OperationId)
                 Assert.Contains(String.Format("UUID=""{0}""", Comprobante.UUID), Comprobante.CFDXML)
                 Assert.Contains("<pago10:Pagos ", Comprobante.CFDXML)
+                Assert.DoesNotContain("Monto=""40.00""", Comprobante.CFDXML)
                 Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, OperationId)
                 Assert.True(Operacion.IsGenerated)
                 Assert.Equal(Comprobante.UUID, Operacion.UUID)
                 Assert.Equal(Serie.NextFolio + 1, New CLS_SerieBAL().GetSerie(Serie.Id).NextFolio)
                 Assert.Equal(PaymentId, CInt(Payments.GetComplementoByNumDocP(Comprobante.Id, Comprobante.ComprobanteBookId)))
-                Assert.Equal(1, New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("ePoliza", String.Format("CveCtaContable = '1105-{0}'", Rfc)).HeaderTable.Rows.Count)
+                Assert.Equal(StampedId, CInt(Payments.GetComplementoByNumDocP(Receipt.Id, Receipt.ComprobanteBookId)))
+                Assert.Equal(150.8D, CDec(New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("ePoliza", String.Format("CveCtaContable = '1105-{0}'", Rfc)).HeaderTable.Rows.Cast(Of DataRow)().Single()("Credito")))
                 Assert.Single(xFEP150010Tests.MailTo(Rfc.ToLower() & "@example.com"))
                 ' F22: the duplicate payment receipts (xFEC1000110) list the stamped receipt of the payment's date, still valid at the SAT.
                 Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As Form = FacturakStart.OpenScreen("xFEC1000110")

@@ -207,12 +207,6 @@ Public Class xFEC570010Tests
                 Assert.Equal(Receipts.Select(Function(c) c.FolioSeries & "-" & c.FolioNumber), Complements.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Serie")) & "-" & CStr(r("Folio"))))
                 Assert.Equal({"50.00|1", "66.00|2"}, Complements.Rows.Cast(Of DataRow)().Select(Function(r) CDbl(r("ImpPagado")).ToString("0.00") & "|" & CStr(r("NumParcialidad"))))
                 Assert.All(Complements.Rows.Cast(Of DataRow)(), Sub(r) Assert.Equal(Today, CDate(r("FechaPago")).Date))
-                ' Its payments are marked deleted: the payments book keeps in OperacionId their operation's number, which another test's prepayment may also have.
-                Dim Database As New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject With {.ConnectionString = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString}
-                For Each Pago In Notes.SelectMany(Function(n) Payments.GetDocumentsByUUID(n.UUID)).Select(Function(d) d.OperacionId).Distinct().ToList()
-                    Database.ExecuteNonQuery(String.Format("UPDATE dbENC{0} SET NUM_DOC = NUM_DOC * -1 WHERE NUM_DOC = @Pago", New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book().GetId(DataLayer.Complementos.CLS_RecepcionPagosDAO.BookName2)),
-                                             New Hashtable From {{"@Pago", Pago}})
-                Next
             End Sub, Rfc, "STN", "NOTAS DE CRÉDITO", "PPD")
         End Sub)
     End Sub

@@ -10,12 +10,12 @@ Namespace BusinessLayer.Complementos
     ''' </summary>
     Partial Public Class CLS_RecepcionPagosBAL
 
-        ''' <summary>The payments of the operation Folio of the book BookId, with their documents; none when it has none.</summary>
+        ''' <summary>The payments of the operation Folio of the book BookId that have no CFDI yet (a complement's keep their operation's number in the same column), with their documents.</summary>
         Public Function GetComplementoByPrepago(ByVal BookId As Integer, ByVal Folio As Integer) As List(Of CLS_Pago)
-            Return If(m_RecepcionPagosDAO.GetComplementoByOperationId(BookId, Folio)?.Pagos, New List(Of CLS_Pago))
+            Return If(m_RecepcionPagosDAO.GetComplementoByOperationId(BookId, Folio)?.Pagos, New List(Of CLS_Pago)).FindAll(Function(p) p.ComprobanteId = 0)
         End Function
 
-        ''' <summary>Marks deleted the prepayment of the operation Folio of the book BookId: its payments, their documents and itself.</summary>
+        ''' <summary>Marks deleted the prepayment of the operation Folio of the book BookId: its payments with no CFDI yet, their documents and itself.</summary>
         Public Sub DeletePagosPagoPrepago(ByVal BookId As Integer, ByVal Folio As Integer)
             Dim Connection As String = m_RecepcionPagosDAO.ConnectionString
             Dim Header As String = HeaderTableName(Connection, CLS_RecepcionPagosDAO.BookName)
@@ -24,7 +24,7 @@ Namespace BusinessLayer.Complementos
             Dim Pagos As String = HeaderTableName(Connection, CLS_RecepcionPagosDAO.BookName2)
             Dim Documentos As String = HeaderTableName(Connection, CLS_RecepcionPagosDAO.BookName3)
             For Each Row As DataRow In Prepago.Rows
-                For Each Pago As DataRow In QueryTable(Connection, String.Format("select NUM_DOC from {0} where NUM_DOC > 0 and OperacionId = @p0", Pagos), Row("NUM_DOC")).Rows
+                For Each Pago As DataRow In QueryTable(Connection, String.Format("select NUM_DOC from {0} where NUM_DOC > 0 and OperacionId = @p0 and isnull(ComprobanteId, '0') = '0'", Pagos), Row("NUM_DOC")).Rows
                     If Not String.IsNullOrEmpty(Documentos) Then Execute(Connection, String.Format("update {0} set NUM_DOC = NUM_DOC * -1 where NUM_DOC > 0 and OperacionId = @p0", Documentos), Pago("NUM_DOC"))
                     Execute(Connection, String.Format("update {0} set NUM_DOC = NUM_DOC * -1 where NUM_DOC = @p0", Pagos), Pago("NUM_DOC"))
                 Next
