@@ -26,4 +26,30 @@ Public Class xFEC130110Tests
         End Using
     End Sub
 
+    ''' <summary>F08 opened as the start opens it: the button of "Archivo Texto" shows its "…" as the screen opens, and a click on it on the display opens the file dialog, whose file typed and taken with Return is shown in the box and in Detalle.</summary>
+    <Fact>
+    Public Sub FileButtonIsShownAndOpensTheFileDialog()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Archivo As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllLines(Archivo, {"Honorarios".PadRight(49) & "1000.00"})
+        Using Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC130110", "Serie=TXT"}), Answers As New xFoliosTests.Answers
+            Screen.Show()
+            Dim Editor = CType(xFoliosTests.Part(Screen, "btnsel_ArchivoTexto"), Control)
+            Dim Face As Control = Editor.Controls.OfType(Of Button)().Single()
+            Dim Area As Drawing.Rectangle = Face.RectangleToScreen(Drawing.Rectangle.Inflate(Face.ClientRectangle, -3, -3))
+            Dim Shown = Now.AddSeconds(2)
+            Do While Now < Shown : Application.DoEvents() : Threading.Thread.Sleep(20) : Loop
+            Using Shot As New Drawing.Bitmap(Area.Width, Area.Height), Canvas As Drawing.Graphics = Drawing.Graphics.FromImage(Shot)
+                Canvas.CopyFromScreen(Area.Location, Drawing.Point.Empty, Area.Size)
+                Assert.True(Enumerable.Range(0, Area.Width).Any(Function(x) Enumerable.Range(0, Area.Height).Any(Function(y) Shot.GetPixel(x, y).GetBrightness() < 0.4F)), "the button shows nothing")
+            End Using
+            Dim Keys = Process.Start("sh", String.Format("-c ""xdotool mousemove {0} {1} click 1; xdotool search --sync --onlyvisible --name ^Open$; sleep 1; xdotool type '{2}'; xdotool key Return""", Area.X + Area.Width \ 2, Area.Y + Area.Height \ 2, Archivo))
+            Dim Ends = Now.AddSeconds(30)
+            Do Until (Keys.HasExited AndAlso Editor.Text = Archivo) OrElse Now > Ends : Application.DoEvents() : Threading.Thread.Sleep(20) : Loop
+            Assert.Equal(Archivo, Editor.Text)
+            Assert.Contains("Honorarios", xFoliosTests.Part(Screen, "med_Detalle").Text)
+            Assert.Empty(Answers.Texts)
+        End Using
+    End Sub
+
 End Class

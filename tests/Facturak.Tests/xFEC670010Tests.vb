@@ -51,4 +51,34 @@ Public Class xFEC670010Tests
         Configuration.Save(Previous)
     End Sub
 
+    ''' <summary>F49 opened as the start opens it: the CFD version taken from its dropped list with Up and Return on the display's keyboard is saved by Grabar.</summary>
+    <Fact>
+    Public Sub VersionTakenWithTheKeysIsSaved()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Configuration As New CLS_GeneralConfigBAL
+        Dim Previous = Configuration.GetGeneralConfig()
+        Dim Above As String
+        Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC670010"})
+            Screen.Show()
+            Dim Version = CType(xFoliosTests.Part(Screen, "cboCFDVersion"), DevExpress.XtraEditors.ComboBoxEdit)
+            ' The screen fills its lists once the window system activates it.
+            Dim Ends = Now.AddSeconds(20)
+            Do Until Version.Properties.Items.Count > 0 OrElse Now > Ends : Application.DoEvents() : Threading.Thread.Sleep(20) : Loop
+            Dim Tabs = xFoliosTests.Part(Screen, "XtraTabControl1")
+            Tabs.SelectedTabPage = Tabs.TabPages(Tabs.TabPages.Count - 1)
+            Application.DoEvents()
+            Above = CStr(Version.Properties.Items(Version.Properties.Items.IndexOf(Version.Text) - 1))
+            Dim Arrow As Drawing.Point = Version.PointToScreen(New Drawing.Point(Version.Width - 8, Version.Height \ 2))
+            Dim Keys = Process.Start("sh", String.Format("-c ""sleep 1; xdotool mousemove {0} {1} click 1; sleep 1; xdotool key Up; sleep 0.5; xdotool key Return""", Arrow.X, Arrow.Y))
+            Do Until Keys.HasExited : Application.DoEvents() : Threading.Thread.Sleep(20) : Loop
+            Application.DoEvents()
+            Assert.Equal(Above, Version.Text)
+            CType(GetType(xFEC670010).GetField("btnSave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevExpress.XtraBars.BarItem).PerformClick()
+            Application.DoEvents()
+            Assert.DoesNotContain("Debe indicar la versión del CFD.", Answers.Texts)
+        End Using
+        Assert.Equal([Enum].Parse(GetType(CLS_GeneralConfigInfo.eCFDVersion), Above), Configuration.GetGeneralConfig().CFDVersion)
+        Configuration.Save(Previous)
+    End Sub
+
 End Class

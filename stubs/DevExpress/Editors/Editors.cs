@@ -199,9 +199,11 @@ namespace DevExpress.XtraEditors
             {
                 var eb = Properties.Buttons[i];
                 if (!eb.Visible) continue;
-                var b = new Button { Text = eb.DisplayText, Image = eb.Image, Width = eb.Width > 0 ? eb.Width : Math.Max(18, Height), Dock = DockStyle.Right,
-                    Enabled = eb.Enabled, FlatStyle = FlatStyle.Flat, TabStop = false, Tag = eb, Margin = Padding.Empty, Padding = Padding.Empty };
-                b.FlatAppearance.BorderSize = 0;
+                var b = new Button { Image = eb.Image, Width = eb.Width > 0 ? eb.Width : Math.Max(18, Height), Dock = DockStyle.Right,
+                    Enabled = eb.Enabled, TabStop = false, Tag = eb, Margin = Padding.Empty, Padding = Padding.Empty };
+                // Mono draws a button's text only where a whole line fits inside its border, which an editor's height doesn't leave: the caption is drawn on it.
+                b.Paint += (s, e) => TextRenderer.DrawText(e.Graphics, eb.DisplayText, b.Font, b.ClientRectangle, b.Enabled ? b.ForeColor : SystemColors.GrayText,
+                    TextFormatFlags.HorizontalCenter | TextFormatFlags.VerticalCenter);
                 b.Click += (s, e) => { if (!Properties.ReadOnly || Properties.TextEditStyle != TextEditStyles.Standard) PerformClick((EditorButton)((Button)s).Tag); };
                 buttons.Add(b); Controls.Add(b);
             }
@@ -292,10 +294,11 @@ namespace DevExpress.XtraEditors
             Combo.Enabled = !p.ReadOnly;
             LoadItems();
         }
+        /// <summary>The index of the item whose value is EditValue, or -1.</summary>
+        protected int ValueIndex() { for (int i = 0; i < Combo.Items.Count; i++) if (RepositoryItemLookUpEditBase.ValuesEqual(ItemValue(Combo.Items[i]), editValue)) return i; return -1; }
         protected override void UpdateInnerFromValue()
         {
-            int index = -1;
-            for (int i = 0; i < Combo.Items.Count; i++) if (RepositoryItemLookUpEditBase.ValuesEqual(ItemValue(Combo.Items[i]), editValue)) { index = i; break; }
+            int index = ValueIndex();
             if (Combo.SelectedIndex != index) Combo.SelectedIndex = index;
             if (index < 0 && Combo.DropDownStyle != ComboBoxStyle.DropDownList) Combo.Text = IsNull(editValue) ? "" : base.Properties.GetDisplayText(editValue);
         }
@@ -315,7 +318,8 @@ namespace DevExpress.XtraEditors
         protected override void ApplyProperties() { base.ApplyProperties(); Combo.MaxDropDownItems = Math.Max(1, Properties.DropDownRows); }
         public int SelectedIndex
         {
-            get => Combo.SelectedIndex;
+            // Mono's combo forgets its item at any key pressed in its box (Return that takes an item from the list, too) and keeps the text: the item is the value's.
+            get => Combo.SelectedIndex >= 0 ? Combo.SelectedIndex : ValueIndex();
             set { LoadItems(); Combo.SelectedIndex = value < -1 || value >= Combo.Items.Count ? -1 : value; if (value < 0) InnerChanged(null); }
         }
         public object SelectedItem
