@@ -83,6 +83,40 @@ Public Class xFEC500110Tests
             End Sub)
     End Sub
 
+    ''' <summary>F09: Enviar a Facturas Fijas copies the checked operation, with the date and periodicity answered, into the fixed invoices' book, and F18 lists it.</summary>
+    <Fact>
+    Public Sub CheckedOperationIsSentToTheFixedInvoices()
+        Dim Folio As Integer
+        Dim Serie As CLS_SerieInfo = SentOperation("FACTURAS", Folio)
+        Call New CLS_FacturasFijasBAL().VerifyFacturasFijas()
+        Dim Before As Integer = New CLS_FacturasFijasBAL().GetFacturasFijas(Nothing).Rows.Count
+        ' The date dialog keeps today; the periodicity is typed.
+        Using Answers As New xFEC840011Tests.ScreenAnswers(Sub(Dialog) If TypeOf Dialog Is LORVAVEX.MINETRA.WinForms.xEBR230013 Then Dialog.Controls.Find("QuestionsPanel", True).Single().Controls.OfType(Of DevExpress.XtraEditors.TextEdit)().Single().EditValue = "3")
+            xFEC501010Tests.WithSerieOfUser(Serie.Serie,
+                Sub()
+                    Using Screen As Form = FacturakStart.OpenScreen("xFEC500110")
+                        Screen.Show()
+                        Application.DoEvents()
+                        Dim Grid = CType(xFoliosTests.Part(Screen, "xtraGridComprasGenerarFiscales"), DevExpress.XtraGrid.GridControl)
+                        CType(xFoliosTests.Part(Screen, "bbtnActualizar"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Dim Selection = CType(xFEC840011Tests.Field(Screen, "Marcador"), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                        Selection.SelectRow(CType(Grid.DataSource, DataView).Cast(Of DataRowView)().ToList().IndexOf(xFEC501010Tests.Listed(Grid, Serie.Serie, Folio).Single()), True)
+                        xFEC840011Tests.Ribbon(Screen, "Enviar a Facturas Fijas").PerformClick()
+                    End Using
+                End Sub)
+            Assert.True(Answers.Texts.LastOrDefault() = "La prefactura fue autorizada.", String.Join("|", Answers.Texts))
+            Dim Sent As DataRow = New CLS_FacturasFijasBAL().GetFacturasFijas(Nothing).Select("", "NUM_DOC DESC").First()
+            Assert.Equal(Before + 1, New CLS_FacturasFijasBAL().GetFacturasFijas(Nothing).Rows.Count)
+            Assert.Equal({"XAXX010101000", "3", CStr(Today)}, {CStr(Sent("RFC")), CStr(Sent("Periodicidad")).Trim(), CStr(CDate(Sent("SiguienteFecha")).Date)})
+            Using Screen As New Forms.xRALVONEX
+                Screen.Show()
+                Application.DoEvents()
+                Dim View = CType(CType(Screen.Controls.Find("FacturaGridControl", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                Assert.Equal(116D, CDec(View.GetDataRow(Enumerable.Range(0, View.DataRowCount).Single(Function(h) CInt(View.GetDataRow(h)("NUM_DOC")) = CInt(Sent("NUM_DOC"))))("TotalaPagar")))
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>F11: Editar opens the checked operation of a credit-note series in the receipt editor, with its receiver and amount.</summary>
     <Fact>
     Public Sub EditarOpensTheCheckedCreditNoteInTheReceiptEditor()

@@ -20,7 +20,7 @@ Namespace BusinessLayer
                                                           "#IVA", "#Total", "UUID", "@FechaTimbrado", "Moneda", "#Paridad", "#OperationBookId", "#OperationId", "TipoRelacion", "#Monto", "#IsGenerated"}},
             {"HEC740007", {"#NumDocto", "@FechaAVigencia", "TipoExpedicion", "@FechaUltimaEdicion", "Folio", "FolioFactura", "@FechaFactura", "#MontoFactura", "#ImpuestoFactura",
                             "#RetencionFactura", "MonedaFactura", "TipoComprobanteFactura", "IdentificaFactura", "#CantidadPartidasFactura", "#ComprobanteCancelado",
-                            "@FechaOperacionComprobante", "Status", "@Fecha", "@FecVen", "PlazoCredito", "#PedidoFolio", "@ProcDate", "D:NumDeEmpleado",
+                            "@FechaOperacionComprobante", "Status", "@Fecha", "@FecVen", "PlazoCredito", "#PedidoFolio", "@ProcDate", "Periodicidad", "@SiguienteFecha", "D:NumDeEmpleado",
                             "D:ClaveProducto", "D:#Cantidad", "D:Medida", "D:Descripcion", "D:#ValorUnitario", "D:#Importe", "D:#IVA", "D:#Descuento", "D:ClaveProdServ",
                             "D:ClaveUnidad", "D:ObjetoImp", "D:Codigo"}},
             {"eProduct", {"Code", "Clave", "Descripcion", "Medida", "#ValorUnitario", "ClaveProdServ", "ClaveUnidad", "ObjetoImpuesto", "CveCtaContable", "#Recurrente",

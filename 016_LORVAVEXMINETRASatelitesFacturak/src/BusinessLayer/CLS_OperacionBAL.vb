@@ -102,7 +102,7 @@ Namespace BusinessLayer
             {"Receptor", "RazonSocial"}, {"Receptor.RazonSocial", "RazonSocial"}, {"Nombre_Cte", "RazonSocial"}, {"Num_Cte", "RFC"}, {"Total", "TotalaPagar"},
             {"Importe_MN", "TotalaPagar"}, {"Import_MN", "TOT_Importe"}, {"Proveedor", "RazonSocial"}, {"Identificacion", "RFC"},
             {"FechaComprobante", "FHA_ALTA"}, {"TotalComercial", "TOT_Importe"}, {"TotalImpuesto", "IVACalculado"},
-            {"Id", "NUM_DOC"}, {"SERIEFISCAL", "Serie"}, {"Serie_Fecha", "Serie"}}
+            {"Id", "NUM_DOC"}, {"SERIEFISCAL", "Serie"}, {"Serie_Fecha", "Serie"}, {"ordentrabajoId", "NUM_DOC"}, {"ComprobanteBookId", "BookId"}}
 
         ''' <summary>Reemplaza, en su lugar, la columna Nombre de la lista por una del tipo dado con el valor que Valor da a cada renglón.</summary>
         Private Shared Sub ConTipo(ByVal Lista As DataTable, ByVal Nombre As String, ByVal Tipo As Type, ByVal Valor As Func(Of DataRow, Object))
