@@ -13,10 +13,11 @@ Public Class xRALVONEXTests
         Return xFEC840011Tests.Document(New CLS_Book().GetBook(CLS_FacturasFijasBAL.BookName), Values)
     End Function
 
-    ''' <summary>F18: the fixed invoices show their date of issue; Observaciones opens the notes of the focused one, and the note written is stored on it.</summary>
+    ''' <summary>F18: the fixed invoices show their date of issue and their total by their exchange rate (the total alone where they have none); Observaciones opens the notes of the focused one, and the note written is stored on it.</summary>
     <Fact>
     Public Sub NoteWrittenOnTheFocusedFixedInvoiceIsStored()
-        Dim Number As Integer = FixedInvoice({"Status", "V-Vigente"})
+        Dim Number As Integer = FixedInvoice({"Status", "V-Vigente"}, {"TotalaPagar", 100D}, {"Paridad", 20D})
+        Dim InPesos As Integer = FixedInvoice({"Status", "V-Vigente"}, {"TotalaPagar", 50D})
         Dim Note As String = "Llamar al cliente " & Guid.NewGuid().ToString("N")
 
         Using Screen As New Forms.xRALVONEX, Answers As New xFEC840011Tests.ScreenAnswers(Sub(Dialog) Dialog.Controls.Find("NoteTextBox", True).Single().Text = Note)
@@ -25,6 +26,8 @@ Public Class xRALVONEXTests
             Dim View = CType(CType(Screen.Controls.Find("FacturaGridControl", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
             View.FocusedRowHandle = Enumerable.Range(0, View.DataRowCount).Single(Function(h) CInt(View.GetDataRow(h)("NUM_DOC")) = Number)
             Assert.Equal(Today, CDate(View.GetRowCellValue(View.FocusedRowHandle, "FechaEmision")).Date)
+            Assert.Equal(2000D, CDec(View.GetRowCellValue(View.FocusedRowHandle, "TotalMonedaNacional")))
+            Assert.Equal(50D, CDec(View.GetDataRow(Enumerable.Range(0, View.DataRowCount).Single(Function(h) CInt(View.GetDataRow(h)("NUM_DOC")) = InPesos))("TotalMonedaNacional")))
             xFEC840011Tests.Ribbon(Screen, "Observaciones").PerformClick()
         End Using
         Dim Saved As DataTable = New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject().ExecuteDatatable("SELECT Libro, Num_Doc FROM eBookNotas WHERE Nota = @Nota", New Hashtable From {{"@Nota", Note}})

@@ -58,6 +58,8 @@ Partial Public Class CLS_FacturasFijasBAL
         For i As Integer = 0 To NombresDeRejilla.GetUpperBound(0)
             If Facturas.Columns.Contains(NombresDeRejilla(i, 1)) AndAlso Not Facturas.Columns.Contains(NombresDeRejilla(i, 0)) Then Facturas.Columns.Add(NombresDeRejilla(i, 0), Facturas.Columns(NombresDeRejilla(i, 1)).DataType, "[" & NombresDeRejilla(i, 1) & "]")
         Next
+        ' El total en moneda nacional: el total por su tipo de cambio, 1 donde no lo tiene.
+        If Facturas.Columns.Contains("TotalaPagar") AndAlso Facturas.Columns.Contains("Paridad") AndAlso Not Facturas.Columns.Contains("TotalMonedaNacional") Then Facturas.Columns.Add("TotalMonedaNacional", GetType(Decimal), "[TotalaPagar] * IIF(ISNULL([Paridad], 0) = 0, 1, [Paridad])")
         Return Facturas
     End Function
 
