@@ -36,8 +36,8 @@ Public Module FacturakStart
     ''' <summary>
     ''' Loads the configuration from the program's .config (before any web-service client is made), signs in the user
     ''' of the command line (asking for one when none is given), loads the general configuration of the project and
-    ''' returns the screen of the option; Nothing when the sign-in is cancelled. A user of the command line that can't
-    ''' sign in throws.
+    ''' returns the screen of the option, which closes once it sets its DialogResult; Nothing when the sign-in is
+    ''' cancelled. A user of the command line that can't sign in throws.
     ''' </summary>
     Public Function Start(ByVal CommandLine As IList(Of String)) As Form
         Dim Arguments As String() = ReadArguments(CommandLine)
@@ -49,7 +49,19 @@ Public Module FacturakStart
             Throw New Exception("Usuario o contraseña incorrectos.")
         End If
         gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
-        Return OpenScreen(Arguments(2), Arguments.Skip(3).ToArray())
+        Return CloseOnDialogResult(OpenScreen(Arguments(2), Arguments.Skip(3).ToArray()))
+    End Function
+
+    ''' <summary>
+    ''' The screen, closed once it sets its DialogResult, as a dialog closes (xFEC130110's Aceptar sets it once saved; so
+    ''' does a button whose DialogResult is set): as the start's main window nothing else closes it, and the program ends
+    ''' with it. Checked each time the program is idle; a screen that sets none, or cancels its closing, stays open.
+    ''' </summary>
+    Private Function CloseOnDialogResult(ByVal Screen As Form) As Form
+        Dim Check As EventHandler = Sub() If Screen.DialogResult <> DialogResult.None Then Screen.Close()
+        AddHandler Application.Idle, Check
+        AddHandler Screen.Disposed, Sub() RemoveHandler Application.Idle, Check
+        Return Screen
     End Function
 
     ''' <summary>
