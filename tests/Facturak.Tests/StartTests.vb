@@ -16,13 +16,24 @@ Public Class StartTests
             Assert.Equal("admin", [GLOBAL].gUsuario.Login)
             Assert.True([GLOBAL].gUsuario.ID > 0)
             Assert.NotNull(gGeneralConfig)
-            List.Show()
-            Dim Item = CType(List.Controls.Find("Forms.xFEC140010", True).Single(), Button)
-            Assert.Contains("Configuración de empresas", Item.Text)
-            Item.PerformClick()
-            Using Opened As Form = Application.OpenForms.OfType(Of Forms.xFEC140010)().Single()
-                Opened.Close()
+            Assert.Contains("Configuración de empresas", CType(List.Controls.Find("Forms.xFEC140010", True).Single(), Button).Text)
+            ' Run by the program's loop: FC210010 opened from the list closes at Cerrar, which sets its DialogResult; the list stays.
+            Dim Opened As FC210010 = Nothing
+            Using Answers As New xFoliosTests.Answers, Bound As New Timer With {.Interval = 20000, .Enabled = True}, Watch As New Timer With {.Interval = 200, .Enabled = True}
+                AddHandler Bound.Tick, Sub() Bound.Enabled = False
+                AddHandler Watch.Tick, Sub()
+                                           If Opened Is Nothing Then
+                                               CType(List.Controls.Find("FC210010", True).Single(), Button).PerformClick()
+                                               Opened = Application.OpenForms.OfType(Of FC210010)().Single()
+                                               CType(xFoliosTests.Part(Opened, "btnClose"), Button).PerformClick()
+                                           ElseIf Opened.IsDisposed OrElse Not Bound.Enabled Then
+                                               Watch.Enabled = False
+                                               List.Close()
+                                           End If
+                                       End Sub
+                Application.Run(List)
             End Using
+            Assert.True(Opened.IsDisposed, "FC210010 stayed open after Cerrar")
         End Using
     End Sub
 

@@ -24,14 +24,17 @@ Public Class xFEC670010Tests
             Tabs.SelectedTabPage = Tabs.TabPages(Tabs.TabPages.Count - 1)
             Application.DoEvents()
             Dim Grabar = CType(GetType(xFEC670010).GetField("btnSave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), DevExpress.XtraBars.BarItem)
-            Dim Current As String = Version.Text
             Version.SelectedIndex = -1
             Grabar.PerformClick()
             Application.DoEvents()
             Assert.Contains("Debe indicar la versión del CFD.", Answers.Texts)
             Assert.Equal(Previous.CFDVersion, Configuration.GetGeneralConfig().CFDVersion)
-            Version.Text = Current
-            Above = CStr(Version.Properties.Items(Version.Properties.Items.IndexOf(Current) - 1))
+            ' From a version whose item above is another version (not No aplica) and not the stored one, so Grabar's is the one chosen.
+            Dim Items = Version.Properties.Items.Cast(Of String)().ToList()
+            Dim Value As Func(Of String, Object) = Function(Name) [Enum].Parse(GetType(CLS_GeneralConfigInfo.eCFDVersion), Name)
+            Dim Start As Integer = Enumerable.Range(2, Items.Count - 2).First(Function(i) Not Value(Items(i - 1)).Equals(Value(Items(i))) AndAlso Not Value(Items(i - 1)).Equals(Previous.CFDVersion))
+            Version.Text = Items(Start)
+            Above = Items(Start - 1)
             Dim Arrow As Drawing.Point = Version.PointToScreen(New Drawing.Point(Version.Width - 8, Version.Height \ 2))
             Dim Keys = Process.Start("sh", String.Format("-c ""sleep 1; xdotool mousemove {0} {1} click 1; sleep 1; xdotool key Up; sleep 0.5; xdotool key Return""", Arrow.X, Arrow.Y))
             Ends = Now.AddSeconds(20)

@@ -206,7 +206,7 @@ Partial Class xRALVONEX
         Me.FacturaGridView.CustomizationFormBounds = New System.Drawing.Rectangle(907, 461, 266, 208)
         Me.FacturaGridView.GridControl = Me.FacturaGridControl
         Me.FacturaGridView.GroupPanelText = "Agrupe por:"
-        Me.FacturaGridView.GroupSummary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Sum, "Total", Me.GridColumn9, "{0:n2}"), New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Sum, "TotalMonedaNacional", Me.GridColumn10, "{0:n2}"), New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Sum, "Subtotal", Me.GridColumn11, "{0:n2}"), New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Sum, "CveTran", Me.GridColumn3, "")})
+        Me.FacturaGridView.GroupSummary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Sum, "Total", Me.GridColumn9, "{0:n2}"), New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Sum, "Subtotal", Me.GridColumn10, "{0:n2}"), New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Sum, "TotalMonedaNacional", Me.GridColumn11, "{0:n2}"), New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Sum, "CveTran", Me.GridColumn3, "")})
         Me.FacturaGridView.Name = "FacturaGridView"
         Me.FacturaGridView.OptionsView.ShowFooter = True
         '
@@ -307,7 +307,7 @@ Partial Class xRALVONEX
         Me.GridColumn10.FieldName = "Subtotal"
         Me.GridColumn10.Name = "GridColumn17"
         Me.GridColumn10.OptionsColumn.ReadOnly = True
-        Me.GridColumn10.Summary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridColumnSummaryItem(DevExpress.Data.SummaryItemType.Sum, "TotalMonedaNacional", "{0:n2}")})
+        Me.GridColumn10.Summary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridColumnSummaryItem(DevExpress.Data.SummaryItemType.Sum, "Subtotal", "{0:n2}")})
         Me.GridColumn10.Visible = True
         Me.GridColumn10.Width = 70
         '
@@ -319,7 +319,7 @@ Partial Class xRALVONEX
         Me.GridColumn11.FieldName = "TotalMonedaNacional"
         Me.GridColumn11.Name = "GridColumn18"
         Me.GridColumn11.OptionsColumn.ReadOnly = True
-        Me.GridColumn11.Summary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridColumnSummaryItem(DevExpress.Data.SummaryItemType.Sum, "Subtotal", "{0:n2}")})
+        Me.GridColumn11.Summary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridColumnSummaryItem(DevExpress.Data.SummaryItemType.Sum, "TotalMonedaNacional", "{0:n2}")})
         Me.GridColumn11.Visible = True
         Me.GridColumn11.Width = 84
         '

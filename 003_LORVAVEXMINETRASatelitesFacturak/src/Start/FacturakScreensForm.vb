@@ -1,6 +1,6 @@
 ''' <summary>
 ''' "Más módulos de Facturación" (option 0): the list of Facturak's screens, each opening on click, with the message
-''' of the start above it when there is one.
+''' of the start above it when there is one. A screen opened from it closes once it sets its DialogResult; the list stays.
 ''' </summary>
 Public Class FacturakScreensForm
     Inherits Form
@@ -24,7 +24,7 @@ Public Class FacturakScreensForm
 
     Private Sub ScreenClicked(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            CreateScreen(CType(CType(sender, Button).Tag, Type)).Show()
+            CloseOnDialogResult(CreateScreen(CType(CType(sender, Button).Tag, Type))).Show()
         Catch ex As Exception
             MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try

@@ -54,10 +54,11 @@ Public Module FacturakStart
 
     ''' <summary>
     ''' The screen, closed once it sets its DialogResult, as a dialog closes (xFEC130110's Aceptar sets it once saved; so
-    ''' does a button whose DialogResult is set): as the start's main window nothing else closes it, and the program ends
-    ''' with it. Checked each time the program is idle; a screen that sets none, or cancels its closing, stays open.
+    ''' does a button whose DialogResult is set): as the start's main window, or shown from the list of screens, nothing
+    ''' else closes it; the start's main window ends the program. Checked each time the program is idle; a screen that
+    ''' sets none, or cancels its closing, stays open.
     ''' </summary>
-    Private Function CloseOnDialogResult(ByVal Screen As Form) As Form
+    Friend Function CloseOnDialogResult(ByVal Screen As Form) As Form
         Dim Check As EventHandler = Sub() If Screen.DialogResult <> DialogResult.None Then Screen.Close()
         AddHandler Application.Idle, Check
         AddHandler Screen.Disposed, Sub() RemoveHandler Application.Idle, Check
