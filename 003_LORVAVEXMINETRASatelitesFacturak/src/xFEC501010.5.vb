@@ -15,9 +15,14 @@ Partial Public Class xFEC501010
     Friend WithEvents mnu_operations_cancel_ As New BarButtonItem With {.Caption = "Cancelar operación"}
     Friend WithEvents mnu_change_operation_fecha_expedicion_method_ As New BarButtonItem With {.Caption = "Cambiar fecha de expedición"}
     Friend WithEvents Recepcion_pagos_ As New BarButtonItem With {.Caption = "Recepción de pagos"}
+    ''' <summary>The cancellation and the substitution of the checked operation's CFDI, which the designer gives no item.</summary>
+    Private ReadOnly mnu_cfdi_cancel_ As New BarButtonItem With {.Caption = "Cancelar CFDI"}
+    Private ReadOnly mnu_cfdi_substitution_ As New BarButtonItem With {.Caption = "Sustitución"}
 
     Private Sub AddOperationMenus(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        For Each Item As BarItem In {mnu_change_batch_serie_methods_, mnu_operations_cancel_, mnu_change_operation_fecha_expedicion_method_}
+        AddHandler mnu_cfdi_cancel_.ItemClick, AddressOf bbiCancelacion_ItemClick
+        AddHandler mnu_cfdi_substitution_.ItemClick, AddressOf bbiSustitucion_ItemClick
+        For Each Item As BarItem In {mnu_change_batch_serie_methods_, mnu_operations_cancel_, mnu_change_operation_fecha_expedicion_method_, mnu_cfdi_cancel_, mnu_cfdi_substitution_}
             RibbonControl.Items.Add(Item)
             RgOpcionesCFDI.ItemLinks.Add(Item)
         Next

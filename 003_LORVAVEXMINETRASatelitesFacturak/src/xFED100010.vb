@@ -23,7 +23,7 @@ Public Class xFED100010
             Cursor = Cursors.WaitCursor
             Dim Operacion As CLS_OperacionInfo = GetOperacion()
             Dim ComprobanteBAL As New CLS_ComprobanteBAL
-            Dim Comprobante As CLS_ComprobanteInfo = ComprobanteBAL.GetComprobante(New CLS_ComprobanteInfo With {.Id = Operacion.CfdId, .ComprobanteBookId = Operacion.CfdBookId})
+            Dim Comprobante As CLS_ComprobanteInfo = ComprobanteBAL.GetComprobante(Operacion.FolioSerie, Operacion.Id)
             If Comprobante Is Nothing OrElse String.IsNullOrEmpty(Comprobante.UUID) Then
                 MessageBox.Show("La operación no tiene un CFDI timbrado.", Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
             ElseIf ComprobanteBAL.CancelaComprobante(Comprobante, MotivoCancelacion, UUID, False) > 0 Then

@@ -67,6 +67,32 @@ Public Class xFEC501010Tests
             End Sub)
     End Sub
 
+    ''' <summary>F10: the cancellation of a checked operation's CFDI (xFED100010, on its series and number), with the reason chosen, cancels the stamped operation's CFDI in its book and at the PAC.</summary>
+    <Fact>
+    Public Sub CancelCancelsTheStampedOperationsCfdi()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("CFC", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        Dim Folio As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "Público en general"), New CLS_FieldValues("IsGenerated", 0),
+                                                                                                  New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE")},
+                                                  New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 1), New CLS_FieldValues("ValorUnitario", 100), New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("IVA", 16)}})
+        xFEC500010Tests.WithStamping(
+            Sub()
+                Dim Comprobante As CLS_ComprobanteInfo = New CLS_OperacionBAL().CreateCfdWithLorvavexLibrary2(New CLS_OperacionBAL().GetOperacion(Serie, Folio))
+                Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFED100010", "SerieName=CFC", "OperationID=" & Folio)
+                    Screen.Show()
+                    ' The reason's help leaves its key in the folio editor's Tag.
+                    CType(xFoliosTests.Part(Screen, "TextEdit2"), Control).Tag = "02"
+                    CType(xFoliosTests.Part(Screen, "CMDSustitucion"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Screen.Close()
+                    Assert.Equal({String.Format("Se canceló el CFDI {0}.", Comprobante.UUID)}, Answers.Texts)
+                End Using
+                Assert.True(New CLS_ComprobanteBAL().GetComprobante(Comprobante.UUID).IsCancelled)
+                Assert.Equal("Cancelado", CLS_ComprobanteBAL.GetCfdiStatus(Comprobante.EmisorRFC, Comprobante.ReceptorRfc, Comprobante.Total, Comprobante.UUID).Estado)
+            End Sub)
+    End Sub
+
     ''' <summary>F10: the catalogue update creates the comercio-exterior books and fills the SAT's fixed catalogues, each read through its help.</summary>
     <Fact>
     Public Sub CatalogueUpdateFillsTheComercioExteriorCatalogues()
