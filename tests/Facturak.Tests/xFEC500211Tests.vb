@@ -58,7 +58,28 @@ Public Class xFEC500211Tests
         Assert.Equal("Cliente del corte corregido", New CLS_OperacionBAL().GetOperacion(Serie, NumDoc).Receptor.RazonSocial.Trim())
     End Sub
 
-    ''' <summary>F06 opened on the operation NumDoc of the book BookId loads with no message and the receiver's name Shown, and saves the name Typed.</summary>
+    ''' <summary>F06: an operation typed in its series' book screen, a line and its customer, its lodging tax, tip and other charges left empty, is loaded with its line and saved.</summary>
+    <Fact>
+    Public Sub OperationTypedInItsBookIsEditedAndSaved()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("LIBH" & Guid.NewGuid().ToString("N").Substring(0, 3).ToUpper(), New CLS_TipoComprobanteBAL().GetTiposComprobante().First().Id)
+        Dim NumDoc As Integer
+        Using Screen As New LORVAVEX.MINETRA.WinForms.eBook.xEBC110014 With {.BookId = Serie.BookId, .OnlyOneDocument = True}
+            Screen.Show()
+            Application.DoEvents()
+            ' The line as the detail grid's new item row posts it.
+            Dim Lines = CType(CType(Screen.Controls.Find("DetailGridControl", True).Single(), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+            Dim Line As DataRow = Lines.NewRow()
+            Line("Cantidad") = 1D : Line("Descripcion") = "Hospedaje" : Line("ValorUnitario") = 1000D : Line("Importe") = 1000D
+            Lines.Rows.Add(Line)
+            xFEC840011Tests.Type(Screen, {"RFC", "XAXX010101000"}, {"RazonSocial", "Cliente del libro"})
+            NumDoc = Screen.DocumentNumber
+        End Using
+        EditAndSave(Serie.BookId, NumDoc, Serie.Serie, "Cliente del libro", "Cliente del libro corregido")
+        Assert.Equal("Cliente del libro corregido", New CLS_OperacionBAL().GetOperacion(Serie, NumDoc).Receptor.RazonSocial.Trim())
+    End Sub
+
+    ''' <summary>F06 opened on the operation NumDoc of the book BookId loads with no message, its lines and the receiver's name Shown, and saves the name Typed.</summary>
     Private Shared Sub EditAndSave(ByVal BookId As Integer, ByVal NumDoc As Integer, ByVal Serie As String, ByVal Shown As String, ByVal Typed As String)
         Using Screen As New xFEC500211 With {.OperationInfo = New CLS_OperacionInfo With {.BookId = BookId, .Id = NumDoc, .FolioSerie = Serie}}, Answers As New xFoliosTests.Answers
             Screen.Show()
@@ -66,6 +87,7 @@ Public Class xFEC500211Tests
             GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})
             Application.DoEvents()
             Assert.Equal("", String.Join("|", Answers.Texts))
+            Assert.NotEmpty(CType(xFoliosTests.Part(Screen, "GridControlDetalles").DataSource, DataTable).Rows)
             Assert.Equal(Shown, xFoliosTests.Part(Screen, "TextEditRazonSocial").Text)
             xFoliosTests.Part(Screen, "TextEditRazonSocial").Text = Typed
             xFoliosTests.Part(Screen, "SaveBarLargeButtonItem").PerformClick()

@@ -97,7 +97,7 @@ Public Class xFEC840011Tests
     End Function
 
     ''' <summary>Types the header values given in the book screen shown and saves them with its Guardar.</summary>
-    Private Shared Sub Type(ByVal Screen As Form, ByVal ParamArray Values()() As Object)
+    Friend Shared Sub Type(ByVal Screen As Form, ByVal ParamArray Values()() As Object)
         Dim Header As Control = Screen.Controls.Find("HeaderPanel", True).Single()
         For Each Value In Values
             Header.Controls(CStr(Value(0))).Controls.OfType(Of DevExpress.XtraEditors.BaseEdit)().Single().EditValue = Value(1)

@@ -131,16 +131,22 @@ Namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
         ''' </summary>
         Public Function CopyDocumentTo(ByVal BookId As Integer) As Integer
             Dim Target As New CLS_Book_Document(New CLS_Book() With {.ConnectionString = ConnectionString}.GetBook(BookId)) With {.ConnectionString = ConnectionString, .dtEnc = dtEnc.Copy(), .dtDet = dtDet?.Copy()}
-            ' A number left empty is copied as 0, as a document written with its values (an operation captured) holds it.
-            For Each Table In {Target.dtEnc, Target.dtDet}.Where(Function(t) t IsNot Nothing)
+            Target.SetEmptyNumbersToZero()
+            Return Target.Save()
+        End Function
+
+        ''' <summary>
+        ''' Sets the numbers left empty in the header and detail rows to 0, as a document written with its values (an operation captured) holds them.
+        ''' </summary>
+        Public Sub SetEmptyNumbersToZero()
+            For Each Table In {dtEnc, dtDet}.Where(Function(t) t IsNot Nothing)
                 For Each Column In Table.Columns.Cast(Of DataColumn).Where(Function(c) {GetType(Decimal), GetType(Double), GetType(Single)}.Contains(c.DataType))
                     For Each Row In Table.Rows.Cast(Of DataRow).Where(Function(r) r.RowState <> DataRowState.Deleted AndAlso IsDBNull(r(Column)))
                         Row(Column) = 0
                     Next
                 Next
             Next
-            Return Target.Save()
-        End Function
+        End Sub
 
     End Class
 

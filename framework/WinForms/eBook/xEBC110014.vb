@@ -94,6 +94,8 @@ Namespace LORVAVEX.MINETRA.WinForms.eBook
                 Next
                 Me.BindingContext(Me.BookDataset.dtEnc).EndCurrentEdit()
                 Me.DetailGridView.UpdateCurrentRow()
+                ' The numbers left empty are written as 0, as a copy of the document holds them.
+                Me.BookDataset.SetEmptyNumbersToZero()
                 ' A document read is updated; a new one is written with the book's next number.
                 If Me.DocumentNumber > 0 Then
                     Me.BookDataset.Update()
