@@ -271,8 +271,14 @@ Public Class xFEC540011Tests
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Payments = New CLS_SerieBAL().GetSeriesPAG().Rows.Cast(Of DataRow)().Select(Function(r) r(CLS_Serie.Columns.Serie).ToString()).ToList()
         Dim Seen = New CLS_ComprobanteBAL().GetComprobantesEmitidosTable(Now.Year, Now.Month)
-        Dim Name = If(Seen?.Rows.Cast(Of DataRow)().Select(Function(r) r("FolioSeries").ToString()).FirstOrDefault(Function(x) x <> "" AndAlso Not Payments.Contains(x)), "EMI")
-        Dim Serie = If(New CLS_SerieBAL().GetSeriesBySerie(Name), FC210010Tests.OperationsSerie(Name, New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id))
+        Dim Facturas As Integer = New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id
+        ' A seen series of invoices with its operations book (another test's series of notes or tickets would refuse the payment).
+        Dim Invoices As Func(Of String, Boolean) = Function(x)
+                                                       Dim Known As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(x)
+                                                       Return Known IsNot Nothing AndAlso Known.OperationType = Facturas AndAlso Known.BookId > 0
+                                                   End Function
+        Dim Name = If(Seen?.Rows.Cast(Of DataRow)().Select(Function(r) r("FolioSeries").ToString()).FirstOrDefault(Function(x) x <> "" AndAlso Not Payments.Contains(x) AndAlso Invoices(x)), "EMI")
+        Dim Serie = If(New CLS_SerieBAL().GetSeriesBySerie(Name), FC210010Tests.OperationsSerie(Name, Facturas))
         Return Enumerable.Range(1, 2).Select(
             Function(i)
                 Dim Uuid = Guid.NewGuid().ToString().ToUpperInvariant()
