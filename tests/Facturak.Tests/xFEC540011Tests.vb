@@ -273,12 +273,10 @@ Public Class xFEC540011Tests
         Dim Seen = New CLS_ComprobanteBAL().GetComprobantesEmitidosTable(Now.Year, Now.Month)
         Dim Facturas As Integer = New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id
         ' A seen series of invoices with its operations book (another test's series of notes or tickets would refuse the payment).
-        Dim Invoices As Func(Of String, Boolean) = Function(x)
-                                                       Dim Known As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(x)
-                                                       Return Known IsNot Nothing AndAlso Known.OperationType = Facturas AndAlso Known.BookId > 0
-                                                   End Function
-        Dim Name = If(Seen?.Rows.Cast(Of DataRow)().Select(Function(r) r("FolioSeries").ToString()).FirstOrDefault(Function(x) x <> "" AndAlso Not Payments.Contains(x) AndAlso Invoices(x)), "EMI")
-        Dim Serie = If(New CLS_SerieBAL().GetSeriesBySerie(Name), FC210010Tests.OperationsSerie(Name, Facturas))
+        Dim Serie = If(Seen?.Rows.Cast(Of DataRow)().Select(Function(r) r("FolioSeries").ToString()).Where(Function(x) x <> "" AndAlso Not Payments.Contains(x)).Distinct().
+                           Select(Function(x) New CLS_SerieBAL().GetSeriesBySerie(x)).FirstOrDefault(Function(s) s IsNot Nothing AndAlso s.OperationType = Facturas AndAlso s.BookId > 0),
+                       If(New CLS_SerieBAL().GetSeriesBySerie("EMI"), FC210010Tests.OperationsSerie("EMI", Facturas)))
+        Dim Name = Serie.Serie
         Return Enumerable.Range(1, 2).Select(
             Function(i)
                 Dim Uuid = Guid.NewGuid().ToString().ToUpperInvariant()
