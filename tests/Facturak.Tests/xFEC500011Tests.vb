@@ -43,4 +43,28 @@ Public Class xFEC500011Tests
             End Sub)
     End Sub
 
+    ''' <summary>F02: "Cancelar venta" on a checked pending operation with no CFDI, with the reason chosen, cancels the sale: it leaves its book, and a second try on its row finds it cancelled.</summary>
+    <Fact>
+    Public Sub CancelarVentaCancelsTheCheckedSale()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("VTA", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        Dim Operacion As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("IsGenerated", 0)}, Nothing)
+        xFEC501010Tests.WithSerieOfUser("VTA",
+            Sub()
+                Using Answers = xFEC501010Tests.CancelDialogAnswers("03"), Screen As Form = FacturakStart.OpenScreen("xFEC500011")
+                    Screen.Show()
+                    Dim Listed = CType(CType(xFoliosTests.Part(Screen, "grdOperaciones"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()
+                    Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Selection.SelectRow(Listed.FindIndex(Function(r) CStr(r("Serie")) = "VTA" AndAlso CInt(r("IDCFDI")) = Operacion), True)
+                    CType(xFoliosTests.Part(Screen, "miDeleteOperacion"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.Equal(String.Format("Se canceló la venta {0} de la serie VTA.", Operacion), Answers.Texts.Single())
+                    Assert.Null(New CLS_OperacionBAL().GetOperacion(Serie, Operacion))
+                    CType(xFoliosTests.Part(Screen, "miDeleteOperacion"), DevExpress.XtraBars.BarItem).PerformClick()
+                    Assert.EndsWith("ya esta cancelada.", Answers.Texts.Last())
+                End Using
+            End Sub)
+    End Sub
+
 End Class

@@ -67,29 +67,72 @@ Public Class xFEC501010Tests
             End Sub)
     End Sub
 
-    ''' <summary>F10: the cancellation of a checked operation's CFDI (xFED100010, on its series and number), with the reason chosen, cancels the stamped operation's CFDI in its book and at the PAC.</summary>
+    ''' <summary>Answers the cancellation dialog (Forms.xFEC830010) as its user does, with reason Motivo (the key its help leaves in the folio editor's Tag) and its button; and each message.</summary>
+    Friend Shared Function CancelDialogAnswers(ByVal Motivo As String) As xFEC840011Tests.ScreenAnswers
+        Dim Answers As xFEC840011Tests.ScreenAnswers = Nothing
+        Answers = New xFEC840011Tests.ScreenAnswers(Sub(Dialog)
+                                                         Answers.Known.Add(Dialog)
+                                                         CType(xFoliosTests.Part(Dialog, "TextEdit2"), Control).Tag = Motivo
+                                                         Dialog.BeginInvoke(Sub() CType(xFoliosTests.Part(Dialog, "CMDSustitucion"), DevExpress.XtraBars.BarItem).PerformClick())
+                                                     End Sub)
+        Return Answers
+    End Function
+
+    ''' <summary>
+    ''' F10: the cancellation of an operation's CFDI (xFED100010, from the start) cancels the stamped operation's CFDI in its book and at the PAC; back on the list as the
+    ''' monitor leaves it, F10's "Cancelar CFDI" on its checked row answers that the CFDI is already cancelled and sends nothing; stamped again, its new CFDI is the one
+    ''' cancelled; the CFDI of a receiver who must accept stays in process, and the message says so.
+    ''' </summary>
     <Fact>
-    Public Sub CancelCancelsTheStampedOperationsCfdi()
+    Public Sub CancelTakesTheOperationsLiveCfdi()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("CFC", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
-        Dim Folio As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "Público en general"), New CLS_FieldValues("IsGenerated", 0),
-                                                                                                  New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE")},
-                                                  New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 1), New CLS_FieldValues("ValorUnitario", 100), New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("IVA", 16)}})
+        Dim Operation = Function(Receptor As CLS_FieldValues(), Valor As Decimal) Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues)(Receptor) From {New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE")},
+                                                        New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 1), New CLS_FieldValues("ValorUnitario", Valor), New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("IVA", 16)}})
+        Dim Folio As Integer = Operation({New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "Público en general")}, 100)
+        Dim Aceptante As Integer = Operation({New CLS_FieldValues("RFC", "URE180429TM6"), New CLS_FieldValues("RazonSocial", "UNIVERSIDAD ROBOTICA ESPAÑOLA"), New CLS_FieldValues("CodigoPostal", "86991"),
+                                              New CLS_FieldValues("RegimenFiscalReceptor", "601"), New CLS_FieldValues("UsoCFDI", "G03")}, 2000)
+        Dim Operaciones As New CLS_OperacionBAL
+        Dim Cancel = Function(Numero As Integer) As List(Of String)
+                         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFED100010", "SerieName=CFC", "OperationID=" & Numero)
+                             Screen.Show()
+                             CType(xFoliosTests.Part(Screen, "TextEdit2"), Control).Tag = "02"
+                             CType(xFoliosTests.Part(Screen, "CMDSustitucion"), DevExpress.XtraBars.BarItem).PerformClick()
+                             Screen.Close()
+                             Return Answers.Texts
+                         End Using
+                     End Function
         xFEC500010Tests.WithStamping(
             Sub()
-                Dim Comprobante As CLS_ComprobanteInfo = New CLS_OperacionBAL().CreateCfdWithLorvavexLibrary2(New CLS_OperacionBAL().GetOperacion(Serie, Folio))
-                Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFED100010", "SerieName=CFC", "OperationID=" & Folio)
-                    Screen.Show()
-                    ' The reason's help leaves its key in the folio editor's Tag.
-                    CType(xFoliosTests.Part(Screen, "TextEdit2"), Control).Tag = "02"
-                    CType(xFoliosTests.Part(Screen, "CMDSustitucion"), DevExpress.XtraBars.BarItem).PerformClick()
-                    Screen.Close()
-                    Assert.Equal({String.Format("Se canceló el CFDI {0}.", Comprobante.UUID)}, Answers.Texts)
-                End Using
-                Assert.True(New CLS_ComprobanteBAL().GetComprobante(Comprobante.UUID).IsCancelled)
-                Assert.Equal("Cancelado", CLS_ComprobanteBAL.GetCfdiStatus(Comprobante.EmisorRFC, Comprobante.ReceptorRfc, Comprobante.Total, Comprobante.UUID).Estado)
+                Dim First As CLS_ComprobanteInfo = Operaciones.CreateCfdWithLorvavexLibrary2(Operaciones.GetOperacion(Serie, Folio))
+                Assert.Equal({String.Format("Se canceló el CFDI {0}.", First.UUID)}, Cancel(Folio))
+                Dim Cancelled As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante(First.UUID)
+                Assert.True(Cancelled.IsCancelled)
+                Assert.Equal("Cancelado", CLS_ComprobanteBAL.GetCfdiStatus(First.EmisorRFC, First.ReceptorRfc, First.Total, First.UUID).Estado)
+                ' Back on the pending lists, with its cancelled CFDI, as the monitor leaves it.
+                Call New CLS_OperacionDAO().UpdateStatusCanceladoCFDI(Operaciones.GetOperacion(Serie, Folio))
+                WithSerieOfUser("CFC",
+                    Sub()
+                        Using Answers = CancelDialogAnswers("02"), Screen As Form = FacturakStart.OpenScreen("xFEC501010")
+                            Screen.Show()
+                            Application.DoEvents()
+                            Dim Grid = CType(xFoliosTests.Part(Screen, "GridControl"), DevExpress.XtraGrid.GridControl)
+                            Dim Selection = CType(Screen.GetType().GetField("ga", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                            Selection.SelectRow(CType(Grid.DataSource, DataView).Cast(Of DataRowView)().ToList().IndexOf(Listed(Grid, "CFC", Folio).Single()), True)
+                            xFEC840011Tests.Ribbon(Screen, "Cancelar CFDI").PerformClick()
+                            Assert.Equal({String.Format("El CFDI {0} ya está cancelado.", First.UUID)}, Answers.Texts)
+                        End Using
+                    End Sub)
+                Assert.Equal(Cancelled.AcuseCancelado, New CLS_ComprobanteBAL().GetComprobante(First.UUID).AcuseCancelado)
+                Dim Again As CLS_ComprobanteInfo = Operaciones.CreateCfdWithLorvavexLibrary2(Operaciones.GetOperacion(Serie, Folio))
+                Assert.Equal({String.Format("Se canceló el CFDI {0}.", Again.UUID)}, Cancel(Folio))
+                Assert.True(New CLS_ComprobanteBAL().GetComprobante(Again.UUID).IsCancelled)
+                Dim Waiting As CLS_ComprobanteInfo = Operaciones.CreateCfdWithLorvavexLibrary2(Operaciones.GetOperacion(Serie, Aceptante))
+                Assert.Equal({String.Format("Se solicitó la cancelación del CFDI {0}; queda en proceso hasta que el receptor la acepte.", Waiting.UUID)}, Cancel(Aceptante))
+                Assert.False(New CLS_ComprobanteBAL().GetComprobante(Waiting.UUID).IsCancelled)
+                Assert.Equal("En proceso", CLS_ComprobanteBAL.GetCfdiStatus(Waiting.EmisorRFC, Waiting.ReceptorRfc, Waiting.Total, Waiting.UUID).EstatusCancelacion)
             End Sub)
     End Sub
 
