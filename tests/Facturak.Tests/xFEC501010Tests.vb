@@ -133,6 +133,10 @@ Public Class xFEC501010Tests
                 Assert.Equal({String.Format("Se solicitó la cancelación del CFDI {0}; queda en proceso hasta que el receptor la acepte.", Waiting.UUID)}, Cancel(Aceptante))
                 Assert.False(New CLS_ComprobanteBAL().GetComprobante(Waiting.UUID).IsCancelled)
                 Assert.Equal("En proceso", CLS_ComprobanteBAL.GetCfdiStatus(Waiting.EmisorRFC, Waiting.ReceptorRfc, Waiting.Total, Waiting.UUID).EstatusCancelacion)
+                ' Its request waits for the receiver in eFactCancelacion: it goes with the test, as F62's list (InvoiceListForm) repeats each waiting request for each pair of books that another one names.
+                Dim Request As New CLS_Book_Document(New CLS_Book().GetBook(CLS_FacturasCancelacion_BAL.BookName))
+                Request.SetNumDocto(New CLS_FacturasCancelacion_BAL().GetCancelacionInfo(Waiting.UUID).Id)
+                Request.Delete()
             End Sub)
     End Sub
 
