@@ -6,13 +6,19 @@ Partial Public Class xFEC540112
     ''' The parts' names for the rows checked in the list and for the invoice routines point at the ones the screen builds;
     ''' the designer's grid shows the list's columns (its columns carry no field name) beside the check marks, its period editors and load button get
     ''' their captions, and each of the screen's actions gets a captioned item in an actions group, as the designer's items
-    ''' carry no caption, name or handler; the refresh that the sales policy clicks (BarBtnRefresh) lists the month again.
+    ''' carry no caption, name or handler; the refresh that the sales policy clicks (BarBtnRefresh) lists the month again, as does
+    ''' the one that the cancel clicks (btnRefreshInvoice) while it still holds the screen's events.
     ''' </summary>
     Private Sub JoinActions()
         Da = mCheckMarks : grdCheckMarks = mCheckMarks : _selectionManager = mCheckMarks
         Fa = New CLS_Invoices : Invoices = Fa
         ' The preview and the posting read the list's grid under the names of the designer's second half.
         GridSuccessfulOrders = GridControl1 : GridView_Masters = GridView1
+        btnRefreshInvoice = New DevExpress.XtraEditors.SimpleButton
+        AddHandler btnRefreshInvoice.Click, Sub(sender, e)
+                                                bEnableEvents = True
+                                                LoadData_Click(sender, e)
+                                            End Sub
         Dim Columnas As New List(Of (Columna As DevExpress.XtraGrid.Columns.GridColumn, Campo As String, Titulo As String)) From {
             (GridColumn12, "FolioSeries", "Serie"), (GridColumn13, "FolioNumber", "Folio"), (GridColumn14, "UUID", "Folio fiscal"),
             (GridColumn15, "ReceptorName", "Cliente"), (GridColumn16, "ReceptorRFC", "RFC"), (GridColumn17, "Moneda", "Moneda"),

@@ -78,6 +78,17 @@ Public Class xFEC501010Tests
         Return Answers
     End Function
 
+    ''' <summary>The general public, and a receiver whose cancellations above 1,000 wait for its acceptance, as an operation names them.</summary>
+    Friend Shared ReadOnly Publico As CLS_FieldValues() = {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "Público en general")}
+    Friend Shared ReadOnly Receptor As CLS_FieldValues() = {New CLS_FieldValues("RFC", "URE180429TM6"), New CLS_FieldValues("RazonSocial", "UNIVERSIDAD ROBOTICA ESPAÑOLA"), New CLS_FieldValues("CodigoPostal", "86991"),
+                                                            New CLS_FieldValues("RegimenFiscalReceptor", "601"), New CLS_FieldValues("UsoCFDI", "G03")}
+
+    ''' <summary>A pending operation of the series, of one service of Valor plus IVA, paid at once, to the receiver Fields name.</summary>
+    Friend Shared Function Operation(ByVal Serie As CLS_SerieInfo, ByVal Valor As Decimal, ByVal ParamArray Fields As CLS_FieldValues()) As Integer
+        Return Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues)(Fields) From {New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE")},
+                                      New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 1), New CLS_FieldValues("ValorUnitario", Valor), New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("IVA", 16)}})
+    End Function
+
     ''' <summary>
     ''' F10: the cancellation of an operation's CFDI (xFED100010, from the start) cancels the stamped operation's CFDI in its book and at the PAC; back on the list as the
     ''' monitor leaves it, F10's "Cancelar CFDI" on its checked row answers that the CFDI is already cancelled and sends nothing; stamped again, its new CFDI is the one
@@ -89,11 +100,8 @@ Public Class xFEC501010Tests
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("CFC", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
-        Dim Operation = Function(Receptor As CLS_FieldValues(), Valor As Decimal) Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues)(Receptor) From {New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("numIVA", 16), New CLS_FieldValues("FormadePago", "01"), New CLS_FieldValues("MetododePago", "PUE")},
-                                                        New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 1), New CLS_FieldValues("ValorUnitario", Valor), New CLS_FieldValues("Descripcion", "Servicio"), New CLS_FieldValues("IVA", 16)}})
-        Dim Folio As Integer = Operation({New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("RazonSocial", "Público en general")}, 100)
-        Dim Aceptante As Integer = Operation({New CLS_FieldValues("RFC", "URE180429TM6"), New CLS_FieldValues("RazonSocial", "UNIVERSIDAD ROBOTICA ESPAÑOLA"), New CLS_FieldValues("CodigoPostal", "86991"),
-                                              New CLS_FieldValues("RegimenFiscalReceptor", "601"), New CLS_FieldValues("UsoCFDI", "G03")}, 2000)
+        Dim Folio As Integer = Operation(Serie, 100, Publico)
+        Dim Aceptante As Integer = Operation(Serie, 2000, Receptor)
         Dim Operaciones As New CLS_OperacionBAL
         Dim Cancel = Function(Numero As Integer) As List(Of String)
                          Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFED100010", "SerieName=CFC", "OperationID=" & Numero)
@@ -121,8 +129,11 @@ Public Class xFEC501010Tests
                             Dim Grid = CType(xFoliosTests.Part(Screen, "GridControl"), DevExpress.XtraGrid.GridControl)
                             Dim Selection = CType(Screen.GetType().GetField("ga", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
                             Selection.SelectRow(CType(Grid.DataSource, DataView).Cast(Of DataRowView)().ToList().IndexOf(Listed(Grid, "CFC", Folio).Single()), True)
+                            Dim Cancelado As String = String.Format("El CFDI {0} ya está cancelado.", First.UUID)
                             xFEC840011Tests.Ribbon(Screen, "Cancelar CFDI").PerformClick()
-                            Assert.Equal({String.Format("El CFDI {0} ya está cancelado.", First.UUID)}, Answers.Texts)
+                            Assert.Equal({Cancelado}, Answers.Texts)
+                            xFEC840011Tests.Ribbon(Screen, "Sustitución").PerformClick()
+                            Assert.Equal({Cancelado, Cancelado}, Answers.Texts)
                         End Using
                     End Sub)
                 Assert.Equal(Cancelled.AcuseCancelado, New CLS_ComprobanteBAL().GetComprobante(First.UUID).AcuseCancelado)
@@ -133,10 +144,6 @@ Public Class xFEC501010Tests
                 Assert.Equal({String.Format("Se solicitó la cancelación del CFDI {0}; queda en proceso hasta que el receptor la acepte.", Waiting.UUID)}, Cancel(Aceptante))
                 Assert.False(New CLS_ComprobanteBAL().GetComprobante(Waiting.UUID).IsCancelled)
                 Assert.Equal("En proceso", CLS_ComprobanteBAL.GetCfdiStatus(Waiting.EmisorRFC, Waiting.ReceptorRfc, Waiting.Total, Waiting.UUID).EstatusCancelacion)
-                ' Its request waits for the receiver in eFactCancelacion: it goes with the test, as F62's list (InvoiceListForm) repeats each waiting request for each pair of books that another one names.
-                Dim Request As New CLS_Book_Document(New CLS_Book().GetBook(CLS_FacturasCancelacion_BAL.BookName))
-                Request.SetNumDocto(New CLS_FacturasCancelacion_BAL().GetCancelacionInfo(Waiting.UUID).Id)
-                Request.Delete()
             End Sub)
     End Sub
 

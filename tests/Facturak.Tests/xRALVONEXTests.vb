@@ -13,7 +13,7 @@ Public Class xRALVONEXTests
         Return xFEC840011Tests.Document(New CLS_Book().GetBook(CLS_FacturasFijasBAL.BookName), Values)
     End Function
 
-    ''' <summary>F18: the fixed invoices show their date of issue and their total by their exchange rate (the total alone where they have none), summed in the Total and Subtotal columns' footers; Observaciones opens the notes of the focused one, and the note written is stored on it.</summary>
+    ''' <summary>F18: the fixed invoices show their date of issue and their total by their exchange rate (the total alone where they have none), summed in the Total and Subtotal columns' footers and group footers; Observaciones opens the notes of the focused one, and the note written is stored on it.</summary>
     <Fact>
     Public Sub NoteWrittenOnTheFocusedFixedInvoiceIsStored()
         Dim Number As Integer = FixedInvoice({"Status", "V-Vigente"}, {"TotalaPagar", 100D}, {"TOT_Importe", 80D}, {"Paridad", 20D})
@@ -30,6 +30,7 @@ Public Class xRALVONEXTests
             Assert.Equal(50D, CDec(View.GetDataRow(Enumerable.Range(0, View.DataRowCount).Single(Function(h) CInt(View.GetDataRow(h)("NUM_DOC")) = InPesos))("TotalMonedaNacional")))
             For Each Total In {View.Columns.ColumnByFieldName("TotalMonedaNacional"), View.Columns.ColumnByFieldName("Subtotal")}
                 Assert.Equal(Enumerable.Range(0, View.DataRowCount).Sum(Function(h) If(TypeOf View.GetRowCellValue(h, Total) Is Decimal, CDec(View.GetRowCellValue(h, Total)), 0D)), CDec(Total.Summary(0).SummaryValue))
+                Assert.Equal(Total.FieldName, View.GroupSummary.Cast(Of DevExpress.XtraGrid.GridGroupSummaryItem)().Single(Function(s) s.ShowInGroupColumnFooter Is Total).FieldName)
             Next
             xFEC840011Tests.Ribbon(Screen, "Observaciones").PerformClick()
         End Using

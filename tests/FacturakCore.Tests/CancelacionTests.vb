@@ -30,4 +30,17 @@ Public Class CancelacionTests
         Assert.Empty(bal.GetCancelacionesPendientes(CLS_FacturasCancelacion_Info.eTipoCancelacion.Proveedor, False).Select(String.Format("UUID = '{0}'", uuid)))
     End Sub
 
+    ''' <summary>Una solicitud nueva no toma el número de una que el libro borró (su número hecho negativo).</summary>
+    <Fact>
+    Public Sub UnaSolicitudNuevaNoTomaElNumeroDeUnaBorrada()
+        Dim bal As New CLS_FacturasCancelacion_BAL With {.ConnectionString = m_Connection}
+        Dim nueva = Function() bal.Save(New CLS_FacturasCancelacion_Info With {.UUID = Guid.NewGuid().ToString().ToUpper()})
+        Dim borrada As Integer = nueva()
+        Dim documento As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book_Document(
+            New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_Book With {.ConnectionString = m_Connection}.GetBook(CLS_FacturasCancelacion_BAL.BookName)) With {.ConnectionString = m_Connection}
+        documento.SetNumDocto(borrada)
+        documento.Delete()
+        Assert.True(nueva() > borrada)
+    End Sub
+
 End Class

@@ -198,7 +198,7 @@ Public Class InvoiceListForm
                                          "inner Join {2} on {2}.NUM_DOC = {0}.OperacionId " & _
                                          "where {0}.NUM_DOC > 0 and {0}.Tipo = 0", dbENC221, dbENC156, dbENC206)
 
-                dtPendientesRespuesta.Merge(PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sCommand, ConnectionString), False, MissingSchemaAction.Add)
+                dtPendientesRespuesta.Merge(getSolicitudesDeLibros(sCommand, dbENC221, Libros), False, MissingSchemaAction.Add)
             Next
 
             Return dtPendientesRespuesta
@@ -227,7 +227,7 @@ Public Class InvoiceListForm
                                          "inner Join {2} on {2}.NUM_DOC = {0}.OperacionId " & _
                                          "where {0}.NUM_DOC > 0 and {0}.Tipo = 1", dbENC221, dbENC156, dbENC206)
 
-                dtPendientesRespuesta.Merge(PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sCommand, ConnectionString), False, MissingSchemaAction.Add)
+                dtPendientesRespuesta.Merge(getSolicitudesDeLibros(sCommand, dbENC221, Libros), False, MissingSchemaAction.Add)
             Next
 
             Return dtPendientesRespuesta
@@ -254,7 +254,7 @@ Public Class InvoiceListForm
                                          "inner Join {1} on {1}.NUM_DOC = {0}.ComprobanteId " &
                                          "where {0}.NUM_DOC > 0 and {1}.NUM_DOC = '{2}'", dbENC221, dbENC156, ComprobanteID)
 
-                dtAcuseCancelado.Merge(PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sCommand, ConnectionString), False, MissingSchemaAction.Add)
+                dtAcuseCancelado.Merge(getSolicitudesDeLibros(sCommand, dbENC221, Libros), False, MissingSchemaAction.Add)
             Next
 
             If dtAcuseCancelado IsNot Nothing And dtAcuseCancelado.Rows.Count > 0 Then
@@ -285,6 +285,13 @@ Public Class InvoiceListForm
     Private Function getLibrosSolicitudes(ByVal dbENC221 As String) As DataTable
         Return PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(String.Format("select distinct ComprobanteBookId, OperacionBookId from {0} " &
                                                                             "where NUM_DOC > 0 and ComprobanteBookId > 0 and OperacionBookId > 0", dbENC221), ConnectionString)
+    End Function
+
+    ''' <summary>The rows of the list's query (Consulta, on the requests' table dbENC221) of the requests of one pair of books (Libros) alone.</summary>
+    Private Function getSolicitudesDeLibros(ByVal Consulta As String, ByVal dbENC221 As String, ByVal Libros As DataRow) As DataTable
+        Return New CoreFoundation.eBook.DataLayer.CLS_BaseDataObject With {.ConnectionString = ConnectionString}.ExecuteDatatable(
+            String.Format("{0} and {1}.ComprobanteBookId = @ComprobanteBookId and {1}.OperacionBookId = @OperacionBookId", Consulta, dbENC221),
+            New Hashtable From {{"@ComprobanteBookId", Libros("ComprobanteBookId")}, {"@OperacionBookId", Libros("OperacionBookId")}})
     End Function
 
     Public Function getVerifyUUID(ByVal UUID As String)

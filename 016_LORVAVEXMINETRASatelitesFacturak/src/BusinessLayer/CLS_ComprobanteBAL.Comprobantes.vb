@@ -118,8 +118,12 @@ Namespace BusinessLayer
             Return Nothing
         End Function
 
-        ''' <summary>Marca el comprobante como cancelado en su libro (y en el SAT cuando ya lo está allí). Devuelve los renglones cambiados.</summary>
+        ''' <summary>
+        ''' Marca el comprobante como cancelado en su libro (y en el SAT cuando ya lo está allí), y deja dicho en CanceloDocumento
+        ''' si quedó cancelado. Devuelve los renglones cambiados.
+        ''' </summary>
         Public Function CancelaComprobante(ByVal Info As CLS_ComprobanteInfo, ByVal EsPago As Boolean, ByVal Motivo As Object, ByVal EnviarAlSAT As Boolean, Optional ByVal UUIDSustitucion As String = Nothing) As Integer
+            SetCanceloDocumento(Info IsNot Nothing AndAlso Info.IsCancelled)
             If Info Is Nothing Then Return 0
             If EnviarAlSAT Then
                 Dim certificado As CLS_CertificadoInfo = New CLS_CertificadoBAL With {.ConnectionString = ConnectionString}.GetCertificadoActivo(Now)
@@ -132,6 +136,7 @@ Namespace BusinessLayer
             End If
             Info.IsCancelled = True
             If Info.CancelledOn = Date.MinValue Then Info.CancelledOn = Now
+            SetCanceloDocumento(True)
             Return DAO().UpdateStatusComprobante(Info)
         End Function
 

@@ -28,12 +28,12 @@ Namespace BusinessLayer
             End Get
         End Property
 
-        ''' <summary>Estatus de la cancelación ante el SAT.</summary>
+        ''' <summary>Estatus de la cancelación ante el SAT; EnProceso y EnProcesoCancelacion son sinónimos.</summary>
         Public Enum eEstatusCancelacion
             Ninguno = 0
             NE = 1
             EnProceso = 2
-            EnProcesoCancelacion = 3
+            EnProcesoCancelacion = 2
             Cancelado = 4
             CanceladoSinAceptacion = 5
             CanceladoConAceptacion = 6

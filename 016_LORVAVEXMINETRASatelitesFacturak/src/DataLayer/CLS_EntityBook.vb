@@ -96,8 +96,8 @@ Namespace DataLayer
                 Execute(ConnectionString, String.Format("update {0} set {1}{2}ULTIMOUSR = @p{3} where NUM_DOC = @p{4}", table, sets, If(sets = "", "", ", "), names.Count, names.Count + 1), values.ToArray())
                 Return Id
             End If
-            ' Documents deleted by the eBook framework stay in the book under numbers of zero or less.
-            If Id <= 0 Then Id = CInt(Scalar(ConnectionString, String.Format("select isnull(max(NUM_DOC), 0) + 1 from {0} where NUM_DOC > 0", table)))
+            ' Documents deleted by the eBook framework stay in the book under their numbers made negative; new numbers follow those too.
+            If Id <= 0 Then Id = CInt(Scalar(ConnectionString, String.Format("select isnull(max(abs(NUM_DOC)), 0) + 1 from {0}", table)))
             Dim columns As String = String.Join("", names.Select(Function(n) n & ", "))
             Dim marks As String = String.Join("", names.Select(Function(n, i) String.Format("@p{0}, ", i)))
             values.Add(user) : values.Add(Id)

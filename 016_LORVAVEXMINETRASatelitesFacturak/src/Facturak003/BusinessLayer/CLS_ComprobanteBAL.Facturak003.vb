@@ -217,9 +217,10 @@ Namespace BusinessLayer
 
         ''' <summary>
         ''' Cancela otra vez ante el SAT el comprobante, con el motivo y el UUID que lo sustituye, y lo marca cancelado en su
-        ''' libro. Devuelve los renglones cambiados.
+        ''' libro; CanceloDocumento dice si quedó cancelado. Devuelve los renglones cambiados.
         ''' </summary>
         Public Function CancelaCFDIRetry(ByVal Info As CLS_ComprobanteInfo, ByVal Motivo As String, ByVal FolioSustitucion As String, ByVal EsPago As Boolean) As Integer
+            SetCanceloDocumento(Info IsNot Nothing AndAlso Info.IsCancelled)
             If Info Is Nothing Then Return 0
             Dim certificado As CLS_CertificadoInfo = New CLS_CertificadoBAL With {.ConnectionString = ConnectionString}.GetCertificadoActivo(Now)
             If certificado Is Nothing Then Throw New Exception("No existen CERTIFICADOS vigentes para cancelar el comprobante.")
@@ -230,6 +231,7 @@ Namespace BusinessLayer
             If EnProceso(Info, respuesta, credenciales) Then Return DAO().UpdateStatusComprobante(Info)
             Info.IsCancelled = True
             If Info.CancelledOn = Date.MinValue Then Info.CancelledOn = Now
+            SetCanceloDocumento(True)
             Return DAO().UpdateStatusComprobante(Info)
         End Function
 
