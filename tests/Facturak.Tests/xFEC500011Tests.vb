@@ -43,7 +43,7 @@ Public Class xFEC500011Tests
             End Sub)
     End Sub
 
-    ''' <summary>F02: "Cancelar venta" on a checked pending operation with no CFDI, with the reason chosen, cancels the sale: it leaves its book, and a second try on its row finds it cancelled.</summary>
+    ''' <summary>F02: "Cancelar venta" on a checked pending operation with no CFDI, with the reason chosen, cancels the sale: its number is made negative in its book (the book's delete), and a second try on its row finds it cancelled.</summary>
     <Fact>
     Public Sub CancelarVentaCancelsTheCheckedSale()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

@@ -44,6 +44,14 @@ Namespace BusinessLayer
             Return True
         End Function
 
+        ''' <summary>Marca el comprobante cancelado en su libro (desde ahora, si no tenía fecha) y lo deja dicho en CanceloDocumento. Devuelve los renglones cambiados.</summary>
+        Private Function MarcaCancelado(ByVal Info As CLS_ComprobanteInfo) As Integer
+            Info.IsCancelled = True
+            If Info.CancelledOn = Date.MinValue Then Info.CancelledOn = Now
+            SetCanceloDocumento(True)
+            Return DAO().UpdateStatusComprobante(Info)
+        End Function
+
     End Class
 
 End Namespace

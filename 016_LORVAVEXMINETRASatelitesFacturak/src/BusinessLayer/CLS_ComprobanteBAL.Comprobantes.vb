@@ -134,10 +134,7 @@ Namespace BusinessLayer
                     If(Motivo Is Nothing, "02", Motivo.ToString()), UUIDSustitucion, certificado.KeyFileBytes, certificado.Password)
                 If EnProceso(Info, respuesta, credenciales) Then Return DAO().UpdateStatusComprobante(Info)
             End If
-            Info.IsCancelled = True
-            If Info.CancelledOn = Date.MinValue Then Info.CancelledOn = Now
-            SetCanceloDocumento(True)
-            Return DAO().UpdateStatusComprobante(Info)
+            Return MarcaCancelado(Info)
         End Function
 
         Public Function CancelaComprobante(ByVal Info As CLS_ComprobanteInfo, ByVal EnviarAlSAT As Boolean) As Integer

@@ -44,13 +44,11 @@ Namespace BusinessLayer
             If String.IsNullOrWhiteSpace(Info.Email) Then Return 0
             Dim xml As String = IO.Path.Combine(TempPath, GetComprobanteOutputFileName(Info) & ".xml")
             IO.File.WriteAllText(xml, If(Info.CFDXML, ""))
-            Dim cuerpo As String = New EntityObjects.CLS_MailTemplateInfo().GetDefaultEmailBody2012.
-                Replace("[FolioSeries]", Info.FolioSeries).Replace("[FolioNumber]", Info.FolioNumber).Replace("[InvoiceDate]", Info.InvoiceDate.ToString("dd/MM/yyyy")).Replace("[Total]", Info.Total.ToString("N2"))
-            Dim asunto As String = String.Format("Comprobante fiscal {0}-{1}", Info.FolioSeries, Info.FolioNumber)
-            If EsSolicitudCancelacion Then
-                asunto = String.Format("Solicitud de cancelación del comprobante fiscal {0}-{1}", Info.FolioSeries, Info.FolioNumber)
-                cuerpo = String.Format("<p>Se solicitó la cancelación del comprobante fiscal {0}-{1} (UUID {2}); queda en espera de su aceptación.</p>", Info.FolioSeries, Info.FolioNumber, Info.UUID)
-            End If
+            Dim asunto As String = String.Format(If(EsSolicitudCancelacion, "Solicitud de cancelación del comprobante fiscal {0}-{1}", "Comprobante fiscal {0}-{1}"), Info.FolioSeries, Info.FolioNumber)
+            Dim cuerpo As String = If(EsSolicitudCancelacion,
+                String.Format("<p>Se solicitó la cancelación del comprobante fiscal {0}-{1} (UUID {2}); queda en espera de su aceptación.</p>", Info.FolioSeries, Info.FolioNumber, Info.UUID),
+                New EntityObjects.CLS_MailTemplateInfo().GetDefaultEmailBody2012.
+                Replace("[FolioSeries]", Info.FolioSeries).Replace("[FolioNumber]", Info.FolioNumber).Replace("[InvoiceDate]", Info.InvoiceDate.ToString("dd/MM/yyyy")).Replace("[Total]", Info.Total.ToString("N2")))
             If Not LORVAVEX.PROCNASA.BusinessLayer.CLS_Email.SendEmailMessage(Config.SmtpServer, Config.SmtpPort, Config.SmtpLogin, Config.SmtpPass, Config.SmtpLogin, "Facturak",
                                                                              Info.Email.Split({";"c, ","c}, StringSplitOptions.RemoveEmptyEntries), asunto,
                                                                              cuerpo, False, True, {xml, Pdf}.Where(Function(f) Not String.IsNullOrEmpty(f)), Config.SmtpSSL) Then Return 0

@@ -229,10 +229,7 @@ Namespace BusinessLayer
                 gGeneralConfig IsNot Nothing AndAlso gGeneralConfig.CFDIEnProduccion, credenciales.Username, credenciales.Password, Info.EmisorRFC, Info.UUID,
                 If(String.IsNullOrEmpty(Motivo), "02", Motivo), If(String.IsNullOrWhiteSpace(FolioSustitucion), Nothing, FolioSustitucion.Trim()), certificado.KeyFileBytes, certificado.Password)
             If EnProceso(Info, respuesta, credenciales) Then Return DAO().UpdateStatusComprobante(Info)
-            Info.IsCancelled = True
-            If Info.CancelledOn = Date.MinValue Then Info.CancelledOn = Now
-            SetCanceloDocumento(True)
-            Return DAO().UpdateStatusComprobante(Info)
+            Return MarcaCancelado(Info)
         End Function
 
         ''' <summary>
