@@ -175,10 +175,13 @@ Partial Public Class CLS_OperacionDAO
         Return Execute(Me.ConnectionString, String.Format("update {0} set {1} where NUM_DOC = @p0", header, String.Join(", ", sets)), OperacionInfo.Id)
     End Function
 
-    ''' <summary>Da de baja la operación: su número queda negativo, como se dan de baja los documentos de un libro.</summary>
+    ''' <summary>Da de baja la operación: su número queda negativo en su encabezado y sus renglones, como se dan de baja los documentos de un libro.</summary>
     Public Function Delete(ByVal BookId As Integer, ByVal NumDoc As Integer) As Integer
-        Dim header As String = New CLS_MAESTRA With {.ConnectionString = Me.ConnectionString}.GetHeaderTableName(BookId)
+        Dim maestra As New CLS_MAESTRA With {.ConnectionString = Me.ConnectionString}
+        Dim header As String = maestra.GetHeaderTableName(BookId)
         If String.IsNullOrEmpty(header) Then Return 0
+        Dim detail As String = maestra.GetDetailTableName(BookId)
+        If Not String.IsNullOrEmpty(detail) Then Execute(Me.ConnectionString, String.Format("update {0} set NUM_DOC = -NUM_DOC where NUM_DOC = @p0", detail), NumDoc)
         Return Execute(Me.ConnectionString, String.Format("update {0} set NUM_DOC = -NUM_DOC where NUM_DOC = @p0", header), NumDoc)
     End Function
 

@@ -43,14 +43,14 @@ Public Class xFEC500011Tests
             End Sub)
     End Sub
 
-    ''' <summary>F02: "Cancelar venta" on a checked pending operation with no CFDI, with the reason chosen, cancels the sale: its number is made negative in its book (the book's delete), and a second try on its row finds it cancelled.</summary>
+    ''' <summary>F02: "Cancelar venta" on a checked pending operation with no CFDI, with the reason chosen, cancels the sale: its number is made negative in its book, on its header and its lines (the book's delete), and a second try on its row finds it cancelled.</summary>
     <Fact>
     Public Sub CancelarVentaCancelsTheCheckedSale()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("VTA", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
-        Dim Operacion As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("IsGenerated", 0)}, Nothing)
+        Dim Operacion As Integer = xFEC501010Tests.Operation(Serie, 100, xFEC501010Tests.Publico)
         xFEC501010Tests.WithSerieOfUser("VTA",
             Sub()
                 Using Answers = xFEC501010Tests.CancelDialogAnswers("03"), Screen As Form = FacturakStart.OpenScreen("xFEC500011")
@@ -61,6 +61,11 @@ Public Class xFEC500011Tests
                     CType(xFoliosTests.Part(Screen, "miDeleteOperacion"), DevExpress.XtraBars.BarItem).PerformClick()
                     Assert.Equal(String.Format("Se canceló la venta {0} de la serie VTA.", Operacion), Answers.Texts.Single())
                     Assert.Null(New CLS_OperacionBAL().GetOperacion(Serie, Operacion))
+                    Dim Venta As New CLS_Book_Document(New CLS_Book().GetBook(Serie.BookId))
+                    Venta.SetNumDocto(-Operacion)
+                    Assert.Equal({1, 1}, {Venta.dtEnc.Rows.Count, Venta.dtDet.Rows.Count})
+                    Venta.SetNumDocto(Operacion)
+                    Assert.Equal({0, 0}, {Venta.dtEnc.Rows.Count, Venta.dtDet.Rows.Count})
                     CType(xFoliosTests.Part(Screen, "miDeleteOperacion"), DevExpress.XtraBars.BarItem).PerformClick()
                     Assert.EndsWith("ya esta cancelada.", Answers.Texts.Last())
                 End Using
