@@ -175,14 +175,11 @@ Partial Public Class CLS_OperacionDAO
         Return Execute(Me.ConnectionString, String.Format("update {0} set {1} where NUM_DOC = @p0", header, String.Join(", ", sets)), OperacionInfo.Id)
     End Function
 
-    ''' <summary>Da de baja la operación: su número queda negativo en su encabezado y sus renglones, como se dan de baja los documentos de un libro.</summary>
+    ''' <summary>Da de baja la operación como se dan de baja los documentos de un libro (CLS_Book_Document.Delete): su número queda negativo en su encabezado y sus renglones.</summary>
     Public Function Delete(ByVal BookId As Integer, ByVal NumDoc As Integer) As Integer
-        Dim maestra As New CLS_MAESTRA With {.ConnectionString = Me.ConnectionString}
-        Dim header As String = maestra.GetHeaderTableName(BookId)
-        If String.IsNullOrEmpty(header) Then Return 0
-        Dim detail As String = maestra.GetDetailTableName(BookId)
-        If Not String.IsNullOrEmpty(detail) Then Execute(Me.ConnectionString, String.Format("update {0} set NUM_DOC = -NUM_DOC where NUM_DOC = @p0", detail), NumDoc)
-        Return Execute(Me.ConnectionString, String.Format("update {0} set NUM_DOC = -NUM_DOC where NUM_DOC = @p0", header), NumDoc)
+        Dim book As CLS_BookInfo = New CLS_Book With {.ConnectionString = Me.ConnectionString}.GetBook(BookId)
+        If book Is Nothing OrElse String.IsNullOrEmpty(book.HeaderTableName) Then Return 0
+        Return New CLS_Book_Document(book) With {.ConnectionString = Me.ConnectionString, .NumDocto = NumDoc}.Delete()
     End Function
 
 End Class

@@ -75,38 +75,51 @@ Public Class CLS_Interface2GuardataTests
     <Fact>
     Public Sub CheckedInvoicesAreSentFromTheIssuedList()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        WithGuardataProject(False,
+            Sub()
+                xFEC540011Tests.OnStamped(
+                    Sub(Invoices)
+                        xFEC540011Tests.OnChecked(Invoices.Take(1), Sub(Box) Return, Sub(Screen, Answers) xFEC540011Tests.Click(Screen, "Cancelar"))
+                        xFEC540011Tests.OnChecked(Invoices, Nothing,
+                            Sub(Screen, Answers)
+                                ' The user clicks a row of the list: the current record.
+                                CType(xFoliosTests.Part(Screen, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView).FocusedRowHandle = 1
+                                xFEC540011Tests.Click(Screen, "Enviar a Guardata")
+                                Assert.True(Answers.Texts.Count = 2 AndAlso Answers.Texts.Last().Contains("Fueron enviados 2 comprobantes"), String.Join("|", Answers.Texts))
+                            End Sub)
+                        xFEC540011Tests.OnChecked(Invoices, Nothing,
+                            Sub(Screen, Answers)
+                                xFEC540011Tests.Click(Screen, "Verificar estatus SAT")
+                                Assert.Contains("Comprobantes Cancelados: 1", Answers.Texts.Single())
+                            End Sub)
+                        Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", Invoices(0).UUID).IsCancelledInGuardata)
+                        Assert.False(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", Invoices(1).UUID).IsCancelledInGuardata)
+                        Dim Guardata As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
+                        For Each Invoice In Invoices
+                            Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", Invoice.UUID).IsInGuardata)
+                            Dim Maestra = New Business.CLS_gMaestraBAL With {.ConnectionString = Guardata}.GetEntityObjectsByUUID(Invoice.UUID)
+                            Assert.Equal(CDec(Invoice.Iva), CDec(SqlTable(Guardata, "gTraslados", Maestra.Id).Rows.Cast(Of DataRow)().Single()("Importe")))
+                        Next
+                    End Sub)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Runs Action with the general configuration's Guardata project the installation's first project and its automatic sending Automatico, as the
+    ''' administrator writes them in the configuration book; the configuration as it was afterwards.
+    ''' </summary>
+    Friend Shared Sub WithGuardataProject(ByVal Automatico As Boolean, ByVal Action As Action)
         Dim Configuration As New CLS_GeneralConfigBAL
         Dim Config = Configuration.GetGeneralConfig()
-        Dim Before As Integer = Config.IdGuardataProject
+        Dim Proyecto As Integer = Config.IdGuardataProject, Envio As Boolean = Config.IsAutomaticSending2Guardata
         Config.IdGuardataProject = New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_Project().DeserializeProjects().First().Id
+        Config.IsAutomaticSending2Guardata = Automatico
         Configuration.Save(Config)
         Try
-            xFEC540011Tests.OnStamped(
-                Sub(Invoices)
-                    xFEC540011Tests.OnChecked(Invoices.Take(1), Sub(Box) Return, Sub(Screen, Answers) xFEC540011Tests.Click(Screen, "Cancelar"))
-                    xFEC540011Tests.OnChecked(Invoices, Nothing,
-                        Sub(Screen, Answers)
-                            ' The user clicks a row of the list: the current record.
-                            CType(xFoliosTests.Part(Screen, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView).FocusedRowHandle = 1
-                            xFEC540011Tests.Click(Screen, "Enviar a Guardata")
-                            Assert.True(Answers.Texts.Count = 2 AndAlso Answers.Texts.Last().Contains("Fueron enviados 2 comprobantes"), String.Join("|", Answers.Texts))
-                        End Sub)
-                    xFEC540011Tests.OnChecked(Invoices, Nothing,
-                        Sub(Screen, Answers)
-                            xFEC540011Tests.Click(Screen, "Verificar estatus SAT")
-                            Assert.Contains("Comprobantes Cancelados: 1", Answers.Texts.Single())
-                        End Sub)
-                    Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", Invoices(0).UUID).IsCancelledInGuardata)
-                    Assert.False(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", Invoices(1).UUID).IsCancelledInGuardata)
-                    Dim Guardata As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
-                    For Each Invoice In Invoices
-                        Assert.True(New Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore().GetComprobanteInfo("Facturak", Invoice.UUID).IsInGuardata)
-                        Dim Maestra = New Business.CLS_gMaestraBAL With {.ConnectionString = Guardata}.GetEntityObjectsByUUID(Invoice.UUID)
-                        Assert.Equal(CDec(Invoice.Iva), CDec(SqlTable(Guardata, "gTraslados", Maestra.Id).Rows.Cast(Of DataRow)().Single()("Importe")))
-                    Next
-                End Sub)
+            Action()
         Finally
-            Config.IdGuardataProject = Before
+            Config.IdGuardataProject = Proyecto
+            Config.IsAutomaticSending2Guardata = Envio
             Configuration.Save(Config)
         End Try
     End Sub

@@ -197,51 +197,42 @@ Public Class xFEC540112Tests
         Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("CRE", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
         Dim Correo As String = Guid.NewGuid().ToString("N").Substring(0, 8) & "@example.com"
         Dim Folios = {xFEC501010Tests.Operation(Serie, 100, xFEC501010Tests.Publico), xFEC501010Tests.Operation(Serie, 2000, xFEC501010Tests.Receptor.Append(New CLS_FieldValues("Email", Correo)).ToArray())}
-        Dim Configuration As New CLS_GeneralConfigBAL
-        Dim Config = Configuration.GetGeneralConfig()
-        Dim Proyecto As Integer = Config.IdGuardataProject, Automatico As Boolean = Config.IsAutomaticSending2Guardata
-        Config.IdGuardataProject = New LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_Project().DeserializeProjects().First().Id
-        Config.IsAutomaticSending2Guardata = True
-        Configuration.Save(Config)
-        Try
-            xFEC500010Tests.WithStamping(
-                Sub()
-                    Dim Operaciones As New CLS_OperacionBAL
-                    Dim Issued = Folios.Select(Function(f) Operaciones.CreateCfdWithLorvavexLibrary2(Operaciones.GetOperacion(Serie, f))).ToList()
-                    Using Answers = xFEC501010Tests.CancelDialogAnswers("02"), Screen As Form = FacturakStart.OpenScreen("xFEC540112")
-                        Screen.Show()
-                        CType(Member(Screen, "SimpleButton1"), Button).PerformClick()
-                        Dim Grid = CType(Member(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl)
-                        Dim Selection = CType(Screen.GetType().GetField("mCheckMarks", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                        Dim Row = Function(c As CLS_ComprobanteInfo) CType(Grid.DataSource, DataTable).Rows.Cast(Of DataRow)().Single(Function(r) r("UUID").ToString() = c.UUID)
-                        Dim Cancel = Sub(c As CLS_ComprobanteInfo)
-                                         Selection.SelectRow(CType(Grid.DataSource, DataTable).Rows.IndexOf(Row(c)), True)
-                                         xFEC840011Tests.Ribbon(Screen, "Cancelar").PerformClick()
-                                     End Sub
-                        Dim Shown = Grid.DataSource
-                        Cancel(Issued(0))
-                        Assert.Equal("No se logró marcar la factura como cancelada en la base de datos", Answers.Texts.Last())
-                        Assert.True(New Business.CLS_gMaestraBAL With {.ConnectionString = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString}.GetEntityObjectsByUUID(Issued(0).UUID).Cancelado)
-                        Assert.NotSame(Shown, Grid.DataSource)
-                        Assert.True(CBool(Row(Issued(0))("isCancelled")))
-                        Cancel(Issued(1))
-                        Assert.Equal(String.Format("Se envió al receptor la solicitud de cancelación del comprobante {0}-{1}.", Issued(1).FolioSeries, Issued(1).FolioNumber), Answers.Texts.Last())
-                        Assert.False(New CLS_Invoices().GetSeCancelo())
-                        Cancel(Issued(1))
-                        Assert.Equal(String.Format("El comprobante {0}-{1} ya tiene una solicitud de cancelación en proceso.", Issued(1).FolioSeries, Issued(1).FolioNumber), Answers.Texts.Last())
-                        Assert.Equal(2, Answers.Known.OfType(Of Forms.xFEC830010)().Count())
-                    End Using
-                    Dim Mail As String = Assert.Single(xFEP150010Tests.MailTo(Correo))
-                    Dim Cuerpo As String = Text.Encoding.UTF8.GetString(Convert.FromBase64String(Mail.Split({"base64"}, StringSplitOptions.None)(1).Split("-"c)(0)))
-                    Assert.StartsWith("<p>Se solicitó la cancelación del comprobante fiscal", Cuerpo)
-                    Assert.Contains(Issued(1).UUID, Cuerpo)
-                    Assert.False(New CLS_ComprobanteBAL().GetComprobante(Issued(1).UUID).IsSent)
-                End Sub)
-        Finally
-            Config.IdGuardataProject = Proyecto
-            Config.IsAutomaticSending2Guardata = Automatico
-            Configuration.Save(Config)
-        End Try
+        CLS_Interface2GuardataTests.WithGuardataProject(True,
+            Sub()
+                xFEC500010Tests.WithStamping(
+                    Sub()
+                        Dim Operaciones As New CLS_OperacionBAL
+                        Dim Issued = Folios.Select(Function(f) Operaciones.CreateCfdWithLorvavexLibrary2(Operaciones.GetOperacion(Serie, f))).ToList()
+                        Using Answers = xFEC501010Tests.CancelDialogAnswers("02"), Screen As Form = FacturakStart.OpenScreen("xFEC540112")
+                            Screen.Show()
+                            CType(Member(Screen, "SimpleButton1"), Button).PerformClick()
+                            Dim Grid = CType(Member(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl)
+                            Dim Selection = CType(Screen.GetType().GetField("mCheckMarks", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                            Dim Row = Function(c As CLS_ComprobanteInfo) CType(Grid.DataSource, DataTable).Rows.Cast(Of DataRow)().Single(Function(r) r("UUID").ToString() = c.UUID)
+                            Dim Cancel = Sub(c As CLS_ComprobanteInfo)
+                                             Selection.SelectRow(CType(Grid.DataSource, DataTable).Rows.IndexOf(Row(c)), True)
+                                             xFEC840011Tests.Ribbon(Screen, "Cancelar").PerformClick()
+                                         End Sub
+                            Dim Shown = Grid.DataSource
+                            Cancel(Issued(0))
+                            Assert.Equal("No se logró marcar la factura como cancelada en la base de datos", Answers.Texts.Last())
+                            Assert.True(New Business.CLS_gMaestraBAL With {.ConnectionString = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString}.GetEntityObjectsByUUID(Issued(0).UUID).Cancelado)
+                            Assert.NotSame(Shown, Grid.DataSource)
+                            Assert.True(CBool(Row(Issued(0))("isCancelled")))
+                            Cancel(Issued(1))
+                            Assert.Equal(String.Format("Se envió al receptor la solicitud de cancelación del comprobante {0}-{1}.", Issued(1).FolioSeries, Issued(1).FolioNumber), Answers.Texts.Last())
+                            Assert.False(New CLS_Invoices().GetSeCancelo())
+                            Cancel(Issued(1))
+                            Assert.Equal(String.Format("El comprobante {0}-{1} ya tiene una solicitud de cancelación en proceso.", Issued(1).FolioSeries, Issued(1).FolioNumber), Answers.Texts.Last())
+                            Assert.Equal(2, Answers.Known.OfType(Of Forms.xFEC830010)().Count())
+                        End Using
+                        Dim Mail As String = Assert.Single(xFEP150010Tests.MailTo(Correo))
+                        Dim Cuerpo As String = Text.Encoding.UTF8.GetString(Convert.FromBase64String(Mail.Split({"base64"}, StringSplitOptions.None)(1).Split("-"c)(0)))
+                        Assert.StartsWith("<p>Se solicitó la cancelación del comprobante fiscal", Cuerpo)
+                        Assert.Contains(Issued(1).UUID, Cuerpo)
+                        Assert.False(New CLS_ComprobanteBAL().GetComprobante(Issued(1).UUID).IsSent)
+                    End Sub)
+            End Sub)
     End Sub
 
 End Class
