@@ -106,7 +106,7 @@ Public Class CLS_Interface2GuardataTests
 
     ''' <summary>
     ''' Runs Action with the general configuration's Guardata project the installation's first project and its automatic sending Automatico, as the
-    ''' administrator writes them in the configuration book; the configuration as it was afterwards.
+    ''' administrator writes them in the configuration book; the configuration as it was afterwards, in the book and loaded in the program.
     ''' </summary>
     Friend Shared Sub WithGuardataProject(ByVal Automatico As Boolean, ByVal Action As Action)
         Dim Configuration As New CLS_GeneralConfigBAL
@@ -121,6 +121,7 @@ Public Class CLS_Interface2GuardataTests
             Config.IdGuardataProject = Proyecto
             Config.IsAutomaticSending2Guardata = Envio
             Configuration.Save(Config)
+            gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
         End Try
     End Sub
 

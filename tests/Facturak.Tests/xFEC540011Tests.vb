@@ -32,39 +32,45 @@ Public Class xFEC540011Tests
     ''' <summary>
     ''' F25/F39: Cancelar, with the reason given in its dialog, cancels the checked invoice at the PAC and marks it cancelled in its book;
     ''' two checked are refused. The reason 01 chosen in the dialog's help asks for the substitute's folio fiscal and goes with it.
+    ''' With automatic sending to Guardata, the cancel marks it cancelled in the Guardata project too, with no error on the list's row.
     ''' </summary>
     <Fact>
     Public Sub CancelCancelsTheCheckedInvoiceAtThePac()
-        OnStamped(
-            Sub(Issued)
-                Dim Shown As New List(Of Form)
-                Dim Refusals As New List(Of String)
-                Dim Reason = Sub(Box As Form)
-                                 Shown.Add(Box)
-                                 ' The user clicks the reason, picks 01 in the help, accepts without the folio, then types it.
-                                 Using Help As New xFEC840011Tests.ScreenAnswers(Sub(Lookup) CType(Lookup.GetType().GetField("FilterTextBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Lookup), TextBox).Text = "01")
-                                     GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(xFoliosTests.Part(Box, "TextEdit1"), {EventArgs.Empty})
-                                     Refusals.Add("Folio " & CType(xFoliosTests.Part(Box, "TextEdit2"), Control).Enabled)
+        CLS_Interface2GuardataTests.WithGuardataProject(True,
+            Sub()
+                OnStamped(
+                    Sub(Issued)
+                    Dim Shown As New List(Of Form)
+                    Dim Refusals As New List(Of String)
+                    Dim Reason = Sub(Box As Form)
+                                     Shown.Add(Box)
+                                     ' The user clicks the reason, picks 01 in the help, accepts without the folio, then types it.
+                                     Using Help As New xFEC840011Tests.ScreenAnswers(Sub(Lookup) CType(Lookup.GetType().GetField("FilterTextBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Lookup), TextBox).Text = "01")
+                                         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(xFoliosTests.Part(Box, "TextEdit1"), {EventArgs.Empty})
+                                         Refusals.Add("Folio " & CType(xFoliosTests.Part(Box, "TextEdit2"), Control).Enabled)
+                                         CType(xFoliosTests.Part(Box, "CMDSustitucion"), DevExpress.XtraBars.BarItem).PerformClick()
+                                         Refusals.AddRange(Help.Texts)
+                                     End Using
+                                     CType(xFoliosTests.Part(Box, "TextEdit2"), Control).Text = Issued(1).UUID
                                      CType(xFoliosTests.Part(Box, "CMDSustitucion"), DevExpress.XtraBars.BarItem).PerformClick()
-                                     Refusals.AddRange(Help.Texts)
-                                 End Using
-                                 CType(xFoliosTests.Part(Box, "TextEdit2"), Control).Text = Issued(1).UUID
-                                 CType(xFoliosTests.Part(Box, "CMDSustitucion"), DevExpress.XtraBars.BarItem).PerformClick()
-                             End Sub
-                OnChecked(Issued, Reason,
-                    Sub(Screen, Answers)
-                        Click(Screen, "Cancelar")
-                        Assert.Contains("Solo se puede cancelar un comprobante a la vez", Answers.Texts.Single())
-                        Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                        Selection.SelectRow(Listed(Screen).Rows.IndexOf(Row(Screen, Issued(0))), True)
-                        Click(Screen, "Cancelar")
-                        Assert.IsType(Of Forms.xFEC830010)(Shown.Single())
-                        Assert.True(Refusals.Count = 2 AndAlso Refusals(0) = "Folio True" AndAlso Refusals(1).Contains("Se debe escribir el Folio Fiscal del Sustituto"), String.Join("|", Refusals))
-                        Assert.True(New CLS_ComprobanteBAL().GetComprobante(Issued(0).UUID).IsCancelled, String.Join("|", Answers.Texts))
-                    End Sub)
-                Dim Cancelled = New CLS_ComprobanteBAL().GetComprobante(Issued(0).UUID)
-                Assert.Equal("Cancelado", CLS_ComprobanteBAL.GetCfdiStatus(Cancelled.EmisorRFC, Cancelled.ReceptorRfc, Cancelled.Total, Cancelled.UUID).Estado)
-                Assert.Equal("Vigente", CLS_ComprobanteBAL.GetCfdiStatus(Issued(1).EmisorRFC, Issued(1).ReceptorRfc, Issued(1).Total, Issued(1).UUID).Estado)
+                                 End Sub
+                    OnChecked(Issued, Reason,
+                        Sub(Screen, Answers)
+                            Click(Screen, "Cancelar")
+                            Assert.Contains("Solo se puede cancelar un comprobante a la vez", Answers.Texts.Single())
+                            Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                            Selection.SelectRow(Listed(Screen).Rows.IndexOf(Row(Screen, Issued(0))), True)
+                            Click(Screen, "Cancelar")
+                            Assert.IsType(Of Forms.xFEC830010)(Shown.Single())
+                            Assert.True(Refusals.Count = 2 AndAlso Refusals(0) = "Folio True" AndAlso Refusals(1).Contains("Se debe escribir el Folio Fiscal del Sustituto"), String.Join("|", Refusals))
+                            Assert.True(New CLS_ComprobanteBAL().GetComprobante(Issued(0).UUID).IsCancelled, String.Join("|", Answers.Texts))
+                            Assert.DoesNotContain("Cannot set Guardata.", Answers.Texts)
+                        End Sub)
+                    Dim Cancelled = New CLS_ComprobanteBAL().GetComprobante(Issued(0).UUID)
+                    Assert.Equal("Cancelado", CLS_ComprobanteBAL.GetCfdiStatus(Cancelled.EmisorRFC, Cancelled.ReceptorRfc, Cancelled.Total, Cancelled.UUID).Estado)
+                    Assert.Equal("Vigente", CLS_ComprobanteBAL.GetCfdiStatus(Issued(1).EmisorRFC, Issued(1).ReceptorRfc, Issued(1).Total, Issued(1).UUID).Estado)
+                    Assert.True(New Business.CLS_gMaestraBAL With {.ConnectionString = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString}.GetEntityObjectsByUUID(Issued(0).UUID).Cancelado)
+                End Sub)
             End Sub)
     End Sub
 

@@ -26,7 +26,8 @@ Namespace BusinessLayer
         ''' número, en el orden en que los pasa a GetOperacionByComprobante); para la lista de xFEC540111, TipoComprobante (la serie, que compara
         ''' con las series de pagos), IDComprobante (NUM_DOC, decimal como la columna que la relación con sus pagos toma cuando no los hay)
         ''' y statusCobro, que su contabilización de pagos lee ('Pendiente' mientras tiene Saldo, 'Cobrado' sin él);
-        ''' para xFEC540112, cxc_FolioPoliza (cxcFolioPoliza) y strEstatusGuardata y strEstatusGuardataSAT, vacías, donde su cancelación escribe lo que Guardata devuelve; para la lista de xFEC660010, FechaFactura (InvoiceDate), BiblioId (UUID),
+        ''' para xFEC540112, cxc_FolioPoliza (cxcFolioPoliza) y strEstatusGuardata y strEstatusGuardataSAT, vacías, donde su cancelación escribe lo que Guardata devuelve;
+        ''' para xFEC540011, Guardata, vacía, donde su cancelación marca con 1 el comprobante enviado a Guardata; para la lista de xFEC660010, FechaFactura (InvoiceDate), BiblioId (UUID),
         ''' ClienteNombre (ReceptorName), UsuarioCaptura (USUARIO, quien lo capturó) y Total Iva (IVA).
         ''' </summary>
         Friend Shared Function WithKeys(ByVal Table As DataTable) As DataTable
@@ -56,6 +57,7 @@ Namespace BusinessLayer
             For Each Name In {"strEstatusGuardata", "strEstatusGuardataSAT"}
                 If Not Table.Columns.Contains(Name) Then Table.Columns.Add(Name, GetType(Boolean))
             Next
+            If Not Table.Columns.Contains("Guardata") Then Table.Columns.Add("Guardata", GetType(Integer))
             Return Table
         End Function
 
