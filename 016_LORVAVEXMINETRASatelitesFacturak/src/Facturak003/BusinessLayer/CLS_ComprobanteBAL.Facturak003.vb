@@ -54,10 +54,9 @@ Namespace BusinessLayer
                     Row(Mark.Name) = If(Not IsDBNull(Row(Mark.Source)) AndAlso CBool(Row(Mark.Source)), 1, 0)
                 Next
             Next
-            For Each Name In {"strEstatusGuardata", "strEstatusGuardataSAT"}
-                If Not Table.Columns.Contains(Name) Then Table.Columns.Add(Name, GetType(Boolean))
+            For Each Column In {New DataColumn("strEstatusGuardata", GetType(Boolean)), New DataColumn("strEstatusGuardataSAT", GetType(Boolean)), New DataColumn("Guardata", GetType(Integer))}
+                If Not Table.Columns.Contains(Column.ColumnName) Then Table.Columns.Add(Column)
             Next
-            If Not Table.Columns.Contains("Guardata") Then Table.Columns.Add("Guardata", GetType(Integer))
             Return Table
         End Function
 
