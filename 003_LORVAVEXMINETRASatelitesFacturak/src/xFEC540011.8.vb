@@ -19,9 +19,7 @@ Partial Public Class xFEC540011
             Dim lOperacionId, lOperacionIdRef, lSerieId, lResult As Integer
             Dim gOperationRet As CLS_ComprobanteInfo
             Dim SerieFactura As String
-            'Modificación Issue 49352
             Dim mMensajeContabiliza As String
-            'Fin de modificación Issue 49352
             Dim cntContabilidad As Integer
 
             ' CDate(Nothing) is Date.MinValue. It is overwritten from the loaded comprobante
@@ -113,7 +111,6 @@ Partial Public Class xFEC540011
                         Exit Sub
                     End If
 
-                    'Issue 40091
                     'Seccion que valida que un CFDI no haya sido refacturado previamente
                     If gComprobanteInfo.OpearationIdRefacturado > 0 Then
                         ' Reached when the value is above zero, which marks an invoice already
@@ -122,7 +119,6 @@ Partial Public Class xFEC540011
                         MessageBox.Show("Este CFDI ya fue previamente refacturado. Imposible continuar la operación.", "Facturación desde un Comprobante", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Exit Sub
                     End If
-                    'Issue 29094
                     SplashScreenManager1.SetWaitFormDescription("Verificando Versión y CFDIs a Refacturar...")
                     ' Only two pairs proceed: configured version 4 with a 3.3 source, or version 5
                     ' with a 4.0 source. Any other pair leaves the loop with no message and
@@ -138,7 +134,6 @@ Partial Public Class xFEC540011
                             ' The Exit For after this message leaves the selection loop before
                             ' anything is copied.
                             MessageBox.Show("Se cancela el proceso de refacturación, ya que el CFDI por refacturar se encuentra descuadrado con respecto a sus conceptos. Se recomienda corregir el CFDI, para poder llevar a cabo el proceso de refacturación.", "Facturación desde un Comprobante", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                            ' Issue 30443
                             Exit For
                         Else
                             SplashScreenManager1.SetWaitFormDescription("Duplicando el comprobante fiscal...")
@@ -177,7 +172,7 @@ Partial Public Class xFEC540011
 
                             Dim SerieBalFolios As New BusinessLayer.CLS_SerieBAL
                             Dim ListaSeries As List(Of CLS_SerieInfo) = SerieBalFolios.GetSeriesComprobantes()
-                            'Issue 31165: Lista de series verificar Folios
+                            'Lista de series verificar Folios
                             If gGeneralConfig.CFDVersion <> 4 AndAlso gGeneralConfig.CFDVersion <> 5 Then
                                 For Each item As CLS_SerieInfo In ListaSeries
                                     Dim serieinfo1 As CLS_SerieInfo = SerieBalFolios.GetSerie(item.Id)
@@ -304,7 +299,7 @@ Partial Public Class xFEC540011
                                                         Continue For
                                                     End If
                                                 End If
-                                                'Producto Expension - Issue 34441
+                                                'Producto Expension
                                                 Dim mensajePrd As String = String.Empty
                                                 ' Missing accounts for all products are gathered
                                                 ' into one message before the copy is skipped.
@@ -349,7 +344,6 @@ Partial Public Class xFEC540011
                                                             Exit Sub
                                                         End If
                                                     End If
-                                                    ' Modificación Issue 49352
                                                     Dim mValorRetorno = MessageBox.Show("¿Desea generar Pago de un nuevo Documento?", "Facturación desde Operaciones", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                                                     ' The payment is decided before stamping, so
                                                     ' declining or not choosing a bank account leaves no
@@ -589,7 +583,6 @@ salirCicloCFDi:
                             ' value the earlier reissue check tests for being above zero.
                             gComprobanteInfo.OpearationIdRefacturado = lOperacionIdRef
                             gComprobanteBAL.Save(gComprobanteInfo)
-                            'Fin Issue 29094
                         End If
                     End If
                 Next
