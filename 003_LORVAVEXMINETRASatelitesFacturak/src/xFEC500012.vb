@@ -2,7 +2,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 
 ''' <summary>
 ''' Cancellation of a sale of the operations list (xFEC500011), given as OperationInfo: the reason and the substitute UUID
-''' are asked; a live CFDI is cancelled as for a pending operation (xFED100010), and a sale with none is cancelled as F10's
+''' are asked; a live CFDI is cancelled as for a pending operation (xFED100010), and a sale with none is cancelled as xFEC501010's
 ''' delete does (it leaves the lists).
 ''' </summary>
 Public Class xFEC500012

@@ -66,7 +66,7 @@ Public Class PendingCancellationTests
     End Sub
 
     ''' <summary>
-    ''' C07: a supplier's invoice to the company, imported as a received CFD, whose cancellation the supplier asks at the PAC: the monitor's
+    ''' A supplier's invoice to the company, imported as a received CFD, whose cancellation the supplier asks at the PAC: the monitor's
     ''' cycle records the request with the CFD's operation, PCAN 1 lists it, and its Aceptar or Rechazar answers it at the PAC (in production).
     ''' </summary>
     <Theory>

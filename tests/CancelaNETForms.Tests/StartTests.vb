@@ -171,7 +171,7 @@ Public Class StartTests
             Assert.Equal("xFEC140010", Screen.Name)
             Screen.Show()
             Application.DoEvents()
-            ' C05: two entries typed and saved with the mouse, each entry's panel scrolled to its end to reach Guardar (the second keeps the first's scroll).
+            ' Two entries typed and saved with the mouse, each entry's panel scrolled to its end to reach Guardar (the second keeps the first's scroll).
             Dim Part = Function(Name As String) Screen.GetType().GetProperty(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen)
             For Each Rfc As String In {"AAA010101AAA", "BBB010101BB1"}
                 MouseClick(Part("SimpleButtonAgregarRubroConcepto"))

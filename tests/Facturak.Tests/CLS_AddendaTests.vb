@@ -6,7 +6,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>The addenda editor of an operation (CLS_Addenda.PerformAddendaEditForm).</summary>
 Public Class CLS_AddendaTests
 
-    ''' <summary>F60: an operation that isn't saved yet opens no addenda editor; the routine says so and returns no answer.</summary>
+    ''' <summary>An operation that isn't saved yet opens no addenda editor; the routine says so and returns no answer.</summary>
     <Fact>
     Public Sub UnsavedOperationOpensNoEditor()
         Using Answers As New xFoliosTests.Answers
@@ -18,7 +18,7 @@ Public Class CLS_AddendaTests
     End Sub
 
     ''' <summary>
-    ''' F60: "Editar addenda" of the operations administration opens the addenda book configured for the customer's RFC on the
+    ''' "Editar addenda" of the operations administration opens the addenda book configured for the customer's RFC on the
     ''' checked operation's addenda: the one captured for it, whose two addenda fields typed are saved with Guardar, or a new one.
     ''' </summary>
     <Fact>

@@ -4,7 +4,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The previews of a comprobante or operation (003's CLS_FacturaPreview).</summary>
 Public Class CLS_FacturaPreviewTests
 
-    ''' <summary>F68: the PDF stored with an operation is written to a local file to be opened.</summary>
+    ''' <summary>The PDF stored with an operation is written to a local file to be opened.</summary>
     <Fact>
     Public Sub StoredPdfOfTheOperationIsWrittenToOpen()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -23,7 +23,7 @@ Public Class CLS_FacturaPreviewTests
         IO.File.Delete(Source)
     End Sub
 
-    ''' <summary>F68: "Imprimir Reporte de Facturas" of the issued invoices' list previews the checked comprobante with its own data, each of two in turn.</summary>
+    ''' <summary>"Imprimir Reporte de Facturas" of the issued invoices' list previews the checked comprobante with its own data, each of two in turn.</summary>
     <Fact>
     Public Sub PreviewOfTheCheckedComprobanteShowsItsData()
         For Each Comprobante In xFEC540011Tests.IssueTwo()

@@ -5,7 +5,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Interfaces
 ''' <summary>The import's sending to suppliers (CLS_ImportCFD) on the files of an import folder.</summary>
 Public Class CLS_ImportCFDTests
 
-    ''' <summary>F66: the results of the files read from the import folder are mailed, with the template SUBMSGEXITO, to the address of their issuer in the suppliers' book, in one message that lists the issuer's files.</summary>
+    ''' <summary>The results of the files read from the import folder are mailed, with the template SUBMSGEXITO, to the address of their issuer in the suppliers' book, in one message that lists the issuer's files.</summary>
     <Fact>
     Public Sub ResultsAreMailedToTheSupplierOfEachIssuer()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

@@ -24,7 +24,7 @@ Public Class CLS_Interface2GuardataTests
             "<tfd:TimbreFiscalDigital Version=""1.1"" UUID=""{0}"" FechaTimbrado=""2026-03-02T10:01:00""/></cfdi:Complemento></cfdi:Comprobante>", UUID, Serie, Folio)
     End Function
 
-    ''' <summary>F67: an issued invoice goes to Guardata's master index with its taxes, and its book marks it as sent.</summary>
+    ''' <summary>An issued invoice goes to Guardata's master index with its taxes, and its book marks it as sent.</summary>
     <Fact>
     Public Sub IssuedInvoiceIsImportedIntoGuardataWithItsTaxesAndMarkedInItsBook()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -68,7 +68,7 @@ Public Class CLS_Interface2GuardataTests
     End Sub
 
     ''' <summary>
-    ''' F67: with a Guardata project chosen, "Enviar a Guardata" of the issued invoices' list sends two stamped 4.0 invoices checked
+    ''' With a Guardata project chosen, "Enviar a Guardata" of the issued invoices' list sends two stamped 4.0 invoices checked
     ''' to that project, with their transferred VAT, with no error, marks each as sent in its book and the one cancelled at the SAT as cancelled in Guardata,
     ''' a mark that the list's "Verificar estatus SAT" keeps.
     ''' </summary>

@@ -3,7 +3,7 @@ Imports LORVAVEX.PROCNASA
 ''' <summary>The invoice actions (CLS_Invoices) that the invoice lists call.</summary>
 Public Class CLS_InvoicesTests
 
-    ''' <summary>F63: the connection moves to the databases of a project of the system; the licence server refuses any other, so the connection stays.</summary>
+    ''' <summary>The connection moves to the databases of a project of the system; the licence server refuses any other, so the connection stays.</summary>
     <Fact>
     Public Sub ConnectionMovesToAProjectOfTheSystemOnly()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

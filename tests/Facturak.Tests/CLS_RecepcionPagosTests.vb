@@ -4,7 +4,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Complementos
 ''' <summary>The payment receipts (CLS_InvoicesPagos over the payment books of CLS_RecepcionPagosBAL), on the stand-in.</summary>
 Public Class CLS_RecepcionPagosTests
 
-    ''' <summary>F64: suppressing a stamped payment receipt by its comprobante takes its payment and paid documents out of the books.</summary>
+    ''' <summary>Suppressing a stamped payment receipt by its comprobante takes its payment and paid documents out of the books.</summary>
     <Fact>
     Public Sub SuppressedReceiptTakesItsPaymentOutOfThePaymentBooks()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

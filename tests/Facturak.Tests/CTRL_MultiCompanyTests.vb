@@ -4,7 +4,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects
 Public Class CTRL_MultiCompanyTests
 
     ''' <summary>
-    ''' F55: a group named in the combo is added on its button and saved when the window closes; opened again, the control
+    ''' A group named in the combo is added on its button and saved when the window closes; opened again, the control
     ''' lists it and refuses the same name a second time.
     ''' </summary>
     <Fact>

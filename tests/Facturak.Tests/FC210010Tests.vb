@@ -9,7 +9,7 @@ Public Class FC210010Tests
         Return New CLS_SerieBAL().GetSeriesBySerie(Serie)
     End Function
 
-    ''' <summary>F07: choosing an issuing type and one of its series hands back the series' book of operations.</summary>
+    ''' <summary>Choosing an issuing type and one of its series hands back the series' book of operations.</summary>
     <Fact>
     Public Sub ChosenSeriesHandsBackItsBook()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

@@ -8,7 +8,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 Public Class InvoiceListFormTests
 
     ''' <summary>
-    ''' F62: an invoice of an operation, stamped and then cancelled with the customer's acceptance pending, is listed with its
+    ''' An invoice of an operation, stamped and then cancelled with the customer's acceptance pending, is listed with its
     ''' request, its comprobante and its operation, from the books the request names.
     ''' </summary>
     <Fact>

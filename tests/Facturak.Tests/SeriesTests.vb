@@ -6,7 +6,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>Series of the installation and series added by code, as the pending lists and the book screen meet them.</summary>
 Public Class SeriesTests
 
-    ''' <summary>The pending operations (F01-F12) list an operation of its series' book, beside the installation's series (CANCREC, saved with its own operations book, empty) and a series on a book that holds no operations.</summary>
+    ''' <summary>The pending operations' screens list an operation of its series' book, beside the installation's series (CANCREC, saved with its own operations book, empty) and a series on a book that holds no operations.</summary>
     <Fact>
     Public Sub PendingOperationsTakeOnlySeriesWhoseOperationsBookExists()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

@@ -4,7 +4,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>The CFDI log (frmBitacoraCFDI), in the book "Bitácora CFDI".</summary>
 Public Class frmBitacoraCFDITests
 
-    ''' <summary>F38: the query of a day lists what was logged that day, and nothing of other days.</summary>
+    ''' <summary>The query of a day lists what was logged that day, and nothing of other days.</summary>
     <Fact>
     Public Sub QueryListsWhatWasLoggedThatDay()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

@@ -4,7 +4,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 Public Class xCUS010010Tests
 
     ''' <summary>
-    ''' F40: the input folder is listed on opening and on Actualizar; Validar asks the SAT stand-in for each file (the broken one is rejected),
+    ''' The input folder is listed on opening and on Actualizar; Validar asks the SAT stand-in for each file (the broken one is rejected),
     ''' Guardar Validación imports the valid ones into the received-CFD book, Enviar Resultados mails the supplier, and closing the session
     ''' moves the CFDs read to Procesados, leaving the broken file in the folder.
     ''' </summary>
@@ -40,7 +40,7 @@ Public Class xCUS010010Tests
         End Using
     End Sub
 
-    ''' <summary>F40: "Proceso Automático" validates the folder, imports the valid CFDIs, mails the results to their supplier and to the administrator, and closes the session.</summary>
+    ''' <summary>"Proceso Automático" validates the folder, imports the valid CFDIs, mails the results to their supplier and to the administrator, and closes the session.</summary>
     <Fact>
     Public Sub AutomaticProcessImportsMailsAndClosesTheSession()
         Dim Folder As String = Nothing
@@ -71,7 +71,7 @@ Public Class xCUS010010Tests
         End Using
     End Sub
 
-    ''' <summary>F40: with the rejected ones shown, "Eliminar Inválidos" moves the checked invalid files that "Abrir Carpeta" listed (a broken one and an altered one) to the folder's Eliminados; the folder opened again lists the valid ones.</summary>
+    ''' <summary>With the rejected ones shown, "Eliminar Inválidos" moves the checked invalid files that "Abrir Carpeta" listed (a broken one and an altered one) to the folder's Eliminados; the folder opened again lists the valid ones.</summary>
     <Fact>
     Public Sub DeleteInvalidWorksOnTheCheckedRowsOfTheList()
         Dim Folder As String = Nothing

@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The certificates control (Controls.xCertificados) as the start opens it.</summary>
 Public Class xCertificadosTests
 
-    ''' <summary>F52: the certificates added are listed under the list's columns; "Activar / Desactivar" deactivates the focused active one and "Eliminar" removes the other from the book.</summary>
+    ''' <summary>The certificates added are listed under the list's columns; "Activar / Desactivar" deactivates the focused active one and "Eliminar" removes the other from the book.</summary>
     <Fact>
     Public Sub FocusedCertificateIsDeactivatedAndTheOtherDeleted()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The cancellation monitor (xFCP100010, tray) as the start opens it.</summary>
 Public Class xFCP100010Tests
 
-    ''' <summary>F61: the monitor's "Configuración" opens its settings (xFCC100010), whose "Guardar" writes CancelacionConfig.xml; opened alone, they show it and refuse a daily hour already listed.</summary>
+    ''' <summary>The monitor's "Configuración" opens its settings (xFCC100010), whose "Guardar" writes CancelacionConfig.xml; opened alone, they show it and refuse a daily hour already listed.</summary>
     <Fact>
     Public Sub SettingsOfTheMonitorAreSavedToItsFile()
         Dim Attempts As Integer = New Random().Next(4, 90)
@@ -42,7 +42,7 @@ Public Class xFCP100010Tests
     End Sub
 
     ''' <summary>
-    ''' T02: at a daily hour gone by since its last check, the started monitor runs the cancellation engine's cycle (the customers'
+    ''' At a daily hour gone by since its last check, the started monitor runs the cancellation engine's cycle (the customers'
     ''' answers and the suppliers' requests) and logs its steps; in CFD 3.3 mode the query to the PAC records its consumed folio
     ''' (book eFact_FoliosConsumidos, created by the first one) with the PAC that answered.
     ''' </summary>

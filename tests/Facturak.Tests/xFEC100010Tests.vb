@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The received-invoice window configuration (xFEC100010) and the duplicated payment receipts (xFEC1000110).</summary>
 Public Class xFEC100010Tests
 
-    ''' <summary>F57: saving the chosen report kind stores it as the screen's search method, which the screen shows when opened again.</summary>
+    ''' <summary>Saving the chosen report kind stores it as the screen's search method, which the screen shows when opened again.</summary>
     <Fact>
     Public Sub ChosenReportKindIsSavedAndShownAgain()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -25,7 +25,7 @@ Public Class xFEC100010Tests
         End Using
     End Sub
 
-    ''' <summary>F22: a stamped payment receipt of a payment made today is listed to be issued again, under the grid's columns.</summary>
+    ''' <summary>A stamped payment receipt of a payment made today is listed to be issued again, under the grid's columns.</summary>
     <Fact>
     Public Sub PaymentReceiptOfTodayIsListedToBeIssuedAgain()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -55,7 +55,7 @@ Public Class xFEC100010Tests
         End Using
     End Sub
 
-    ''' <summary>F22: the stamped receipt of an invoice's payment, issued again from the list, is a new payment CFDI that substitutes it (relation 04).</summary>
+    ''' <summary>The stamped receipt of an invoice's payment, issued again from the list, is a new payment CFDI that substitutes it (relation 04).</summary>
     <Fact>
     Public Sub ReceiptIssuedAgainSubstitutesTheListedOne()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

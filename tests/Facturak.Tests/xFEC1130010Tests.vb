@@ -17,7 +17,7 @@ Public Class xFEC1130010Tests
         Return New CLS_SerieBAL().GetSeriesBySerie("AAPAG")
     End Function
 
-    ''' <summary>F20: the capture opens with the month list naming the twelve months and the payment operation of its complement for the payments series, unsaved, and adds the complement's payment rows.</summary>
+    ''' <summary>The capture opens with the month list naming the twelve months and the payment operation of its complement for the payments series, unsaved, and adds the complement's payment rows.</summary>
     <Fact>
     Public Sub CaptureOpensWithItsPaymentOperationAndAddsPayments()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -38,7 +38,7 @@ Public Class xFEC1130010Tests
     End Sub
 
     ''' <summary>
-    ''' F20: the search lists the month's invoices whose operation is posted (cxcFolioPoliza), with their balance in the
+    ''' The search lists the month's invoices whose operation is posted (cxcFolioPoliza), with their balance in the
     ''' customer's account; an unposted invoice is left out.
     ''' </summary>
     <Fact>
@@ -78,7 +78,7 @@ Public Class xFEC1130010Tests
     End Sub
 
     ''' <summary>
-    ''' F20: a payment row of the complement, a posted credit note of the month checked and "add": the payment captured for it
+    ''' A payment row of the complement, a posted credit note of the month checked and "add": the payment captured for it
     ''' pays its balance in the customer's account (charges less credits) and its document shows under the payment row.
     ''' </summary>
     <Fact>

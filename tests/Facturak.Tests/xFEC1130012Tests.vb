@@ -5,7 +5,7 @@ Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks
 Public Class xFEC1130012Tests
 
     ''' <summary>
-    ''' F21: the RFC editor left empty looks up nothing, with no message; an RFC that no client has, typed letter by letter, is
+    ''' The RFC editor left empty looks up nothing, with no message; an RFC that no client has, typed letter by letter, is
     ''' looked up once its editor is left: one message, none at each key.
     ''' </summary>
     <Fact>
@@ -22,7 +22,7 @@ Public Class xFEC1130012Tests
     End Sub
 
     ''' <summary>
-    ''' F21: one client's RFC entered fills its receiver; changed to another client's and Generar clicked at once (the ribbon
+    ''' One client's RFC entered fills its receiver; changed to another client's and Generar clicked at once (the ribbon
     ''' leaves the editor as it is), Generar stops at the name that no longer holds the first client's, and the RFC entered
     ''' fills the receiver of its own client.
     ''' </summary>

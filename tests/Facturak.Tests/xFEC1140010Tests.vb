@@ -5,7 +5,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Complementos
 ''' <summary>The prepayments to issue (xFEC1140010) on the database stand-in.</summary>
 Public Class xFEC1140010Tests
 
-    ''' <summary>F19: an operation's prepayment is listed to issue with its total, and deleting it takes it and its payments out.</summary>
+    ''' <summary>An operation's prepayment is listed to issue with its total, and deleting it takes it and its payments out.</summary>
     <Fact>
     Public Sub DeletedPrepaymentLeavesTheListWithItsPayments()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -35,7 +35,7 @@ Public Class xFEC1140010Tests
         Assert.Empty(Payments.GetComplementoByPrepago(Serie.BookId, OperationId))
     End Sub
 
-    ''' <summary>F19: the ticked prepayment is generated as the payment CFDI of its operation's series, stamped by the PAC; the operation is generated with its UUID, the series' folio consumed, the payment linked to the comprobante and posted, and the receipt mailed to the customer; the duplicate receipts' screen (F22) lists it and stamps its charge note.</summary>
+    ''' <summary>The ticked prepayment is generated as the payment CFDI of its operation's series, stamped by the PAC; the operation is generated with its UUID, the series' folio consumed, the payment linked to the comprobante and posted, and the receipt mailed to the customer; the duplicate receipts' screen lists it and stamps its charge note.</summary>
     <Fact>
     Public Sub GeneratedPrepaymentIsStampedAsItsPaymentReceipt()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -66,7 +66,7 @@ Public Class xFEC1140010Tests
                                                             Assert.Contains("CFDs generados correctamente", xFEC500210Tests.Generate(Function() FacturakStart.OpenScreen("xFEC500210"), "PREF", Folio))
                                                             Factura = New CLS_ComprobanteBAL().GetComprobante(New CLS_OperacionBAL().GetOperacion(Facturas, Folio).UUID)
                                                         End Sub)
-                ' A payment of the invoice that the complement (F21) stamped first, its operation's number, kept in the same column as the prepayment's, the prepayment's.
+                ' A payment of the invoice that the complement stamped first, its operation's number, kept in the same column as the prepayment's, the prepayment's.
                 Dim Stamped As New CLS_Pago With {.FechaPago = "2026-03-09T09:00:00", .FormaDePagoP = "03", .MonedaP = "MXN", .Monto = "40.00", .RFC = Rfc, .CuentaPago = "1102-001"}
                 Stamped.Documentos.Add(New CLS_DoctoRelacionado With {.IdDocumento = Factura.UUID, .Serie = Factura.FolioSeries, .Folio = Factura.FolioNumber, .MonedaDR = "MXN", .NumParcialidad = "1",
                                                                       .ImpSaldoAnt = "150.80", .ImpPagado = "40.00", .ImpSaldoInsoluto = "110.80"})
@@ -99,7 +99,7 @@ Public Class xFEC1140010Tests
                 Assert.Equal(StampedId, CInt(Payments.GetComplementoByNumDocP(Receipt.Id, Receipt.ComprobanteBookId)))
                 Assert.Equal(150.8D, CDec(New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("ePoliza", String.Format("CveCtaContable = '1105-{0}'", Rfc)).HeaderTable.Rows.Cast(Of DataRow)().Single()("Credito")))
                 Assert.Single(xFEP150010Tests.MailTo(Rfc.ToLower() & "@example.com"))
-                ' F22: the duplicate payment receipts (xFEC1000110) list the stamped receipt of the payment's date, still valid at the SAT.
+                ' The duplicate payment receipts (xFEC1000110) list the stamped receipt of the payment's date, still valid at the SAT.
                 Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As Form = FacturakStart.OpenScreen("xFEC1000110")
                     Screen.Show()
                     CType(xFoliosTests.Part(Screen, "dtpFechaInicio"), DevExpress.XtraEditors.DateEdit).EditValue = #3/9/2026#

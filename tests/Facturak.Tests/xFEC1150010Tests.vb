@@ -1,7 +1,7 @@
 ''' <summary>The generation's validation rules (xFEC1150010), kept in ValidacionesInternas.xml.</summary>
 Public Class xFEC1150010Tests
 
-    ''' <summary>F23: the rules "PDF required" and "store key" checked and saved are what the next load reads.</summary>
+    ''' <summary>The rules "PDF required" and "store key" checked and saved are what the next load reads.</summary>
     <Fact>
     Public Sub SavedRuleIsReadBack()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

@@ -6,7 +6,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Clientes.ValroNor
 Public Class xFEC1160010Tests
 
     ''' <summary>
-    ''' V11/F45: the workbook opened in the import gives its columns to the columns screen (xFEC1170010), where the user maps them (the
+    ''' The workbook opened in the import gives its columns to the columns screen (xFEC1170010), where the user maps them (the
     ''' RFC under strRFC); in automatic mode the workbooks of the input folder then create and update their suppliers in the company of
     ''' their code and move to Imported.
     ''' </summary>

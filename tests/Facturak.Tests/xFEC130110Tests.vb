@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The pre-invoice read from a text file with IVA retention (xFEC130110).</summary>
 Public Class xFEC130110Tests
 
-    ''' <summary>F08, opened as the start opens it with its series and run by the program's loop: the amounts of the file up to its second separator are saved as an operation of the series, with the retention of their total as its last line, and the window closes at Aceptar, which ends the loop.</summary>
+    ''' <summary>xFEC130110, opened as the start opens it with its series and run by the program's loop: the amounts of the file up to its second separator are saved as an operation of the series, with the retention of their total as its last line, and the window closes at Aceptar, which ends the loop.</summary>
     <Fact>
     Public Sub FileAmountsAreSavedAsAnOperationWithTheRetention()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -35,7 +35,7 @@ Public Class xFEC130110Tests
         End Using
     End Sub
 
-    ''' <summary>F08 opened as the start opens it: a click on the button of "Archivo Texto" on the display opens the file dialog, whose file typed and taken with Return is shown in the box and in Detalle.</summary>
+    ''' <summary>xFEC130110 opened as the start opens it: a click on the button of "Archivo Texto" on the display opens the file dialog, whose file typed and taken with Return is shown in the box and in Detalle.</summary>
     <Fact>
     Public Sub FileButtonIsShownAndOpensTheFileDialog()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer
 ''' <summary>The multi-company configuration (xFEC140010) as the start opens it.</summary>
 Public Class xFEC140010Tests
 
-    ''' <summary>F55: two companies added on the screen ("Guardar" of the entry: the project's database and the RFC typed) land in MultiEConfig.json with the ribbon's save; an RFC already in the list is refused.</summary>
+    ''' <summary>Two companies added on the screen ("Guardar" of the entry: the project's database and the RFC typed) land in MultiEConfig.json with the ribbon's save; an RFC already in the list is refused.</summary>
     <Fact>
     Public Sub AddedCompaniesAreSavedToTheConfigurationFile()
         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:Forms.xFEC140010"})

@@ -1,7 +1,7 @@
 ''' <summary>The copy set parameters (xFEC250012), the report fields that the configuration's F4 lists, as the start opens it.</summary>
 Public Class xFEC250012Tests
 
-    ''' <summary>F58: the comprobante's and its totals' fields are listed; a double-clicked one is copied as Table.Field, and a double click with none chosen copies nothing.</summary>
+    ''' <summary>The comprobante's and its totals' fields are listed; a double-clicked one is copied as Table.Field, and a double click with none chosen copies nothing.</summary>
     <Fact>
     Public Sub DoubleClickedFieldIsCopiedWithItsTable()
         Using Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC250012"})

@@ -9,7 +9,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>The batch stamping of pending operations (xFEC500010).</summary>
 Public Class xFEC500010Tests
 
-    ''' <summary>F01: a pending operation of the user's series is listed by its folio to be stamped, and stamping it without a valid certificate leaves it pending.</summary>
+    ''' <summary>A pending operation of the user's series is listed by its folio to be stamped, and stamping it without a valid certificate leaves it pending.</summary>
     <Fact>
     Public Sub PendingOperationIsListedAndStaysPendingWithoutCertificate()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -57,7 +57,7 @@ Public Class xFEC500010Tests
         Return New CLS_CertificadoInfo With {.CetificateFileBytes = Certificate.GetEncoded(), .KeyFileBytes = Key.GetEncoded(), .Password = Password}
     End Function
 
-    ''' <summary>F01: a pending operation stamped with the company's active certificate is sealed, stamped by the PAC and recorded in the month's book, with the customer's use of CFDI, regime and postal code where the operation holds none; the operation is generated with the comprobante's UUID and folio, and the series' next folio advances.</summary>
+    ''' <summary>A pending operation stamped with the company's active certificate is sealed, stamped by the PAC and recorded in the month's book, with the customer's use of CFDI, regime and postal code where the operation holds none; the operation is generated with the comprobante's UUID and folio, and the series' next folio advances.</summary>
     <Fact>
     Public Sub PendingOperationIsStampedWithTheActiveCertificate()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

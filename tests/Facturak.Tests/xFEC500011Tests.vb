@@ -6,7 +6,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>The operations administration (xFEC500011).</summary>
 Public Class xFEC500011Tests
 
-    ''' <summary>F02: a pending operation of the user's series is listed by its number, under the names of its grid, while another is sent to the fixed invoices; cancelling asks first for a checked one, and Desmarcar factura marks the checked one in its book.</summary>
+    ''' <summary>A pending operation of the user's series is listed by its number, under the names of its grid, while another is sent to the fixed invoices; cancelling asks first for a checked one, and Desmarcar factura marks the checked one in its book.</summary>
     <Fact>
     Public Sub PendingOperationIsListedAndCancellingAsksForACheckedOne()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -43,7 +43,7 @@ Public Class xFEC500011Tests
             End Sub)
     End Sub
 
-    ''' <summary>F02: "Cancelar venta" on a checked pending operation with no CFDI, with the reason chosen, cancels the sale: its number is made negative in its book, on its header and its lines (the book's delete), and a second try on its row finds it cancelled.</summary>
+    ''' <summary>"Cancelar venta" on a checked pending operation with no CFDI, with the reason chosen, cancels the sale: its number is made negative in its book, on its header and its lines (the book's delete), and a second try on its row finds it cancelled.</summary>
     <Fact>
     Public Sub CancelarVentaCancelsTheCheckedSale()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

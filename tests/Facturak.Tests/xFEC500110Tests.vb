@@ -7,7 +7,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>The pending operations generation screen (xFEC500110), on the stand-in.</summary>
 Public Class xFEC500110Tests
 
-    ''' <summary>F09: its update shows the list of the operations being sent to the fixed invoices, and its delete button takes the checked one out of its book.</summary>
+    ''' <summary>Its update shows the list of the operations being sent to the fixed invoices, and its delete button takes the checked one out of its book.</summary>
     <Fact>
     Public Sub ListShowsOperationsSentToFixedInvoicesAndDeletesThem()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -37,7 +37,7 @@ Public Class xFEC500110Tests
             End Sub)
     End Sub
 
-    ''' <summary>F09, on an installation with no FieldsOperation: the checked operation being sent to the fixed invoices is generated: stamped by the PAC into the month's comprobante book, the operation generated with its UUID, and the list no longer shows it.</summary>
+    ''' <summary>On an installation with no FieldsOperation: the checked operation being sent to the fixed invoices is generated: stamped by the PAC into the month's comprobante book, the operation generated with its UUID, and the list no longer shows it.</summary>
     <Fact>
     Public Sub CheckedOperationIsGeneratedAndStamped()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -83,7 +83,7 @@ Public Class xFEC500110Tests
             End Sub)
     End Sub
 
-    ''' <summary>F09: Enviar a Facturas Fijas copies the checked operation, with the date and periodicity answered, into the fixed invoices' book, and F18 lists it.</summary>
+    ''' <summary>Enviar a Facturas Fijas copies the checked operation, with the date and periodicity answered, into the fixed invoices' book, and xRALVONEX lists it.</summary>
     <Fact>
     Public Sub CheckedOperationIsSentToTheFixedInvoices()
         Dim Folio As Integer
@@ -117,14 +117,14 @@ Public Class xFEC500110Tests
         End Using
     End Sub
 
-    ''' <summary>F11: Editar opens the checked operation of a credit-note series in the receipt editor, with its receiver and amount.</summary>
+    ''' <summary>Editar opens the checked operation of a credit-note series in the receipt editor, with its receiver and amount.</summary>
     <Fact>
     Public Sub EditarOpensTheCheckedCreditNoteInTheReceiptEditor()
         Dim Shown As String = OpenFromRibbon("NOTAS DE CRÉDITO", "Editar", Function(Editor) xFoliosTests.Part(Editor, "txtRazonSocial").Text & "|" & xFoliosTests.Part(Editor, "txtImporte").Text)
         Assert.Equal("xFEC501011:Público en general|116", Shown)
     End Sub
 
-    ''' <summary>F13: Agregar opens the advances of the checked operation of an invoice series, for its receiver and amount.</summary>
+    ''' <summary>Agregar opens the advances of the checked operation of an invoice series, for its receiver and amount.</summary>
     <Fact>
     Public Sub AgregarOpensTheAdvancesOfTheCheckedOperation()
         Dim Shown As String = OpenFromRibbon("FACTURAS", "Agregar", Function(Picker) xFoliosTests.Part(Picker, "TextEdit1").Text & "|" & xFoliosTests.Part(Picker, "TextEdit3").Text)

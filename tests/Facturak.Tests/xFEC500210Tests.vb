@@ -6,7 +6,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>The pending-to-issue pre-invoices (002's xFEC500210).</summary>
 Public Class xFEC500210Tests
 
-    ''' <summary>F03: a pending pre-invoice is listed, and deleting it once checked takes it out of its series' book and of the list.</summary>
+    ''' <summary>A pending pre-invoice is listed, and deleting it once checked takes it out of its series' book and of the list.</summary>
     <Fact>
     Public Sub CheckedPreInvoiceIsDeletedFromItsBook()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -28,7 +28,7 @@ Public Class xFEC500210Tests
         Assert.Equal(0, New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Folio).HeaderTable.Rows.Count)
     End Sub
 
-    ''' <summary>F03: Generar Factura, in the OnQ import mode and with an active certificate, stamps the checked pre-invoice: its comprobante lands in the month's book with the PAC's UUID, the pre-invoice is generated with that UUID and leaves the list, the series' folio is consumed and the comprobante is mailed to the guest.</summary>
+    ''' <summary>Generar Factura, in the OnQ import mode and with an active certificate, stamps the checked pre-invoice: its comprobante lands in the month's book with the PAC's UUID, the pre-invoice is generated with that UUID and leaves the list, the series' folio is consumed and the comprobante is mailed to the guest.</summary>
     <Fact>
     Public Sub CheckedPreInvoiceIsStamped()
         GeneratesCheckedPreInvoice("PFT", Function() FacturakStart.OpenScreen("xFEC500210"))
@@ -52,7 +52,7 @@ Public Class xFEC500210Tests
             End Sub, OnQ:=False)
     End Sub
 
-    ''' <summary>F03 in the Micros import mode (3): Importar Micros reads the tickets (.tck) of the OnQ configuration's input folder into pre-invoices of its series, with their lines, and moves each to Procesados; a ticket whose total doesn't add up goes to Error.</summary>
+    ''' <summary>In the Micros import mode (3): Importar Micros reads the tickets (.tck) of the OnQ configuration's input folder into pre-invoices of its series, with their lines, and moves each to Procesados; a ticket whose total doesn't add up goes to Error.</summary>
     <Fact>
     Public Sub MicrosTicketsAreImported()
         WithPreInvoices("PFM",
@@ -84,7 +84,7 @@ Public Class xFEC500210Tests
             End Sub, Mode:=3)
     End Sub
 
-    ''' <summary>F03 Dividir: a pre-invoice with no reference is not split; one with its reference is split by the lines chosen in the split dialog into two pre-invoices of the series with that reference, each with its own lines and totals.</summary>
+    ''' <summary>Dividir: a pre-invoice with no reference is not split; one with its reference is split by the lines chosen in the split dialog into two pre-invoices of the series with that reference, each with its own lines and totals.</summary>
     <Fact>
     Public Sub CheckedPreInvoiceIsSplit()
         WithPreInvoices("PFD",
@@ -114,7 +114,7 @@ Public Class xFEC500210Tests
             End Sub)
     End Sub
 
-    ''' <summary>F03 Agrupar: one checked pre-invoice is not grouped; two are joined into one pre-invoice of the series, referenced as a group, holding the lines of both under their references and the total of both with their ISH, and leave the list.</summary>
+    ''' <summary>Agrupar: one checked pre-invoice is not grouped; two are joined into one pre-invoice of the series, referenced as a group, holding the lines of both under their references and the total of both with their ISH, and leave the list.</summary>
     <Fact>
     Public Sub CheckedPreInvoicesAreGrouped()
         WithPreInvoices("PFG",
@@ -138,7 +138,7 @@ Public Class xFEC500210Tests
             End Sub)
     End Sub
 
-    ''' <summary>F03 Relacionar Anticipos: two checked pre-invoices are not related; for one, the dialog lists the guest's stamped advances, and the checked pre-invoice is related (07) to the two chosen with the amount applied from each; its CFDI, once generated, relates their UUIDs.</summary>
+    ''' <summary>Relacionar Anticipos: two checked pre-invoices are not related; for one, the dialog lists the guest's stamped advances, and the checked pre-invoice is related (07) to the two chosen with the amount applied from each; its CFDI, once generated, relates their UUIDs.</summary>
     <Fact>
     Public Sub CheckedPreInvoiceIsRelatedToTwoAdvances()
         WithPreInvoices("PFI",

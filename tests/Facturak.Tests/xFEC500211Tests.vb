@@ -9,7 +9,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>The hotel pre-invoice edition (002's xFEC500211) over a pre-invoice of an OnQ series book, on the stand-in.</summary>
 Public Class xFEC500211Tests
 
-    ''' <summary>F06: the edited customer data of a pre-invoice are saved to its document, with the use of CFDI of a named customer, outside the OnQ import mode too.</summary>
+    ''' <summary>The edited customer data of a pre-invoice are saved to its document, with the use of CFDI of a named customer, outside the OnQ import mode too.</summary>
     <Fact>
     Public Sub EditedPreInvoiceIsSavedToItsDocument()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -47,7 +47,7 @@ Public Class xFEC500211Tests
         Assert.Equal("Huésped Corregido", Clientes.GetClienteByRfc("AAA010101AAA").RazonSocial)
     End Sub
 
-    ''' <summary>F06: an operation copied by the billing cut's Aplicar, whose tip, other charges and lodging tax were never typed, is loaded and saved.</summary>
+    ''' <summary>An operation copied by the billing cut's Aplicar, whose tip, other charges and lodging tax were never typed, is loaded and saved.</summary>
     <Fact>
     Public Sub CopiedOperationIsEditedAndSaved()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -58,7 +58,7 @@ Public Class xFEC500211Tests
         Assert.Equal("Cliente del corte corregido", New CLS_OperacionBAL().GetOperacion(Serie, NumDoc).Receptor.RazonSocial.Trim())
     End Sub
 
-    ''' <summary>F06: an operation typed in its series' book screen, a line and its customer, its lodging tax, tip and other charges left empty, is loaded with its line and saved.</summary>
+    ''' <summary>An operation typed in its series' book screen, a line and its customer, its lodging tax, tip and other charges left empty, is loaded with its line and saved.</summary>
     <Fact>
     Public Sub OperationTypedInItsBookIsEditedAndSaved()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -79,7 +79,7 @@ Public Class xFEC500211Tests
         Assert.Equal("Cliente del libro corregido", New CLS_OperacionBAL().GetOperacion(Serie, NumDoc).Receptor.RazonSocial.Trim())
     End Sub
 
-    ''' <summary>F06 opened on the operation NumDoc of the book BookId loads with no message, its lines and the receiver's name Shown, and saves the name Typed.</summary>
+    ''' <summary>xFEC500211 opened on the operation NumDoc of the book BookId loads with no message, its lines and the receiver's name Shown, and saves the name Typed.</summary>
     Private Shared Sub EditAndSave(ByVal BookId As Integer, ByVal NumDoc As Integer, ByVal Serie As String, ByVal Shown As String, ByVal Typed As String)
         Using Screen As New xFEC500211 With {.OperationInfo = New CLS_OperacionInfo With {.BookId = BookId, .Id = NumDoc, .FolioSerie = Serie}}, Answers As New xFoliosTests.Answers
             Screen.Show()

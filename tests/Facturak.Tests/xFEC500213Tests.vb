@@ -7,7 +7,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>The receptions/pre-invoices of issuer companies (002's xFEC500213).</summary>
 Public Class xFEC500213Tests
 
-    ''' <summary>F04: a pending pre-invoice of the OnQ tickets series is listed, and cancelling it once checked takes it out of its series' book and of the list.</summary>
+    ''' <summary>A pending pre-invoice of the OnQ tickets series is listed, and cancelling it once checked takes it out of its series' book and of the list.</summary>
     <Fact>
     Public Sub CheckedPreInvoiceOfTheTicketsSeriesIsCancelled()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

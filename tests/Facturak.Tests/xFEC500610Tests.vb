@@ -1,7 +1,7 @@
 ''' <summary>The payroll receipts of a branch (Forms.xFEC500610), over vFec_ReciboNomina and its returns.</summary>
 Public Class xFEC500610Tests
 
-    ''' <summary>F15: the search of a branch lists its payroll receipts, and Importar of two checked saves an invoice of the sum of each one's returns with VAT, its description and customer, in the screen's series.</summary>
+    ''' <summary>The search of a branch lists its payroll receipts, and Importar of two checked saves an invoice of the sum of each one's returns with VAT, its description and customer, in the screen's series.</summary>
     <Fact>
     Public Sub ImportedReceiptsBecomeInvoices()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

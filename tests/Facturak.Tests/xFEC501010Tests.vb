@@ -42,7 +42,7 @@ Public Class xFEC501010Tests
         Return CType(Grid.DataSource, DataView).Cast(Of DataRowView)().Where(Function(r) CStr(r("Serie")) = Serie AndAlso CInt(r("NUM_DOC")) = NumDoc).ToList()
     End Function
 
-    ''' <summary>F10: on an installation with no FieldsOperation, the list shows the pending operations that aren't hidden (Mostrar 1), and its delete button takes the checked one out.</summary>
+    ''' <summary>On an installation with no FieldsOperation, the list shows the pending operations that aren't hidden (Mostrar 1), and its delete button takes the checked one out.</summary>
     <Fact>
     Public Sub PendingListShowsAndDeletesOperations()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -90,8 +90,8 @@ Public Class xFEC501010Tests
     End Function
 
     ''' <summary>
-    ''' F10: the cancellation of an operation's CFDI (xFED100010, from the start) cancels the stamped operation's CFDI in its book and at the PAC; back on the list as the
-    ''' monitor leaves it, F10's "Cancelar CFDI" on its checked row answers that the CFDI is already cancelled and sends nothing; stamped again, its new CFDI is the one
+    ''' The cancellation of an operation's CFDI (xFED100010, from the start) cancels the stamped operation's CFDI in its book and at the PAC; back on the list as the
+    ''' monitor leaves it, xFEC501010's "Cancelar CFDI" on its checked row answers that the CFDI is already cancelled and sends nothing; stamped again, its new CFDI is the one
     ''' cancelled; the CFDI of a receiver who must accept stays in process, and the message says so.
     ''' </summary>
     <Fact>
@@ -147,7 +147,7 @@ Public Class xFEC501010Tests
             End Sub)
     End Sub
 
-    ''' <summary>F10: the catalogue update creates the comercio-exterior books and fills the SAT's fixed catalogues, each read through its help.</summary>
+    ''' <summary>The catalogue update creates the comercio-exterior books and fills the SAT's fixed catalogues, each read through its help.</summary>
     <Fact>
     Public Sub CatalogueUpdateFillsTheComercioExteriorCatalogues()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

@@ -9,7 +9,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 Public Class xFEC501011Tests
 
     ''' <summary>
-    ''' F11: once the SAT's catalogues are downloaded, a new receipt starts with the payment method PPD; one of a branch and a customer picked by their keys, of 116 with VAT, is worked out as 100 plus 16 and
+    ''' Once the SAT's catalogues are downloaded, a new receipt starts with the payment method PPD; one of a branch and a customer picked by their keys, of 116 with VAT, is worked out as 100 plus 16 and
     ''' Facturar saves it to the series' book with those amounts and the customer as receiver, then generates its CFDI: stamped
     ''' by the PAC into the month's comprobante book, the receipt generated with its UUID.
     ''' </summary>
@@ -55,7 +55,7 @@ Public Class xFEC501011Tests
             End Sub)
     End Sub
 
-    ''' <summary>F11: the second credit note of 116 of a series opened as the pending list's Editar opens it, with 69.60 typed and worked out with VAT, is saved and stamped with its line rewritten: 60 plus 9.60.</summary>
+    ''' <summary>The second credit note of 116 of a series opened as the pending list's Editar opens it, with 69.60 typed and worked out with VAT, is saved and stamped with its line rewritten: 60 plus 9.60.</summary>
     <Fact>
     Public Sub EditedCreditNoteIsStampedWithTheAmountTyped()
         Dim Primera As Integer

@@ -5,7 +5,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>The pending-to-send comprobantes screen (xFEC510010) over the comprobante books.</summary>
 Public Class xFEC510010Tests
 
-    ''' <summary>F34: a payroll receipt not yet sent is listed with its e-mail and series, ready to be sent; a sent one is not.</summary>
+    ''' <summary>A payroll receipt not yet sent is listed with its e-mail and series, ready to be sent; a sent one is not.</summary>
     <Fact>
     Public Sub PendingPayrollReceiptsAreListedWithTheirMailAndSentOnesAreNot()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -28,7 +28,7 @@ Public Class xFEC510010Tests
     End Sub
 
     ''' <summary>
-    ''' F34: two unsent invoices of the month, stamped from their operations, are listed; Enviar mails both to their clients,
+    ''' Two unsent invoices of the month, stamped from their operations, are listed; Enviar mails both to their clients,
     ''' once their type has its report (xFEC530120), and marks them received, and Envíos varios marks checked ones sent.
     ''' </summary>
     <Fact>

@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The print layouts of the document types (xFEC530011) as the start opens it.</summary>
 Public Class xFEC530011Tests
 
-    ''' <summary>F58: the design button of a document type opens the report designer, and its "Guardar" stores the layout with the type.</summary>
+    ''' <summary>The design button of a document type opens the report designer, and its "Guardar" stores the layout with the type.</summary>
     <Fact>
     Public Sub DesignedLayoutIsSavedWithTheDocumentType()
         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC530011"})

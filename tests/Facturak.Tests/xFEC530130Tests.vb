@@ -7,7 +7,7 @@ Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer
 Public Class xFEC530130Tests
 
     ''' <summary>
-    ''' F58: "Actualizar" on two ticked requests that the service has ready attaches each one's layout to the print template it was
+    ''' "Actualizar" on two ticked requests that the service has ready attaches each one's layout to the print template it was
     ''' made for, named and typed CR; with a request still pending among the ticked ones it says so and attaches nothing.
     ''' </summary>
     <Fact>

@@ -7,7 +7,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 Public Class xFEC540011Tests
 
     ''' <summary>
-    ''' F25: the screen opens on the current month, its Actualizar button lists the comprobantes issued today with their
+    ''' The screen opens on the current month, its Actualizar button lists the comprobantes issued today with their
     ''' folio fiscal, folio and client in the grid's columns, and Ver Documento shows the XML of the comprobante checked.
     ''' </summary>
     <Fact>
@@ -30,7 +30,7 @@ Public Class xFEC540011Tests
     End Sub
 
     ''' <summary>
-    ''' F25/F39: Cancelar, with the reason given in its dialog, cancels the checked invoice at the PAC and marks it cancelled in its book;
+    ''' Cancelar, with the reason given in its dialog, cancels the checked invoice at the PAC and marks it cancelled in its book;
     ''' two checked are refused. The reason 01 chosen in the dialog's help asks for the substitute's folio fiscal and goes with it.
     ''' With automatic sending to Guardata, the cancel marks it cancelled in the Guardata project too, with no error on the list's row.
     ''' </summary>
@@ -75,7 +75,7 @@ Public Class xFEC540011Tests
     End Sub
 
     ''' <summary>
-    ''' F25: a cancel that the PAC refuses (signed with a newer certificate than the one that sealed the invoice) shows the PAC's
+    ''' A cancel that the PAC refuses (signed with a newer certificate than the one that sealed the invoice) shows the PAC's
     ''' error and leaves the invoice as it was, in its book and at the PAC.
     ''' </summary>
     <Fact>
@@ -102,7 +102,7 @@ Public Class xFEC540011Tests
     End Sub
 
     ''' <summary>
-    ''' F25: Copiar Documento, in a configuration of version 5.0, takes one checked 4.0 invoice of the month shown and refuses
+    ''' Copiar Documento, in a configuration of version 5.0, takes one checked 4.0 invoice of the month shown and refuses
     ''' two; the invoice taken is reissued: its copy stamped as a new comprobante, and a second copy refused.
     ''' </summary>
     <Fact>
@@ -132,7 +132,7 @@ Public Class xFEC540011Tests
             End Sub)
     End Sub
 
-    ''' <summary>F25: Verificar estatus SAT asks the SAT for each checked comprobante and counts those it doesn't know.</summary>
+    ''' <summary>Verificar estatus SAT asks the SAT for each checked comprobante and counts those it doesn't know.</summary>
     <Fact>
     Public Sub SatStatusCountsTheCheckedComprobantesTheSatDoesNotKnow()
         OnChecked(IssueTwo(), Nothing,
@@ -142,7 +142,7 @@ Public Class xFEC540011Tests
             End Sub)
     End Sub
 
-    ''' <summary>F25: Exportar PDF and Exportar Word write the report of each checked comprobante in the folder chosen, after the XML viewer too; Crear correo mails each to its client.</summary>
+    ''' <summary>Exportar PDF and Exportar Word write the report of each checked comprobante in the folder chosen, after the XML viewer too; Crear correo mails each to its client.</summary>
     <Fact>
     Public Sub ExportAndMailActOnEachCheckedComprobante()
         Dim Issued = IssueTwo()
@@ -154,7 +154,7 @@ Public Class xFEC540011Tests
                               If Owner IsNot Nothing Then CType(Owner.GetValue(Box), FolderBrowserDialog).SelectedPath = Folder
                           End Sub,
             Sub(Screen, Answers)
-                ' The XML viewer, opened first on one of them, leaves the session's temp folder where the exports find their report (F63).
+                ' The XML viewer, opened first on one of them, leaves the session's temp folder where the exports find their report.
                 Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
                 Selection.SelectRow(Listed(Screen).Rows.IndexOf(Row(Screen, Issued(1))), False)
                 CType(xFoliosTests.Part(Screen, "rbiImprimirFactura"), DevExpress.XtraBars.BarItem).PerformClick()
@@ -173,7 +173,7 @@ Public Class xFEC540011Tests
             End Sub)
     End Sub
 
-    ''' <summary>F25/F37: Ver acuse opens the acuse viewer (xFEC770010) on the acuse stored with the checked cancelled comprobante.</summary>
+    ''' <summary>Ver acuse opens the acuse viewer (xFEC770010) on the acuse stored with the checked cancelled comprobante.</summary>
     <Fact>
     Public Sub ShowAcuseOpensTheStoredAcuse()
         Dim Issued = IssueTwo()

@@ -14,7 +14,7 @@ Public Class xFEC540110Tests
         Return Screen.GetType().GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Screen)
     End Function
 
-    ''' <summary>F26: the consult button lists the month's comprobantes of the user's series in the designer's grid, under the names its actions read.</summary>
+    ''' <summary>The consult button lists the month's comprobantes of the user's series in the designer's grid, under the names its actions read.</summary>
     <Fact>
     Public Sub TheConsultButtonListsTheComprobantesIssuedThatMonth()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -35,7 +35,7 @@ Public Class xFEC540110Tests
             End Sub)
     End Sub
 
-    ''' <summary>F26: Copiar operación copies the operation of each ticked comprobante into its series' book as a new, unissued one.</summary>
+    ''' <summary>Copiar operación copies the operation of each ticked comprobante into its series' book as a new, unissued one.</summary>
     <Fact>
     Public Sub CopyMakesANewOperationOfEachTickedComprobante()
         Dim Issued = xFEC510010Tests.FromOperations(xFEC540011Tests.IssueTwo())
@@ -57,7 +57,7 @@ Public Class xFEC540110Tests
         Assert.All(Copies, Sub(c) Assert.False(New CLS_OperacionBAL().GetOperacion(Serie, c).IsGenerated))
     End Sub
 
-    ''' <summary>F26: the detail button shows the ticked comprobante of the list in the CFDI viewer.</summary>
+    ''' <summary>The detail button shows the ticked comprobante of the list in the CFDI viewer.</summary>
     <Fact>
     Public Sub TheDetailButtonShowsTheTickedComprobante()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -82,7 +82,7 @@ Public Class xFEC540110Tests
     End Sub
 
     ''' <summary>
-    ''' F26: with the cancellations posted automatically, the cancel button cancels the ticked invoice of the list at the PAC and posts its
+    ''' With the cancellations posted automatically, the cancel button cancels the ticked invoice of the list at the PAC and posts its
     ''' cancellation in the ePoliza book, found by the folio of its operation: the charge to the customer reversed.
     ''' </summary>
     <Fact>

@@ -9,7 +9,7 @@ Public Class xFEC540111Tests
     End Function
 
     ''' <summary>
-    ''' F27: choosing a period lists the comprobantes of the year and period, keyed by UUID for their payments, in the list's
+    ''' Choosing a period lists the comprobantes of the year and period, keyed by UUID for their payments, in the list's
     ''' columns, a cancelled one with its cancellation status; its XML button writes the XML of each checked comprobante in the folder chosen.
     ''' </summary>
     <Fact>
@@ -42,7 +42,7 @@ Public Class xFEC540111Tests
     End Sub
 
     ''' <summary>
-    ''' F27: "Contabilizar pagos" of the Acciones group, confirmed, keeps the listed comprobantes whose collection is pending (a
+    ''' "Contabilizar pagos" of the Acciones group, confirmed, keeps the listed comprobantes whose collection is pending (a
     ''' balance in the client's account, in the comprobante's series) and writes their movements to its workbook, the configuration's
     ''' bank account charged and the client's account credited with each total; it stops where it opens that workbook, asking
     ''' nothing more. A comprobante paid in its series is left out, though another series' document of its number has a balance.

@@ -25,7 +25,7 @@ Public Class xFEC540112Tests
         Functions.UpdateinBook("eConfigGral", New List(Of CLS_FieldValues) From {New CLS_FieldValues("CtaBancoOrden", BankAccount)}, Nothing, 1)
     End Sub
 
-    ''' <summary>F28: the month's button lists the comprobantes issued that month, with their UUID as the key of their payments.</summary>
+    ''' <summary>The month's button lists the comprobantes issued that month, with their UUID as the key of their payments.</summary>
     <Fact>
     Public Sub TheMonthButtonListsTheComprobantesIssuedThatMonth()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -43,9 +43,9 @@ Public Class xFEC540112Tests
     End Sub
 
     ''' <summary>
-    ''' F28: the grid shows the list's columns beside its check marks; on two checked comprobantes its actions export a PDF of each to the folder chosen,
+    ''' The grid shows the list's columns beside its check marks; on two checked comprobantes its actions export a PDF of each to the folder chosen,
     ''' stop the sales policy at a client with no accounting account and, once the client has one, stamp the payment of both
-    ''' posted invoices, post it in ePoliza (the bank charged, the client credited for each) and, with automatic sending on, mail it to the invoices' addresses (F64).
+    ''' posted invoices, post it in ePoliza (the bank charged, the client credited for each) and, with automatic sending on, mail it to the invoices' addresses.
     ''' </summary>
     <Fact>
     Public Sub ActionsRunOnTheCheckedComprobantes()
@@ -119,7 +119,7 @@ Public Class xFEC540112Tests
             ' The receipt is suppressed afterwards, so that its payment stays out of the prepayments' payments, which share its operation numbers.
             Dim Receipt = New CLS_ComprobanteBAL().GetComprobantesEmitidosTable(Now.Year, Now.Month).Select(String.Format("FolioSeries <> '{0}' AND ReceptorRFC = '{1}'", Issued(0).FolioSeries, Rfc)).Single()
             Call New CLS_InvoicesPagos().SuprimirPago(CStr(Receipt("id")), False, Today)
-            ' F64: with automatic sending on, the stamped receipt is mailed with its XML to both invoices' addresses.
+            ' With automatic sending on, the stamped receipt is mailed with its XML to both invoices' addresses.
             For Each c In Issued
                 Assert.Contains(xFEP150010Tests.MailTo(c.Email), Function(m) m.Contains(String.Format("filename={0}{1}.xml", Receipt("FolioSeries"), Receipt("FolioNumber"))))
             Next
@@ -127,7 +127,7 @@ Public Class xFEC540112Tests
     End Sub
 
     ''' <summary>
-    ''' F28: on the checked invoices of two stamped, Vista previa previews the list's grid; Contabilizar asks to go on and, for the
+    ''' On the checked invoices of two stamped, Vista previa previews the list's grid; Contabilizar asks to go on and, for the
     ''' listed invoices whose CxC policy folio is 28, writes its workbook of movements (the configuration's bank account charged, the client credited); Cancelar
     ''' refuses both at once and cancels one at the PAC, marking it cancelled in its book.
     ''' </summary>
@@ -184,7 +184,7 @@ Public Class xFEC540112Tests
     End Sub
 
     ''' <summary>
-    ''' F28, with automatic sending to Guardata: "Cancelar" cancels an invoice to the public at once, with no error, marks it cancelled in
+    ''' With automatic sending to Guardata: "Cancelar" cancels an invoice to the public at once, with no error, marks it cancelled in
     ''' the Guardata project and lists the month again; on an invoice whose receiver must accept, the request waits (not cancelled), the
     ''' receiver gets the request by mail (the invoice stays unsent) and the message says so; "Cancelar" again on it is refused before its
     ''' dialog, so nothing goes to the PAC.

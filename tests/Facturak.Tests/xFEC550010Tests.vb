@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The list of cancelled comprobantes (xFEC550010) on the database stand-in.</summary>
 Public Class xFEC550010Tests
 
-    ''' <summary>F32: the screen lists the cancelled comprobantes of the issued books, and not the valid ones.</summary>
+    ''' <summary>The screen lists the cancelled comprobantes of the issued books, and not the valid ones.</summary>
     <Fact>
     Public Sub ListShowsTheCancelledComprobantesOnly()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

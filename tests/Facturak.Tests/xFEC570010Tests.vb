@@ -9,7 +9,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 Public Class xFEC570010Tests
 
     ''' <summary>
-    ''' F29: the screen opened for a client's RFC lists the invoices issued to that client, and its XMLs button shows the
+    ''' The screen opened for a client's RFC lists the invoices issued to that client, and its XMLs button shows the
     ''' XML of the invoice checked in the list.
     ''' </summary>
     <Fact>
@@ -50,7 +50,7 @@ Public Class xFEC570010Tests
     End Sub
 
     ''' <summary>
-    ''' F29: Cancelar on the client's list refuses two invoices at once; an invoice with a payment recorded first has that payment
+    ''' Cancelar on the client's list refuses two invoices at once; an invoice with a payment recorded first has that payment
     ''' asked about (the user answers No, and it stays as it was), and one without is cancelled at the PAC with no question.
     ''' </summary>
     <Fact>
@@ -101,7 +101,7 @@ Public Class xFEC570010Tests
     End Sub
 
     ''' <summary>
-    ''' F21: with the SINF project set, Pagar todas on a client's two posted credit notes (PPD) opens the payment dialog, where
+    ''' With the SINF project set, Pagar todas on a client's two posted credit notes (PPD) opens the payment dialog, where
     ''' the user pays part of the first, and the payment complement, where the RFC typed fills the receiver once, and whose
     ''' Generar complemento stamps the payment with the postal code typed on it and stores its documents; a second payment of
     ''' the first note is its part 2. Each note's balance is that of its own series, while an invoice of another series of the

@@ -5,7 +5,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 Public Class xFEC580010Tests
 
     ''' <summary>
-    ''' F31: the search by dates lists the company's comprobantes of those dates; Gen. Crystal writes the list to the workbook
+    ''' The search by dates lists the company's comprobantes of those dates; Gen. Crystal writes the list to the workbook
     ''' chosen, and Exportar CFDI shows the XML that the blob storage keeps for the checked comprobante.
     ''' </summary>
     <Fact>

@@ -22,7 +22,7 @@ Public Class xFEC590110Tests
         Return CType(Screen.Controls.Find(Name, True).Single(), T)
     End Function
 
-    ''' <summary>F14, opened as the pending list opens it under its licences (the series of the checked operation and its number): the selector shows the operation's receiver and amount, and Relacionar saves it with no relations.</summary>
+    ''' <summary>xFEC590111, opened as the pending list opens it under its licences (the series of the checked operation and its number): the selector shows the operation's receiver and amount, and Relacionar saves it with no relations.</summary>
     <Fact>
     Public Sub RelatedUuidSelectorOpensOnTheOperationAndSavesIt()
         Dim Folio As Integer
@@ -36,7 +36,7 @@ Public Class xFEC590110Tests
         End Using
     End Sub
 
-    ''' <summary>F13: the advances picker offers every relation type and shows the description of the chosen one.</summary>
+    ''' <summary>The advances picker offers every relation type and shows the description of the chosen one.</summary>
     <Fact>
     Public Sub AdvancesPickerShowsTheDescriptionOfTheChosenRelation()
         Using Screen As Form = Picker("xFEC590110", TipoOperacion.Factura, TypeCFD.Ingreso)
@@ -47,7 +47,7 @@ Public Class xFEC590110Tests
         End Using
     End Sub
 
-    ''' <summary>F12: an income operation is offered relation 03 only, with its description in the notes; the screen's pending operations load with its fields.</summary>
+    ''' <summary>An income operation is offered relation 03 only, with its description in the notes; the screen's pending operations load with its fields.</summary>
     <Fact>
     Public Sub RelatedDocumentsOfAnIncomeOperationOfferTheReturnRelation()
         Using Answers As New xFoliosTests.Answers
@@ -66,7 +66,7 @@ Public Class xFEC590110Tests
         End Using
     End Sub
 
-    ''' <summary>F12 without a SINF project chosen: a credit note relates two stamped invoices typed by series and folio (a folio not issued is reported); the list shows their series, folio and UUID, and Generar saves a pre-invoice of the note's series relating both UUIDs for their total.</summary>
+    ''' <summary>Without a SINF project chosen: a credit note relates two stamped invoices typed by series and folio (a folio not issued is reported); the list shows their series, folio and UUID, and Generar saves a pre-invoice of the note's series relating both UUIDs for their total.</summary>
     <Fact>
     Public Sub CreditNoteRelatesTwoStampedInvoices()
         Dim Name As String = "NI" & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper()
@@ -115,7 +115,7 @@ Public Class xFEC590110Tests
             End Sub)
     End Sub
 
-    ''' <summary>F12: each invoice typed is listed with the balance of its own series and folio: two invoices of folio 1 in two series, each posted to the customer's account, show each its own total.</summary>
+    ''' <summary>Each invoice typed is listed with the balance of its own series and folio: two invoices of folio 1 in two series, each posted to the customer's account, show each its own total.</summary>
     <Fact>
     Public Sub TypedInvoicesShowTheBalanceOfTheirOwnSeries()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The CFDI cancelled and pending before the SAT (xFEC600010) over the comprobante books.</summary>
 Public Class xFEC600010Tests
 
-    ''' <summary>F33: a comprobante cancelled here and not yet before the SAT is listed to be cancelled; a valid one is not.</summary>
+    ''' <summary>A comprobante cancelled here and not yet before the SAT is listed to be cancelled; a valid one is not.</summary>
     <Fact>
     Public Sub CancelledComprobantePendingBeforeTheSatIsListed()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

@@ -1,7 +1,7 @@
 ''' <summary>The XML file query (xFEC610011) as the start opens it.</summary>
 Public Class xFEC610011Tests
 
-    ''' <summary>F44: the folder typed in the query's field is listed on "Refrescar", each CFDI with its UUID and issuer; the broken file is listed without them.</summary>
+    ''' <summary>The folder typed in the query's field is listed on "Refrescar", each CFDI with its UUID and issuer; the broken file is listed without them.</summary>
     <Fact>
     Public Sub RefreshListsTheFolderFilesWithTheirCfdiData()
         Dim Folder As String = Nothing

@@ -2,7 +2,7 @@
 Public Class xFEC610013Tests
 
     ''' <summary>
-    ''' F41: with the imported status shown by Recargar cambios and the folder loaded by "Cargar Archivos", "Importar Facturak" moves the
+    ''' With the imported status shown by Recargar cambios and the folder loaded by "Cargar Archivos", "Importar Facturak" moves the
     ''' imported copy of the checked file to Eliminados and, with no imported folder configured, keeps its image under the program's folder,
     ''' where the import copies; a checked invalid file goes to its folder's Eliminados and the folder loaded again no longer lists it.
     ''' </summary>

@@ -4,7 +4,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak
 Public Class xFEC610015Tests
 
     ''' <summary>
-    ''' F42: the list shows under the top panel; the folder's files are validated against the SAT stand-in (the broken one is rejected), Timbrar imports the valid ones into
+    ''' The list shows under the top panel; the folder's files are validated against the SAT stand-in (the broken one is rejected), Timbrar imports the valid ones into
     ''' the received-CFD book, "Enviar resultados a proveedores" mails their supplier once, and closing moves the CFDs read to the folder's Procesados, leaving the broken file.
     ''' </summary>
     <Fact>
@@ -36,7 +36,7 @@ Public Class xFEC610015Tests
         End Using
     End Sub
 
-    ''' <summary>F42: "Importar de Pac" validates and imports the folder's CFDIs into the received-CFD book and moves them to Procesados, once.</summary>
+    ''' <summary>"Importar de Pac" validates and imports the folder's CFDIs into the received-CFD book and moves them to Procesados, once.</summary>
     <Fact>
     Public Sub ImportFromPacImportsTheValidFilesIntoTheReceivedBook()
         Dim Folder As String = Nothing

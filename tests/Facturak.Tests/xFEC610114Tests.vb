@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak
 ''' <summary>The received CFD import (xFEC610114) as the start opens it, over a folder of received CFDIs.</summary>
 Public Class xFEC610114Tests
 
-    ''' <summary>F43: the list shows under the top panel; its Buscar reads the folder's files (stripping their .xml, as its code does); "Importar" validates them file by file against the SAT stand-in (the broken one is rejected), copies the valid ones to the imported folder and moves them to the folder's Procesados.</summary>
+    ''' <summary>The list shows under the top panel; its Buscar reads the folder's files (stripping their .xml, as its code does); "Importar" validates them file by file against the SAT stand-in (the broken one is rejected), copies the valid ones to the imported folder and moves them to the folder's Procesados.</summary>
     <Fact>
     Public Sub ImportValidatesTheFilesOfItsSearchAndImportsTheValidCfdis()
         Dim Folder As String = Nothing

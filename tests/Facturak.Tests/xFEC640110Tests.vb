@@ -4,7 +4,7 @@ Imports LORVAVEX.PROCNASA.DataAccess
 Public Class xFEC640110Tests
 
     ''' <summary>
-    ''' F47: the create-tables button, for a database that the server doesn't hold yet, creates it (through the server's
+    ''' The create-tables button, for a database that the server doesn't hold yet, creates it (through the server's
     ''' master database) and the generic interface's interchange tables in it.
     ''' </summary>
     <Fact>

@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Interfase
 ''' <summary>The interface folder monitor (xFEC650010) as the start opens it.</summary>
 Public Class xFEC650010Tests
 
-    ''' <summary>F46: once started, each file created in the interface's input folder beside its _IMP.csv and _DET.csv is queued in FacturakFiles; a file without them is not.</summary>
+    ''' <summary>Once started, each file created in the interface's input folder beside its _IMP.csv and _DET.csv is queued in FacturakFiles; a file without them is not.</summary>
     <Fact>
     Public Sub StartedMonitorQueuesTheFilesCreatedInTheInputFolder()
         Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "xFEC650010Tests", Guid.NewGuid().ToString("N"))

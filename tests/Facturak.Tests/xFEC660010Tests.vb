@@ -4,7 +4,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 Public Class xFEC660010Tests
 
     ''' <summary>
-    ''' F30: the filter of the current month (named in Spanish, as on its users' machines) lists a comprobante issued today, with its
+    ''' The filter of the current month (named in Spanish, as on its users' machines) lists a comprobante issued today, with its
     ''' date, folio fiscal, client, creator and VAT in the grid's columns.
     ''' </summary>
     <Fact>
@@ -31,7 +31,7 @@ Public Class xFEC660010Tests
     End Sub
 
     ''' <summary>
-    ''' F30: the button that rebuilds the operation from the XML takes the operation of the checked stamped invoice by the list's
+    ''' The button that rebuilds the operation from the XML takes the operation of the checked stamped invoice by the list's
     ''' keys and reads its XML (where a CFDI 4.0, lacking the CFD's nodes it reads, stops); none checked is refused.
     ''' </summary>
     <Fact>

@@ -5,7 +5,7 @@ Imports LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak
 Public Class xFEC670010Tests
 
     ''' <summary>
-    ''' F49 opened as the start opens it: with no CFD version Grabar asks for it and saves nothing; the version taken from
+    ''' xFEC670010 opened as the start opens it: with no CFD version Grabar asks for it and saves nothing; the version taken from
     ''' its dropped list with Up and Return on the display's keyboard is saved by Grabar with the prefactura import process.
     ''' </summary>
     <Fact>

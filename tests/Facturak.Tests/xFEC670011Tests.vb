@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The general configuration (xFEC670011) and the accounting setup wizard (xFEC114010).</summary>
 Public Class xFEC670011Tests
 
-    ''' <summary>F48: the configuration opens from the start with the saved settings in the editors its pages bind; "Catálogos SAT" migrates to the version chosen, and its save keeps the version and import process chosen.</summary>
+    ''' <summary>The configuration opens from the start with the saved settings in the editors its pages bind; "Catálogos SAT" migrates to the version chosen, and its save keeps the version and import process chosen.</summary>
     <Fact>
     Public Sub GeneralConfigurationShowsTheSavedSettingsAndSavesTheChosenVersionAndImportProcess()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -43,7 +43,7 @@ Public Class xFEC670011Tests
     End Sub
 
     ''' <summary>
-    ''' F48 (T02's credentials): "PAC" opens the credentials of the configuration's PSE; the user and password typed and saved
+    ''' "PAC" opens the credentials of the configuration's PSE; the user and password typed and saved
     ''' there are those the stamping and the monitor read, and "Credenciales PAC" finds them.
     ''' </summary>
     <Fact>
@@ -80,7 +80,7 @@ Public Class xFEC670011Tests
     End Sub
 
     ''' <summary>
-    ''' F51's catalogue step (the wizard's finish, behind its licence page): the SAT's catalogues are downloaded from the SAT's
+    ''' xFEC114010's catalogue step (the wizard's finish, behind its licence page): the SAT's catalogues are downloaded from the SAT's
     ''' catalogue service into the books the CFDI screens read (payment forms and methods, uses of the CFDI…); a second
     ''' download keeps each key once.
     ''' </summary>
@@ -97,7 +97,7 @@ Public Class xFEC670011Tests
         Assert.Equal("Pieza", New LORVAVEX.MINETRA.Satelites.Facturak.Business.CLS_CFDIClaveUnidadBAL().GetNombre("H87"))
     End Sub
 
-    ''' <summary>F51: the wizard opens with the company and licence it sets up, and stays on the serial key page while the licence server refuses the key.</summary>
+    ''' <summary>The wizard opens with the company and licence it sets up, and stays on the serial key page while the licence server refuses the key.</summary>
     <Fact>
     Public Sub AccountingWizardStaysOnTheSerialKeyPageWhileTheLicenceServerRefusesIt()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

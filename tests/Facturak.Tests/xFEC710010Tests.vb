@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>ValidaNET's print rules (xFEC710010) as the start opens it.</summary>
 Public Class xFEC710010Tests
 
-    ''' <summary>V10: a saved print rule is listed with its template, printer and copies.</summary>
+    ''' <summary>A saved print rule is listed with its template, printer and copies.</summary>
     <Fact>
     Public Sub PrintRulesScreenListsTheSavedRules()
         Using Rules As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC710010"})

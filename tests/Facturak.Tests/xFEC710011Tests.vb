@@ -4,7 +4,7 @@ Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 ''' <summary>The print templates list "Reporte de facturas" (xFEC710011) as the start opens it.</summary>
 Public Class xFEC710011Tests
 
-    ''' <summary>F05: a template's Herramientas button opens it in the designer, whose save stores the layout in the template.</summary>
+    ''' <summary>A template's Herramientas button opens it in the designer, whose save stores the layout in the template.</summary>
     <Fact>
     Public Sub DesignerOpenedFromTheListSavesTheLayoutInTheTemplate()
         Using List As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC710011"})

@@ -15,7 +15,7 @@ Public Class xFEC750010Tests
         Return Parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
     End Function
 
-    ''' <summary>F37: the viewer exports the comprobante's XML to the file chosen.</summary>
+    ''' <summary>The viewer exports the comprobante's XML to the file chosen.</summary>
     <Fact>
     Public Sub ExportWritesTheXmlOfTheComprobante()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

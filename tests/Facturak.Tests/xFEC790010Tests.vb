@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The configuration assistant (xFEC790010) on the database stand-in.</summary>
 Public Class xFEC790010Tests
 
-    ''' <summary>F50: leaving the assistant's general page saves the CFDI version, environment and fiscal regime chosen in it.</summary>
+    ''' <summary>Leaving the assistant's general page saves the CFDI version, environment and fiscal regime chosen in it.</summary>
     <Fact>
     Public Sub GeneralPageSavesTheVersionAndRegimeChosen()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -27,7 +27,7 @@ Public Class xFEC790010Tests
         Assert.Equal(LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40, Saved.CFDVersion)
     End Sub
 
-    ''' <summary>F52: the assistant's certificate page adds a CSD from its KEY and CER files and the key's password (Agregar, Siguiente); a wrong password is reported and saves nothing.</summary>
+    ''' <summary>The assistant's certificate page adds a CSD from its KEY and CER files and the key's password (Agregar, Siguiente); a wrong password is reported and saves nothing.</summary>
     <Fact>
     Public Sub CertificatePageSavesTheCsdAndReportsAWrongPassword()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

@@ -5,7 +5,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>The mass invoices of customer accounts through an Excel sheet (xFEC810010).</summary>
 Public Class xFEC810010Tests
 
-    ''' <summary>F16: the wizard opens with its catalogues and won't pass its parameters page until the series, branch, currency and accounts are chosen; with them, it writes the checked customers' accounts to the sheet FACTURAS_.xls and stops where it opens the sheet (a workbook's start, which Mono refuses).</summary>
+    ''' <summary>The wizard opens with its catalogues and won't pass its parameters page until the series, branch, currency and accounts are chosen; with them, it writes the checked customers' accounts to the sheet FACTURAS_.xls and stops where it opens the sheet (a workbook's start, which Mono refuses).</summary>
     <Fact>
     Public Sub CheckedAccountsAreWrittenToTheSheet()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

@@ -5,7 +5,7 @@ Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
 ''' <summary>The print rule parameters (xFEC830010) as the start opens it.</summary>
 Public Class xFEC830010Tests
 
-    ''' <summary>F59: a rule without its format name isn't saved; "Grabar formato" says what is missing and the screen stays open.</summary>
+    ''' <summary>A rule without its format name isn't saved; "Grabar formato" says what is missing and the screen stays open.</summary>
     <Fact>
     Public Sub RuleWithoutNameIsNotSaved()
         Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC830010"})
@@ -17,7 +17,7 @@ Public Class xFEC830010Tests
     End Sub
 
     ''' <summary>
-    ''' F59: a rule of two report fields, saved with its template and the machine's printer, chooses that template for a comprobante
+    ''' A rule of two report fields, saved with its template and the machine's printer, chooses that template for a comprobante
     ''' whose operation holds both values, and not for one whose operation differs in one of them.
     ''' </summary>
     <Fact>

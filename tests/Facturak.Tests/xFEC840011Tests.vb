@@ -6,7 +6,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The billing cut (xFEC840011) on the database stand-in.</summary>
 Public Class xFEC840011Tests
 
-    ''' <summary>F17: a document typed in the catalogue's book screen (Nuevo), two lines one after another (a third begun and dropped with Esc, and the empty new item row then left, add none), its validity date and header fields, shows its invoice fields; Aplicar copies each checked document of the catalogue, with its values (its invoice's and its operation's), into the book of a user's series, chosen by its name, with its lines, and renews its validity by its expedition type.</summary>
+    ''' <summary>A document typed in the catalogue's book screen (Nuevo), two lines one after another (a third begun and dropped with Esc, and the empty new item row then left, add none), its validity date and header fields, shows its invoice fields; Aplicar copies each checked document of the catalogue, with its values (its invoice's and its operation's), into the book of a user's series, chosen by its name, with its lines, and renews its validity by its expedition type.</summary>
     <Fact>
     Public Sub ApplyCopiesTheCheckedDocumentAndRenewsItsValidity()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

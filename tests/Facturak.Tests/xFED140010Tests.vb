@@ -15,7 +15,7 @@ Public Class xFED140010Tests
         Call New CLS_Book().VerifyBookStruct(New CLS_BookStructure("Facturak", New CLS_BookInfo With {.Name = BookName, .Description = BookName, .Status = 0}, BookName, Template), False)
     End Sub
 
-    ''' <summary>F24, opened as the start opens it with its series and operation: two legends typed in its table's new-item row, clicked in its Leyenda, on the display's keyboard (Enter on the last cell posts each; End leads to the next row's Leyenda), are saved by Generar Cuenta under the operation and the series' book.</summary>
+    ''' <summary>xFED140010, opened as the start opens it with its series and operation: two legends typed in its table's new-item row, clicked in its Leyenda, on the display's keyboard (Enter on the last cell posts each; End leads to the next row's Leyenda), are saved by Generar Cuenta under the operation and the series' book.</summary>
     <Fact>
     Public Sub TypedLegendsAreSavedUnderTheOperationAndItsSeries()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

@@ -5,7 +5,7 @@ Imports Functions = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions
 ''' <summary>The sending of a CFDI to a special customer's receipt service (xFEP120010), on the receipt service stand-in.</summary>
 Public Class xFEP120010Tests
 
-    ''' <summary>F35: a CFDI the service refuses (not stamped) keeps the service's reply as its constancy and stays not sent.</summary>
+    ''' <summary>A CFDI the service refuses (not stamped) keeps the service's reply as its constancy and stays not sent.</summary>
     <Fact>
     Public Sub RefusedCfdiKeepsTheReplyAndStaysNotSent()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -25,7 +25,7 @@ Public Class xFEP120010Tests
     End Sub
 
     ''' <summary>
-    ''' F35: two operations of a client with the Soriana addenda (a type the installation registers), stamped by the batch
+    ''' Two operations of a client with the Soriana addenda (a type the installation registers), stamped by the batch
     ''' stamping screen (xFEC500010), are sent with Enviar of the pending-to-send screen (xFEC510010) through the special
     ''' customer's sender, whose dialog, validated, gets the receipt service's acceptance: each comprobante is marked sent
     ''' with that constancy.

@@ -4,7 +4,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Interfaces
 Public Class xFEP150010Tests
 
     ''' <summary>
-    ''' T01: "Importar archivos" validates the files of the import folder against the SAT stand-in (the broken one fails), mails the results
+    ''' "Importar archivos" validates the files of the import folder against the SAT stand-in (the broken one fails), mails the results
     ''' to the files' supplier and to the configured address, and moves the CFDs read to Procesados.
     ''' </summary>
     <Fact>

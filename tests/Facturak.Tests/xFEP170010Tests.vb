@@ -5,7 +5,7 @@ Imports LORVAVEX.PROCNASA
 ''' <summary>The disconnection of a month's issued comprobantes (xFEP170010) on the database stand-in.</summary>
 Public Class xFEP170010Tests
 
-    ''' <summary>F36: the month chosen is disconnected: its two waiting comprobantes leave the list and their payments land in the payment books.</summary>
+    ''' <summary>The month chosen is disconnected: its two waiting comprobantes leave the list and their payments land in the payment books.</summary>
     <Fact>
     Public Sub MonthChosenIsDisconnectedIntoThePaymentBooks()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

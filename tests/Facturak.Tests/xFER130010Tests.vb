@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The users' series and branches (xFER130010) as the start opens it.</summary>
 Public Class xFER130010Tests
 
-    ''' <summary>F56: on the installation's books (PER040, FER130, branches, users' series), two of the series listed, checked for a user, are saved as that user's series.</summary>
+    ''' <summary>On the installation's books (PER040, FER130, branches, users' series), two of the series listed, checked for a user, are saved as that user's series.</summary>
     <Fact>
     Public Sub CheckedSeriesAreSavedForTheSelectedUser()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()

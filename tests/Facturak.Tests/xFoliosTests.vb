@@ -17,7 +17,7 @@ Public Class xFoliosTests
         Return Path
     End Function
 
-    ''' <summary>F53: the series control lists each series of the book with its folio range as its detail.</summary>
+    ''' <summary>The series control lists each series of the book with its folio range as its detail.</summary>
     <Fact>
     Public Sub SeriesControlListsEachSeriesWithItsFolioRange()
         SignIn()
@@ -35,7 +35,7 @@ Public Class xFoliosTests
         End Using
     End Sub
 
-    ''' <summary>F53: a series read from a folio file is not added while the licence server refuses its key, and the refusal is reported.</summary>
+    ''' <summary>A series read from a folio file is not added while the licence server refuses its key, and the refusal is reported.</summary>
     <Fact>
     Public Sub SeriesFromAFolioFileIsNotAddedWhileTheLicenceServerRefusesItsKey()
         Call New CLS_TipoComprobanteBAL().VerifyDefaultCFDTypes()
@@ -54,7 +54,7 @@ Public Class xFoliosTests
         Assert.Null(New CLS_SerieBAL().GetSeriesBySerie("LICT"))
     End Sub
 
-    ''' <summary>F53, F54: the folio request, the SAT download and the SAT folio check each ask the licence server, and its refusal is their answer.</summary>
+    ''' <summary>The folio request, the SAT download and the SAT folio check each ask the licence server, and its refusal is their answer.</summary>
     <Fact>
     Public Sub FolioRequestsAndChecksAnswerTheLicenceServersRefusal()
         SignIn()
@@ -65,7 +65,7 @@ Public Class xFoliosTests
         Assert.Contains("solicitud FoliosAreValidForSAT", Series.FoliosAreValidForSAT(Serie.Rfc, 77, 2026, Serie.Serie, Serie.FirstFolio))
     End Sub
 
-    ''' <summary>F54: the folio request wizard shows what it asks for and stays short of its result while the licence server refuses the request.</summary>
+    ''' <summary>The folio request wizard shows what it asks for and stays short of its result while the licence server refuses the request.</summary>
     <Fact>
     Public Sub FolioRequestStaysShortOfItsResultWhileTheLicenceServerRefusesIt()
         SignIn()

@@ -13,7 +13,7 @@ Public Class xRALVONEXTests
         Return xFEC840011Tests.Document(New CLS_Book().GetBook(CLS_FacturasFijasBAL.BookName), Values)
     End Function
 
-    ''' <summary>F18: the fixed invoices show their date of issue and their total by their exchange rate (the total alone where they have none), summed in the Total and Subtotal columns' footers and group footers; Observaciones opens the notes of the focused one, and the note written is stored on it.</summary>
+    ''' <summary>The fixed invoices show their date of issue and their total by their exchange rate (the total alone where they have none), summed in the Total and Subtotal columns' footers and group footers; Observaciones opens the notes of the focused one, and the note written is stored on it.</summary>
     <Fact>
     Public Sub NoteWrittenOnTheFocusedFixedInvoiceIsStored()
         Dim Number As Integer = FixedInvoice({"Status", "V-Vigente"}, {"TotalaPagar", 100D}, {"TOT_Importe", 80D}, {"Paridad", 20D})
@@ -38,7 +38,7 @@ Public Class xRALVONEXTests
         Assert.Equal({CLS_FacturasFijasBAL.BookName, CStr(Number)}, {CStr(Saved.Rows(0)("Libro")), CStr(Saved.Rows(0)("Num_Doc"))})
     End Sub
 
-    ''' <summary>F18: Copiar Factura copies the checked fixed invoice, with its values and its number, into the book of a user's series chosen by its name, with an internal order, and renews its due date by its status.</summary>
+    ''' <summary>Copiar Factura copies the checked fixed invoice, with its values and its number, into the book of a user's series chosen by its name, with an internal order, and renews its due date by its status.</summary>
     <Fact>
     Public Sub CopiedFixedInvoiceLandsInTheSeriesBookAndIsRenewed()
         Dim Number As Integer = FixedInvoice({"Status", "T-Trimestral"}, {"FecVen", #1/31/2099#})

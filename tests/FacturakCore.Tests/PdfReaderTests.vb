@@ -1,4 +1,4 @@
-''' <summary>S05: los PDF que genera el programa (un reporte exportado) leídos página por página con CLS_PdfReader.</summary>
+''' <summary>Los PDF que genera el programa (un reporte exportado) leídos página por página con CLS_PdfReader.</summary>
 Public Class PdfReaderTests
 
     <Fact>

@@ -14,7 +14,7 @@ Public Class FacturakServiceHostTests
     End Function
 
     ''' <summary>
-    ''' S01: the template requests that xFEC530130 lists are the documents of the installation's book eFact_RequestTemplate;
+    ''' The template requests that xFEC530130 lists are the documents of the installation's book eFact_RequestTemplate;
     ''' the service gives a request's layout once the file made for it is attached to it.
     ''' </summary>
     <Fact>

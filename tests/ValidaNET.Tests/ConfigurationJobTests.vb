@@ -18,7 +18,7 @@ Public Class ConfigurationJobTests
         Assert.Contains(Codes.Rows.Cast(Of DataRow)(), Function(r) CStr(r("Parameter")) = "CEA")
     End Sub
 
-    ''' <summary>V10 (AAJ2): the order set on the screen (Subir, Guardar) is the one saved and read back, the order the comprobantes' printing tries the rules in.</summary>
+    ''' <summary>xFEC101010 (AAJ2): the order set on the screen (Subir, Guardar) is the one saved and read back, the order the comprobantes' printing tries the rules in.</summary>
     <Fact>
     Public Sub PrintRuleOrderSetOnTheScreenIsSavedAndReadBack()
         Dim Key As String = Guid.NewGuid().ToString("N")

@@ -174,7 +174,7 @@ Public Class JobTests
     End Sub
 
     ''' <summary>
-    ''' F41: the import with acknowledgements (xFEC610013) opens for received CFDs: Recargar cambios lists the import folder, Guardar validates it
+    ''' The import with acknowledgements (xFEC610013) opens for received CFDs: Recargar cambios lists the import folder, Guardar validates it
     ''' against the SAT, Acuse Factura imports the valid CFDIs into the received book and Acuse Recepción mails their supplier, once for both.
     ''' </summary>
     <Fact>
