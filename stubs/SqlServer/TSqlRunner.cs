@@ -163,7 +163,7 @@ namespace SqlServerStandIn
                         return Flow.Normal;
                     }
                 case DeclareCursorStatement c:
-                    // 016 CLS_ComprobanteDAO.3.vb: "declare #Cursor cursor local for ... open #Cursor fetch #Cursor into @OperationBookId"
+                    // 016 CLS_ComprobanteDAO.IssuedTables.vb: "declare #Cursor cursor local for ... open #Cursor fetch #Cursor into @OperationBookId"
                     scope.Cursors[c.Name.Value] = new Cursor { Select = c.CursorDefinition.Select, Tokens = tokens };
                     return Flow.Normal;
                 case OpenCursorStatement o:

@@ -140,7 +140,7 @@ namespace SqlServerStandIn
             switch (node)
             {
                 case BinaryQueryExpression b:
-                    // 016 CLS_ComprobanteDAO.3.vb: "... union select top 1 OperationBookId from ..."
+                    // 016 CLS_ComprobanteDAO.IssuedTables.vb: "... union select top 1 OperationBookId from ..."
                     unionMembers.Add(b.FirstQueryExpression); unionMembers.Add(b.SecondQueryExpression);
                     break;
                 case QuerySpecification q when q.TopRowFilter != null:
@@ -159,7 +159,7 @@ namespace SqlServerStandIn
                     });
                     break;
                 case SelectStatement s when s.Into != null:
-                    // 016 CLS_ComprobanteDAO.7.vb: "select ... into #con1 from ..." -> CREATE TEMPORARY TABLE ... AS SELECT
+                    // 016 CLS_ComprobanteDAO.MiscQueries.vb: "select ... into #con1 from ..." -> CREATE TEMPORARY TABLE ... AS SELECT
                     int into = FindToken(s.Into.FirstTokenIndex - 1, s.FirstTokenIndex, "into", -1);
                     Skip(into, s.Into.LastTokenIndex);
                     Rule(s, () => "CREATE " + (IsTemp(s.Into) ? "TEMPORARY " : "") + "TABLE " + Name(s.Into) + " AS " + EmitRange(s.FirstTokenIndex, s.LastTokenIndex));
@@ -169,7 +169,7 @@ namespace SqlServerStandIn
                     Rule(b, () => "CONCAT(" + string.Join(", ", Operands(b).Select(Emit)) + ")");
                     break;
                 case SelectScalarExpression e when e.ColumnName != null && e.ColumnName.FirstTokenIndex >= 0 && e.ColumnName.FirstTokenIndex < e.Expression.FirstTokenIndex:
-                    // 003 xFEC501010.3.vb: "select ..., [Total] = SUM(x)" -> "SUM(x) AS [Total]"
+                    // 003 xFEC501010.SeriesLoad.vb: "select ..., [Total] = SUM(x)" -> "SUM(x) AS [Total]"
                     Rule(e, () => Emit(e.Expression) + " AS " + Emit(e.ColumnName));
                     break;
                 case CastCall c:
@@ -219,26 +219,26 @@ namespace SqlServerStandIn
                     Rule(d, () => ColumnType(d));
                     break;
                 case AlterTableAddTableElementStatement a:
-                    // 016 CLS_ComprobanteDAO.5.vb: "ALTER TABLE t ADD [c1] type, [c2] type" -> ADD COLUMN each
+                    // 016 CLS_ComprobanteDAO.HeaderFieldsCheck.vb: "ALTER TABLE t ADD [c1] type, [c2] type" -> ADD COLUMN each
                     Rule(a, () => "ALTER TABLE " + Name(a.SchemaObjectName) + " " + string.Join(", ",
                         a.Definition.ColumnDefinitions.Select(c => "ADD COLUMN " + Emit(c))
                         .Concat(a.Definition.TableConstraints.Select(c => "ADD " + Emit(c)))));
                     break;
                 case AlterTableAlterColumnStatement a:
-                    // 016 CLS_ComprobanteDAO.5.vb: "ALTER TABLE t ALTER COLUMN email nvarchar(500)" -> MODIFY COLUMN
+                    // 016 CLS_ComprobanteDAO.HeaderFieldsCheck.vb: "ALTER TABLE t ALTER COLUMN email nvarchar(500)" -> MODIFY COLUMN
                     if (a.DataType == null) throw Unsupported("ALTER COLUMN without a type");
                     columnTypes.Add(a.DataType);
                     Rule(a, () => "ALTER TABLE " + Name(a.SchemaObjectName) + " MODIFY COLUMN " + Emit(a.ColumnIdentifier) + " " + EmitRange(a.DataType.FirstTokenIndex, a.LastTokenIndex));
                     break;
                 case DropIndexStatement d:
-                    // 016 CLS_ComprobanteDAO.5.vb: "DROP INDEX t.[i]" -> DROP INDEX i ON t
+                    // 016 CLS_ComprobanteDAO.HeaderFieldsCheck.vb: "DROP INDEX t.[i]" -> DROP INDEX i ON t
                     Rule(d, () => string.Join("; ", d.DropIndexClauses.Select(c =>
                         c is BackwardsCompatibleDropIndexClause b
                             ? "DROP INDEX " + Quote(b.Index.ChildIdentifier.Value) + " ON " + Quote(b.Index.BaseIdentifier.Value)
                             : "DROP INDEX " + Quote(((DropIndexClause)c).Index.Value) + " ON " + Name(((DropIndexClause)c).Object))));
                     break;
                 case CreateIndexStatement c:
-                    // 016 CLS_ComprobanteDAO.5.vb: "CREATE INDEX [idx_…] ON [dbo].[t] (…)"
+                    // 016 CLS_ComprobanteDAO.HeaderFieldsCheck.vb: "CREATE INDEX [idx_…] ON [dbo].[t] (…)"
                     Rule(c, () => "CREATE " + (c.Unique ? "UNIQUE " : "") + "INDEX " + Quote(c.Name.Value) + " ON " + Name(c.OnName) + " (" +
                         string.Join(", ", c.Columns.Select(col => Emit(col.Column) + (col.SortOrder == SortOrder.Descending ? " DESC" : ""))) + ")");
                     break;
@@ -283,7 +283,7 @@ namespace SqlServerStandIn
                 case "GETDATE": Rule(f, () => "NOW(3)"); break;                         // 016 CLS_TacticaDAO.vb
                 case "LEN": Rule(f, () => "CHAR_LENGTH(RTRIM(" + Args() + "))"); break;
                 case "SERVERPROPERTY":
-                    // 016 CLS_ComprobanteDAO.5.vb: "SELECT CAST(SERVERPROPERTY('productversion') AS VARCHAR)": the stand-in speaks SQL Server 2022's dialect.
+                    // 016 CLS_ComprobanteDAO.HeaderFieldsCheck.vb: "SELECT CAST(SERVERPROPERTY('productversion') AS VARCHAR)": the stand-in speaks SQL Server 2022's dialect.
                     Rule(f, () => "'16.0.1000.6'"); break;
                 case "STR":
                     // 002 xFEC500210.3.vb: STR(x[, length[, decimals]]) right-justifies a number in a field of 10 by default.
@@ -314,7 +314,7 @@ namespace SqlServerStandIn
                     dateParts.Add(f.Parameters[0]);
                     Rule(f, () => "TIMESTAMPDIFF(" + DatePart(f.Parameters[0]) + ", " + DateArgument(f.Parameters[1]) + ", " + DateArgument(f.Parameters[2]) + ")"); break;
                 default:
-                    // 016 CLS_ComprobanteDAO.7.vb: "dbo.fGetNumericValueString(...)"
+                    // 016 CLS_ComprobanteDAO.MiscQueries.vb: "dbo.fGetNumericValueString(...)"
                     if (dbo) Rule(f, () => f.FunctionName.Value + "(" + Args() + ")");
                     break;
             }
@@ -452,7 +452,7 @@ namespace SqlServerStandIn
             var option = s?.SqlDataTypeOption;
             bool date = option == SqlDataTypeOption.DateTime || option == SqlDataTypeOption.SmallDateTime || option == SqlDataTypeOption.DateTime2 || option == SqlDataTypeOption.Date;
             if (style != null) throw Unsupported("CONVERT with a style");
-            // 003 xRALVONEX.4.vb: "cast('31/03/2024' as datetime)" relies on the server's day-month-year format.
+            // 003 xRALVONEX.SearchAndReplace.vb: "cast('31/03/2024' as datetime)" relies on the server's day-month-year format.
             if (date && value is StringLiteral l)
             {
                 var m = Regex.Match(l.Value, @"^\s*(\d{1,2})/(\d{1,2})/(\d{4})(\s+\d{1,2}:\d{2}(:\d{2})?)?\s*$");
