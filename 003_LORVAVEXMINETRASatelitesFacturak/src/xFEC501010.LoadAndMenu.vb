@@ -35,28 +35,28 @@ Partial Public Class xFEC501010
 #Region "Inicio: Propiedades"
     Public Property ViewOperation As String
         Get
-            Return ja
+            Return _viewOperation
         End Get
         Set(value As String)
-            ja = value
+            _viewOperation = value
         End Set
     End Property
 
     Public Property ViewSeries As String
         Get
-            Return ka
+            Return _viewSeries
         End Get
         Set(value As String)
-            ka = value
+            _viewSeries = value
         End Set
     End Property
 
     Public Property FieldOperation As String
         Get
-            Return la
+            Return _fieldOperation
         End Get
         Set(value As String)
-            la = value
+            _fieldOperation = value
         End Set
     End Property
 #End Region
@@ -76,7 +76,7 @@ Partial Public Class xFEC501010
         ModGlobal.PerformMenuNuevaOperacionClick(lCatId, String.Empty)
         ' The selection is cleared before refreshing so no stale check marks remain on the
         ' reloaded rows.
-        Me.ga.ClearSelection()
+        Me.checkMarksSelection.ClearSelection()
         cargarSeries()
     End Sub
 
@@ -99,7 +99,7 @@ Partial Public Class xFEC501010
         cargarSeries()
         ' The check-mark selection is attached after the first grid refresh, so the handlers below
         ' assume it exists once loading has finished.
-        ga = New GridCheckMarksSelection(Me.GridView)
+        checkMarksSelection = New GridCheckMarksSelection(Me.GridView)
         XtraProgressControl.Visible = False
         GridView.ShowFindPanel()
         ShowProgressControlEvent()
@@ -113,7 +113,7 @@ Partial Public Class xFEC501010
 
     Private Sub InitializeInfo(ByVal sender As Object, ByVal e As ItemClickEventArgs)
         Try
-            If ga.SelectedCount = 0 Then
+            If checkMarksSelection.SelectedCount = 0 Then
                 MessageBox.Show(
                     "Debe seleccionar un elemento para ver su información.",
                     "Aviso", MessageBoxButtons.OK,
@@ -121,19 +121,19 @@ Partial Public Class xFEC501010
             Else
                 ' More than one mark clears the whole selection and stops, so exactly one document
                 ' must be checked.
-                If ga.SelectedCount > 1 Then
+                If checkMarksSelection.SelectedCount > 1 Then
                     MessageBox.Show(
                         String.Format(
                             "Solo puede seleccionar un elemento para ver su información [{0}].",
                             "1"), "Aviso", MessageBoxButtons.OK,
                         MessageBoxIcon.Information)
-                    ga.ClearSelection()
+                    checkMarksSelection.ClearSelection()
                     Exit Sub
                 End If
 
-                If ga.SelectedCount > 0 Then
-                    Dim recordNumber As Integer = CInt(TryCast(ga.GetSelectedRow(0), DataRowView)("RecordNumber"))
-                    Dim recordSerie As String = CStr(TryCast(ga.GetSelectedRow(0), DataRowView)("Serie"))
+                If checkMarksSelection.SelectedCount > 0 Then
+                    Dim recordNumber As Integer = CInt(TryCast(checkMarksSelection.GetSelectedRow(0), DataRowView)("RecordNumber"))
+                    Dim recordSerie As String = CStr(TryCast(checkMarksSelection.GetSelectedRow(0), DataRowView)("Serie"))
                     Dim oSerie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(recordSerie)
                     Call New CLS_OperacionBAL().GetOperacion(oSerie, recordNumber)
                     ' The detail only opens for a series with a positive book id; otherwise
@@ -142,7 +142,7 @@ Partial Public Class xFEC501010
                         Call New xFEC501011 With {.BookId = oSerie.BookId, .DocumentNumber = recordNumber, .OnlyOneDocument = True}.ShowDialog()
                         ' Cleared and reloaded after the dialog closes so the grid reflects any
                         ' changes made in the detail.
-                        Me.ga.ClearSelection()
+                        Me.checkMarksSelection.ClearSelection()
                         cargarSeries()
                     End If
                 End If
@@ -164,11 +164,11 @@ Partial Public Class xFEC501010
             XtraProgressControl.BringToFront()
             XtraProgressControl.Reset()
             ' Only one document can pass the checks below, so this run takes at most one step.
-            XtraProgressControl.MaxValue = ga.SelectedCount
+            XtraProgressControl.MaxValue = checkMarksSelection.SelectedCount
             Application.DoEvents()
 
             ' Selección válida.
-            If ga.SelectedCount = 0 Then
+            If checkMarksSelection.SelectedCount = 0 Then
                 MessageBox.Show("Debe seleccionar un elemento para su impresión.",
                                 "Aviso",
                                 MessageBoxButtons.OK,
@@ -177,22 +177,22 @@ Partial Public Class xFEC501010
             End If
 
             ' Impresión Rápida sólo puede ser hecha para 1 documento a la vez.
-            If ga.SelectedCount > 1 Then
+            If checkMarksSelection.SelectedCount > 1 Then
                 MessageBox.Show(String.Format("Solo puede seleccionar un elemento para su impresión rápida [{0}].", "1"),
                                 "Note",
                                 MessageBoxButtons.OK,
                                 MessageBoxIcon.Information)
                 ' The Finally block clears the selection again, so every path leaves nothing
                 ' selected.
-                Me.ga.ClearSelection()
+                Me.checkMarksSelection.ClearSelection()
                 Exit Sub
             End If
 
-            If ga.SelectedCount > 0 Then
+            If checkMarksSelection.SelectedCount > 0 Then
                 Dim oSerie As CLS_SerieInfo
                 Dim oTipoComprobante As CLS_TipoComprobanteInfo
-                Dim recordNumber As String = CStr(TryCast(ga.GetSelectedRow(0), DataRowView)("RecordNumber"))
-                Dim recordSerie As String = CStr(TryCast(ga.GetSelectedRow(0), DataRowView)("Serie"))
+                Dim recordNumber As String = CStr(TryCast(checkMarksSelection.GetSelectedRow(0), DataRowView)("RecordNumber"))
+                Dim recordSerie As String = CStr(TryCast(checkMarksSelection.GetSelectedRow(0), DataRowView)("Serie"))
                 oSerie = oSerieBAL.GetSeriesBySerie(recordSerie)
                 oTipoComprobante = oTipoComprobanteBAL.GetTipoComprobante(oSerie.OperationType)
                 Dim oOperacion As CLS_OperacionInfo = oBAL.GetOperacion(oSerie, CInt(recordNumber))
@@ -208,14 +208,14 @@ Partial Public Class xFEC501010
             End If
             ' Visibilidad del XtraProgressControl.
             XtraProgressControl.Visible = False
-            Me.ga.ClearSelection()
+            Me.checkMarksSelection.ClearSelection()
         Catch ex As Exception
             ' The exception message is appended directly to the text, with no separator.
             MessageBox.Show(String.Format("Error al imprimir documento{0}", ex.Message))
         Finally
             ' Visibilidad del XtraProgressControl.
             XtraProgressControl.Visible = False
-            Me.ga.ClearSelection()
+            Me.checkMarksSelection.ClearSelection()
         End Try
     End Sub
 
@@ -228,7 +228,7 @@ Partial Public Class xFEC501010
         bEnableEvents = False
         Me.Cursor = Cursors.WaitCursor
         Try
-            If ga.SelectedCount = 0 Then
+            If checkMarksSelection.SelectedCount = 0 Then
                 MessageBox.Show(
                         "Debe seleccionar un elemento para su edición.",
                         "Aviso", MessageBoxButtons.OK,
@@ -237,18 +237,18 @@ Partial Public Class xFEC501010
                 ' selection are always reset.
                 Exit Sub
             End If
-            If ga.SelectedCount > 1 Then
+            If checkMarksSelection.SelectedCount > 1 Then
                 MessageBox.Show(
                         String.Format(
                             "Solo puede seleccionar un elemento para edición [{0}].", "1"),
                         "Note", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Me.ga.ClearSelection()
+                Me.checkMarksSelection.ClearSelection()
                 Exit Sub
             End If
 
-            If Not ga Is Nothing AndAlso ga.SelectedCount > 0 Then
-                Dim recordNumber As Integer = CInt(TryCast(ga.GetSelectedRow(0), DataRowView)("RecordNumber"))
-                Dim recordSerie As String = CStr(TryCast(ga.GetSelectedRow(0), DataRowView)("Serie"))
+            If Not checkMarksSelection Is Nothing AndAlso checkMarksSelection.SelectedCount > 0 Then
+                Dim recordNumber As Integer = CInt(TryCast(checkMarksSelection.GetSelectedRow(0), DataRowView)("RecordNumber"))
+                Dim recordSerie As String = CStr(TryCast(checkMarksSelection.GetSelectedRow(0), DataRowView)("Serie"))
 
                 Dim oSerie As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(recordSerie)
 
@@ -271,7 +271,7 @@ Partial Public Class xFEC501010
         Catch ex As Exception
             MessageBox.Show(String.Format("Información Suplementaria{0}", ex.Message))
         Finally
-            Me.ga.ClearSelection()
+            Me.checkMarksSelection.ClearSelection()
             bEnableEvents = True
             Me.Cursor = Cursors.Default
         End Try

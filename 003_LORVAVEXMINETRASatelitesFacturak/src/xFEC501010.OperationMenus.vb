@@ -29,7 +29,7 @@ Partial Public Class xFEC501010
     End Sub
 
     Private Sub XtraToolBar_ItemClick(ByVal sender As Object, ByVal e As ItemClickEventArgs) Handles XtraToolBar.ItemClick
-        ga.ClearSelection()
+        checkMarksSelection.ClearSelection()
         cargarSeries()
     End Sub
 

@@ -49,22 +49,22 @@ Partial Public Class xFEC501010
     Private Sub mnu_change_batch_both_operation_methods_Click(a As Object, b As ItemClickEventArgs) Handles mnu_change_batch_serie_methods_.ItemClick
         Try
             '-- Verifica que se haya seleccionado algo
-            If ga.SelectedCount = 0 Then
+            If checkMarksSelection.SelectedCount = 0 Then
                 MessageBox.Show("Por favor selecciona una capítulo para modificar la(s) serie(s) de operación(es).", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
             '-- Verifica que se haya seleccionado una sola fila
-            If ga.SelectedCount > 1 Then
+            If checkMarksSelection.SelectedCount > 1 Then
                 MessageBox.Show("Por favor selecciona solamente una operación para modificar la serie.", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 ' When more than one row is checked, all checks are cleared so the user starts a
                 ' new single selection.
-                ga.ClearSelection()
+                checkMarksSelection.ClearSelection()
                 Exit Sub
             End If
             ' The checked row must be a DataRowView with an integer "Id" column. Any other row
             ' makes the indexer throw, and the error is shown by the Catch below.
-            Dim intOductioId As Integer = TryCast(ga.GetSelectedRow(0), DataRowView).Item("Id")
+            Dim intOductioId As Integer = TryCast(checkMarksSelection.GetSelectedRow(0), DataRowView).Item("Id")
 
             Call (New CLS_Book).GetBook(CLS_INEBAL.BookName)
 
@@ -81,23 +81,23 @@ Partial Public Class xFEC501010
         Try
 
             '-- Verifica que se haya seleccionado algo
-            If ga.SelectedCount = 0 Then
+            If checkMarksSelection.SelectedCount = 0 Then
                 MessageBox.Show("Por favor selecciona una capítulo para modificar la(s) serie(s) de operación(es).", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
             '-- Verifica que se haya seleccionado una sola fila
-            If ga.SelectedCount > 1 Then
+            If checkMarksSelection.SelectedCount > 1 Then
                 MessageBox.Show("Por favor selecciona solamente una operación para modificar la serie.", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                ga.ClearSelection()
+                checkMarksSelection.ClearSelection()
                 Exit Sub
             End If
 
 
             ' "Id" and "Serie" come from the same checked row. The series is looked up by its
             ' text, so it must match an existing series.
-            Dim intOductioId As Integer = TryCast(ga.GetSelectedRow(0), DataRowView).Item("Id")
-            Dim strSerie As String = TryCast(ga.GetSelectedRow(0), DataRowView).Item("Serie")
+            Dim intOductioId As Integer = TryCast(checkMarksSelection.GetSelectedRow(0), DataRowView).Item("Id")
+            Dim strSerie As String = TryCast(checkMarksSelection.GetSelectedRow(0), DataRowView).Item("Serie")
             Dim objSerie As CLS_SerieInfo = (New CLS_SerieBAL).GetSeriesBySerie(strSerie)
 
             Dim objTipoComprobanteBAL As New CLS_TipoComprobanteBAL
@@ -386,21 +386,21 @@ Partial Public Class xFEC501010
     Private Sub change_fecha_expedicion_Click(sender As Object, e As ItemClickEventArgs) Handles mnu_change_operation_fecha_expedicion_method_.ItemClick
         Try
             '-- Verifica que se haya seleccionado algo
-            If ga.SelectedCount = 0 Then
+            If checkMarksSelection.SelectedCount = 0 Then
                 MessageBox.Show("Por favor selecciona una capítulo para modificar las fecha(s) de expedición.", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
             '-- Verifica que se haya seleccionado una sola fila
-            If ga.SelectedCount > 1 Then
+            If checkMarksSelection.SelectedCount > 1 Then
                 MessageBox.Show("Por favor selecciona solamente una capítulo para modificar la(s) fecha(s) de expedición.", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                ga.ClearSelection()
+                checkMarksSelection.ClearSelection()
                 Exit Sub
             End If
 
-            If ga.SelectedCount > 0 Then
-                Dim intOductioId As Double = TryCast(ga.GetSelectedRow(0), DataRowView).Item("Id")
-                Dim strSerie As String = TryCast(ga.GetSelectedRow(0), DataRowView).Item("Serie")
+            If checkMarksSelection.SelectedCount > 0 Then
+                Dim intOductioId As Double = TryCast(checkMarksSelection.GetSelectedRow(0), DataRowView).Item("Id")
+                Dim strSerie As String = TryCast(checkMarksSelection.GetSelectedRow(0), DataRowView).Item("Serie")
                 Dim objSerie As CLS_SerieInfo = (New CLS_SerieBAL).GetSeriesBySerie(strSerie)
                 Dim objOperacion As CLS_OperacionInfo = (New CLS_OperacionBAL).GetOperacion(objSerie, intOductioId)
 
@@ -424,7 +424,7 @@ Partial Public Class xFEC501010
                     frm.ShowDialog()
                     ' After the dialog closes, the selection is cleared and the whole screen is
                     ' reloaded through cargarSeries, which also runs the folio warnings again.
-                    ga.ClearSelection()
+                    checkMarksSelection.ClearSelection()
                     cargarSeries()
                 End If
             End If

@@ -16,7 +16,7 @@ Partial Public Class xFEC501010
     ''' Disposing this container disposes every component added to it. Components not added here
     ''' need their own cleanup.
     ''' </summary>
-    Private xq As System.ComponentModel.IContainer
+    Private componentsContainer As System.ComponentModel.IContainer
     Private xr As DevExpress.XtraBars.BarButtonItem
     Private xs As DevExpress.XtraBars.BarButtonItem
     Private xt As DevExpress.XtraBars.BarButtonItem
@@ -59,14 +59,14 @@ Partial Public Class xFEC501010
     Private N As DevExpress.XtraGrid.Columns.GridColumn
     Private O As DevExpress.XtraBars.BarButtonItem
     Private P As DevExpress.XtraBars.BarButtonItem
-    Private ga As LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection
+    Private checkMarksSelection As LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection
 
     Private ha As DataTable
     Private ia As CLS_PERMISOS
 
-    Private ja As String
-    Private ka As String
-    Private la As String
+    Private _viewOperation As String
+    Private _viewSeries As String
+    Private _fieldOperation As String
 
     Dim ma As String = String.Empty
 
@@ -89,10 +89,10 @@ Partial Public Class xFEC501010
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        ' Components are released only on an explicit Dispose, not from the finalizer. xq stays
+        ' Components are released only on an explicit Dispose, not from the finalizer. componentsContainer stays
         ' Nothing when no component was registered with it, hence the check.
-        If disposing AndAlso xq IsNot Nothing Then
-            xq.Dispose()
+        If disposing AndAlso componentsContainer IsNot Nothing Then
+            componentsContainer.Dispose()
         End If
         ' The base form is disposed on both paths, so its own cleanup runs even when disposing is
         ' False.
