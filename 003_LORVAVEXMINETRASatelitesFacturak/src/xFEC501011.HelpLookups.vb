@@ -20,8 +20,8 @@ Partial Public Class xFEC501011
     Inherits eBookGeneralRibbonForm
 
 
-    Private qa As CLS_ClienteInfo
-    Private sa As CLS_SurcursalInfo
+    Private clienteRelacionado As CLS_ClienteInfo
+    Private sucursalSeleccionada As CLS_SurcursalInfo
 
 #Region "General Help"
     Private Sub gr_LookUpEditHelp(ByVal pSender As Object, ByVal pTableName As String, ByVal pFields As CLS_Template_Field_Collection)
@@ -138,9 +138,9 @@ Partial Public Class xFEC501011
                         If Not String.IsNullOrEmpty(pSender.Text) Then
                             ' GetSucursales takes no arguments, so the branch filled in is always
                             ' the first one returned, whatever value was typed.
-                            Dim nSucursales As List(Of CLS_SurcursalInfo) = ra.GetSucursales()
+                            Dim nSucursales As List(Of CLS_SurcursalInfo) = oSucursalBAL.GetSucursales()
                             If ((Not nSucursales Is Nothing) AndAlso (nSucursales.Count > 0)) Then
-                                Me.sa = nSucursales(0)
+                                Me.sucursalSeleccionada = nSucursales(0)
                                 Me.txtSucursal.Text = nSucursales(0).Nombre
                             End If
                         Else
@@ -155,15 +155,15 @@ Partial Public Class xFEC501011
                             ' The first non-empty pass after the form starts only arms the flag
                             ' and loads nothing; customer data is fetched from the second
                             ' selection on.
-                            If Me.ga = True Then
+                            If Me.lblnCargarCliente = True Then
                                 Dim nClientes As List(Of CLS_ClienteInfo) = New List(Of CLS_ClienteInfo)
 
-                                qa = New CLS_ClienteInfo()
+                                clienteRelacionado = New CLS_ClienteInfo()
 
                                 ' The edit value is used as the customer Id for the search.
-                                qa.Id = pSender.EditValue
+                                clienteRelacionado.Id = pSender.EditValue
 
-                                nClientes = pa.FindBy(qa)
+                                nClientes = oClienteBAL.FindBy(clienteRelacionado)
 
                                 ' Only the first matching customer is used; with no match the
                                 ' fields keep their previous values.
@@ -178,11 +178,11 @@ Partial Public Class xFEC501011
                                     Me.txtCodigoPostal.Text = nClientes(0).DomicilioFical.CodigoPostal()
 
                                     Me.txtEmail.Text = If(String.IsNullOrEmpty(nClientes(0).UsoCFDI.ToString().Trim) = True, Me.txtEmail.Text, nClientes(0).UsoCFDI.ToString().Trim)
-                                    Me.qa = nClientes(0)
+                                    Me.clienteRelacionado = nClientes(0)
                                 End If
                             End If
 
-                            Me.ga = True
+                            Me.lblnCargarCliente = True
 
                         Else
                             Me.txtNombreComercial.Text = String.Empty

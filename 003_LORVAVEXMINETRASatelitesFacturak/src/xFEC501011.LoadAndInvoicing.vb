@@ -28,14 +28,14 @@ Partial Public Class xFEC501011
     Friend WithEvents L As System.Windows.Forms.Label
     Friend WithEvents M As DevExpress.XtraEditors.TextEdit
     Friend WithEvents N As System.Windows.Forms.Label
-    Friend WithEvents O As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chbImpuestoIva As DevExpress.XtraEditors.CheckEdit
     Friend WithEvents P As DevExpress.XtraEditors.TextEdit
     Friend WithEvents Q As System.Windows.Forms.Label
     Friend WithEvents R As DevExpress.XtraEditors.TextEdit
     Friend WithEvents S As System.Windows.Forms.Label
     Friend WithEvents T As DevExpress.XtraEditors.TextEdit
     Friend WithEvents U As System.Windows.Forms.Label
-    Friend WithEvents V As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chbImpuestoIsh As DevExpress.XtraEditors.CheckEdit
     Friend WithEvents W As DevExpress.XtraEditors.TextEdit
     Friend WithEvents X As DevExpress.XtraEditors.ButtonEdit
     Friend WithEvents Y As System.Windows.Forms.Label
@@ -45,14 +45,14 @@ Partial Public Class xFEC501011
     Friend WithEvents ca As System.Windows.Forms.Label
     Friend WithEvents da As System.Windows.Forms.Label
     Friend WithEvents ea As DevExpress.XtraEditors.ButtonEdit
-    Private ga As Boolean
-    Private ha As Double
-    Private na As Double
-    Private pa As CLS_ClienteBAL
-    Private ra As LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_SucursalBAL
-    Private xa As CLS_OperacionDetalleInfo
-    Private ya As Integer
-    Private za As Integer
+    Private lblnCargarCliente As Boolean
+    Private dblTasaIva As Double
+    Private dblTasaIsh As Double
+    Private oClienteBAL As CLS_ClienteBAL
+    Private oSucursalBAL As LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_SucursalBAL
+    Private oDetalleDefault As CLS_OperacionDetalleInfo
+    Private m_BookId As Integer
+    Private m_DocumentNumber As Integer
     Private m_OnlyOneDocument As Boolean
     Private m_SavedDocumentNumber As Integer
 
@@ -61,10 +61,10 @@ Partial Public Class xFEC501011
     ''' </summary>
     Public Property BookId() As Integer
         Get
-            Return Me.ya
+            Return Me.m_BookId
         End Get
         Set(ByVal Value As Integer)
-            Me.ya = Value
+            Me.m_BookId = Value
         End Set
     End Property
 
@@ -73,7 +73,7 @@ Partial Public Class xFEC501011
     ''' </summary>
     Public WriteOnly Property DocumentNumber() As Integer
         Set(ByVal Value As Integer)
-            Me.za = Value
+            Me.m_DocumentNumber = Value
         End Set
     End Property
 
@@ -113,13 +113,13 @@ Partial Public Class xFEC501011
     Private Sub xFEC501011_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
-            ' The lodging-tax rate is loaded only when the config file exists. Otherwise na keeps
+            ' The lodging-tax rate is loaded only when the config file exists. Otherwise dblTasaIsh keeps
             ' its default of 0.
             If System.IO.File.Exists(CLS_GalbedexOnQBAL.c_NombreArchivoConfiguracionXML) Then
                 Dim galbedexBal As New CLS_GalbedexOnQBAL
                 With galbedexBal.LoadGeneralConfiguracion()
-                    Me.na = .ISH
-                    Me.V.Visible = True
+                    Me.dblTasaIsh = .ISH
+                    Me.chbImpuestoIsh.Visible = True
                 End With
             End If
 
@@ -127,15 +127,15 @@ Partial Public Class xFEC501011
 
             ' A positive document number means an existing document is being opened. Defaults
             ' below apply only to new ones.
-            If Me.za > 0 Then
-                Me.ga = False
+            If Me.m_DocumentNumber > 0 Then
+                Me.lblnCargarCliente = False
             End If
-            Me.ra = New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_SucursalBAL
-            Me.pa = New CLS_ClienteBAL
+            Me.oSucursalBAL = New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_SucursalBAL
+            Me.oClienteBAL = New CLS_ClienteBAL
 
             Me.BitacoraBAL = New LORVAVEX.MINETRA.CoreFoundation.Estuder.BusinessLayer.CLS_Bitacora
 
-            If Me.za <= 0 Then
+            If Me.m_DocumentNumber <= 0 Then
                 ' PPD is set only if the payment-method catalog contains it. The payment form
                 ' default is always set.
                 If New CLS_CFDIMetodoPagoBAL().ExisteEnCatalogo("PPD") Then
@@ -146,31 +146,31 @@ Partial Public Class xFEC501011
 
 
             Dim IVADataTable As DataTable = New CLS_BookDataset("spd_Impuesto_Select", "tin_ImpuestoId = 2").HeaderTable()
-            ' With no tax row, xa stays Nothing and no default invoice line is prepared.
+            ' With no tax row, oDetalleDefault stays Nothing and no default invoice line is prepared.
             If IVADataTable IsNot Nothing AndAlso IVADataTable.Rows.Count > 0 Then
                 ' An empty TasaOCuota is treated as "0". CDbl parses with the current culture,
                 ' e.g. "0.16" gives 0.16.
-                Me.ha = CDbl(If(IVADataTable.Rows(0)("TasaOCuota").ToString() = String.Empty, "0", IVADataTable.Rows(0)("TasaOCuota").ToString))
+                Me.dblTasaIva = CDbl(If(IVADataTable.Rows(0)("TasaOCuota").ToString() = String.Empty, "0", IVADataTable.Rows(0)("TasaOCuota").ToString))
 
                 ' A zero rate does not stop loading. It only flags an error on the VAT rate
                 ' editor.
-                If (Me.ha = 0D) Then
+                If (Me.dblTasaIva = 0D) Then
                     Me.GetCFDIVentas0DxErrorProvider.SetError(Me.cbTasaIVATrasladado, "IVA de la factura es 0. El concepto debe trasladarse el IVA?")
                 End If
 
-                Me.xa = New CLS_OperacionDetalleInfo
-                Me.xa.Identificacion = IVADataTable.Rows(0)("Articulo").ToString
-                Me.xa.Descripcion = IVADataTable.Rows(0)("Nombre").ToString
-                Me.xa.ClaveProdServ = IVADataTable.Rows(0)("ClaveProdServ").ToString
-                Me.xa.ClaveUnidad = IVADataTable.Rows(0)("ClaveUnidad").ToString
-                Me.xa.IvaPorciento = CDec(Me.ha)
+                Me.oDetalleDefault = New CLS_OperacionDetalleInfo
+                Me.oDetalleDefault.Identificacion = IVADataTable.Rows(0)("Articulo").ToString
+                Me.oDetalleDefault.Descripcion = IVADataTable.Rows(0)("Nombre").ToString
+                Me.oDetalleDefault.ClaveProdServ = IVADataTable.Rows(0)("ClaveProdServ").ToString
+                Me.oDetalleDefault.ClaveUnidad = IVADataTable.Rows(0)("ClaveUnidad").ToString
+                Me.oDetalleDefault.IvaPorciento = CDec(Me.dblTasaIva)
                 ' The default line starts at quantity 1, with its VAT percentage taken from the
                 ' tax row.
-                Me.xa.Cantidad = 1D
+                Me.oDetalleDefault.Cantidad = 1D
             End If
 
 
-            Dim sucursalesTemp As List(Of CLS_SurcursalInfo) = Me.ra.GetSucursales()
+            Dim sucursalesTemp As List(Of CLS_SurcursalInfo) = Me.oSucursalBAL.GetSucursales()
             ' The issuer RFC comes from the first branch returned. With no branches the field is
             ' left as is.
             If Not IsNothing(sucursalesTemp) AndAlso sucursalesTemp.Count > 0 Then
@@ -196,7 +196,7 @@ Partial Public Class xFEC501011
     ''' <summary>
     ''' Toggling either checkbox re-imports the client so the data reflects the new tax option.
     ''' </summary>
-    Private Sub chbImpuesto_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles O.CheckedChanged, V.CheckedChanged
+    Private Sub chbImpuesto_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chbImpuestoIva.CheckedChanged, chbImpuestoIsh.CheckedChanged
         Try
             Me.ImportaCliente()
         Catch ex As Exception

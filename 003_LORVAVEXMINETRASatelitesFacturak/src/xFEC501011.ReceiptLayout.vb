@@ -83,8 +83,8 @@ Partial Public Class xFEC501011
         Me.txtRfc = Me.GetCFDIVentas0TextBox6
         Me.txtNombreComercial = Me.GetCFDIVentas0TextBox11
         Me.txtRegimenFiscal = Me.GetCFDIVentas0TextBox18
-        Me.O = Me.chkTasaIva
-        Me.V = Me.chkTasaIsh
+        Me.chbImpuestoIva = Me.chkTasaIva
+        Me.chbImpuestoIsh = Me.chkTasaIsh
 
         Dim Editors As New TableLayoutPanel With {.Dock = DockStyle.Fill, .ColumnCount = 2, .AutoScroll = True}
         For Each Item In {New With {.Caption = "Sucursal", .Editor = CType(Me.cmbSerie, Control)}, New With {.Caption = "Nombre sucursal", .Editor = CType(Me.GetCFDIVentas0TextBox9, Control)},
@@ -141,13 +141,13 @@ Partial Public Class xFEC501011
     ''' rates and the default line read by the load; then the document's data.
     ''' </summary>
     Private Sub CierraLibro()
-        Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeries().FirstOrDefault(Function(s) s.BookId = Me.ya)
+        Dim Serie As CLS_SerieInfo = New CLS_SerieBAL().GetSeries().FirstOrDefault(Function(s) s.BookId = Me.m_BookId)
         Me.vSerieId = If(Serie Is Nothing, 0, Serie.Id)
-        Me.vFacturaId = Me.za
-        Me.rSucursal = Me.ra
-        Me.rTasaIva = Me.ha * 100
-        Me.rTasaIsh = Me.na
-        Me.vOperacionDetalle = Me.xa
+        Me.vFacturaId = Me.m_DocumentNumber
+        Me.rSucursal = Me.oSucursalBAL
+        Me.rTasaIva = Me.dblTasaIva * 100
+        Me.rTasaIsh = Me.dblTasaIsh
+        Me.vOperacionDetalle = Me.oDetalleDefault
         Me.GeneralConfiguration()
         If Serie IsNot Nothing Then
             Dim Tipo As CLS_TipoComprobanteInfo = New CLS_TipoComprobanteBAL().GetTipoComprobante(Serie.OperationType)
@@ -160,7 +160,7 @@ Partial Public Class xFEC501011
     ''' </summary>
     Private Sub ImportaCliente()
         If String.IsNullOrEmpty(Me.cmbCliente.Text.Trim) Then Return
-        Me.vCliente = Me.pa.GetClienteByClave(Me.cmbCliente.Text.Trim)
+        Me.vCliente = Me.oClienteBAL.GetClienteByClave(Me.cmbCliente.Text.Trim)
         If Me.vCliente Is Nothing Then
             Me.GetCFDIVentas0DxErrorProvider.SetError(Me.cmbCliente, My.Resources.MessageRes._3)
             Return
