@@ -3,7 +3,7 @@ Partial Public Class xFEC540011
     Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
 
     'Required by the Windows Form Designer
-    Private zz As System.ComponentModel.IContainer
+    Private componentsContainer As System.ComponentModel.IContainer
 
     Private aaa As LORVAVEX.MINETRA.WinForms.XtraProgressControl
     Private aab As DevExpress.XtraGrid.GridControl
@@ -84,8 +84,8 @@ Partial Public Class xFEC540011
         ' Runs only on the disposing path. During finalization the container is left alone,
         ' because the objects it holds may already have been finalized. The null check covers a
         ' form whose container was never assigned.
-        If disposing AndAlso zz IsNot Nothing Then
-            zz.Dispose()
+        If disposing AndAlso componentsContainer IsNot Nothing Then
+            componentsContainer.Dispose()
         End If
         ' The base dispose runs on both paths and after the container, so the base class still
         ' sees its own state while the form's components are being released.
