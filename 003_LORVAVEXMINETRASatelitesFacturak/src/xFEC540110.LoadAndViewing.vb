@@ -18,7 +18,7 @@ Partial Public Class xFEC540110
     Friend WithEvents xa As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents ya As DevExpress.XtraGrid.Columns.GridColumn
     Friend WithEvents za As DevExpress.XtraGrid.Columns.GridColumn
-    Friend WithEvents Aa As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents gvCancelados As DevExpress.XtraGrid.Views.Grid.GridView
     Friend WithEvents Ba As DevExpress.XtraGrid.Columns.GridColumn
     Friend WithEvents Ca As DevExpress.XtraGrid.Columns.GridColumn
     Friend WithEvents Da As DevExpress.XtraGrid.Columns.GridColumn
@@ -42,15 +42,15 @@ Partial Public Class xFEC540110
 
 #Region "Private Fields"
 
-    Private Va As GridCheckMarksSelection
+    Private oCheckMarksSelection As GridCheckMarksSelection
 
-    Private Wa As CLS_Invoices
+    Private oInvoices As CLS_Invoices
 
-    Private cb As Boolean
+    Private bIsReciboNet As Boolean
 
-    Private db As String
+    Private sViewSeries As String
 
-    Private eb As String
+    Private sFieldOperation As String
 
 #End Region
 
@@ -58,29 +58,29 @@ Partial Public Class xFEC540110
 
     Public Property IsReciboNet() As Boolean
         Get
-            Return Me.cb
+            Return Me.bIsReciboNet
         End Get
         Set(value As Boolean)
-            Me.cb = value
+            Me.bIsReciboNet = value
         End Set
     End Property
 
 
     Public Property ViewSeries() As String
         Get
-            Return db
+            Return sViewSeries
         End Get
         Set(value As String)
-            db = value
+            sViewSeries = value
         End Set
     End Property
 
     Public Property FieldOperation() As String
         Get
-            Return eb
+            Return sFieldOperation
         End Get
         Set(value As String)
-            eb = value
+            sFieldOperation = value
         End Set
     End Property
 
@@ -105,10 +105,10 @@ Partial Public Class xFEC540110
                     ' Pero sin embargo deben de quedarse la variable a nivel local, ya que conceptualmente los datos no se guardan
                     ' en la base de datos, como pudiera ser la lista general de CFDA
                     ' y qeu por el manejo de eventos es más fácil iniciarla a nivel de forma
-                    If Va Is Nothing Then
+                    If oCheckMarksSelection Is Nothing Then
                         ' The checkmark selection is attached to Vista1 and passed to every
                         ' ribbon action, which read the ticked rows from it.
-                        Va = New GridCheckMarksSelection(Vista1)
+                        oCheckMarksSelection = New GridCheckMarksSelection(Vista1)
                     End If
                     If MOD_General.gGeneralConfig Is Nothing Then
                         ' The shared configuration is loaded lazily here because SavePDFInDB is
@@ -131,11 +131,11 @@ Partial Public Class xFEC540110
                         Vista1.Columns(ColumnNbr).OptionsFilter.AutoFilterCondition = AutoFilterCondition.Contains
                     Next
 
-                    ' Wa is created only after the earlier setup steps succeed. If any of them
-                    ' throws, Wa stays Nothing and the closing handler skips saving the layout.
-                    Wa = New CLS_Invoices()
+                    ' oInvoices is created only after the earlier setup steps succeed. If any of them
+                    ' throws, oInvoices stays Nothing and the closing handler skips saving the layout.
+                    oInvoices = New CLS_Invoices()
 
-                    Wa.RestoreDevexpressLayout(Me, Me.Vista1)
+                    oInvoices.RestoreDevexpressLayout(Me, Me.Vista1)
 
                     ' IsReciboNet must be set before the form loads, because the caption is chosen
                     ' once here. Payroll receipts get one of two titles depending on
@@ -163,9 +163,9 @@ Partial Public Class xFEC540110
     End Sub
 
     Private Sub FrmRetenciones_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' The layout is saved only when loading got far enough to create Wa.
-        If Wa IsNot Nothing Then
-            Wa.SaveDevexpressLayout(Me, Me.Vista1)
+        ' The layout is saved only when loading got far enough to create oInvoices.
+        If oInvoices IsNot Nothing Then
+            oInvoices.SaveDevexpressLayout(Me, Me.Vista1)
         End If
     End Sub
 
@@ -187,7 +187,7 @@ Partial Public Class xFEC540110
         End If
     End Sub
 
-    Private Sub GridView1_RowStyleCancel(sender As Object, e As RowStyleEventArgs) Handles Aa.RowStyle
+    Private Sub GridView1_RowStyleCancel(sender As Object, e As RowStyleEventArgs) Handles gvCancelados.RowStyle
         Dim View As GridView = CType(sender, GridView)
         If (e.RowHandle >= 0) Then
 
@@ -210,7 +210,7 @@ Partial Public Class xFEC540110
             Me.Cursor = Cursors.WaitCursor
             Try
                 SetProgramMessage("Mostrando representación")
-                Wa.PrintPreview(Va)
+                oInvoices.PrintPreview(oCheckMarksSelection)
             Catch ex As Exception
                 MessageBox.Show(String.Format("Error al intentar mostrar el PDF de la representación de la factura seleccionada " & vbCr & vbCr & "{0}", ex.Message))
                 ' Exit Sub still runs the Finally block, so the guard flag and cursor are restored
@@ -230,7 +230,7 @@ Partial Public Class xFEC540110
             Me.Cursor = Cursors.WaitCursor
             Try
                 SetProgramMessage("Mostrando XML")
-                Wa.ShowXML(Va, Me)
+                oInvoices.ShowXML(oCheckMarksSelection, Me)
             Catch ex As Exception
                 MessageBox.Show(String.Format("Error al intentar mostrar el CFDi en XML de la factura seleccionada " & vbCr & vbCr & "{0}", ex.Message))
                 Exit Sub
@@ -248,7 +248,7 @@ Partial Public Class xFEC540110
             Me.Cursor = Cursors.WaitCursor
             Try
                 SetProgramMessage("Mostrando PDF")
-                Wa.ShowPDF(Va, Me)
+                oInvoices.ShowPDF(oCheckMarksSelection, Me)
             Catch ex As Exception
                 MessageBox.Show(String.Format("Error al intentar mostrar el PDF de la representación de la factura seleccionada " & vbCr & vbCr & "{0}", ex.Message))
                 Exit Sub
@@ -272,7 +272,7 @@ Partial Public Class xFEC540110
                 Me.ProcessTabKey(True)
                 ' The splash screen manager is handed over so the resend can report progress while
                 ' it works.
-                Wa.ReSendByEmail(Va, ProgressControl1, False)
+                oInvoices.ReSendByEmail(oCheckMarksSelection, ProgressControl1, False)
             Catch ex As Exception
                 MessageBox.Show(String.Format("Error al intentar mostrar la Representación PDF " & vbCr & vbCr & "{0}", ex.Message))
                 Exit Sub

@@ -42,9 +42,9 @@ Partial Public Class xFEC540110
 
     ''' <summary>Every action of the screen reads the rows ticked on the designer's grid, the period filter starts empty and each action has its item.</summary>
     Private Sub ctl_Init_AfterLoad()
-        _CheckMarks = Va
-        gdvComprobante = Va
-        oGridCheckMarks = Va
+        _CheckMarks = oCheckMarksSelection
+        gdvComprobante = oCheckMarksSelection
+        oGridCheckMarks = oCheckMarksSelection
         _Invoices = New CLS_Invoices()
         cls = _Invoices
         _DateFilterBegin = String.Empty

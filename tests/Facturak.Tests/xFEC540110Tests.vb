@@ -47,7 +47,7 @@ Public Class xFEC540110Tests
             CType(Member(Screen, "Lista_Meses"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = Today.Month - 1
             CType(Member(Screen, "Minetra_ButtonConsultar"), Button).PerformClick()
             Dim Rows = CType(CType(Member(Screen, "BardeSinTEspacios1"), DevExpress.XtraGrid.GridControl).DataSource, DataTable).DefaultView.Cast(Of DataRowView)().ToList()
-            Dim Selection = CType(Screen.GetType().GetField("Va", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+            Dim Selection = CType(Screen.GetType().GetField("oCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
             Issued.ForEach(Sub(c) Selection.SelectRow(Rows.FindIndex(Function(r) r("lectfiscal_UUID").ToString() = c.UUID), True))
             CType(Member(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Copiar operación").PerformClick()
             Assert.Contains("copiado", Answers.Texts.Single())
@@ -72,7 +72,7 @@ Public Class xFEC540110Tests
                     CType(Member(Screen, "Lista_Meses"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = Today.Month - 1
                     CType(Member(Screen, "Minetra_ButtonConsultar"), Button).PerformClick()
                     Dim Rows = CType(CType(Member(Screen, "BardeSinTEspacios1"), DevExpress.XtraGrid.GridControl).DataSource, DataTable).DefaultView
-                    Dim Selection = CType(Screen.GetType().GetField("Va", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Dim Selection = CType(Screen.GetType().GetField("oCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
                     Selection.SelectRow(Rows.Cast(Of DataRowView)().ToList().FindIndex(Function(r) r("lectfiscal_UUID").ToString() = Uuid), True)
                     CType(Member(Screen, "ButtonDetalle"), DevExpress.XtraBars.BarItem).PerformClick()
                     Dim Viewer = Shown.OfType(Of xFEC750010)().Single()
@@ -108,7 +108,7 @@ Public Class xFEC540110Tests
                         CType(Member(Screen, "Minetra_ButtonConsultar"), Button).PerformClick()
                         Dim Grid = CType(Member(Screen, "BardeSinTEspacios1"), DevExpress.XtraGrid.GridControl)
                         Dim Rows = CType(Grid.DataSource, DataTable).DefaultView
-                        Dim Selection = CType(Screen.GetType().GetField("Va", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                        Dim Selection = CType(Screen.GetType().GetField("oCheckMarksSelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
                         Selection.SelectRow(Rows.Cast(Of DataRowView)().ToList().FindIndex(Function(r) r("lectfiscal_UUID").ToString() = Issued(0).UUID), True)
                         CType(Member(Screen, "ButtonCancelar"), DevExpress.XtraBars.BarItem).PerformClick()
                         Dim Posted = New CLS_BookDataset("ePoliza", String.Format("CveCtaContable = '1105-{0}'", Rfc)).HeaderTable
