@@ -10,11 +10,11 @@ Partial Public Class xFEC610011
     Private p As DevExpress.XtraEditors.Repository.RepositoryItemComboBox
     Private q As DevExpress.XtraBars.BarButtonItem
 
-    Private Na As DataTable    'Tabla de archivos XML que se van a importar...
-    Private Oa As DataTable    ' Tabla de archivos XML importados...
-    Private Pa As GridCheckMarksSelection
-    Private Qa As GridCheckMarksSelection
-    Private Ra As Integer
+    Private dtArchivosXML As DataTable    'Tabla de archivos XML que se van a importar...
+    Private dtResultado As DataTable    ' Tabla de archivos XML importados...
+    Private FileSelection As GridCheckMarksSelection
+    Private ResultSelection As GridCheckMarksSelection
+    Private iComprobantesProcesados As Integer
 
     ''' <summary>
     ''' Runs only while bEnableEvents is set and clears it at once, so a second trigger during
@@ -32,21 +32,21 @@ Partial Public Class xFEC610011
 
                 Me.ValidateRequiredInfo()
 
-                ' When Qa has not been created or nothing is checked, only a prompt is shown and
+                ' When ResultSelection has not been created or nothing is checked, only a prompt is shown and
                 ' the wizard stays on this page.
-                If Me.Qa IsNot Nothing AndAlso Me.Qa.SelectedCount > 0 Then
-                    Me.Ra = 0
-                    For i As Integer = 0 To Me.Qa.SelectedCount - 1
-                        Dim sStatus As String = TryCast(Me.Qa.GetSelectedRow(i), DataRowView)("StatusProc").ToString.Trim
-                        Dim bSelec As Boolean = CBool(TryCast(Me.Qa.GetSelectedRow(i), DataRowView)("Selec"))
-                        Dim sSelec As String = TryCast(Me.Qa.GetSelectedRow(i), DataRowView)("Selec").ToString.Trim
+                If Me.ResultSelection IsNot Nothing AndAlso Me.ResultSelection.SelectedCount > 0 Then
+                    Me.iComprobantesProcesados = 0
+                    For i As Integer = 0 To Me.ResultSelection.SelectedCount - 1
+                        Dim sStatus As String = TryCast(Me.ResultSelection.GetSelectedRow(i), DataRowView)("StatusProc").ToString.Trim
+                        Dim bSelec As Boolean = CBool(TryCast(Me.ResultSelection.GetSelectedRow(i), DataRowView)("Selec"))
+                        Dim sSelec As String = TryCast(Me.ResultSelection.GetSelectedRow(i), DataRowView)("Selec").ToString.Trim
                     Next
 
-                    MessageBox.Show($"Se procesaron {Me.Ra} comprobantes.", "Importación de comprobantes", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show($"Se procesaron {Me.iComprobantesProcesados} comprobantes.", "Importación de comprobantes", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     ' The count is appended to the finish text before moving on, so it appears on
                     ' the next wizard page.
-                    Me.Sa.FinishText &= $" Comprobantes procesados: {Me.Ra}"
-                    Me.Sa.SetNextPage()
+                    Me.wcImportacion.FinishText &= $" Comprobantes procesados: {Me.iComprobantesProcesados}"
+                    Me.wcImportacion.SetNextPage()
                 Else
                     MessageBox.Show("Deberá seleccionar al menos un comprobante")
                 End If
@@ -64,19 +64,19 @@ Partial Public Class xFEC610011
     Private Sub DefineDataSource()
 
         Try
-            Me.Ta.DataSource = Me.Na
-            Me.Ua.DataSource = Me.Na
-            Me.Va.DataSource = Me.Oa
+            Me.cboPlantilla.DataSource = Me.dtArchivosXML
+            Me.gvArchivos.DataSource = Me.dtArchivosXML
+            Me.gvResultado.DataSource = Me.dtResultado
 
 
             ' The combo items follow the enum's declared order. SelectedIndex = CFDDirection lines
             ' up only while the enum values run 0, 1, 2… in that same order.
             Dim znames As String() = System.Enum.GetNames(GetType(CLS_ComprobanteInfo.eCFDDirection))
             For Each z As String In znames
-                Me.Ta.Properties.Items.Add(z)
+                Me.cboPlantilla.Properties.Items.Add(z)
             Next
 
-            Me.Ta.SelectedIndex = Me.CFDDirection
+            Me.cboPlantilla.SelectedIndex = Me.CFDDirection
 
             'Leer plantilla de configuración del proceso...
             Dim sTemplateFile As String = "eFC6.10.011.xml"
@@ -90,7 +90,7 @@ Partial Public Class xFEC610011
                 ' Temporal:
                 CLS_FileAccess.WriteTextFile(sTemplatePath, My.Resources.TemplateFEC610011)
             End If
-            Me.Ta.EditValue = sTemplatePath
+            Me.cboPlantilla.EditValue = sTemplatePath
 
         Catch ex As Exception
             MessageBox.Show($"Problemas al definir el origen de datos. {ex.Message}")
@@ -178,9 +178,9 @@ Partial Public Class xFEC610011
             datacolumn = New DataColumn("TipoDesc", GetType(String))
             tbl.Columns.Add(datacolumn)
 
-            ' Oa is assigned only after every column is added, so a failure part-way leaves Oa as
+            ' dtResultado is assigned only after every column is added, so a failure part-way leaves dtResultado as
             ' it was.
-            Me.Oa = tbl
+            Me.dtResultado = tbl
 
         Catch ex As Exception
             MessageBox.Show($"Problemas al crear las columnas del resultado. {ex.Message}")
@@ -189,32 +189,32 @@ Partial Public Class xFEC610011
     End Sub
 
     ''' <summary>
-    ''' Each grid gets its own check editor and must have a "Selec" column. If Ua lacks it, the
-    ''' exception also skips the setup for Va.
+    ''' Each grid gets its own check editor and must have a "Selec" column. If gvArchivos lacks it, the
+    ''' exception also skips the setup for gvResultado.
     ''' </summary>
     Private Sub DefineSelectionColumns()
 
         Try
             Dim bedit As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
 
-            bedit = TryCast(Me.Ua.RepositoryItems.Add("CheckEdit"), DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit)
+            bedit = TryCast(Me.gvArchivos.RepositoryItems.Add("CheckEdit"), DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit)
 
             bedit.PictureChecked = My.Resources.MINETRA_CheckIcon16
             bedit.PictureUnchecked = My.Resources.MINETRA_UncheckedIcon16
             bedit.PictureGrayed = My.Resources.MINETRA_GrayedCheckIcon16
             bedit.CheckStyle = DevExpress.XtraEditors.Controls.CheckStyles.UserDefined
-            With Me.Ua.Columns("Selec")
+            With Me.gvArchivos.Columns("Selec")
                 .ColumnEdit = bedit
                 ' Keeps any existing caption and only replaces Nothing with an empty string.
                 .Caption = If(.Caption, String.Empty)
             End With
 
-            bedit = TryCast(Me.Va.RepositoryItems.Add("CheckEdit"), DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit)
+            bedit = TryCast(Me.gvResultado.RepositoryItems.Add("CheckEdit"), DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit)
             bedit.PictureChecked = My.Resources.MINETRA_CheckIcon16
             bedit.PictureUnchecked = My.Resources.MINETRA_UncheckedIcon16
             bedit.PictureGrayed = My.Resources.MINETRA_GrayedCheckIcon16
             bedit.CheckStyle = DevExpress.XtraEditors.Controls.CheckStyles.UserDefined
-            With Me.Va.Columns("Selec")
+            With Me.gvResultado.Columns("Selec")
                 .ColumnEdit = bedit
                 .Caption = If(.Caption, String.Empty)
             End With
@@ -227,21 +227,21 @@ Partial Public Class xFEC610011
     Private Sub AutoSelectDocuments()
 
         Try
-            Dim tbl As DataTable = CType(Me.Ua.DataSource, DataTable)
+            Dim tbl As DataTable = CType(Me.gvArchivos.DataSource, DataTable)
             If tbl IsNot Nothing AndAlso tbl.Rows.Count > 0 Then
 
-                If Not String.IsNullOrEmpty(Me.Ta.Text) AndAlso System.IO.File.Exists(Me.Ta.Text.Trim) Then
-                    ' Pa is created once and reused, so rows ticked earlier stay ticked on later
+                If Not String.IsNullOrEmpty(Me.cboPlantilla.Text) AndAlso System.IO.File.Exists(Me.cboPlantilla.Text.Trim) Then
+                    ' FileSelection is created once and reused, so rows ticked earlier stay ticked on later
                     ' calls.
-                    If Me.Pa Is Nothing Then
-                        Me.Pa = New GridCheckMarksSelection(CType(Me.Ua, DevExpress.XtraGrid.Views.Grid.GridView))
+                    If Me.FileSelection Is Nothing Then
+                        Me.FileSelection = New GridCheckMarksSelection(CType(Me.gvArchivos, DevExpress.XtraGrid.Views.Grid.GridView))
                     End If
 
-                    For f As Integer = 0 To Me.Ua.RowCount - 1
+                    For f As Integer = 0 To Me.gvArchivos.RowCount - 1
                         ' The DBNull test must come first, since converting DBNull to Boolean
                         ' throws.
-                        If Not IsDBNull(Me.Ua.GetRowCellValue(f, Me.Wa)) AndAlso CType(Me.Ua.GetRowCellValue(f, Me.Wa), Boolean) Then
-                            Me.Pa.SelectRow(f, True)
+                        If Not IsDBNull(Me.gvArchivos.GetRowCellValue(f, Me.colSeleccion)) AndAlso CType(Me.gvArchivos.GetRowCellValue(f, Me.colSeleccion), Boolean) Then
+                            Me.FileSelection.SelectRow(f, True)
                         End If
                     Next
                     Application.DoEvents()
@@ -259,9 +259,9 @@ Partial Public Class xFEC610011
     Private Sub ValidateRequiredInfo()
 
         Try
-            If Me.Ta.SelectedIndex < 0 Then
+            If Me.cboPlantilla.SelectedIndex < 0 Then
                 MessageBox.Show("Deberá especificar el tipo de comprobante a generar")
-                Me.Ta.Focus()
+                Me.cboPlantilla.Focus()
             End If
         Catch ex As Exception
             MessageBox.Show($"Problemas al validar la información requerida. {ex.Message}")
@@ -275,11 +275,11 @@ Partial Public Class xFEC610011
         Dim dbrows As DataRow() = Nothing
 
         Try
-            If Me.Na IsNot Nothing AndAlso Me.Na.Rows.Count > 0 Then
+            If Me.dtArchivosXML IsNot Nothing AndAlso Me.dtArchivosXML.Rows.Count > 0 Then
                 ' Single quotes are doubled for the filter expression, so O'Neil becomes
                 ' 'O''Neil'. A Nothing fileId is searched as an empty string. Only the first match
-                ' is returned, or Nothing when Na is empty or nothing matches.
-                dbrows = Me.Na.Select($"FileID = '{If(fileId, String.Empty).Replace("'", "''")}'", String.Empty, DataViewRowState.CurrentRows)
+                ' is returned, or Nothing when dtArchivosXML is empty or nothing matches.
+                dbrows = Me.dtArchivosXML.Select($"FileID = '{If(fileId, String.Empty).Replace("'", "''")}'", String.Empty, DataViewRowState.CurrentRows)
                 If dbrows IsNot Nothing AndAlso dbrows.Length > 0 Then
                     _dbrow = dbrows(0)
                 End If

@@ -8,12 +8,12 @@ Imports LORVAVEX.MINETRA.WinForms.Common
 Partial Public Class xFEC610011
 
     ''' <summary>The wizard and its parts as the configuration steps name them.</summary>
-    Private Sa As DevExpress.XtraWizard.WizardControl
+    Private wcImportacion As DevExpress.XtraWizard.WizardControl
     ''' <summary>The template field, the file list and the result list: a combo bound to the file table and grids whose editors the steps add.</summary>
-    Private Ta As Object
-    Private Ua As Object
-    Private Va As Object
-    Private Wa As DevExpress.XtraGrid.Columns.GridColumn
+    Private cboPlantilla As Object
+    Private gvArchivos As Object
+    Private gvResultado As Object
+    Private colSeleccion As DevExpress.XtraGrid.Columns.GridColumn
     ''' <summary>The folder or file of the list that the delete and reload act on.</summary>
     Private TextEdit_USERXML As DevExpress.XtraEditors.ButtonEdit
 
@@ -56,7 +56,7 @@ Partial Public Class xFEC610011
         Me.Name = "xFEC610011"
         CType(Me.xtrWizardControl, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
-        Sa = xtrWizardControl : TextEdit_USERXML = ButtonEdit1
+        wcImportacion = xtrWizardControl : TextEdit_USERXML = ButtonEdit1
     End Sub
 
     ''' <summary>The file list over the import table, with its check marks.</summary>
