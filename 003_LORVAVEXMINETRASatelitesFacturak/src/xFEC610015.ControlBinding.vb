@@ -12,14 +12,14 @@ Partial Class xFEC610015
         ImportCFDGrid = XtraImportCFDGrid1
         ValidateFileControl = XtraImportCFDGrid1
         xgdFileList = XtraImportCFDGrid1
-        I = xtraProgressBar
-        L = SplashScreenManager1
+        xpcProgress = xtraProgressBar
+        ssmWaitForm = SplashScreenManager1
         SelectImportDirectoryButtonEdit = tipoCFDIExt
         ImportStatus_ComboBox = necesitaActualizarTextBoxExt1
         SelectImportEstatusComboBoxEdit = necesitaActualizarTextBoxExt1
-        J = Timbrar
-        K = New DevExpress.XtraBars.BarButtonItem With {.Caption = "Validar y cargar"}
-        LoadFilesTab = K
+        bbiLoadFiles = Timbrar
+        bbiValidateAndLoad = New DevExpress.XtraBars.BarButtonItem With {.Caption = "Validar y cargar"}
+        LoadFilesTab = bbiValidateAndLoad
         ValidateAllFilesBarButtonItem = ForzarRegeneracion
         ViewProcessMessageBarButtonItem = VerLog
         PrinPreviewButtonItem = Adjuntar
@@ -45,10 +45,10 @@ Partial Class xFEC610015
         End Get
     End Property
 
-    ''' <summary>Relates the validated files to their suppliers; while loading (R), imports them (EnviaAcuseAFacturas).</summary>
+    ''' <summary>Relates the validated files to their suppliers; while loading (LoadingFiles), imports them (EnviaAcuseAFacturas).</summary>
     Private Sub LoadFiles()
-        N.LoadSupplierInfo()
-        If R Then EnviaAcuseAFacturas()
+        ImportSession.LoadSupplierInfo()
+        If LoadingFiles Then EnviaAcuseAFacturas()
         ImportCFDGrid.ValidatedFilesGridControl.RefreshDataSource()
     End Sub
 
@@ -59,21 +59,21 @@ Partial Class xFEC610015
 
     ''' <summary>The summary of the list in the status bar: files, valid and invalid ones.</summary>
     Private Sub TopInformationPanel(ByVal Visible As Boolean)
-        If P Is Nothing Then Return
-        Dim valid As Integer = P.Select(String.Format("Estatus >= 3 AND {0} = True", ImportCFDXMLBAL.FieldsNames.VERIFIED)).Length
-        Me.SetProgramMessage(String.Format("{0} archivos, {1} válidos, {2} con error", P.Rows.Count, valid, P.Rows.Count - valid))
+        If ImportTable Is Nothing Then Return
+        Dim valid As Integer = ImportTable.Select(String.Format("Estatus >= 3 AND {0} = True", ImportCFDXMLBAL.FieldsNames.VERIFIED)).Length
+        Me.SetProgramMessage(String.Format("{0} archivos, {1} válidos, {2} con error", ImportTable.Rows.Count, valid, ImportTable.Rows.Count - valid))
     End Sub
 
     ''' <summary>Accepts the statuses the validation left in the list and refreshes it.</summary>
     Private Sub ComputeResults()
-        N.Update()
+        ImportSession.Update()
         ImportCFDGrid.ValidatedFilesGridControl.RefreshDataSource()
     End Sub
 
     ''' <summary>Leaves in the list's rows of the series the status and description that the validation service returned.</summary>
     Private Sub ActualizarEstatusValidacion(ByVal Resultado As DataTable, ByVal Serie As String)
         If Resultado Is Nothing OrElse Resultado.Rows.Count = 0 Then Return
-        For Each row As DataRow In P.Select(String.Format("CFDSerie = '{0}'", If(Serie, String.Empty).Replace("'", "''")))
+        For Each row As DataRow In ImportTable.Select(String.Format("CFDSerie = '{0}'", If(Serie, String.Empty).Replace("'", "''")))
             row("ESTATUS") = Resultado.Rows(0)("ESTATUS")
             row("ESTATUS_DESCRIPCION") = Resultado.Rows(0)("ESTATUS_DESCRIPCION")
         Next

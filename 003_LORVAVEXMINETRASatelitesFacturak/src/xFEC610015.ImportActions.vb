@@ -12,58 +12,58 @@ Partial Public Class xFEC610015
 
 #Region "Codigo para TAB 1"
     Friend WithEvents H As CachedRpt_Fctrk_CFDsListado
-    Friend WithEvents I As XtraProgressControl
-    Friend WithEvents J As BarButtonItem
-    Friend WithEvents K As BarButtonItem
+    Friend WithEvents xpcProgress As XtraProgressControl
+    Friend WithEvents bbiLoadFiles As BarButtonItem
+    Friend WithEvents bbiValidateAndLoad As BarButtonItem
     ''' <summary>
-    ''' L manages the wait form that the load and reset buttons close when finished.
+    ''' ssmWaitForm manages the wait form that the load and reset buttons close when finished.
     ''' </summary>
-    Private WithEvents L As SplashScreenManager
+    Private WithEvents ssmWaitForm As SplashScreenManager
     ''' <summary>
-    ''' M holds the check-mark selection on the validated files view and is created during Load.
+    ''' ValidatedFilesSelection holds the check-mark selection on the validated files view and is created during Load.
     ''' </summary>
-    Private M As GridCheckMarksSelection
+    Private ValidatedFilesSelection As GridCheckMarksSelection
 
     ''' <summary>
-    ''' N is the import session whose table is used by the database import and which ClearResult
+    ''' ImportSession is the import session whose table is used by the database import and which ClearResult
     ''' saves and finishes.
     ''' </summary>
-    Private N As CLS_ImportCFDBAL
-    Private O As CLS_ImportCFD
+    Private ImportSession As CLS_ImportCFDBAL
+    Private ImportCFDProcess As CLS_ImportCFD
     ''' <summary>
-    ''' P holds one row per file, with its path, optional reference and XML content.
+    ''' ImportTable holds one row per file, with its path, optional reference and XML content.
     ''' </summary>
-    Private P As System.Data.DataTable
+    Private ImportTable As System.Data.DataTable
     ''' <summary>
-    ''' Q is True once results were cleared, and FormClosing then skips its prompt and clean-up.
+    ''' SessionSaved is True once results were cleared, and FormClosing then skips its prompt and clean-up.
     ''' </summary>
-    Private Q As Boolean
+    Private SessionSaved As Boolean
     ''' <summary>
-    ''' R is True while files are being loaded through the validate-and-load or load buttons.
+    ''' LoadingFiles is True while files are being loaded through the validate-and-load or load buttons.
     ''' </summary>
-    Private R As Boolean
-    Private S As CLS_ComprobanteInfo.eCFDDirection
-    Private T As eImportStatusCFD
-    Private U As Boolean
-    Private V As String
-    Private W As Int32
+    Private LoadingFiles As Boolean
+    Private mCFDDirection As CLS_ComprobanteInfo.eCFDDirection
+    Private mCFDImportStatus As eImportStatusCFD
+    Private mAutoProcess As Boolean
+    Private mPath As String
+    Private mSucursal As Int32
 
 
     Public Property CFDDirection() As CLS_ComprobanteInfo.eCFDDirection
         Get
-            Return Me.S
+            Return Me.mCFDDirection
         End Get
         Set(value As CLS_ComprobanteInfo.eCFDDirection)
-            S = value
+            mCFDDirection = value
         End Set
     End Property
 
     Public Property CFDImportStatus() As eImportStatusCFD
         Get
-            Return Me.T
+            Return Me.mCFDImportStatus
         End Get
         Set(value As eImportStatusCFD)
-            T = value
+            mCFDImportStatus = value
         End Set
     End Property
 
@@ -73,36 +73,36 @@ Partial Public Class xFEC610015
     ''' </summary>
     Public Property AutoProcess() As Boolean
         Get
-            Return Me.U
+            Return Me.mAutoProcess
         End Get
         Set(value As Boolean)
-            U = value
+            mAutoProcess = value
         End Set
     End Property
 
     Public Property Path() As String
         Get
-            Return Me.V
+            Return Me.mPath
         End Get
         Set(value As String)
-            V = value
+            mPath = value
         End Set
     End Property
 
     Public Property Sucursal() As Int32
         Get
-            Return Me.W
+            Return Me.mSucursal
         End Get
         Set(value As Int32)
-            W = value
+            mSucursal = value
         End Set
     End Property
 
     Private Sub xfecCFDImportGridBase_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
-        ' Q becomes True only after ClearResult has saved and finished the session. Once
+        ' SessionSaved becomes True only after ClearResult has saved and finished the session. Once
         ' results are cleared, the form closes without asking or saving again.
-        If Not Me.Q Then
+        If Not Me.SessionSaved Then
             If Me.ImportCFDGrid.ValidateFilesGridView.RowCount > 0 Then
                 ' GetChanges returns Nothing when no row was added, changed or deleted since
                 ' the last AcceptChanges. That is why Nothing and the row count are checked
@@ -112,7 +112,7 @@ Partial Public Class xFEC610015
                     If oChanges.Rows.Count > 0 Then
                         ' In AutoProcess mode pending changes are cleared without asking. Only
                         ' an interactive No keeps the form open.
-                        If Not Me.U Then
+                        If Not Me.mAutoProcess Then
                             If MessageBox.Show(String.Format("Desea salir de la interface {0} ?", Me.ClearResult_Boton.Caption), "Descartar Resultado ?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
                                 e.Cancel = True
                                 Exit Sub
@@ -143,7 +143,7 @@ Partial Public Class xFEC610015
                 Me.FormNameBarStaticItem.Caption = Me.Name
                 Try
                     'Inicializando Clases
-                    O = New CLS_ImportCFD
+                    ImportCFDProcess = New CLS_ImportCFD
                     MOD_General.gInterfaseBetaConfig = (New CLS_InterfaseBetaConfigBAL).LoadConfiguration
                     ' GetNames lists the names ordered by their underlying values. Combo index
                     ' 0, passed to InitData, is therefore the status with the lowest value.
@@ -155,10 +155,10 @@ Partial Public Class xFEC610015
                     ' the initial filter.
                     Me.ImportStatus_ComboBox.SelectedIndex = 0
                     Me.InitData(Me.ImportStatus_ComboBox.SelectedIndex)
-                    Me.M = New GridCheckMarksSelection(Me.ImportCFDGrid.ValidateFilesGridView)
+                    Me.ValidatedFilesSelection = New GridCheckMarksSelection(Me.ImportCFDGrid.ValidateFilesGridView)
                     ' Unattended runs need saved settings. With none, the form warns and
                     ' closes; with settings, loading starts only when AutoStart is set.
-                    If Me.U Then
+                    If Me.mAutoProcess Then
                         If MOD_General.gInterfaseBetaConfig IsNot Nothing Then
                             If MOD_General.gInterfaseBetaConfig.AutoStart Then
                                 Me.LoadFilesTab.PerformClick()
@@ -196,15 +196,15 @@ Partial Public Class xFEC610015
                     If Not String.IsNullOrEmpty(lFile) Then
                         Dim lInfo As New FileInfo(lFile)
                         If lInfo.Exists Then
-                            Dim oRow As System.Data.DataRow = Me.P.NewRow
+                            Dim oRow As System.Data.DataRow = Me.ImportTable.NewRow
                             oRow("CFD_XMLFILE") = lFile
                             ' CFD_REFERENCE is optional in the table. When present, it gets
                             ' the file name with its extension but without the folder.
-                            If Me.P.Columns.Contains("CFD_REFERENCE") Then
+                            If Me.ImportTable.Columns.Contains("CFD_REFERENCE") Then
                                 oRow("CFD_REFERENCE") = lInfo.Name
                             End If
                             oRow("CFD_XML") = CLS_ImportCFDBAL.ReadTextFile(lFile)
-                            Me.P.Rows.Add(oRow)
+                            Me.ImportTable.Rows.Add(oRow)
                         End If
                     End If
                 Next
@@ -245,17 +245,17 @@ Partial Public Class xFEC610015
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
             Try
-                ' Nothing is imported unless N exists and its XML table has rows. The
+                ' Nothing is imported unless ImportSession exists and its XML table has rows. The
                 ' CloseWhenFinish check below runs either way.
-                If Not N Is Nothing AndAlso
-                        Not N.ImportCFDXMLTable Is Nothing AndAlso
-                        N.ImportCFDXMLTable.Rows.Count > 0 Then
+                If Not ImportSession Is Nothing AndAlso
+                        Not ImportSession.ImportCFDXMLTable Is Nothing AndAlso
+                        ImportSession.ImportCFDXMLTable.Rows.Count > 0 Then
                     Me.SetProgramMessage("1/3 Validando Archivos")
                     ' Validation runs before relating files, in both the database and file
                     ' paths.
                     Me.Validate()
                     Me.SetProgramMessage("2/3 Relacionando Archivos")
-                    N.ImportCFDs()
+                    ImportSession.ImportCFDs()
                     Me.SetProgramMessage("3/3 Recuperando Resultados")
                     Me.ShowSummaryPages(False)
                     Me.SetProgramMessage("3/3 Recuperando el Resumen")
@@ -288,12 +288,12 @@ Partial Public Class xFEC610015
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
             Try
-                If Not Me.P Is Nothing AndAlso
-                   Me.P.Rows.Count > 0 Then
+                If Not Me.ImportTable Is Nothing AndAlso
+                   Me.ImportTable.Rows.Count > 0 Then
                     ' The progress control is positioned before it is shown; Finally hides it
                     ' again.
                     Me.RelocateProgressControl()
-                    Me.I.Visible = True
+                    Me.xpcProgress.Visible = True
                     Me.SetProgramMessage("1/3 Validando Archivos")
                     Me.Validate()
                     Me.SetProgramMessage("2/3 Relacionando Archivos")
@@ -306,14 +306,14 @@ Partial Public Class xFEC610015
                     ' them instead.
                     Me.ComputeResults()
 
-                ElseIf Not Me.U Then
+                ElseIf Not Me.mAutoProcess Then
                     MessageBox.Show("No se encontraron elementos para validar")
 
                 End If
             Catch ex As Exception
                 MessageBox.Show(String.Format("Sucedio un error al cargar los archivos. {0}", ex.Message, "Error Interno de la Aplicacion Cliente", ex.StackTrace))
             Finally
-                Me.I.Visible = False
+                Me.xpcProgress.Visible = False
                 Me.SetProgramMessage(String.Empty)
                 Me.bEnableEvents = True
                 Me.Cursor = Cursors.Default
@@ -321,19 +321,19 @@ Partial Public Class xFEC610015
         End If
     End Sub
 
-    Private Sub ValicCFD_Buton_ItemClick(sender As Object, e As ItemClickEventArgs) Handles K.ItemClick
+    Private Sub ValicCFD_Buton_ItemClick(sender As Object, e As ItemClickEventArgs) Handles bbiValidateAndLoad.ItemClick
 
         If Me.bEnableEvents Then
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
             Try
-                If Not Me.P Is Nothing AndAlso
-                   Me.P.Rows.Count > 0 Then
+                If Not Me.ImportTable Is Nothing AndAlso
+                   Me.ImportTable.Rows.Count > 0 Then
                     Me.RelocateProgressControl()
-                    Me.I.Visible = True
-                    ' R is raised around this LoadFiles call, as in LoadFiles_Boton.
+                    Me.xpcProgress.Visible = True
+                    ' LoadingFiles is raised around this LoadFiles call, as in LoadFiles_Boton.
                     ' ResetValidation and ValidateFiles do not raise it.
-                    Me.R = True
+                    Me.LoadingFiles = True
                     Me.SetProgramMessage("1/3 Validando Archivos")
                     Me.Validate()
                     Me.SetProgramMessage("2/3 Relacionando Archivos")
@@ -344,15 +344,15 @@ Partial Public Class xFEC610015
                     Me.bEnableEvents = True
                     Me.ClearResult_Boton.PerformClick()
                     Me.bEnableEvents = False
-                    Me.R = False
-                ElseIf Not Me.U Then
+                    Me.LoadingFiles = False
+                ElseIf Not Me.mAutoProcess Then
                     MessageBox.Show("No se encontraron elementos para validar")
 
                 End If
             Catch ex As Exception
                 MessageBox.Show(String.Format("Sucedio un error al cargar los archivos. {0}", ex.Message, "Error Interno de la Aplicacion Cliente", ex.StackTrace))
             Finally
-                Me.I.Visible = False
+                Me.xpcProgress.Visible = False
                 Me.SetProgramMessage(String.Empty)
                 Me.bEnableEvents = True
                 Me.Cursor = Cursors.Default
@@ -365,18 +365,18 @@ Partial Public Class xFEC610015
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
             Try
-                If Not Me.P Is Nothing AndAlso Me.P.Rows.Count > 0 Then
+                If Not Me.ImportTable Is Nothing AndAlso Me.ImportTable.Rows.Count > 0 Then
                     Me.RelocateProgressControl()
-                    Me.I.Visible = True
+                    Me.xpcProgress.Visible = True
                     Me.SetProgramMessage("1/2 Validando Archivos")
                     Me.LoadFiles()
                     ' The data source is refreshed so the new statuses set by LoadFiles appear
                     ' in the grid.
                     Me.ImportCFDGrid.ValidatedFilesGridControl.RefreshDataSource()
-                    If Not Me.U Then
+                    If Not Me.mAutoProcess Then
                         MessageBox.Show("Proceso Terminado", "Resultado Limpio", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
-                ElseIf Not Me.U Then
+                ElseIf Not Me.mAutoProcess Then
                     MessageBox.Show("No se encontraron elementos para validar")
                 End If
             Catch ex As Exception
@@ -384,7 +384,7 @@ Partial Public Class xFEC610015
             Finally
                 ' The wait form is closed here if it is still visible, including after an
                 ' error.
-                If Me.L.IsSplashFormVisible Then Me.L.CloseWaitForm()
+                If Me.ssmWaitForm.IsSplashFormVisible Then Me.ssmWaitForm.CloseWaitForm()
                 Me.SetProgramMessage(String.Empty)
                 Me.bEnableEvents = True
                 Me.Cursor = Cursors.Default
@@ -392,24 +392,24 @@ Partial Public Class xFEC610015
         End If
     End Sub ' ResetValidation_Boton_ItemClick
 
-    Private Sub LoadFiles_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles J.ItemClick
+    Private Sub LoadFiles_Boton_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbiLoadFiles.ItemClick
         If Me.bEnableEvents Then
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
             Try
-                If Not Me.P Is Nothing AndAlso Me.P.Rows.Count > 0 Then
+                If Not Me.ImportTable Is Nothing AndAlso Me.ImportTable.Rows.Count > 0 Then
                     ' DataTable.Select ignores the view's RowFilter, so this counts Valid rows
                     ' in the whole table, not just the rows shown. The filter compares the
                     ' integer value; if Valid were 1 the expression would be "CFD_IMPORTSTATUS
                     ' = 1".
                     If CType(CType(Me.ImportCFDGrid.ValidateFilesGridView, BaseView).DataSource, DataView).Table.Select("CFD_IMPORTSTATUS = " & CInt(CInt(eImportStatusCFD.Valid))).Length > 0 Then
                         Me.RelocateProgressControl()
-                        Me.I.Visible = True
+                        Me.xpcProgress.Visible = True
                         Me.SetProgramMessage("Cargando Archivos Seleccionados")
-                        Me.R = True
+                        Me.LoadingFiles = True
                         Me.LoadFiles()
                         Me.ImportCFDGrid.ValidatedFilesGridControl.RefreshDataSource()
-                        If Not Me.U Then
+                        If Not Me.mAutoProcess Then
                             MessageBox.Show("Proceso Terminado", "Resultado Limpio", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         End If
                     Else
@@ -417,14 +417,14 @@ Partial Public Class xFEC610015
                         ' mode.
                         MessageBox.Show("Debe seleccionar Comprobantes para importar.")
                     End If
-                ElseIf Not Me.U Then
+                ElseIf Not Me.mAutoProcess Then
                     MessageBox.Show("No se encontraron elementos para validar")
                 End If
             Catch ex As Exception
                 MessageBox.Show(String.Format("Sucedió un error al validar los archivos. {0}", ex.Message))
             Finally
-                Me.R = False
-                If Me.L.IsSplashFormVisible Then Me.L.CloseWaitForm()
+                Me.LoadingFiles = False
+                If Me.ssmWaitForm.IsSplashFormVisible Then Me.ssmWaitForm.CloseWaitForm()
                 Me.SetProgramMessage(String.Empty)
                 Me.bEnableEvents = True
                 Me.Cursor = Cursors.Default
@@ -437,8 +437,8 @@ Partial Public Class xFEC610015
             Me.bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
             Try
-                Me.N.LoadSupplierInfo()
-                Me.N.Update()
+                Me.ImportSession.LoadSupplierInfo()
+                Me.ImportSession.Update()
                 Me.ShowSummaryPages(True)
                 Me.TopInformationPanel(False)
 
@@ -458,11 +458,11 @@ Partial Public Class xFEC610015
             Me.Cursor = Cursors.WaitCursor
             Try
                 Me.SetProgramMessage("Limpiando Resultado")
-                ' Q is set only after the save returns. If the save throws, closing the form
+                ' SessionSaved is set only after the save returns. If the save throws, closing the form
                 ' will try to clear again.
-                Me.N.SaveAndFinishSesion()
-                Me.Q = True
-                If Not Me.U Then
+                Me.ImportSession.SaveAndFinishSesion()
+                Me.SessionSaved = True
+                If Not Me.mAutoProcess Then
                     MessageBox.Show("Se Limpio el Resultado", "Resultado Limpio", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
                 Me.ImportCFDGrid.ValidatedFilesGridControl.RefreshDataSource()
@@ -486,19 +486,19 @@ Partial Public Class xFEC610015
             Try
                 Me.SetProgramMessage("Descartando Comprobantes Inválidos")
                 Dim lOper As CLS_ImportCFD = New CLS_ImportCFD
-                If Not Me.P Is Nothing AndAlso Me.P.Rows.Count > 0 Then
+                If Not Me.ImportTable Is Nothing AndAlso Me.ImportTable.Rows.Count > 0 Then
                     ' The combo items are the enum names added in Load, so EditValue is
                     ' compared as a string. Invalid entries are discarded only while the
                     ' Invalid status is selected.
                     If Me.ImportStatus_ComboBox.EditValue = eImportStatusCFD.Invalid.ToString() Then
-                        Dim lTOTAL As Int32 = lOper.DeleteInvalidSelection(Me.P, Me.M, Me.I)
+                        Dim lTOTAL As Int32 = lOper.DeleteInvalidSelection(Me.ImportTable, Me.ValidatedFilesSelection, Me.xpcProgress)
                         ' A count of zero means no element was removed.
                         If lTOTAL > 0 Then
-                            If Not Me.U Then
+                            If Not Me.mAutoProcess Then
                                 MessageBox.Show("Se eliminaron los elementos inválidos.", "Resultado Limpio", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End If
                         Else
-                            If Not Me.U Then
+                            If Not Me.mAutoProcess Then
                                 MessageBox.Show("No se logro eliminar ningun elemento.", "Resultado Limpio", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End If
                         End If
@@ -514,7 +514,7 @@ Partial Public Class xFEC610015
                 Me.Cursor = Cursors.Default
                 ' Check marks are cleared in Finally, so they are dropped even after an error
                 ' or when the Invalid status was not selected.
-                Me.M.ClearSelection()
+                Me.ValidatedFilesSelection.ClearSelection()
             End Try
         End If
     End Sub

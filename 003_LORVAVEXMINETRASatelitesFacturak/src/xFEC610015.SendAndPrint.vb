@@ -236,7 +236,7 @@ Partial Public Class xFEC610015 : Inherits eBookGeneralRibbonForm
             ' The grid is bound to the table before files are loaded, so the rows added by
             ' LoadFilesFromDirectory show up through the binding.
             ImportCFDTable = mImport.ImportCFDXMLTable
-            N = mImport : importCfdBal = mImport : P = ImportCFDTable : ImportCFDXMLTable = ImportCFDTable : CFDImportDirection = Me.CFDDirection
+            ImportSession = mImport : importCfdBal = mImport : ImportTable = ImportCFDTable : ImportCFDXMLTable = ImportCFDTable : CFDImportDirection = Me.CFDDirection
             Me.ValidateFileControl.ValidatedFilesGridControl.DataSource = ImportCFDTable
             ' A non-empty Path takes precedence over the configured input directory. If the
             ' directory does not exist, nothing is loaded and the grid stays empty without any

@@ -20,11 +20,11 @@ Partial Public Class xFEC610015
 
         If gGeneralConfig Is Nothing Then gGeneralConfig = New CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
 
-        ' With web-service XML validation off, the whole batch goes to N and no wait form is
+        ' With web-service XML validation off, the whole batch goes to ImportSession and no wait form is
         ' shown.
         If Not gGeneralConfig.ValidateXMLforWebService Then
-            N.ValidarSoloEnSAT = gGeneralConfig.ValidarSoloEnSAT
-            N.ValidateSATRequirements()
+            ImportSession.ValidarSoloEnSAT = gGeneralConfig.ValidarSoloEnSAT
+            ImportSession.ValidateSATRequirements()
             Return
         End If
 
@@ -49,14 +49,14 @@ Partial Public Class xFEC610015
                 filaOrigen = ImportCFDGrid.ValidateFilesGridView.GetFocusedDataRow()
 
                 If filaOrigen IsNot Nothing Then
-                    ' Rows not bound to P are skipped but still counted, so the caption counter
+                    ' Rows not bound to ImportTable are skipped but still counted, so the caption counter
                     ' keeps matching the grid position.
-                    If filaOrigen.Table IsNot Nothing AndAlso filaOrigen.Table Is P Then
+                    If filaOrigen.Table IsNot Nothing AndAlso filaOrigen.Table Is ImportTable Then
                         Me.SetWaitFormCaption(String.Format("{0}/{1}", contador, ImportCFDGrid.ValidateFilesGridView.RowCount))
                         Me.SetWaitFormDescription("Validando y consultando en el Webservice el estatus de la factura electrónica")
                         ' Clone copies only the schema. Each service call gets a one-row table, so
                         ' one invoice is checked at a time.
-                        tablaValidar = P.Clone()
+                        tablaValidar = ImportTable.Clone()
                         filaValidar = tablaValidar.NewRow()
                         filaValidar("CFD_Id") = filaOrigen("CFD_Id")
                         filaValidar("NombreArchivo") = filaOrigen("NombreArchivo")
@@ -155,15 +155,15 @@ Partial Public Class xFEC610015
                 contador += 1
             Loop
 
-            ' This runs after the loop over every row of P, including rows the grid did not show.
+            ' This runs after the loop over every row of ImportTable, including rows the grid did not show.
             If CONFIG.LicenseSerial = "XXXX-XXXX-XXXX-XXXX" Then
                 compania = New CLS_CompaniaBAL().GetCompaniaInfo()
 
-                For Each fila In P.Rows
+                For Each fila In ImportTable.Rows
                     ' Dots and commas are stripped before comparing, so "Foo, S.A." matches "Foo
                     ' SA". Case and spaces still count.
                     If fila("RFC") = compania.Rfc AndAlso fila("Razon_Social").ToString().Replace(".", String.Empty).Replace(",", String.Empty) <> compania.RazonSocial.Replace(".", String.Empty).Replace(",", String.Empty) Then
-                        ' DOCS_LDC is optional in P's schema, so it is only written when present.
+                        ' DOCS_LDC is optional in ImportTable's schema, so it is only written when present.
                         If fila.Table.Columns.Contains("DOCS_LDC") Then fila("DOCS_LDC") = False
                         fila("ESTATUS") = False
                         fila("ESTATUS_DESCRIPCION") = "La razón social del comprobante " + fila("Razon_Social") + " no coincide con la razón social de la compañía " + compania.RazonSocial
