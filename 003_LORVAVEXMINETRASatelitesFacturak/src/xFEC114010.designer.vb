@@ -62,7 +62,7 @@ Partial Class xFEC114010
     Private ra As LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection
     Private sa As New Collection
 
-    Private ta As String
+    Private mCFDIVersion As String
 
     Private ua As New System.Collections.Generic.List(Of String)
     Private va As LORVAVEX.MINETRA.CoreFoundation.CHK_NET.EntityObjects.CLS_ProjectInfo
@@ -74,7 +74,7 @@ Partial Class xFEC114010
 
 #Region ""
     Public Sub New()
-        Me.ta = ""
+        Me.mCFDIVersion = ""
 
         ' Llamada necesaria para el Diseñador de Windows Forms.
         InitializeComponent()
@@ -83,7 +83,7 @@ Partial Class xFEC114010
     End Sub
 
     Public Sub New(ByVal CFDIVersion As String)
-        Me.ta = CFDIVersion
+        Me.mCFDIVersion = CFDIVersion
 
         ' Llamada necesaria para el Diseñador de Windows Forms.
         InitializeComponent()
