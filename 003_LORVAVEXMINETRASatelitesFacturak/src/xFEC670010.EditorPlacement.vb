@@ -38,10 +38,10 @@ Partial Public Class xFEC670010
         Dim Editors As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .FlowDirection = FlowDirection.TopDown, .AutoScroll = True}
         Page.Controls.Add(Editors)
         XtraTabControl1.TabPages.Add(Page)
-        R.Properties.Caption = "Uso CFDI" : T.Properties.Caption = "Uso concepto" : ia.Properties.Caption = "Importar prefacturas"
-        For Each Editor In {New With {.Caption = "Versión CFD", .Control = CType(cboCFDVersion, Control)}, New With {.Caption = "Proceso de importación de prefacturas", .Control = CType(V, Control)},
-                            New With {.Caption = "PSE CFDI", .Control = CType(cboPSECFDI, Control)}, New With {.Caption = "", .Control = CType(R, Control)},
-                            New With {.Caption = "", .Control = CType(T, Control)}, New With {.Caption = "", .Control = CType(ia, Control)}}
+        chkUsoCFDI.Properties.Caption = "Uso CFDI" : chkUsoConcepto.Properties.Caption = "Uso concepto" : chkImportarPrefacturas.Properties.Caption = "Importar prefacturas"
+        For Each Editor In {New With {.Caption = "Versión CFD", .Control = CType(cboCFDVersion, Control)}, New With {.Caption = "Proceso de importación de prefacturas", .Control = CType(cboImportProcessPrefacturas, Control)},
+                            New With {.Caption = "PSE CFDI", .Control = CType(cboPSECFDI, Control)}, New With {.Caption = "", .Control = CType(chkUsoCFDI, Control)},
+                            New With {.Caption = "", .Control = CType(chkUsoConcepto, Control)}, New With {.Caption = "", .Control = CType(chkImportarPrefacturas, Control)}}
             If Editor.Caption <> "" Then Editors.Controls.Add(New Label With {.Text = Editor.Caption, .AutoSize = True})
             Editor.Control.Width = 300
             Editors.Controls.Add(Editor.Control)

@@ -23,7 +23,7 @@ Partial Public Class xFEC670010
             bEnableEvents = False
             Cursor = Cursors.WaitCursor
             Try
-                ' Save copies the combo selections into ua and commits pending binding
+                ' Save copies the combo selections into oConfiguracionGeneral and commits pending binding
                 ' edits before Validations reads the controls. Save shows its own errors and
                 ' returns normally, so this handler continues after a failure there.
                 Me.Save()
@@ -31,7 +31,7 @@ Partial Public Class xFEC670010
                 If (Not Validations()) Then Return
 
                 Dim GeneralConfigBAL As New CLS_GeneralConfigBAL
-                GeneralConfigBAL.Save(ua)
+                GeneralConfigBAL.Save(oConfiguracionGeneral)
 
                 MessageBox.Show(My.Resources.GeneralMessageSaveSucessfull, My.Resources.GeneralConfigCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
@@ -81,10 +81,10 @@ Partial Public Class xFEC670010
 
     Private Sub Save()
         Try
-            With ua
+            With oConfiguracionGeneral
                 ' The version is stored as the value of the name chosen; the other stored values are combo indices.
                 .CFDVersion = If(cboCFDVersion.SelectedIndex < 0, cboCFDVersion.SelectedIndex, [Enum].Parse(GetType(CLS_GeneralConfigInfo.eCFDVersion), cboCFDVersion.Text))
-                .ImportProcessPrefacturas = V.SelectedIndex
+                .ImportProcessPrefacturas = cboImportProcessPrefacturas.SelectedIndex
 
                 ' EndCurrentEdit pushes the value still being edited into the bound object.
                 ' Without it, a change not yet committed by leaving the control would not reach
@@ -136,9 +136,9 @@ Partial Public Class xFEC670010
 
             If cboCFDVersion.SelectedIndex = 2 OrElse cboCFDVersion.SelectedIndex = 3 Then
                 ' Only a blank editor fails this check; any entered text passes.
-                If V.Text.Trim = String.Empty Then
+                If cboImportProcessPrefacturas.Text.Trim = String.Empty Then
                     MessageBox.Show(My.Resources.MsgMustSelectProcessPrefacturas, My.Resources.EasyInvoicingCaption, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                    V.Focus()
+                    cboImportProcessPrefacturas.Focus()
                     Return False
                 End If
             End If

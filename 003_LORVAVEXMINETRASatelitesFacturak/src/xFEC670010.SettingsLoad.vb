@@ -23,11 +23,11 @@ Partial Public Class xFEC670010
     Friend WithEvents m As DevExpress.XtraBars.BarDockControl
     Friend WithEvents p As DevExpress.XtraBars.BarEditItem
     Friend WithEvents Q As DevExpress.XtraLayout.LayoutControlItem
-    Friend WithEvents R As New DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkUsoCFDI As New DevExpress.XtraEditors.CheckEdit
     Friend WithEvents S As DevExpress.XtraLayout.LayoutControlItem
-    Friend WithEvents T As New DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkUsoConcepto As New DevExpress.XtraEditors.CheckEdit
     Friend WithEvents U As DevExpress.XtraLayout.LayoutControlItem
-    Friend WithEvents V As New DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents cboImportProcessPrefacturas As New DevExpress.XtraEditors.ComboBoxEdit
     Friend WithEvents W As DevExpress.XtraLayout.LayoutControlItem
     Friend WithEvents X As DevExpress.XtraEditors.SimpleButton
     Friend WithEvents Y As DevExpress.XtraLayout.LayoutControlItem
@@ -40,7 +40,7 @@ Partial Public Class xFEC670010
     Friend WithEvents fa As DevExpress.XtraLayout.LayoutControlItem
     Friend WithEvents ga As DevExpress.XtraBars.BarLargeButtonItem
     Friend WithEvents ha As DevExpress.XtraBars.BarLargeButtonItem
-    Friend WithEvents ia As New DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkImportarPrefacturas As New DevExpress.XtraEditors.CheckEdit
     Friend WithEvents ja As DevExpress.XtraLayout.LayoutControlItem
     Friend WithEvents ka As DevExpress.XtraEditors.SpinEdit
     Friend WithEvents la As DevExpress.XtraLayout.LayoutControlItem
@@ -50,7 +50,7 @@ Partial Public Class xFEC670010
     Friend WithEvents pa As DevExpress.XtraEditors.TextEdit
     Friend WithEvents qa As DevExpress.XtraLayout.LayoutControlItem
 
-    Private ua As LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo
+    Private oConfiguracionGeneral As LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo
 
 #Region " Private Methods "
 
@@ -110,7 +110,7 @@ Partial Public Class xFEC670010
 
                         For Each sVersion As String In eImportProcessPrefacturasNames
 
-                            Me.V.Properties.Items.Add(sVersion)
+                            Me.cboImportProcessPrefacturas.Properties.Items.Add(sVersion)
 
                         Next sVersion
 
@@ -129,37 +129,37 @@ Partial Public Class xFEC670010
 
                     ' The stored configuration is read once per form. Everything below binds to
                     ' this single instance.
-                    Me.ua = objPresentation.LoadGeneralConfiguracion
+                    Me.oConfiguracionGeneral = objPresentation.LoadGeneralConfiguracion
 
                     ' A missing stored configuration falls back to a new default instance, so the
                     ' SelectedIndex assignments and bindings always have an object to work on.
-                    If (Me.ua Is Nothing) Then
-                        Me.ua = New LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo
+                    If (Me.oConfiguracionGeneral Is Nothing) Then
+                        Me.oConfiguracionGeneral = New LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo
                     End If
 
                     ' The version's names share its value, so the saved version is chosen by its name.
-                    Me.cboCFDVersion.EditValue = Me.ua.CFDVersion.ToString()
-                    Me.V.SelectedIndex = Me.ua.ImportProcessPrefacturas
+                    Me.cboCFDVersion.EditValue = Me.oConfiguracionGeneral.CFDVersion.ToString()
+                    Me.cboImportProcessPrefacturas.SelectedIndex = Me.oConfiguracionGeneral.ImportProcessPrefacturas
 
-                    ' These bindings attach the editors to ua, so edits made on screen are written
+                    ' These bindings attach the editors to oConfiguracionGeneral, so edits made on screen are written
                     ' to that object and not straight to storage.
-                    Me.cboPSECFDI.DataBindings.Add("EditValue", Me.ua, "USOSAT")
-                    Me.cboCFDVersion.DataBindings.Add("EditValue", Me.ua, "ClaveAutDias")
-                    Me.cboPSECFDI.SelectedIndex = Me.ua.PSECFDI
-                    Me.V.DataBindings.Add("EditValue", Me.ua, "ImportProcessPrefacturas")
+                    Me.cboPSECFDI.DataBindings.Add("EditValue", Me.oConfiguracionGeneral, "USOSAT")
+                    Me.cboCFDVersion.DataBindings.Add("EditValue", Me.oConfiguracionGeneral, "ClaveAutDias")
+                    Me.cboPSECFDI.SelectedIndex = Me.oConfiguracionGeneral.PSECFDI
+                    Me.cboImportProcessPrefacturas.DataBindings.Add("EditValue", Me.oConfiguracionGeneral, "ImportProcessPrefacturas")
 
-                    Me.cboPSECFDI.DataBindings.Add("SelectedIndex", Me.ua, "ePSCECFDI")
-                    Me.cboCFDVersion.DataBindings.Add("SelectedIndex", Me.ua, "CFDVersion")
-                    Me.cboPSECFDI.DataBindings.Add("SelectedIndex", Me.ua, "USOSAT")
-                    Me.cboCFDVersion.DataBindings.Add("SelectedIndex", Me.ua, "ClaveAutDias")
+                    Me.cboPSECFDI.DataBindings.Add("SelectedIndex", Me.oConfiguracionGeneral, "ePSCECFDI")
+                    Me.cboCFDVersion.DataBindings.Add("SelectedIndex", Me.oConfiguracionGeneral, "CFDVersion")
+                    Me.cboPSECFDI.DataBindings.Add("SelectedIndex", Me.oConfiguracionGeneral, "USOSAT")
+                    Me.cboCFDVersion.DataBindings.Add("SelectedIndex", Me.oConfiguracionGeneral, "ClaveAutDias")
 
-                    Me.cboCFDVersion.DataBindings.Add("EditValue", Me.ua, "bNotIncNewCFDI")
-                    Me.R.DataBindings.Add("EditValue", Me.ua, "UsoCFDi")
-                    Me.T.DataBindings.Add("EditValue", Me.ua, "UsoConcepto")
+                    Me.cboCFDVersion.DataBindings.Add("EditValue", Me.oConfiguracionGeneral, "bNotIncNewCFDI")
+                    Me.chkUsoCFDI.DataBindings.Add("EditValue", Me.oConfiguracionGeneral, "UsoCFDi")
+                    Me.chkUsoConcepto.DataBindings.Add("EditValue", Me.oConfiguracionGeneral, "UsoConcepto")
 
-                    Me.ia.DataBindings.Add("EditValue", Me.ua, "ImportProcessPrefacturas")
-                    Me.cboPSECFDI.DataBindings.Add("SelectedIndex", Me.ua, "FormaPagoSAT")
-                    Me.V.DataBindings.Add("SelectedIndex", Me.ua, "VersionCEP")
+                    Me.chkImportarPrefacturas.DataBindings.Add("EditValue", Me.oConfiguracionGeneral, "ImportProcessPrefacturas")
+                    Me.cboPSECFDI.DataBindings.Add("SelectedIndex", Me.oConfiguracionGeneral, "FormaPagoSAT")
+                    Me.cboImportProcessPrefacturas.DataBindings.Add("SelectedIndex", Me.oConfiguracionGeneral, "VersionCEP")
 
                     ' oa is made visible only when the system clock year is 2012 or later.
                     ' Otherwise it keeps the visibility set in the designer.
@@ -167,7 +167,7 @@ Partial Public Class xFEC670010
                         Me.oa.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                     End If
                     'Agregando validacion de dereho de CFDI
-                    Me.R.DataBindings.Add("SelectedIndex", Me.ua, "DerechosCFDi")
+                    Me.chkUsoCFDI.DataBindings.Add("SelectedIndex", Me.oConfiguracionGeneral, "DerechosCFDi")
 
                 Catch ex As Exception
                     ' Any failure while filling or binding is shown with its message only. The
@@ -187,7 +187,7 @@ Partial Public Class xFEC670010
     End Sub
 
     ''' <summary>
-    ''' This only closes the form. Nothing in this method writes ua back.
+    ''' This only closes the form. Nothing in this method writes oConfiguracionGeneral back.
     ''' </summary>
     Private Sub _Save(ByVal sender As System.Object,
                       ByVal e As DevExpress.XtraBars.ItemClickEventArgs)

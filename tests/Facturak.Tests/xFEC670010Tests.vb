@@ -42,7 +42,7 @@ Public Class xFEC670010Tests
                 Do Until Keys.HasExited OrElse Now > Ends : Application.DoEvents() : Threading.Thread.Sleep(20) : Loop
                 Application.DoEvents()
                 Assert.Equal(Above, Version.Text)
-                CType(xFoliosTests.Part(Screen, "V"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = 2
+                CType(xFoliosTests.Part(Screen, "cboImportProcessPrefacturas"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = 2
                 Grabar.PerformClick()
                 Application.DoEvents()
                 Assert.DoesNotContain(Answers.Texts, Function(t) t.StartsWith("Error al guardar"))
