@@ -12,25 +12,25 @@ Imports LORVAVEX.PROCNASA.[GLOBAL]
 Partial Public Class xFEC790010
     Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
 
-    Private Ma As CLS_GeneralConfigInfo
-    Private Na As CLS_GeneralConfigBAL
+    Private oGeneralConfig As CLS_GeneralConfigInfo
+    Private oGeneralConfigBAL As CLS_GeneralConfigBAL
 
     Private Sub InitConfiguration()
         Try
-            Ma = New CLS_GeneralConfigInfo
-            Ma.PSECFDI = CLS_GeneralConfigInfo.ePSECFDI.MinetraServiciosTimbrado
+            oGeneralConfig = New CLS_GeneralConfigInfo
+            oGeneralConfig.PSECFDI = CLS_GeneralConfigInfo.ePSECFDI.MinetraServiciosTimbrado
 
-            Na = New CLS_GeneralConfigBAL
+            oGeneralConfigBAL = New CLS_GeneralConfigBAL
 
             ' Both versions are listed before the loaded version is selected, so the stored name
             ' can match an item.
             Me.CmbCFDIVersion.Properties.Items.Add(CLS_GeneralConfigInfo.eCFDVersion.CFDI33.ToString)
             Me.CmbCFDIVersion.Properties.Items.Add(CLS_GeneralConfigInfo.eCFDVersion.CFDI40.ToString)
             ' The loaded configuration replaces the object created above.
-            Ma = Na.LoadGeneralConfiguracion()
-            Me.CmbCFDIVersion.SelectedItem = Ma.CFDVersion.ToString
-            Me.CFDIAmbiente.Checked = Ma.CFDIEnProduccion
-            Me.CmbRegimenFiscal.Text = Ma.RegimenFiscal
+            oGeneralConfig = oGeneralConfigBAL.LoadGeneralConfiguracion()
+            Me.CmbCFDIVersion.SelectedItem = oGeneralConfig.CFDVersion.ToString
+            Me.CFDIAmbiente.Checked = oGeneralConfig.CFDIEnProduccion
+            Me.CmbRegimenFiscal.Text = oGeneralConfig.RegimenFiscal
         Catch ex As Exception
             MessageBox.Show(ex.Message, Global.p.a(-2138059437), MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -54,7 +54,7 @@ Partial Public Class xFEC790010
             ' replaces serie selection.
             Me.xWizardPage_04_Serie.Visible = False
             Me.xWizardPage_05_Paginas.Visible = True
-            Qa = True
+            bValidaPagina4 = True
         End If
 
     End Sub
@@ -129,9 +129,9 @@ Partial Public Class xFEC790010
     ' Comentarios: Carga o guarda los datos de la Configuración Hacienda
     Private Sub SaveCFDIGeneral()
         Try
-            With Ma
+            With oGeneralConfig
                 ' Enum.Parse throws if no version is selected or the text is not an eCFDVersion
-                ' name. The Catch below then runs, so Na.Save is skipped and nothing is stored.
+                ' name. The Catch below then runs, so oGeneralConfigBAL.Save is skipped and nothing is stored.
                 .CFDVersion = [Enum].Parse(GetType(CLS_GeneralConfigInfo.eCFDVersion), Me.CmbCFDIVersion.SelectedItem.ToString())
                 .CFDIEnProduccion = Me.CFDIAmbiente.Checked
                 .RegimenFiscal = Me.CmbRegimenFiscal.Text
@@ -139,7 +139,7 @@ Partial Public Class xFEC790010
 
             ' Both supported versions make this True, so the version-specific branches below only
             ' change page captions.
-            Dim isOlderVersion As Boolean = Ma.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI33 OrElse Ma.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI40
+            Dim isOlderVersion As Boolean = oGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI33 OrElse oGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI40
 
             Me.xWizardPage_04_Serie.Visible = Not isOlderVersion
             Me.xWizardPage_05_Paginas.Visible = Not isOlderVersion
@@ -150,26 +150,26 @@ Partial Public Class xFEC790010
             ' above, and only WpDownload receives the Boolean result.
             Me.WpDownload.Visible = Me.xWizardPage_04_Serie.Visible = isOlderVersion
 
-            If Ma.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI40 Then
+            If oGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI40 Then
                 WpCFDI40.Text = Global.p.a(-2138250749)
                 WpDownload.Text = Global.p.a(-2138250519)
             End If
 
-            If Ma.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI33 Then
+            If oGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI33 Then
                 WpCFDI40.Text = Global.p.a(-2138248208)
                 WpDownload.Text = Global.p.a(-2138250143)
             End If
 
             ' Saving runs last, so a failure in any earlier step leaves the stored configuration
             ' unchanged.
-            Na.Save(Ma)
+            oGeneralConfigBAL.Save(oGeneralConfig)
         Catch ex As Exception
             MessageBox.Show(ex.Message, Global.p.a(-2138059437), MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 
     Private Sub SaveSymbolicalCertificates()
-        If Me.Qa Then
+        If Me.bValidaPagina4 Then
             Dim cer As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_CertificadoInfo
             cer.KeyFile = Me.eBookWizardPageFinishControl1.bteKeyFile.Text
             cer.CetificateFile = Me.eBookWizardPageFinishControl1.bteCertFile.Text

@@ -21,7 +21,7 @@ Partial Public Class xFEC790010
     ''' <summary>
     ''' Bandera que indica si estan validos los datos de la página 4
     ''' </summary>
-    Private Qa As Boolean
+    Private bValidaPagina4 As Boolean
 
     Friend WithEvents Ca As DevExpress.XtraGrid.Columns.GridColumn
     Friend WithEvents Da As DevExpress.XtraGrid.Columns.GridColumn
@@ -37,15 +37,15 @@ Partial Public Class xFEC790010
 
 
 #Region " Properties "
-    Private Ra As CLS_SerieInfo
-    Private Sa As Boolean
+    Private oSerieInfo As CLS_SerieInfo
+    Private bIsReciboNET As Boolean
 
     Public Property SerieInfo() As CLS_SerieInfo
         Get
-            Return Ra
+            Return oSerieInfo
         End Get
         Set(ByVal value As CLS_SerieInfo)
-            Ra = value
+            oSerieInfo = value
         End Set
     End Property
     ''' <summary>
@@ -53,10 +53,10 @@ Partial Public Class xFEC790010
     ''' </summary>
     Public Property IsReciboNET() As Boolean
         Get
-            Return Sa
+            Return bIsReciboNET
         End Get
         Set(ByVal value As Boolean)
-            Sa = value
+            bIsReciboNET = value
         End Set
     End Property
 #End Region
@@ -127,9 +127,9 @@ Partial Public Class xFEC790010
             Me.WpSymbolics.Visible = True
             Me.WizardExpedir.SetNextPage()
 
-            ' Qa is set only after SetNextPage succeeds. It enables the file checks in
+            ' bValidaPagina4 is set only after SetNextPage succeeds. It enables the file checks in
             ' WizardPage4_PageValidating.
-            Me.Qa = True
+            Me.bValidaPagina4 = True
         Catch ex As System.Exception
             MessageBox.Show(ex.Message, "Errores al generar el documento", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -317,10 +317,10 @@ Partial Public Class xFEC790010
 
                 If e.Direction = DevExpress.XtraWizard.Direction.Forward Then
                     Try
-                        ' Qa is true only after Page4Next_Click has run. When it is false,
+                        ' bValidaPagina4 is true only after Page4Next_Click has run. When it is false,
                         ' forward validation skips the KEY/CER checks and the page passes as
                         ' valid.
-                        If Me.Qa Then
+                        If Me.bValidaPagina4 Then
                             If Me.eBookWizardPageFinishControl1.bteKeyFile.EditValue = Nothing Then
                                 Me.eBookWizardPageFinishControl1.bteKeyFile.Focus()
                                 Throw New Exception("Debe Seleccionar el Archivo KEY del CSD del Emisor")
@@ -335,12 +335,12 @@ Partial Public Class xFEC790010
                             ' fails, e.Valid is set to False without showing a message here.
                             If Me.eBookWizardPageFinishControl1.isValid Then
                                 ' i() runs before the page switch. If it throws, page 4 stays
-                                ' visible and Qa stays true, so the next Next repeats every
+                                ' visible and bValidaPagina4 stays true, so the next Next repeats every
                                 ' check.
                                 SaveSymbolicalCertificates()
                                 Me.WpSymbolics.Visible = False
                                 Me.xWizardPage_06_Importar.Visible = True
-                                Me.Qa = False
+                                Me.bValidaPagina4 = False
                             Else
                                 e.Valid = False
                             End If
