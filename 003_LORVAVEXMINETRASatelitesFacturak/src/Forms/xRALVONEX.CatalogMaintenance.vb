@@ -12,12 +12,12 @@ Partial Public Class xRALVONEX
     Friend WithEvents va As Global.DevExpress.XtraGrid.Views.BandedGrid.GridBand
     Friend WithEvents wa As Global.DevExpress.XtraGrid.Views.BandedGrid.BandedGridColumn
 
-    Private xa As CoreFoundation.eBook.BusinessLayer.CLS_BookDataset
-    Private ya As WinForms.Common.GridBandedCheckMarksSelection
-    Private za As String
-    Private Aa As Integer
-    Private Ea As String
-    Private Fa As WinForms.Common.GridCheckMarksSelection
+    Private dsFacturasFijas As CoreFoundation.eBook.BusinessLayer.CLS_BookDataset
+    Private oBandedCheckMarks As WinForms.Common.GridBandedCheckMarksSelection
+    Private sLayoutFilePath As String
+    Private nIdVistaFacturasFijas As Integer
+    Private sHeaderTableName As String
+    Private oGridCheckMarks As WinForms.Common.GridCheckMarksSelection
     Private Ga As String
     Private Ha As Integer
 
@@ -42,7 +42,7 @@ Partial Public Class xRALVONEX
 
     Private Sub Form_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The column layout is saved on every close to the same path that load reads back.
-        Me.FacturasFijasBandedGridView.SaveLayoutToXml(za)
+        Me.FacturasFijasBandedGridView.SaveLayoutToXml(sLayoutFilePath)
     End Sub
 
     Private Sub GeneralForm_AfterLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -62,10 +62,10 @@ Partial Public Class xRALVONEX
                     MyBase.Size = New Size(790, 580)
                     ' With no saved layout file yet, the designer layout is written out so later
                     ' sessions always find one to restore.
-                    If System.IO.File.Exists(Me.za) Then
-                        Me.FacturasFijasBandedGridView.RestoreLayoutFromXml(Me.za)
+                    If System.IO.File.Exists(Me.sLayoutFilePath) Then
+                        Me.FacturasFijasBandedGridView.RestoreLayoutFromXml(Me.sLayoutFilePath)
                     Else
-                        Me.FacturasFijasBandedGridView.SaveLayoutToXml(Me.za)
+                        Me.FacturasFijasBandedGridView.SaveLayoutToXml(Me.sLayoutFilePath)
                     End If
                     Dim series = (New CLS_SerieBAL).GetSeries()
                     ' The grid is set up only when at least one invoice series exists. A missing
@@ -76,18 +76,18 @@ Partial Public Class xRALVONEX
                         facturasFijas.VerifyFacturasFijas()
                         Me.ConfigureGrid()
                         Me.RefreshFacturasFijas()
-                        Me.ya = New WinForms.Common.GridBandedCheckMarksSelection(Me.FacturasFijasBandedGridView)
+                        Me.oBandedCheckMarks = New WinForms.Common.GridBandedCheckMarksSelection(Me.FacturasFijasBandedGridView)
                         Dim config As CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo = (New CLS_GeneralConfigBAL With {.ConnectionString = [GLOBAL].CONFIG.SystemConnectionString}).LoadGeneralConfiguracion()
                         ' A value of zero or less means no view template. The detail dialogs
                         ' receive TemplateId only when this is above zero.
-                        Me.Aa = config.IdVistaFacturasFijas
+                        Me.nIdVistaFacturasFijas = config.IdVistaFacturasFijas
                         Me.ApplyTemplateView()
                         Dim book As CoreFoundation.eBook.EntityObjects.CLS_BookInfo = (New CoreFoundation.eBOOK.BusinessLayer.CLS_Book).GetBook("")
-                        Me.Ea = book.HeaderTableName
+                        Me.sHeaderTableName = book.HeaderTableName
                         If Me.FolioPedido > 0 Then
                             Me.AccionBarButtonItem.Caption = ""
                         End If
-                        Me.Fa = New WinForms.Common.GridCheckMarksSelection(CType(Me.FacturasFijasBandedGridView, DevExpress.XtraGrid.Views.Grid.GridView))
+                        Me.oGridCheckMarks = New WinForms.Common.GridCheckMarksSelection(CType(Me.FacturasFijasBandedGridView, DevExpress.XtraGrid.Views.Grid.GridView))
                     Else
                         MessageBox.Show("")
                     End If
@@ -120,8 +120,8 @@ Partial Public Class xRALVONEX
                 ' Using disposes the dialog once it closes, whatever its result.
                 Using frmFacturasFijasDetalle
                     frmFacturasFijasDetalle.WindowState = FormWindowState.Maximized
-                    If Me.Aa > 0 Then
-                        frmFacturasFijasDetalle.TemplateId = Me.Aa
+                    If Me.nIdVistaFacturasFijas > 0 Then
+                        frmFacturasFijasDetalle.TemplateId = Me.nIdVistaFacturasFijas
                     End If
                     ' The list is reloaded only on OK. A cancelled dialog leaves the grid as it
                     ' was.
@@ -158,8 +158,8 @@ Partial Public Class xRALVONEX
                         .DocumentNumber = departamentoRowPosition
                     End With
                     Using frmFacturaFijaDetalle
-                        If Me.Aa > 0 Then
-                            frmFacturaFijaDetalle.TemplateId = Me.Aa
+                        If Me.nIdVistaFacturasFijas > 0 Then
+                            frmFacturaFijaDetalle.TemplateId = Me.nIdVistaFacturasFijas
                         End If
                         frmFacturaFijaDetalle.WindowState = FormWindowState.Maximized
                         If frmFacturaFijaDetalle.ShowDialog = System.Windows.Forms.DialogResult.OK Then
@@ -219,7 +219,7 @@ Partial Public Class xRALVONEX
                 Me.RibbonControl.Focus()
                 ' The dataset is saved before the exit question, so answering No still keeps
                 ' whatever was just written.
-                Me.xa.Update()
+                Me.dsFacturasFijas.Update()
                 If MessageBox.Show("Desea salir del catálogo?", "Salir...", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.Yes Then
                     Me.Close()
                 End If

@@ -80,8 +80,8 @@ Namespace Forms
 
         ''' <summary>The layout file, the book of the notes, the ribbon's buttons and the check marks that the actions read under their several names.</summary>
         Private Sub JoinFixedInvoiceActions(sender As Object, e As EventArgs) Handles MyBase.HandleCreated
-            If za IsNot Nothing Then Return
-            za = IO.Path.Combine(IO.Path.GetTempPath(), Name.ToLower() & ".xml")
+            If sLayoutFilePath IsNot Nothing Then Return
+            sLayoutFilePath = IO.Path.Combine(IO.Path.GetTempPath(), Name.ToLower() & ".xml")
             _vBook = BusinessLayer.CLS_FacturasFijasBAL.BookName
             AddHandler BarButtonItem11.ItemClick, AddressOf GeneraDocto
             AddHandler BarButtonItem4.ItemClick, AddressOf SendEmailButton_ItemClick
@@ -94,12 +94,12 @@ Namespace Forms
 
         ''' <summary>Every reading of the check marks of the grid goes through the one selection the load makes.</summary>
         Private Sub ShareCheckMarks()
-            _GridBandedCheckMarksSelection = ya
-            dXBSStamp = ya
-            seleccionMarcas = ya
-            GridInvoices = ya
-            itCheckBandedSelection = ya
-            CheckMarkGridSelection = ya
+            _GridBandedCheckMarksSelection = oBandedCheckMarks
+            dXBSStamp = oBandedCheckMarks
+            seleccionMarcas = oBandedCheckMarks
+            GridInvoices = oBandedCheckMarks
+            itCheckBandedSelection = oBandedCheckMarks
+            CheckMarkGridSelection = oBandedCheckMarks
         End Sub
 
         Private Sub ConfigureGrid()
@@ -109,10 +109,10 @@ Namespace Forms
         ''' <summary>With a view of the fixed invoices (IdVistaFacturasFijas), shows only the columns of its fields.</summary>
         Private Sub ApplyTemplateView()
             ShareCheckMarks()
-            If Aa <= 0 Then Return
-            Dim Names = New CLS_Template(Aa).Fields.Select(Function(f) f.FieldName).ToList()
+            If nIdVistaFacturasFijas <= 0 Then Return
+            Dim Names = New CLS_Template(nIdVistaFacturasFijas).Fields.Select(Function(f) f.FieldName).ToList()
             For Each Column As DevExpress.XtraGrid.Columns.GridColumn In FacturasFijasBandedGridView.Columns
-                If Not String.IsNullOrEmpty(Column.FieldName) AndAlso Column IsNot ya.CheckMarkColumn Then Column.Visible = Names.Contains(Column.FieldName, StringComparer.OrdinalIgnoreCase)
+                If Not String.IsNullOrEmpty(Column.FieldName) AndAlso Column IsNot oBandedCheckMarks.CheckMarkColumn Then Column.Visible = Names.Contains(Column.FieldName, StringComparer.OrdinalIgnoreCase)
             Next
         End Sub
 
