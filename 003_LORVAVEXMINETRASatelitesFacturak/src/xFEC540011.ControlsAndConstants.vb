@@ -135,20 +135,10 @@ Partial Public Class xFEC540011
     Friend WithEvents txtVersion As New DevExpress.XtraEditors.TextEdit
     Friend WithEvents riVersionLookup As New DevExpress.XtraEditors.LookUpEdit
 
-    ' The rows checked in the grid and the invoice routines over them, under the names the parts use.
-    Private ReadOnly Property Ta As GridCheckMarksSelection
-        Get
-            Return mGridCheckMarks
-        End Get
-    End Property
+    ' The rows checked in the grid, under the name the parts use.
     Private ReadOnly Property grdComprobantes As GridCheckMarksSelection
         Get
             Return mGridCheckMarks
-        End Get
-    End Property
-    Private ReadOnly Property Va As CLS_Invoices
-        Get
-            Return mInvoices
         End Get
     End Property
 
@@ -237,7 +227,7 @@ Partial Public Class xFEC540011
 
     ''' <summary>Sends the checked documents by e-mail to their addressees.</summary>
     Private Sub _Enviar_Proveedor()
-        Va.ReSendByEmail(Ta, xtraProgressControl1)
+        mInvoices.ReSendByEmail(grdComprobantes, xtraProgressControl1)
     End Sub
 
     ''' <summary>The selection and invoice routines of every part, and the operation filter (none).</summary>

@@ -39,17 +39,17 @@ Partial Public Class xFEC540011
 
             ' Exactly one checked row is required. When more than one is checked, the whole
             ' selection is cleared rather than trimmed.
-            If Me.Ta.SelectedCount = 0 Then
+            If Me.grdComprobantes.SelectedCount = 0 Then
                 MessageBox.Show("La Factura a Cancelar no ha sido seleccionada", "Facturación Electrónica", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Return
             End If
-            If Me.Ta.SelectedCount > 1 Then
+            If Me.grdComprobantes.SelectedCount > 1 Then
                 MessageBox.Show(String.Format("Solo es posible cancelar un(a) {0} a la vez.", "Factura"), "Facturación Electrónica", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Me.Ta.ClearSelection()
+                Me.grdComprobantes.ClearSelection()
                 Return
             End If
-            Dim idSeleccionado As Integer = CInt(TryCast(Me.Ta.GetSelectedRow(0), System.Data.DataRowView)("Id"))
-            Dim bookIdSeleccionado As Integer = CInt(TryCast(Me.Ta.GetSelectedRow(0), System.Data.DataRowView)("BookId"))
+            Dim idSeleccionado As Integer = CInt(TryCast(Me.grdComprobantes.GetSelectedRow(0), System.Data.DataRowView)("Id"))
+            Dim bookIdSeleccionado As Integer = CInt(TryCast(Me.grdComprobantes.GetSelectedRow(0), System.Data.DataRowView)("BookId"))
             comprobanteId = idSeleccionado
             comprobanteBookId = bookIdSeleccionado
             Dim comprobante As New CLS_ComprobanteInfo
@@ -95,10 +95,10 @@ Partial Public Class xFEC540011
             If gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI33 OrElse gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI40 Then
                 ' Payment records are examined only for CFDI 3.3 and 4.0 when the grid Total
                 ' differs from Saldo. A Saldo equal to vbEmpty is compared as 0.
-                If CDec(TryCast(Me.Ta.GetSelectedRow(0), System.Data.DataRowView)("Total").ToString()) <> CDec(IIf(Not (TryCast(Me.Ta.GetSelectedRow(0), System.Data.DataRowView)("Saldo") = vbEmpty), TryCast(Me.Ta.GetSelectedRow(0), System.Data.DataRowView)("Saldo").ToString, 0)) Then
+                If CDec(TryCast(Me.grdComprobantes.GetSelectedRow(0), System.Data.DataRowView)("Total").ToString()) <> CDec(IIf(Not (TryCast(Me.grdComprobantes.GetSelectedRow(0), System.Data.DataRowView)("Saldo") = vbEmpty), TryCast(Me.grdComprobantes.GetSelectedRow(0), System.Data.DataRowView)("Saldo").ToString, 0)) Then
                     Dim cmpPago As DataTable
                     Dim compPago As New Complementos.CLS_RecepcionPagosBAL
-                    cmpPago = compPago.GetComprobantesByUUID(TryCast(Me.Ta.GetSelectedRow(0), System.Data.DataRowView)("UUID").ToString)
+                    cmpPago = compPago.GetComprobantesByUUID(TryCast(Me.grdComprobantes.GetSelectedRow(0), System.Data.DataRowView)("UUID").ToString)
                     For Each row As DataRow In cmpPago.Rows
                         If Not cmpPago Is Nothing AndAlso cmpPago.Rows.Count > 0 Then
                             ' Payment rows with Estatus CANCELADO are ignored. An unapplied
@@ -133,11 +133,11 @@ Partial Public Class xFEC540011
             Dim exito As Boolean = False
             ' Two results drive the follow-up steps. The return value gates accounting and the
             ' acknowledgement, while GetSeCancelo gates the Guardata step.
-            exito = Me.Va.Cancel(Me.Ta, m4pjvj4rma3n8kj5ut8579bfvxlbqdyczQa(), pagoCancelado, False)
+            exito = Me.mInvoices.Cancel(Me.grdComprobantes, m4pjvj4rma3n8kj5ut8579bfvxlbqdyczQa(), pagoCancelado, False)
             ' The invoice is reloaded so that EstatusCancelacion, checked near the end, reflects
             ' the state after cancelling.
             comprobante = comprobanteBAL.GetComprobante(comprobante)
-            Dim bSeCanceloCFDI As Boolean = Me.Va.GetSeCancelo
+            Dim bSeCanceloCFDI As Boolean = Me.mInvoices.GetSeCancelo
 
             Dim objCancelacion As New CLS_CancelacionCFDI
             If bSeCanceloCFDI Then
@@ -161,8 +161,8 @@ Partial Public Class xFEC540011
                             End If
                             ' The Discontinued flags returned by CancelarEnGuardata are written
                             ' back into the checked grid row.
-                            TryCast(Me.Ta.GetSelectedRow(0), System.Data.DataRowView)("Discontinued") = bDiscontinued
-                            TryCast(Me.Ta.GetSelectedRow(0), System.Data.DataRowView)("Discontinued2") = bDiscontinued2
+                            TryCast(Me.grdComprobantes.GetSelectedRow(0), System.Data.DataRowView)("Discontinued") = bDiscontinued
+                            TryCast(Me.grdComprobantes.GetSelectedRow(0), System.Data.DataRowView)("Discontinued2") = bDiscontinued2
                         Catch ex As Exception
                             sError = ex.Message
                         End Try
@@ -177,10 +177,10 @@ Partial Public Class xFEC540011
 
             'Generación de Operación Contable
             If exito Then
-                Dim serieText As String = TryCast(Me.Ta.GetSelectedRow(0), System.Data.DataRowView)("Serie").ToString()
+                Dim serieText As String = TryCast(Me.grdComprobantes.GetSelectedRow(0), System.Data.DataRowView)("Serie").ToString()
                 Dim operacionBAL As New CLS_OperacionBAL
                 serieInfo = serieBAL.GetSeriesBySerie(serieText)
-                Dim folioNumber As String = TryCast(Me.Ta.GetSelectedRow(0), System.Data.DataRowView)("FolioNumber").ToString()
+                Dim folioNumber As String = TryCast(Me.grdComprobantes.GetSelectedRow(0), System.Data.DataRowView)("FolioNumber").ToString()
 
                 CXCId = operacionBAL.GetOperacionByFolioNumber(serieInfo, folioNumber)
 
@@ -252,8 +252,8 @@ Partial Public Class xFEC540011
                     sm.SetWaitFormDescription("Enviando acuse de cancelación...")
                     Dim sError As String = String.Empty
                     Try
-                        objCancelacion.InvoiceFunctions = Me.Va
-                        comprobante.Email = TryCast(Me.Ta.GetSelectedRow(0), System.Data.DataRowView)("Email").ToString()
+                        objCancelacion.InvoiceFunctions = Me.mInvoices
+                        comprobante.Email = TryCast(Me.grdComprobantes.GetSelectedRow(0), System.Data.DataRowView)("Email").ToString()
                         sError = objCancelacion.EnviarAcuse(comprobante)
                     Catch ex As Exception
                         sError = ex.Message

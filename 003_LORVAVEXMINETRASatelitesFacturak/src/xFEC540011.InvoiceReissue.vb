@@ -140,7 +140,7 @@ Partial Public Class xFEC540011
                             SetProgramMessage("Aplicando parámetros...")
                             ' Returns the Id of the copied operation. The later lookup, the
                             ' messages and the final Save all use it.
-                            lOperacionIdRef = Va.CopyOperationRefacturacion(cntContabilidad, lOperacionId, lSerieId, SerieFactura, "Iva0", NumeroOrden, dFechaCreacion)
+                            lOperacionIdRef = mInvoices.CopyOperationRefacturacion(cntContabilidad, lOperacionId, lSerieId, SerieFactura, "Iva0", NumeroOrden, dFechaCreacion)
                             SplashScreenManager1.SetWaitFormDescription("Duplicando el comprobante fiscal...")
                             SetProgramMessage("Cancelando el comprobante fiscal original (Refacturado)...")
                             ' The new invoice is dated now, not with the original creation date

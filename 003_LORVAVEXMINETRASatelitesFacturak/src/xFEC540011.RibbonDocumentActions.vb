@@ -54,7 +54,7 @@ Partial Public Class xFEC540011
             Me.Cursor = Cursors.WaitCursor
 
             ' The Finally block always clears the message, re-enables events and restores the
-            ' cursor, so an exception from Va never leaves the form blocked.
+            ' cursor, so an exception from mInvoices never leaves the form blocked.
             Try
 
                 ' Presenta condiciones de impresion
@@ -62,7 +62,7 @@ Partial Public Class xFEC540011
 
                 ' Checa los items que han sido seleccionaos por el usuario
                 ' y los envía a la impresora para impresión masiva
-                Va.PrintPreview(Ta)
+                mInvoices.PrintPreview(grdComprobantes)
             Catch ex As Exception
                 ' Despliega el mensaje de error
                 MessageBox.Show(String.Format("Error al intentar realizar la operación." & _
@@ -100,8 +100,8 @@ Partial Public Class xFEC540011
 
                 Me.SetProgramMessage("Generando archivo XML")
 
-                ' Works on the rows checked in Ta.
-                Va.ShowXML(Ta, Me)
+                ' Works on the rows checked in grdComprobantes.
+                mInvoices.ShowXML(grdComprobantes, Me)
             Catch ex As Exception
                 ' Despliega el mensaje de error
                 MessageBox.Show(String.Format("Error al intentar realizar la operación." & _
@@ -141,7 +141,7 @@ Partial Public Class xFEC540011
                 Me.SetProgramMessage("Generando archivos PDF con la representación impresa")
 
                 ' Llamando a la impresión
-                Va.ShowPDF(Ta, Me)
+                mInvoices.ShowPDF(grdComprobantes, Me)
             Catch ex As Exception
                 ' Despliega el mensaje de error
                 MessageBox.Show(String.Format("Error al intentar realizar la operación." & _
@@ -185,8 +185,8 @@ Partial Public Class xFEC540011
                 ' edit before rgReSendByEmail is read.
                 Me.ProcessTabKey(True)
 
-                ' Works on the rows checked in Ta, using the current value of rgReSendByEmail.
-                Va.ReSendByEmail(Ta, rgReSendByEmail, False)
+                ' Works on the rows checked in grdComprobantes, using the current value of rgReSendByEmail.
+                mInvoices.ReSendByEmail(grdComprobantes, rgReSendByEmail, False)
             Catch ex As Exception
                 ' Despliega el mensaje de error
                 MessageBox.Show(String.Format("Error al intentar realizar la operación." & _
@@ -225,24 +225,24 @@ Partial Public Class xFEC540011
             Me.Cursor = Cursors.WaitCursor
 
             Try
-                If Ta.SelectedCount = 0 Then
+                If grdComprobantes.SelectedCount = 0 Then
                     MessageBox.Show("Es necesario que primero seleccione el comprobante que desea Cancelar.", "Cancelar un comprobante", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     ' A Return inside the Try still runs the Finally block, so each early exit
                     ' below also re-enables events, restores the cursor and clicks
                     ' rgReSendByEmail.
                     Return
                 End If
-                If Ta.SelectedCount > 1 Then
+                If grdComprobantes.SelectedCount > 1 Then
                     MessageBox.Show(String.Format("Solo se puede cancelar un comprobante a la vez.{0}Si requiere cancelar más de un comprobante vaya al menú {0}Comprobantes del Sistema, submenú {0}Comprobantes a Cancelar.", ""), "Cancelar un comprobante", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     ' The selection is cleared so the user must pick a single row again.
-                    Ta.ClearSelection()
+                    grdComprobantes.ClearSelection()
                     Return
                 End If
                 ' Exactly one row is selected at this point, so row 0 is the one to cancel. A
                 ' row that is not a DataRowView, or a DBNull Id, throws and ends in the
                 ' generic error message.
-                Dim iComprobanteId As Integer = CInt((TryCast(Ta.GetSelectedRow(0), DataRowView)("Id")))
-                Dim iComprobanteBookId As Integer = CInt((TryCast(Ta.GetSelectedRow(0), DataRowView)("ComprobanteBookId")))
+                Dim iComprobanteId As Integer = CInt((TryCast(grdComprobantes.GetSelectedRow(0), DataRowView)("Id")))
+                Dim iComprobanteBookId As Integer = CInt((TryCast(grdComprobantes.GetSelectedRow(0), DataRowView)("ComprobanteBookId")))
 
                 'Se busca el comprobante que se va a cancelar para obtener su version
                 Dim iComprobante As New CLS_ComprobanteInfo() With { _
@@ -262,10 +262,10 @@ Partial Public Class xFEC540011
                 ' compares 500 with 0, so the linked payment is looked up; an Anticipo of 1000
                 ' against an origin total of 1000 skips it.
                 If gGeneralConfig.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.v3_2 And rComprobante.Version = "2.0" AndAlso _
-                   CDec((TryCast(Ta.GetSelectedRow(0), DataRowView)("Anticipo")).ToString()) <> CDec(IIf(Not TryCast(Ta.GetSelectedRow(0), DataRowView)("TotalFacturaOrigen") = vbEmpty, TryCast(Ta.GetSelectedRow(0), DataRowView)("TotalFacturaOrigen").ToString(), 0)) Then
+                   CDec((TryCast(grdComprobantes.GetSelectedRow(0), DataRowView)("Anticipo")).ToString()) <> CDec(IIf(Not TryCast(grdComprobantes.GetSelectedRow(0), DataRowView)("TotalFacturaOrigen") = vbEmpty, TryCast(grdComprobantes.GetSelectedRow(0), DataRowView)("TotalFacturaOrigen").ToString(), 0)) Then
 
                     'Checar si esta factura es un pago
-                    Dim dComplementoDePago As DataTable = (New CLS_RecepcionPagosBAL).GetComprobantesByUUID(TryCast(Ta.GetSelectedRow(0), DataRowView)("UUID").ToString)
+                    Dim dComplementoDePago As DataTable = (New CLS_RecepcionPagosBAL).GetComprobantesByUUID(TryCast(grdComprobantes.GetSelectedRow(0), DataRowView)("UUID").ToString)
                     ' Only the first matching payment row is examined, and only when its
                     ' status differs from the given value.
                     If dComplementoDePago IsNot Nothing AndAlso dComplementoDePago.Rows.Count > 0 AndAlso dComplementoDePago.Rows(0)("ComprobanteStatusId").ToString.Trim() <> Global.p.a(-2138207262) Then
@@ -274,11 +274,11 @@ Partial Public Class xFEC540011
                         If String.IsNullOrEmpty(dComplementoDePago.Rows(0)("CanceladoDesde")) Then 'Si el pago entonces cancelo tambien el pago y el pago no esta cancelado
                             If MessageBox.Show(Global.p.a(-2138207249), Global.p.a(-2138059611), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                                 Dim bCancelarPago As New CLS_InvoicesPagos()
-                                ' This flag tells Va.Cancel that a payment complement was
+                                ' This flag tells mInvoices.Cancel that a payment complement was
                                 ' cancelled with this invoice.
                                 bComplementoDePago = True
                                 ' The payment is cancelled here, before the tax authority
-                                ' status check and before Va.Cancel; if either of those later
+                                ' status check and before mInvoices.Cancel; if either of those later
                                 ' fails, this call is not undone.
                                 bCancelarPago.CancelarPago(dComplementoDePago.Rows(0)("Id").ToString, False)
                             Else
@@ -304,13 +304,13 @@ Partial Public Class xFEC540011
 
                     Me.SetProgramMessage("Cancelando los comprobantes fiscales")
 
-                    ' bSucces and Va.GetSeCancelo are read separately; each one gates a
+                    ' bSucces and mInvoices.GetSeCancelo are read separately; each one gates a
                     ' different follow-up step.
-                    Dim bSucces As Boolean = Va.Cancel(Ta, rgReSendByEmail, bComplementoDePago, False)
+                    Dim bSucces As Boolean = mInvoices.Cancel(grdComprobantes, rgReSendByEmail, bComplementoDePago, False)
 
-                    ' Archive sending depends on Va.GetSeCancelo and on the configuration, not
+                    ' Archive sending depends on mInvoices.GetSeCancelo and on the configuration, not
                     ' on bSucces. Accounting below depends only on bSucces.
-                    If Va.GetSeCancelo() AndAlso gGeneralConfig IsNot Nothing AndAlso gGeneralConfig.IdGuardataProject > 0 AndAlso gGeneralConfig.IsAutomaticSending2Guardata Then
+                    If mInvoices.GetSeCancelo() AndAlso gGeneralConfig IsNot Nothing AndAlso gGeneralConfig.IdGuardataProject > 0 AndAlso gGeneralConfig.IsAutomaticSending2Guardata Then
                         'Si se cancelo, se envia a Guardata en caso de estar configurado para el envio en automatico
                         Dim bGuardata As New CLS_ProjectInfo
                         Dim sDBName As String = Nothing
@@ -345,12 +345,12 @@ Partial Public Class xFEC540011
                         ErrorType = 0
 
                         ' Por cada comprobante seleccionado
-                        For i As Integer = 0 To Ta.SelectedCount - 1
+                        For i As Integer = 0 To grdComprobantes.SelectedCount - 1
                             ' Rows without a UUID cannot be sent, so they are counted in
                             ' ErrorType instead.
-                            If Not String.IsNullOrEmpty(TryCast(Ta.GetSelectedRow(i), DataRowView)("UUID").ToString.Trim) Then
+                            If Not String.IsNullOrEmpty(TryCast(grdComprobantes.GetSelectedRow(i), DataRowView)("UUID").ToString.Trim) Then
                                 Try
-                                    Dim iResult As Hashtable = iSharedToGD.StartCancelacion(CStr(TryCast(Ta.GetSelectedRow(i), DataRowView)("UUID")), sDBName, SplashScreenManager1, Global.p.a(-2138059454), iUserGuardata)
+                                    Dim iResult As Hashtable = iSharedToGD.StartCancelacion(CStr(TryCast(grdComprobantes.GetSelectedRow(i), DataRowView)("UUID")), sDBName, SplashScreenManager1, Global.p.a(-2138059454), iUserGuardata)
                                     ' Any key in the result is treated as an error. The first
                                     ' one is thrown and caught just below, so one failed row
                                     ' does not stop the loop.
@@ -359,7 +359,7 @@ Partial Public Class xFEC540011
                                             Throw New Exception(CStr(iResult(iValor)))
                                         Next
                                     Else
-                                        TryCast(Ta.GetSelectedRow(i), DataRowView)("Guardata") = 1
+                                        TryCast(grdComprobantes.GetSelectedRow(i), DataRowView)("Guardata") = 1
                                         ' DoEvents lets the grid repaint between rows.
                                         ' Re-entry into these ribbon handlers is blocked
                                         ' because bEnableEvents is still False.
@@ -375,17 +375,17 @@ Partial Public Class xFEC540011
                             End If
                         Next
                     End If
-                    ' The accounting reversal is attempted only after Va.Cancel reports
+                    ' The accounting reversal is attempted only after mInvoices.Cancel reports
                     ' success.
                     If bSucces Then
                         'Si fue posible hacer cancelación legal hago cancelación contable
 
                         'Codigo para CANCELAR el comprobante de Pase CONTABLE.
-                        Dim sSerie As String = TryCast(Ta.GetSelectedRow(0), DataRowView)("Serie").ToString()
+                        Dim sSerie As String = TryCast(grdComprobantes.GetSelectedRow(0), DataRowView)("Serie").ToString()
                         Dim bBookCampos As New CLS_OperacionBAL()
                         Dim iSerie As CLS_SerieInfo = (New CLS_SerieBAL()).GetSeriesBySerie(sSerie)
-                        Dim sFolio As String = TryCast(Ta.GetSelectedRow(0), DataRowView)("NumFolio").ToString()
-                        Dim iPase As String = bBookCampos.GetOperacionByFolioNumber(iSerie, TryCast(Ta.GetSelectedRow(0), DataRowView)("NumFolio").ToString())
+                        Dim sFolio As String = TryCast(grdComprobantes.GetSelectedRow(0), DataRowView)("NumFolio").ToString()
+                        Dim iPase As String = bBookCampos.GetOperacionByFolioNumber(iSerie, TryCast(grdComprobantes.GetSelectedRow(0), DataRowView)("NumFolio").ToString())
                         'tag-contabilidad
                         If gGeneralConfig.CxCContabilizaAutomatica AndAlso Not String.IsNullOrWhiteSpace(iPase) And iPase <> Global.p.a(-2138058194) Then
                             ' Zero selects the built-in posting process; other values go to
@@ -430,10 +430,10 @@ Partial Public Class xFEC540011
                     End If
 
                     ' A DBNull in this column skips sending the receipt entirely.
-                    If Not IsDBNull(TryCast(Ta.GetSelectedRow(0), DataRowView)(Global.p.a(-2138061186))) Then
-                        If CBool(TryCast(Ta.GetSelectedRow(0), DataRowView)(Global.p.a(-2138061186))) AndAlso gGeneralConfig.IsAutoSendAcuse Then
-                            Dim iAcuseId As Integer = CInt(TryCast(Ta.GetSelectedRow(0), DataRowView)("Id"))
-                            Dim iAcuseBookId As Integer = CInt(TryCast(Ta.GetSelectedRow(0), DataRowView)("ComprobanteBookId"))
+                    If Not IsDBNull(TryCast(grdComprobantes.GetSelectedRow(0), DataRowView)(Global.p.a(-2138061186))) Then
+                        If CBool(TryCast(grdComprobantes.GetSelectedRow(0), DataRowView)(Global.p.a(-2138061186))) AndAlso gGeneralConfig.IsAutoSendAcuse Then
+                            Dim iAcuseId As Integer = CInt(TryCast(grdComprobantes.GetSelectedRow(0), DataRowView)("Id"))
+                            Dim iAcuseBookId As Integer = CInt(TryCast(grdComprobantes.GetSelectedRow(0), DataRowView)("ComprobanteBookId"))
                             Dim rAcuse As New CLS_ComprobanteInfo()
                             Dim bComprobanteBAL As New CLS_ComprobanteBAL()
                             rAcuse.Id = iAcuseId
@@ -450,7 +450,7 @@ Partial Public Class xFEC540011
                                     ' and commit a pending edit before rgReSendByEmail is
                                     ' read.
                                     Me.ProcessTabKey(True)
-                                    Va.ReSendByEmail(Ta, rgReSendByEmail, False)
+                                    mInvoices.ReSendByEmail(grdComprobantes, rgReSendByEmail, False)
                                     Me.SetProgramMessage(String.Empty)
                                 Else
                                     Me.SetProgramMessage(Global.p.a(-2138208942))
