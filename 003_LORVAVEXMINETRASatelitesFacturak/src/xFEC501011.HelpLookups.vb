@@ -396,7 +396,7 @@ Partial Public Class xFEC501011
     Private Sub gr_ButtonPressed(ByVal pSender As Object, ByVal e As ButtonPressedEventArgs)
         Try
             ' Button, F1 help and F4 all open the same help through this call.
-            Me.a(pSender)
+            Me.EvalueteTag(pSender)
         Catch ex As Exception
             ' Errors are shown as a warning and not rethrown, so a failed lookup does not escape
             ' the event handler.
@@ -406,7 +406,7 @@ Partial Public Class xFEC501011
 
     Private Sub gr_HelpRequested(ByVal pSender As Object, ByVal e As EventArgs)
         Try
-            Me.a(pSender)
+            Me.EvalueteTag(pSender)
         Catch ex As Exception
             MessageBox.Show(String.Format("Help: {0}", ex.Message), "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
@@ -417,7 +417,7 @@ Partial Public Class xFEC501011
             ' F4 and the clearing keys are checked separately; a single key can only match one of
             ' them.
             If e.KeyCode = Keys.F4 Then
-                Me.a(pSender)
+                Me.EvalueteTag(pSender)
             End If
 
             ' Delete and Backspace clear the whole edit value, not one character.
@@ -439,7 +439,7 @@ Partial Public Class xFEC501011
                 If Me.chkAplicar.Checked Then
                     Me.chkAplicar.Checked = False
 
-                    Me.c()
+                    Me.Calcular()
                 End If
 
                 Me.chkAplicar.Enabled = False

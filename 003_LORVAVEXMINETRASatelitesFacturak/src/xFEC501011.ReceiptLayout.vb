@@ -130,7 +130,7 @@ Partial Public Class xFEC501011
 
     Private Sub btnCalcular_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnCalcular.ItemClick
         Try
-            Me.c()
+            Me.Calcular()
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Application.Info.Description, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
@@ -248,16 +248,6 @@ Partial Public Class xFEC501011
             Case CF_ID
                 Me.ImportaCliente()
         End Select
-    End Sub
-
-    ''' <summary>Opens the help of the editor.</summary>
-    Private Sub a(ByVal pSender As Object)
-        Me.EvalueteTag(pSender)
-    End Sub
-
-    ''' <summary>Works out the receipt's amounts again.</summary>
-    Private Sub c()
-        Me.Calcular()
     End Sub
 
 End Class
