@@ -7,11 +7,11 @@ Imports LORVAVEX.MINETRA.WinForms.Common
 Public Class xFEC1000110
 
 #Region "Declarations"
-    Private K As New GridCheckMarksSelection
-    Private L As DataTable
+    Private mGridCheckMarks As New GridCheckMarksSelection
+    Private dtComprobantesPago As DataTable
     Public OperacionPago As CLS_OperacionInfo
-    Dim M As New CLS_RecepcionPagosBAL
-    Private N As New List(Of CLS_Pago)
+    Dim RecepcionPagosBAL As New CLS_RecepcionPagosBAL
+    Private PagosList As New List(Of CLS_Pago)
     Public OperacionList As New List(Of CLS_OperacionInfo)
 
 #End Region
@@ -23,9 +23,9 @@ Public Class xFEC1000110
         dtpFechaInicio.EditValue = Now.Date
         dtpFechaFin.EditValue = Now.Date
         FormNameBarStaticItem.Caption = Me.Name
-        ' K must be rebuilt around grdComprobantes. The field's initial instance is not attached
+        ' mGridCheckMarks must be rebuilt around grdComprobantes. The field's initial instance is not attached
         ' to any grid.
-        K = New GridCheckMarksSelection(Me.grdComprobantes)
+        mGridCheckMarks = New GridCheckMarksSelection(Me.grdComprobantes)
     End Sub
 
     Private Sub xFECDuplicados_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
@@ -44,10 +44,10 @@ Public Class xFEC1000110
                 SplashScreenManager1.SetWaitFormCaption("Espere un momento por favor...")
                 SplashScreenManager1.SetWaitFormDescription("Generando información...")
                 Dim _pago As New CLS_RecepcionPagosBAL
-                L = _pago.GetComprobantesPagoByFechas(Me.dtpFechaInicio.EditValue, Me.dtpFechaFin.EditValue)
-                ' The grid is bound before filtering. Rows removed from L must be followed by
+                dtComprobantesPago = _pago.GetComprobantesPagoByFechas(Me.dtpFechaInicio.EditValue, Me.dtpFechaFin.EditValue)
+                ' The grid is bound before filtering. Rows removed from dtComprobantesPago must be followed by
                 ' RefreshDataSource to disappear.
-                Me.grdComprobantes.DataSource = L
+                Me.grdComprobantes.DataSource = dtComprobantesPago
                 Me.SplashScreenManager1.SetWaitFormDescription("Búscando duplicados...")
                 Me.RemoverComprobantesTimbrados()
                 Me.grdComprobantes.RefreshDataSource()
@@ -67,15 +67,15 @@ Public Class xFEC1000110
         Try
             ' With no rows nothing is queried. The Finally still clears the message and restores
             ' the cursor.
-            If L.Rows.Count = 0 Then
+            If dtComprobantesPago.Rows.Count = 0 Then
                 Exit Sub
             End If
-            If L.Rows.Count > 0 Then
+            If dtComprobantesPago.Rows.Count > 0 Then
                 Dim _todelete As New List(Of DataRow)
                 Dim i As Integer = 0
-                For Each _row As DataRow In L.Rows
+                For Each _row As DataRow In dtComprobantesPago.Rows
                     i += 1
-                    Me.SplashScreenManager1.SetWaitFormDescription(String.Format("Búscando duplicados...{0}/{1}", i, L.Rows.Count))
+                    Me.SplashScreenManager1.SetWaitFormDescription(String.Format("Búscando duplicados...{0}/{1}", i, dtComprobantesPago.Rows.Count))
                     Dim _id As Integer = _row.Item("Identificador")
                     Dim _bookid As New LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer.CLS_Book
                     Dim _book As Integer = _row.Item("BookId")
@@ -120,10 +120,10 @@ Public Class xFEC1000110
                         End If
                     End If
                 Next
-                ' Rows are removed after the loop because removing them from L.Rows inside For
+                ' Rows are removed after the loop because removing them from dtComprobantesPago.Rows inside For
                 ' Each would break the enumeration.
                 For Each _rowDelete In _todelete
-                    L.Rows.Remove(_rowDelete)
+                    dtComprobantesPago.Rows.Remove(_rowDelete)
                 Next
 
             End If
@@ -144,13 +144,13 @@ Public Class xFEC1000110
             bEnableEvents = False
             Me.Cursor = Cursors.WaitCursor
             Try
-                If K.SelectedCount = 0 Then
+                If mGridCheckMarks.SelectedCount = 0 Then
                     MessageBox.Show("No se ha seleccionado ningún comprobante para duplicar")
                     ' Exit Sub inside Try still runs Finally, restoring bEnableEvents and the
                     ' cursor.
                     Exit Sub
                 Else
-                    If K.SelectedCount > 0 Then
+                    If mGridCheckMarks.SelectedCount > 0 Then
                         If SplashScreenManager1.IsSplashFormVisible = False Then
                             SplashScreenManager1.ShowWaitForm()
                         End If
@@ -162,8 +162,8 @@ Public Class xFEC1000110
 
 
                         Dim i As Integer
-                        For i = 0 To K.SelectedCount - 1
-                            Me.SplashScreenManager1.SetWaitFormDescription(String.Format("Duplicando Pago...{0}/{1}", i + 1, K.SelectedCount))
+                        For i = 0 To mGridCheckMarks.SelectedCount - 1
+                            Me.SplashScreenManager1.SetWaitFormDescription(String.Format("Duplicando Pago...{0}/{1}", i + 1, mGridCheckMarks.SelectedCount))
                             ' A failure on one row is swallowed so the rest still run. The closing
                             ' message is shown even if every row failed.
                             Try
@@ -171,19 +171,19 @@ Public Class xFEC1000110
                                 ' set True by an earlier pass are skipped, so a second click does
                                 ' not stamp them again. A DBNull Duplicar throws here, and that
                                 ' row is skipped.
-                                If Not CBool(TryCast(K.GetSelectedRow(i), DataRowView)("Duplicar")) Then
+                                If Not CBool(TryCast(mGridCheckMarks.GetSelectedRow(i), DataRowView)("Duplicar")) Then
                                     Dim _comprobante As New CLS_ComprobanteInfo
-                                    Dim _id As Integer = TryCast(K.GetSelectedRow(i), DataRowView)("Identificador")
+                                    Dim _id As Integer = TryCast(mGridCheckMarks.GetSelectedRow(i), DataRowView)("Identificador")
 
                                     Dim _bookid As New LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer.CLS_Book
-                                    Dim bookIds As Integer = TryCast(K.GetSelectedRow(i), DataRowView)("BookId")
-                                    Dim _folio As String = TryCast(K.GetSelectedRow(i), DataRowView)("Serie")
+                                    Dim bookIds As Integer = TryCast(mGridCheckMarks.GetSelectedRow(i), DataRowView)("BookId")
+                                    Dim _folio As String = TryCast(mGridCheckMarks.GetSelectedRow(i), DataRowView)("Serie")
                                     ' _serie holds the UUID column and _numero holds the Folio
                                     ' column. GetComprobante2 takes them as UUID, then folio
                                     ' number.
-                                    Dim _serie As String = TryCast(K.GetSelectedRow(i), DataRowView)("UUID")
-                                    Dim _numero As String = TryCast(K.GetSelectedRow(i), DataRowView)("Folio")
-                                    Dim _operationdate As Date = TryCast(K.GetSelectedRow(i), DataRowView)("FechaFacturacion")
+                                    Dim _serie As String = TryCast(mGridCheckMarks.GetSelectedRow(i), DataRowView)("UUID")
+                                    Dim _numero As String = TryCast(mGridCheckMarks.GetSelectedRow(i), DataRowView)("Folio")
+                                    Dim _operationdate As Date = TryCast(mGridCheckMarks.GetSelectedRow(i), DataRowView)("FechaFacturacion")
 
                                     If _comp Is Nothing Then
                                         _comp = New CLS_ComprobanteInfo
@@ -195,20 +195,20 @@ Public Class xFEC1000110
                                     _comp.InvoiceDate = _operationdate
                                     Dim _oper As New CLS_OperacionInfo
 
-                                    ' N is replaced per row with the payments parsed from that
+                                    ' PagosList is replaced per row with the payments parsed from that
                                     ' receipt's XML.
-                                    N = M.GetListPagosFromXML(_comp.CFDXML)
+                                    PagosList = RecepcionPagosBAL.GetListPagosFromXML(_comp.CFDXML)
 
-                                    Dim _comp1 = CreateComprobanteFromOperacion(N, _comp)
+                                    Dim _comp1 = CreateComprobanteFromOperacion(PagosList, _comp)
 
                                     ' The grid row is overwritten only when stamping produced a
                                     ' non-empty UUID. Setting Duplicar to True marks it done.
                                     If _comp1 Is Nothing = False And String.IsNullOrEmpty(_comp1.UUID) = False Then
-                                        TryCast(K.GetSelectedRow(i), DataRowView)("Duplicar") = True
-                                        TryCast(K.GetSelectedRow(i), DataRowView)("UUID") = _comp1.UUID
-                                        TryCast(K.GetSelectedRow(i), DataRowView)("NumeroCertificado") = _comp1.CertificateSerialNumber
-                                        TryCast(K.GetSelectedRow(i), DataRowView)("FechaFacturacion") = _comp1.InvoiceDate
-                                        TryCast(K.GetSelectedRow(i), DataRowView)("FechaTimbrado") = _comp1.FechaTimbrado
+                                        TryCast(mGridCheckMarks.GetSelectedRow(i), DataRowView)("Duplicar") = True
+                                        TryCast(mGridCheckMarks.GetSelectedRow(i), DataRowView)("UUID") = _comp1.UUID
+                                        TryCast(mGridCheckMarks.GetSelectedRow(i), DataRowView)("NumeroCertificado") = _comp1.CertificateSerialNumber
+                                        TryCast(mGridCheckMarks.GetSelectedRow(i), DataRowView)("FechaFacturacion") = _comp1.InvoiceDate
+                                        TryCast(mGridCheckMarks.GetSelectedRow(i), DataRowView)("FechaTimbrado") = _comp1.FechaTimbrado
                                     End If
 
                                 End If
@@ -272,7 +272,7 @@ Public Class xFEC1000110
 
             ' If no operation was found, OperacionList(0) throws. The Catch below swallows it and
             ' the function returns Nothing, so the caller leaves that row unchanged.
-            OperacionPago = M.CreateOperacionPago(OperacionList(0).ExpedidoEn.CodigoPostal, OperacionList(0).Receptor.Rfc, OperacionList(0).Receptor.RazonSocial, _
+            OperacionPago = RecepcionPagosBAL.CreateOperacionPago(OperacionList(0).ExpedidoEn.CodigoPostal, OperacionList(0).Receptor.Rfc, OperacionList(0).Receptor.RazonSocial, _
                                          OperacionList(0).ResidenciaFiscal, OperacionList(0).NumRegIdTrib, String.Empty, String.Empty, _
                                           Nothing, _
                                           p_comprobante.FolioSeries, String.Empty, String.Empty)
@@ -281,7 +281,7 @@ Public Class xFEC1000110
             OperacionPago.Receptor.Rfc = p_comprobante.ReceptorRfc
             OperacionPago.Receptor.RazonSocial = p_comprobante.ReceptorName
 
-            Dim _cfdi = M.CreateCfdWithLorvavexLibrary2(OperacionPago, M.ConvertPagotoCFDPago(p_importesList), Nothing, p_comprobante)
+            Dim _cfdi = RecepcionPagosBAL.CreateCfdWithLorvavexLibrary2(OperacionPago, RecepcionPagosBAL.ConvertPagotoCFDPago(p_importesList), Nothing, p_comprobante)
 
             Return _cfdi
         Catch

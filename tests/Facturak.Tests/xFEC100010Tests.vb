@@ -92,7 +92,7 @@ Public Class xFEC100010Tests
                     Dim Receipts = CType(xFoliosTests.Part(Screen, "grdComprobantes").DataSource, DataTable)
                     Dim Row As DataRow = Receipts.Select(String.Format("UUID = '{0}'", Receipt.UUID)).Single()
                     Assert.False(CBool(Row("Duplicar")), String.Join("|", Answers.Texts))
-                    Dim Selection = CType(Screen.GetType().GetField("K", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                    Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarks", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
                     Selection.SelectRow(Receipts.Rows.IndexOf(Row), True)
                     xFoliosTests.Part(Screen, "btnMarcarComprobantes").PerformClick()
                     Assert.True(CBool(Row("Duplicar")), String.Join("|", Answers.Texts))

@@ -110,7 +110,7 @@ Public Class xFEC1140010Tests
                     Dim Row As DataRow = Receipts.Select(String.Format("UUID = '{0}'", Comprobante.UUID)).Single()
                     Assert.False(CBool(Row("Duplicar")))
                     ' Duplicar stamps the charge note of the checked receipt, which takes the receipt's place in the list.
-                    CType(Screen.GetType().GetField("K", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection).SelectRow(Receipts.Rows.IndexOf(Row), True)
+                    CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection).SelectRow(Receipts.Rows.IndexOf(Row), True)
                     CType(xFoliosTests.Part(Screen, "btnMarcarComprobantes"), DevExpress.XtraBars.BarItem).PerformClick()
                     Assert.True(CBool(Row("Duplicar")), String.Join("|", Answers.Texts))
                     Assert.Contains(String.Format("UUID=""{0}""", Row("UUID")), New CLS_ComprobanteBAL().GetComprobante(CStr(Row("UUID"))).CFDXML)
