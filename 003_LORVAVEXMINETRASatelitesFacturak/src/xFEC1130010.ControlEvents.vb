@@ -15,9 +15,9 @@ Partial Public Class xFEC1130010
 #Region " Variables "
     Private p As DevExpress.XtraLayout.LayoutControlItem
 
-    Private Ga As String
+    Private numeroOrden As String
 
-    Private Oa As Integer
+    Private idPagoSeleccionado As Integer
 #End Region
 
 #Region " Eventos De Controles "
@@ -109,7 +109,7 @@ Partial Public Class xFEC1130010
                 End If
 
                 Dim DT_Comprobantes As DataTable
-                ' An empty Fuebaja lists every issued document of the month; otherwise Fuebaja and Ga
+                ' An empty Fuebaja lists every issued document of the month; otherwise Fuebaja and numeroOrden
                 ' filter by operation. Only CFDI 3.3 uses the database-specific queries.
                 If String.IsNullOrEmpty(Fuebaja.Trim()) Then
                     If gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.Version33 Then
@@ -126,9 +126,9 @@ Partial Public Class xFEC1130010
                 Else
                     If gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.Version33 Then
                         If Not ObjProject Is Nothing AndAlso ObjProject.Id > 0 Then
-                            DT_Comprobantes = _ComprobanteBAL.GetComprobantesEmitidosWithOperationTable33(year, mes, Fuebaja, Ga, ObjProject.EbookDatabase)
+                            DT_Comprobantes = _ComprobanteBAL.GetComprobantesEmitidosWithOperationTable33(year, mes, Fuebaja, numeroOrden, ObjProject.EbookDatabase)
                         ElseIf Not String.IsNullOrWhiteSpace(ProjectSinfGuardata) Then
-                            DT_Comprobantes = _ComprobanteBAL.GetComprobantesEmitidosWithOperationTable33(year, mes, Fuebaja, Ga, ProjectSinfGuardata)
+                            DT_Comprobantes = _ComprobanteBAL.GetComprobantesEmitidosWithOperationTable33(year, mes, Fuebaja, numeroOrden, ProjectSinfGuardata)
                         Else
                             DT_Comprobantes = _ComprobanteBAL.GetComprobantesEmitidosWithOperationTable(year, mes, Fuebaja)
                         End If
@@ -252,19 +252,19 @@ Partial Public Class xFEC1130010
                             If gridCheckMarksSelection2.SelectedCount > 0 Then
                                 ' The "Id" of the checked receipt row serves as its 1-based
                                 ' position in listaPagos and listaEtiquetasPago. An Id of 1 maps to listaPagos(0) and listaEtiquetasPago(0).
-                                Oa = CInt(TryCast(gridCheckMarksSelection2.GetSelectedRow(0), DataRowView)("Id"))
+                                idPagoSeleccionado = CInt(TryCast(gridCheckMarksSelection2.GetSelectedRow(0), DataRowView)("Id"))
                             Else
                                 MessageBox.Show("No se ha seleccionado el Ingreso pendiente por asociar.", "Atención", MessageBoxButtons.OK)
                             End If
                             Dim _pago As CLS_Pago
                             If listaPagos.Count > 0 Then
-                                ' Oa is a 1-based position in listaPagos. When a payment already sits
+                                ' idPagoSeleccionado is a 1-based position in listaPagos. When a payment already sits
                                 ' there it is reused and updated through SetPago; otherwise a
-                                ' new payment is appended. For example, with Oa = 2 and three
+                                ' new payment is appended. For example, with idPagoSeleccionado = 2 and three
                                 ' payments, listaPagos(1) is reused; with only one payment, a new one
                                 ' is added.
-                                If listaPagos.Count >= Oa Then
-                                    _pagoAux = listaPagos(Oa - 1)
+                                If listaPagos.Count >= idPagoSeleccionado Then
+                                    _pagoAux = listaPagos(idPagoSeleccionado - 1)
                                 Else
                                     _pagoAux = Nothing
                                 End If
@@ -278,7 +278,7 @@ Partial Public Class xFEC1130010
                                 _pago = rDb.GenerarPagoMulti(listaOperaciones, _pagoAux, listaPagos, etiquetaCliente, String.Empty, False, Nothing)
                                 If Not _pagoAux Is Nothing Then
                                     If Not _pago Is Nothing Then
-                                        ActualizarPago(_pagoAux, _pago, Oa - 1)
+                                        ActualizarPago(_pagoAux, _pago, idPagoSeleccionado - 1)
                                     End If
                                 Else
                                     If Not _pago Is Nothing Then
@@ -287,7 +287,7 @@ Partial Public Class xFEC1130010
                                         ' both lists aligned by position. The reuse branch
                                         ' adds to neither list.
                                         listaEtiquetasPago.Add(etiquetaCliente)
-                                        MostrarPago(_pago, CStr(Oa))
+                                        MostrarPago(_pago, CStr(idPagoSeleccionado))
                                         ActualizarPagos(_pago)
                                         ' Both check-mark selections are cleared after a new
                                         ' payment, so the next link starts from nothing
@@ -331,11 +331,11 @@ Partial Public Class xFEC1130010
                     SplashScreenManager1.ShowWaitForm()
                 End If
                 Dim UUID As String()
-                ' listaEtiquetasPago gains one entry per payment appended to listaPagos, so listaEtiquetasPago(Oa - 1) belongs to the
-                ' same payment as listaPagos(Oa - 1). The text is split on commas. The first part
+                ' listaEtiquetasPago gains one entry per payment appended to listaPagos, so listaEtiquetasPago(idPagoSeleccionado - 1) belongs to the
+                ' same payment as listaPagos(idPagoSeleccionado - 1). The text is split on commas. The first part
                 ' fills ResidenciaFiscal and the second fills NumRegIdTrib, each only when the
                 ' invoice left it empty.
-                UUID = listaEtiquetasPago(Oa - 1).Split(","c)
+                UUID = listaEtiquetasPago(idPagoSeleccionado - 1).Split(","c)
                 If String.IsNullOrEmpty(listaOperaciones(0).ResidenciaFiscal) Then
                     listaOperaciones(0).ResidenciaFiscal = If(UUID(0) Is Nothing, String.Empty, UUID(0))
                 End If
