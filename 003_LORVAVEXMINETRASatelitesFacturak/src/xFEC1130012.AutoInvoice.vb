@@ -135,25 +135,25 @@ Partial Public Class xFEC1130012
                 Dim datosNewCFDI As New CLS_Pago
 
                 Dim rowCount As Integer
-                ' When Fa is set, Ca and Ea take the series row count and rowCount stays 0.
+                ' When Fa is set, IdPagoSeleccionado and IdPagoActual take the series row count and rowCount stays 0.
                 ' That 0 is what is later passed to MakerInsertALLPreRegistro_CallBackControl.
                 If FaFlag Then
-                    Ea = gvPagos.DataRowCount
-                    Ca = Ea
+                    IdPagoActual = gvPagos.DataRowCount
+                    IdPagoSeleccionado = IdPagoActual
                 Else
                     rowCount = gvPagos.DataRowCount
                     ' The value from the last series row is converted implicitly from String
                     ' to Integer. A non-numeric value throws and ends in the Catch below.
-                    Ca = gvPagos.GetRowCellValue(rowCount - 1, Global.p.a(-2138082867)).ToString
-                    Ea = gvPagos.GetRowCellValue(rowCount - 1, Global.p.a(-2138082867)).ToString
+                    IdPagoSeleccionado = gvPagos.GetRowCellValue(rowCount - 1, Global.p.a(-2138082867)).ToString
+                    IdPagoActual = gvPagos.GetRowCellValue(rowCount - 1, Global.p.a(-2138082867)).ToString
                 End If
 
-                ' Ca is used as a 1-based position in ProcPagos. For example, with Ca = 3 and five
-                ' entries, ProcPagos(2) is the earlier payment. If ProcPagos is empty or shorter than Ca,
+                ' IdPagoSeleccionado is used as a 1-based position in ProcPagos. For example, with IdPagoSeleccionado = 3 and five
+                ' entries, ProcPagos(2) is the earlier payment. If ProcPagos is empty or shorter than IdPagoSeleccionado,
                 ' datosNewCFDI stays Nothing and a new receipt is generated instead.
                 If ProcPagos.Count > 0 Then
-                    If ProcPagos.Count >= Ca Then
-                        datosNewCFDI = ProcPagos(Ca - 1)
+                    If ProcPagos.Count >= IdPagoSeleccionado Then
+                        datosNewCFDI = ProcPagos(IdPagoSeleccionado - 1)
                     Else
                         datosNewCFDI = Nothing
                     End If
@@ -164,9 +164,9 @@ Partial Public Class xFEC1130012
 
                 Dim ResultadoPago As New CLS_Pago
                 If OperacionList IsNot Nothing AndAlso OperacionList.Count >= 0 Then
-                    ' za is cleared before each generation so that the value later stored in
+                    ' InfoExtraPago is cleared before each generation so that the value later stored in
                     ' PagoInfoExtra belongs only to this receipt.
-                    za = String.Empty
+                    InfoExtraPago = String.Empty
                     Dim RecepcionPagos As New CLS_RecepcionPagos
                     RecepcionPagos.SplashScreenManager1 = Me.SplashScreenManager1
                     RecepcionPagos.ProgramMessageBarStaticItem = Me.ProgramMessageBarStaticItem
@@ -174,7 +174,7 @@ Partial Public Class xFEC1130012
                         OperacionList,
                         datosNewCFDI,
                         ProcPagos,
-                        za,
+                        InfoExtraPago,
                         Global.p.a(-2138117573),
                         False,
                         Nothing
@@ -188,7 +188,7 @@ Partial Public Class xFEC1130012
                                datosNewCFDI,
                                ResultadoPago,
                                rowCount,
-                               Ca)
+                               IdPagoSeleccionado)
 
 
                         End If
@@ -198,11 +198,11 @@ Partial Public Class xFEC1130012
                             ' ProcPagos and PagoInfoExtra are appended together here, so the same
                             ' index refers to a payment and its extra data.
                             Me.ProcPagos.Add(ResultadoPago)
-                            Me.PagoInfoExtra.Add(za)
+                            Me.PagoInfoExtra.Add(InfoExtraPago)
 
                             AgregarDocumentosPago(
                                ResultadoPago,
-                               CStr(Ca))
+                               CStr(IdPagoSeleccionado))
 
                             ActualizarPagoEnGrid(ResultadoPago)
 
@@ -211,10 +211,10 @@ Partial Public Class xFEC1130012
                             Auto_OperacionList = ActualizaOperacionList(Auto_OperacionList, Me.ProcPagos)
                         Else
                             ' Generation failed. The last DtComplementos row is dropped only
-                            ' when the last series row still holds Ea, so a row added by
+                            ' when the last series row still holds IdPagoActual, so a row added by
                             ' something else is kept.
                             If gvPagos.RowCount > 0 Then
-                                If CInt(gvPagos.GetRowCellValue(gvPagos.RowCount - 1, Global.p.a(-2138082867))) = Ea Then
+                                If CInt(gvPagos.GetRowCellValue(gvPagos.RowCount - 1, Global.p.a(-2138082867))) = IdPagoActual Then
                                     DtComplementos.Rows.RemoveAt(gvPagos.RowCount - 1)
                                     DGA_01.RefreshDataSource()
                                 End If

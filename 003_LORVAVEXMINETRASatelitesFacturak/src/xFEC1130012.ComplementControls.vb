@@ -36,8 +36,8 @@ Partial Public Class xFEC1130012
     Private Const gcNumParcialidad As String = "NumParcialidad"
 
     ''' <summary>The UniqueId of the payment being changed and of the payment whose later partialities follow it.</summary>
-    Private Ca As Integer
-    Private Ea As Integer
+    Private IdPagoSeleccionado As Integer
+    Private IdPagoActual As Integer
 
     Private Sub InitializeComplementControls()
         Me.DGA_01 = New GridControl With {.Name = "DGA_01", .Dock = DockStyle.Fill}
@@ -61,7 +61,7 @@ Partial Public Class xFEC1130012
         Me.TEDomicilio = New TextEdit With {.Name = "TEDomicilio"}
         Me.txtRegimenFiscalReceptor = New TextEdit With {.Name = "txtRegimenFiscalReceptor"}
         Me.txtSucursalID = New ButtonEdit With {.Name = "txtSucursalID"}
-        Me.ja = New DevExpress.XtraLayout.LayoutControlItem With {.Name = "ja", .Control = Me.txtSucursalID}
+        Me.lciSucursal = New DevExpress.XtraLayout.LayoutControlItem With {.Name = "lciSucursal", .Control = Me.txtSucursalID}
         Dim Editors As New TableLayoutPanel With {.Dock = DockStyle.Top, .AutoSize = True, .ColumnCount = 4}
         For Each Editor As KeyValuePair(Of String, Control) In New Dictionary(Of String, Control) From {
                 {"Proyecto", Me.TEProyecto}, {"RFC del receptor", Me.LUEReceptor}, {"Razón social", Me.lkpRazonSocial},

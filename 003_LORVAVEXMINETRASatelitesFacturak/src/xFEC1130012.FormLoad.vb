@@ -14,7 +14,7 @@ Partial Public Class xFEC1130012
     Inherits eBookGeneralRibbonForm
 
     Private p As DevExpress.XtraLayout.LayoutControlItem
-    Friend WithEvents ja As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents lciSucursal As DevExpress.XtraLayout.LayoutControlItem
 
 #Region "PROPIEDADES PRIVADAS"
 #End Region
@@ -23,7 +23,7 @@ Partial Public Class xFEC1130012
 #End Region
 
 #Region "PROPIEDADES PROTEGIDAS"
-    Private za As String
+    Private InfoExtraPago As String
 #End Region
 
 #Region "PROPIEDADES PÚBLICAS"
@@ -56,7 +56,7 @@ Partial Public Class xFEC1130012
                 ' ProcPagos and PagoInfoExtra must already exist at this point. If either is Nothing, Add
                 ' throws and the load stops in the Catch.
                 ProcPagos.Add(InitialPag)
-                PagoInfoExtra.Add(za)
+                PagoInfoExtra.Add(InfoExtraPago)
 
                 AgregarDocumentosPago(InitialPag, "1")
                 ActualizarPagoEnGrid(InitialPag)
@@ -70,7 +70,7 @@ Partial Public Class xFEC1130012
 
                 ' With no branch given, the branch item is hidden and its editor is disabled.
                 If PF_SucursalInfo Is Nothing Then
-                    ja.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
+                    lciSucursal.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                     txtSucursalID.Enabled = False
                     txtSucursalID.Text = "SALICHE? "
                 Else

@@ -17,7 +17,7 @@ Partial Public Class xFEC1130012
 #Region "Campos"
 #End Region
 
-    Private wa As CLS_SurcursalInfo
+    Private SucursalSeleccionada As CLS_SurcursalInfo
 
     Private Sub BuscarSucursal(ByVal sender As Object)
         Dim ctrl As System.Windows.Forms.Control
@@ -28,17 +28,17 @@ Partial Public Class xFEC1130012
             ' The lookup leaves its result in sender.Tag, so the original tag is kept here and put
             ' back once the result has been read.
             Dim valor As String = ctrl.Tag
-            OnHelpRequest(sender, "", atf())
+            OnHelpRequest(sender, "", ObtenerCamposAyuda())
             ' If the lookup leaves the tag empty, the method ends here and the original tag is not
             ' put back.
             If sender.Tag.ToString = "" Then
                 Exit Sub
             Else
                 If Not String.IsNullOrEmpty(sender.Tag.ToString) Then
-                    wa = PG_SurcursalBAL.GetSucursal(sender.Tag.ToString())
+                    SucursalSeleccionada = PG_SurcursalBAL.GetSucursal(sender.Tag.ToString())
                     ' When no branch matches, SucursalIDAux keeps whatever value it held before.
-                    If Not wa Is Nothing Then
-                        SucursalIDAux = wa.Id
+                    If Not SucursalSeleccionada Is Nothing Then
+                        SucursalIDAux = SucursalSeleccionada.Id
                     End If
                 End If
             End If
@@ -50,7 +50,7 @@ Partial Public Class xFEC1130012
     End Sub
 
 
-    Private Function atf() As CLS_Template_Field_Collection
+    Private Function ObtenerCamposAyuda() As CLS_Template_Field_Collection
         ' The order of the Add calls is the order in which the fields reach getBaseFields.
         Try
             Dim coleccion As New CLS_Template_Field_Collection
@@ -282,9 +282,9 @@ Partial Public Class xFEC1130012
         Dim focusedRowIndex As Integer = Me.gvPagos.FocusedRowHandle
 
         ' When InitialPag is set, the row with UniqueId 1 is always the target. Otherwise the
-        ' update needs a focused row or Fa, and matches the current Ea.
+        ' update needs a focused row or Fa, and matches the current IdPagoActual.
         If Not InitialPag Is Nothing Then
-            Ea = 1
+            IdPagoActual = 1
         Else
             If Not (focusedRowIndex >= 0 Or Me.FaFlag) Then
                 Exit Sub
@@ -293,9 +293,9 @@ Partial Public Class xFEC1130012
 
         For i As Integer = 0 To Me.gvPagos.DataRowCount - 1
 
-            ' The cell holds text and Ea is an Integer, so the comparison converts between them.
+            ' The cell holds text and IdPagoActual is an Integer, so the comparison converts between them.
             ' Every row with a matching id is updated, not only the first.
-            If Me.gvPagos.GetRowCellValue(i, "UniqueId") = Ea Then
+            If Me.gvPagos.GetRowCellValue(i, "UniqueId") = IdPagoActual Then
 
                 ' The grid columns Cnclascve and CuentaPago are filled from CuentaPago and
                 ' FormaDePagoP respectively.
@@ -363,7 +363,7 @@ Partial Public Class xFEC1130012
         ProcPagos(index).Documentos.Clear()
         ProcPagos(index).Documentos = pagoNuevo.Documentos
 
-        PagoInfoExtra(index) = za
+        PagoInfoExtra(index) = InfoExtraPago
 
         ' myselector is the payment id written into column 0 of each related-document row.
         AgregarDocumentosPago(pagoNuevo, CStr(myselector))

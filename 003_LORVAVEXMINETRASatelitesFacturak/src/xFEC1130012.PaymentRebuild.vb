@@ -48,9 +48,9 @@ Partial Public Class xFEC1130012
 
             Dim gvRowHandle = gvDoctoRelacionados.GetRowCellValue(gvFocusedRowIndex, ID_Pagos)
 
-            ' Ca keeps the Id_Pagos of the focused row. Ea copies it later, and rows with a higher
+            ' IdPagoSeleccionado keeps the Id_Pagos of the focused row. IdPagoActual copies it later, and rows with a higher
             ' Id_Pagos are treated as later partial payments of the same documents.
-            Ca = CInt(gvRowHandle.ToString)
+            IdPagoSeleccionado = CInt(gvRowHandle.ToString)
 
             If gvFocusedRowIndex >= 0 Then
 
@@ -113,7 +113,7 @@ Partial Public Class xFEC1130012
                 Dim AuxSukOp As New List(Of CLS_OperacionInfo)
 
                 ' If this returns Nothing, nothing is changed apart from the refresh at Finalizar.
-                NewPago = R_Pagos.GenerarPagoMulti(OpDocs, DocRel, ProcPagos, za, String.Empty, True, PF_SucursalInfo)
+                NewPago = R_Pagos.GenerarPagoMulti(OpDocs, DocRel, ProcPagos, InfoExtraPago, String.Empty, True, PF_SucursalInfo)
 
 
                 If PF_SucursalInfo Is Nothing = False Then
@@ -184,7 +184,7 @@ Partial Public Class xFEC1130012
 
                             Dim SavedFocus As Integer = gvFocusedRowIndex
 
-                            Ea = Ca
+                            IdPagoActual = IdPagoSeleccionado
                             For Each Op As CLS_OperacionInfo In CopyOperacionList
 
                                 For i = 0 To NewPago.Documentos.Count - 1
@@ -268,10 +268,10 @@ Partial Public Class xFEC1130012
 
                                     End If
 
-                                    ' Parcia is only set by the row whose Id_Pagos equals Ea.
+                                    ' Parcia is only set by the row whose Id_Pagos equals IdPagoActual.
                                     ' Later payments' rows rely on that row coming first, which is
                                     ' what the row-order comment below refers to.
-                                    If Dr(Id_Pagos) > Ea Then
+                                    If Dr(Id_Pagos) > IdPagoActual Then
                                         If Dr("IdDocumento") = NewPago.Documentos(m).IdDocumento Then
 
                                             If CDbl(DocRel.Documentos(m).ImpPagado) <> CDbl(NewPago.Documentos(m).ImpPagado) Then
@@ -290,7 +290,7 @@ Partial Public Class xFEC1130012
 
                                         End If
 
-                                    ElseIf Dr(Id_Pagos) = Ea Then
+                                    ElseIf Dr(Id_Pagos) = IdPagoActual Then
 
                                         If Dr("IdDocumento") = NewPago.Documentos(m).IdDocumento Then
 
@@ -325,7 +325,7 @@ Partial Public Class xFEC1130012
                                 Next
                             Next
 
-                            ReemplazarPago(DocRel, NewPago, gvFocusedRowIndex, Ca)
+                            ReemplazarPago(DocRel, NewPago, gvFocusedRowIndex, IdPagoSeleccionado)
 
                         Else
 
@@ -387,7 +387,7 @@ Partial Public Class xFEC1130012
                                 OperacionReturnedList.Remove(IOP)
                             Next
 
-                            Ea = Ca
+                            IdPagoActual = IdPagoSeleccionado
                             Dim BorrarFila As New List(Of DataRow)
                             Dim Parcia As Double
                             Dim DocMINIST As New List(Of Complementos.CLS_DoctoRelacionado)
@@ -398,7 +398,7 @@ Partial Public Class xFEC1130012
                                 ' shifted by it.
                                 Parcia = 0
                                 For Each Dr As DataRow In DtDocRelacionados.Rows
-                                    If Dr(Id_Pagos) > Ea Then
+                                    If Dr(Id_Pagos) > IdPagoActual Then
                                         If Dr("IdDocumento") = D.IdDocumento Then
                                             ' One earlier partial payment is gone, so the
                                             ' partiality number of later ones drops by one.
@@ -419,7 +419,7 @@ Partial Public Class xFEC1130012
 
                                         End If
 
-                                    ElseIf Dr(Id_Pagos) = Ea Then
+                                    ElseIf Dr(Id_Pagos) = IdPagoActual Then
 
 
                                         If Dr("IdDocumento") = D.IdDocumento Then
@@ -427,12 +427,12 @@ Partial Public Class xFEC1130012
                                             Parcia = Dr(gcImporte)
                                             BorrarFila.Add(Dr)
 
-                                            For i = 0 To ProcPagos(Ea - 1).Documentos.Count
-                                                If ProcPagos(Ea - 1).Documentos(i).IdDocumento = D.IdDocumento Then
+                                            For i = 0 To ProcPagos(IdPagoActual - 1).Documentos.Count
+                                                If ProcPagos(IdPagoActual - 1).Documentos(i).IdDocumento = D.IdDocumento Then
                                                     ' The payment's Monto loses the removed document's
                                                     ' amount.
-                                                    ProcPagos(Ea - 1).Monto = ProcPagos(Ea - 1).Monto - Parcia
-                                                    DocMINIST.Add(ProcPagos(Ea - 1).Documentos(i))
+                                                    ProcPagos(IdPagoActual - 1).Monto = ProcPagos(IdPagoActual - 1).Monto - Parcia
+                                                    DocMINIST.Add(ProcPagos(IdPagoActual - 1).Documentos(i))
                                                     Exit For
                                                 End If
                                             Next
@@ -450,7 +450,7 @@ Partial Public Class xFEC1130012
                                 DtDocRelacionados.Rows.Remove(Dr)
                             Next
 
-                            ReemplazarPago(DocRel, NewPago, gvFocusedRowIndex, Ca)
+                            ReemplazarPago(DocRel, NewPago, gvFocusedRowIndex, IdPagoSeleccionado)
 
                         End If
 
