@@ -253,8 +253,8 @@ Partial Public Class xFEC114010
             ' If the user cancels the lookup, nothing comes back and the editor keeps its
             ' value.
             If selRow IsNot Nothing Then
-                Dim bo As Object = sender
-                bo.Text = selRow("Cuenta").ToString().Trim()
+                Dim editorCuenta As Object = sender
+                editorCuenta.Text = selRow("Cuenta").ToString().Trim()
                 sender.EditValue = selRow("Cuenta")
             End If
 
