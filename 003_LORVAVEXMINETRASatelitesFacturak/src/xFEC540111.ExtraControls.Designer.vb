@@ -55,5 +55,5 @@ Partial Class xFEC540111
     Friend WithEvents bbiComplementosPago2 As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents btnRefresh As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents repAnioFacturas_BTI As DevExpress.XtraEditors.SpinEdit
-    Friend WithEvents Cu As New DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents cboMes As New DevExpress.XtraEditors.ComboBoxEdit
 End Class

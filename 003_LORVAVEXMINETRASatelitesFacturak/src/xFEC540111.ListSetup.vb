@@ -33,10 +33,10 @@ Partial Public Class xFEC540111
 
     ''' <summary>The months of the year (0: the whole year) in the month list.</summary>
     Private Sub LoadTipoCfdi()
-        Cu.Properties.Items.Clear()
-        Cu.Properties.Items.Add("Todo el año")
-        Cu.Properties.Items.AddRange(Globalization.CultureInfo.GetCultureInfo("es-MX").DateTimeFormat.MonthNames.Where(Function(m) m <> String.Empty).ToArray())
-        Cu.SelectedIndex = 0
+        cboMes.Properties.Items.Clear()
+        cboMes.Properties.Items.Add("Todo el año")
+        cboMes.Properties.Items.AddRange(Globalization.CultureInfo.GetCultureInfo("es-MX").DateTimeFormat.MonthNames.Where(Function(m) m <> String.Empty).ToArray())
+        cboMes.SelectedIndex = 0
     End Sub
 
     ''' <summary>

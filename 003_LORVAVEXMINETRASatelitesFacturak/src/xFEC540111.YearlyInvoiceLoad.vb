@@ -25,9 +25,9 @@ Partial Public Class xFEC540111
 
 #Region "Miembros"
     Dim p As DevExpress.XtraGrid.Columns.GridColumn
-    Dim Ca As GridCheckMarksSelection
-    Dim Fa As String
-    Dim Ga As String
+    Dim mCheckMarksFacturas As GridCheckMarksSelection
+    Dim mCampoOperacion As String
+    Dim mNumeroOrden As String
     Dim Ma As Boolean
 #End Region
 #Region "bl"
@@ -42,7 +42,7 @@ Partial Public Class xFEC540111
                 If (Not Me.SplashScreenManager1.IsSplashFormVisible) Then
                     Me.SplashScreenManager1.ShowWaitForm()
                 End If
-                If (Me.Cu.SelectedIndex > 0) Then
+                If (Me.cboMes.SelectedIndex > 0) Then
                     Me.SplashScreenManager1.SetWaitFormDescription("Buscando facturas...")
                 Else
                     Me.SplashScreenManager1.SetWaitFormDescription("Buscando todas las facturas...")
@@ -50,7 +50,7 @@ Partial Public Class xFEC540111
 
                 Dim tablaFacturas As DataTable
                 Dim cfdiDAL = New CLS_ComprobanteBAL
-                Dim serie As String = Me.ShortString_(CType(Me.Cu, DevExpress.XtraEditors.TextEdit).Text)
+                Dim serie As String = Me.ShortString_(CType(Me.cboMes, DevExpress.XtraEditors.TextEdit).Text)
 
                 Me.Text = String.Format("Facturas emitidas al mes de {0} del {1}", IIf(Ma = True, "DICIEMBRE", "DICIEMBRE"), anio)
                 ' Years up to and including 2008 only show the warning. Nothing is loaded, and the
@@ -89,9 +89,9 @@ Partial Public Class xFEC540111
                         End If
                     End If
 
-                    ' A blank Fa selects the plain queries. Otherwise the queries also take the
-                    ' operation filter Fa.
-                    If (String.IsNullOrEmpty(Fa.Trim)) Then
+                    ' A blank mCampoOperacion selects the plain queries. Otherwise the queries also take the
+                    ' operation filter mCampoOperacion.
+                    If (String.IsNullOrEmpty(mCampoOperacion.Trim)) Then
                         If (gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI) Then
                             If (projData IsNot Nothing AndAlso projData.Id > 0) Then
                                 tablaFacturas = Me.ObtenComprobantesAnio(anio, projData.EbookDatabase, "")
@@ -117,7 +117,7 @@ Partial Public Class xFEC540111
                             End If
 
                         Else
-                            tablaFacturas = cfdiDAL.GetComprobantesEmitidosWithOperationTable(anio, CInt(serie), Fa)
+                            tablaFacturas = cfdiDAL.GetComprobantesEmitidosWithOperationTable(anio, CInt(serie), mCampoOperacion)
                         End If
                     End If
 
@@ -224,7 +224,7 @@ Partial Public Class xFEC540111
                         Me.SplashScreenManager1.SetWaitFormDescription("Ajustando el estado de Cancelaciones pendientes...")
 
                         Dim auditoria As Object = New CLS_OperacionBAL()
-                        Dim cfdis As DataTable = auditoria.GetAllCancelacionesPendientesTable(Me.Fa)
+                        Dim cfdis As DataTable = auditoria.GetAllCancelacionesPendientesTable(Me.mCampoOperacion)
 
                         Dim rssd() As DataRow
 
@@ -266,7 +266,7 @@ Partial Public Class xFEC540111
                 ' This runs on success, on the early return for the year warning, and after any
                 ' swallowed exception. It leaves no stale checkmarks, no open wait form, and
                 ' events enabled again.
-                Ca.ClearSelection()
+                mCheckMarksFacturas.ClearSelection()
                 Me.SetProgramMessage(String.Empty)
                 If (Me.SplashScreenManager1.IsSplashFormVisible) Then
                     Me.SplashScreenManager1.CloseWaitForm()
@@ -282,7 +282,7 @@ Partial Public Class xFEC540111
     ''' <summary>
     ''' Returns the receipts for one month when a month is selected, otherwise for months 1 to 6. A
     ''' non-blank Ebookdatabase selects the "33" queries. A non-empty Tipo selects the queries
-    ''' filtered by Fa, plus Ga for the "33" queries.
+    ''' filtered by mCampoOperacion, plus mNumeroOrden for the "33" queries.
     ''' </summary>
     Public Function ObtenComprobantesAnio(ByVal anio As Integer, Ebookdatabase As String, Tipo As String) As DataTable
 
@@ -292,13 +292,13 @@ Partial Public Class xFEC540111
         Try
             Dim cfdiDAL = New CLS_ComprobanteBAL
             ' The selected index is used directly as the month number, so index 1 means month 1.
-            If Me.Cu.SelectedIndex > 0 Then
-                Dim mes As Integer = Me.Cu.SelectedIndex
+            If Me.cboMes.SelectedIndex > 0 Then
+                Dim mes As Integer = Me.cboMes.SelectedIndex
                 If dtLista IsNot Nothing AndAlso dtLista.Rows.Count = 0 Then
-                    Dim dtMes As DataTable = If(Tipo = "", If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable33(anio, mes, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable(anio, mes)), If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable33(anio, mes, Fa, Ga, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable(anio, mes, Fa)))
+                    Dim dtMes As DataTable = If(Tipo = "", If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable33(anio, mes, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable(anio, mes)), If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable33(anio, mes, mCampoOperacion, mNumeroOrden, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable(anio, mes, mCampoOperacion)))
                     dtLista = dtMes
                 Else
-                    Dim dtMes2 As DataTable = If(Tipo = "", If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable33(anio, mes, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable(anio, mes)), If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable33(anio, mes, Fa, Ga, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable(anio, mes, Fa)))
+                    Dim dtMes2 As DataTable = If(Tipo = "", If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable33(anio, mes, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable(anio, mes)), If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable33(anio, mes, mCampoOperacion, mNumeroOrden, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable(anio, mes, mCampoOperacion)))
 
                     If dtMes2 IsNot Nothing AndAlso dtMes2.Rows.Count > 0 Then
                         dtLista.Merge(dtMes2)
@@ -311,11 +311,11 @@ Partial Public Class xFEC540111
                     ' kept. Later months are merged into it.
                     If dtLista IsNot Nothing AndAlso dtLista.Rows.Count = 0 Then
 
-                        Dim dtMes2 As DataTable = If(Tipo = "", If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable33(anio, mes, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable(anio, mes)), If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable33(anio, mes, Fa, Ga, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable(anio, mes, Fa)))
+                        Dim dtMes2 As DataTable = If(Tipo = "", If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable33(anio, mes, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable(anio, mes)), If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable33(anio, mes, mCampoOperacion, mNumeroOrden, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable(anio, mes, mCampoOperacion)))
                         dtLista = dtMes2
 
                     Else
-                        Dim dtMes As DataTable = If(Tipo = "", If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable33(anio, mes, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable(anio, mes)), If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable33(anio, mes, Fa, Ga, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable(anio, mes, Fa)))
+                        Dim dtMes As DataTable = If(Tipo = "", If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable33(anio, mes, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosTable(anio, mes)), If(Not String.IsNullOrWhiteSpace(Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable33(anio, mes, mCampoOperacion, mNumeroOrden, Ebookdatabase), cfdiDAL.GetComprobantesEmitidosWithOperationTable(anio, mes, mCampoOperacion)))
 
                         If dtMes IsNot Nothing AndAlso dtMes.Rows.Count > 0 Then
                             dtLista.Merge(dtMes)
