@@ -10,8 +10,8 @@ Partial Public Class xFEC540112
     ''' the one that the cancel clicks (btnRefreshInvoice) while it still holds the screen's events.
     ''' </summary>
     Private Sub JoinActions()
-        Da = mCheckMarks : grdCheckMarks = mCheckMarks : _selectionManager = mCheckMarks
-        Fa = New CLS_Invoices : Invoices = Fa
+        oCheckMarks = mCheckMarks : grdCheckMarks = mCheckMarks : _selectionManager = mCheckMarks
+        oInvoices = New CLS_Invoices : Invoices = oInvoices
         ' The preview and the posting read the list's grid under the names of the designer's second half.
         GridSuccessfulOrders = GridControl1 : GridView_Masters = GridView1
         btnRefreshInvoice = New DevExpress.XtraEditors.SimpleButton

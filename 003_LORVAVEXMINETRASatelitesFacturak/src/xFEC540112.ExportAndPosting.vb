@@ -22,8 +22,8 @@ Partial Public Class xFEC540112
     Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
 
     Private p As GridColumn
-    Private Da As GridCheckMarksSelection
-    Private Fa As CLS_Invoices
+    Private oCheckMarks As GridCheckMarksSelection
+    Private oInvoices As CLS_Invoices
 
     Private Sub xBarBtnShowFindPanel(sender As Object, e As ItemClickEventArgs)
         Try
@@ -46,7 +46,7 @@ Partial Public Class xFEC540112
         Try
 
             SetProgramMessage("Generando archivo XML relacionados...")
-            Fa.ExportXML(Da)
+            oInvoices.ExportXML(oCheckMarks)
         Catch ex As Exception
             MessageBox.Show($"Error al generar el archivo XML: {ex.Message}")
         Finally
@@ -62,7 +62,7 @@ Partial Public Class xFEC540112
         Try
 
             SetProgramMessage("Generando archivo PDF relacionados...")
-            Fa.ExportPDF(Da)
+            oInvoices.ExportPDF(oCheckMarks)
         Catch ex As Exception
             MessageBox.Show($"Error al generar el archivo PDF: {ex.Message}")
         Finally
@@ -78,7 +78,7 @@ Partial Public Class xFEC540112
         Try
 
             SetProgramMessage("Enviando facturas...")
-            Fa.PrintPDF(Da)
+            oInvoices.PrintPDF(oCheckMarks)
         Catch ex As Exception
             MessageBox.Show($"Error al enviar las facturas: {ex.Message}")
         Finally
@@ -87,7 +87,7 @@ Partial Public Class xFEC540112
             Me.Cursor = Cursors.Default
             ' Runs in Finally, so the checked rows are cleared even when sending fails and
             ' must be checked again to retry.
-            Da.ClearSelection()
+            oCheckMarks.ClearSelection()
         End Try
     End Sub
     Private Sub BtnGeneraWord(sender As Object, e As ItemClickEventArgs)
@@ -97,7 +97,7 @@ Partial Public Class xFEC540112
         Try
 
             SetProgramMessage("Generando archivosWORD relacionados...")
-            Fa.ExportWord(Da)
+            oInvoices.ExportWord(oCheckMarks)
         Catch ex As Exception
             MessageBox.Show($"Error al generar el archivo WORD:{ex.Message}")
         Finally
@@ -138,7 +138,7 @@ Partial Public Class xFEC540112
                 Dim xReciboPagoInfo As New CLS_RecepcionPagos With {.SplashScreenManager1 = MainSplashScreenManager, .ProgramMessageBarStaticItem = ProgramMessageBarStaticItem}
 
                 ' The list is built in the order of the checked rows, so index i here matches
-                ' Da.GetSelectedRow(i) below; reordering either side sends the grid email to
+                ' oCheckMarks.GetSelectedRow(i) below; reordering either side sends the grid email to
                 ' the wrong receiver.
                 Dim xListOperaciones As List(Of CLS_OperacionInfo) = Me.GetOperaciones()
                 Dim d As CLS_OperacionInfo = Nothing
@@ -173,8 +173,8 @@ Partial Public Class xFEC540112
 
                     ' A non-empty email in the grid replaces the receiver's stored email; an
                     ' empty cell keeps the stored one.
-                    If TryCast(Da.GetSelectedRow(i), DataRowView)("Email").ToString <> String.Empty Then
-                        xListOperaciones(i).Receptor.Email = TryCast(Da.GetSelectedRow(i), DataRowView)("Email").ToString
+                    If TryCast(oCheckMarks.GetSelectedRow(i), DataRowView)("Email").ToString <> String.Empty Then
+                        xListOperaciones(i).Receptor.Email = TryCast(oCheckMarks.GetSelectedRow(i), DataRowView)("Email").ToString
                     End If
                 Next
 
@@ -250,12 +250,12 @@ Partial Public Class xFEC540112
         ' The wait form opened here is left open; the caller's Finally closes it.
         If Not Me.MainSplashScreenManager.IsSplashFormVisible Then Me.MainSplashScreenManager.ShowWaitForm()
         Me.MainSplashScreenManager.SetWaitFormDescription("Obteniendo comprobantes y operaciones relacionadas a los faltates...")
-        For j As Integer = 0 To Da.SelectedCount - 1
+        For j As Integer = 0 To oCheckMarks.SelectedCount - 1
             ' Each checked row must have id and ComprobanteBookId values convertible to
             ' Integer, or the whole generation fails.
-            Dim xId As Integer = CInt(TryCast(Da.GetSelectedRow(j), DataRowView)("id"))
-            Dim xBookId As Integer = CInt(TryCast(Da.GetSelectedRow(j), DataRowView)("ComprobanteBookId"))
-            Dim xSerie As String = TryCast(Da.GetSelectedRow(j), DataRowView)("Serie").ToString
+            Dim xId As Integer = CInt(TryCast(oCheckMarks.GetSelectedRow(j), DataRowView)("id"))
+            Dim xBookId As Integer = CInt(TryCast(oCheckMarks.GetSelectedRow(j), DataRowView)("ComprobanteBookId"))
+            Dim xSerie As String = TryCast(oCheckMarks.GetSelectedRow(j), DataRowView)("Serie").ToString
             xSerieInfo = New CLS_SerieInfo
             xComprobanteInfo = New CLS_ComprobanteInfo
             xSerieInfo = xSerieBAL.GetSeriesBySerie(xSerie)
