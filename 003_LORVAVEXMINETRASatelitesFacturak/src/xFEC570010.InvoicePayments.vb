@@ -11,8 +11,8 @@ Partial Public Class xFEC570010
     Inherits LORVAVEX.MINETRA.WinForms.eBookGeneralRibbonForm
 
     Private p As DevExpress.XtraGrid.Columns.GridColumn
-    Private da As LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection
-    Private ea As LORVAVEX.PROCNASA.Classes.CLS_PERMISOS
+    Private paymentGridSelection As LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection
+    Private permisosFacturak As LORVAVEX.PROCNASA.Classes.CLS_PERMISOS
 
     ''' <summary>
     ''' The bEnableEvents flag blocks a second click while this one runs. Finally always sets it
@@ -154,7 +154,7 @@ Partial Public Class xFEC570010
                 bEnableEvents = True
                 ' The checkmarks are cleared on both success and error, so every run starts from a
                 ' fresh selection.
-                da.ClearSelection()
+                paymentGridSelection.ClearSelection()
             End Try
         End If
     End Sub
@@ -166,16 +166,16 @@ Partial Public Class xFEC570010
         Try
             SplashScreenManager1.SetWaitFormDescription("Verificando permisos en el sistema.")
             Dim permissionsBAL As New Satelites.Facturak.BusinessLayer.CLS_PermissionBAL
-            ea = permissionsBAL.GetUserPermissionsOverFacturak()
-            If ea Is Nothing Then Exit Sub
+            permisosFacturak = permissionsBAL.GetUserPermissionsOverFacturak()
+            If permisosFacturak Is Nothing Then Exit Sub
 
-            btnCancelarDocumento.Enabled = ea(CLS_PERMISOS_SAT.CancelarOperaciones)
-            btnClonarDocumento.Enabled = ea(CLS_PERMISOS_SAT.ClonarOperaciones)
-            btnAutorizarODesautorizarDocumentos.Enabled = ea(CLS_PERMISOS_SAT.AutorizarDocumentos)
-            btnVistaPrevia.Enabled = ea(CLS_PERMISOS_SAT.VistaPreviaDocumentos)
-            btnAsignarFolio.Enabled = ea(CLS_PERMISOS_SAT.AsignarFolioAOperaciones)
-            btnGuardarDocumento.Enabled = ea(CLS_PERMISOS_SAT.GuardarOperaciones)
-            btnGenerarFacturaGlobal.Enabled = ea(CLS_PERMISOS_SAT.GenerarFacturaGlobal)
+            btnCancelarDocumento.Enabled = permisosFacturak(CLS_PERMISOS_SAT.CancelarOperaciones)
+            btnClonarDocumento.Enabled = permisosFacturak(CLS_PERMISOS_SAT.ClonarOperaciones)
+            btnAutorizarODesautorizarDocumentos.Enabled = permisosFacturak(CLS_PERMISOS_SAT.AutorizarDocumentos)
+            btnVistaPrevia.Enabled = permisosFacturak(CLS_PERMISOS_SAT.VistaPreviaDocumentos)
+            btnAsignarFolio.Enabled = permisosFacturak(CLS_PERMISOS_SAT.AsignarFolioAOperaciones)
+            btnGuardarDocumento.Enabled = permisosFacturak(CLS_PERMISOS_SAT.GuardarOperaciones)
+            btnGenerarFacturaGlobal.Enabled = permisosFacturak(CLS_PERMISOS_SAT.GenerarFacturaGlobal)
         Catch ex As Exception
             MessageBox.Show(String.Format("Error al verificar permisos: {0}", ex.Message))
         End Try
@@ -216,12 +216,12 @@ Partial Public Class xFEC570010
 
         If Not SplashScreenManager1.IsSplashFormVisible Then SplashScreenManager1.ShowWaitForm()
         SplashScreenManager1.SetWaitFormDescription("Recuperando documentos seleccionados")
-        For i = 0 To da.SelectedCount - 1
+        For i = 0 To paymentGridSelection.SelectedCount - 1
             ' Each checked row must be a DataRowView with IDComprobante, bookid and serie columns.
             ' Otherwise the read here throws.
-            Dim IDComprobante As Integer = TryCast(da.GetSelectedRow(i), DataRowView)("IDComprobante")
-            Dim projectId As Integer = TryCast(da.GetSelectedRow(i), DataRowView)("bookid")
-            Dim serie As String = TryCast(da.GetSelectedRow(i), DataRowView)("serie").ToString
+            Dim IDComprobante As Integer = TryCast(paymentGridSelection.GetSelectedRow(i), DataRowView)("IDComprobante")
+            Dim projectId As Integer = TryCast(paymentGridSelection.GetSelectedRow(i), DataRowView)("bookid")
+            Dim serie As String = TryCast(paymentGridSelection.GetSelectedRow(i), DataRowView)("serie").ToString
 
             Dim oserie As New CLS_SerieInfo()
             Dim ocomprobante As New CLS_ComprobanteInfo()
@@ -250,7 +250,7 @@ Partial Public Class xFEC570010
             Try
                 ' Exit Try skips the rest of the block but still runs Finally. The flag is
                 ' restored and the selection cleared.
-                If da.SelectedCount = 0 Then
+                If paymentGridSelection.SelectedCount = 0 Then
                     MessageBox.Show("Favor de seleccionar al menos un documento")
                     Exit Try
                 End If
@@ -342,7 +342,7 @@ Partial Public Class xFEC570010
                     btnConsulta.PerformClick()
                 End If
                 ' The selection is cleared here on success and again in Finally.
-                da.ClearSelection()
+                paymentGridSelection.ClearSelection()
 
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
@@ -351,7 +351,7 @@ Partial Public Class xFEC570010
                 If SplashScreenManager1.IsSplashFormVisible Then SplashScreenManager1.CloseWaitForm()
                 Me.Cursor = Cursors.Default
                 bEnableEvents = True
-                da.ClearSelection()
+                paymentGridSelection.ClearSelection()
             End Try
         End If
     End Sub

@@ -184,7 +184,7 @@ Partial Public Class xFEC570010
     ''' <summary>The grid's check marks, the invoices and the list's background task, under each name the screen's parts use.</summary>
     Private Sub ShareLoadedObjects()
         gridSelection = workingGrid
-        da = workingGrid
+        paymentGridSelection = workingGrid
         _chkGrid = workingGrid
         gridCheckMarks = workingGrid
         invoices = workingInvoices
