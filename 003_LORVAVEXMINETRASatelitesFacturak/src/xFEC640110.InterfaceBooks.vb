@@ -65,10 +65,10 @@ Partial Public Class xFEC640110
     Private Sub Opcion_SelectedIndexChanged(sender As Object, e As EventArgs)
         ' SelectedIndex is zero-based, so 3 is the fourth entry; with no selection (-1) the check
         ' box stays disabled.
-        If m.SelectedIndex = 3 Then
-            p.Enabled = True
+        If OpcionComboBoxEdit.SelectedIndex = 3 Then
+            OpcionCheckEdit.Enabled = True
         Else
-            p.Enabled = False
+            OpcionCheckEdit.Enabled = False
         End If
     End Sub
 

@@ -20,10 +20,10 @@ Partial Public Class xFEC640110 : Inherits LORVAVEX.MINETRA.WinForms.eBookGenera
 
 #Region " Declaraciones "
 
-    Private m As ComboBoxEdit
-    Private p As CheckEdit
+    Private OpcionComboBoxEdit As ComboBoxEdit
+    Private OpcionCheckEdit As CheckEdit
 
-    Private Ta As CLS_DatabaseConnectionInfo
+    Private _baseDatosInterfaz As CLS_DatabaseConnectionInfo
 
 #End Region
 
@@ -245,22 +245,22 @@ Partial Public Class xFEC640110 : Inherits LORVAVEX.MINETRA.WinForms.eBookGenera
 
     ''' <summary>
     ''' Loads the stored connection for PROGRAM_NAME. If none is stored, it starts a new one typed
-    ''' SQL2000 for the dialog to fill in. Ta keeps whichever connection was opened last.
+    ''' SQL2000 for the dialog to fill in. _baseDatosInterfaz keeps whichever connection was opened last.
     ''' </summary>
     Private Sub VerifyDatabaseCF()
         Try
             Dim sql_conectionInfo As New CLS_DatabaseConnection
-            Ta = sql_conectionInfo.GetEntityObject(PROGRAM_NAME, PROGRAM_SECTION)
+            _baseDatosInterfaz = sql_conectionInfo.GetEntityObject(PROGRAM_NAME, PROGRAM_SECTION)
 
-            If Ta Is Nothing Then
-                Ta = New CLS_DatabaseConnectionInfo
-                Ta.ProgramName = PROGRAM_NAME
-                Ta.ProgramSectionName = PROGRAM_SECTION
-                Ta.DatabaseType = CLS_DatabaseConnectionInfo.eDatabaseType.SQL2000
+            If _baseDatosInterfaz Is Nothing Then
+                _baseDatosInterfaz = New CLS_DatabaseConnectionInfo
+                _baseDatosInterfaz.ProgramName = PROGRAM_NAME
+                _baseDatosInterfaz.ProgramSectionName = PROGRAM_SECTION
+                _baseDatosInterfaz.DatabaseType = CLS_DatabaseConnectionInfo.eDatabaseType.SQL2000
             End If
 
             Using _frm As New xEBC740011
-                _frm.ConnectionInfo = Ta
+                _frm.ConnectionInfo = _baseDatosInterfaz
                 _frm.ShowGeneralInfoGroup = False
 
                 _frm.ShowDialog()
@@ -271,22 +271,22 @@ Partial Public Class xFEC640110 : Inherits LORVAVEX.MINETRA.WinForms.eBookGenera
         End Try
     End Sub
     ''' <summary>
-    ''' Same steps as VerifyDatabaseCF, but for PROGRAM_NAME2, and it overwrites the same Ta field.
+    ''' Same steps as VerifyDatabaseCF, but for PROGRAM_NAME2, and it overwrites the same _baseDatosInterfaz field.
     ''' </summary>
     Private Sub VerificationCP()
         Try
             Dim sql_conectionInfo As New CLS_DatabaseConnection
-            Ta = sql_conectionInfo.GetEntityObject(PROGRAM_NAME2, PROGRAM_SECTION)
+            _baseDatosInterfaz = sql_conectionInfo.GetEntityObject(PROGRAM_NAME2, PROGRAM_SECTION)
 
-            If Ta Is Nothing Then
-                Ta = New CLS_DatabaseConnectionInfo
-                Ta.ProgramName = PROGRAM_NAME2
-                Ta.ProgramSectionName = PROGRAM_SECTION
-                Ta.DatabaseType = CLS_DatabaseConnectionInfo.eDatabaseType.SQL2000
+            If _baseDatosInterfaz Is Nothing Then
+                _baseDatosInterfaz = New CLS_DatabaseConnectionInfo
+                _baseDatosInterfaz.ProgramName = PROGRAM_NAME2
+                _baseDatosInterfaz.ProgramSectionName = PROGRAM_SECTION
+                _baseDatosInterfaz.DatabaseType = CLS_DatabaseConnectionInfo.eDatabaseType.SQL2000
             End If
 
             Using _frm As New xEBC740011
-                _frm.ConnectionInfo = Ta
+                _frm.ConnectionInfo = _baseDatosInterfaz
                 _frm.ShowGeneralInfoGroup = False
 
                 _frm.ShowDialog()
