@@ -9,7 +9,7 @@ Imports eFacturakEO = LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects
 
 Partial Public Class xFEC670012
 
-    Private N As eBookEOFactory.Facturak.CLS_GeneralConfigInfo
+    Private oGeneralConfig As eBookEOFactory.Facturak.CLS_GeneralConfigInfo
     Public Sub New()
 
         ' This call is required by the Windows Form Designer.
@@ -23,22 +23,22 @@ Partial Public Class xFEC670012
         Try
             Dim oBO As New eFacturakBO.CLS_GeneralConfigBAL()
             Dim oIntBO As New CLS_InterfaseBetaConfigBAL
-            N = oBO.LoadGeneralConfiguracion
+            oGeneralConfig = oBO.LoadGeneralConfiguracion
             gInterfaseBetaConfig = oIntBO.LoadConfiguration()
 
             If gInterfaseBetaConfig Is Nothing Then
                 gInterfaseBetaConfig = New CLS_InterfaseBetaConfigInfo
             End If
-            ' Copy the saved sort order before N is replaced by a default instance, so a fresh N
+            ' Copy the saved sort order before oGeneralConfig is replaced by a default instance, so a fresh oGeneralConfig
             ' never overwrites the interface setting.
-            If N IsNot Nothing Then
-                gInterfaseBetaConfig.OrdenarProcesadosPor = N.ImportProcessSortBy
+            If oGeneralConfig IsNot Nothing Then
+                gInterfaseBetaConfig.OrdenarProcesadosPor = oGeneralConfig.ImportProcessSortBy
             End If
 
-            ' From here on N is never Nothing, so the bindings below and Save_btnSave work on this
+            ' From here on oGeneralConfig is never Nothing, so the bindings below and Save_btnSave work on this
             ' one instance.
-            If Me.N Is Nothing Then
-                N = New eBookEOFactory.Facturak.CLS_GeneralConfigInfo
+            If Me.oGeneralConfig Is Nothing Then
+                oGeneralConfig = New eBookEOFactory.Facturak.CLS_GeneralConfigInfo
             End If
 
             If gInterfaseBetaConfig Is Nothing Then
@@ -54,17 +54,17 @@ Partial Public Class xFEC670012
                 Next
             End If
 
-            ' Editors bind straight to N, so whatever the user types is what Save_btnSave
+            ' Editors bind straight to oGeneralConfig, so whatever the user types is what Save_btnSave
             ' persists.
-            ImportProcessSortByEdit.DataBindings.Add("EditValue", Me.N, "ImportProcessSortBy")
-            ImportInputDirectoryTextEdit.DataBindings.Add("EditValue", Me.N, "ImportInputDirectory")
-            ProcessedDocumentsDirTextEdit.DataBindings.Add("EditValue", Me.N, "ImportedDirectory")
+            ImportProcessSortByEdit.DataBindings.Add("EditValue", Me.oGeneralConfig, "ImportProcessSortBy")
+            ImportInputDirectoryTextEdit.DataBindings.Add("EditValue", Me.oGeneralConfig, "ImportInputDirectory")
+            ProcessedDocumentsDirTextEdit.DataBindings.Add("EditValue", Me.oGeneralConfig, "ImportedDirectory")
 
-            RunProcessInServiceCheckEdit.DataBindings.Add("EditValue", Me.N, "RunInService")
-            RunServiceProcess.DataBindings.Add("EditValue", Me.N, "InServiceProcess")
-            ProcessOptionCheckEdit1.DataBindings.Add("EditValue", Me.N, "")
-            ProcessingChargeRateCalculationSpinEdit.DataBindings.Add("EditValue", Me.N, "InServiceProcessInterval")
-            ProcessOptionCheckEdit2.DataBindings.Add("EditValue", Me.N, "")
+            RunProcessInServiceCheckEdit.DataBindings.Add("EditValue", Me.oGeneralConfig, "RunInService")
+            RunServiceProcess.DataBindings.Add("EditValue", Me.oGeneralConfig, "InServiceProcess")
+            ProcessOptionCheckEdit1.DataBindings.Add("EditValue", Me.oGeneralConfig, "")
+            ProcessingChargeRateCalculationSpinEdit.DataBindings.Add("EditValue", Me.oGeneralConfig, "InServiceProcessInterval")
+            ProcessOptionCheckEdit2.DataBindings.Add("EditValue", Me.oGeneralConfig, "")
 
             InterfaceOptionCheckEdit1.DataBindings.Add("EditValue", gInterfaseBetaConfig, "")
             InterfaceOptionTextEdit.DataBindings.Add("EditValue", gInterfaseBetaConfig, "")
@@ -80,16 +80,16 @@ Partial Public Class xFEC670012
     End Sub
 
     ''' <summary>
-    ''' N is saved first. The interface config then takes its sort order and both folders from N, so
+    ''' oGeneralConfig is saved first. The interface config then takes its sort order and both folders from oGeneralConfig, so
     ''' the two stores agree after commit.
     ''' </summary>
     Private Sub Save_btnSave(sender As Object, e As EventArgs) Handles ConfigurationWizardPage.PageCommit
         Dim oBO As New eFacturakBO.CLS_GeneralConfigBAL()
-        Dim result As Integer = oBO.Save(Me.N)
+        Dim result As Integer = oBO.Save(Me.oGeneralConfig)
         Dim oIntBO As New CLS_InterfaseBetaConfigBAL
-        gInterfaseBetaConfig.OrdenarProcesadosPor = Me.N.ImportProcessSortBy
-        gInterfaseBetaConfig.ImportPath = Me.N.ImportInputDirectory
-        gInterfaseBetaConfig.ProcessedPath = Me.N.ImportedDirectory
+        gInterfaseBetaConfig.OrdenarProcesadosPor = Me.oGeneralConfig.ImportProcessSortBy
+        gInterfaseBetaConfig.ImportPath = Me.oGeneralConfig.ImportInputDirectory
+        gInterfaseBetaConfig.ProcessedPath = Me.oGeneralConfig.ImportedDirectory
         oIntBO.Save(gInterfaseBetaConfig)
     End Sub
 
@@ -114,7 +114,7 @@ Partial Public Class xFEC670012
     End Sub
 
     ''' <summary>
-    ''' Push pending editor text into N. A value that fails to convert is reported instead of
+    ''' Push pending editor text into oGeneralConfig. A value that fails to convert is reported instead of
     ''' thrown, and the message points to Windows regional settings.
     ''' </summary>
     Private Sub EndEditValueControlBinding()
