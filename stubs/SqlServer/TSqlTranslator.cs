@@ -144,7 +144,7 @@ namespace SqlServerStandIn
                     unionMembers.Add(b.FirstQueryExpression); unionMembers.Add(b.SecondQueryExpression);
                     break;
                 case QuerySpecification q when q.TopRowFilter != null:
-                    // 002 xFEC500210.5.vb: "SELECT TOP(1) ..." -> "SELECT ... LIMIT 1"
+                    // 002 xFEC500210.Reinvoicing.vb: "SELECT TOP(1) ..." -> "SELECT ... LIMIT 1"
                     if (q.TopRowFilter.Percent) throw Unsupported("TOP … PERCENT");
                     Skip(q.TopRowFilter.FirstTokenIndex, q.TopRowFilter.LastTokenIndex);
                     Rule(q, () =>
@@ -279,14 +279,14 @@ namespace SqlServerStandIn
             string Args(int from = 0) => string.Join(", ", f.Parameters.Skip(from).Select(Emit));
             switch (name)
             {
-                case "ISNULL": Rule(f, () => "IFNULL(" + Args() + ")"); break;        // 002 xFEC500210.5.vb
+                case "ISNULL": Rule(f, () => "IFNULL(" + Args() + ")"); break;        // 002 xFEC500210.Reinvoicing.vb
                 case "GETDATE": Rule(f, () => "NOW(3)"); break;                         // 016 CLS_TacticaDAO.vb
                 case "LEN": Rule(f, () => "CHAR_LENGTH(RTRIM(" + Args() + "))"); break;
                 case "SERVERPROPERTY":
                     // 016 CLS_ComprobanteDAO.HeaderFieldsCheck.vb: "SELECT CAST(SERVERPROPERTY('productversion') AS VARCHAR)": the stand-in speaks SQL Server 2022's dialect.
                     Rule(f, () => "'16.0.1000.6'"); break;
                 case "STR":
-                    // 002 xFEC500210.3.vb: STR(x[, length[, decimals]]) right-justifies a number in a field of 10 by default.
+                    // 002 xFEC500210.CfdGeneration.vb: STR(x[, length[, decimals]]) right-justifies a number in a field of 10 by default.
                     Rule(f, () =>
                     {
                         string len = f.Parameters.Count > 1 ? Emit(f.Parameters[1]) : "10", dec = f.Parameters.Count > 2 ? Emit(f.Parameters[2]) : "0";
