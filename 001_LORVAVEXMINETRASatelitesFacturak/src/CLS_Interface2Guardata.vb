@@ -63,6 +63,7 @@ Public Class CLS_Interface2Guardata
             AddImportation.Add(Config.AutoImportTrabajadorProducts)
             For Each UUID As String In ListUUIDs
                 ComprobanteInfo = New CLS_ComprobanteInfo
+                BitacoraInfo = New CLS_BitacoraInfo
                 ' A new transaction for each UUID means a failure rolls back only that document.
                 ' Earlier documents stay committed.
                 SqlCommand = New CLS_SqlCommandWithTransaction(ConnectionString)
@@ -215,10 +216,9 @@ Public Class CLS_Interface2Guardata
                     If SqlCommand IsNot Nothing Then
                         SqlCommand.RollBackTransaction()
                     End If
-                    ' Hashtable.Add throws on a key that is already present. A UUID repeated in
-                    ' the list that fails twice therefore escapes this handler, goes to the outer
-                    ' catch and ends the run.
-                    Errores.Add(UUID, ex.Message)
+                    ' A UUID repeated in the list that fails more than once keeps the message of
+                    ' its last failure.
+                    Errores(UUID) = ex.Message
                     ' A log entry without Evento is filled with default fields so the failure is
                     ' still recorded.
                     If BitacoraInfo Is Nothing OrElse String.IsNullOrEmpty(BitacoraInfo.Evento) Then
@@ -306,13 +306,16 @@ Public Class CLS_Interface2Guardata
                 If ListDocumentosRelacionados.Count > 0 Then
                     For index = 0 To ListDocumentosRelacionados.Count - 1
                         BitacoraInfo = New CLS_BitacoraInfo
+                        If SqlCommand IsNot Nothing Then
+                            SqlCommand.Dispose()
+                        End If
                         SqlCommand = New CLS_SqlCommandWithTransaction(GuardataonnectionString)
                         ComProbCFDI = ListDocumentosRelacionados(index).OperacionId
                         XMLPago = ComplementoPagoDetalleBAL.GetXMLByOperacionID(ComProbCFDI)
                         If XMLPago Is Nothing Then
-                            ' A related document with no payment row ends the whole method here,
-                            ' so the remaining related documents are not visited.
-                            Return ""
+                            ' A related document with no payment row is skipped, and the
+                            ' remaining related documents are still visited.
+                            Continue For
                         Else
                             CFDXML = XMLPago("CFDXML")
                             UUIDPago = XMLPago("UUID")
@@ -385,6 +388,7 @@ Public Class CLS_Interface2Guardata
                 BitacoraInfo.XML = "0"
             End If
             BitacoraInfo.Message = ex.Message
+            BitacoraBAL.Save(BitacoraInfo)
         Finally
             If SqlCommand IsNot Nothing Then
                 SqlCommand.Dispose()
@@ -419,6 +423,7 @@ Public Class CLS_Interface2Guardata
             Dim Parity As Double = 0
             Dim gMaestraBAL As CLS_gMaestraBAL = New CLS_gMaestraBAL
             BitacoraInfo = New CLS_BitacoraInfo
+            SqlCommand.Dispose()
             SqlCommand = New CLS_SqlCommandWithTransaction(GuardataonnectionString)
             ' An empty UUID does nothing and returns 0.
             If Not String.IsNullOrEmpty(UUID) Then
@@ -479,6 +484,7 @@ Public Class CLS_Interface2Guardata
                 BitacoraInfo.XML = "0"
             End If
             BitacoraInfo.Message = ex.Message
+            BitacoraBAL.Save(BitacoraInfo)
         Finally
             If SqlCommand IsNot Nothing Then
                 SqlCommand.Dispose()
@@ -511,6 +517,7 @@ Public Class CLS_Interface2Guardata
 
             For Each UUID As String In ListUUIDs
                 ComprobanteInfo = New CLS_ComprobanteInfo
+                BitacoraInfo = New CLS_BitacoraInfo
                 SqlCommand = New CLS_SqlCommandWithTransaction(ConnectionString)
                 Try
                     ComprobanteInfo = GetComprobanteInfo(Origen, UUID)
@@ -574,7 +581,7 @@ Public Class CLS_Interface2Guardata
                     End If
                 Catch ex As Exception
                     SqlCommand.RollBackTransaction()
-                    Errores.Add(UUID, ex.Message)
+                    Errores(UUID) = ex.Message
                     If BitacoraInfo Is Nothing OrElse String.IsNullOrEmpty(BitacoraInfo.Evento) Then
                         BitacoraInfo.Evento = "Envío a Guardata"
                         BitacoraInfo.FechaDeEvento = Now.Date
