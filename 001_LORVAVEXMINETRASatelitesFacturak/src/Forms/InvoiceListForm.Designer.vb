@@ -191,7 +191,7 @@ Partial Class InvoiceListForm
         '
         Me.ActualizarFacturasBarButtonItem.Caption = "Actualizar Facturas"
         Me.ActualizarFacturasBarButtonItem.Id = 21
-        Me.ActualizarFacturasBarButtonItem.ImageOptions.LargeImageIndex = 5
+        Me.ActualizarFacturasBarButtonItem.ImageOptions.LargeImageIndex = 4
         Me.ActualizarFacturasBarButtonItem.Name = "ActualizarFacturasBarButtonItem"
         '
         'HerramientasRibbonPageGroup
