@@ -340,8 +340,9 @@ Public Class InvoiceListForm
 
             ' A receipt of Nothing shows a notice rather than an empty viewer.
             If oComprobante.AcuseCancelado IsNot Nothing Then
-                Dim oVisorAcuseCancelado As New AcuseViewerForm(oComprobante)
-                oVisorAcuseCancelado.ShowDialog(Me.ParentForm)
+                Using oVisorAcuseCancelado As New AcuseViewerForm(oComprobante)
+                    oVisorAcuseCancelado.ShowDialog(Me.ParentForm)
+                End Using
             Else
                 MessageBox.Show("El comprobante seleccionado no tiene Acuse de Cancelación", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             End If
@@ -375,8 +376,9 @@ Public Class InvoiceListForm
                 oComprobante.FolioSeries = fsr
                 oComprobante = oComprobanteBAL.GetComprobante(oComprobante)
 
-                Dim oVisorFacturas As New InvoiceViewerForm(oComprobante)
-                oVisorFacturas.ShowDialog(Me)
+                Using oVisorFacturas As New InvoiceViewerForm(oComprobante)
+                    oVisorFacturas.ShowDialog(Me)
+                End Using
             Else
                 MessageBox.Show("Debe seleccionar solo una factura para visualizar", "", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                 Exit Function
