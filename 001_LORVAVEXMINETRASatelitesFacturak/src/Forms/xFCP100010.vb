@@ -95,8 +95,11 @@ Public Class xFCP100010
             ProcessTimer.Stop()
             ' TimeInterval is in seconds and has a 3000 ms floor. For example, 2 gives 2000 ms,
             ' which is raised to 3000.
-            ProcessTimer.Interval = CancelacionConfigInfo.TimeInterval * 1000
-            If ProcessTimer.Interval < 3000 Then ProcessTimer.Interval = 3000
+            If CancelacionConfigInfo.TimeInterval * 1000 < 3000 Then
+                ProcessTimer.Interval = 3000
+            Else
+                ProcessTimer.Interval = CancelacionConfigInfo.TimeInterval * 1000
+            End If
 
             Call Monitorear()
         Catch ex As Exception
@@ -380,13 +383,21 @@ Public Class xFCP100010
                     CheckAttemps = 0
                     ProcessComplete = True
                 Else
-                    CheckAttemps += 1
                     Call SaveCheckDate(Now)
+                    CheckAttemps += 1
                 End If
             End If
 
         Catch ex As Exception
-
+            ' Log rethrows a failed write, so a broken log is still swallowed here.
+            Try
+                If Processing Then
+                    Call SaveCheckDate(Now)
+                    CheckAttemps += 1
+                End If
+                Log(String.Format("Monitorear: {0}", ex.Message))
+            Catch
+            End Try
         Finally
             Processing = False
         End Try
