@@ -150,9 +150,9 @@ Partial Public Class xFEC500210
 
         ' The relative path is resolved against the current working directory. Without that
         ' executable, editing always goes to the pre-invoice editor.
-        If System.IO.File.Exists("InterfaseHilton.exe") Then
-            ' Only the first checked row is read, so at least one row must be checked. A null
-            ' UsuarioXML counts as empty.
+        If System.IO.File.Exists("InterfaseHilton.exe") AndAlso TempGridCheckMarksSelection.SelectedCount > 0 Then
+            ' Only the first checked row is read; with none checked, the pre-invoice editor
+            ' below says so. A null UsuarioXML counts as empty.
             Dim varUsuarioXML As String = IIf(IsDBNull(CType(TempGridCheckMarksSelection.GetSelectedRow(0), DataRowView).Item("UsuarioXML")), "", CType(TempGridCheckMarksSelection.GetSelectedRow(0), DataRowView).Item("UsuarioXML"))
             Dim BussXML As Boolean = (varUsuarioXML = "")
             Dim varSerie As String = CType(TempGridCheckMarksSelection.GetSelectedRow(0), DataRowView).Item("serie")
