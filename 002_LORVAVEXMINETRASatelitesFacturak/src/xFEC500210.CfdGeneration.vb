@@ -52,9 +52,10 @@ Partial Public Class xFEC500210
                 ' effect without reopening the form.
                 GeneralConfig = GeneralConfigBAL.LoadGeneralConfiguracion
                 If GeneralConfig.MostrarFhaGenerarCFD = True Then
-                    Dim fechaDeFacturacion As New xFEC520010
-                    oDialogResult = fechaDeFacturacion.ShowDialog(Me)
-                    dFechaGenerarCFD = fechaDeFacturacion.SelectedDate
+                    Using fechaDeFacturacion As New xFEC520010
+                        oDialogResult = fechaDeFacturacion.ShowDialog(Me)
+                        dFechaGenerarCFD = fechaDeFacturacion.SelectedDate
+                    End Using
                 Else
                     oDialogResult = System.Windows.Forms.DialogResult.OK
                     dFechaGenerarCFD = Date.Now
@@ -166,13 +167,13 @@ Partial Public Class xFEC500210
                                 ' below.
                                 iCfdId = oComprobanteBAL.PrintAndSendByMail(oComprobanteInfo, bPrintOnPdfOnGenerated, True)
                                 ' A nonzero ExtraNumerico8 is read as an earlier document number
-                                ' in the same series. With Refacturacion, GeneraRefactura runs
-                                ' first, then that earlier operation is reloaded and its
+                                ' in the same series. With Refacturacion and the new CFD saved,
+                                ' GeneraRefactura runs first, then that earlier operation is reloaded and its
                                 ' comprobante is cancelled with "02". Without it, a credit note is
                                 ' generated instead.
                                 If oOperacionInfo.ExtraNumerico8 <> 0 Then
                                     Dim sNoControl As String = oComprobanteInfo.NumeroControl
-                                    If Refacturacion Then
+                                    If Refacturacion AndAlso iCfdId > 0 Then
                                         GeneraRefactura(oOperacionInfo.ExtraNumerico8, oOperacionInfo.BookId, oOperacionInfo.NumeroControl)
                                         ' From here on, oOperacionInfo refers to the earlier
                                         ' operation, not the one being generated.
@@ -209,7 +210,7 @@ Partial Public Class xFEC500210
                                 oSerieBAL.ConnectionString = ConnectionBAL.GetConnectionString(ConnectionInfo(0))
                                 oSerieInfo1 = oSerieBAL.GetSeriesBySerie(oOperacionInfo.FolioSerie)
                                 oSerieBAL = New BusinessLayer.CLS_SerieBAL
-                                oSerieBAL.ConnectionString = ConnectionBAL.GetConnectionString(ConnectionInfo(0))
+                                oSerieBAL.ConnectionString = ConnectionBAL.GetConnectionString(ConnectionInfo(1))
                                 oSerieInfo2 = oSerieBAL.GetSeriesBySerie(oOperacionInfo.FolioSerie)
 
                                 Dim oOperacionBAL2 As New BusinessLayer.CLS_OperacionBAL
@@ -218,15 +219,17 @@ Partial Public Class xFEC500210
                                 ' control number. If none is found (Nothing or Id 0), that company
                                 ' gets no CFD and no error is shown.
                                 Dim oOperacionInfo2 = oOperacionBAL2.GetOperacionByNumeroControl(oSerieInfo1, oOperacionInfo)
+                                Dim bGenerado As Boolean = False
                                 If Not oOperacionInfo2 Is Nothing AndAlso oOperacionInfo2.Id > 0 Then
                                     oOperacionInfo2.InvoiceDate = dFechaGenerarCFD
                                     oOperacionInfo2.TipoComprobante = oTipoComprobanteInfo
                                     oComprobanteInfo = oOperacionBAL2.CreateCfdWithLorvavexLibrary2(oOperacionInfo2, oAddendaInfo)
                                     Dim oComprobanteBAL As New BusinessLayer.CLS_ComprobanteBAL With {.ConnectionString = ConnectionBAL.GetConnectionString(ConnectionInfo(0))}
                                     oComprobanteBAL.PrintAndSendByMail(oComprobanteInfo, True, True)
+                                    bGenerado = True
                                 End If
                                 oOperacionBAL2 = New BusinessLayer.CLS_OperacionBAL
-                                oOperacionBAL2.ConnectionString = ConnectionBAL.GetConnectionString(ConnectionInfo(0))
+                                oOperacionBAL2.ConnectionString = ConnectionBAL.GetConnectionString(ConnectionInfo(1))
                                 Dim oOperacionInfo3 = oOperacionBAL2.GetOperacionByNumeroControl(oSerieInfo2, oOperacionInfo)
                                 If Not oOperacionInfo3 Is Nothing AndAlso oOperacionInfo3.Id > 0 Then
                                     oOperacionInfo3.InvoiceDate = dFechaGenerarCFD
@@ -239,12 +242,15 @@ Partial Public Class xFEC500210
                                     ' matching operation is found.
                                     Dim oComprobanteBAL As New BusinessLayer.CLS_ComprobanteBAL With {.ConnectionString = ConnectionBAL.GetConnectionString(ConnectionInfo(1))}
                                     oComprobanteBAL.PrintAndSendByMail(oComprobanteInfo2, True, True)
+                                    bGenerado = True
                                 End If
                                 'comprueba que el cfd se pueda generar, si puede hay que poner la integracion de las clases
-                                oOperacionInfo.IsGenerated = True
-                                ' The local pre-invoice is marked generated whether or not either
+                                ' The local pre-invoice is marked generated only when either
                                 ' company produced a CFD.
-                                oOperacionBAL.UpdateStatusGenerado(oOperacionInfo)
+                                If bGenerado Then
+                                    oOperacionInfo.IsGenerated = True
+                                    oOperacionBAL.UpdateStatusGenerado(oOperacionInfo)
+                                End If
                             End If
                             Dim oTipoComprobanteoBAL As New BusinessLayer.CLS_TipoComprobanteBAL()
                             Dim oTipoComprobanteInfos As CLS_TipoComprobanteInfo
@@ -265,7 +271,7 @@ Partial Public Class xFEC500210
                                     ' only, and only print means print only. With neither set, the
                                     ' note is created but PrintAndSendByMail is not called.
                                     If (MOD_General.gGeneralConfig.SeEnviaAlGenerar Or MOD_General.gGeneralConfig.SeImprimeAlGenerar) Then
-                                        If GeneralConfig.SeEnviaAlGenerar And MOD_General.gGeneralConfig.SeImprimeAlGenerar Then
+                                        If MOD_General.gGeneralConfig.SeEnviaAlGenerar And MOD_General.gGeneralConfig.SeImprimeAlGenerar Then
                                             oComprobanteBAL.PrintAndSendByMail(oComproanteNotedInfo, True, True)
                                         Else
                                             If MOD_General.gGeneralConfig.SeEnviaAlGenerar Then
@@ -449,8 +455,8 @@ Partial Public Class xFEC500210
                     ' reset below, since all of them select rows by extranumerico7 = inumdoc and
                     ' the reset sets that column to 0.
                     sSql = String.Format("select nocontrol from {0} where extranumerico7 = {1}", oBookInfo.HeaderTableName, inumdoc)
-                    Dim snocontrol As String = SqlHelper.ExecuteScalar(sSql, CONFIG.SystemConnectionString, 300)
-                    If Not IsNothing(snocontrol) AndAlso snocontrol.Substring(0, 1) = "X" Then
+                    Dim snocontrol As String = Convert.ToString(SqlHelper.ExecuteScalar(sSql, CONFIG.SystemConnectionString, 300))
+                    If Not String.IsNullOrEmpty(snocontrol) AndAlso snocontrol.Substring(0, 1) = "X" Then
                         ' A nocontrol starting with "X" has its first character stripped from
                         ' nocontrol and nodeorden. Otherwise the detail value loses its first two
                         ' characters: str(12345) trimmed is "12345", and substring from position 3
