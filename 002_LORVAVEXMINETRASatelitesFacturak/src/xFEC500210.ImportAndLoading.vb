@@ -89,6 +89,7 @@ Partial Public Class xFEC500210
                             Dim validFile As Boolean = True
 
                             'Aca leemos el archivo por lineas 
+                            Try
                             While MyStreamReader.EndOfStream <> True
                                 Dim LineString As String = ""
                                 Dim StrArray() As String
@@ -147,10 +148,12 @@ Partial Public Class xFEC500210
                                 End If
                             End While
 
+                            Finally
                             ' The reader is closed before the file is moved, because a file still
                             ' open here cannot be moved.
                             MyStreamReader.Close()
                             MyStreamReader.Dispose()
+                            End Try
 
                             ' Math.Abs subtracts the discount whether the "D" records carry it as
                             ' a positive or a negative amount.
@@ -346,7 +349,7 @@ Partial Public Class xFEC500210
         ' Inside an MDI parent the pending list opens as a non-modal child, otherwise as a modal
         ' dialog. Both receive the same series filter.
         If Me.Parent IsNot Nothing Then
-            Pendientes.MdiParent = Me.Parent
+            Pendientes.MdiParent = Me.MdiParent
             Pendientes.ViewSeries = ViewSeries
             Pendientes.Show()
         Else
