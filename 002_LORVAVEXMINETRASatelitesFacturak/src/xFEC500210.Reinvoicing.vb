@@ -374,13 +374,16 @@ Partial Public Class xFEC500210
         Dim strCon As String = "Provider=Microsoft.Jet.OLEDB.4.0;" +
             "Data Source=c:\;Extended Properties=Text;"
         Dim mycon As New OleDbConnection(strCon)
+        Try
         mycon.Open()
         Dim mycom As New OleDbCommand("SELECT * FROM test.csv", mycon)
         Dim da As New OleDbDataAdapter
         da.SelectCommand = mycom
         Dim ds As New DataSet
         da.Fill(ds, "Test")
+        Finally
         mycon.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' Dbq is the folder and the file name is used as the table. HDR=NO makes the first line a data
@@ -412,9 +415,9 @@ Partial Public Class xFEC500210
     ''' </summary>
     Private Function GetCSVFileData(ByVal FullCSVFileName) As DataTable
         Dim result As DataTable = Nothing
+        Dim fileReader As StreamReader = Nothing
         Try
 
-            Dim fileReader As StreamReader
             fileReader = File.OpenText(FullCSVFileName)
 
             Dim stringData As String = ""
@@ -426,9 +429,9 @@ Partial Public Class xFEC500210
             Dim i As Integer = 0
             Dim intNumberOfColumns As Integer = arrHeaderItems.Length
 
-            ' 0 To Length is inclusive, so this creates one column more than the fields in the
-            ' first line: 3 fields give 4 columns. A later line with more fields than that throws.
-            For i = 0 To intNumberOfColumns
+            ' One column for each field of the first line: 3 fields give 3 columns. A later line
+            ' with more fields than that throws.
+            For i = 0 To intNumberOfColumns - 1
                 Dim col As DataColumn = New DataColumn
                 col.Caption = "Column" & i
                 datable.Columns.Add(col)
@@ -455,6 +458,8 @@ Partial Public Class xFEC500210
         Catch ex As Exception
             MessageBox.Show("GetCSVFileData : " & ex.Message)
             Return Nothing
+        Finally
+            If fileReader IsNot Nothing Then fileReader.Close()
         End Try
 
         Return result
