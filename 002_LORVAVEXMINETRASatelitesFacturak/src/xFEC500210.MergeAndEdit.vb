@@ -23,7 +23,7 @@ Partial Public Class xFEC500210
             xDialogo.ViewSeries = ViewSeries
             xDialogo.ShowDialog()
         Else
-            xDialogo.MdiParent = MyBase.Parent
+            xDialogo.MdiParent = Me.MdiParent
             xDialogo.ViewSeries = ViewSeries
             xDialogo.Show()
         End If
@@ -94,21 +94,28 @@ Partial Public Class xFEC500210
             xDialogo.OperationInfo.Serie = SerieInfo
 
             ' Show on an MDI parent returns immediately, so the selection is cleared and InitData
-            ' reloads the grid before the split dialog is closed.
+            ' reloads the grid once the split dialog is closed.
             If MyBase.Parent Is Nothing Then
                 xDialogo.ShowDialog()
+
+                If Me.GridView1.RowCount > 0 Then Me.TempGridCheckMarksSelection.ClearSelection()
+
+                Call Me.InitData()
             Else
-                xDialogo.MdiParent = MyBase.Parent
+                xDialogo.MdiParent = Me.MdiParent
+                AddHandler xDialogo.FormClosed, AddressOf DialogoDividir_FormClosed
                 xDialogo.Show()
             End If
 
-            If Me.GridView1.RowCount > 0 Then Me.TempGridCheckMarksSelection.ClearSelection()
-
-            Call Me.InitData()
-
         Catch ex As Exception
-
+            MessageBox.Show(String.Format("Dividir Factura: {0}", ex.Message))
         End Try
+    End Sub
+
+    Private Sub DialogoDividir_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+        If Me.IsDisposed Then Exit Sub
+        If Me.GridView1.RowCount > 0 Then Me.TempGridCheckMarksSelection.ClearSelection()
+        Call Me.InitData()
     End Sub
 
     ''' <summary>
@@ -132,6 +139,7 @@ Partial Public Class xFEC500210
         Dim OperacionBAL As CLS_OperacionBAL
         Dim Resultado As Integer
         Dim Serie As String
+        Dim Borrar As New List(Of CLS_OperacionInfo)
 
         Try
 
@@ -194,14 +202,13 @@ Partial Public Class xFEC500210
                 OperationInfo = OperationBAL.GetOperacion(SerieInfo, NumFactura)
 
                 ' Header values come only from the first selected draft. Receptor, payment,
-                ' currency, tax rates and UsoCFDI of the other drafts are ignored. Paridad is
-                ' fixed at 1.
+                ' currency, exchange rate, tax rates and UsoCFDI of the other drafts are ignored.
                 If Ciclo = 0 Then
                     GrupoOperacion.FechaFactura = Now
                     GrupoOperacion.FormaPago = OperationInfo.FormaPago
                     GrupoOperacion.MetodoPago = OperationInfo.MetodoPago
                     GrupoOperacion.Moneda = OperationInfo.Moneda
-                    GrupoOperacion.Paridad = 1
+                    GrupoOperacion.Paridad = OperationInfo.Paridad
                     GrupoOperacion.Receptor = OperationInfo.Receptor
                     GrupoOperacion.TasaIva = OperationInfo.TasaIva
                     GrupoOperacion.ISHPorciento = OperationInfo.ISHPorciento
@@ -268,11 +275,7 @@ Partial Public Class xFEC500210
                 GrupoOperacion.Subtotal += OperationInfo.Subtotal
 
 
-                'Borra la prefactura
-                OperationBAL.Delete(OperationInfo.BookId, OperationInfo.Id)
-                ' DoEvents keeps the progress bar repainting between deletions.
-                Me.XtraProgressControl1.PerformStep()
-                Application.DoEvents()
+                Borrar.Add(OperationInfo)
             Next
 
             ' Drafts with subtotals 100 and 200, IVA 16 and 32 and ISH 3 and 6 give 300 + 48 + 9 =
@@ -286,12 +289,21 @@ Partial Public Class xFEC500210
             SerieInfo = SerieBAL.GetSeriesBySerie(Serie)
             Resultado = OperacionBAL.Save(SerieInfo, GrupoOperacion)
 
+            For Each Borrada As CLS_OperacionInfo In Borrar
+                'Borra la prefactura
+                OperationBAL.Delete(Borrada.BookId, Borrada.Id)
+                ' DoEvents keeps the progress bar repainting between deletions.
+                Me.XtraProgressControl1.PerformStep()
+                Application.DoEvents()
+            Next
+
             If Me.GridView1.RowCount > 0 Then Me.TempGridCheckMarksSelection.ClearSelection()
 
             Call Me.InitData()
 
             Me.XtraProgressControl1.Visible = False
         Catch ex As Exception
+            Me.XtraProgressControl1.Visible = False
             MessageBox.Show(String.Format("Agrupar Factura: {0}", ex.Message))
         End Try
     End Sub
@@ -474,7 +486,7 @@ Partial Public Class xFEC500210
             End If
 
         Catch ex As Exception
-
+            MessageBox.Show(String.Format("Relacionar Documentos: {0}", ex.Message))
         End Try
     End Sub
 
