@@ -207,6 +207,7 @@ Partial Public Class xFEC500211
                     Dim dtDet = CType(GridControlDetalles.DataSource, DataTable)
 
                     For Each FilaD As DataRow In dtDet.Rows
+                        If FilaD.RowState = DataRowState.Deleted OrElse IsDBNull(FilaD("Importe")) Then Continue For
                         vxitem = FilaD("Importe")
                         subt += vxitem
                     Next
@@ -214,6 +215,7 @@ Partial Public Class xFEC500211
                     Dim impdet As Double
                     Dim subtExento As Double = 0.0
                     For Each fila As DataRow In dtDet.Rows
+                        If fila.RowState = DataRowState.Deleted OrElse IsDBNull(fila("Importe")) Then Continue For
                         isExento = IIf(Not IsDBNull(fila("ExtraNumericoDET1")), fila("ExtraNumericoDET1"), 0)
                         If isExento = 1 Then 'Es exento
                             impdet = fila("Importe")
@@ -260,7 +262,7 @@ Partial Public Class xFEC500211
                     ' The general discount is subtracted before the tip. Only the grand total is
                     ' rounded.
                     TextEditTotal.Text = CDbl(TextEditSubTotal.Text) + CDbl(TextEditIVA.Text) + CDbl(TextEditISH.Text) - descuentogral
-                    TextEditGranTotal.Text = Math.Round((CDbl(TextEditTotal.Text) + CDbl(TextEditPropina.Text)), 2)
+                    TextEditGranTotal.Text = Math.Round((CDbl(TextEditTotal.Text) + CDbl(IIf(String.IsNullOrEmpty(TextEditPropina.Text), 0, TextEditPropina.Text))), 2)
 
 
                 End If
@@ -302,8 +304,9 @@ Partial Public Class xFEC500211
 
 
         For Each Fila2 As DataRow In dtDet.Rows
-            ' Every row needs a value in Cantidad and ValorUnitario, because CDbl on DBNull
-            ' throws. There is no Try in this handler.
+            ' Deleted rows, and rows still without Cantidad or ValorUnitario, are skipped, because
+            ' CDbl on DBNull throws. There is no Try in this handler.
+            If Fila2.RowState = DataRowState.Deleted OrElse IsDBNull(Fila2("Cantidad")) OrElse IsDBNull(Fila2("ValorUnitario")) Then Continue For
             Fila2("Importe") = (CDbl(Fila2("Cantidad"))) * (CDbl(Fila2("ValorUnitario")))
             suma = Fila2("Importe")
 
@@ -318,6 +321,7 @@ Partial Public Class xFEC500211
         Dim impdet As Double
         Dim subtExento As Double = 0.0
         For Each fila As DataRow In dtDet.Rows
+            If fila.RowState = DataRowState.Deleted OrElse IsDBNull(fila("Importe")) Then Continue For
             isExento = IIf(Not IsDBNull(fila("ExtraNumericoDET1")), fila("ExtraNumericoDET1"), 0)
             If isExento = 1 Then 'Es exento
                 impdet = fila("Importe")
@@ -346,18 +350,20 @@ Partial Public Class xFEC500211
 
 
         TextEditTotal.Text = CDbl(TextEditSubTotal.Text) + CDbl(TextEditIVA.Text) + CDbl(TextEditISH.Text) - descuentogral
-        TextEditGranTotal.Text = Math.Round((CDbl(TextEditTotal.Text) + CDbl(TextEditPropina.Text)), 2)
+        TextEditGranTotal.Text = Math.Round((CDbl(TextEditTotal.Text) + CDbl(IIf(String.IsNullOrEmpty(TextEditPropina.Text), 0, TextEditPropina.Text))), 2)
     End Sub
     Private Sub SimpleButton2_Click(sender As Object, e As EventArgs) Handles SimpleButton2.Click
         Dim avanceSobreCaja As New xFEC500212
         avanceSobreCaja.datatable = CType(GridControlDetalles.DataSource, DataTable)
-        If Not Me.Parent Is Nothing Then
-            avanceSobreCaja.MdiParent = CType(Me.Parent, Form)
-            ' Show returns at once, so on this path Recalcula runs before anything is done in the
-            ' other form. Only the ShowDialog path recalculates after it closes.
+        If Not Me.MdiParent Is Nothing Then
+            avanceSobreCaja.MdiParent = Me.MdiParent
+            ' Show returns at once, so on this path Recalcula runs again when the other form
+            ' closes.
+            AddHandler avanceSobreCaja.FormClosed, Sub(s As Object, ev As FormClosedEventArgs) If Not Me.IsDisposed Then Recalcula()
             avanceSobreCaja.Show()
         Else
             avanceSobreCaja.ShowDialog()
+            avanceSobreCaja.Dispose()
         End If
         Recalcula()
     End Sub
@@ -383,10 +389,11 @@ Partial Public Class xFEC500211
             ' Amounts are summed before the rows are deleted, because a deleted row's values can
             ' no longer be read.
             For Each Fila2 As DataRow In dtDet.Rows
+                If Fila2.RowState = DataRowState.Deleted OrElse IsDBNull(Fila2("Importe")) Then Continue For
                 vxitem = Fila2("Importe")
                 subt += vxitem
             Next
-            For Each fila As DataRow In dtDet.Rows
+            For Each fila As DataRow In dtDet.Select()
                 fila.Delete()
             Next
             ' Saving here stores the deletions before the new row is added.
