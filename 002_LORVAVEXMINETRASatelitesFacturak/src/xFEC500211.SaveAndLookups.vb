@@ -103,9 +103,9 @@ Partial Public Class xFEC500211
                 ' Connections are looked up by program Facturak and section OnQ.
                 Dim dbConnectionBAL As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.InternalBooks.CLS_DatabaseConnection
                 Dim dbConnectionInfoList = dbConnectionBAL.FindBy(New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.InternalBooks.CLS_DatabaseConnectionInfo With {.ProgramName = "Facturak", .ProgramSectionName = "OnQ"})
-                ' With no configured connections, the exception below is raised after the header
+                ' With fewer than two configured connections, the exception below is raised after the header
                 ' has already been saved, and the catch only reports it.
-                If dbConnectionInfoList IsNot Nothing AndAlso dbConnectionInfoList.Count > 0 Then
+                If dbConnectionInfoList IsNot Nothing AndAlso dbConnectionInfoList.Count > 1 Then
                     Dim serieBAL = New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_SerieBAL With {.ConnectionString = dbConnectionBAL.GetConnectionString(dbConnectionInfoList(0))}
                     Dim serieInfo = serieBAL.GetSeriesBySerie(OperationInfo.FolioSerie)
                     Dim operationBAL = New CLS_OperacionBAL With {.ConnectionString = dbConnectionBAL.GetConnectionString(dbConnectionInfoList(0))}
@@ -156,11 +156,11 @@ Partial Public Class xFEC500211
                         End If
                     End If
 
-                    ' Reading entry (1) requires at least two configured connections. With only
-                    ' one, indexing raises here, after the first copy was saved.
+                    ' Reading entry (1) requires at least two configured connections, which the
+                    ' guard above ensures.
                     serieBAL = New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_SerieBAL With {.ConnectionString = dbConnectionBAL.GetConnectionString(dbConnectionInfoList(1))}
                     serieInfo = serieBAL.GetSeriesBySerie(OperationInfo.FolioSerie)
-                    operationBAL = New CLS_OperacionBAL With {.ConnectionString = dbConnectionBAL.GetConnectionString(dbConnectionInfoList(0))}
+                    operationBAL = New CLS_OperacionBAL With {.ConnectionString = dbConnectionBAL.GetConnectionString(dbConnectionInfoList(1))}
                     Dim operationInfo2 = operationBAL.GetOperacionByNumeroControl(serieInfo, OperationInfo)
                     If operationInfo2 IsNot Nothing Then
                         If operationInfo2.Id > 0 Then
@@ -398,7 +398,9 @@ Partial Public Class xFEC500211
     End Sub
 
     Private Sub TextEditANIO_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles TextEditANIO.KeyDown
-        getHelp_Anio()
+        If e.KeyCode = Keys.F4 Then
+            getHelp_Anio()
+        End If
     End Sub
 
 
@@ -421,8 +423,10 @@ Partial Public Class xFEC500211
 
         Dim TotalIVACnc As Double = 0.0
 
-        ' A DBNull Importe cannot be assigned to a Double and raises here.
+        ' Deleted rows, and rows still without Importe, are skipped, because a DBNull Importe
+        ' cannot be assigned to a Double.
         For Each _datarow In dtt.Rows
+            If _datarow.RowState = DataRowState.Deleted OrElse IsDBNull(_datarow("Importe")) Then Continue For
             _importe = _datarow.Item("Importe")
             _total += _importe
             TotalIVACnc += System.Math.Round(_importe * (configInfo_pctjeIVA / 100), 4)
@@ -430,6 +434,7 @@ Partial Public Class xFEC500211
         Next
 
         For Each dr As DataRow In dtt.Rows
+            If dr.RowState = DataRowState.Deleted OrElse IsDBNull(dr("Importe")) Then Continue For
             ExtraNumericoDET1 = IIf(Not IsDBNull(dr.Item("ExtraNumericoDET1")), dr.Item("ExtraNumericoDET1"), 0)
             If ExtraNumericoDET1 = 1 Then
                 _importeP = dr("Importe")
@@ -461,7 +466,7 @@ Partial Public Class xFEC500211
         TextEditTotal.Text = CDbl(TextEditSubTotal.Text) + CDbl(TextEditIVA.Text) + CDbl(TextEditISH.Text) - descuentogral
         ' The grand total adds the tip and other charges and is rounded to 2 decimals. Example:
         ' 158.66 + 15.00 + 0 = 173.66.
-        TextEditGranTotal.Text = Math.Round(CDbl(TextEditTotal.Text) + CDbl(TextEditPropina.Text) + CDbl(TextEditOtrosCargos.Text), 2)
+        TextEditGranTotal.Text = Math.Round(CDbl(TextEditTotal.Text) + CDbl(IIf(String.IsNullOrEmpty(TextEditPropina.Text), 0, TextEditPropina.Text)) + CDbl(IIf(String.IsNullOrEmpty(TextEditOtrosCargos.Text), 0, TextEditOtrosCargos.Text)), 2)
     End Sub
 
 
@@ -475,7 +480,9 @@ Partial Public Class xFEC500211
     End Sub
 
     Private Sub TextEditExportacion_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles TextEditExportacion.KeyDown
-        getHelp_Exportacion()
+        If e.KeyCode = Keys.F4 Then
+            getHelp_Exportacion()
+        End If
     End Sub
 
     Private Sub TextEditRegimenFiscal_DoubleClick(sender As System.Object, e As System.EventArgs) Handles TextEditRegimenFiscal.DoubleClick
@@ -483,7 +490,9 @@ Partial Public Class xFEC500211
     End Sub
 
     Private Sub TextEditRegimenFiscal_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles TextEditRegimenFiscal.KeyDown
-        getHelp_Regimen()
+        If e.KeyCode = Keys.F4 Then
+            getHelp_Regimen()
+        End If
     End Sub
 
 End Class
