@@ -349,7 +349,7 @@ Partial Public Class xFEC500213
                                         ' is in ExtraNumerico8, looked up by its serie and folio
                                         ' and cancelled. Reversing the order would leave the sale
                                         ' with no valid invoice if stamping failed.
-                                        If Refacturacion Then
+                                        If Refacturacion AndAlso numFiscalComprobante > 0 Then
                                             GeneraRefactura(Operacion.ExtraNumerico8, Operacion.BookId, Operacion.NumeroControl)
 
                                             Operacion = operacionBAL.GetOperacion(serieInfo, Operacion.ExtraNumerico8)
@@ -384,13 +384,13 @@ Partial Public Class xFEC500213
                                 ' Two-entity branch. Matching operations are looked up by control
                                 ' number in the other Facturak database, and each is stamped only
                                 ' when found with Id > 0. When neither is found, nothing is
-                                ' stamped, but the local operation is still marked generated
-                                ' below.
-                                If Not databaseConnectionInfoList Is Nothing AndAlso databaseConnectionInfoList.Count > 0 Then
+                                ' stamped and the local operation stays pending.
+                                If Not databaseConnectionInfoList Is Nothing AndAlso databaseConnectionInfoList.Count > 1 Then
+                                    Dim generado As Boolean = False
                                     Dim serieFACControlEntradaBal As New BusinessLayer.CLS_SerieBAL With {.ConnectionString = databaseConnectionBAL.GetConnectionString(databaseConnectionInfoList(0))}
                                     serieFACControlEntrada = serieFACControlEntradaBal.GetSeriesBySerie(Operacion.FolioSerie)
 
-                                    Dim serieFACControlSalidaBal As New BusinessLayer.CLS_SerieBAL With {.ConnectionString = databaseConnectionBAL.GetConnectionString(databaseConnectionInfoList(0))}
+                                    Dim serieFACControlSalidaBal As New BusinessLayer.CLS_SerieBAL With {.ConnectionString = databaseConnectionBAL.GetConnectionString(databaseConnectionInfoList(1))}
                                     serieFACControlSalida = serieFACControlSalidaBal.GetSeriesBySerie(Operacion.FolioSerie)
 
                                     Dim operacionBAL2 As New CLS_OperacionBAL With {.ConnectionString = databaseConnectionBAL.GetConnectionString(databaseConnectionInfoList(0))}
@@ -403,9 +403,10 @@ Partial Public Class xFEC500213
                                         Dim comprobanteEntrada As CLS_ComprobanteInfo = operacionBAL2.CreateCfdWithLorvavexLibrary2(operacionComprobanteEntrada, AddendaInfo)
                                         Dim comprobanteEntradaBal As New BusinessLayer.CLS_ComprobanteBAL With {.ConnectionString = databaseConnectionBAL.GetConnectionString(databaseConnectionInfoList(0))}
                                         comprobanteEntradaBal.PrintAndSendByMail(comprobanteEntrada, True, True)
+                                        generado = True
                                     End If
 
-                                    Dim operacionBAL3 As New CLS_OperacionBAL With {.ConnectionString = databaseConnectionBAL.GetConnectionString(databaseConnectionInfoList(0))}
+                                    Dim operacionBAL3 As New CLS_OperacionBAL With {.ConnectionString = databaseConnectionBAL.GetConnectionString(databaseConnectionInfoList(1))}
                                     Dim operacionComprobanteSalida As CLS_OperacionInfo = operacionBAL3.GetOperacionByNumeroControl(serieFACControlSalida, Operacion)
                                     If Not operacionComprobanteSalida Is Nothing AndAlso operacionComprobanteSalida.Id > 0 Then
                                         operacionComprobanteSalida.InvoiceDate = fhaGreneraCFD
@@ -414,14 +415,17 @@ Partial Public Class xFEC500213
                                         Dim comprobanteSalida As CLS_ComprobanteInfo = operacionBAL3.CreateCfdWithLorvavexLibrary2(operacionComprobanteSalida)
                                         Dim comprobanteSalidaBal As New BusinessLayer.CLS_ComprobanteBAL With {.ConnectionString = databaseConnectionBAL.GetConnectionString(databaseConnectionInfoList(1))}
                                         comprobanteSalidaBal.PrintAndSendByMail(comprobanteSalida, True, True)
+                                        generado = True
                                         CType(TempGridCheckMarksSelection.GetSelectedRow(iSelectedRow), System.Data.DataRowView)("IsGenerated") = 1
                                     End If
 
-                                    ' This runs whether or not either matching operation was
+                                    ' This runs only when at least one matching operation was
                                     ' found, so the pre-invoice leaves the pending list after this
                                     ' pass.
-                                    Operacion.IsGenerated = True
-                                    operacionBAL.UpdateStatusGenerado(Operacion)
+                                    If generado Then
+                                        Operacion.IsGenerated = True
+                                        operacionBAL.UpdateStatusGenerado(Operacion)
+                                    End If
 
                                 Else
                                     ' The exception skips the rest of the loop. The Catch block
