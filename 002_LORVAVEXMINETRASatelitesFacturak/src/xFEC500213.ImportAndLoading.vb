@@ -171,10 +171,10 @@ Partial Public Class xFEC500213
                     sSql = String.Format("select nocontrol from {0} where extranumerico7 = {1}", BookInfo.HeaderTableName, num_doc)
                     ' ExecuteScalar yields Nothing when no header row is linked, and then only the
                     ' detail marker is stripped.
-                    Dim nocontrol As String = SqlHelper.ExecuteScalar(sSql, PROCNASA.[GLOBAL].CONFIG.SystemConnectionString, 300)
+                    Dim nocontrol As String = Convert.ToString(SqlHelper.ExecuteScalar(sSql, PROCNASA.[GLOBAL].CONFIG.SystemConnectionString, 300))
 
 
-                    If Not IsNothing(nocontrol) Then
+                    If Not String.IsNullOrEmpty(nocontrol) Then
                         ' A leading "X" is removed from both nocontrol and nodeorden. SQL
                         ' substring is 1-based, so start 2 drops one character ("X123" becomes
                         ' "123").
