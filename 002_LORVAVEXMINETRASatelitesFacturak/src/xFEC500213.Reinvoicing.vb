@@ -126,7 +126,7 @@ Partial Public Class xFEC500213
 
                     ' The global-invoice period comes from the current clock, not from the source
                     ' dates. For example, March gives "03".
-                    operation.MesesSAT = "0" + DateTime.Now.Month.ToString
+                    operation.MesesSAT = DateTime.Now.Month.ToString("00")
                     operation.AnioSAT = DateTime.Now.Year.ToString
                     operation.Receptor.RegimenFiscalReceptor = "616"
                     operation.ExportacionSAT = "01"
@@ -163,14 +163,16 @@ Partial Public Class xFEC500213
                     dtDetalle = PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sql, PROCNASA.GLOBAL.CONFIG.SystemConnectionString, 300)
                     ' Only the row with this IdDet is marked. Its ExtraNumericoDET10 gets the
                     ' prefix "99", e.g. 4512 becomes 994512.
-                    generalScript = String.Format("{3} Update {0} set extranumericoDET7 = {1}, extranumericoDET10 = '{4}' where IdDet = {2}", Book.DetailTableName, "#DOC#", id_detalle, generalScript, String.Format("99{0}", dtDetalle.Rows(0)("ExtraNumericoDET10")))
+                    If dtDetalle.Rows.Count > 0 Then
+                        generalScript = String.Format("{3} Update {0} set extranumericoDET7 = {1}, extranumericoDET10 = '{4}' where IdDet = {2}", Book.DetailTableName, "#DOC#", id_detalle, generalScript, String.Format("99{0}", dtDetalle.Rows(0)("ExtraNumericoDET10")))
+                    End If
                     ' With a single line, that line's ExtraNumericoDET10 becomes the order and
                     ' control number. With more lines it is carried into each line and into numdoc
                     ' instead.
                     If dtDetalle.Rows.Count = 1 Then
                         operation.NumeroOrden = dtDetalle.Rows(0)("ExtraNumericoDET10")
                         operation.NumeroControl = dtDetalle.Rows(0)("ExtraNumericoDET10")
-                    Else
+                    ElseIf dtDetalle.Rows.Count > 1 Then
                         ultimoFolio = dtDetalle.Rows(0)("ExtraNumericoDET10")
                         numdoc = dtDetalle.Rows(0)("ExtraNumericoDET10").ToString
                     End If
@@ -340,6 +342,7 @@ Partial Public Class xFEC500213
         'Creamos los objetos Conexion y Comando
         Dim Conn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=c:\;Extended Properties=Text;")
         Conn.Open()
+        Try
         Dim Cmd As New OleDbCommand("SELECT * FROM test.csv", Conn)
 
 
@@ -351,7 +354,9 @@ Partial Public Class xFEC500213
 
         DataAdapter.Fill(Ds, "Test")
 
+        Finally
         Conn.Close()
+        End Try
     End Sub
 
     Private Function GetCSVFileData(ByVal FileFolder As String, ByVal FileShortName As String) As DataTable
@@ -379,8 +384,9 @@ Partial Public Class xFEC500213
     Private Function GetCSVFileData(ByVal FullCSVFileName) As DataTable
         Dim resultDatatable As DataTable = Nothing
         Try
-            Dim tw As StreamReader
+            Dim tw As StreamReader = Nothing
             Dim s As String
+            Try
             ' The first line is read only to size the table. It is read again as data on the
             ' second pass.
             tw = File.OpenText(FullCSVFileName)
@@ -389,10 +395,9 @@ Partial Public Class xFEC500213
             Dim VecStr() As String = s.Split(",")
             Dim dt As New DataTable
             Dim c As Integer = 0
-            ' The loop runs up to Length inclusive, so there is one more column than the first
-            ' line has fields, e.g. 5 fields give 6 columns. A later line with more fields than
-            ' that throws.
-            For c = 0 To VecStr.Length
+            ' One column for each field of the first line, e.g. 5 fields give 5 columns. A later
+            ' line with more fields than that throws.
+            For c = 0 To VecStr.Length - 1
                 Dim dc As New DataColumn
                 dc.Caption = "Column" & c
                 dt.Columns.Add(dc)
@@ -415,6 +420,9 @@ Partial Public Class xFEC500213
             End While
             tw.Close()
             resultDatatable = dt
+            Finally
+                If tw IsNot Nothing Then tw.Close()
+            End Try
         Catch ex As Exception
             ' After the message, the function returns Nothing. An empty file also ends here,
             ' because ReadLine returns Nothing.
@@ -478,7 +486,7 @@ Partial Public Class xFEC500213
 
         ' Inside a parent the report opens as an MDI child. Otherwise it opens modally.
         If Not Me.Parent Is Nothing Then
-            FormCFDReport.MdiParent = Me.Parent
+            FormCFDReport.MdiParent = Me.MdiParent
             ' The serie is wrapped in single quotes, as the report's filter expects.
             FormCFDReport.ViewSeries = String.Format("'{0}'", Me.HamptomOnQConfigInfo.SerieBoletos)
             FormCFDReport.Show()
