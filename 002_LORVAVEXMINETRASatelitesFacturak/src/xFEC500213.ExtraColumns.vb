@@ -10,7 +10,7 @@ Partial Public Class xFEC500213
         ' With a parent the list opens as a non-modal MDI child; otherwise it opens as a modal
         ' dialog.
         If Not Me.Parent Is Nothing Then
-            Form.MdiParent = Me.Parent
+            Form.MdiParent = Me.Parent.FindForm()
             Form.ViewSeries = String.Format("'{0}'", Me.HamptomOnQConfigInfo.SerieBoletos)
             Form.Show()
         Else
@@ -46,7 +46,7 @@ Partial Public Class xFEC500213
                 Me.GridView1.Columns.Add(Column)
             Next
         Catch ex As Exception
-
+            DevExpress.XtraEditors.XtraMessageBox.Show(ex.Message)
         End Try
 
     End Sub
