@@ -83,6 +83,7 @@ Public Class CLS_Addenda
             Dim AddendaInfo As CLS_AddendaInfo = CLS_Addenda.SelectAddenda(ComprobanteInfo.ReceptorRfc, CStr(ComprobanteInfo.OperationType), CStr(0))
             If AddendaInfo IsNot Nothing Then
                 CLS_Addenda.PerformAddendaOperation(ComprobanteInfo, AddendaInfo)
+                Return True
             Else
                 MessageBox.Show(p.a(-2138056676), p.a(-2138056486), MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Return False
