@@ -139,7 +139,7 @@ Public Class CLS_ImportCFD
                                             If gInterfaseBetaConfig.AttachResultFile Then
 
                                                 Try
-                                                    Dim XAuthFile As String = row(ImportCFDXMLBAL.FieldsNames.UUID).ToString()
+                                                    Dim XAuthFile As String = rowTable(ImportCFDXMLBAL.FieldsNames.UUID).ToString()
                                                     Dim oXmlTable As DataTable = mCFDBuilder.GetXmlData(XAuthFile)
 
                                                     Dim oReportBal As New CLS_ReportBAL
@@ -342,6 +342,7 @@ Public Class CLS_ImportCFD
                 ' Obtener un Proveedor Segun su RFC
 
                 Dim supplier As New CLS_SupplierBAL
+                Dim RfcProcesados As New HashSet(Of String)
 
                 For Each drCFDITable As DataRow In ImportCFDXMLTable.Rows
 
@@ -352,6 +353,9 @@ Public Class CLS_ImportCFD
                     End If
 
                     Dim RfcEmisor As String = row(ImportCFDXMLBAL.FieldsNames.RfcEmisor).ToString.Trim
+                    If Not String.IsNullOrEmpty(RfcEmisor) AndAlso Not RfcProcesados.Add(RfcEmisor) Then
+                        Continue For
+                    End If
                     Dim ClaveEstablecimientoEmisor As String = row(ImportCFDXMLBAL.FieldsNames.CLAVE_ESTABLECIMIENTO_EMISOR).ToString.Trim
                     Dim RazonSocialEmisor As String = row(ImportCFDXMLBAL.FieldsNames.RAZONSOCIALEMISOR).ToString.Trim
                     Dim NombreComercialEmisor As String = row(ImportCFDXMLBAL.FieldsNames.NOMBRECOMERCIALEMISOR).ToString.Trim
@@ -417,15 +421,14 @@ Public Class CLS_ImportCFD
                                     For Each rowTable As DataRow In ImportCFDXMLTable.Rows
                                         If RfcEmisor = rowTable(ImportCFDXMLBAL.FieldsNames.RfcEmisor).ToString.Trim Then
 
-                                            Dim XAuthFile As String = row(ImportCFDXMLBAL.FieldsNames.UUID).ToString()
-                                            Dim oXmlTable As DataTable = mCFDBuilder.GetXmlData(XAuthFile)
-
                                             If gInterfaseBetaConfig Is Nothing Then _
                                                    gInterfaseBetaConfig = (New CLS_InterfaseBetaConfigBAL).LoadConfiguration()
 
                                             If gInterfaseBetaConfig.AttachResultFile Then
 
                                                 Try
+                                                    Dim XAuthFile As String = rowTable(ImportCFDXMLBAL.FieldsNames.UUID).ToString()
+                                                    Dim oXmlTable As DataTable = mCFDBuilder.GetXmlData(XAuthFile)
 
                                                     Dim oReportBal As New CLS_ReportBAL
                                                     Dim oReportInfo As CoreFoundation.eBook.EntityObjects.CLS_ReportInfo
