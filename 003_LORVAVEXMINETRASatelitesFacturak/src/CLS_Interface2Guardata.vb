@@ -66,6 +66,7 @@ Public Class CLS_Interface2Guardata
             For Each uuid As String In lstUUid
                 Dim cfdxml As String = uuid
                 Dim Comprobante As New CLS_ComprobanteInfo
+                bitacoraInfo = New CLS_BitacoraInfo
                 ' A new transaction per UUID. It is disposed in Finally whether the invoice
                 ' succeeds or fails.
                 Dim uDBAccess As New CLS_SqlCommandWithTransaction(ConnectionString)
@@ -334,8 +335,8 @@ Public Class CLS_Interface2Guardata
                     If uDBAccess IsNot Nothing Then
                         uDBAccess.RollBackTransaction()
                     End If
-                    ' Keyed by UUID. A UUID that fails twice in one list makes Add throw.
-                    ErrorsTable.Add(cfdxml, ex.Message)
+                    ' Keyed by UUID. A UUID that fails twice in one list keeps its latest message.
+                    ErrorsTable(cfdxml) = ex.Message
                     ' When no log event has been filled yet, a default "no action" entry with
                     ' today's date and no master ID is recorded.
                     If bitacoraInfo Is Nothing OrElse String.IsNullOrEmpty(bitacoraInfo.Evento) Then
@@ -415,15 +416,18 @@ Public Class CLS_Interface2Guardata
 
                         bitacoraInfo = New CLS_BitacoraInfo()
                         ' Each related document gets its own transaction.
+                        If uDBAccess IsNot Nothing Then
+                            uDBAccess.Dispose()
+                        End If
                         uDBAccess = New CLS_SqlCommandWithTransaction(GuardataonnectionString)
                         Dim NoDocRelacionado As Integer = oListDocs(i).OperacionId
 
                         Dim dtPagos As DataRow = RecibosComp.GetXMLByOperacionID(NoDocRelacionado)
 
-                        ' A missing row for any related document ends the whole method. The
-                        ' remaining documents in oListDocs are not processed.
+                        ' A related document with no payment row is skipped, and the
+                        ' remaining documents in oListDocs are still processed.
                         If dtPagos Is Nothing Then
-                            Return String.Empty
+                            Continue For
                         End If
 
                         Dim uuidRelacionadoComp As String = dtPagos("ComponenteUUID")
@@ -497,6 +501,7 @@ Public Class CLS_Interface2Guardata
                 bitacoraInfo.XML = "No se afecto el XML"
             End If
             bitacoraInfo.Message = ex.Message
+            bitacoraBL.Save(bitacoraInfo)
         Finally
             If uDBAccess IsNot Nothing Then
                 uDBAccess.Dispose()
@@ -529,6 +534,9 @@ Public Class CLS_Interface2Guardata
             Dim gMaestraBAL As New Business.CLS_gMaestraBAL
             Dim gMaestraInfo As CLS_gMaestraInfo
             bitacoraInfo = New CLS_BitacoraInfo()
+            If uDBAccess IsNot Nothing Then
+                uDBAccess.Dispose()
+            End If
             uDBAccess = New CLS_SqlCommandWithTransaction(GuardataonnectionString)
 
             ' An empty UUID does nothing and returns 0.
@@ -595,6 +603,7 @@ Public Class CLS_Interface2Guardata
                 bitacoraInfo.XML = "No se afecto el XML"
             End If
             bitacoraInfo.Message = ex.Message
+            bitacoraBL.Save(bitacoraInfo)
         Finally
             If uDBAccess IsNot Nothing Then
                 uDBAccess.Dispose()
@@ -619,6 +628,7 @@ Public Class CLS_Interface2Guardata
             For i As Integer = 0 To lstUUid.Length - 1
                 Dim cfdxml As String = lstUUid(i)
                 Dim Comprobante As New CLS_ComprobanteInfo
+                bitacoraInfo = New CLS_BitacoraInfo
                 Dim uDBAccess As New CLS_SqlCommandWithTransaction(ConnectionString)
                 Try
                     Comprobante = GetComprobanteInfo(Origen, cfdxml)
@@ -687,7 +697,7 @@ Public Class CLS_Interface2Guardata
                     End If
                 Catch ex As Exception
                     uDBAccess.RollBackTransaction()
-                    ErrorsTable.Add(cfdxml, ex.Message)
+                    ErrorsTable(cfdxml) = ex.Message
                     If bitacoraInfo Is Nothing OrElse String.IsNullOrEmpty(bitacoraInfo.Evento) Then
                         bitacoraInfo.Evento = "Ninguna acción realizada"
                         bitacoraInfo.FechaDeEvento = Now.Date
@@ -795,8 +805,13 @@ Public Class CLS_Interface2Guardata
                         splashScreenManager.SetWaitFormCaption("Actualizando Guardata")
                         splashScreenManager.SetWaitFormDescription($"Actualizando Cancelado {rowcount + 1} de {tablacancelados.Rows.Count}")
                         ' One UUID per call, so a thrown error is shown for that row and the loop
-                        ' continues. Errors returned in the error table are not shown.
-                        StartImportation(tablacancelados.Rows(rowcount)("UUID"), EbookServer, splashScreenManager, "Guardata", Contador)
+                        ' continues. Errors returned in the error table are shown as well.
+                        Dim erroresCancelados As Collections.Hashtable = StartImportation(tablacancelados.Rows(rowcount)("UUID"), EbookServer, splashScreenManager, "Guardata", Contador)
+                        If erroresCancelados IsNot Nothing Then
+                            For Each errorCancelado As Collections.DictionaryEntry In erroresCancelados
+                                System.Windows.Forms.MessageBox.Show($"{errorCancelado.Key}: {errorCancelado.Value}", "Importación", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                            Next
+                        End If
                     Catch ex As Exception
                         System.Windows.Forms.MessageBox.Show(ex.Message, "Importación", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                     End Try
