@@ -624,7 +624,7 @@ Public Class CLS_Invoices
                             Else
                                 MessageBox.Show("El " & ComprobanteInfo.FolioSeries & vbCrLf & "Folio No. " & ComprobanteInfo.FolioNumber & " ya se encuentra cancelado en el SAT revise en consultas para verificar que el estatus en el SAT.", "Consulta", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 id = .CancelaCFDIRetry(ComprobanteInfo, comboMotivoCancelacion, comboComprobante, False)
-                                If id > 0 Then
+                                If id <= 0 Then
                                     MessageBox.Show("No se logró marcar la factura como cancelada en la base de datos", "Cancelar Comprobante", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 End If
                             End If
@@ -652,8 +652,8 @@ Public Class CLS_Invoices
                     ' reaches the Return False below.
                     If a Then
                         Dim info As CLS_GeneralConfigInfo = New CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
-                        ' The success message appears only for configured versions 312, 314 or 32
-                        ' with a positive id. Otherwise the other message appears, and both cases
+                        ' For configured versions 312, 314 or 32 with a positive id the success
+                        ' message appears here. Otherwise it appears below, and both cases
                         ' return True.
                         If info.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.Ver_312 OrElse info.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.Ver_314 OrElse info.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.Ver_32 Then
                             If id > 0 Then
@@ -663,7 +663,7 @@ Public Class CLS_Invoices
                         End If
 
 
-                        MessageBox.Show("No se logró marcar la factura como cancelada en la base de datos", "Cancelar Comprobante", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        MessageBox.Show("Su comprobante fue enviado a cancelar ante el SAT exitosamente", "Cancelar Comprobante", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Return True
                     End If
                     Return False
@@ -1191,7 +1191,7 @@ Public Class CLS_Invoices
     ''' </summary>
     Public Function ExportPDF(ByVal TempGridCheckMarksSelection As GridCheckMarksSelection, ByVal CfdDirection As CLS_ComprobanteInfo.eCFDDirection) As Boolean
 
-        Dim rpt As ReportDocument
+        Dim rpt As ReportDocument = Nothing
         Dim options As DiskFileDestinationOptions
         Dim ComprobanteInfo As CLS_ComprobanteInfo
         Dim DireccionPdf As String
@@ -1335,6 +1335,11 @@ Public Class CLS_Invoices
         Catch ex As Exception
             MessageBox.Show(ex.Message)
             TempGridCheckMarksSelection.ClearSelection()
+        Finally
+            If rpt IsNot Nothing Then
+                rpt.Close()
+                rpt.Dispose()
+            End If
         End Try
     End Function
     ''' <summary>
@@ -1342,7 +1347,7 @@ Public Class CLS_Invoices
     ''' row's FolioSeries, and no missing values are saved.
     ''' </summary>
     Public Function ExportWord(ByVal TempGridCheckMarksSelection As GridCheckMarksSelection) As Boolean
-        Dim rpt As ReportDocument
+        Dim rpt As ReportDocument = Nothing
         Dim options As DiskFileDestinationOptions
         Dim DireccionWord As String
         Dim i As Integer
@@ -1415,8 +1420,8 @@ Public Class CLS_Invoices
 
                             Dim OutputFileName As String = String.Empty
                             ' The file name is the trimmed series followed by the folio number.
-                            ' Example: series "A" and folio 15 give "A15.pdf".
-                            OutputFileName = String.Format("{0}{1}.pdf", ComprobanteInfo.FolioSeries.ToString.Trim, ComprobanteInfo.FolioNumber.ToString.Trim)
+                            ' Example: series "A" and folio 15 give "A15.doc".
+                            OutputFileName = String.Format("{0}{1}.doc", ComprobanteInfo.FolioSeries.ToString.Trim, ComprobanteInfo.FolioNumber.ToString.Trim)
 
                             options = New DiskFileDestinationOptions()
                             options.DiskFileName = String.Format("{0}{1}", DireccionWord, OutputFileName)
@@ -1452,6 +1457,11 @@ Public Class CLS_Invoices
         Catch ex As Exception
             MessageBox.Show(ex.Message)
             TempGridCheckMarksSelection.ClearSelection()
+        Finally
+            If rpt IsNot Nothing Then
+                rpt.Close()
+                rpt.Dispose()
+            End If
         End Try
     End Function
     ''' <summary>
@@ -1459,7 +1469,7 @@ Public Class CLS_Invoices
     ''' which applies to every invoice.
     ''' </summary>
     Public Function PrintPDF(ByVal TempGridCheckMarksSelection As GridCheckMarksSelection) As Boolean
-        Dim rpt As ReportDocument
+        Dim rpt As ReportDocument = Nothing
         Dim options As DiskFileDestinationOptions
         Dim i As Integer
         Dim FolioSeries As String
@@ -1578,6 +1588,11 @@ Public Class CLS_Invoices
         Catch ex As Exception
             MessageBox.Show("Error al Imprimir PDF " & ex.Message)
             TempGridCheckMarksSelection.ClearSelection()
+        Finally
+            If rpt IsNot Nothing Then
+                rpt.Close()
+                rpt.Dispose()
+            End If
         End Try
     End Function
 
@@ -1652,6 +1667,7 @@ Public Class CLS_Invoices
     End Function
     Public Function ValidarContraElSAT(ByVal IdComprobantesRecibidos As String) As Boolean
         Dim IdValidar() As String
+        Dim vigentes As Integer = 0
         Dim canceladosSAT As Integer = 0
         Dim canceladosSolo As Integer = 0
         Dim depurados As Integer = 0
@@ -1708,16 +1724,16 @@ Public Class CLS_Invoices
                             CFDStatus = ComProvayBAL.EstatusAnteSAT(ComprobanteInfo.EmisorRFC, ComprobanteInfo.ReceptorRfc, Convert.ToDouble(total), ComprobanteInfo.UUID)
 
                             ' The comparisons are case-sensitive. "Vigente" keeps vigente True.
-                            ' Lowercase "vigente" sets it False, and the invoice is then marked
+                            ' "Cancelado" sets it False, and the invoice is then marked
                             ' cancelled locally and at the SAT. Any other reply, including an
                             ' empty one, goes to depurados and nothing is saved.
-                            If CFDStatus = "Vigente" Or CFDStatus = "vigente" Then
+                            If CFDStatus = "Vigente" Or CFDStatus = "Cancelado" Then
                                 cancelado_depurado = True
                                 If CFDStatus = "Vigente" Then
                                     vigente = True
                                 End If
 
-                                If CFDStatus = "vigente" Then
+                                If CFDStatus = "Cancelado" Then
                                     vigente = False
                                 End If
                                 ComprobanteInfo.EstatusSAT = CFDStatus
@@ -1740,6 +1756,7 @@ Public Class CLS_Invoices
                                     ComprobanteInfo.IsCancelled = True
                                     ComprobanteInfo.isCancelledSAT = True ''CANCELA LA FACTURA EN EL SAT
                                 Else
+                                    vigentes = vigentes + 1
                                     ComprobanteInfo.IsCancelled = False
                                     ComprobanteInfo.isCancelledSAT = False
                                 End If
@@ -1770,8 +1787,8 @@ Public Class CLS_Invoices
                 MessageBox.Show("Los documentos seleccionados han sido validados respecto del SAT." & vbNewLine + vbNewLine & _
                                 "Documentos en el SAT Cancelados: " + canceladosSAT.ToString & vbNewLine + vbNewLine & _
                                 "Documentos solo Cancelados: " + (canceladosSolo).ToString & vbNewLine + vbNewLine & _
-                                "Documentos Vigentes: " + depurados.ToString & vbNewLine + vbNewLine & _
-                                "Documentos Procesados: " + canceladosSAT.ToString, _
+                                "Documentos Vigentes: " + vigentes.ToString & vbNewLine + vbNewLine & _
+                                "Documentos Procesados: " + (canceladosSAT + vigentes + depurados).ToString, _
                                 "Proceso Concluido", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
 
@@ -1835,13 +1852,13 @@ Public Class CLS_Invoices
                             ' Other status texts, including "No encontrado", leave vigente True.
                             ' The invoice is then saved as not cancelled, with EstatusSAT "No
                             ' encontrado en el SAT", and depurados never increases in this method.
-                            If CFDStatus = "Vigente" Or CFDStatus = "vigente" Then
+                            If CFDStatus = "Vigente" Or CFDStatus = "Cancelado" Then
 
                                 If CFDStatus = "Vigente" Then
                                     vigente = True
                                 End If
 
-                                If CFDStatus = "vigente" Then
+                                If CFDStatus = "Cancelado" Then
                                     vigente = False
                                 End If
                                 ComprobanteInfo.EstatusSAT = CFDStatus
@@ -1968,12 +1985,12 @@ Public Class CLS_Invoices
                 CFDStatus = "No encontrado en el SAT"
             End If
 
-            ' Only lowercase "vigente" clears Validado. "Vigente", "No encontrado en el SAT" and
+            ' Only "Cancelado" clears Validado. "Vigente", "No encontrado en el SAT" and
             ' any other text all save the invoice as not cancelled.
             If CFDStatus = "Vigente" Then
                 Validado = True
             End If
-            If CFDStatus = "vigente" Then
+            If CFDStatus = "Cancelado" Then
                 Validado = False
             End If
 
