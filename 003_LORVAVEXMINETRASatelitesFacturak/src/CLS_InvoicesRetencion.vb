@@ -11,7 +11,7 @@ Public Class CLS_InvoicesRetencion
         If MessageBox.Show("Se generaron los siguientes documento(s)" & vbCr & vbCr &
                             "Desea exportar a PDF?", String.Empty, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
             Dim fbd As New FolderBrowserDialog
-            fbd.ShowDialog()
+            If fbd.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
             Dim sPath As String = fbd.SelectedPath
 
@@ -71,7 +71,7 @@ Public Class CLS_InvoicesRetencion
         If MessageBox.Show("Se generaron los siguientes documento(s)" & vbCr & vbCr &
                             "Desea exportar a XML?", String.Empty, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
             Dim fbd As New FolderBrowserDialog
-            fbd.ShowDialog()
+            If fbd.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
             Dim sPath As String = fbd.SelectedPath
 
