@@ -45,6 +45,7 @@ Public Class CLS_Prompt
 
         Dim result As DialogResult = promptForm.ShowDialog()
         value = inputBox.Text
+        promptForm.Dispose()
         Return result
     End Function
 End Class
