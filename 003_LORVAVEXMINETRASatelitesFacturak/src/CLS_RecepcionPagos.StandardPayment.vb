@@ -338,6 +338,7 @@ Partial Public Class CLS_RecepcionPagos
                                                                     Nothing)
 
                         End If
+                        If Cfd Is Nothing Then Throw New Exception("La versión de CFD configurada no genera el complemento de pago, Acción Cancelada")
 
 
 
@@ -397,6 +398,7 @@ Partial Public Class CLS_RecepcionPagos
                             If Not String.IsNullOrEmpty(OperacionPago.cxcFolioPoliza) Then
                                 opbal.UpdateFolioPolizaCXC(OperacionPago, False)
                             End If
+                        End If
                             'Envio de pago
                             If SeEnviaAlGenerar Then
                                 Dim CorreosElectronicos As String = String.Empty
@@ -415,10 +417,9 @@ Partial Public Class CLS_RecepcionPagos
                             End If
 
                             ' Despite its name, bError carries the success result. It becomes True
-                            ' only here, inside the automatic-posting branch; every other path
+                            ' only here, once the payment is saved; every other path
                             ' returns False.
                             bError = True
-                        End If
                     Else
                         Throw New Exception("Proceso Cancelado por el usuario")
                     End If
