@@ -122,9 +122,9 @@ Partial Public Class CLS_RecepcionPagos
                         ' from the first invoice's currency.
                         _documento.TipoCambioDR = IIf(OperacionList(0).Moneda <> Operacion.Moneda, Operacion.Paridad, String.Empty)
                         _documento.MetodoDePagoDR = Operacion.MetodoPago
-                        ' Empty when the invoice has no earlier payments; otherwise it holds
-                        ' the sequence number.
-                        _documento.NumParcialidad = IIf(secuencia = 0, IIf(Not Operacion.MetodoPago = "PPD", "", String.Empty), secuencia.ToString())
+                        ' With no earlier payments it is 1 for PPD invoices and empty for the
+                        ' rest; otherwise it holds the sequence number.
+                        _documento.NumParcialidad = IIf(secuencia = 0, IIf(Not Operacion.MetodoPago = "PPD", "", "1"), secuencia.ToString())
                         ' With no ledger balance, the invoice total is the previous balance.
                         ' Either value is rounded to the currency's decimals.
                         _documento.ImpSaldoAnt = Math.Round(IIf(dSaldoPrevio = 0, Operacion.TotalImporte, dSaldoPrevio), iDecimales)
@@ -180,6 +180,9 @@ Partial Public Class CLS_RecepcionPagos
 
                         SplashScreenManager1.SetWaitFormDescription("Generando pago(s), Creando CFDI Pago. Espere un momento porfavor")
                         Dim cfdiPagoCreado = EntidadBC.CreateCfdWithLorvavexLibrary2(OperacionPago, EntidadBC.ConvertPagotoCFDPago(PagoList), Nothing, Nothing)
+                        If (cfdiPagoCreado Is Nothing) Then
+                            Throw New Exception("No se pudo crear el CFDI del pago.")
+                        End If
 
                         SplashScreenManager1.SetWaitFormDescription("Generando pago(s), Guardando pago. Espere un momento porfavor")
 
