@@ -293,6 +293,9 @@ Partial Public Class CLS_RecepcionPagos
                             SplashScreenManager1.SetWaitFormDescription("Configurando CDFI CON NASALIB.exe 2")
                         End If
                         Dim PagoCfd As CLS_ComprobanteInfo = DocumentoRelBal.CreateCfdWithLorvavexLibrary2(OperacionPago, DocumentoRelBal.ConvertPagotoCFDPago(ComplementoList), Nothing, Nothing)
+                        If PagoCfd Is Nothing Then
+                            Throw New Exception("No se pudo crear el CFDI del pago.")
+                        End If
 
                         If Not OmitirSplash Then
                             SplashScreenManager1.SetWaitFormDescription("Guardando Recepcion de pago")
@@ -341,6 +344,11 @@ Partial Public Class CLS_RecepcionPagos
                             OperacionBAL.UpdateFolioPolizaCXC(OperacionPago, False)
                         End If
                         Complete = True
+                        If Not OmitirSplash Then
+                            If SplashScreenManager1.IsSplashFormVisible Then
+                                SplashScreenManager1.CloseWaitForm()
+                            End If
+                        End If
                         'Finalizar Recepcion de pago
                     End If
 
@@ -350,6 +358,9 @@ Partial Public Class CLS_RecepcionPagos
             End Using
 
         Catch ex As Exception
+            If Not OmitirSplash AndAlso SplashScreenManager1 IsNot Nothing AndAlso SplashScreenManager1.IsSplashFormVisible Then
+                SplashScreenManager1.CloseWaitForm()
+            End If
             MessageBox.Show(String.Format("No se pudo contabilizar el pago." & vbCrLf & "{0}", ex.Message), String.Empty, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
         Return Complete
