@@ -90,6 +90,7 @@ Partial Public Class CLS_RecepcionPagos
                     Dim parcialidad As Integer = 0
                     Dim SaldoAnt As Double = 0
                     Dim ImpSaldoAnt As Double = 0
+                    saldoAntProp = 0
                     Dim enableNote As Boolean = False
                     Dim comprobanteNotacredito As New CLS_ComprobanteBAL
 
@@ -136,9 +137,9 @@ Partial Public Class CLS_RecepcionPagos
                         SaldoAnt = DoctosPagados.Last.ImpSaldoInsoluto
                         ImpSaldoAnt = IIf(DoctosPagados.Last.ImpPagado > DoctosPagados.Last.ImpSaldoInsoluto, DoctosPagados.Last.ImpSaldoInsoluto, DoctosPagados.Last.ImpPagado)
 
-                        ' saldoAntProp is declared before the loop and is never reset for each
-                        ' invoice. An invoice with no earlier payments keeps the tip balance left
-                        ' by the invoice before it.
+                        ' saldoAntProp is declared before the loop and is reset for each
+                        ' invoice. An invoice with no earlier payments starts with no tip balance
+                        ' from the invoice before it.
                         saldoAntProp = DoctosPagados.Last.PropinaInsoluto
                         Dim ImpSaldoAntProp As Double = IIf(DoctosPagados.Last.PropinaPagada > DoctosPagados.Last.PropinaInsoluto, DoctosPagados.Last.PropinaInsoluto, DoctosPagados.Last.PropinaPagada)
 
@@ -213,7 +214,7 @@ Partial Public Class CLS_RecepcionPagos
                         Documents.PropinaAnt = Math.Round(Convert.ToDecimal(Documents.PropinaAnt), Decimales)
                     End If
 
-                    Documents.ImpPagado = IIf(OperacionPoliza.MetodoPago <> "98", "Es necesario actualizar la razón social del cliente porque no esta registrado como este cliente en Oasis.", Documents.ImpSaldoAnt)
+                    Documents.ImpPagado = Documents.ImpSaldoAnt
                     ' The remaining balance is the previous balance minus the amount paid, so a
                     ' full payment leaves 0.
                     Documents.ImpSaldoInsoluto = Math.Round((Convert.ToDecimal(Documents.ImpSaldoAnt) - Convert.ToDecimal(Documents.ImpPagado)), Decimales)
@@ -222,12 +223,12 @@ Partial Public Class CLS_RecepcionPagos
                     If saldoAntProp = 0 And enableNote Then
                         ' With earlier payments and no tip balance left, PropinaPagada is read
                         ' before PropinaAnt is cleared, so it still gets the prior tip amount.
-                        Documents.PropinaPagada = IIf(OperacionPoliza.MetodoPago <> "98", "Es necesario actualizar la razón social del cliente porque no esta registrado como este cliente en Oasis.", Documents.PropinaAnt)
+                        Documents.PropinaPagada = Documents.PropinaAnt
                         Documents.PropinaInsoluto = 0
                         Documents.GranTotal = 0
                         Documents.PropinaAnt = 0
                     Else
-                        Documents.PropinaPagada = IIf(OperacionPoliza.MetodoPago <> "98", "Es necesario actualizar la razón social del cliente porque no esta registrado como este cliente en Oasis.", Documents.PropinaAnt)
+                        Documents.PropinaPagada = Documents.PropinaAnt
                         ' Example: a tip of 50.00 paid in full leaves 0.00 pending.
                         Documents.PropinaInsoluto = Math.Round((Convert.ToDecimal(Documents.PropinaAnt) - Convert.ToDecimal(Documents.PropinaPagada)), Decimales)
                         Documents.GranTotal = 0
@@ -329,6 +330,10 @@ Partial Public Class CLS_RecepcionPagos
 
                     If gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDv40 Then
                         CfdPago = RecepcionPagosBAL.CreateCfdWithLorvavexLibrary2(OperacionPago, RecepcionPagosBAL.ConvertPagotoCFDPago40(Pagos), Addenda, Nothing)
+                    End If
+
+                    If CfdPago Is Nothing Then
+                        Throw New Exception("No se pudo generar el CFDI del complemento de pago.")
                     End If
 
 
