@@ -326,6 +326,10 @@ Partial Public Class CLS_RecepcionPagos
                             cfdi = v_CLS_RecepcionPagosBAL.CreateCfdWithLorvavexLibrary2(OperacionPago, v_CLS_RecepcionPagosBAL.ConvertPagotoCFDPago40(PagoList), objAdd, Nothing)
                         End If
 
+                        If cfdi Is Nothing Then
+                            Throw New Exception("No se pudo crear el comprobante fiscal de pago.")
+                        End If
+
                         SplashScreenManager1.SetWaitFormDescription("Guardando el comprobante de pago.")
                         FormFEC1120110.Pago.OperacionId = OperacionPago.Id
                         PagoList(0).Id = v_CLS_RecepcionPagosBAL.Save(PagoList)
