@@ -103,7 +103,7 @@ Partial Public Class CLS_RecepcionPagos
                             doc.ImpSaldoAnt = Math.Round(If(String.Compare(op.Moneda, "MXN", True) <> 0 AndAlso op.Paridad > 0, Convert.ToDecimal(doc.ImpSaldoAnt) / op.Paridad, Convert.ToDecimal(doc.ImpSaldoAnt)), Decimales)
                             ' For PPD invoices the full previous balance is paid, so the remaining
                             ' balance on the next line comes out as zero.
-                            doc.ImpPagado = IIf(op.MetodoPago <> "PPD", "N/A", doc.ImpSaldoAnt)
+                            doc.ImpPagado = IIf(op.MetodoPago <> "PPD", 0, doc.ImpSaldoAnt)
                             doc.ImpSaldoInsoluto = Math.Round(Decimal.Subtract(Convert.ToDecimal(doc.ImpSaldoAnt), Convert.ToDecimal(doc.ImpPagado)), Decimales)
 
                             ''gGeneralConfig.TipoPagoClientes devuele 0 si es clientes normales
@@ -126,7 +126,7 @@ Partial Public Class CLS_RecepcionPagos
 
                     frx.SetDocuments(dats)
                     frx.Pago.Id = 0 ''Nuevo Comprobante
-                    frx.Pago.FechaPago = Date.Now.ToString("FORMATO_FECHA_PAGO")
+                    frx.Pago.FechaPago = Date.Now.ToString("yyyy-MM-dd'T'HH:mm:ss")
                     frx.Pago.FormaDePagoP = OperacionList(0).FormaPago
 
                     frx.Pago.MonedaP = OperacionList(0).Moneda
