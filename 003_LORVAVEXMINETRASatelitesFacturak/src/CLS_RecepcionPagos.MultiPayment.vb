@@ -162,9 +162,8 @@ Partial Public Class CLS_RecepcionPagos
                   DoctoRel.TipoCambioDR = IIf(OperacionList(0).Moneda <> oper.Moneda, oper.Paridad, String.Empty)
                   DoctoRel.TipoCambioFactura = oper.Paridad
                   DoctoRel.MetodoDePagoDR = oper.MetodoPago
-                  ' Both inner branches give an empty text, so a zero count always leaves
-                  ' NumParcialidad blank.
-                  DoctoRel.NumParcialidad = IIf(numParcialidad = 0, IIf(oper.MetodoPago <> "PPD", "", String.Empty), numParcialidad.ToString)
+                  ' With a zero count it is 1 for PPD documents and blank for the rest.
+                  DoctoRel.NumParcialidad = IIf(numParcialidad = 0, IIf(oper.MetodoPago <> "PPD", "", "1"), numParcialidad.ToString)
                   ' A zero ledger balance falls back to the document total. A foreign currency
                   ' with Paridad above 0 is divided by it. For example, 2000 / 20.00 gives 100.00
                   ' at 2 decimals.
@@ -177,7 +176,7 @@ Partial Public Class CLS_RecepcionPagos
                   ' For PPD the whole previous balance counts as paid, so ImpSaldoInsoluto comes
                   ' out 0.
                   DoctoRel.ImpPagado = IIf(oper.MetodoPago <> "PPD", "", DoctoRel.ImpSaldoAnt)
-                  DoctoRel.ImpSaldoInsoluto = Math.Round(Convert.ToDecimal(DoctoRel.ImpSaldoAnt) - Convert.ToDecimal(DoctoRel.ImpPagado), n_Decimales)
+                  DoctoRel.ImpSaldoInsoluto = Math.Round(Convert.ToDecimal(DoctoRel.ImpSaldoAnt) - If(String.IsNullOrEmpty(DoctoRel.ImpPagado), 0D, Convert.ToDecimal(DoctoRel.ImpPagado)), n_Decimales)
 
                   DoctoRelList.Add(DoctoRel)
                   If Not String.IsNullOrEmpty(DoctoRel.ImpSaldoAnt) Then
@@ -193,7 +192,7 @@ Partial Public Class CLS_RecepcionPagos
                 DoctoRel.TipoCambioDR = IIf(OperacionList(0).Moneda <> oper.Moneda, oper.Paridad, "")
                 DoctoRel.TipoCambioFactura = oper.Paridad
                 DoctoRel.MetodoDePagoDR = oper.MetodoPago
-                DoctoRel.NumParcialidad = IIf(numParcialidad = 0, IIf(oper.MetodoPago <> "PPD", "", String.Empty), numParcialidad.ToString)
+                DoctoRel.NumParcialidad = IIf(numParcialidad = 0, IIf(oper.MetodoPago <> "PPD", "", "1"), numParcialidad.ToString)
                 DoctoRel.ImpSaldoAnt = IIf(ImpSaldoAnt = 0, oper.TotalImporte, ImpSaldoAnt)
                 If String.Compare(oper.Moneda, "MXN", True) <> 0 AndAlso oper.Paridad > 0 Then
                   DoctoRel.ImpSaldoAnt = Math.Round((Convert.ToDecimal(DoctoRel.ImpSaldoAnt) / oper.Paridad), n_Decimales)
@@ -201,7 +200,7 @@ Partial Public Class CLS_RecepcionPagos
                   DoctoRel.ImpSaldoAnt = Math.Round(Convert.ToDecimal(DoctoRel.ImpSaldoAnt), n_Decimales)
                 End If
                 DoctoRel.ImpPagado = IIf(oper.MetodoPago <> "PPD", "", DoctoRel.ImpSaldoAnt)
-                DoctoRel.ImpSaldoInsoluto = Math.Round(Convert.ToDecimal(DoctoRel.ImpSaldoAnt) - Convert.ToDecimal(DoctoRel.ImpPagado), n_Decimales)
+                DoctoRel.ImpSaldoInsoluto = Math.Round(Convert.ToDecimal(DoctoRel.ImpSaldoAnt) - If(String.IsNullOrEmpty(DoctoRel.ImpPagado), 0D, Convert.ToDecimal(DoctoRel.ImpPagado)), n_Decimales)
                 DoctoRelList.Add(DoctoRel)
                 If Not String.IsNullOrEmpty(DoctoRel.ImpSaldoAnt) Then
                   ImpSaldoAntList.Add(DoctoRel.ImpSaldoAnt)
