@@ -62,8 +62,8 @@ Partial Public Class CLS_RecepcionPagos
                .LciCtaOrdenante.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                .LciRfcEmisorCtaBen.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
 
-               ' These are declared once for the whole list, so a value found for one invoice
-               ' stays in effect for later invoices that have no matching documents.
+               ' These are declared once for the whole list and reset for each invoice, so a
+               ' value found for one invoice does not carry over to later invoices.
                Dim iNumParcialidad As Integer = 0
                Dim dImpPag As Double = 0
 
@@ -86,6 +86,8 @@ Partial Public Class CLS_RecepcionPagos
                      Dim docRelacionado As New EntityObjects.Complementos.CLS_DoctoRelacionado
                      Dim operaciones As New List(Of EntityObjects.Complementos.CLS_DoctoRelacionado)
                      Dim SaldoFact As Double = 0
+                     iNumParcialidad = 0
+                     dImpPag = 0
                      ' obtener el total pagos
                      operaciones = bs.GetDocumentsByUUID(Operacion.UUID)
                      If operaciones IsNot Nothing Then
@@ -162,7 +164,7 @@ Partial Public Class CLS_RecepcionPagos
 
                      ' For PPD invoices the paid amount equals the previous balance, so the
                      ' remaining balance below comes out as 0.
-                     docRelacionado.ImpPagado = IIf(Operacion.MetodoPago <> "PPD", If(dImpPag > 0, dImpPag, "pendiente"), docRelacionado.ImpSaldoAnt)
+                     docRelacionado.ImpPagado = IIf(Operacion.MetodoPago <> "PPD", If(dImpPag > 0, dImpPag, Convert.ToDouble(docRelacionado.ImpSaldoAnt)), docRelacionado.ImpSaldoAnt)
 
                      ' Example: 580.00 - 580.00 = 0.00, rounded to the currency's decimals.
                      docRelacionado.ImpSaldoInsoluto = Math.Round(Convert.ToDecimal(docRelacionado.ImpSaldoAnt) - Convert.ToDecimal(docRelacionado.ImpPagado), decimales)
