@@ -85,6 +85,8 @@ Public Class CTRL_GeneralAgrupaciones
             ' Don't display the legend for simple charts such as the Pie chart.
             If Not (TypeOf chartcontrol1.SeriesTemplate.View Is SimpleDiagramSeriesViewBase) Then
                 chartcontrol1.Legend.Visible = True
+            Else
+                chartcontrol1.Legend.Visible = False
             End If
 
             ' Enable scrolling/zooming/rotation for the 3D diagram.
@@ -165,7 +167,7 @@ Public Class CTRL_GeneralAgrupaciones
         ByVal e As PivotCellDisplayTextEventArgs) _
         Handles PivotGridControl1.CustomCellDisplayText
         Try
-            If e.DataField.Caption = "Total" OrElse String.Compare(e.DataField.Caption, "Cantidad", True) = 0 OrElse String.Compare(e.DataField.Caption, "Numero", True) = 0 Then
+            If e.DataField.Caption = "Total" OrElse String.Compare(e.DataField.Caption, "Cantidad", True) = 0 OrElse String.Compare(e.DataField.Caption, "Numero", True) = 0 OrElse e.DataField.Caption = "Beca/Subsidio %" Then
                 Dim nfi As System.Globalization.NumberFormatInfo
                 nfi = System.Globalization.CultureInfo.CreateSpecificCulture("es-MX").NumberFormat()
 
