@@ -267,6 +267,7 @@ Public Class CTRL_MultiCompany
         ConfigInfo.ProjectsConfigList.Add(New CLS_MultiCompanyConfigInfo.ProjectConfigInfo() With
                                           {.Code = Me.TextEditNombre.Text.Trim, .RFC = TextEditProject.Text.Trim, .ProjectId = CInt(Me.TextEditNombre.Text.Trim)}
                                           )
+        Me.GridControl1.RefreshDataSource()
         CancelCData()
       Catch ex As Exception
         MessageBox.Show($"No se pudo agregar el proyecto. Ocurrió la excepión {ex.Message}", "eFacturas", MessageBoxButtons.OK, MessageBoxIcon.Information)
