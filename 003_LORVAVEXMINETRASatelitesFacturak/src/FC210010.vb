@@ -220,7 +220,7 @@ Public Class FC210010
                 ' SQL literal intact.
                 If bllUserSerie.GetUserSerie(HeaderTableName).Count > 0 Then
                     tblSeries = bllUserSerie.GetUserSerieAsDataTable( _
-                        "SELECT Id, Descripcion FROM viewSeries WHERE IdSerie IN (SELECT IdSerie FROM tblUserSeries WHERE Usuario = '" & Replace(gUsuario.Login, "'", "''") & "')")
+                        "SELECT * FROM viewSeries WHERE IdSerie IN (SELECT IdSerie FROM tblUserSeries WHERE Usuario = '" & Replace(gUsuario.Login, "'", "''") & "')")
                 End If
             End If
 
