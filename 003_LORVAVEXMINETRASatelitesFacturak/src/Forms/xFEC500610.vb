@@ -90,8 +90,12 @@ Public Class xFEC500610
                     For i = 0 To (m_oGridCheckMarksSelection.SelectedCount - 1)
                         aRow = CType(m_oGridCheckMarksSelection.GetSelectedRow(i), DataRowView).Row
                         ' DifImporteTotal exists only after Buscar has run. A receipt with no
-                        ' matching Doc_Enc rows holds DBNull here. The cast then throws outside
-                        ' the per-row Try, which ends the whole batch in the outer Catch.
+                        ' matching Doc_Enc rows holds DBNull here. It is listed among the errors
+                        ' and skipped, so the rest of the batch goes on.
+                        If IsDBNull(aRow("DifImporteTotal")) Then
+                            strMessage &= String.Format("Id: {0} ({1})" + vbNewLine, aRow("IdCliente"), "DifImporteTotal")
+                            Continue For
+                        End If
                         dblSubTotal = aRow("DifImporteTotal")
 
                         'Crear Operación
@@ -172,7 +176,7 @@ Public Class xFEC500610
                                     ' The due date comes from the "A Hasta" date editor, written
                                     ' as yyyy-MM-dd.
                                     SqlHelper.ExecuteNonQuery(String.Format("Update Doc_Enc Set FechaVto='{0}' Where NumDocto={1}",
-                                                         Format(VersionBarEditItem1.EditValue, "yyyy-MM-dd"), iId),
+                                                         Format(VersionBarEditItem1.EditValue, "yyyy-MM-dd"), aRow(0)),
                                                          LORVAVEX.EVRERA.GLOBAL.CONFIG.SystemConnectionString)
 
                                     intCant += 1
@@ -198,7 +202,7 @@ Public Class xFEC500610
 
                     'Limpiar Seleccion 
                     m_oGridCheckMarksSelection.ClearSelection()
-                    BuscarBarButtonItem1.PerformClick()
+                    Buscar()
                 Else
                     MessageBox.Show("Debe seleccionar los documentos a importar.")
                 End If
@@ -305,7 +309,7 @@ Public Class xFEC500610
             End If
 
         Catch ex As Exception
-            MessageBox.Show(String.Format("Error al Leer Sucursales: ", ex.Message))
+            MessageBox.Show(String.Format("Error al Leer Sucursales: {0}", ex.Message))
         End Try
     End Sub
 
