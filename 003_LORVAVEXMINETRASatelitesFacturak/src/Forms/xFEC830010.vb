@@ -41,7 +41,7 @@ Public Class xFEC830010
             Else
                 If String.IsNullOrEmpty(TextEdit2.Text.Trim) Then
                     Throw New Exception("Datos Incompletos: Se debe escribir el Folio Fiscal del Sustituto")
-                ElseIf Not Regex.IsMatch(TextEdit2.Text.Trim, "[0-9A-Fa-f]{8}-([0-9A-Fa-f]{4}-){3}[0-9A-Fa-f]{12}") Then
+                ElseIf Not Regex.IsMatch(TextEdit2.Text.Trim, "^[0-9A-Fa-f]{8}-([0-9A-Fa-f]{4}-){3}[0-9A-Fa-f]{12}$") Then
                     Throw New Exception("Tipo de Caracteres Incorrectos: Teclee Solo Numeros y Letras de la A-F")
                 Else
                     Return True
