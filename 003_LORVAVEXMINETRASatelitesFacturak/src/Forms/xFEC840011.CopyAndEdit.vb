@@ -228,7 +228,7 @@ Namespace Forms
                                                                     bookDocument.dtEnc.Rows(0)("FechaAVigencia") = fechaAvigencia.AddMonths(1)
 
                                                                 Case "1"
-                                                                    bookDocument.dtEnc.Rows(0)("FechaAVigencia") = fechaAvigencia.AddYears(1)
+                                                                    bookDocument.dtEnc.Rows(0)("FechaAVigencia") = fechaAvigencia.AddMonths(2)
 
                                                                 Case "2"
                                                                     bookDocument.dtEnc.Rows(0)("FechaAVigencia") = DBNull.Value
