@@ -178,7 +178,7 @@ Partial Class xFEC840011
         Me.BandedGridView1.GridControl = Me.GridControl1
         Me.BandedGridView1.GroupPanelText = "Drag a column header here to fill the Filter in this form and view the concentra" & _
     "te"
-        Me.BandedGridView1.GroupSummary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Sum, "MontoFactura", Me.BandedGridColumn5, "{0:n2}"), New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Sum, "ImpuestoFactura", Me.BandedGridColumn6, "{0:n2}"), New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Sum, "RetencionFactura", Me.BandedGridColumn7, "{0:n2}"), New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Sum, "FolioFactura", Me.BandedGridColumn4, "{0}")})
+        Me.BandedGridView1.GroupSummary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Sum, "MontoFactura", Me.BandedGridColumn5, "{0:n2}"), New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Sum, "ImpuestoFactura", Me.BandedGridColumn6, "{0:n2}"), New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Sum, "RetencionFactura", Me.BandedGridColumn7, "{0:n2}"), New DevExpress.XtraGrid.GridGroupSummaryItem(DevExpress.Data.SummaryItemType.Count, "FolioFactura", Me.BandedGridColumn4, "{0}")})
         Me.BandedGridView1.Name = "BandedGridView1"
         Me.BandedGridView1.OptionsView.ShowFooter = True
         '
