@@ -509,7 +509,7 @@ Namespace Forms
                     Dim htable = book.GetBook(CLS_FacturasFijasBAL.BookName).HeaderTableName
 
                     'Obtenemos los datos necesarios para el documento
-                    _BookDataset.HeaderTable = oBAL.GetFacturasFijas(String.Format("SELECT * FROM {0} O WHERE O.RFC = '{1}' AND (O.Status ='P-Pagado' OR O.Status = 'NR-No Renovar' OR O.Status = 'T-Trimestral' OR O.Status = 'S-Semestral' OR O.Status = 'A-1-Año') ", htable, RFC.Replace("'", "''")))
+                    _BookDataset.HeaderTable = oBAL.GetFacturasFijas(String.Format("SELECT * FROM {0} O WHERE O.RFC = '{1}' AND (O.Status ='P-Pagado' OR O.Status = 'NR-No Renovar' OR O.Status = 'T-Trimestral' OR O.Status = 'S-Semestral' OR O.Status = 'A-1 Año') ", htable, RFC.Replace("'", "''")))
                 Else
                     _BookDataset.HeaderTable = oBAL.GetFacturasFijas(Nothing)
                 End If
