@@ -214,6 +214,7 @@ Namespace Forms
                 If Not String.IsNullOrWhiteSpace(txtFacFija.EditValue) Then
                     If MessageBox.Show("¿Está seguro de reemplazar las Facturas Fijas seleccionadas?", "Confirmar", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                         gdcMaster.ShowWaitForm()
+                        Try
                         gdcMaster.SetWaitFormCaption("Operación en proceso...")
                         gdcMaster.SetWaitFormDescription("Guardando datos")
                         Dim _Doc As New CLS_Book()
@@ -233,6 +234,9 @@ Namespace Forms
                             book.dtDet.Rows(0)(_config.Fields.Replace.ColumnName) = txtFacFija.EditValue
                             book.Save()
                         Next
+                        Finally
+                            gdcMaster.CloseWaitForm()
+                        End Try
                     End If
                     ' Runs whether or not the user confirmed, so declining also resets the view.
                     SetViewModeFacFija()
