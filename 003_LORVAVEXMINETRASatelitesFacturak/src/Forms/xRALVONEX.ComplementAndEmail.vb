@@ -337,7 +337,7 @@ Partial Public Class xRALVONEX
         Catch ex As Exception
             ' The error is rethrown with its message and stack trace. SendEmailButton_ItemClick
             ' shows it.
-            Throw New Exception($"Error -> {ex.Message} \n {ex.StackTrace}")
+            Throw New Exception($"Error -> {ex.Message} {vbCrLf} {ex.StackTrace}")
         Finally
             dXBSStamp.ClearSelection()
 
@@ -402,9 +402,9 @@ Partial Public Class xRALVONEX
             Next
 
             sHtml.AppendLine("<tr>")
-            ' TOTALES spans two columns. It is followed by subtotal, IVA retenido, total IVA and
-            ' total importe, so the totals row has six cells against ten header columns.
-            sHtml.AppendLine("    <td colspan='2' style='border-right: solid 1px black; border-top: solid 1px black; border-bottom: solid 1px black; background-color: #d5d5d5; font-weight:bold;'>TOTALES</td>")
+            ' TOTALES spans six columns. It is followed by subtotal, IVA retenido, total IVA and
+            ' total importe, so the totals row fills all ten header columns.
+            sHtml.AppendLine("    <td colspan='6' style='border-right: solid 1px black; border-top: solid 1px black; border-bottom: solid 1px black; background-color: #d5d5d5; font-weight:bold;'>TOTALES</td>")
 
             importeDecimal = Convert.ToDecimal(opi.Subtotal)
             sHtml.AppendLine(String.Format("    <td style='text-align: right; border: solid 1px black; background-color: #d5d5d5; font-weight:bold;'>{0}</td>", importeDecimal.ToString(importeCurrencyFormart)))
