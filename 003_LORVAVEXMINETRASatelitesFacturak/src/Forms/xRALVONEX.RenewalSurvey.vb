@@ -191,6 +191,7 @@ Partial Public Class xRALVONEX
                             IO.Directory.CreateDirectory(MOD_General.gSystemConfig.TempDirectory)
                         End If
                         Reporte = New ReportDocument()
+                        Try
                         MyBase.SetProgramMessage("Cargando formato de impresión...")
                         Reporte.Load(RutaReporte)
                         MyBase.SetProgramMessage("Asignando información al formato...")
@@ -206,6 +207,10 @@ Partial Public Class xRALVONEX
                             .ExportOptions.DestinationOptions = OpcionesDestino
                             .Export()
                         End With
+                        Finally
+                            Reporte.Close()
+                            Reporte.Dispose()
+                        End Try
                     Else
                         MessageBox.Show("No hay información para generar el comprobante de ejemplo.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
