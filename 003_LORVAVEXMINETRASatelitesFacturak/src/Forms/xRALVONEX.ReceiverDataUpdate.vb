@@ -86,15 +86,15 @@ Partial Public Class xRALVONEX
                             ' than "Indistinto" differs from the header. When it is rewritten, all
                             ' five fields are copied, including blank or "Indistinto" ones.
                             If Not String.IsNullOrWhiteSpace(SelectedClient(0).RFC) AndAlso SelectedClient(0).RFC <> "Indistinto" _
-                                AndAlso SelectedClient(0).RFC <> BD.dtEnc.Rows(0)("RFC") OrElse
+                                AndAlso SelectedClient(0).RFC <> BD.dtEnc.Rows(0)("RFC").ToString() OrElse
                             (Not String.IsNullOrWhiteSpace(SelectedClient(0).NombreComercial) AndAlso SelectedClient(0).NombreComercial <> "Indistinto" _
-                            AndAlso SelectedClient(0).NombreComercial <> BD.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.NombreAttributeName)) OrElse
+                            AndAlso SelectedClient(0).NombreComercial <> BD.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.NombreAttributeName).ToString()) OrElse
                             (Not String.IsNullOrWhiteSpace(SelectedClient(0).RazonSocial) AndAlso SelectedClient(0).RazonSocial <> "Indistinto" _
-                             AndAlso SelectedClient(0).RazonSocial <> BD.dtEnc.Rows(0)("RazonSocial")) OrElse
+                             AndAlso SelectedClient(0).RazonSocial <> BD.dtEnc.Rows(0)("RazonSocial").ToString()) OrElse
                              (Not String.IsNullOrWhiteSpace(SelectedClient(0).RegimenFiscalReceptor) AndAlso SelectedClient(0).RegimenFiscalReceptor <> "Indistinto" _
                               AndAlso SelectedClient(0).RegimenFiscalReceptor <> BD.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.RegimenFiscalReceptorAttributeName).ToString() OrElse
                             (Not String.IsNullOrWhiteSpace(SelectedClient(0).CodigoPostal) AndAlso SelectedClient(0).CodigoPostal <> "Indistinto" _
-                             AndAlso SelectedClient(0).CodigoPostal <> BD.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.DomicilioFiscalReceptorAttributeName))) Then
+                             AndAlso SelectedClient(0).CodigoPostal <> BD.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.DomicilioFiscalReceptorAttributeName).ToString())) Then
 
                                 BD.dtEnc.Rows(0)("RFC") = SelectedClient(0).RFC
                                 BD.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.NombreAttributeName) = SelectedClient(0).NombreComercial
