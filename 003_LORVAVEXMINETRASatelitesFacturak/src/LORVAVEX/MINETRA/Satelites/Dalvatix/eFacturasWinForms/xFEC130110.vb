@@ -109,8 +109,8 @@ Public Class xFEC130110
                         conceptoDetalle.Cantidad = 1
                         conceptoDetalle.Descripcion = "Retencion IVA"
                         ' The rate is multiplied as stored. The "p2" format shows 0.04 as 4.00%,
-                        ' so a total of 1,000.00 at 0.04 gives 40.00, added as a positive line.
-                        conceptoDetalle.Importe = deTotal * se_Retencion.EditValue
+                        ' so a total of 1,000.00 at 0.04 gives 40.00, added as a negative line.
+                        conceptoDetalle.Importe = -(deTotal * se_Retencion.EditValue)
                         conceptoDetalle.Unidades = "PZA"
                         conceptoDetalle.ValorUnitario = conceptoDetalle.Importe
                         CFDInfo.Detalle.Add(conceptoDetalle)
