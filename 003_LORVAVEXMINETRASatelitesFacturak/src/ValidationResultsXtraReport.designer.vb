@@ -102,7 +102,7 @@ Partial Class ValidationResultsXtraReport
         Me.XrCheckBox90.Name = "XrCheckBox90"
         Me.XrCheckBox90.Size = New System.Drawing.Size(33, 25)
         Me.XrCheckBox90.StylePriority.UseFont = False
-        Me.XrCheckBox90.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Checked", Nothing, "Calle", "")})
+        Me.XrCheckBox90.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Checked", Nothing, "ValidateCFDs.Calle", "")})
         '
         'XrCheckBox91
         '
