@@ -449,7 +449,7 @@ Partial Class XtraImportCFDGrid
         Me.fechaColumn.OptionsColumn.AllowEdit = False
         Me.fechaColumn.OptionsColumn.AllowFocus = False
         Me.fechaColumn.OptionsColumn.ReadOnly = True
-        Me.fechaColumn.Summary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridColumnSummaryItem(DevExpress.Data.SummaryItemType.Sum, "fecha", "MMMM dd, yyyy HH:mm ")})
+        Me.fechaColumn.Summary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridColumnSummaryItem(DevExpress.Data.SummaryItemType.Max, "fecha", "{0:MMMM dd, yyyy HH:mm}")})
         Me.fechaColumn.Visible = True
         Me.fechaColumn.VisibleIndex = 20
         '
@@ -585,7 +585,7 @@ Partial Class XtraImportCFDGrid
         'EditorRowCantidad
         '
         Me.EditorRowCantidad.Name = "EditorRowCantidad"
-        Me.EditorRowCantidad.Properties.Caption = "Nombre_Emisor"
+        Me.EditorRowCantidad.Properties.Caption = "Archivo"
         Me.EditorRowCantidad.Properties.FieldName = "Archivo"
         Me.EditorRowCantidad.Properties.ReadOnly = True
         '
