@@ -81,6 +81,9 @@ Partial Public Class xFEC540111
                     Dim objCliente As CLS_ClientInfo = Nothing
                     Dim bal23 As New CLS_ContabilizaBAL()
                     objCliente = bal23.GetClient(DtOperacion(i).Receptor.Rfc, DtOperacion(i).Receptor.NombreComercial)
+                    If objCliente Is Nothing Then
+                        Throw New Exception("El cliente " & DtOperacion(i).Receptor.Rfc & " no cuenta con cuenta contable configurada, el CFDI " & DtOperacion(i).FolioSerie & DtOperacion(i).FolioNumber)
+                    End If
                     Dim cveCtaContable As String = String.Empty
 
                     If DtOperacion(i).Moneda = "MXN" Then
@@ -128,9 +131,9 @@ Partial Public Class xFEC540111
                 ' The wait form is closed first so the message box is not shown under it.
                 If SplashScreenManager1.IsSplashFormVisible Then SplashScreenManager1.CloseWaitForm()
 
-                Dim mensaje1 As String = IIf(objOperacion IsNot Nothing, String.Format("El Complemento de Pago se guardó en el sistema como {0}{1}", objOperacion.FolioSerie, objOperacion.FolioNumber), String.Empty)
+                Dim mensaje1 As String = If(objOperacion IsNot Nothing, String.Format("El Complemento de Pago se guardó en el sistema como {0}{1}", objOperacion.FolioSerie, objOperacion.FolioNumber), String.Empty)
 
-                MessageBox.Show(String.Format("La Poliza del SAT no pudo generarse automáticamente porque no tiene un saldo pendiente por facturar en la cuenta del cliente y fue relacionada a un Pago #{0}. {1}", objOperacion.cxcFolioPoliza, mensaje1), "Minetra", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show(String.Format("La Poliza del SAT no pudo generarse automáticamente porque no tiene un saldo pendiente por facturar en la cuenta del cliente y fue relacionada a un Pago #{0}. {1}", objOperacion?.cxcFolioPoliza, mensaje1), "Minetra", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
 
         Catch ex As Exception
