@@ -101,7 +101,7 @@ Partial Public Class xFEC610114
 
                         newRow("IsSend") = IIf(Not IsDBNull(selectedRow("IsSend")), selectedRow("IsSend"), False)
 
-                        newRow("Concepto") = CLS_facade.EliminaCaracteresEspeciales(CStr(selectedRow("Concepto")))
+                        newRow("Concepto") = CLS_facade.EliminaCaracteresEspeciales(selectedRow("Concepto").ToString())
                         newRow("Moneda") = selectedRow("Moneda")
 
 
@@ -138,7 +138,7 @@ Partial Public Class xFEC610114
 
 
                             selectedRow("progressSend") = 0
-                            newRow("progressWS") = DBNull.Value
+                            selectedRow("progressWS") = DBNull.Value
 
                             ' Only valid rows are backed up, and only when ActivarFTP is set. For
                             ' example, "C:\in\A.pdf" with receptor "X" goes to "C:\in\BACKUPS\X".
@@ -166,7 +166,7 @@ Partial Public Class xFEC610114
                             selectedRow("IsValidated") = False
                             selectedRow("reasonError") = ex.Message
                             selectedRow("progressSend") = 0
-                            newRow("progressWS") = DBNull.Value
+                            selectedRow("progressWS") = DBNull.Value
                         End Try
 
                     End If
