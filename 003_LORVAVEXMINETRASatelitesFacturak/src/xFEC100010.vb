@@ -39,8 +39,12 @@ Public Class xFEC100010
 
             End If
             oConfigurarFormularioBAL.Update(oFiltroInfo)
-            GuardarCheckListBox()
-            MessageBox.Show("Se actualizó el formulario de Configurar.")
+            Try
+                GuardarCheckListBox()
+                MessageBox.Show("Se actualizó el formulario de Configurar.")
+            Catch ex As Exception
+                MessageBox.Show(String.Format("[eFACTURAS][ADM-Conf-Comprobante]:{0}", ex.Message))
+            End Try
         End If
 
     End Sub
@@ -126,8 +130,8 @@ Public Class xFEC100010
             Dim oConfigurarFormularioBAL As New CLS_Configurar_Formulario_BAL
 
             ' Every control in GroupControl1 is cast to CheckEdit, so only CheckEdits may be added
-            ' there; any other control throws and the empty Catch silently skips the remaining
-            ' updates.
+            ' there; any other control throws, the remaining updates are skipped and the error
+            ' is passed to the caller.
             For Each c As Control In GroupControl1.Controls
                 Dim check As New DevExpress.XtraEditors.CheckEdit
                 Dim value As Integer
@@ -144,7 +148,7 @@ Public Class xFEC100010
 
             Next
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
