@@ -86,9 +86,9 @@ Partial Public Class xFEC1130010
                             Dim m As New Integer()
                             m = 0
                             For Each objInsertar As CLS_DoctoRelacionado In ListaDocInsert
-                                ' m restarts at the deleted position for each removed document. It
-                                ' moves forward once per later row of that document, so each later
-                                ' instalment maps to the next payment in ListaPagos.
+                                ' For each later row of that document, m is set to the position of
+                                ' that row's payment in DtComplementos, which is also its position
+                                ' in ListaPagos.
                                 m = CInt(RegInsertar)
                                 Dim dr As DataRow
                                 For Each dr In Me.DtDocRelacionados.Rows
@@ -107,14 +107,23 @@ Partial Public Class xFEC1130010
                                             dr.Item("NuevoSaldo") = CDbl(dr.Item("NuevoSaldo")) + CDbl(objInsertar.ImpPagado)
                                             ' The matching document in the in-memory payment gets
                                             ' the same values, so the list and the table agree.
-                                            For Inicio = 0 To ListaPagos(m).Documentos.Count - 1
-                                                If ListaPagos(m).Documentos(Inicio).IdDocumento = objInsertar.IdDocumento Then
-                                                    ListaPagos(m).Documentos(Inicio).NumParcialidad = CInt(dr.Item("NoParcialidad"))
-                                                    ListaPagos(m).Documentos(Inicio).ImpSaldoAnt = CType(dr.Item("SaldoAnterior"), Double)
-                                                    ListaPagos(m).Documentos(Inicio).ImpSaldoInsoluto = CType(dr.Item("NuevoSaldo"), Double)
+                                            m = -1
+                                            For k As Integer = 0 To Me.DtComplementos.Rows.Count - 1
+                                                If Me.DtComplementos.Rows(k).Item("ID").ToString() = dr.Item("ID").ToString() Then
+                                                    m = k
                                                     Exit For
                                                 End If
                                             Next
+                                            If m >= 0 AndAlso m < ListaPagos.Count Then
+                                                For Inicio = 0 To ListaPagos(m).Documentos.Count - 1
+                                                    If ListaPagos(m).Documentos(Inicio).IdDocumento = objInsertar.IdDocumento Then
+                                                        ListaPagos(m).Documentos(Inicio).NumParcialidad = CInt(dr.Item("NoParcialidad"))
+                                                        ListaPagos(m).Documentos(Inicio).ImpSaldoAnt = CType(dr.Item("SaldoAnterior"), Double)
+                                                        ListaPagos(m).Documentos(Inicio).ImpSaldoInsoluto = CType(dr.Item("NuevoSaldo"), Double)
+                                                        Exit For
+                                                    End If
+                                                Next
+                                            End If
                                             m = m + 1
                                         End If
                                     End If
