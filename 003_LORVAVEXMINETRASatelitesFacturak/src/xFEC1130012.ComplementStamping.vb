@@ -80,12 +80,12 @@ Partial Public Class xFEC1130012
 
 
                 NotasCreditoSaldo = 0
-                ' Only the ImportePagado of the first row with TipoRelacion 2 and EstaPagada 0 is
-                ' read. Further matching rows do not add to NotasCreditoSaldo.
+                ' The ImportePagado of every row with TipoRelacion 2 and EstaPagada 0 is added
+                ' to NotasCreditoSaldo.
                 dr = DtDocRelacionados.Select(String.Format("TipoRelacion={0} and EstaPagada={1} ", 2, 0))
-                If dr.Length > 0 Then
-                    NotasCreditoSaldo = dr(0)("ImportePagado")
-                End If
+                For Each row As DataRow In dr
+                    NotasCreditoSaldo += row("ImportePagado")
+                Next
 
                 If NotasCreditoSaldo > 0 Then
                     'si la suma del saldo de las notas de credito quiere saldar todas o alguna de las facturas no continuar.
@@ -154,7 +154,7 @@ Partial Public Class xFEC1130012
                             OperacionList(0).ResidenciaFiscal = If(PDFKeys(0) IsNot Nothing, PDFKeys(0), String.Empty)
                         End If
                         If String.IsNullOrEmpty(OperacionList(0).NumRegIdTrib) Then
-                            OperacionList(0).NumRegIdTrib = If(PDFKeys(1) IsNot Nothing, PDFKeys(1), String.Empty)
+                            OperacionList(0).NumRegIdTrib = If(PDFKeys.Length > 1, PDFKeys(1), String.Empty)
                         End If
 
                         'El emisor
