@@ -154,7 +154,7 @@ Partial Public Class xFEC1130012
 
                     ' Events are switched on only for the tab move, so the next control's handlers
                     ' run. They are then switched off again until the Finally block.
-                    If ctl.DataBindings.DefaultDataSourceUpdateMode <> String.Empty Then
+                    If CStr(ctl.Tag) <> String.Empty Then
                         bEnableEvents = True
                         Me.ProcessTabKey(True)
                         bEnableEvents = False
@@ -211,10 +211,10 @@ Partial Public Class xFEC1130012
         row(1) = "Pago " & (ultimoId + 1)
         row(2) = String.Empty
         row(3) = String.Empty
-        row(4) = String.Empty
-        row(5) = "MXN"
-        row(6) = "MXN"
-        row(7) = "MXN"
+        row(4) = "MXN"
+        row(5) = String.Empty
+        row(6) = String.Empty
+        row(7) = String.Empty
         row(8) = String.Empty
         row(9) = String.Empty
         row(10) = String.Empty
