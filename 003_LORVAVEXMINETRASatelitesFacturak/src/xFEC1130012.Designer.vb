@@ -495,8 +495,8 @@ Partial Class xFEC1130012
         'GridColumn216
         '
         Me.GridColumn216.Caption = "Precio Unitario"
-        Me.GridColumn216.DisplayFormat.FormatString = "d"
-        Me.GridColumn216.DisplayFormat.FormatType = DevExpress.Utils.FormatType.DateTime
+        Me.GridColumn216.DisplayFormat.FormatString = "c4"
+        Me.GridColumn216.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Numeric
         Me.GridColumn216.FieldName = "Precio Unitario"
         Me.GridColumn216.Name = "GridColumn216"
         Me.GridColumn216.OptionsColumn.AllowEdit = False
