@@ -139,6 +139,10 @@ Public Class xFEC1140010
                                 cfdiPagoList.Add(pagoCalc)
                             Next
 
+                            If PagoList Is Nothing OrElse PagoList.Count = 0 OrElse PagoList(0).Documentos Is Nothing OrElse PagoList(0).Documentos.Count = 0 Then
+                                Throw New Exception(String.Format("El prepago {0} no tiene pagos o documentos relacionados", Folio))
+                            End If
+
                             addendaInfo = Me.GetAddenda(ope)
 
                             ope.FolioNumber = 0.ToString
@@ -157,10 +161,8 @@ Public Class xFEC1140010
 
                             comp_bal.Save(comprobanteInfo, DateTime.MinValue)
 
-                            ' If the first payment has no related documents, or PagoList is empty,
-                            ' this throws. By then the receipt has already been created and saved;
-                            ' the per-row Catch reports the error and the loop moves to the next
-                            ' row.
+                            ' PagoList and the first payment's related documents are checked before
+                            ' the receipt is created, so this lookup has a document to read.
                             serieInfo = k_bal.GetSeriesBySerie(PagoList(0).Documentos(0).Serie)
                             ' Only PagoList(0) gets an accounting entry. Only the first payment is
                             ' linked to the receipt, saved, mailed and archived.
@@ -192,7 +194,7 @@ Public Class xFEC1140010
                                     ' is "A,B". With no client mail it is just "B". The comparison
                                     ' is case-sensitive, so "A" and "a" count as different
                                     ' addresses.
-                                    mailNotificaciones = If(String.Compare(mailNotificaciones, gSystemConfig.DefaultMail) <> 0, String.Format("{0}{1}", mailNotificaciones, If(Not String.IsNullOrEmpty(gSystemConfig.DefaultMail), If(Not String.IsNullOrEmpty(mailNotificaciones), String.Format(",{0}", gSystemConfig.DefaultMail), gSystemConfig.DefaultMail), String.Empty)), String.Empty)
+                                    mailNotificaciones = If(String.Compare(mailNotificaciones, gSystemConfig.DefaultMail) <> 0, String.Format("{0}{1}", mailNotificaciones, If(Not String.IsNullOrEmpty(gSystemConfig.DefaultMail), If(Not String.IsNullOrEmpty(mailNotificaciones), String.Format(",{0}", gSystemConfig.DefaultMail), gSystemConfig.DefaultMail), String.Empty)), mailNotificaciones)
 
                                     RecepcionPagosBAL.EnvioCorreoPago(cfdiPagoList.Item(0).Id, mailNotificaciones, True, False, False, String.Empty, String.Empty)
 
@@ -282,7 +284,7 @@ Public Class xFEC1140010
                     ope = k_bal.GetOperacionByComprobante(serieInfo, serieInfo.BookId, Folio)
 
                     Dim pagoCalc As CLS_Pago
-                    pagoCalc = pgo
+                    pagoCalc = facturak_k_bal.GetComplementoByPrepago(serieInfo.BookId, Folio)(0)
                     pagoCalc.FechaPago = Convert.ToDateTime(pagoCalc.FechaPago).ToString("yyyy-MM-ddTHH:mm:ss")
                     Dim listPagoTemp As New List(Of CLS_Pago)
                     listPagoTemp.Add(pagoCalc)
@@ -299,6 +301,7 @@ Public Class xFEC1140010
                             xc.Pago.MonedaP = pagoCalc.MonedaP
 
                             For Each dr As CLS_DoctoRelacionado In pagoCalc.Documentos
+                                iNumParcialidad = 0
 
                                 Dim cfdiDocumentoRelacionado As New CLS_DoctoRelacionado
                                 Dim drList As List(Of CLS_DoctoRelacionado) = New List(Of CLS_DoctoRelacionado)
@@ -387,8 +390,13 @@ Public Class xFEC1140010
 
                                 Dim pagosList As New List(Of CLS_Pago)
                                 pagosList.Add(xc.Pago)
+                                ' The dialog's documents are copies with no Id. The stored ones' Ids make Save
+                                ' update them instead of adding them again.
+                                For d As Integer = 0 To Math.Min(pagosList.Item(0).Documentos.Count, pagoCalc.Documentos.Count) - 1
+                                    pagosList.Item(0).Documentos(d).Id = pagoCalc.Documentos(d).Id
+                                Next
 
-                                listPagoTemp.Item(0).Id = facturak_k_bal.Save(listPagoTemp)
+                                pagosList.Item(0).Id = facturak_k_bal.Save(pagosList)
                             End If
                         End If
                     End Using
