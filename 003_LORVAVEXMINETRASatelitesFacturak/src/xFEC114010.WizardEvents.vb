@@ -377,18 +377,27 @@ Partial Public Class xFEC114010
     ''' <summary>
     ''' _sesiones is a VB Collection, which is 1-based, hence the range from 1 to Count. Each
     ''' session is closed right after its accounts are created. An exception stops the loop, so
-    ''' later sessions are not reached. An empty collection returns True.
+    ''' no accounts are created for later sessions; the sessions not yet closed are closed before
+    ''' the exception is rethrown. An empty collection returns True.
     ''' </summary>
     Private Function crearCuentasContables() As Boolean
+        Dim siguiente As Integer = 1
         Try
             For i As Integer = 1 To _sesiones.Count
+                siguiente = i
                 Dim cuentaBAL As New CLS_CuentaContableBAL()
                 Dim sessionId As String = CType(_sesiones(i), CLS_SESS_VARS).getSessionId()
                 cuentaBAL.AltaCuentaBySCR(sessionId, String.Empty)
+                siguiente = i + 1
                 CType(_sesiones(i), CLS_SESS_VARS).closeSession()
             Next
             Return True
         Catch ex As Exception
+            If _sesiones IsNot Nothing Then
+                For j As Integer = siguiente To _sesiones.Count
+                    CType(_sesiones(j), CLS_SESS_VARS).closeSession()
+                Next
+            End If
             Throw ex
         End Try
     End Function
