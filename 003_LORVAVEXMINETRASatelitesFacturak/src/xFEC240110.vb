@@ -101,8 +101,8 @@ Public Class xFEC240110
             cmplctnwzrdPideInfoPrev.AllowBack = False
             ' LastFolio must be strictly greater than FirstFolio. A range of 1 to 1 is rejected
             ' and 1 to 2 is accepted.
-            If (objSerieInfo.ApprovalNumber.ToString IsNot Nothing _
-           And objSerieInfo.ApprovalYear.ToString IsNot Nothing _
+            If (objSerieInfo.ApprovalNumber <> 0 _
+           And objSerieInfo.ApprovalYear <> 0 _
            And objSerieInfo.FirstFolio.ToString IsNot Nothing _
            And objSerieInfo.LastFolio.ToString IsNot Nothing _
            And objSerieInfo.LastFolio > objSerieInfo.FirstFolio) Then
@@ -177,6 +177,8 @@ Public Class xFEC240110
     ''' </summary>
     Private Sub CargaInterfaz()
         Try
+            ' This is created first, so the page handlers that use it have it even if loading throws.
+            objSerieInfo = New CLS_SerieInfo
             objSerieBAL = New CLS_SerieBAL
             Dim datTableSeries As DataTable = objSerieBAL.GetSeriesTable()
 
@@ -195,9 +197,6 @@ Public Class xFEC240110
                     txtSerie.TabStop = False
                 End If
             End If
-            ' This is created last, so if loading throws it stays Nothing and the page handlers
-            ' that use it will fail.
-            objSerieInfo = New CLS_SerieInfo
         Catch ex As Exception
             MessageBox.Show(If(ex.Message, String.Empty))
         End Try
@@ -212,9 +211,7 @@ Public Class xFEC240110
         Try
             If txtLastFolio.EditValue IsNot Nothing And txtFolioFinal.EditValue IsNot Nothing And txtFirstFolio.EditValue IsNot Nothing And txtApprovalYear.EditValue IsNot Nothing Then
                 ValidarRequerimientoFoliosConOperacionDelsuperior = objSerieBAL.SendFoliosRequest(serieInfo)
-            End If
-
-            If txtNumeroAprobacion.EditValue IsNot Nothing And txtFinalFolios.EditValue IsNot Nothing And txtAnoAprobacion.EditValue IsNot Nothing And txtRfc.EditValue IsNot Nothing Then
+            ElseIf txtNumeroAprobacion.EditValue IsNot Nothing And txtFinalFolios.EditValue IsNot Nothing And txtAnoAprobacion.EditValue IsNot Nothing And txtRfc.EditValue IsNot Nothing Then
                 ValidarRequerimientoFoliosConOperacionDelsuperior = objSerieBAL.SendFoliosRequest(serieInfo)
             End If
 
