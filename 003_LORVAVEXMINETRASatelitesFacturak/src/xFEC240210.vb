@@ -70,6 +70,7 @@ Partial Public Class xFEC240210
         If e.PrevPage Is wzpArchivo AndAlso e.Direction = Direction.Forward Then
             If Not ValidarArchivo(bedArchivo.Text) Then
                 e.Page = wzpArchivo
+                Exit Sub
             End If
             Dim series As CLS_SerieInfo = (New CLS_SerieBAL).GetSeriesBySerie(p_SerieInfo.Serie)
             If Not IsNothing(series) Then
@@ -86,11 +87,8 @@ Partial Public Class xFEC240210
 
         If e.PrevPage Is wzpTipoSerie AndAlso e.Direction = Direction.Forward Then
             Dim ValorControlador As String = cboTipoComprobante.SelectedText
-            ' IsRetencion is set only when the displayed type text equals this string. It is never
-            ' cleared here.
-            If String.Equals(cboTipoComprobante.Text, p.a(-2138160486)) Then
-                p_SerieInfo.IsRetencion = True
-            End If
+            ' IsRetencion is True only when the displayed type text equals this string.
+            p_SerieInfo.IsRetencion = String.Equals(cboTipoComprobante.Text, p.a(-2138160486))
             p_SerieInfo.OperationType = CType(cboTipoComprobante.SelectedValue, TypeCFD)
 
         End If
@@ -155,6 +153,7 @@ Partial Public Class xFEC240210
         Dim exm As XmlNodeList = Nothing
         Dim xml As XmlDocument
         Try
+            p_SerieInfo = New CLS_SerieInfo
             ' Si el archivo existe 
             If File.Exists(pCadena.Trim()) Then
                 Dim doc As XmlDocument = New XmlDocument
@@ -237,6 +236,7 @@ Partial Public Class xFEC240210
             NewFolio.XmlFolios = pSerieInfo.XmlFolios
             ' The folio range goes into the series' Folios so that series and folios are saved in
             ' one Save call.
+            pSerieInfo.Folios.Clear()
             pSerieInfo.Folios.Add(NewFolio)
 
             Dim ValidaFolioInicial As String = String.Empty
