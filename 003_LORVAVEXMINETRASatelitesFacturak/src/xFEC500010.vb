@@ -120,6 +120,7 @@ Public Class xFEC500010
                     xpreview.DocumentNumber = selected
                     xpreview.OnlyOneDocument = True
                     xpreview.ShowDialog()
+                    xpreview.Dispose()
 
                     mGridSelection.ClearSelection()
                     'carga el listado
@@ -165,6 +166,7 @@ Public Class xFEC500010
                     dlgFecha = New xFEC520010()
                     dlgRes = dlgFecha.ShowDialog(Me)
                     dtFecha = dlgFecha.SelectedDate()
+                    dlgFecha.Dispose()
                 Else
                     dlgRes = System.Windows.Forms.DialogResult.OK
                     dtFecha = System.DateTime.Now()
@@ -480,6 +482,7 @@ Public Class xFEC500010
             liTipoComprobante = Me.cbFacturables.Properties.Items
 
             liTipoComprobante.BeginUpdate()
+            liTipoComprobante.Clear()
 
             For Each item As CLS_TipoComprobanteInfo In listado
                 liTipoComprobante.Add(item.Descripcion)
