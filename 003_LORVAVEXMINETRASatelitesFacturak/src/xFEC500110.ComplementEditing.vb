@@ -339,12 +339,13 @@ Partial Public Class xFEC500110
                 ' A serie with BookId of zero or less opens nothing, and the grid is not
                 ' refreshed.
                 If l_oSerieInfo.BookId > 0 Then
-                    Dim fCFD As New xFEC590010
-                    With fCFD
-                        .SerieInfo = l_oSerieInfo
-                        .OperationId = l_dblComplementoId
-                        .ShowDialog()
-                    End With
+                    Using fCFD As New xFEC590010
+                        With fCFD
+                            .SerieInfo = l_oSerieInfo
+                            .OperationId = l_dblComplementoId
+                            .ShowDialog()
+                        End With
+                    End Using
                     Marcador.ClearSelection()
                     ' ShowDialog is modal, so the refresh runs only after the editor has
                     ' closed and shows its changes.
@@ -352,6 +353,7 @@ Partial Public Class xFEC500110
                 End If
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message, ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 
@@ -381,8 +383,8 @@ Partial Public Class xFEC500110
                     Dim lobol_OPeracionBAL As CLS_OperacionBAL = New CLS_OperacionBAL()
                     ' Each row is deleted under the BookId of its own serie, so checked rows
                     ' from different series go to different books. If an exception occurs, the
-                    ' loop stops silently, rows already deleted stay deleted, and the grid is
-                    ' not refreshed.
+                    ' loop stops, rows already deleted stay deleted, the error is shown and the
+                    ' grid is refreshed.
                     lobol_OPeracionBAL.Delete(l_oSerieInfo.BookId, CInt(l_dblOperationId))
                     XtraProgressControl1.PerformStep()
                     Application.DoEvents()
@@ -394,6 +396,10 @@ Partial Public Class xFEC500110
                 Call UpdateOperations()
             End If
         Catch ex As Exception
+            XtraProgressControl1.Visible = False
+            MessageBox.Show(ex.Message, ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Marcador.ClearSelection()
+            Call UpdateOperations()
         End Try
     End Sub
 
@@ -431,25 +437,28 @@ Partial Public Class xFEC500110
                     ' OperationId, and the selection is cleared and the grid refreshed
                     ' afterwards in either case.
                     If PROCNASA.GLOBAL.CONFIG.LicenseSerial = "R3-52-M71" OrElse PROCNASA.GLOBAL.CONFIG.LicenseSerial = "RG-43-J9D" OrElse PROCNASA.GLOBAL.CONFIG.LicenseSerial = "QA-72-K3G" OrElse PROCNASA.GLOBAL.CONFIG.LicenseSerial = "WE-12-H6K" Then     'auditar
-                        Dim fCFD As New xFEC590111
-                        With fCFD
-                            .SerieInfo = l_oSerieInfo
-                            .OperationId = l_dblOperationId
-                            .ShowDialog()
-                        End With
+                        Using fCFD As New xFEC590111
+                            With fCFD
+                                .SerieInfo = l_oSerieInfo
+                                .OperationId = l_dblOperationId
+                                .ShowDialog()
+                            End With
+                        End Using
                     Else
-                        Dim fCFD As New xFEC590110
-                        With fCFD
-                            .SerieInfo = l_oSerieInfo
-                            .OperationId = l_dblOperationId
-                            .ShowDialog()
-                        End With
+                        Using fCFD As New xFEC590110
+                            With fCFD
+                                .SerieInfo = l_oSerieInfo
+                                .OperationId = l_dblOperationId
+                                .ShowDialog()
+                            End With
+                        End Using
                     End If
                     Marcador.ClearSelection()
                     Call UpdateOperations()
                 End If
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message, ResourceMessages.TITLE_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 
