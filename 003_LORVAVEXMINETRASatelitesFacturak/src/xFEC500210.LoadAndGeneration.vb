@@ -139,9 +139,8 @@ Partial Public Class xFEC500210
     ''' printing runs.
     ''' </summary>
     Private Sub btnImpresion_ItemClick(sender As Object, e As ItemClickEventArgs)
-        If System.IO.File.Exists(gFileBlobPrint33) Then
-            ' This reads the first checked row, so a row must be checked whenever the blob
-            ' file exists. A DBNull TemplateName is treated as empty.
+        If System.IO.File.Exists(gFileBlobPrint33) AndAlso grdCheckMarksSel.SelectedCount > 0 Then
+            ' This reads the first checked row. A DBNull TemplateName is treated as empty.
             Dim cTemplateName As String = CStr(IIf(IsDBNull(CType(grdCheckMarksSel.GetSelectedRow(0), DataRowView)("TemplateName")), String.Empty, CType(grdCheckMarksSel.GetSelectedRow(0), DataRowView)("TemplateName")))
             Dim serieTemplate As String = CStr(CType(grdCheckMarksSel.GetSelectedRow(0), DataRowView)(CS_FIELDSERIEFOLIO))
             If cTemplateName = String.Empty And serieTemplate <> String.Empty Then
@@ -157,7 +156,7 @@ Partial Public Class xFEC500210
     ''' <summary>
     ''' Generation is limited to one checked row, so the loop below runs once. The general
     ''' configuration is reloaded on every click, so changes saved after the form opened take
-    ''' effect. _GalbedexOnQInfo is assigned only in Load, when ImportProcessPrefacturas is 2.
+    ''' effect. When Load did not assign _GalbedexOnQInfo, a blank one is used here.
     ''' </summary>
     Private Sub btnGenerar_ItemClick(sender As Object, e As ItemClickEventArgs)
         Try
@@ -179,6 +178,7 @@ Partial Public Class xFEC500210
                 Dim oFhaGenerar As New xFEC520010
                 oFecha = oFhaGenerar.ShowDialog(Me)
                 dInvoiceDate = oFhaGenerar.SelectedDate
+                oFhaGenerar.Dispose()
             Else
                 oFecha = DialogResult.OK
                 dInvoiceDate = Date.Now
@@ -187,6 +187,7 @@ Partial Public Class xFEC500210
             ' value leaves it False. The flag is passed to both PrintAndSendByMail and
             ' GeneraNotaCredito.
             Dim GenerarNotaCredito As Boolean = False
+            If _GalbedexOnQInfo Is Nothing Then _GalbedexOnQInfo = New CLS_GalbedexOnQInfo()
             Select Case _GalbedexOnQInfo.ImprimirFactura
                 Case 0
                     GenerarNotaCredito = True
@@ -273,9 +274,9 @@ Partial Public Class xFEC500210
                                 If rslt > 0 Then
                                     CType(grdCheckMarksSel.GetSelectedRow(row), DataRowView)("NumRelacion") = 1
                                 End If
-                            ElseIf oListDatabase IsNot Nothing AndAlso oListDatabase.Count > 0 Then
+                            ElseIf oListDatabase IsNot Nothing AndAlso oListDatabase.Count > 1 Then
                                 oSerieInfoPre = New CLS_SerieBAL With {.ConnectionString = oDatabaseBAL.GetConnectionString(oListDatabase(0))}.GetSeriesBySerie(Operacion.FolioSerie)
-                                oSerieInfoNot = New CLS_SerieBAL With {.ConnectionString = oDatabaseBAL.GetConnectionString(oListDatabase(0))}.GetSeriesBySerie(Operacion.FolioSerie)
+                                oSerieInfoNot = New CLS_SerieBAL With {.ConnectionString = oDatabaseBAL.GetConnectionString(oListDatabase(1))}.GetSeriesBySerie(Operacion.FolioSerie)
                                 Dim vOperacionIngresoBAL As New CLS_OperacionBAL() With {.ConnectionString = oDatabaseBAL.GetConnectionString(oListDatabase(0))}
                                 Dim vOperacionIngresoInfo = vOperacionIngresoBAL.GetOperacionByNumeroControl(oSerieInfoPre, Operacion)
                                 If Not vOperacionIngresoInfo Is Nothing AndAlso vOperacionIngresoInfo.Id > 0 Then
@@ -286,7 +287,7 @@ Partial Public Class xFEC500210
                                     Dim cfdBal = New CLS_ComprobanteBAL() With {.ConnectionString = oDatabaseBAL.GetConnectionString(oListDatabase(0))}
                                     Dim rslt = cfdBal.PrintAndSendByMail(NewCfd, True, True)
                                 End If
-                                vOperacionIngresoBAL = New CLS_OperacionBAL() With {.ConnectionString = oDatabaseBAL.GetConnectionString(oListDatabase(0))}
+                                vOperacionIngresoBAL = New CLS_OperacionBAL() With {.ConnectionString = oDatabaseBAL.GetConnectionString(oListDatabase(1))}
                                 Dim vOperacionEgresoInfo = vOperacionIngresoBAL.GetOperacionByNumeroControl(oSerieInfoNot, Operacion)
                                 If Not vOperacionEgresoInfo Is Nothing AndAlso vOperacionEgresoInfo.Id > 0 Then
                                     vOperacionEgresoInfo.InvoiceDate = dInvoiceDate
@@ -320,7 +321,7 @@ Partial Public Class xFEC500210
                                     ' credit note is created but never passed to
                                     ' PrintAndSendByMail.
                                     If (MOD_General.gGeneralConfig.SeEnviaAlGenerar Or MOD_General.gGeneralConfig.SeImprimeAlGenerar) Then
-                                        If _GeneralConfigInfo.SeEnviaAlGenerar And MOD_General.gGeneralConfig.SeImprimeAlGenerar Then
+                                        If MOD_General.gGeneralConfig.SeEnviaAlGenerar And MOD_General.gGeneralConfig.SeImprimeAlGenerar Then
                                             cfdBal.PrintAndSendByMail(NewCfdEgr, True, True)
                                         ElseIf MOD_General.gGeneralConfig.SeEnviaAlGenerar Then
                                             cfdBal.PrintAndSendByMail(NewCfdEgr, False, True)
