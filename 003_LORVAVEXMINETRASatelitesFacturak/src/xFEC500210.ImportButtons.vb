@@ -316,6 +316,7 @@ Partial Public Class xFEC500210
                                 Dim ISHImporte2 As Double = 0.0
                                 Dim Descuento2 As Double = 0.0
                                 Dim bandera As Boolean = True
+                                Try
                                 While Not (vStream.EndOfStream)
                                     Dim Registro As String = String.Empty
                                     Registro = vStream.ReadLine
@@ -360,10 +361,12 @@ Partial Public Class xFEC500210
                                         End Select
                                     End If
                                 End While
+                                Finally
                                 ' The reader is closed before the file is moved, because File.Move
                                 ' fails while the file is still open.
                                 vStream.Close()
                                 vStream.Dispose()
+                                End Try
 
                                 ' Discount amounts are subtracted as absolute values, so the
                                 ' discount line may carry positive or negative figures.
@@ -536,7 +539,7 @@ Partial Public Class xFEC500210
         ' Inside a parent, the series form opens as a non-modal MDI child; otherwise it opens as a
         ' modal dialog. Both ways pass ViewSeries on.
         If (Not (Parent Is Nothing)) Then
-            vForm.MdiParent = CType(Parent, Form)
+            vForm.MdiParent = Parent.FindForm()
             vForm.ViewSeries = ViewSeries
             vForm.Show()
             Exit Sub
