@@ -201,8 +201,6 @@ Partial Public Class xFEC500210
                     Dim DirectoryInfo_1 As FileInfo = New FileInfo(archivo)
 
                     Dim classGalbedex As New BusinessLayer.Interfaces.CLS_GalbedexOnQBAL()
-                    classGalbedex.ImportXML(DirectoryInfo_1, Schedule)
-
                     Dim r As Boolean = classGalbedex.ImportXML(DirectoryInfo_1, Schedule)
 
                     If r Then
@@ -243,7 +241,7 @@ Partial Public Class xFEC500210
         'Abrimos la conexion
         Dim pathToExcelFile As String = "C:\Reportes\campo.xlsx"
         Dim cs As String = "provider=Microsoft.ACE.OLEDB.12.0;" & " Data Source='" & pathToExcelFile & "';Extended Properties='Excel 12.0;HDR=YES'"
-        Dim conexion = New OleDbConnection(cs)
+        Using conexion = New OleDbConnection(cs)
         conexion.Open()
         'La instruccion sql con el comando
         Dim comando = New OleDbCommand("SELECT * FROM [Hoja1$]", conexion)
@@ -256,6 +254,7 @@ Partial Public Class xFEC500210
         adaptador.Fill(dataset, "muestra")
         'Cerramos la conexion
         conexion.Close()
+        End Using
     End Sub
 
     ''' <summary>
@@ -288,9 +287,10 @@ Partial Public Class xFEC500210
     ''' </summary>
     Private Function ImportToDatatable(ByVal path As Object) As DataTable
         Dim dt As DataTable = Nothing
+        Dim vrFile As StreamReader = Nothing
 
         Try
-            Dim vrFile As StreamReader = File.OpenText(path)
+            vrFile = File.OpenText(path)
 
             Dim pCSV As String() = vrFile.ReadLine().Split(",")
 
@@ -298,7 +298,7 @@ Partial Public Class xFEC500210
             Dim temp As DataRow
             Dim index As Integer = 0
 
-            For index = 0 To pCSV.Length
+            For index = 0 To pCSV.Length - 1
                 Dim aux As DataColumn = New DataColumn()
                 aux.Caption = "col" & index
 
@@ -325,6 +325,8 @@ Partial Public Class xFEC500210
             ' After showing the message the function returns Nothing, so callers must handle a
             ' Nothing result.
             MessageBox.Show("Ha ocurrido el siguiente error al leer el archivo: " & ex.Message)
+        Finally
+            If vrFile IsNot Nothing Then vrFile.Close()
         End Try
 
         Return Nothing
@@ -413,7 +415,7 @@ Partial Public Class xFEC500210
         'validar si la forma esta contenedora en alguien
         If Not Me.Parent Is Nothing Then
             'asignamos el valor del padre
-            objCierreX.MdiParent = DirectCast(Me.Parent, Form)
+            objCierreX.MdiParent = Me.Parent.FindForm()
             objCierreX.ViewSeries = Me.ViewSeries
             objCierreX.Show()
             Return
@@ -487,7 +489,7 @@ Partial Public Class xFEC500210
             ' As an MDI child the form is modeless, so the reload below runs right away. As a
             ' dialog, the reload runs only after the form is closed.
             If Not Me.Parent Is Nothing Then
-                objform.MdiParent = DirectCast(Me.Parent, Form)
+                objform.MdiParent = Me.Parent.FindForm()
                 objform.Show()
             Else
                 objform.ShowDialog()
@@ -499,7 +501,7 @@ Partial Public Class xFEC500210
 
             Me.LoadData()
         Catch ex As Exception
-
+            MessageBox.Show(String.Format("Ha ocurrido el siguiente error: {0}", ex.Message))
         End Try
     End Sub
 
