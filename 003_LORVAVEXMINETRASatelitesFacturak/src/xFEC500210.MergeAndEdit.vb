@@ -21,8 +21,8 @@ Partial Public Class xFEC500210
 
     ''' <summary>
     ''' Merges two or more selected sales orders of one series into one new operation. Each source
-    ''' order is deleted as soon as its lines are copied, and the merged operation is saved only
-    ''' after the loop.
+    ''' order is deleted only after the merged operation has been saved, which happens after the
+    ''' loop.
     ''' </summary>
     Private Sub MultiplesCfdi(sender As Object, e As ItemClickEventArgs)
         Try
@@ -61,6 +61,7 @@ Partial Public Class xFEC500210
             Application.DoEvents()
 
             Dim vOperacionFinal As New CLS_OperacionInfo
+            Dim vOperacionesOrigen As New System.Collections.Generic.List(Of CLS_OperacionInfo)
             Dim vBook As New LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer.CLS_Book
             Dim vSurcursalInfo As New CLS_SurcursalInfo
             vSurcursalInfo = New CLS_SucursalDAO With {.ConnectionString = SystemConnectionString}.GetSucursal(1)
@@ -83,8 +84,8 @@ Partial Public Class xFEC500210
                         .FormaPago = vOperacionInfo.FormaPago
                         .MetodoPago = vOperacionInfo.MetodoPago
                         .Moneda = vOperacionInfo.Moneda
-                        ' The exchange rate is forced to 1 whatever currency the first order uses.
-                        .Paridad = 1D
+                        ' The exchange rate is taken from the first order, matching its currency.
+                        .Paridad = vOperacionInfo.Paridad
                         .Receptor = vOperacionInfo.Receptor
                         .TasaIva = vOperacionInfo.TasaIva
                         .ISHPorciento = vOperacionInfo.ISHPorciento
@@ -142,7 +143,7 @@ Partial Public Class xFEC500210
                 vOperacionFinal.ExtraNumerico1 += vOperacionInfo.ExtraNumerico1
                 vOperacionFinal.ExtraNumerico3 += vOperacionInfo.ExtraNumerico3
                 vOperacionFinal.Subtotal += vOperacionInfo.Subtotal
-                vOperacionBAL.Delete(vOperacionInfo.BookId, vOperacionInfo.Id)
+                vOperacionesOrigen.Add(vOperacionInfo)
                 pbProgreso.PerformStep()
                 Application.DoEvents()
             Next
@@ -153,6 +154,10 @@ Partial Public Class xFEC500210
             Dim vSerieInfo2 As New CLS_SerieInfo
             vSerieInfo2 = vSerieBAL.GetSeriesBySerie(vSerieTemp)
             vOperacionBAL2.Save(vSerieInfo2, vOperacionFinal)
+            For Each vOrigen As CLS_OperacionInfo In vOperacionesOrigen
+                Dim vOperacionBALDel As New BusinessLayer.CLS_OperacionBAL
+                vOperacionBALDel.Delete(vOrigen.BookId, vOrigen.Id)
+            Next
             ' The selection is cleared only when the grid still has rows.
             If VDGVDatos.RowCount > 0 Then
                 Ea.ClearSelection()
