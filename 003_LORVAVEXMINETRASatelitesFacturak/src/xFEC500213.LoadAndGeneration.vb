@@ -202,6 +202,7 @@ Partial Public Class xFEC500213
                 fecha = New xFEC520010()
                 result = fecha.ShowDialog(Me)
                 DeliveryDate = fecha.SelectedDate
+                fecha.Dispose()
             Else
                 ' 1 is the value of DialogResult.OK, so skipping the date dialog lets processing
                 ' continue with the current date.
@@ -327,13 +328,13 @@ Partial Public Class xFEC500213
 
                                 End If
                             Else
-                                If Not options Is Nothing AndAlso options.Count > 0 Then
+                                If Not options Is Nothing AndAlso options.Count > 1 Then
 
-                                    ' Both copies of the series are read from the first configured
-                                    ' connection, options(0), and looked up by the folio series of
+                                    ' The accept series is read from options(0) and the reject
+                                    ' series from options(1), both looked up by the folio series of
                                     ' the primary operation.
                                     dSerieOnAccept = (New CLS_SerieBAL With {.ConnectionString = dconnection.GetConnectionString(options(0))}).GetSeriesBySerie(dUtil.FolioSerie)
-                                    dSerieOnReject = (New CLS_SerieBAL With {.ConnectionString = dconnection.GetConnectionString(options(0))}).GetSeriesBySerie(dUtil.FolioSerie)
+                                    dSerieOnReject = (New CLS_SerieBAL With {.ConnectionString = dconnection.GetConnectionString(options(1))}).GetSeriesBySerie(dUtil.FolioSerie)
 
                                     dOperacionOnAccept = New CLS_OperacionBAL With {.ConnectionString = dconnection.GetConnectionString(options(0))}
                                     ' The matching operation in the other database is found by its
@@ -355,7 +356,7 @@ Partial Public Class xFEC500213
 
                                     End If
 
-                                    dOperacionOnReject = New CLS_OperacionBAL With {.ConnectionString = dconnection.GetConnectionString(options(0))}
+                                    dOperacionOnReject = New CLS_OperacionBAL With {.ConnectionString = dconnection.GetConnectionString(options(1))}
                                     dUtilOnReject = dOperacionOnReject.GetOperacionByNumeroControl(dSerieOnReject, dUtil)
 
                                     If Not dUtilOnReject Is Nothing AndAlso dUtilOnReject.Id > 0 Then
@@ -367,8 +368,8 @@ Partial Public Class xFEC500213
                                         Dim comprobanteOnReject As CLS_ComprobanteInfo = dOperacionOnReject.CreateCfdWithLorvavexLibrary2(dUtilOnReject)
 
                                         ' The reject document is saved through the second
-                                        ' configured connection, options(1), while its series and
-                                        ' operation come from options(0).
+                                        ' configured connection, options(1), the same one its series
+                                        ' and operation come from.
                                         Dim dComprobanteOnReject As New CLS_ComprobanteBAL With {.ConnectionString = dconnection.GetConnectionString(options(1))}
                                         dComprobanteOnReject.PrintAndSendByMail(comprobanteOnReject, True, True)
 
