@@ -331,6 +331,7 @@ Partial Public Class xFEC500213
 
             With Me.cboTipoComprobante.Properties.Items
                 .BeginUpdate()
+                .Clear()
                 For Each TiposComprobante_loopVariable As CLS_TipoComprobanteInfo In listacomprobantes
                     Dim xtipo = TiposComprobante_loopVariable
                     .Add(xtipo.Descripcion)
@@ -512,14 +513,16 @@ Partial Public Class xFEC500213
 
         Dim conn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=C:\scantron.mdb")
         conn.Open()
-        Dim cmd As New OleDbCommand("Select * from Table1;", conn)
+        Try
+            Dim cmd As New OleDbCommand("Select * from Table1;", conn)
 
-        Dim da As New OleDbDataAdapter
-        da.SelectCommand = cmd
-        ds = New DataSet
-        da.Fill(ds, "Table1")
-
-        conn.Close()
+            Dim da As New OleDbDataAdapter
+            da.SelectCommand = cmd
+            ds = New DataSet
+            da.Fill(ds, "Table1")
+        Finally
+            conn.Close()
+        End Try
     End Sub
 
 #End Region
