@@ -21,16 +21,17 @@ Partial Public Class xFEC500213
 #Region "Metodos"
     Private Function DataTable_FromCSV(filepath As Object) As DataTable
         Dim dt_Return As DataTable = Nothing
+        Dim _stream As StreamReader = Nothing
         Try
 
-            Dim _stream As StreamReader = System.IO.File.OpenText(CStr(filepath))
+            _stream = System.IO.File.OpenText(CStr(filepath))
             Dim _splitArray As String() = _stream.ReadLine().Split(CChar(","))
 
             Dim _dt As New DataTable
             Dim i As Integer = 0
-            ' The loop runs to Length inclusive, so the table gets one more column than the first
-            ' line has fields.
-            For i = 0 To _splitArray.Length
+            ' The loop runs to Length - 1, so the table gets one column for each field of the
+            ' first line.
+            For i = 0 To _splitArray.Length - 1
 
                 Dim dc As New DataColumn
                 dc.Caption = "30000" & i
@@ -60,6 +61,8 @@ Partial Public Class xFEC500213
         Catch ex As Exception
 
             MessageBox.Show("Una exepcion ocurrió al leer el archivo origen " & ex.Message)
+        Finally
+            If _stream IsNot Nothing Then _stream.Close()
         End Try
 
         Return dt_Return
@@ -126,7 +129,7 @@ Partial Public Class xFEC500213
         ' Inside a parent the screen opens as a non-modal MDI child, otherwise as a modal dialog.
         ' Both paths read _CFG, so it must be set first.
         If Not Me.Parent Is Nothing Then
-            myIssues.MdiParent = Me.Parent
+            myIssues.MdiParent = Me.MdiParent
             myIssues.ViewSeries = $"{_CFG.SerieBoletos}"
             myIssues.Show()
         Else
@@ -139,7 +142,7 @@ Partial Public Class xFEC500213
 
         Dim myIssues As New xFEC510010
         If Not Me.Parent Is Nothing Then
-            myIssues.MdiParent = Me.Parent
+            myIssues.MdiParent = Me.MdiParent
             myIssues.ViewSeries = $"{_CFG.SerieBoletos}"
             myIssues.Show()
         Else
