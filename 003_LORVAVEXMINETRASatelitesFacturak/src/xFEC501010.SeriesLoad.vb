@@ -167,6 +167,7 @@ Partial Public Class xFEC501010
             Dim lstTipoComprobante As List(Of CLS_TipoComprobanteInfo) = objTipoComprobanteBAL.GetTiposComprobante()
             Dim ItemsComboSerie As ComboBoxItemCollection = Me.ComboBoxEdit1.Properties.Items
             ItemsComboSerie.BeginUpdate()
+            ItemsComboSerie.Clear()
             For Each Item As CLS_TipoComprobanteInfo In lstTipoComprobante
                 ItemsComboSerie.Add(Item.Descripcion)
             Next
@@ -327,6 +328,7 @@ Partial Public Class xFEC501010
         Dim strCatalgo As String
 
         SplashScreenManager.ShowForm(Me, GetType(WaitForm1), True, True, False)
+        Try
         SplashScreenManager.Default.SetWaitFormDescription("Generando tablas referentes al libro: BD_COMERCIO_EXTERIOR")
 
         ' Every catalog structure is added to the list and checked by VerifyStruct before any
@@ -380,7 +382,9 @@ Partial Public Class xFEC501010
         Importar.VerifyHelpInField("BD_COMPLEMENTOS", "ccePais", ccePais.GetorCreateHelp)
         ' The currency help is changed last, after all catalogs have been filled.
         cceComercioExterior.ChangeHelpMoneda()
-        SplashScreenManager.CloseForm()
+        Finally
+            SplashScreenManager.CloseForm()
+        End Try
     End Sub
 
     Private Sub change_fecha_expedicion_Click(sender As Object, e As ItemClickEventArgs) Handles mnu_change_operation_fecha_expedicion_method_.ItemClick
@@ -417,11 +421,12 @@ Partial Public Class xFEC501010
                 ' The dialog opens only for series with a positive BookId. Otherwise the click
                 ' does nothing.
                 If objSerie.BookId > 0 Then
-                    Dim frm As New xFEC590010 With {
+                    Using frm As New xFEC590010 With {
                       .SerieInfo = objSerie,
                       .OperationId = intOductioId
                   }
-                    frm.ShowDialog()
+                        frm.ShowDialog()
+                    End Using
                     ' After the dialog closes, the selection is cleared and the whole screen is
                     ' reloaded through cargarSeries, which also runs the folio warnings again.
                     checkMarksSelection.ClearSelection()
@@ -429,6 +434,7 @@ Partial Public Class xFEC501010
                 End If
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 
