@@ -11,7 +11,7 @@ Partial Public Class xFEC501010
 
     ''' <summary>
     ''' Deletes every ticked invoice after confirmation. An exception stops the remaining
-    ''' deletions without a message, and rows deleted before it stay deleted.
+    ''' deletions and is shown to the user, and rows deleted before it stay deleted.
     ''' </summary>
     Private Sub bbiDeleteOperationn_ItemClick(sender As Object, e As ItemClickEventArgs) Handles BarButtonItem2.ItemClick
         Try
@@ -42,7 +42,11 @@ Partial Public Class xFEC501010
                     Me.cargarSeries()
                 End If
             End If
-        Catch
+        Catch ex As Exception
+            Me.XtraProgressControl.Visible = False
+            Me.checkMarksSelection.ClearSelection()
+            Me.cargarSeries()
+            MessageBox.Show(ex.Message, MINETRA_APPLICATION, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
