@@ -242,11 +242,12 @@ Partial Public Class xFEC501011
                     MessageBox.Show("La factura se procesó exitosamente, pero no se pudo generar el documento.", My.Application.Info.Description, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             Else
-                ' Only a False result from ImportCfdi33 clears this flag. An exception leaves it
-                ' True, so in single-document mode the form still closes with OK.
+                ' A False result from ImportCfdi33 clears this flag, as does an exception, so the
+                ' form closes with OK only on success.
                 bEnCierre = False
             End If
         Catch ex As Exception
+            bEnCierre = False
             MessageBox.Show(String.Format("Ocurrió el siguiente error inesperado al procesar la factura.{0}", ex.Message))
         Finally
             ' Runs on success, failure and exception alike, so the cursor and event state are
