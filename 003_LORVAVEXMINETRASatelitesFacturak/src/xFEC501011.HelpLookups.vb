@@ -188,7 +188,9 @@ Partial Public Class xFEC501011
                             Me.txtNombreComercial.Text = String.Empty
                             Me.txtRazonSocial.Text = String.Empty
                             Me.txtEmail.Text = String.Empty
-                            Me.txtEmail.Text = String.Empty
+                            Me.txtRfc.Text = String.Empty
+                            Me.txtRegimenFiscal.Text = String.Empty
+                            Me.txtCodigoPostal.Text = String.Empty
                         End If
                     End If
                     pSender.Tag = nTag
