@@ -404,7 +404,7 @@ Partial Class xFEC510010
         Me.colSubTotal.Name = "colSubTotal"
         Me.colSubTotal.OptionsColumn.AllowEdit = False
         Me.colSubTotal.OptionsColumn.ReadOnly = True
-        Me.colSubTotal.Summary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridColumnSummaryItem(DevExpress.Data.SummaryItemType.Sum, "Sub_Total", "$ ###,###,##0.00")})
+        Me.colSubTotal.Summary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridColumnSummaryItem(DevExpress.Data.SummaryItemType.Sum, "Sub_Total", "{0:$ ###,###,##0.00}")})
         Me.colSubTotal.Visible = True
         Me.colSubTotal.VisibleIndex = 8
         '
@@ -417,7 +417,7 @@ Partial Class xFEC510010
         Me.colImpuesto.Name = "colImpuesto"
         Me.colImpuesto.OptionsColumn.AllowEdit = False
         Me.colImpuesto.OptionsColumn.ReadOnly = True
-        Me.colImpuesto.Summary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridColumnSummaryItem(DevExpress.Data.SummaryItemType.Sum, "Impuesto", "$ ###,###,##0.00")})
+        Me.colImpuesto.Summary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridColumnSummaryItem(DevExpress.Data.SummaryItemType.Sum, "Impuesto", "{0:$ ###,###,##0.00}")})
         Me.colImpuesto.Visible = True
         Me.colImpuesto.VisibleIndex = 9
         '
@@ -430,7 +430,7 @@ Partial Class xFEC510010
         Me.colTotal.Name = "colTotal"
         Me.colTotal.OptionsColumn.AllowEdit = False
         Me.colTotal.OptionsColumn.ReadOnly = True
-        Me.colTotal.Summary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridColumnSummaryItem(DevExpress.Data.SummaryItemType.Sum, "Total", "$ ###,###,##0.00")})
+        Me.colTotal.Summary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridColumnSummaryItem(DevExpress.Data.SummaryItemType.Sum, "Total", "{0:$ ###,###,##0.00}")})
         Me.colTotal.Visible = True
         Me.colTotal.VisibleIndex = 10
         '
