@@ -499,8 +499,8 @@ Public Class xFEC510010
                 Dim col As New DevExpress.XtraGrid.Columns.GridColumn()
 
                 Dim a As String()
-                ' An entry with no "&" leaves a(1) out of range. The empty Catch below swallows
-                ' that error, so that entry and every entry after it add no column.
+                ' An entry with no "&" leaves a(1) out of range. The Catch below reports that
+                ' error, and that entry and every entry after it add no column.
                 a = strSplitFields(i).Split("&"c)
 
                 ' Each entry of FieldOperation has the form "code&field", and entries are joined
@@ -517,11 +517,12 @@ Public Class xFEC510010
                 col.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Custom
 
                 gvDetalles.Columns.Add(col)
+                col.Visible = True
 
             Next
 
         Catch ex As Exception
-
+            MessageBox.Show(String.Format("Error al cargar los campos configurados {0}", ex.Message))
         End Try
     End Sub
 
