@@ -105,7 +105,7 @@ Public Class xFEC530011
                     .ReportName = String.Format("Reporte-{0}{1}{2}-{3}{4}{5}", xreportName)
                     .ReportType = "Por Omisión"
                 End With
-                ' Saves under the Id of the row most recently opened in the designer, not the row
+                ' Saves under the Id of the row this designer was opened for, not the row
                 ' focused now.
                 Call New CLS_TipoComprobanteBAL().SaveReportLayout(_CLS_TipoComprobanteInfoNew, xml)
                 LoadDriveList()
@@ -156,6 +156,8 @@ Public Class xFEC530011
 
             ' Each open replaces the field that Save_Click reads the report from.
             xFERV00010Open = New xFERV00010()
+            Dim designer As xFERV00010 = xFERV00010Open
+            Dim designerId As Integer = idTipoComprobante
 
             Dim xrSavedLayout As XtraReport
             Dim tbl As System.Data.DataView = CType(Me.GridView1.DataSource, System.Data.DataView)
@@ -170,6 +172,7 @@ Public Class xFEC530011
                     ' The writer buffers its output, so Flush is needed before the base stream
                     ' holds the layout.
                     sr.Flush()
+                    sr.BaseStream.Position = 0
                     xrSavedLayout = XtraReport.FromStream(sr.BaseStream, True)
                 End Using
 
@@ -177,14 +180,22 @@ Public Class xFEC530011
                 xrSavedLayout.XmlDataPath = DirectorioTemp
                 xFERV00010Open.XrDesignPanel1.OpenReport(xrSavedLayout)
                 xFERV00010Open.Show()
-                AddHandler xFERV00010Open.SaveReportClick, AddressOf Me.Save_Click
+                AddHandler designer.SaveReportClick, Sub()
+                                                         xFERV00010Open = designer
+                                                         idTipoComprobante = designerId
+                                                         Save_Click(designer, EventArgs.Empty)
+                                                     End Sub
             Else
 
                 xrSavedLayout = New XtraReportFactura()
                 xrSavedLayout.XmlDataPath = DirectorioTemp
                 xFERV00010Open.XrDesignPanel1.OpenReport(xrSavedLayout)
                 xFERV00010Open.Show()
-                AddHandler xFERV00010Open.SaveReportClick, AddressOf Me.Save_Click
+                AddHandler designer.SaveReportClick, Sub()
+                                                         xFERV00010Open = designer
+                                                         idTipoComprobante = designerId
+                                                         Save_Click(designer, EventArgs.Empty)
+                                                     End Sub
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message & String.Empty)
