@@ -55,16 +55,17 @@ Partial Public Class xFEC540011
                 ' "Total*2&Doble|Iva" appends "[Total*2] as [Doble],[Iva]" to _ExistingFields, and
                 ' the grid shows columns Doble and Iva.
                 Me._ExistingFields += String.Format("{0}[{1}] as [{2}]", IIf(Me._ExistingFields = String.Empty, String.Empty, ","), ColumnNameAlias, ColumnaOperacion)
-                Me._ExistingFieldsConnectors += String.Format("{0}[{1}]", IIf(Me._ExistingFields = String.Empty, String.Empty, ","), ColumnaOperacion)
+                Me._ExistingFieldsConnectors += String.Format("{0}[{1}]", IIf(Me._ExistingFieldsConnectors = String.Empty, String.Empty, ","), ColumnaOperacion)
               Else
                 Me._ExistingFields += String.Format("{0}[{1}]", IIf(Me._ExistingFields = String.Empty, String.Empty, ","), ColumnNameAlias)
-                Me._ExistingFieldsConnectors += String.Format("{0}[{1}]", IIf(Me._ExistingFields = String.Empty, String.Empty, ","), ColumnNameAlias)
+                Me._ExistingFieldsConnectors += String.Format("{0}[{1}]", IIf(Me._ExistingFieldsConnectors = String.Empty, String.Empty, ","), ColumnNameAlias)
               End If
 
               grid_col.FieldName = ColumnaOperacion
               grid_col.Caption = ColumnaOperacion
               ' Every configured column is shown and summed with two decimals, so each expression
               ' must give a number.
+              grid_col.SummaryItem.SummaryType = DevExpress.Data.SummaryItemType.Sum
               grid_col.SummaryItem.DisplayFormat = "{0:n2}"
 
               grid_col.DisplayFormat.FormatString = "{0:n2}"
@@ -118,6 +119,9 @@ Partial Public Class xFEC540011
       xProject = New CLS_Project().GetProjectFromSys(gGeneralConfig.IdGuardataProject)
       If xProject Is Nothing Then
         xProject = _LicenseServiceProxy.GetProject(gGeneralConfig.IdGuardataProject)
+      End If
+      If xProject Is Nothing Then
+        Exit Function
       End If
       ConnectionString = SqlHelper.BuildSQLConnectionString(xProject.EbookServer, xProject.EbookUser, xProject.EbookPassword, xProject.EbookDatabase)
     End If
@@ -189,9 +193,11 @@ Partial Public Class xFEC540011
         Dim _acuse As ConsultaCFDI.Acuse = _service.Consulta(_PortalCFDIString)
 
         If _acuse IsNot Nothing Then
-          ' The check ignores case. Only "No Encontrado" gives False; any other state returned
-          ' counts as True.
+          ' The check ignores case. "No Encontrado" and "Cancelado" give False; any other state
+          ' returned counts as True.
           If _acuse.Estado.Trim.ToUpper = "No Encontrado".ToUpper Then
+            result = False
+          ElseIf _acuse.Estado.Trim.ToUpper = "Cancelado".ToUpper Then
             result = False
           Else
             result = True
