@@ -134,7 +134,9 @@ Partial Public Class xFEC540011
 
     Private Sub CloseForm(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
 
-        mInvoices.SaveDevexpressLayout(Me, InvoicesGridView)
+        If mInvoices IsNot Nothing Then
+            mInvoices.SaveDevexpressLayout(Me, InvoicesGridView)
+        End If
 
     End Sub
 
