@@ -271,7 +271,7 @@ Partial Public Class xFEC540011
                     If dComplementoDePago IsNot Nothing AndAlso dComplementoDePago.Rows.Count > 0 AndAlso dComplementoDePago.Rows(0)("ComprobanteStatusId").ToString.Trim() <> Global.p.a(-2138207262) Then
                         ' An empty CanceladoDesde means the payment is still active and can be
                         ' cancelled along with this invoice.
-                        If String.IsNullOrEmpty(dComplementoDePago.Rows(0)("CanceladoDesde")) Then 'Si el pago entonces cancelo tambien el pago y el pago no esta cancelado
+                        If String.IsNullOrEmpty(dComplementoDePago.Rows(0)("CanceladoDesde").ToString()) Then 'Si el pago entonces cancelo tambien el pago y el pago no esta cancelado
                             If MessageBox.Show(Global.p.a(-2138207249), Global.p.a(-2138059611), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                                 Dim bCancelarPago As New CLS_InvoicesPagos()
                                 ' This flag tells mInvoices.Cancel that a payment complement was
