@@ -107,14 +107,14 @@ Partial Public Class xFEC540011
                             Select Case row("Estatus").ToString.Trim
                                 Case "CANCELADO"
                                 Case Else
-                                    If String.IsNullOrEmpty(row("FechaAplicacion")) Then
+                                    If String.IsNullOrEmpty(row("FechaAplicacion").ToString) Then
                                         Dim respuesta As DialogResult = MessageBox.Show("El comprobante está aplicado a complemento de Pago, ¿Desea proceder a la cancelación?", "Complemento de Pago", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                                         If respuesta = DialogResult.Yes Then
                                             Dim CpaSer As New CLS_InvoicesPagos
                                             ' This flag is passed to Cancel below, so the
                                             ' cancellation knows a payment was cancelled first.
                                             pagoCancelado = True
-                                            CpaSer.CancelarPago(cmpPago.Rows(0)("IdPago").ToString, False)
+                                            CpaSer.CancelarPago(row("IdPago").ToString, False)
                                         Else
                                             Return
                                         End If
