@@ -162,9 +162,10 @@ Partial Public Class xFEC540011
 
                     ' Pulls each LEFT("...",n)=Comprobantes.Serie term out of the credit-note
                     ' query fragment. These give the series that mark a row as a credit note.
-                    Dim colMatchesSeries As MatchCollection = Regex.Matches(strSeriesQueryPart, "(LEFT\(""\w{1,}"",\d{1}\)\=Comprobantes.Serie)")
+                    Dim colMatchesSeries As MatchCollection = Regex.Matches(strSeriesQueryPart, "(LEFT\(""(\w{1,})"",(\d{1})\)\=Comprobantes.Serie)")
                     For sCnt As Integer = 0 To colMatchesSeries.Count - 1
-                        lstSeries.Add(colMatchesSeries(sCnt).Value.Replace("LEFT("""", 1)=Comprobantes.Serie", String.Empty))
+                        Dim strSerieLiteral As String = colMatchesSeries(sCnt).Groups(2).Value
+                        lstSeries.Add(strSerieLiteral.Substring(0, Math.Min(CInt(colMatchesSeries(sCnt).Groups(3).Value), strSerieLiteral.Length)))
                     Next
 
                     Dim lstRowsToDelete As List(Of DataRow) = New List(Of DataRow)()
@@ -452,7 +453,7 @@ Partial Public Class xFEC540011
             Try
                 ' Nothing is sent unless the user answers Yes. The values in the prompt come
                 ' from the focused row, while the send itself takes the checked rows.
-                If MessageBox.Show(String.Format("Desea enviar el CFDI con folio fiscal {0} serie {1} a Facturas-Fijas.com?", ViewInvoices_GridView.GetFocusedRowCellValue(grcFolioSerie), ViewInvoices_GridView.GetFocusedRowCellValue(grcFolioFolio)),
+                If MessageBox.Show(String.Format("Desea enviar el CFDI con folio fiscal {0} serie {1} a Facturas-Fijas.com?", ViewInvoices_GridView.GetFocusedRowCellValue(grcFolioFolio), ViewInvoices_GridView.GetFocusedRowCellValue(grcFolioSerie)),
                                         MSG_CONFIRMATION, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
 
                     SetProgramMessage("Enviando CFDI a Facturas-Fijas")
