@@ -66,10 +66,10 @@ Partial Public Class xFEC540011
                 ' GetSelectedRow(counter).
                 cntContabilidad = grdComprobantes.SelectedCount
 
-                ' Blocks only earlier months of the current year, so a period in an earlier year
-                ' passes this check. cTE_MONTH.Text is converted to a number for the comparison,
+                ' Blocks earlier months of the current year and any period in an earlier year.
+                ' cTE_MONTH.Text is converted to a number for the comparison,
                 ' so a non-numeric month raises and the outer handler shows the error.
-                If (cTE_MONTH.Text < Month(Now)) And (Convert.ToInt32(cTE_YEAR.Value) = Year(Now)) Then
+                If ((cTE_MONTH.Text < Month(Now)) And (Convert.ToInt32(cTE_YEAR.Value) = Year(Now))) Or (Convert.ToInt32(cTE_YEAR.Value) < Year(Now)) Then
                     MessageBox.Show($"No se pueden copiar documentos de meses anteriores al mes de {xMonthName}.", "Facturación desde un Comprobante", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If
@@ -99,6 +99,7 @@ Partial Public Class xFEC540011
                     ' GetComprobante returns a new instance that replaces the one holding the Id
                     ' and book Id.
                     gComprobanteInfo = gComprobanteBAL.GetComprobante(gComprobanteInfo)
+                    Dim gComprobanteOriginal As CLS_ComprobanteInfo = gComprobanteInfo
 
                     dFechaCreacion = gComprobanteInfo.InvoiceDate
                     ' The series is found by its text, not by SerieId.
@@ -244,7 +245,7 @@ Partial Public Class xFEC540011
                                             ' accounts; process 2 validates through the DorlaTix
                                             ' process below.
                                             If (gGeneralConfig.idCxCProcesoDeContabilizacion = 0) Then
-                                                If (String.IsNullOrEmpty(cliInfo.CveCtaContable) And gGeneralConfig.CFDVersion = 4) Or (gGeneralConfig.CFDVersion = 5 And gOperationInfoOrigenCon) Then
+                                                If String.IsNullOrEmpty(cliInfo.CveCtaContable) And (gGeneralConfig.CFDVersion = 4 Or (gGeneralConfig.CFDVersion = 5 And gOperationInfoOrigenCon)) Then
                                                     MessageBox.Show("Se requiere configurar la Cuenta Contable de la Persona " & cliInfo.RFC & " identificada en la cuenta contable del sistema de contabilización" & SerieFactura & lOperacionIdRef.ToString, "Facturación desde un Comprobante", MessageBoxButtons.OK)
                                                     ' Continue For skips this copy only, and no invoice
                                                     ' is stamped for it.
@@ -253,10 +254,10 @@ Partial Public Class xFEC540011
                                                     Dim dtSinCta As DataTable = eBook.BusinessLayer.CLS_ProductoBAL.cxc_ObtenProductosSinCuenta()
                                                     Dim drs1() As DataRow
                                                     For xCont = 0 To gOperation.Detalle.Count - 1
-                                                        ' Identificacion is placed unquoted in the filter,
-                                                        ' so it must read as a number in a DataTable.Select
+                                                        ' Identificacion is placed quoted in the filter,
+                                                        ' so it is read as text in a DataTable.Select
                                                         ' expression.
-                                                        drs1 = dtSinCta.Select("Identificacion = " + gOperation.Detalle(xCont).Identificacion.ToString + " And (IngresoCtaContable = '' or EgresoCtaContable = '' or IVATrasladoCtaContable = '' or IVATrasladoCtaContable = '' or  ISRRetencionCtaContable = '' or IVARetencionCtaContable = '' or IEPSCtaContable = '')")
+                                                        drs1 = dtSinCta.Select("Identificacion = '" + gOperation.Detalle(xCont).Identificacion.ToString.Replace("'", "''") + "' And (IngresoCtaContable = '' or EgresoCtaContable = '' or IVATrasladoCtaContable = '' or IVATrasladoCtaContable = '' or  ISRRetencionCtaContable = '' or IVARetencionCtaContable = '' or IEPSCtaContable = '')")
                                                         If Not IsNothing(drs1) Then
                                                             If drs1.Length > 0 Then
                                                                 ' Any product missing an account blocks stamping.
@@ -287,7 +288,7 @@ Partial Public Class xFEC540011
                                                 If gOperation.Moneda = "MXN" Then
 
 
-                                                    If (String.IsNullOrEmpty(cliInfo.CveCtaContable) And gGeneralConfig.CFDVersion = 4) Or (gGeneralConfig.CFDVersion = 5 And gOperationInfoOrigenCon) Then
+                                                    If String.IsNullOrEmpty(cliInfo.CveCtaContable) And (gGeneralConfig.CFDVersion = 4 Or (gGeneralConfig.CFDVersion = 5 And gOperationInfoOrigenCon)) Then
                                                         MessageBox.Show("Se requiere configurar la Cuenta Contable de la Persona " & cliInfo.RFC & " identificada en la cuenta contable del sistema de contabilización" & SerieFactura & lOperacionIdRef.ToString, "Facturación desde un Comprobante", MessageBoxButtons.OK)
                                                         Continue For
                                                     End If
@@ -385,6 +386,7 @@ Partial Public Class xFEC540011
                                                         gComprobanteInfo = gOperationBAL.CreateCfdWithLorvavexLibrary2(gOperation, gAddenda)
                                                     Else
                                                         MessageBox.Show(xexception.Message, "Facturación desde Operaciones", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                                        Exit Sub
                                                     End If
                                                 End Try
 
@@ -523,7 +525,7 @@ Partial Public Class xFEC540011
 
                                                             ' Contabilizamos NCA
                                                             Dim xDocNCA As eBook.BusinessLayer.CLS_Book_Document
-                                                            xDocNCA = ContabilizaBal.ObtenInfoFACTURA(xSerie.Serie, xFolioNCA)
+                                                            xDocNCA = ContabilizaBal.ObtenInfoFACTURA(gNota.Serie.Serie, xFolioNCA)
                                                             xContabiliza = ContabilizaBal.ContabilizaNotaDeCredito(Constantes.CF, xDocNCA, Nothing, String.Empty)
                                                             MessageBox.Show("Información de Contabilidad " & xContabiliza, String.Empty, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                                         End If
@@ -578,11 +580,11 @@ salirCicloCFDi:
                                 MessageBox.Show($"{mensajeSalida}{tipoOperacion}.{mensajeNotas}", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End If
 
-                            ' gComprobanteInfo holds the stamped invoice returned by the creation
-                            ' call. It is saved carrying the copied operation's Id, which is the
+                            ' gComprobanteOriginal holds the invoice being reissued, as loaded
+                            ' before the copy. It is saved carrying the copied operation's Id, which is the
                             ' value the earlier reissue check tests for being above zero.
-                            gComprobanteInfo.OpearationIdRefacturado = lOperacionIdRef
-                            gComprobanteBAL.Save(gComprobanteInfo)
+                            gComprobanteOriginal.OpearationIdRefacturado = lOperacionIdRef
+                            gComprobanteBAL.Save(gComprobanteOriginal)
                         End If
                     End If
                 Next
