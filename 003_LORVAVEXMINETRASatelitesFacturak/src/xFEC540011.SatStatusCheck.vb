@@ -71,7 +71,9 @@ Partial Public Class xFEC540011
             ' The wait form is shown again on each pass because it is closed inside the loop
             ' before prompts and after each invoice.
             For mCont = 0 To Me._Selection.SelectedCount - 1
-                mSplashManager.ShowWaitForm()
+                If mSplashManager.IsSplashFormVisible = False Then
+                    mSplashManager.ShowWaitForm()
+                End If
                 mSplashManager.SetWaitFormCaption("Guardatas - Facturak")
 
                 mFolioSeries = TryCast(Me._Selection.GetSelectedRow(mCont), DataRowView).Item("UUID").ToString
@@ -391,6 +393,7 @@ Partial Public Class xFEC540011
                 mfrm.SectionName = "F"
                 mfrm.TipoDeProceso = pTipoProceso
                 mfrm.ShowDialog()
+                mfrm.Dispose()
             End If
             ' False is returned only after an exception; the caller in VerificarEstatusSAT ignores
             ' the result.
