@@ -72,7 +72,7 @@ Partial Public Class xFEC540110
                     ' here. If it has an operation number, the user must cancel it first.
                     ' Otherwise the user may cancel it together with this one.
                     If Not dtComplemento Is Nothing AndAlso dtComplemento.Rows.Count > 0 AndAlso Not dtComplemento.Rows(0)("productos_ClaveSAT").ToString.Trim = Constantes.ClaveProdServ_ComplPago Then
-                        If Not String.IsNullOrEmpty(dtComplemento.Rows(0)("No_OperationNumber")) Then
+                        If Not String.IsNullOrEmpty(dtComplemento.Rows(0)("No_OperationNumber").ToString) Then
                             MessageBox.Show(String.Format(My.Resources.ResMessagesFEC540110.MsgRelatedRecordsMustBeCanceledFirstProcsand, My.Resources.ResCommon.Record), My.Resources.ResMessagesFEC540110.MsgAttention, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Exit Sub
                         Else
@@ -345,6 +345,7 @@ Partial Public Class xFEC540110
                             If _filaActual.Item("ingresos_Serie").ToString() = rowAv.Item("Serie_Serie").ToString() Then                                ' Se añaden los documentos omitidos para borrarlos del datatable principal
                                 _dvListaCo.Add(_filaActual)
                                 BlockedComprobantes = True
+                                Exit For
                             Else
                                 BlockedComprobantes = False
                             End If
