@@ -526,8 +526,8 @@ Partial Public Class xFEC540110
                     ' The wait form is closed before the message box so it does not cover it. The
                     ' check in the Finally makes the second close do nothing.
                     If WaitForm1DevEx1.IsSplashFormVisible = True Then WaitForm1DevEx1.CloseWaitForm()
-                    Dim sLabelFactura As String = CStr(IIf(Not oPago Is Nothing, $"{oPago.FolioSerie}{oPago.FolioNumber}", String.Empty))
-                    MessageBox.Show($"La recepción de pagos {oPago.cxcFolioPoliza} fue importada con éxito y está en las cuentas por cobrar para su uso.{vbNewLine}{sLabelFactura}", "Facturak", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Dim sLabelFactura As String = CStr(If(Not oPago Is Nothing, $"{oPago.FolioSerie}{oPago.FolioNumber}", String.Empty))
+                    MessageBox.Show($"La recepción de pagos {oPago?.cxcFolioPoliza} fue importada con éxito y está en las cuentas por cobrar para su uso.{vbNewLine}{sLabelFactura}", "Facturak", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
