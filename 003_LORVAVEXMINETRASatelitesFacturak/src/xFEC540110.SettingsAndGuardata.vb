@@ -229,13 +229,13 @@ Partial Public Class xFEC540110
                             If Not String.IsNullOrEmpty(col) Then
                                 If fieldStr.Length > 1 Then
                                     gSql += String.Format(" , {0} f.{1} AS [{2}]", IIf(gSql = String.Empty, String.Empty, "m."), col, text)
-                                    gSumSql += String.Format(",'' AS [{0}]", IIf(gSql = String.Empty, String.Empty, "m."), text)
+                                    gSumSql += String.Format(",'' AS [{0}]", text)
                                 Else
                                     gSql += String.Format(" , {0} f.{1} ", IIf(gSql = String.Empty, String.Empty, "m."), col)
-                                    gSumSql += String.Format(",'' AS [{0}]", IIf(gSql = String.Empty, String.Empty, "m."), col)
+                                    gSumSql += String.Format(",'' AS [{0}]", col)
                                 End If
 
-                                column.FieldName = text
+                                column.FieldName = If(String.IsNullOrEmpty(text), col, text)
                                 column.Caption = text
 
                                 ' Values show two decimals, e.g. 1234.5 shows as "1234.50" and 0.5
@@ -306,6 +306,9 @@ Partial Public Class xFEC540110
                     If item Is Nothing Then
                         item = licenseServiceBAL.GetProject(MOD_General.gGeneralConfig.IdGuardataProject)
                     End If
+                    If item Is Nothing Then
+                        Return 0
+                    End If
                     _CadenaConexionGuardata = SqlHelper.BuildSQLConnectionString(item.EbookServer, item.EbookUser, item.EbookPassword, item.EbookDatabase)
                 End If
 
@@ -346,6 +349,7 @@ Partial Public Class xFEC540110
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End Try
+                Return FunctionReturnType
             End If
         End If
     End Function
