@@ -71,9 +71,9 @@ Partial Public Class xFEC540110
                                                                             WaitForm1DevEx1,
                                                                             "XAXX010101000",
                                                                             numeroProgresivo)
-                        ' This runs before the result check, so a cancelled invoice is flagged as
-                        ' cancelled in the archive even when the import reported errors.
-                        If TryCast(oGridCheckMarks.GetSelectedRow(iterador), DataRowView)("IsCancelled") Then
+                        ' A cancelled invoice is flagged as cancelled in the archive only when the
+                        ' import reported no errors.
+                        If (result_Guardata Is Nothing OrElse result_Guardata.Keys.Count = 0) AndAlso TryCast(oGridCheckMarks.GetSelectedRow(iterador), DataRowView)("IsCancelled") Then
                             Dim nameCmp As String = TryCast(oGridCheckMarks.GetSelectedRow(iterador), DataRowView)("Comprobante").ToString()
                             Dim buscadorComprobantes As New CLS_ComprobanteBAL
                             Dim comprobanteSeleccionado As New CLS_ComprobanteInfo
@@ -193,8 +193,8 @@ Partial Public Class xFEC540110
                 bEnableEvents = True
                 Minetra_ButtonConsultar.PerformClick()
                 If WaitForm1DevEx1.IsSplashFormVisible Then WaitForm1DevEx1.CloseWaitForm()
-                Dim str_FolioCFDI As String = IIf(Not oPolAldevia Is Nothing, String.Format("Folio CFDI Complemento: {0}{1}", oPolAldevia.FolioSerie, oPolAldevia.FolioNumber), String.Empty)
-                MessageBox.Show(String.Format("El pago Aldevia fué generado correctamente. " & vbCrLf & "Folio Póliza Pago: {0}" & vbCrLf & "{1}", oPolAldevia.cxcFolioPoliza, str_FolioCFDI), "Factura Electrónica (CFDI 4.0)", MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
+                Dim str_FolioCFDI As String = If(Not oPolAldevia Is Nothing, String.Format("Folio CFDI Complemento: {0}{1}", oPolAldevia.FolioSerie, oPolAldevia.FolioNumber), String.Empty)
+                MessageBox.Show(String.Format("El pago Aldevia fué generado correctamente. " & vbCrLf & "Folio Póliza Pago: {0}" & vbCrLf & "{1}", If(Not oPolAldevia Is Nothing, oPolAldevia.cxcFolioPoliza, String.Empty), str_FolioCFDI), "Factura Electrónica (CFDI 4.0)", MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
             End If
 
         Catch ex As Exception
