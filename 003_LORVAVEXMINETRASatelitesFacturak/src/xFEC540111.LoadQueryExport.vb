@@ -259,7 +259,7 @@ Partial Public Class xFEC540111
 
                 Dim wSerie As String = Me.ShortString_(Me.cboAnos.Text)
 
-                Me.Text = String.Format("COMPROBANTES {0}",
+                Me.Text = String.Format("{0} {1}",
                                         IIf(Me.IsReciboNet, "VENTA PAGO RECIBO NETO", "COMPROBANTES"),
                                         Me.cboAnos.Text)
 
@@ -269,7 +269,7 @@ Partial Public Class xFEC540111
                     Exit Sub
                 End If
 
-                If wSerie <= 0 Then
+                If String.IsNullOrWhiteSpace(wSerie) Then
                     MessageBox.Show("Favor elegir una serie.", "Información", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
@@ -449,6 +449,7 @@ Partial Public Class xFEC540111
                 End If
 
             Catch ex As Exception
+                MessageBox.Show(String.Format("No fue posible actualizar los comprobantes.{0}{1}", Environment.NewLine, ex.Message))
             Finally
                 ' This runs after every refresh, even a failed one, so no check mark is carried
                 ' over to rows from an earlier load.
