@@ -421,15 +421,15 @@ Partial Public Class xFEC540111
                             ' prefixed with ", ". mFields and mFieldsTable are appended, never
                             ' reset, so repeated calls add the columns twice.
                             mFields &= String.Format("{0}IIF([{1}] IS NULL, '', convert(varchar(max), [{1}])) as [{2}]", IIf(mFields = String.Empty, String.Empty, ", "), FieldName, FieldCaption)
-                            mFieldsTable &= String.Format("{0}RTRIM(DT.{1}) as '{1}'", IIf(mFields = String.Empty, String.Empty, ", "), FieldCaption)
+                            mFieldsTable &= String.Format("{0}RTRIM(DT.{1}) as '{1}'", IIf(mFieldsTable = String.Empty, String.Empty, ", "), FieldCaption)
                         Else
                             mFields &= String.Format("{0}IIF([{1}] IS NULL, '', convert(varchar(max), [{1}])) as [{1}]", IIf(mFields = String.Empty, String.Empty, ", "), FieldName)
-                            mFieldsTable &= String.Format("{0}RTRIM(DT.{1}) as '{1}'", IIf(mFields = String.Empty, String.Empty, ", "), FieldName)
+                            mFieldsTable &= String.Format("{0}RTRIM(DT.{1}) as '{1}'", IIf(mFieldsTable = String.Empty, String.Empty, ", "), FieldName)
                         End If
 
                         ' The grid column binds to the alias produced in the select list.
-                        ColumnNew.FieldName = FieldCaption
-                        ColumnNew.Caption = FieldCaption
+                        ColumnNew.FieldName = If(ColumnInfo.Length > 1, FieldCaption, FieldName)
+                        ColumnNew.Caption = If(ColumnInfo.Length > 1, FieldCaption, FieldName)
                         ColumnNew.SummaryItem.DisplayFormat = "{0:n0}"
                         ColumnNew.DisplayFormat.FormatString = "{0:n0}"
                         ColumnNew.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Custom
@@ -439,8 +439,8 @@ Partial Public Class xFEC540111
                 End If
             Next
 
-        Catch
-
+        Catch ex As Exception
+            MessageBox.Show(String.Format("Se ha producido un error al crear las columnas dinámicas, motivo: {0}", ex.Message))
         End Try
 
     End Sub
