@@ -220,8 +220,8 @@ Partial Public Class xFEC540111
                             If SplashScreenManager1.IsSplashFormVisible Then
                                 SplashScreenManager1.CloseWaitForm()
                             End If
-                            Dim mensajeProvision As String = IIf(PolizaProvision IsNot Nothing, String.Format("Se generó una provisión : {0}-{1}", PolizaProvision.FolioSerie, PolizaProvision.FolioNumber), String.Empty)
-                            MessageBox.Show(String.Format("Se generó póliza de pago: {0}" & vbNewLine & vbNewLine & " {1}", PolizaProvision.cxcFolioPoliza, mensajeProvision), "Mensaje Minetra", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            Dim mensajeProvision As String = If(PolizaProvision IsNot Nothing, String.Format("Se generó una provisión : {0}-{1}", PolizaProvision.FolioSerie, PolizaProvision.FolioNumber), String.Empty)
+                            MessageBox.Show(String.Format("Se generó póliza de pago: {0}" & vbNewLine & vbNewLine & " {1}", If(PolizaProvision IsNot Nothing, PolizaProvision.cxcFolioPoliza, String.Empty), mensajeProvision), "Mensaje Minetra", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         End If
                     End If
                 End If
@@ -281,6 +281,7 @@ Partial Public Class xFEC540111
                 manualRefresh = True
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Mensaje Minetra", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             SetProgramMessage(String.Empty)
             bEnableEvents = True
@@ -377,7 +378,7 @@ Partial Public Class xFEC540111
                 End If
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Mensaje Minetra", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             ' The check-mark selection is cleared even when the run fails or is cancelled.
             checksel.ClearSelection()
