@@ -103,7 +103,7 @@ Partial Public Class xFEC540112
                     ' balance 400 runs the check; total 1000 and balance 1000 skips it.
                     If gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI And
                         oComprobante.Version = OPERSTR015 AndAlso CDec(DirectCast(Me.grdCheckMarks.GetSelectedRow(0), DataRowView)(FieldComproTotal).ToString) <>
-                        CDec(IIf(Not DirectCast(Me.grdCheckMarks.GetSelectedRow(0), DataRowView)(FieldComproSaldo) = VariantType.Empty,
+                        CDec(IIf(Not IsDBNull(DirectCast(Me.grdCheckMarks.GetSelectedRow(0), DataRowView)(FieldComproSaldo)),
                                     DirectCast(Me.grdCheckMarks.GetSelectedRow(0), DataRowView)(FieldComproSaldo).ToString, 0)) Then
 
                         ' Only the first payment row found for this UUID is consulted.
@@ -116,7 +116,7 @@ Partial Public Class xFEC540112
                                 ' A payment row with an empty book id may be cancelled here after
                                 ' the user confirms. A row with a book id blocks the invoice
                                 ' cancellation. Answering No also leaves without cancelling.
-                                If String.IsNullOrEmpty(dtComprobantes.Rows(0)(FieldComproBookId)) Then
+                                If String.IsNullOrEmpty(dtComprobantes.Rows(0)(FieldComproBookId).ToString()) Then
 
                                     If MessageBox.Show("La factura que desea cancelar será afectada por un complemento de pagos. Al cancelarla también se cancelarán cada uno de los pagos que estén relacionados a ésta. ¿Está seguro de cancelarla?",
                                                        MSGSTR162, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
@@ -430,7 +430,7 @@ Partial Public Class xFEC540112
     ''' <summary>
     ''' Adds grid columns from FieldsOperation, written as "field&amp;caption" entries separated by
     ''' "|". Example: "A&amp;Uno|B&amp;Dos" adds columns Uno and Dos. Entries with a blank field
-    ''' name are skipped. Any exception is swallowed, leaving the columns added so far.
+    ''' name are skipped. Any exception is shown in a message box, leaving the columns added so far.
     ''' </summary>
     Private Sub SetColumnsByDefault()
 
@@ -470,15 +470,15 @@ Partial Public Class xFEC540112
                                     ' here, so calling this again repeats their entries.
                                     Me.ListFields += String.Format(QRYSTR146, IIf(Me.ListFields = String.Empty, String.Empty, ", "), strFieldName, strCaption)
 
-                                    Me.GroupByFields += String.Format(OPERSTR001, IIf(Me.ListFields = String.Empty, String.Empty, ", "), strCaption)
+                                    Me.GroupByFields += String.Format(OPERSTR001, IIf(Me.GroupByFields = String.Empty, String.Empty, ", "), strCaption)
                                 Else
                                     Me.ListFields += String.Format(QRYSTR149, IIf(Me.ListFields = String.Empty, String.Empty, ", "), strFieldName)
 
-                                    Me.GroupByFields += String.Format(OPERSTR001, IIf(Me.ListFields = String.Empty, String.Empty, ", "), strFieldName)
+                                    Me.GroupByFields += String.Format(OPERSTR001, IIf(Me.GroupByFields = String.Empty, String.Empty, ", "), strFieldName)
                                 End If
 
-                                oGridColumn.FieldName = strCaption
-                                oGridColumn.Caption = strCaption
+                                oGridColumn.FieldName = If(String.IsNullOrEmpty(strCaption), strFieldName, strCaption)
+                                oGridColumn.Caption = If(String.IsNullOrEmpty(strCaption), strFieldName, strCaption)
 
                                 ' Every added column gets the same INVOICESTR019 custom format.
                                 oGridColumn.SummaryItem.DisplayFormat = INVOICESTR019
@@ -496,7 +496,7 @@ Partial Public Class xFEC540112
             End If
 
         Catch ex As Exception
-
+            MessageBox.Show(String.Format("Error al crear las columnas configuradas [{0}]", ex.Message))
         End Try
     End Sub
 
