@@ -33,9 +33,9 @@ Partial Public Class xFEC540112
 
                 If acuse IsNot Nothing Then
                     If acuse.Estado.Trim.ToUpper = "VIGENTE" Then
-                        retEsVigenteAnteSAT = False
-                    Else
                         retEsVigenteAnteSAT = True
+                    Else
+                        retEsVigenteAnteSAT = False
                     End If
                 End If
 
@@ -204,7 +204,7 @@ Partial Public Class xFEC540112
             End If
 
         Catch ex As Exception
-
+            MessageBox.Show("Error: " & ex.Message)
         Finally
             Me.SetProgramMessage(String.Empty)
             bEnableEvents = True
@@ -307,7 +307,7 @@ Partial Public Class xFEC540112
 
             End If
         Catch ex As Exception
-
+            MessageBox.Show("Error: " & ex.Message)
         Finally
             ' The check-mark selection is cleared on every exit, including cancel and error.
             _selectionManager.ClearSelection()
