@@ -45,7 +45,7 @@ Partial Public Class xFEC540112
             ' number only when those branches run.
             Dim FPAC As String = CStr(ObtenClavePAC(btnSelectPAC.Text))
 
-            Me.Text = String.Format("Registro de Ventas {1} del Año {0} ", CStr(IIf(bContables, "Contables", "sin Efecto Contable")), anio)
+            Me.Text = String.Format("Registro de Ventas {0} del Año {1} ", CStr(IIf(bContables, "Contables", "sin Efecto Contable")), anio)
             ' For years up to 2008, nothing is queried. The message at the end is shown instead.
             If anio > 2008 Then
                 If gGeneralConfig Is Nothing Then
@@ -146,6 +146,7 @@ Partial Public Class xFEC540112
 
                                 Lr_Comp58.Add(row2)
                                 IsNotInSer = True
+                                Exit For
 
                             Else
                                 IsNotInSer = False
@@ -234,7 +235,11 @@ Partial Public Class xFEC540112
                 MessageBox.Show("El año capturado debe ser mayor a 2008.", "Registro de Ventas", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
 
-        Catch
+        Catch ex As Exception
+            If SplashScreenManager1.IsSplashFormVisible Then
+                SplashScreenManager1.CloseWaitForm()
+            End If
+            MessageBox.Show(ex.Message, "Registro de Ventas", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
 
             ' This always runs once the Try is entered. It clears the operation selection and the
@@ -254,8 +259,7 @@ Partial Public Class xFEC540112
     End Sub
     ''' <summary>
     ''' Returns the issued invoices for the period chosen in cbDate, or for periods 1 to 6 when
-    ''' index 0 is selected. Any exception ends the loading and returns whatever was gathered so
-    ''' far.
+    ''' index 0 is selected. Any exception ends the loading and is passed on to the caller.
     ''' </summary>
     Public Function ObtenComprobantesAnio(ByVal anio As Integer, ByVal Ebookdatabase As String, ByVal Tipo As String) As DataTable
 
@@ -371,6 +375,7 @@ Partial Public Class xFEC540112
 
             End If
         Catch
+            Throw
         End Try
 
         Return Dt_Data
