@@ -126,8 +126,8 @@ Partial Class xFEC540112
 
                     ' The operation's series and folio are added to the message only when an
                     ' operation was saved.
-                    Dim lFolioOperacion = IIf(lOperacionSaved IsNot Nothing, String.Format(" de la Operacion de Pago Serie {0} Folio {1}", lOperacionSaved.FolioSerie, lOperacionSaved.FolioNumber), String.Empty)
-                    MessageBox.Show(String.Format("Se generó la Poliza No.{0}{1}.", lOperacionSaved.cxcFolioPoliza, lFolioOperacion), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Dim lFolioOperacion = If(lOperacionSaved IsNot Nothing, String.Format(" de la Operacion de Pago Serie {0} Folio {1}", lOperacionSaved.FolioSerie, lOperacionSaved.FolioNumber), String.Empty)
+                    MessageBox.Show(String.Format("Se generó la Poliza No.{0}{1}.", If(lOperacionSaved IsNot Nothing, lOperacionSaved.cxcFolioPoliza, String.Empty), lFolioOperacion), "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                 End If
 
