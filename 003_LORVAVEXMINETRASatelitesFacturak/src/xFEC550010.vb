@@ -58,8 +58,8 @@ Public Class xFEC550010
 
     ''' <summary>
     ''' Steps run in order. The columns are configured before RestoreDevexpressLayout, so a saved
-    ''' layout file is applied on top of them. ConfigureGridControles rethrows its errors, so a
-    ''' failure there leaves Load early and Facturas is never created.
+    ''' layout file is applied on top of them. ConfigureGridControles shows its errors in a message
+    ''' box, so a failure there does not stop Load.
     ''' </summary>
     Private Sub xFEC550010_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         'Obtenemos los Permisos
@@ -341,8 +341,8 @@ Public Class xFEC550010
             Dim FacDAL As New DataLayer.CLS_CFDIMotivoCancelacionDAL
             Me.RepositoryItemButtonEdit1.DataSource = FacDAL.GetSimpleHelpTable()
         Catch ex As Exception
-            ' Unlike the other setup methods, this one rethrows instead of showing a message box.
-            Throw New Exception(String.Format("Ocurrió el siguiente error al leer el archivo de ayuda para pedidos:{0}", ex.Message))
+            ' Like the other setup methods, this one shows a message box.
+            MessageBox.Show(String.Format("Ocurrió el siguiente error al leer el archivo de ayuda para pedidos:{0}", ex.Message))
         End Try
     End Sub
 
