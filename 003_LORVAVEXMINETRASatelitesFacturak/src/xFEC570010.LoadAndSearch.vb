@@ -37,7 +37,7 @@ Partial Public Class xFEC570010
 
     Private Sub Me_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Saves the grid layout that RestoreDevexpressLayout reapplies at the next load.
-        workingInvoices.SaveDevexpressLayout(Me, Grl_DxLayout)
+        If workingInvoices IsNot Nothing Then workingInvoices.SaveDevexpressLayout(Me, Grl_DxLayout)
     End Sub
 
     Private Sub Me_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -165,6 +165,7 @@ Partial Public Class xFEC570010
                 obgThreadConfig.RunMethod(New Thread(Sub() LoadGridDataAsync(objData.Config, objData.RFCClient)))
 
             Catch ex As Exception
+                bEnableEvents = True
                 MessageBox.Show(String.Format("ocurrió un error al obtener el listado de facturas {0}", ex.Message))
             End Try
         End If
