@@ -287,6 +287,18 @@ Partial Public Class xFEC570010
                         oCliente = oClientBAL.GetClient(al_selected(a).Receptor.Rfc, al_selected(a).IDCliente)
                     End If
 
+                    If gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.Version4 Then
+                        If al_selected(a).Version = ("CFDI33") Then
+                            'Cambiar el receptor con los datos obtenidos del catalogo de clientes
+                            If Not oCliente Is Nothing Then
+                                al_selected(a).Receptor.NombreComercial = oCliente.NombreComercial
+                                al_selected(a).Receptor.RazonSocial = oCliente.RazonSocial
+                                al_selected(a).Receptor.DomicilioFical.CodigoPostal = oCliente.CodigoPostal
+                                al_selected(a).Receptor.UsoCFDI = oCliente.UsoCFDI
+                            End If
+                        End If
+                    End If
+
                     If oCliente Is Nothing OrElse String.IsNullOrEmpty(oCliente.CveCtaContable) Then Throw New Exception(String.Format("No se encontro el cliente ({0}) o no tiene configurada la cuenta contable en el detalle de cuentas.", al_selected(a).Receptor.Rfc))
 
                     Dim oBAL As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_PolizaBAL
