@@ -96,6 +96,7 @@ Partial Public Class xFEC570010
                         If row(__complementoPago_serie).ToString = row2(___SERIE).ToString() Then
                             listaRows.Add(row)
                             validacionRepetido = True
+                            Exit For
                         Else
                             validacionRepetido = False
                         End If
