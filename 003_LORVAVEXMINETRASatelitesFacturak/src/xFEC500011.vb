@@ -266,6 +266,7 @@ Public Class xFEC500011
 
             With cboRegions.Properties.Items
                 .BeginUpdate()
+                .Clear()
                 For Each lTipoComprobanteInfo As CLS_TipoComprobanteInfo In lTiposComprobanteList
                     .Add(lTipoComprobanteInfo.Descripcion)
                 Next

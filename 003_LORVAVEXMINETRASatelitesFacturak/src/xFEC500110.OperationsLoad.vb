@@ -130,6 +130,7 @@ Partial Public Class xFEC500110
 
             With cmbRepositorio.Properties.Items
                 .BeginUpdate()
+                .Clear()
                 For Each _ComprobanteTypeInfo As CLS_TipoComprobanteInfo In _Comptype
                     .Add(_ComprobanteTypeInfo.Descripcion)
                 Next
