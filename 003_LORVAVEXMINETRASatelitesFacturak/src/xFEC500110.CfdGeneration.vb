@@ -61,6 +61,7 @@ Partial Public Class xFEC500110
                     Dim frm As xFEC520010 = New xFEC520010
                     dtFechaLimite = frm.ShowDialog(Me)
                     fechaGlobal = frm.SelectedDate
+                    frm.Dispose()
                 Else
                     dtFechaLimite = Windows.Forms.DialogResult.OK
                     fechaGlobal = DateTime.Now
