@@ -54,6 +54,7 @@ Public Class CLS_InvoicesPagos
             Dim _frm As New FolderBrowserDialog
             Dim i As Integer
             _frm.ShowDialog()
+            If String.IsNullOrEmpty(_frm.SelectedPath) Then Exit Sub
             Dim path As String
             Dim ArrId() As String
             Dim ids() As Integer
@@ -133,6 +134,7 @@ Public Class CLS_InvoicesPagos
             Dim dfdo As CrystalDecisions.Shared.DiskFileDestinationOptions = Nothing
             Dim _frm As New FolderBrowserDialog
             _frm.ShowDialog()
+            If String.IsNullOrEmpty(_frm.SelectedPath) Then Exit Sub
             Dim _PrintTemplateInfo As CLS_PrintTemplateInfo
             Dim ts As String = _frm.SelectedPath
             ' A blank or non-numeric part makes Integer.Parse throw before any report is
@@ -945,6 +947,7 @@ Public Class CLS_InvoicesPagos
             Dim dfdo As CrystalDecisions.Shared.DiskFileDestinationOptions = Nothing
             Dim _frm As New FolderBrowserDialog
             _frm.ShowDialog()
+            If String.IsNullOrEmpty(_frm.SelectedPath) Then Exit Sub
             Dim _PrintTemplateInfo As CLS_PrintTemplateInfo
             Dim ts As String = _frm.SelectedPath
             Dim facturasnotimbradas As Integer = 0
@@ -1072,6 +1075,7 @@ Public Class CLS_InvoicesPagos
             Dim exportados As Integer = 0
             Dim _frm As New FolderBrowserDialog
             _frm.ShowDialog()
+            If String.IsNullOrEmpty(_frm.SelectedPath) Then Exit Sub
             Dim ArrId() As String
             Dim path As String = _frm.SelectedPath
             Dim _ReportBAL As CoreFoundation.eBook.BusinessLayer.CLS_ReportBAL
@@ -2040,6 +2044,7 @@ Public Class CLS_InvoicesPagos
             Dim _frm As New FolderBrowserDialog
             Dim i As Integer
             _frm.ShowDialog()
+            If String.IsNullOrEmpty(_frm.SelectedPath) Then Exit Sub
             Dim path As String
             Dim ArrId() As String
             Dim ids() As Integer
@@ -2073,6 +2078,7 @@ Public Class CLS_InvoicesPagos
             Dim _frm As New FolderBrowserDialog
             Dim i As Integer
             _frm.ShowDialog()
+            If String.IsNullOrEmpty(_frm.SelectedPath) Then Exit Sub
             Dim path As String
             Dim ArrId() As String
             Dim ids() As Integer
@@ -2169,6 +2175,7 @@ Public Class CLS_InvoicesPagos
             Dim dfdo As CrystalDecisions.Shared.DiskFileDestinationOptions = Nothing
             Dim _frm As New FolderBrowserDialog
             _frm.ShowDialog()
+            If String.IsNullOrEmpty(_frm.SelectedPath) Then Exit Sub
             Dim _PrintTemplateInfo As CLS_PrintTemplateInfo
             Dim _ComprobanteReporteBAL As CLS_ComprobanteBAL
             Dim ts As String = _frm.SelectedPath

@@ -66,6 +66,7 @@ Public Class CLS_InvoicesPagos
             Dim NumDoc() As Integer
             Dim Folder As New FolderBrowserDialog
             Folder.ShowDialog()
+            If String.IsNullOrEmpty(Folder.SelectedPath) Then Exit Sub
             Dim PathXml As String = Folder.SelectedPath
             ' For example, "12,15,20" becomes {12, 15, 20}. A blank entry such as a trailing
             ' comma makes Integer.Parse throw before any file is written.
@@ -149,6 +150,7 @@ Public Class CLS_InvoicesPagos
             Dim diskOpts As CrystalDecisions.Shared.DiskFileDestinationOptions = Nothing
             Dim Folder As New FolderBrowserDialog
             Folder.ShowDialog()
+            If String.IsNullOrEmpty(Folder.SelectedPath) Then Exit Sub
             Dim PathXml As String = Folder.SelectedPath
 
             If idPAG.Contains(",") Then
@@ -875,6 +877,7 @@ Public Class CLS_InvoicesPagos
             Dim diskOpts As CrystalDecisions.Shared.DiskFileDestinationOptions = Nothing
             Dim Folder As New FolderBrowserDialog
             Folder.ShowDialog()
+            If String.IsNullOrEmpty(Folder.SelectedPath) Then Exit Sub
             Dim PathXml As String = Folder.SelectedPath
             Dim cont1 As Integer = 0
             Dim cont2 As Integer = 0
@@ -1017,6 +1020,7 @@ Public Class CLS_InvoicesPagos
 
             Dim Folder As New FolderBrowserDialog
             Folder.ShowDialog()
+            If String.IsNullOrEmpty(Folder.SelectedPath) Then Exit Sub
             Dim PathXml As String = Folder.SelectedPath
 
             If idRet.Contains(",") Then
@@ -1712,6 +1716,7 @@ Public Class CLS_InvoicesPagos
             Dim NumDoc() As Integer
             Dim Folder As New FolderBrowserDialog
             Folder.ShowDialog()
+            If String.IsNullOrEmpty(Folder.SelectedPath) Then Exit Sub
             Dim PathXml As String = Folder.SelectedPath
             If idRet.Contains(",") Then
                 Dim NumDocS() As String = idRet.Split(",")
@@ -1800,6 +1805,7 @@ Public Class CLS_InvoicesPagos
             Dim diskOpts As CrystalDecisions.Shared.DiskFileDestinationOptions = Nothing
             Dim Folder As New FolderBrowserDialog
             Folder.ShowDialog()
+            If String.IsNullOrEmpty(Folder.SelectedPath) Then Exit Sub
             Dim PathXml As String = Folder.SelectedPath
 
             Dim _Compania_BAL As New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL
