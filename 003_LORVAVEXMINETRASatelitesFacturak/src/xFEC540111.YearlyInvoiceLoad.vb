@@ -102,7 +102,7 @@ Partial Public Class xFEC540111
                             End If
 
                         Else
-                            ' Here serie must be numeric text. If CInt fails, the empty Catch ends
+                            ' Here serie must be numeric text. If CInt fails, the Catch shows the error, ends
                             ' the load and the grid is not rebound.
                             tablaFacturas = cfdiDAL.GetComprobantesEmitidosTable(anio, CInt(serie))
                         End If
@@ -165,6 +165,7 @@ Partial Public Class xFEC540111
 
                                     facturasEliminar.Add(dr2)
                                     bienDebiHaberEstar = True
+                                    Exit For
                                 Else
                                     bienDebiHaberEstar = False
                                 End If
@@ -260,11 +261,15 @@ Partial Public Class xFEC540111
                     End If
 
                 End If
-            Catch
+            Catch ex As Exception
+                If (Me.SplashScreenManager1.IsSplashFormVisible) Then
+                    Me.SplashScreenManager1.CloseWaitForm()
+                End If
+                MessageBox.Show(ex.Message, "Advertencia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
 
                 ' This runs on success, on the early return for the year warning, and after any
-                ' swallowed exception. It leaves no stale checkmarks, no open wait form, and
+                ' exception shown above. It leaves no stale checkmarks, no open wait form, and
                 ' events enabled again.
                 mCheckMarksFacturas.ClearSelection()
                 Me.SetProgramMessage(String.Empty)
@@ -326,8 +331,8 @@ Partial Public Class xFEC540111
 
             retornoDT = dtLista
         Catch ex As Exception
-            ' On any exception, the months gathered so far are returned instead of an error.
-            Return dtLista
+            ' Any exception is passed on to the caller.
+            Throw
         End Try
 
         Return retornoDT
