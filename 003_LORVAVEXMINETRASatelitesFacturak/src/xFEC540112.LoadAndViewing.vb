@@ -113,7 +113,9 @@ Partial Public Class xFEC540112
     End Sub
 
     Private Sub xFEC540401_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        mInvoices.SaveDevexpressLayout(Me, GridView1)
+        If mInvoices IsNot Nothing Then
+            mInvoices.SaveDevexpressLayout(Me, GridView1)
+        End If
     End Sub
 
     Private Sub gvwComprobantes_RowStyle(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Grid.RowStyleEventArgs)
