@@ -124,7 +124,9 @@ Partial Public Class xFEC540111
     ''' </summary>
     Private Sub xFEC540111_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' CALL THE FORM SETTINGS SAVER METHOD
-        Me.oCLS_CFD_CloseGridColumnSelector.SaveDevexpressLayout(Me, Me.gvwProductosExistencias)
+        If Me.oCLS_CFD_CloseGridColumnSelector IsNot Nothing Then
+            Me.oCLS_CFD_CloseGridColumnSelector.SaveDevexpressLayout(Me, Me.gvwProductosExistencias)
+        End If
     End Sub
 
 #End Region
