@@ -82,6 +82,9 @@ Partial Class xFEC540112
                         Dim lClienteInfoDorlaTix As DefaultBooks.CLS_ClientInfo = Nothing
                         Dim lBLWelveVex As New CLS_ContabilizaBAL
                         lClienteInfoDorlaTix = lBLWelveVex.GetClient(lSourceInvoiceList.Item(lIdx).Receptor.Rfc, lSourceInvoiceList.Item(lIdx).Receptor.NombreComercial)
+                        If lClienteInfoDorlaTix Is Nothing Then
+                            Throw New Exception("No se encontro el Cliente [" & lSourceInvoiceList.Item(lIdx).Receptor.Rfc & "] en catalogo o no cuenta con cuenta por cobrar [" & lSourceInvoiceList.Item(lIdx).FolioSerie & lSourceInvoiceList.Item(lIdx).FolioNumber)
+                        End If
                         Dim lCveCtaContableDorlaTix As String = String.Empty
                         ' The receivable account depends on the currency. For anything other than
                         ' MXN or USD it stays String.Empty when the balance is queried.
