@@ -21,6 +21,20 @@ Public Class CLS_ImportCFDTests
         Assert.Contains("<td>b.xml</td>", Mail)
     End Sub
 
+    ''' <summary>The acknowledgement of receipt of an issuer with two files in the import folder goes to its address once, counted once.</summary>
+    <Fact>
+    Public Sub AcknowledgementIsMailedOnceToAnIssuerWithTwoFiles()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Folder As String = Nothing
+        ImportFolder(Folder)
+        Dim Address As String = SupplierWithTemplate()
+        Dim Import As New CLS_ImportCFDBAL(LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ComprobanteInfo.eCFDDirection.Recibido, Folder, 0)
+        Import.LoadFilesFromDirectory(Folder)
+        Import.LoadSupplierInfo()
+        Assert.Equal(1, New CLS_ImportCFD().EnviaAcuseAProveedores(Import.ImportCFDXMLTable))
+        Assert.Single(xFEP150010Tests.MailTo(Address))
+    End Sub
+
     ''' <summary>The company's data, the import configuration, the supplier URE180429TM6 with a new address in the suppliers' book and the supplier's mail template SUBMSGEXITO, as the user captures them; the address.</summary>
     Friend Shared Function SupplierWithTemplate() As String
         Dim Address As String = Guid.NewGuid().ToString("N") & "@example.com"

@@ -68,6 +68,31 @@ Public Class CLS_Interface2GuardataTests
     End Sub
 
     ''' <summary>
+    ''' In a list where an invoice is followed twice by a UUID that the books lack, the invoice is imported and the UUID reported,
+    ''' and the invoice's entry in Guardata's log keeps its own message; the same UUID twice in a cancellation list is reported too.
+    ''' </summary>
+    <Fact>
+    Public Sub UnknownUuidAfterAnInvoiceIsReportedAndLeavesTheInvoicesLogEntry()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim UUID As String = Guid.NewGuid().ToString().ToUpperInvariant()
+        Issued(UUID)
+        Dim Unknown As String = Guid.NewGuid().ToString()
+        Dim Guardata As String = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString
+        Dim Count As Integer
+        Using Splash As New DevExpress.XtraSplashScreen.SplashScreenManager(CType(Nothing, Form), GetType(WaitForm1), False, False)
+            Dim Errors As Hashtable = New CLS_Interface2Guardata().StartImportation(String.Join(";", UUID, Unknown, Unknown), Guardata, Splash, "Facturak", Count)
+            Assert.Equal("No se encontró la factura en el origen", Errors(Unknown))
+            Errors = New CLS_Interface2Guardata().StartCancelacion(Unknown & ";" & Unknown, Guardata, Splash, "Facturak", Count)
+            Assert.Equal("No se encontró la factura en el origen", Errors(Unknown))
+        End Using
+        Assert.Equal(1, Count)
+        Dim Maestra = New Business.CLS_gMaestraBAL With {.ConnectionString = Guardata}.GetEntityObjectsByUUID(UUID)
+        Dim Entries = SqlTable(Guardata, "gBitacora", Maestra.Id).Rows.Cast(Of DataRow)()
+        Assert.NotEmpty(Entries)
+        Assert.DoesNotContain(Entries, Function(r) r("Message").ToString() = "No se encontró la factura en el origen")
+    End Sub
+
+    ''' <summary>
     ''' With a Guardata project chosen, "Enviar a Guardata" of the issued invoices' list sends two stamped 4.0 invoices checked
     ''' to that project, with their transferred VAT, with no error, marks each as sent in its book and the one cancelled at the SAT as cancelled in Guardata,
     ''' a mark that the list's "Verificar estatus SAT" keeps.

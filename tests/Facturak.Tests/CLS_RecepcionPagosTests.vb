@@ -1,3 +1,8 @@
+Imports System.Reflection
+Imports LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks
+Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks
 Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.Complementos
 
@@ -24,6 +29,43 @@ Public Class CLS_RecepcionPagosTests
 
         Assert.Equal(0, CInt(Payments.GetComplementoByNumDocP(Receipt.Id, Receipt.ComprobanteBookId)))
         Assert.Empty(Payments.GetDocumentsByUUID(Payment.Documentos(0).IdDocumento))
+    End Sub
+
+    ''' <summary>
+    ''' The capture of the payment to stamp (TimbrarPagoOASIS) of an invoice paid in one exhibition (PUE) opens with the payment
+    ''' dated now in the CFDI's date form, and the invoice with nothing paid and its whole balance left.
+    ''' </summary>
+    <Fact>
+    Public Sub StampingCaptureOfAnInvoicePaidInOneExhibitionOpensWithItsBalance()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("RPAG", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        Dim Rfc As String = "RPG" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
+        Call New Client().Save(New CLS_ClientInfo With {.RFC = Rfc, .RazonSocial = "Cliente de pagos", .CveCtaContable = "1105-" & Rfc})
+        Dim Id As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {
+            New CLS_FieldValues("RFC", Rfc), New CLS_FieldValues("RazonSocial", "Cliente de pagos"), New CLS_FieldValues("UUID", Guid.NewGuid().ToString().ToUpper()),
+            New CLS_FieldValues("MetododePago", "PUE"), New CLS_FieldValues("FormadePago", "03"), New CLS_FieldValues("Moneda", "MXN"), New CLS_FieldValues("Paridad", "1"),
+            New CLS_FieldValues("TotalaPagar", "116"), New CLS_FieldValues("cxcFolioPoliza", "7")}, Nothing)
+        LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.UpdateinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("FolioNumber", CStr(Id))}, Nothing, Id)
+        Call New CLS_PolizaBAL().Save({New CLS_PolizaInfo With {.CveCtaContable = "1105-" & Rfc, .NumReferencia = CStr(Id), .Cargo = 116D, .CveBusqueda1 = "FAC"}})
+        GetSinfConnectionString()
+
+        Dim Shown As CLS_Pago = Nothing
+        Dim Documentos As List(Of CLS_DoctoRelacionado) = Nothing
+        Dim Answers As xFEC840011Tests.ScreenAnswers = Nothing
+        ' The capture is read, then closed without capturing.
+        Answers = New xFEC840011Tests.ScreenAnswers(Sub(Dialog)
+                                                        Shown = CType(Dialog, xFEC1120010).Pago
+                                                        Documentos = New List(Of CLS_DoctoRelacionado)(CType(GetType(xFEC1120010).GetField("Documentos", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialog), List(Of CLS_DoctoRelacionado)))
+                                                        Answers.Known.Add(Dialog)
+                                                        Dialog.DialogResult = DialogResult.Cancel
+                                                    End Sub)
+        Using Answers
+            Assert.False(New CLS_RecepcionPagos().TimbrarPagoOASIS(New List(Of CLS_OperacionInfo) From {New CLS_OperacionBAL().GetOperacion(Serie, Id)}, Nothing, 0))
+            Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+        End Using
+        Assert.Equal(Today, Date.ParseExact(Shown.FechaPago, "yyyy-MM-dd'T'HH:mm:ss", Globalization.CultureInfo.InvariantCulture).Date)
+        Dim Documento As CLS_DoctoRelacionado = Documentos.Single()
+        Assert.Equal({"0.00", "116.00"}, {CDec(Documento.ImpPagado).ToString("0.00"), CDec(Documento.ImpSaldoInsoluto).ToString("0.00")})
     End Sub
 
 End Class

@@ -104,4 +104,39 @@ Public Class xFCP100010Tests
         Assert.Contains(Recorded, Function(r) r("Tipo").ToString() = "CONSULTA" AndAlso r("Concepto").ToString() = "CANCELACIONES_PENDIENTES" AndAlso r("PAC").ToString() = "SW")
     End Sub
 
+    ''' <summary>With the settings' interval left at 0 seconds, the started monitor still runs the cancellation engine's cycle at a daily hour gone by.</summary>
+    <Fact>
+    Public Sub MonitorWithAZeroIntervalRunsItsCycle()
+        Dim Bal As New CLS_CancelacionConfig_BAL()
+        Dim Settings = Bal.LoadConfiguration()
+        Dim Interval As Integer = Settings.TimeInterval
+        Settings.DailyHour = Now.AddMinutes(-1).ToString("HH:mm:ss")
+        Settings.AutomaticEnabled = True
+        Settings.TimeInterval = 0
+        Bal.SaveConfiguration(Settings)
+        IO.File.Delete(IO.Path.Combine(Environment.CurrentDirectory, "MonitoreoFacturas.date"))
+        IO.File.Delete(IO.Path.Combine(Environment.CurrentDirectory, "LOG", Now.ToString("yyyyMMdd") & ".txt"))
+        Try
+            xFEC500010Tests.WithStamping(
+                Sub()
+                    Using Answers As New xFoliosTests.Answers, Monitor As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFCP100010"})
+                        Monitor.Show()
+                        Dim Logged = Function() CType(xFoliosTests.Part(Monitor, "LogListView"), ListView).Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToList()
+                        Dim Limit As Date = Now.AddSeconds(30)
+                        Do Until Logged().Any(Function(l) l.Contains("El proceso")) OrElse Now > Limit
+                            Application.DoEvents()
+                            Threading.Thread.Sleep(20)
+                        Loop
+                        Dim Done As List(Of String) = Logged()
+                        CType(xFoliosTests.Part(Monitor, "StartBarButtonItem"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Assert.True(Done.Any(Function(l) l.Contains("El proceso")), String.Join(vbLf, Done))
+                    End Using
+                End Sub)
+        Finally
+            Settings.AutomaticEnabled = False
+            Settings.TimeInterval = Interval
+            Bal.SaveConfiguration(Settings)
+        End Try
+    End Sub
+
 End Class

@@ -121,4 +121,35 @@ Public Class xFEC1140010Tests
         End Try
     End Sub
 
+    ''' <summary>A ticked prepayment whose payment pays no document is refused before its receipt is made: no CFDI is stamped, its operation stays pending and its payment stays to issue.</summary>
+    <Fact>
+    Public Sub PrepaymentWithoutDocumentsIsNotGenerated()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("PRES", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id)
+        Dim Value = Function(Name As String, Given As Object) New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues(Name, Given)
+        Dim OperationId As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.InsertinBook(Serie.BookId, {Value("RFC", "XAXX010101000"), Value("RazonSocial", "PUBLICO EN GENERAL"),
+            Value("CodigoPostal", "42501"), Value("IsGenerated", 0)}.ToList(), New List(Of List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues)) From {{Value("Cantidad", 1), Value("Descripcion", "Pago")}.ToList()})
+        Complementos.CLS_RecepcionPagosBAL.VerificaLibrosDePago()
+        Dim PrepaymentId As Integer = New DataLayer.Complementos.CLS_RecepcionPagosDAO().Insert(New CLS_RecepcionPagosInfo With {.Version = "2.0", .OperacionId = OperationId, .OperacionBookId = Serie.BookId})
+        Dim Payments As New Complementos.CLS_RecepcionPagosBAL
+        Payments.Save(New List(Of CLS_Pago) From {New CLS_Pago With {.FechaPago = "2026-03-09T10:00:00", .FormaDePagoP = "01", .MonedaP = "MXN", .Monto = "80.00",
+                                                                     .RFC = "XAXX010101000", .OperacionId = PrepaymentId}})
+        xFEC500010Tests.WithStamping(Sub()
+                                         Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As Form = FacturakStart.OpenScreen("xFEC1140010")
+                                             Screen.Show()
+                                             Application.DoEvents()
+                                             Dim Listed = CType(CType(xFoliosTests.Part(Screen, "grcMain"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+                                             Dim Selection = CType(Screen.GetType().GetField("_GridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                                             Selection.SelectRow(Listed.Rows.IndexOf(Listed.Select(String.Format("OperationId = {0} AND ComprobanteSerie = 'PRES'", OperationId)).Single()), True)
+                                             CType(xFoliosTests.Part(Screen, "btnGeneratePOSInvoice"), DevExpress.XtraBars.BarItem).PerformClick()
+                                             Assert.True(Answers.Texts.Last().Contains("no tiene pagos o documentos relacionados"), String.Join("|", Answers.Texts))
+                                         End Using
+                                     End Sub)
+        Assert.Null(New CLS_ComprobanteBAL().GetComprobante("PRES", OperationId))
+        Assert.False(New CLS_OperacionBAL().GetOperacion(Serie, OperationId).IsGenerated)
+        Assert.Single(Payments.GetComplementoByPrepago(Serie.BookId, OperationId))
+    End Sub
+
 End Class

@@ -31,7 +31,7 @@ Public Class xFEC130110Tests
             Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
             Assert.True(Screen.OperationId > 0)
             Dim Saved As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(New CLS_SerieBAL().GetSeriesBySerie("TXT"), Screen.OperationId)
-            Assert.Equal({1000D, 500D, 60D}, Saved.Detalle.Select(Function(d) CDec(d.Importe)).ToArray())
+            Assert.Equal({1000D, 500D, -60D}, Saved.Detalle.Select(Function(d) CDec(d.Importe)).ToArray())
         End Using
     End Sub
 

@@ -39,6 +39,20 @@ Public Class xFEC500010Tests
             End Sub)
     End Sub
 
+    ''' <summary>The new-operation button, closed without a new operation, reloads the screen with each invoice type listed once.</summary>
+    <Fact>
+    Public Sub NewOperationReloadListsEachInvoiceTypeOnce()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Using Screen As Form = FacturakStart.OpenScreen("xFEC500010"), Answers As New xFEC840011Tests.ScreenAnswers()
+            Screen.Show()
+            CType(xFoliosTests.Part(Screen, "BarButtonItem1"), DevExpress.XtraBars.BarItem).PerformClick()
+            Dim Items = CType(xFoliosTests.Part(Screen, "cbFacturables"), DevExpress.XtraEditors.ComboBoxEdit).Properties.Items
+            Assert.Equal(Tipos.GetTiposComprobante().Select(Function(t) t.Descripcion), Items.Cast(Of Object)().Select(Function(i) CStr(i)))
+        End Using
+    End Sub
+
     ''' <summary>A test CSD, of the company's RFC unless another Subject is given: the certificate and its private key encrypted with the password, as the SAT hands them.</summary>
     Friend Shared Function NewCsd(ByVal Password As String, Optional ByVal Serial As String = "30001000000500003417", Optional ByVal Subject As String = "CN=ESCUELA KEMPER URGATE,O=EKU9003173C9", Optional ByVal Years As Integer = 1) As CLS_CertificadoInfo
         Dim Generator As New RsaKeyPairGenerator()

@@ -166,4 +166,18 @@ Public Class xFEC501010Tests
         Assert.Equal(32, Claves(New Complementos.cceEstado).Count)
     End Sub
 
+    ''' <summary>Actualizar loads the list again, and the comprobante types' list still names each type once.</summary>
+    <Fact>
+    Public Sub RefreshListsEachComprobanteTypeOnce()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC501010")
+            Screen.Show()
+            CType(xFoliosTests.Part(Screen, "XtraToolBar"), DevExpress.XtraBars.BarItem).PerformClick()
+            Application.DoEvents()
+            Assert.Equal(Tipos.GetTiposComprobante().Count, CType(xFoliosTests.Part(Screen, "ComboBoxEdit1"), DevExpress.XtraEditors.ComboBoxEdit).Properties.Items.Count)
+        End Using
+    End Sub
+
 End Class

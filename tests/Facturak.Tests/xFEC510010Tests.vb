@@ -73,4 +73,25 @@ Public Class xFEC510010Tests
         Return Issued
     End Function
 
+    ''' <summary>A field that the general configuration adds to the list (code&amp;field) is shown as its column.</summary>
+    <Fact>
+    Public Sub ConfiguredFieldIsShownAsItsColumn()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+        Dim Fields As String = GeneralConfig.FieldsOperation
+        GeneralConfig.FieldsOperation = "A&Bono"
+        Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
+        Try
+            Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As Form = FacturakStart.OpenScreen("xFEC510010")
+                Screen.Show()
+                Dim View = CType(CType(Screen.Controls.Find("gcDatos", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                Assert.True(View.Columns("Bono").Visible)
+                Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
+            End Using
+        Finally
+            GeneralConfig.FieldsOperation = Fields
+            Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
+        End Try
+    End Sub
+
 End Class

@@ -103,7 +103,7 @@ Public Class xFEC540011Tests
 
     ''' <summary>
     ''' Copiar Documento, in a configuration of version 5.0, takes one checked 4.0 invoice of the month shown and refuses
-    ''' two; the invoice taken is reissued: its copy stamped as a new comprobante, and a second copy refused.
+    ''' two; the invoice taken is reissued: its copy stamped as a new comprobante, and a second copy of it refused.
     ''' </summary>
     <Fact>
     Public Sub CopyDocumentReissuesOneInvoiceOfTheMonthShown()
@@ -125,10 +125,32 @@ Public Class xFEC540011Tests
                         Assert.Contains(String.Format("UUID=""{0}""", Copy.UUID), Copy.CFDXML)
                         Assert.Equal(Issued(0).Total, Copy.Total)
                         Selection.ClearSelection()
-                        Selection.SelectRow(Listed(Screen).Rows.IndexOf(Row(Screen, Copy)), True)
+                        Selection.SelectRow(Listed(Screen).Rows.IndexOf(Row(Screen, Issued(0))), True)
                         CType(xFoliosTests.Part(Screen, "bbtFacturaEstandarAgregarEditar"), DevExpress.XtraBars.BarItem).PerformClick()
                         Assert.Contains("ya fue previamente refacturado", Answers.Texts.Last())
                     End Sub, LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CINCO)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Copiar Documento refuses a comprobante listed in a period of an earlier year, as it refuses the earlier months of
+    ''' this year.
+    ''' </summary>
+    <Fact>
+    Public Sub CopyDocumentRefusesAPeriodOfAnEarlierYear()
+        Dim Issued = IssueTwo()(0)
+        Issued.Id = 0
+        Issued.UUID = Guid.NewGuid().ToString().ToUpperInvariant()
+        Issued.InvoiceDate = Now.AddYears(-1)
+        Call New CLS_ComprobanteBAL().Save(Issued)
+        OnChecked({}, Nothing,
+            Sub(Screen, Answers)
+                CType(xFoliosTests.Part(Screen, "numAno"), DevExpress.XtraEditors.SpinEdit).Value = Now.Year - 1
+                CType(xFoliosTests.Part(Screen, "bbtActualizar"), DevExpress.XtraBars.BarItem).PerformClick()
+                Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                Selection.SelectRow(Listed(Screen).Rows.IndexOf(Row(Screen, Issued)), True)
+                CType(xFoliosTests.Part(Screen, "bbtFacturaEstandarAgregarEditar"), DevExpress.XtraBars.BarItem).PerformClick()
+                Assert.Contains("No se pueden copiar documentos de meses anteriores", Answers.Texts.Last())
             End Sub)
     End Sub
 
@@ -163,7 +185,7 @@ Public Class xFEC540011Tests
                 Assert.Equal(Names, IO.Directory.GetFiles(Folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(f) f))
                 Array.ForEach(IO.Directory.GetFiles(Folder), AddressOf IO.File.Delete)
                 Click(Screen, "Exportar Word")
-                Assert.Equal(Names, IO.Directory.GetFiles(Folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(f) f))
+                Assert.Equal(Names.Select(Function(f) IO.Path.ChangeExtension(f, ".doc")), IO.Directory.GetFiles(Folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(f) f))
             End Sub)
         OnChecked(Issued, Nothing,
             Sub(Screen, Answers)

@@ -9,7 +9,7 @@ Public Class xFEC540111Tests
     End Function
 
     ''' <summary>
-    ''' Choosing a period lists the comprobantes of the year and period, keyed by UUID for their payments, in the list's
+    ''' Choosing a period titles the list with that period and lists the comprobantes of the year and period, keyed by UUID for their payments, in the list's
     ''' columns, a cancelled one with its cancellation status; its XML button writes the XML of each checked comprobante in the folder chosen.
     ''' </summary>
     <Fact>
@@ -26,6 +26,7 @@ Public Class xFEC540111Tests
             Screen.Show()
             CType(Member(Screen, "spnNumero"), DevExpress.XtraEditors.SpinEdit).Value = Today.Year
             CType(Member(Screen, "cboAnos"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = Today.Month - 1
+            Assert.Equal("COMPROBANTES " & CType(Member(Screen, "cboAnos"), DevExpress.XtraEditors.ComboBoxEdit).Text, Screen.Text)
             Dim Comprobantes = CType(CType(Member(Screen, "grdEncabezado"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
             Assert.Contains(Comprobantes.Rows.Cast(Of DataRow)(), Function(r) r("UUID").ToString() = Uuid AndAlso r("FolioSeries").ToString() = "CP")
             Assert.NotNull(Comprobantes.DataSet.Relations("Relacion"))
@@ -44,8 +45,9 @@ Public Class xFEC540111Tests
     ''' <summary>
     ''' "Contabilizar pagos" of the Acciones group, confirmed, keeps the listed comprobantes whose collection is pending (a
     ''' balance in the client's account, in the comprobante's series) and writes their movements to its workbook, the configuration's
-    ''' bank account charged and the client's account credited with each total; it stops where it opens that workbook, asking
-    ''' nothing more. A comprobante paid in its series is left out, though another series' document of its number has a balance.
+    ''' bank account charged and the client's account credited with each total; it stops where it opens that workbook, showing
+    ''' the error of that start (under Mono, "Access denied") and asking nothing more. A comprobante paid in its series is left
+    ''' out, though another series' document of its number has a balance.
     ''' </summary>
     <Fact>
     Public Sub PostingThePaymentsWritesTheirMovementsToItsWorkbook()
@@ -72,7 +74,7 @@ Public Class xFEC540111Tests
                     CType(Member(Screen, "spnNumero"), DevExpress.XtraEditors.SpinEdit).Value = Today.Year
                     CType(Member(Screen, "cboAnos"), DevExpress.XtraEditors.ComboBoxEdit).SelectedIndex = Today.Month - 1
                     CType(Member(Screen, "RibbonControl"), DevExpress.XtraBars.Ribbon.RibbonControl).Items.Cast(Of DevExpress.XtraBars.BarItem)().Single(Function(i) i.Caption = "Contabilizar pagos").PerformClick()
-                    Assert.Equal({"¿Desea contabilizar los complementos de pago del listado?"}, Answers.Texts)
+                    Assert.Equal({"¿Desea contabilizar los complementos de pago del listado?", "Access denied"}, Answers.Texts)
                 End Using
                 Dim Sheet = LORVAVEX.MINETRA.WinForms.Common.Classes.CLS_Excel.GetExcelData(Workbooks().Except(Before).Single()).Tables(0)
                 Assert.DoesNotContain(Sheet.Rows.Cast(Of DataRow)(), Function(r) r("NumReferencia").ToString() = Paid.UUID)

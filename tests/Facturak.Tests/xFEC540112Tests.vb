@@ -215,7 +215,7 @@ Public Class xFEC540112Tests
                                          End Sub
                             Dim Shown = Grid.DataSource
                             Cancel(Issued(0))
-                            Assert.Equal("No se logró marcar la factura como cancelada en la base de datos", Answers.Texts.Last())
+                            Assert.Equal("Su comprobante fue enviado a cancelar ante el SAT exitosamente", Answers.Texts.Last())
                             Assert.True(New Business.CLS_gMaestraBAL With {.ConnectionString = LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString}.GetEntityObjectsByUUID(Issued(0).UUID).Cancelado)
                             Assert.NotSame(Shown, Grid.DataSource)
                             Assert.True(CBool(Row(Issued(0))("isCancelled")))

@@ -62,4 +62,18 @@ Public Class xRALVONEXTests
         Assert.True(CInt(Renewed.dtEnc.Rows(0)("PedidoFolio")) > 0)
     End Sub
 
+    ''' <summary>Opened for a tax ID, the screen lists its customer's yearly fixed invoices, under the status the renewal matches.</summary>
+    <Fact>
+    Public Sub ScreenOpenedForATaxIdListsItsYearlyFixedInvoices()
+        Dim Rfc As String = "AN" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpper()
+        Dim Number As Integer = FixedInvoice({"Status", "A-1 Año"}, {"RFC", Rfc})
+
+        Using Screen As New Forms.xRALVONEX With {.RFC = Rfc}, Answers As New xFEC840011Tests.ScreenAnswers()
+            Screen.Show()
+            Application.DoEvents()
+            Dim View = CType(CType(Screen.Controls.Find("FacturaGridControl", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+            Assert.Equal({Number}, Enumerable.Range(0, View.DataRowCount).Select(Function(h) CInt(View.GetDataRow(h)("NUM_DOC"))).ToArray())
+        End Using
+    End Sub
+
 End Class
