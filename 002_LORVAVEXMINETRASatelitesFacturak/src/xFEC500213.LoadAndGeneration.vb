@@ -223,6 +223,7 @@ Partial Public Class xFEC500213
                 Dim form As New xFEC520010
                 dialogResult = form.ShowDialog(Me)
                 fhaGreneraCFD = form.SelectedDate
+                form.Dispose()
             Else
                 dialogResult = Windows.Forms.DialogResult.OK
                 fhaGreneraCFD = Date.Now
