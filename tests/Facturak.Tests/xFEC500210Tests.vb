@@ -197,6 +197,22 @@ Public Class xFEC500210Tests
             End Sub)
     End Sub
 
+    ''' <summary>Deleting a pre-invoice releases the row of its book linked to it (ExtraNumerico7) that has no control number, and the pre-invoice leaves the list with no other message.</summary>
+    <Fact>
+    Public Sub DeletedPreInvoiceReleasesItsLinkedRowWithNoControlNumber()
+        WithPreInvoices("PFL",
+            Sub(Serie)
+                Dim Folio As Integer = PreInvoice(Serie, "")
+                Dim Linked As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XAXX010101000"), New CLS_FieldValues("IsGenerated", 1), New CLS_FieldValues("ExtraNumerico7", Folio)}, Nothing)
+                Using Screen As Form = FacturakStart.OpenScreen("xFEC500210"), Answers As New xFEC840011Tests.ScreenAnswers()
+                    Screen.Show()
+                    Application.DoEvents()
+                    DeleteChecked(Screen, Answers, Function(r) CStr(r("Serie")) = "PFL" AndAlso CInt(r("NUM_DOC")) = Folio)
+                End Using
+                Assert.Equal(0D, CDec(New CLS_BookDataset(Serie.BookId, "NUM_DOC = " & Linked).HeaderTable.Rows(0)("ExtraNumerico7")))
+            End Sub)
+    End Sub
+
     ''' <summary>The rows the screen lists.</summary>
     Private Shared Function Listed(ByVal Screen As Form) As List(Of DataRowView)
         Return CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataView).Cast(Of DataRowView)().ToList()

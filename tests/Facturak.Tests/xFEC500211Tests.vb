@@ -79,6 +79,59 @@ Public Class xFEC500211Tests
         Assert.Equal("Cliente del libro corregido", New CLS_OperacionBAL().GetOperacion(Serie, NumDoc).Receptor.RazonSocial.Trim())
     End Sub
 
+    ''' <summary>In the OnQ import mode a line removed with the remove button, and then a quantity typed in the line left, give the subtotal of the line left, with no message.</summary>
+    <Fact>
+    Public Sub RemovedLineAndTypedQuantityGiveTheSubtotal()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        xFEC500213Tests.WithOnQ(
+            Sub()
+                Using Screen As xFEC500211 = OpenedOnTwoLines("DELH"), Answers As New xFoliosTests.Answers
+                    Dim View = CType(xFoliosTests.Part(Screen, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView)
+                    View.FocusedRowHandle = Enumerable.Range(0, View.DataRowCount).First(Function(h) View.GetDataRow(h)("Descripcion").ToString().Trim() = "Hospedaje")
+                    CType(xFoliosTests.Part(Screen, "SimpleButton1"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                    Application.DoEvents()
+                    View.SetRowCellValue(0, "Cantidad", 2D)
+                    Application.DoEvents()
+                    Assert.Equal("", String.Join("|", Answers.Texts))
+                    Assert.Equal(400D, CDec(CType(xFoliosTests.Part(Screen, "TextEditSubTotal"), DevExpress.XtraEditors.TextEdit).EditValue))
+                End Using
+            End Sub)
+    End Sub
+
+    ''' <summary>In the Micros import mode a line added in the grid is merged with the others into one global line by the global button.</summary>
+    <Fact>
+    Public Sub AddedLineIsMergedIntoTheGlobalLine()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        xFEC500213Tests.WithOnQ(
+            Sub()
+                Using Screen As xFEC500211 = OpenedOnTwoLines("GLBH"), Answers As New xFoliosTests.Answers
+                    Dim Lines = CType(xFoliosTests.Part(Screen, "GridControlDetalles").DataSource, DataTable)
+                    Dim Line As DataRow = Lines.NewRow()
+                    Line("Cantidad") = 1D : Line("Descripcion") = "Lavanderia" : Line("ValorUnitario") = 50D : Line("Importe") = 50D
+                    Lines.Rows.Add(Line)
+                    CType(xFoliosTests.Part(Screen, "SimpleButtonGlobal"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                    Application.DoEvents()
+                    Assert.Equal(1250D, CDec(Lines.Select().Single()("Importe")))
+                End Using
+            End Sub, Mode:=3)
+    End Sub
+
+    ''' <summary>xFEC500211 opened, as on screen, on a new pre-invoice of a new series named Name and three letters, with the lines Hospedaje of 1000 and Desayuno of 200.</summary>
+    Private Shared Function OpenedOnTwoLines(ByVal Name As String) As xFEC500211
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie(Name & Guid.NewGuid().ToString("N").Substring(0, 3).ToUpper(), New CLS_TipoComprobanteBAL().GetTiposComprobante().First().Id)
+        Dim PreFactura As New CLS_OperacionInfo
+        PreFactura.Receptor.Rfc = "XAXX010101000"
+        PreFactura.Receptor.RazonSocial = "Huésped"
+        PreFactura.Detalle.Add(New LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.CLS_OperacionDetalleInfo With {.Descripcion = "Hospedaje", .Cantidad = 1, .ValorUnitario = 1000, .Importe = 1000})
+        PreFactura.Detalle.Add(New LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects.CLS_OperacionDetalleInfo With {.Descripcion = "Desayuno", .Cantidad = 1, .ValorUnitario = 200, .Importe = 200})
+        Dim NumDoc As Integer = New CLS_OperacionBAL().Save(Serie, PreFactura)
+        Dim Screen As New xFEC500211 With {.OperationInfo = New CLS_OperacionInfo With {.BookId = Serie.BookId, .Id = NumDoc, .FolioSerie = Serie.Serie}}
+        Screen.Show()
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})
+        Application.DoEvents()
+        Return Screen
+    End Function
+
     ''' <summary>xFEC500211 opened on the operation NumDoc of the book BookId loads with no message, its lines and the receiver's name Shown, and saves the name Typed.</summary>
     Private Shared Sub EditAndSave(ByVal BookId As Integer, ByVal NumDoc As Integer, ByVal Serie As String, ByVal Shown As String, ByVal Typed As String)
         Using Screen As New xFEC500211 With {.OperationInfo = New CLS_OperacionInfo With {.BookId = BookId, .Id = NumDoc, .FolioSerie = Serie}}, Answers As New xFoliosTests.Answers
