@@ -87,6 +87,25 @@ Public Class xFoliosTests
         End Using
     End Sub
 
+    ''' <summary>A folio request whose approval number and year are left empty is not sent: the wizard says data are missing and goes back.</summary>
+    <Fact>
+    Public Sub FolioRequestWithoutApprovalNumberAndYearIsNotSent()
+        SignIn()
+        Dim Companies As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL()
+        Companies.Save(If(Companies.GetCompaniaInfo(), New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo With {.Rfc = "EKU9003173C9", .RazonSocial = "ESCUELA KEMPER URGATE"}))
+        Using Wizard As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEC240110"}), Answers As New Answers
+            Wizard.Show()
+            Part(Wizard, "txtFirstFolio").EditValue = "1"
+            Part(Wizard, "txtApprovalYear").EditValue = "100"
+            Dim Pages = Part(Wizard, "xtrwzrdrqst")
+            Pages.SelectedPage = Part(Wizard, "wzrdbr1")
+            Pages.SelectedPage = Part(Wizard, "cmplctnwzrdPideInfoPrev")
+            Application.DoEvents()
+            Assert.Contains("Hay datos faltantes, no se solicitarán folios nuevamente.", Answers.Texts)
+            Assert.Same(Part(Wizard, "wzrdpgPideCertificado"), Pages.SelectedPage)
+        End Using
+    End Sub
+
     ''' <summary>A designer field of a screen (its fields are Friend).</summary>
     Friend Shared Function Part(ByVal Owner As Object, ByVal Name As String) As Object
         Return Owner.GetType().GetProperty(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(Owner)

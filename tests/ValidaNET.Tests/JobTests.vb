@@ -12,21 +12,24 @@ Public Class JobTests
         Call New CLS_ChkValidaNet().ExecuteAssemblyBookStructure()
     End Sub
 
-    ''' <summary>A supplier's CFDI 4.0 of 116 pesos to the company, stamped at the PAC.</summary>
-    Private Shared Function StampedCfdi(ByVal Folio As Integer) As String
+    ''' <summary>A supplier's CFDI 4.0 of 116 pesos to the company, stamped at the PAC (and cancelled there by the supplier when Cancelled).</summary>
+    Private Shared Function StampedCfdi(ByVal Folio As Integer, Optional ByVal Cancelled As Boolean = False) As String
         Dim Proveedor As New Csd("EKU9003173C9")
         Dim c As New CFDLib.Entities.Cfd33.Comprobante With {.Serie = "P", .Folio = CStr(Folio), .Fecha = Now.AddMinutes(-5), .FormaPago = "03", .SubTotal = 100D, .Total = 116D,
             .TipoDeComprobante = CFDLib.Entities.Cfd33.Enums.c_TipoDeComprobante.I, .MetodoPago = "PUE", .LugarExpedicion = "20000", .Exportacion = "01",
             .Emisor = New CFDLib.Entities.Cfd33.ComprobanteEmisor With {.Rfc = "EKU9003173C9", .Nombre = "ESCUELA KEMPER URGATE", .RegimenFiscal = "601"},
             .Receptor = New CFDLib.Entities.Cfd33.ComprobanteReceptor With {.Rfc = "URE180429TM6", .Nombre = "UNIVERSIDAD ROBOTICA ESPAÑOLA", .DomicilioFiscalReceptor = "86991", .RegimenFiscalReceptor = "601", .UsoCFDI = "G03"}}
         c.Conceptos.Add(New CFDLib.Entities.Cfd33.ComprobanteConcepto With {.ClaveProdServ = "01010101", .Cantidad = 1, .ClaveUnidad = "E48", .Descripcion = "Servicio", .ValorUnitario = 100D, .Importe = 100D, .ObjetoImp = "01"})
-        Return New CFDLib.Bussines.FacturaHandler().InvoiceOneTimbraCFDI(False, "demo", "demo", New CFDLib.CFD40().GeneraCFDI(c, Proveedor.Cer, Proveedor.Key, Csd.Password))
+        Dim Handler As New CFDLib.Bussines.FacturaHandler()
+        Dim Xml As String = Handler.InvoiceOneTimbraCFDI(False, "demo", "demo", New CFDLib.CFD40().GeneraCFDI(c, Proveedor.Cer, Proveedor.Key, Csd.Password))
+        If Cancelled Then Handler.InvoiceOneCancelaCFDI(False, "demo", "demo", "EKU9003173C9", Handler.GetTimbreFiscalDigital(Xml).UUID, "02", Nothing, Proveedor.Key, Csd.Password)
+        Return Xml
     End Function
 
-    ''' <summary>A supplier's CFDI 4.0 of 116 pesos to the company, stamped at the PAC, in the received book; its document number.</summary>
-    Friend Shared Function NewReceived(Optional ByVal Folio As Integer = 1) As Integer
+    ''' <summary>A supplier's CFDI 4.0 of 116 pesos to the company, stamped at the PAC (cancelled there when Cancelled), in the received book; its document number.</summary>
+    Friend Shared Function NewReceived(Optional ByVal Folio As Integer = 1, Optional ByVal Cancelled As Boolean = False) As Integer
         Dim Handler As New CFDLib.Bussines.FacturaHandler()
-        Dim Xml As String = StampedCfdi(Folio)
+        Dim Xml As String = StampedCfdi(Folio, Cancelled)
         Return Functions.InsertinBook("eFact_ReceivedCFD", New List(Of CLS_FieldValues) From {
             New CLS_FieldValues("UUID", Handler.GetTimbreFiscalDigital(Xml).UUID), New CLS_FieldValues("EmisorRFC", "EKU9003173C9"), New CLS_FieldValues("ReceptorRfc", "URE180429TM6"),
             New CLS_FieldValues("FolioSeries", "P"), New CLS_FieldValues("FolioNumber", Folio), New CLS_FieldValues("Total", 116D),
@@ -96,6 +99,17 @@ Public Class JobTests
         Dim Received As DataRow = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("eFact_ReceivedCFD", "NUM_DOC = " & Id).HeaderTable.Rows(0)
         Assert.Equal("Vigente", Received("EstatusSAT"))
         Assert.False(IsDBNull(Received("FechaActualizacionSAT")))
+    End Sub
+
+    ''' <summary>A received CFDI that its supplier cancelled at the PAC is marked cancelled by the validation against the SAT.</summary>
+    <Fact>
+    Public Sub ValidationAgainstTheSatMarksAnInvoiceCancelledThereAsCancelled()
+        Dim Id As Integer = NewReceived(Cancelled:=True)
+        Run({"admin", "admin", "PerformValidaContraSATClick", CStr(Id)})
+        Dim Received As DataRow = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("eFact_ReceivedCFD", "NUM_DOC = " & Id).HeaderTable.Rows(0)
+        Assert.Equal("Cancelado", Received("EstatusSAT").ToString())
+        Assert.True(CBool(Received("IsCancelled")))
+        Assert.True(CBool(Received("IsCancelledSAT")))
     End Sub
 
     <Fact>
