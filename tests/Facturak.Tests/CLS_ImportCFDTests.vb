@@ -8,13 +8,8 @@ Public Class CLS_ImportCFDTests
     ''' <summary>The results of the files read from the import folder are mailed, with the template SUBMSGEXITO, to the address of their issuer in the suppliers' book, in one message that lists the issuer's files.</summary>
     <Fact>
     Public Sub ResultsAreMailedToTheSupplierOfEachIssuer()
-        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Folder As String = Nothing
-        ImportFolder(Folder)
-        Dim Address As String = SupplierWithTemplate()
-        Dim Import As New CLS_ImportCFDBAL(LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ComprobanteInfo.eCFDDirection.Recibido, Folder, 0)
-        Import.LoadFilesFromDirectory(Folder)
-        Import.LoadSupplierInfo()
+        Dim Address As String = Nothing
+        Dim Import As CLS_ImportCFDBAL = LoadedImport(Address)
         Assert.Equal(1, New CLS_ImportCFD().SendResultsToSuppliers(Import.ImportCFDXMLTable))
         Dim Mail As String = Assert.Single(xFEP150010Tests.MailTo(Address))
         Assert.Contains("<td>a.xml</td>", Mail)
@@ -24,16 +19,23 @@ Public Class CLS_ImportCFDTests
     ''' <summary>The acknowledgement of receipt of an issuer with two files in the import folder goes to its address once, counted once.</summary>
     <Fact>
     Public Sub AcknowledgementIsMailedOnceToAnIssuerWithTwoFiles()
-        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Folder As String = Nothing
-        ImportFolder(Folder)
-        Dim Address As String = SupplierWithTemplate()
-        Dim Import As New CLS_ImportCFDBAL(LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ComprobanteInfo.eCFDDirection.Recibido, Folder, 0)
-        Import.LoadFilesFromDirectory(Folder)
-        Import.LoadSupplierInfo()
+        Dim Address As String = Nothing
+        Dim Import As CLS_ImportCFDBAL = LoadedImport(Address)
         Assert.Equal(1, New CLS_ImportCFD().EnviaAcuseAProveedores(Import.ImportCFDXMLTable))
         Assert.Single(xFEP150010Tests.MailTo(Address))
     End Sub
+
+    ''' <summary>After the start, the import folder's files read, with their issuer's data, from the supplier's new address (Address).</summary>
+    Private Shared Function LoadedImport(ByRef Address As String) As CLS_ImportCFDBAL
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Folder As String = Nothing
+        ImportFolder(Folder)
+        Address = SupplierWithTemplate()
+        Dim Import As New CLS_ImportCFDBAL(LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ComprobanteInfo.eCFDDirection.Recibido, Folder, 0)
+        Import.LoadFilesFromDirectory(Folder)
+        Import.LoadSupplierInfo()
+        Return Import
+    End Function
 
     ''' <summary>The company's data, the import configuration, the supplier URE180429TM6 with a new address in the suppliers' book and the supplier's mail template SUBMSGEXITO, as the user captures them; the address.</summary>
     Friend Shared Function SupplierWithTemplate() As String

@@ -78,15 +78,8 @@ Public Class xFEC1140010Tests
                 Pago.Documentos.Add(New CLS_DoctoRelacionado With {.IdDocumento = Factura.UUID, .Serie = Factura.FolioSeries, .Folio = Factura.FolioNumber, .MonedaDR = "MXN", .NumParcialidad = "1",
                                                                    .ImpSaldoAnt = "150.80", .ImpPagado = "150.80", .ImpSaldoInsoluto = "0.00"})
                 PaymentId = Payments.Save(New List(Of CLS_Pago) From {Pago})
-                Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As Form = FacturakStart.OpenScreen("xFEC1140010")
-                    Screen.Show()
-                    Application.DoEvents()
-                    Dim Listed = CType(CType(xFoliosTests.Part(Screen, "grcMain"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
-                    Dim Selection = CType(Screen.GetType().GetField("_GridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                    Selection.SelectRow(Listed.Rows.IndexOf(Listed.Select(String.Format("OperationId = {0} AND ComprobanteSerie = 'PREG'", OperationId)).Single()), True)
-                    CType(xFoliosTests.Part(Screen, "btnGeneratePOSInvoice"), DevExpress.XtraBars.BarItem).PerformClick()
-                    Assert.True(Answers.Texts.Count = 1, String.Join("|", Answers.Texts))
-                End Using
+                Dim Shown As List(Of String) = GenerateChecked("PREG", OperationId)
+                Assert.True(Shown.Count = 1, String.Join("|", Shown))
                 Dim Comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante("PREG", OperationId)
                 Assert.Contains(String.Format("UUID=""{0}""", Comprobante.UUID), Comprobante.CFDXML)
                 Assert.Contains("<pago10:Pagos ", Comprobante.CFDXML)
@@ -137,19 +130,25 @@ Public Class xFEC1140010Tests
         Payments.Save(New List(Of CLS_Pago) From {New CLS_Pago With {.FechaPago = "2026-03-09T10:00:00", .FormaDePagoP = "01", .MonedaP = "MXN", .Monto = "80.00",
                                                                      .RFC = "XAXX010101000", .OperacionId = PrepaymentId}})
         xFEC500010Tests.WithStamping(Sub()
-                                         Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As Form = FacturakStart.OpenScreen("xFEC1140010")
-                                             Screen.Show()
-                                             Application.DoEvents()
-                                             Dim Listed = CType(CType(xFoliosTests.Part(Screen, "grcMain"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
-                                             Dim Selection = CType(Screen.GetType().GetField("_GridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                                             Selection.SelectRow(Listed.Rows.IndexOf(Listed.Select(String.Format("OperationId = {0} AND ComprobanteSerie = 'PRES'", OperationId)).Single()), True)
-                                             CType(xFoliosTests.Part(Screen, "btnGeneratePOSInvoice"), DevExpress.XtraBars.BarItem).PerformClick()
-                                             Assert.True(Answers.Texts.Last().Contains("no tiene pagos o documentos relacionados"), String.Join("|", Answers.Texts))
-                                         End Using
+                                         Dim Shown As List(Of String) = GenerateChecked("PRES", OperationId)
+                                         Assert.True(Shown.Last().Contains("no tiene pagos o documentos relacionados"), String.Join("|", Shown))
                                      End Sub)
         Assert.Null(New CLS_ComprobanteBAL().GetComprobante("PRES", OperationId))
         Assert.False(New CLS_OperacionBAL().GetOperacion(Serie, OperationId).IsGenerated)
         Assert.Single(Payments.GetComplementoByPrepago(Serie.BookId, OperationId))
     End Sub
+
+    ''' <summary>"Generar" of the screen on the operation OperationId of the series Serie, checked in its list; the messages shown.</summary>
+    Private Shared Function GenerateChecked(ByVal Serie As String, ByVal OperationId As Integer) As List(Of String)
+        Using Answers As New xFEC840011Tests.ScreenAnswers(), Screen As Form = FacturakStart.OpenScreen("xFEC1140010")
+            Screen.Show()
+            Application.DoEvents()
+            Dim Listed = CType(CType(xFoliosTests.Part(Screen, "grcMain"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+            Dim Selection = CType(Screen.GetType().GetField("_GridSelection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+            Selection.SelectRow(Listed.Rows.IndexOf(Listed.Select(String.Format("OperationId = {0} AND ComprobanteSerie = '{1}'", OperationId, Serie)).Single()), True)
+            CType(xFoliosTests.Part(Screen, "btnGeneratePOSInvoice"), DevExpress.XtraBars.BarItem).PerformClick()
+            Return Answers.Texts.ToList()
+        End Using
+    End Function
 
 End Class
