@@ -7,7 +7,7 @@ Partial Class xFEC590010
     Dim objOperacion As CLS_OperacionInfo
     ''' <summary>
     ''' ListRecibos is the grid's data source and the single list that is saved. MetodoPagoList
-    ''' is filled in the same order by Paso1.
+    ''' is kept in the same order by AddFol and LoadDocumentosRelacionados.
     ''' </summary>
     Dim ListRecibos As List(Of CLS_DocumentoRelacionInfo) = New List(Of CLS_DocumentoRelacionInfo)
     Dim Total_ As Double = 0
@@ -207,6 +207,7 @@ Partial Class xFEC590010
         Dim totalComprobante As Double = 0
         Dim objDetalleOperacionInfo As New CLS_OperacionDetalleInfo
         Dim folioPolizaCanc As Integer = 0
+        Dim montosGuardados As List(Of Decimal) = ListRecibos.Select(Function(r) r.Monto).ToList()
 
         Try
             ' Moving the focus out of the grid ends any cell edit in progress, so a typed
@@ -288,6 +289,8 @@ Partial Class xFEC590010
                                     objOperacionInfo.ImpLocTrasladoTasa = 0
                                     objOperacionInfo.ImpLocTrasladoDescripcion = String.Empty
 
+                                    ValidateTotalNotasCredito(objComprobante, objDocumentoRelacionInfo)
+
                                     flags = False
                                 Else
                                     If objDocumentoRelacionInfo.FolioSeries <> CurrentSerie Then
@@ -302,11 +305,6 @@ Partial Class xFEC590010
                                     If objComprobante.Total > totalComprobante Then
                                         objOperacionInfo.FormaPago = objOperacion.FormaPago
                                     End If
-                                    If cbMoneda.Text <> "Seleccione" Then
-
-                                        objDocumentoRelacionInfo.Monto = objDocumentoRelacionInfo.Monto * Convert.ToDouble(txtParidad.Text)
-                                    End If
-
                                     ValidateTotalNotasCredito(objComprobante, objDocumentoRelacionInfo)
 
                                     ' The later operations' detail rows are appended after the
@@ -557,6 +555,9 @@ Partial Class xFEC590010
             End If
 
         Catch ex As Exception
+            For k As Integer = 0 To Math.Min(montosGuardados.Count, ListRecibos.Count) - 1
+                ListRecibos(k).Monto = montosGuardados(k)
+            Next
             MessageBox.Show(String.Format("Ocurrió un error en el sistema: {0}", ex.Message), "Facturación Electrónica", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
@@ -619,7 +620,10 @@ Partial Class xFEC590010
             ' The list is replaced by the stored rows. A stored Paridad of 0 gives Infinity or
             ' NaN here, not an exception. Errors are ignored and the function returns False.
             ListRecibos = RecibosBAL.GetDocumentoRelacionTable(SerieInfo.BookId, OperationId)
+            MetodoPagoList.Clear()
             For Each item In ListRecibos
+                Dim comprobanteDoc As CLS_ComprobanteInfo = New BusinessLayer.CLS_ComprobanteBAL().GetComprobanteBySerieFolio(item.FolioSeries, item.FolioNumber)
+                MetodoPagoList.Add(New CLS_OperacionBAL().GetOperacionByComprobante(New BusinessLayer.CLS_SerieBAL().GetSeriesBySerie(item.FolioSeries), comprobanteDoc.OperationBookId, comprobanteDoc.OperationId).MetodoPago)
                 item.IVA = item.IVA / item.Paridad
                 item.SubTotal = item.SubTotal / item.Paridad
                 item.Total = item.Total / item.Paridad
@@ -676,7 +680,6 @@ Partial Class xFEC590010
                 operacionInfo = operacionBAL.GetOperacionByComprobante(serieDocInfo, comprobanteInfo.OperationBookId, comprobanteInfo.OperationId)
 
                 MetodoPago = operacionInfo.MetodoPago
-                MetodoPagoList.Add(operacionInfo.MetodoPago)
 
                 tipoComprobante = New CLS_TipoComprobanteBAL().GetTipoComprobante(serieDocInfo.OperationType)
 
@@ -837,6 +840,7 @@ Partial Class xFEC590010
                     End With
 
                     ListRecibos.Add(infoDocumentosRela)
+                    MetodoPagoList.Add(MetodoPago)
 
                     ' The first document sets the currency and clears the paridad, so the user
                     ' has to enter the exchange rate. For relation 07, validaMonto refuses an
@@ -891,6 +895,7 @@ Partial Class xFEC590010
                             If Me.ListRecibos(j).ComprobanteBookId = (TryCast(gridCheckMarksSelection.GetSelectedRow(i), CLS_DocumentoRelacionInfo)).ComprobanteBookId And Me.ListRecibos(j).ComprobanteId = (TryCast(gridCheckMarksSelection.GetSelectedRow(i), CLS_DocumentoRelacionInfo)).ComprobanteId Then
                                 Total_ -= Me.ListRecibos(j).Monto
                                 Me.ListRecibos.RemoveAt(j)
+                                MetodoPagoList.RemoveAt(j)
                                 lblTotal.Text = Total_
                                 Exit For
                             End If
@@ -1103,6 +1108,7 @@ Partial Class xFEC590010
 
 
                     Dim rHandle As Integer = view.GetDataRowHandleByGroupRowHandle(e.RowHandle)
+                    Dim listIndex As Integer = view.GetDataSourceRowIndex(rHandle)
                     Dim folioComprobanteColumn As String = view.GetRowCellValue(rHandle, "FolioCFDI").ToString
                     Dim Mnumber As String = view.GetRowCellValue(rHandle, "Serie").ToString
                     Dim rowHandle_ As Double = Convert.ToDouble(view.GetRowCellValue(rHandle, view.Columns("AplicarPago")).ToString)
@@ -1118,11 +1124,11 @@ Partial Class xFEC590010
 
                     ' The message is the only effect, and the value stays in the cell.
                     ' validaMonto checks the amount again before saving.
-                    If rowHandle_ > saldoDisponible And MetodoPagoList(rHandle) = "PPD" Then
+                    If rowHandle_ > saldoDisponible And MetodoPagoList(listIndex) = "PPD" Then
                         MessageBox.Show("El Monto que se desea aplicar supera el Saldo disponible a pagar, verifíquelo")
                         Exit Sub
 
-                    ElseIf rowHandle_ > totalPagar And MetodoPagoList(rHandle) = "PUE" Then
+                    ElseIf rowHandle_ > totalPagar And MetodoPagoList(listIndex) = "PUE" Then
                         MessageBox.Show("El Monto que se desea aplicar supera el Saldo disponible a pagar, verifíquelo")
                         Exit Sub
 
