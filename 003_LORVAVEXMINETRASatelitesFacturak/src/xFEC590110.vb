@@ -335,12 +335,12 @@ Partial Public Class xFEC590110
     Private Sub GridView1_RowCellClick(ByVal sender As Object, ByVal e As RowCellClickEventArgs) Handles GridView1.RowCellClick
         ' Clearing a row's check takes its amount out of the total and sets the amount to 0.
         ' For example, a total of 500 with a row of 200 becomes 300.
-        If e.Column.Caption = "Seleccionar" And gridCheck.IsRowSelected(CInt(e.Handled)) = False Then
+        If e.Column.Caption = "Seleccionar" And gridCheck.IsRowSelected(e.RowHandle) = False Then
             Dim acumulado, acumuladotmp As Double
             acumulado = GridView1.GetFocusedRowCellValue(GridColumn_ComprobanteSerieFactura)
             acumuladotmp = Convert.ToDouble(IIf(LabelControl12.Text = String.Empty, 0, LabelControl12.Text)) - acumulado
             LabelControl12.Text = acumuladotmp.ToString
-            GridView1.SetRowCellValue(CInt(e.Handled), GridColumn_ComprobanteSerieFactura.Name, 0)
+            GridView1.SetRowCellValue(e.RowHandle, GridColumn_ComprobanteSerieFactura.Name, 0)
         End If
     End Sub
 
