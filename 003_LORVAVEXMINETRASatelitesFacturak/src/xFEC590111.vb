@@ -216,7 +216,7 @@ Public Class xFEC590111
                 ' When ExtraNumerico5 is positive the balance becomes ExtraNumerico5 minus the
                 ' flagged amounts. Example: Total 1000, balance 500, ExtraNumerico5 800 gives
                 ' SaldoNC -200 and a balance of 300.
-                If Convert.ToDecimal(Fila(CLS_DocumentoRelacionInfo.Field.ExtraNumerico5.ToString)) > 0 AndAlso Convert.ToDecimal(Fila(CLS_DocumentoRelacionInfo.Field.FolioNumberRelacionado.ToString)) > 0 Then
+                If Not IsDBNull(Fila(CLS_DocumentoRelacionInfo.Field.ExtraNumerico5.ToString)) AndAlso Convert.ToDecimal(Fila(CLS_DocumentoRelacionInfo.Field.ExtraNumerico5.ToString)) > 0 AndAlso Convert.ToDecimal(Fila(CLS_DocumentoRelacionInfo.Field.FolioNumberRelacionado.ToString)) > 0 Then
                     Dim SaldoNC As Decimal = Convert.ToDecimal(Fila(CLS_DocumentoRelacionInfo.Field.ExtraNumerico5.ToString)) - Convert.ToDecimal(Fila(CLS_DocumentoRelacionInfo.Field.Total.ToString))
                     Fila(CLS_DocumentoRelacionInfo.Field.FolioNumberRelacionado.ToString) = Convert.ToDecimal(Fila(CLS_DocumentoRelacionInfo.Field.FolioNumberRelacionado.ToString)) + SaldoNC
                 End If
