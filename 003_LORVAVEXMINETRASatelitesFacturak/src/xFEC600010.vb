@@ -90,11 +90,12 @@ Public Class xFEC600010
                         ' The external tool receives no selection or reason from this form.
                         ' WaitForExit blocks the UI thread until the tool closes, and then GetData
                         ' reloads the list.
-                        Dim prcCancelar As New Process()
-                        prcCancelar.StartInfo.FileName = Path.Combine(Application.StartupPath, "CancelaCFDI.exe")
-                        prcCancelar.StartInfo.WorkingDirectory = Environment.CurrentDirectory
-                        prcCancelar.Start()
-                        prcCancelar.WaitForExit()
+                        Using prcCancelar As New Process()
+                            prcCancelar.StartInfo.FileName = Path.Combine(Application.StartupPath, "CancelaCFDI.exe")
+                            prcCancelar.StartInfo.WorkingDirectory = Environment.CurrentDirectory
+                            prcCancelar.Start()
+                            prcCancelar.WaitForExit()
+                        End Using
                     Else
                         ' Exit Sub here still runs the Finally block, so bEnableEvents and the
                         ' cursor are restored when the reason dialog is dismissed.
