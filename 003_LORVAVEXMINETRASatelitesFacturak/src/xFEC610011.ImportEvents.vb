@@ -101,7 +101,7 @@ Partial Public Class xFEC610011 : Inherits LORVAVEX.MINETRA.WinForms.MinetraGene
         Try
             DeleteSelecteFile(TextEdit_USERXML, "")
         Catch ex As Exception
-            MessageBox.Show("No fue posible eliminar el archivo selecto: ", ex.Message)
+            MessageBox.Show(String.Format("No fue posible eliminar el archivo selecto: {0}", ex.Message))
         End Try
     End Sub
 
