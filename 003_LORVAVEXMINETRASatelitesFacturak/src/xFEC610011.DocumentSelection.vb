@@ -31,6 +31,9 @@ Partial Public Class xFEC610011
             Try
 
                 Me.ValidateRequiredInfo()
+                If Me.cboPlantilla.SelectedIndex < 0 Then
+                    Return
+                End If
 
                 ' When ResultSelection has not been created or nothing is checked, only a prompt is shown and
                 ' the wizard stays on this page.
@@ -81,7 +84,7 @@ Partial Public Class xFEC610011
             'Leer plantilla de configuración del proceso...
             Dim sTemplateFile As String = "eFC6.10.011.xml"
             Dim sTemplatePath As String = Path.Combine(gSystemConfig.TempDirectory, sTemplateFile)
-            If Not File.Exists(sTemplateFile) Then
+            If Not File.Exists(sTemplatePath) Then
 
                 ' The template is written under TempDirectory, so the folder must exist first.
                 If Not Directory.Exists(gSystemConfig.TempDirectory) Then
