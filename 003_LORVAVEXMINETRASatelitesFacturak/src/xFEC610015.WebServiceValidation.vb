@@ -104,7 +104,7 @@ Partial Public Class xFEC610015
                             rutaPdf = String.Empty
 
                             If gGeneralConfig.IsPDFRequired Then
-                                rutaPdf = String.Format("{0}", System.IO.Path.Combine(System.IO.Path.GetDirectoryName(CStr(filaValidar("RutaArchivo"))), System.IO.Path.GetFileNameWithoutExtension(CStr(filaValidar("RutaArchivo")))))
+                                rutaPdf = String.Format("{0}.pdf", System.IO.Path.Combine(System.IO.Path.GetDirectoryName(CStr(filaValidar("RutaArchivo"))), System.IO.Path.GetFileNameWithoutExtension(CStr(filaValidar("RutaArchivo")))))
 
                                 ' A missing printed version rejects the row and overrides the
                                 ' description set by the service result.
