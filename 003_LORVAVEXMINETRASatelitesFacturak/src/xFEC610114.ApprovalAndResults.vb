@@ -339,7 +339,7 @@ Partial Public Class xFEC610114
             If (Not ModoBatch) Then
                 MessageBox.Show(String.Format("La operación se canceló a causa del siguiente error: {0}", ex.Message))
             Else
-                CLS_EventLog.WriteToEventLog(String.Format("Error al enviar los resultados al administrador: {0}", ex.Message), "", EventLogEntryType.Information, "0")
+                CLS_EventLog.WriteToEventLog(String.Format("Error al enviar los resultados al administrador: {0}", ex.Message), "", EventLogEntryType.Error, "0")
             End If
 
         End Try
@@ -404,6 +404,9 @@ Partial Public Class xFEC610114
             End If
 
             ' These bindings show the name, size and progress of the file being loaded.
+            If ValidatedFilesGridControl.DataBindings("FileNameShown") IsNot Nothing Then ValidatedFilesGridControl.DataBindings.Remove(ValidatedFilesGridControl.DataBindings("FileNameShown"))
+            If ValidatedFilesGridControl.DataBindings("FileSizeShown") IsNot Nothing Then ValidatedFilesGridControl.DataBindings.Remove(ValidatedFilesGridControl.DataBindings("FileSizeShown"))
+            If ValidatedFilesGridControl.DataBindings("Progress") IsNot Nothing Then ValidatedFilesGridControl.DataBindings.Remove(ValidatedFilesGridControl.DataBindings("Progress"))
             ValidatedFilesGridControl.DataBindings.Add("FileNameShown", ImportCFDBAL.ProgressTable, "Nombre")
 
             ValidatedFilesGridControl.DataBindings.Add("FileSizeShown", ImportCFDBAL.ProgressTable, "Tamaño")
@@ -423,8 +426,6 @@ Partial Public Class xFEC610114
             ' on after the first load.
             bEnableEvents = True
             Cursor = Cursors.Default
-
-            ImportStatusComboBoxEdit.Dispose()
         End Try
 
 
