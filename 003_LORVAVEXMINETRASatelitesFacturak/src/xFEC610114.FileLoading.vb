@@ -53,7 +53,7 @@ Partial Public Class xFEC610114
                                 ' holds the extension-less path, for example "C:\in\a.xml" becomes
                                 ' "C:\in\a". Renamed files no longer match the "*.xml" filter on a
                                 ' later scan.
-                                My.Computer.FileSystem.RenameFile(X509Name, FileName.Replace(".xml", String.Empty))
+                                My.Computer.FileSystem.MoveFile(X509Name, IO.Path.Combine(IO.Path.GetDirectoryName(X509Name), FileName.Replace(".xml", String.Empty)), True)
                                 X509Name = X509Name.Replace(".xml", String.Empty)
                             End If
 
@@ -100,6 +100,7 @@ Partial Public Class xFEC610114
             Else
                 Throw New Exception("No ha definido una carpeta de archivos XML.")
             End If
+            LoadFilesFromDirectory = True
 
 
         Catch ex As Exception
@@ -173,7 +174,11 @@ Partial Public Class xFEC610114
 
             End If
 
-        Catch
+        Catch ex As Exception
+            Me.SetProgramMessage(String.Format(" Error al enviar ACUSE BeCFDi: {0}", ex.Message))
+            If (Not Me.m_IsAutomaticExecution) Then
+                MessageBox.Show(ex.Message, "Atencion!!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
         End Try
     End Sub
 
@@ -198,6 +203,7 @@ Partial Public Class xFEC610114
             StringfilePath = System.IO.Path.Combine(System.Environment.CurrentDirectory, "_fData.xml")
             If (System.IO.File.Exists(StringfilePath) = False) Then
                 Dim writer As New StreamWriter(StringfilePath)
+                writer.Close()
             End If
             Dim _useriBal = New CLS_CompaniaBAL
             Dim _useriInfo As New CLS_CompaniaInfo
