@@ -74,8 +74,8 @@ Public Class xFEC650010
             Me.PathOut = conf.OutputDirectory
             ConnectionString = LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString
 
-            Me.txtRutaSalida.Text = Me.PathIn
-            Me.txtRutaEntrada.Text = Me.PathOut
+            Me.txtRutaSalida.Text = Me.PathOut
+            Me.txtRutaEntrada.Text = Me.PathIn
 
             oper = "Configurando la ruta de monitorio de carpetas"
             ' This only sets the folder; watching begins when the start handler calls StartWatch.
@@ -90,13 +90,13 @@ Public Class xFEC650010
 
 #Region " Botones de Acción"
 
-    Private Sub btnDetener_Click(Sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnIniciarServicio.ItemClick
+    Private Sub btnDetener_Click(Sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnDetenerServicio.ItemClick
         Me.CLS_FileSystemWatcherBAL1.StopWatch()
         CLS_EventLog.WriteToEventLog("Detenido el servicio", "Ver Configuación", EventLogEntryType.Information, 20000)
         MessageBox.Show("Detenido el servicio")
     End Sub
 
-    Private Sub btnIniciar_Click(Sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnCargarArchivos.ItemClick
+    Private Sub btnIniciar_Click(Sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnIniciarServicio.ItemClick, btnCargarArchivos.ItemClick
         Me.CLS_FileSystemWatcherBAL1.StartWatch()
         CLS_EventLog.WriteToEventLog("Iniciando el servicio", "Ver Configuación", EventLogEntryType.Information, 20000)
         MessageBox.Show("Iniciando el servicio")
@@ -160,7 +160,7 @@ Public Class xFEC650010
     End Sub
 
     Private Sub LogException(ByVal message As String, ByVal eventlogtyp As EventLogEntryType)
-        Dim oLog = New EventLog
+        Using oLog As New EventLog
 
         Const sSource As String = "ProcesoNominas"
 
@@ -173,6 +173,7 @@ Public Class xFEC650010
         oLog.Source = sSource
 
         oLog.WriteEntry(message, eventlogtyp)
+        End Using
 
     End Sub
 
