@@ -499,20 +499,22 @@ Public Class xFEC660010
                     .Subtotal = oComprobante.SubTotal * .Paridad
                     .DescuentoImporte = oComprobante.Descuento * .Paridad
                     If oComprobante.Impuestos IsNot Nothing AndAlso oComprobante.Impuestos.Retenciones IsNot Nothing AndAlso oComprobante.Impuestos.Retenciones.Length > 0 Then
+                        .IsrRetenido = 0
+                        .IvaRetenido = 0
                         For Each oRetencion In oComprobante.Impuestos.Retenciones
                             ' A withholding whose Impuesto converts to 0 is added to IsrRetenido.
                             ' Any other value is added to IvaRetenido.
                             If CInt(oRetencion.Impuesto) = 0 Then
-                                .IsrRetenido += oRetencion.Importe
+                                .IsrRetenido += oRetencion.Importe * .Paridad
                             Else
-                                .IvaRetenido += oRetencion.Importe
+                                .IvaRetenido += oRetencion.Importe * .Paridad
                             End If
                         Next
                     End If
                     If oComprobante.Impuestos IsNot Nothing AndAlso oComprobante.Impuestos.Traslados IsNot Nothing AndAlso oComprobante.Impuestos.Traslados.Length > 0 Then
                         ' Only the first transfer entry is read. Any further transfers in the XML
                         ' are not added to TasaIva or TotalIva.
-                        .TasaIva = oComprobante.Impuestos.Traslados.GetValue(0).Tasa * .Paridad
+                        .TasaIva = oComprobante.Impuestos.Traslados.GetValue(0).Tasa
                         .TotalIva = oComprobante.Impuestos.Traslados.GetValue(0).Importe * .Paridad
                     End If
                     .TotalImporte = oComprobante.Total * .Paridad
