@@ -24,8 +24,8 @@ Partial Public Class xFEC670010
             Cursor = Cursors.WaitCursor
             Try
                 ' Save copies the combo selections into oConfiguracionGeneral and commits pending binding
-                ' edits before Validations reads the controls. Save shows its own errors and
-                ' returns normally, so this handler continues after a failure there.
+                ' edits before Validations reads the controls. Save's errors reach the Catch
+                ' below, so this handler shows them and stops after a failure there.
                 Me.Save()
                 ' Returning here still runs Finally, so the cursor and the event flag are reset.
                 If (Not Validations()) Then Return
@@ -110,8 +110,7 @@ Partial Public Class xFEC670010
 
             End With
         Catch ex As Exception
-            MessageBox.Show(String.Format(My.Resources.GeneralMessageSaveError, ex.Message))
-            Return
+            Throw
         End Try
     End Sub
 
@@ -158,13 +157,15 @@ Partial Public Class xFEC670010
             ' bModifiedNotFound is not read afterwards.
             oEBook.VerifyBookStruct(CLS_XMLCfdBAL.GetBookStructure(), bModifiedNotFound)
 
-            With New xEBC110014
-                .BookId = oEBook.GetId(My.Resources.TitleEBCXML110014)
-                .DocumentNumber = CLS_XMLCfdBAL.GetDocumentId()
-                .OnlyOneDocument = True
-                .WindowState = FormWindowState.Normal
-                .ShowDialog()
-            End With
+            Using oForm As New xEBC110014
+                With oForm
+                    .BookId = oEBook.GetId(My.Resources.TitleEBCXML110014)
+                    .DocumentNumber = CLS_XMLCfdBAL.GetDocumentId()
+                    .OnlyOneDocument = True
+                    .WindowState = FormWindowState.Normal
+                    .ShowDialog()
+                End With
+            End Using
 
         Catch ex As Exception
             ' The error is shown rather than rethrown, so the selection handler that called this
