@@ -68,7 +68,7 @@ Public Class xFEC690010
         If Not Me.cControl Is Nothing Then
             ' Copies the chosen Ident (1, 2 or 3) as text into the hidden numeric field, which
             ' stays the field the header control holds.
-            Me.cControl.txtField.Text = CStr(TryCast(sender, LookUpEdit).EditValue)
+            Me.cControl.txtField.Text = Convert.ToString(TryCast(sender, LookUpEdit).EditValue)
         End If
 
     End Sub
