@@ -194,32 +194,43 @@ Public Class xFEC710011
                     End If
                 End If
                 _Report = New xFERV00010
+                Dim designer As xFERV00010 = _Report
+                Dim designerId As Integer = query
+                Dim designerName As String = RepName
 
                 If _stream IsNot Nothing AndAlso _stream <> String.Empty Then
                     Dim _string As String = (.GetRowCellValue(.FocusedRowHandle, "ReportStream").ToString)
                     Using _stringWriter As StreamWriter = New StreamWriter(New MemoryStream)
                         _stringWriter.Write(_string)
                         _stringWriter.Flush()
+                        _stringWriter.BaseStream.Position = 0
                         xR = DevExpress.XtraReports.UI.XtraReport.FromStream(_stringWriter.BaseStream, True)
                     End Using
                     xR.XmlDataPath = TempFile
                     _Report.XrDesignPanel1.OpenReport(xR)
                     _Report.Show()
-                    ' A handler is added per opening. The save handler reads the _Report field, so
-                    ' it always acts on the most recently opened designer.
-                    AddHandler _Report.SaveReportClick, AddressOf _Report_SaveReportClick
+                    ' A handler is added per opening. It points the shared fields back at this
+                    ' designer and its template before the save handler reads them.
+                    AddHandler _Report.SaveReportClick, Sub(s, ev) SaveFromDesigner(designer, designerId, designerName, s, ev)
                 Else
                     xR = New XtraReportFactura
                     xR.XmlDataPath = TempFile
                     _Report.XrDesignPanel1.OpenReport(xR)
                     _Report.Show()
-                    AddHandler _Report.SaveReportClick, AddressOf _Report_SaveReportClick
+                    AddHandler _Report.SaveReportClick, Sub(s, ev) SaveFromDesigner(designer, designerId, designerName, s, ev)
                 End If
             End With
         Catch ex As Exception
             MessageBox.Show(ex.Message)
 
         End Try
+    End Sub
+
+    Private Sub SaveFromDesigner(ByVal designer As xFERV00010, ByVal id As Integer, ByVal name As String, ByVal sender As Object, ByVal e As EventArgs)
+        _Report = designer
+        query = id
+        RepName = name
+        _Report_SaveReportClick(sender, e)
     End Sub
 
     Private Sub RunReport(ByVal pTemplate As CLS_PrintTemplateInfo)
