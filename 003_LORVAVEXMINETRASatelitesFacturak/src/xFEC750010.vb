@@ -25,9 +25,9 @@ Public Class xFEC750010
 			MOD_General.gSystemConfig.TempDirectory = Path.Combine(Environment.CurrentDirectory, "Temp") & Path.DirectorySeparatorChar
 
 			Me.mXmlDocument = New XmlDocument
-			' Any text not starting with "<?" gets a UTF-8 declaration written back into
+			' Any text whose first non-blank characters are not "<?" gets a UTF-8 declaration written back into
 			' mComprobanteInfo, so the export below also writes the declared text.
-			If Not Me.mComprobanteInfo.CFDXML.StartsWith("<?") Then
+			If Not Me.mComprobanteInfo.CFDXML.TrimStart().StartsWith("<?") Then
 				Me.mComprobanteInfo.CFDXML = "<?xml version=""1.0"" encoding=""utf-8""?>" + Me.mComprobanteInfo.CFDXML
 			End If
 			' LoadXml throws on malformed XML; the catch below shows the message and nothing is
@@ -47,22 +47,24 @@ Public Class xFEC750010
 			'Desplegar XML
 			Me.WebBrowser1.Navigate(Me.mTempFile)
 
-			Try
-				File.Delete(Me.mTempFile)
-			Catch
-			End Try
-
 		Catch ex As Exception
 			MessageBox.Show(ex.Message())
+		End Try
+	End Sub
+
+	Private Sub xFEC750010_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+		Try
+			If Not String.IsNullOrEmpty(Me.mTempFile) Then File.Delete(Me.mTempFile)
+		Catch
 		End Try
 	End Sub
 
 
 	Public Sub ViewXML(ByVal xmlString As String)
 		Try
-			InitializeComponent()
+			If Me.WebBrowser1 Is Nothing Then InitializeComponent()
 			Me.mXmlDocument = New XmlDocument
-			Me.mXmlDocument.LoadXml(Me.mComprobanteInfo.CFDXML.Trim())
+			Me.mXmlDocument.LoadXml(xmlString.Trim())
 
 			'Generar nombre temporal
 			Me.mTempFile = Path.GetRandomFileName()
