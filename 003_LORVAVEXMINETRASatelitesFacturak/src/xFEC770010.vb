@@ -44,15 +44,16 @@ Public Class xFEC770010
 
             wbXml.Navigate(m_TempFile)
 
-            ' A failed delete is ignored so that the document still shows without an error
-            ' message.
-            Try
-                File.Delete(m_TempFile)
-            Catch
-            End Try
-
         Catch ex As Exception
             MessageBox.Show(ex.Message & String.Empty)
+        End Try
+    End Sub
+
+    Private Sub xFEC770010_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        ' A failed delete is ignored so that closing shows no error message.
+        Try
+            File.Delete(m_TempFile)
+        Catch
         End Try
     End Sub
 
@@ -60,10 +61,10 @@ Public Class xFEC770010
         Try
             CheckingFolder()
 
-            ' This replaces m_Xml, so later reads of it see the invoice XML instead of the
+            ' This replaces m_Xml, so later reads of it see the given XML instead of the
             ' acknowledgment.
             m_Xml = New XmlDocument()
-            m_Xml.LoadXml(m_InvoiceInfo.CFDXML.Trim())
+            m_Xml.LoadXml(xmlString.Trim())
 
             Me.m_TempFile = Path.GetRandomFileName
             m_TempFile = Path.Combine(gSystemConfig.TempDirectory, m_TempFile)
