@@ -111,7 +111,7 @@ Partial Public Class xFEC810010
                     ' TBL_DETALLE is Nothing until a sheet has been reloaded, so on the first pass
                     ' rows carry only the defaults and the account fields. Only the first match is
                     ' used.
-                    dv = Me.TBL_DETALLE.Select(String.Format("Cuenta= {0}", Cuenta))
+                    dv = Me.TBL_DETALLE.Select(String.Format("NumCta= {0}", Cuenta))
                     If Not dv Is Nothing AndAlso dv.Length > 0 Then
                         newRow = CargarCuenta(newRow, dv(0))
                     End If
@@ -129,10 +129,12 @@ Partial Public Class xFEC810010
             ' depends on the current directory not changing since the save.
             P.StartInfo.FileName = FILENAME & ".xls"
             P.StartInfo.WindowStyle = ProcessWindowStyle.Normal
-            P.Start()
-            ' This blocks the UI thread until the launched process exits, and only then is the
-            ' file read back.
-            P.WaitForExit()
+            ' This blocks the UI thread until the launched process exits, if one was started, and
+            ' then until the user confirms the editing is done; only then is the file read back.
+            If P.Start() Then
+                P.WaitForExit()
+            End If
+            MessageBox.Show("Guarde y cierre el archivo en Excel y después presione Aceptar.", My.Resources.titulo_Mensaje, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             ' Ahora a importar
             Me.importarCSV(FILENAME)
@@ -225,7 +227,7 @@ Partial Public Class xFEC810010
         Return dt
     End Function
     ''' <summary>
-    ''' Positions 1 to 20 follow the getEstructuraBase order, and position 0 (Ruc) keeps the number
+    ''' Positions 1 to 21 follow the getEstructuraBase order, and position 0 (Ruc) keeps the number
     ''' this table assigned. Values from the earlier sheet replace the Serie, Sucursal, Moneda and
     ''' Paridad defaults, as well as NumCta and CodigoCliente.
     ''' </summary>
@@ -250,6 +252,7 @@ Partial Public Class xFEC810010
         newRow(18) = sourceRow(18)
         newRow(19) = sourceRow(19)
         newRow(20) = sourceRow(20)
+        newRow(21) = sourceRow(21)
         ' Retornamos el objeto...
         Return newRow
     End Function
@@ -283,7 +286,7 @@ Partial Public Class xFEC810010
             ' Ahora cargamos el archivo...
             Me.GeneraEstructuraPolizasExcel(FILENAME)
         Catch ex As Exception
-            MessageBox.Show("ERROR DE IMPORTACION" & ex.Message)
+            Throw New Exception("ERROR DE IMPORTACION" & ex.Message, ex)
         End Try
     End Sub
     Private Sub GeneraEstructuraPolizasExcel(ByVal FILENAME As String)
@@ -319,7 +322,7 @@ Partial Public Class xFEC810010
                 End If
             End If
         Catch ex As Exception
-            MessageBox.Show("Ha ocurrido un error al exportar las polizas. " & ex.Message)
+            Throw New Exception("Ha ocurrido un error al exportar las polizas. " & ex.Message, ex)
         End Try
     End Sub
     Private Function ExportarEfacturas(ByVal FILENAME As String) As Integer
@@ -344,7 +347,7 @@ Partial Public Class xFEC810010
                 End If
             End If
         Catch ex As Exception
-            MessageBox.Show("Ha ocurrido un error al generar las facturas. " & ex.Message)
+            Throw New Exception("Ha ocurrido un error al generar las facturas. " & ex.Message, ex)
         End Try
     End Function
     ''' <summary>
