@@ -88,8 +88,9 @@ Public Class xFEP150010
 
             End If
         Catch ex As Exception
-            ' After a load error the message is shown and the form stays open.
+            ' After a load error the message is shown and the form closes.
             MessageBox.Show(String.Format("El programa no puede cargar debido al siguiente error: {0}", ex.Message))
+            Me.Close()
         End Try
     End Sub
 
@@ -134,6 +135,7 @@ Public Class xFEP150010
 
     Private Sub ShowConfigurationToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShowConfigurationToolStripMenuItem.Click
         Me.Show()
+        Me.ShowInTaskbar = True
         Me.WindowState = FormWindowState.Normal
         ' Restores the size saved at first activation after the window was hidden minimized.
         Me.Size = mainWindowSize
@@ -172,8 +174,8 @@ Public Class xFEP150010
     ''' <summary>
     ''' Fixed order: load files, validate locally or through the service, import, mail suppliers,
     ''' mail the admin, save the session. Each step after validation has its own Try, so one failing
-    ''' step does not stop the next. Returns False only when loading or validation throws, because a
-    ''' Function with no Return yields False.
+    ''' step does not stop the next. Returns False when loading or validation throws (a Function with
+    ''' no Return yields False) or when the session cannot be saved.
     ''' </summary>
     Function PerformImportProcess() As Boolean
         Try
@@ -189,6 +191,7 @@ Public Class xFEP150010
             Else
                 Dim wsProxy As New CLS_FacturakServiceProxy()
                 wsProxy.ActiveService = wsProxy.FacturakServiceActive
+                Dim processedPath As String = Me.jTextEditProcessedPath.Text
 
                 ' Each file goes to the web service on its own. If a call throws, the loop stops
                 ' and every later step (import, e-mails, session save) is skipped; the outer Catch
@@ -233,7 +236,7 @@ Public Class xFEP150010
                     dt.Rows.Add(newRow)
 
                     Dim resulDT As DataTable = wsProxy.ValidateSATRequirementsWebService(CLS_ComprobanteInfo.eCFDDirection.Emitidos,
-                                                               Me.jTextEditProcessedPath.Text,
+                                                               processedPath,
                                                                         FacturakService.eImportStatusCFD.[Nothing],
                                                                         dt)
                     SetNewStatusImportRow(resulDT, CType(newRow(ImportCFDDataSet.eCFDXMLTable.NAM_UUID), String))
@@ -242,7 +245,9 @@ Public Class xFEP150010
                     ' responsive and show each file's result as soon as it arrives.
                     Application.DoEvents()
                     'update UI
-                    Me.XtraImportCFDGrid.ValidatedFilesGridControl.RefreshDataSource()
+                    If Not Me.IsDisposed Then
+                        Me.XtraImportCFDGrid.ValidatedFilesGridControl.RefreshDataSource()
+                    End If
 
                 Next
             End If
@@ -272,7 +277,9 @@ Public Class xFEP150010
                 ' The session is saved last, after the e-mails, whether or not earlier steps
                 ' failed.
                 gImportCFDBAL.SaveAndFinishSesion()
-            Catch
+            Catch exSave As Exception
+                MessageBox.Show(String.Format("No se pudo guardar la sesión debido al siguiente error: {0}", exSave.Message))
+                Return False
             End Try
             ' True means the steps were reached, not that each one succeeded.
             Return True
