@@ -284,6 +284,7 @@ Partial Public Class CancelacionConfigForm
             }
             ' The new project is appended to the same list that is bound to ProjectsGridControl.
             CancelacionConfigInfo.ProjectsConfig.Add(newProject)
+            ProjectsGridControl.RefreshDataSource()
             DisableControls()
 
         Catch ex As Exception
