@@ -66,11 +66,11 @@ Partial Class xRALVONEX
                     ' A field counts as changed only when the catalog value is not blank and
                     ' not "."; once any field differs, all five are copied, blank or "."
                     ' values included.
-                    Dim bToSave = (Not String.IsNullOrWhiteSpace(clientes(0).RFC) AndAlso clientes(0).RFC <> "." AndAlso clientes(0).RFC <> fc.dtEnc.Rows(0)("RFC")) OrElse
-                        (Not String.IsNullOrWhiteSpace(clientes(0).NombreComercial) AndAlso clientes(0).NombreComercial <> "." AndAlso clientes(0).NombreComercial <> fc.dtEnc.Rows(0)("NombreComercial")) OrElse
-                        (Not String.IsNullOrWhiteSpace(clientes(0).RazonSocial) AndAlso clientes(0).RazonSocial <> "." AndAlso clientes(0).RazonSocial <> fc.dtEnc.Rows(0)("RazonSocial")) OrElse
+                    Dim bToSave = (Not String.IsNullOrWhiteSpace(clientes(0).RFC) AndAlso clientes(0).RFC <> "." AndAlso clientes(0).RFC <> fc.dtEnc.Rows(0)("RFC").ToString) OrElse
+                        (Not String.IsNullOrWhiteSpace(clientes(0).NombreComercial) AndAlso clientes(0).NombreComercial <> "." AndAlso clientes(0).NombreComercial <> fc.dtEnc.Rows(0)("NombreComercial").ToString) OrElse
+                        (Not String.IsNullOrWhiteSpace(clientes(0).RazonSocial) AndAlso clientes(0).RazonSocial <> "." AndAlso clientes(0).RazonSocial <> fc.dtEnc.Rows(0)("RazonSocial").ToString) OrElse
                         (Not String.IsNullOrWhiteSpace(clientes(0).RegimenFiscalReceptor) AndAlso clientes(0).RegimenFiscalReceptor <> "." AndAlso clientes(0).RegimenFiscalReceptor <> fc.dtEnc.Rows(0)("RegimenFiscalReceptor").ToString) OrElse
-                        (Not String.IsNullOrWhiteSpace(clientes(0).CodigoPostal) AndAlso clientes(0).CodigoPostal <> "." AndAlso clientes(0).CodigoPostal <> fc.dtEnc.Rows(0)("CodigoPostal"))
+                        (Not String.IsNullOrWhiteSpace(clientes(0).CodigoPostal) AndAlso clientes(0).CodigoPostal <> "." AndAlso clientes(0).CodigoPostal <> fc.dtEnc.Rows(0)("CodigoPostal").ToString)
                     If bToSave Then
                         fc.dtEnc.Rows(0)("RFC") = clientes(0).RFC
                         fc.dtEnc.Rows(0)("NombreComercial") = clientes(0).NombreComercial
