@@ -334,7 +334,8 @@ Public Class xCNC280010
         Try
             If Not Classes.CLS_ProductsProcess.IsConectedToInternet() Then
                 MessageBox.Show("No se ha establecido conexión con www.actualizaciones.example", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Me.Close()
+                If Me.InvokeRequired Then Me.BeginInvoke(Sub() Me.Close()) Else Me.Close()
+                Exit Sub
             End If
 
             Classes.CLS_Process.StatusImageCollection = StatusImageCollection
@@ -367,6 +368,7 @@ Public Class xCNC280010
     End Sub
 
     Dim completeEvent As New System.Threading.ManualResetEventSlim(False)
+    Dim downloadFailed As Boolean = False
 
     Sub DownloadVersion()
         Try
@@ -380,12 +382,14 @@ Public Class xCNC280010
             If Not IO.Directory.Exists(Classes.CLS_Process.PathFiles.DownloadFullFolderName) Then
                 IO.Directory.CreateDirectory(Classes.CLS_Process.PathFiles.DownloadFullFolderName)
             End If
+            completeEvent.Reset()
+            downloadFailed = False
             If IO.File.Exists(Classes.CLS_Process.PathFiles.DownloadFullFileName) AndAlso New IO.FileInfo(Classes.CLS_Process.PathFiles.DownloadFullFileName).Length > 0 Then
                 ProcessClass.SetProgressToStep(Classes.CLS_Process.StepType.DownloadSatellite, 100)
                 ProcessClass.SetMessageToStep(Classes.CLS_Process.StepType.DownloadSatellite, "Descarga Finalizada")
 
                 ProcessGridView.SetRowCellValue(1, ProcesoGridColumn, 100)
-                Call KillProcess()
+                completeEvent.Set()
             Else
                 If IO.File.Exists(Classes.CLS_Process.PathFiles.DownloadFullFileName) Then
                     IO.File.Delete(Classes.CLS_Process.PathFiles.DownloadFullFileName)
@@ -397,6 +401,7 @@ Public Class xCNC280010
                 myWebClient.DownloadFileAsync(New Uri(Classes.CLS_Process.SatelliteInfo.URL), Classes.CLS_Process.PathFiles.DownloadFullFileName)
 
                 completeEvent.Wait()
+                If downloadFailed Then Throw New Exception("La descarga no se completó correctamente.")
             End If
 
             Me.Downloaded()
@@ -408,6 +413,7 @@ Public Class xCNC280010
     End Sub
 
     Sub Download(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
+        downloadFailed = (e.Error IsNot Nothing OrElse e.Cancelled)
         completeEvent.Set()
     End Sub
 
@@ -436,13 +442,19 @@ Public Class xCNC280010
 
         Catch ex As Exception
 
+            Me.IsProcessing = False
+            ProcessClass.InterruptStep(Classes.CLS_Process.StepType.DownloadSatellite, $"[Error en la descarga...] {ex.Message}")
+            Classes.CLS_Process.WriteOnLog($"[{Date.Now.ToLocalTime}] Proceso Interrumpido. Error:{ex.Message}")
+            Me.CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "ERROR", .MssgGral = $"El Proceso de descarga no se pudo completar correctamente: {ex.Message}"})
         End Try
     End Sub
 
     Sub Downloading(sender As Object, e As System.Net.DownloadProgressChangedEventArgs)
         Try
-            ProcessGridView.SetRowCellValue(1, ProcesoGridColumn, e.ProgressPercentage)
-            Application.DoEvents()
+            Me.BeginInvoke(Sub()
+                               ProcessGridView.SetRowCellValue(1, ProcesoGridColumn, e.ProgressPercentage)
+                               Application.DoEvents()
+                           End Sub)
 
         Catch ex As Exception
 
@@ -520,12 +532,13 @@ Public Class xCNC280010
                 End If
 
             Catch ex As Exception
+                Throw
             End Try
 
             GetRunningSatelite = P
         Catch ex As Exception
             MessageBox.Show($"GetRunningSatelite:{ex.Message}")
-            GetRunningSatelite = Nothing
+            Throw
         End Try
 
     End Function
@@ -576,6 +589,7 @@ Public Class xCNC280010
 
             For Each file As IO.FileInfo In FilesToCopy
                 CopyFileToDirectory(file.FullName, Classes.CLS_Process.PathFiles.BackupFullFolderName)
+                Me.listOldFiles.Add(file.Name)
                 totalBar += PercentBar
                 ProcessClass.SetProgressToStep(Classes.CLS_Process.StepType.MoveFiles, Int32.Parse(Math.Round(totalBar)))
                 ProcessGridView.SetRowCellValue(Int32.Parse("4") - 1, ProcesoGridColumn, Int32.Parse(Math.Round(totalBar)))
@@ -630,6 +644,7 @@ Public Class xCNC280010
 
             If String.Compare(FileName, DestinationFile, True) = 0 Then
             Else
+                If IO.File.Exists(DestinationFile) AndAlso listOldFiles.Contains(FileInfo.Name) Then IO.File.Delete(DestinationFile)
                 If Not IO.File.Exists(DestinationFile) Then
                     IO.File.Move(FileName, DestinationFile)
                     Return True
@@ -1087,6 +1102,9 @@ Public Class xCNC280010
             End If
             ProcessClass.SetMessageToStep(Classes.CLS_Process.StepType.CHK, "[Revertido]")
         Catch ex As Exception
+            Classes.CLS_Process.WriteOnLog($"[{Date.Now.ToLocalTime}] No se pudo restaurar el respaldo. Error:{ex.Message}")
+            ProcessClass.InterruptStep(Classes.CLS_Process.StepType.CHK, $"No se pudo restaurar el respaldo. Error: {ex.Message}")
+            Me.CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "ERROR", .MssgGral = $"No se pudo restaurar el respaldo ({Classes.CLS_Process.PathFiles.BackupFullFileName}). La instalación puede quedar incompleta. Error: {ex.Message}"})
 
         End Try
     End Sub
