@@ -409,7 +409,7 @@ Public Class CLS_CancelacionCFDI
 				Exit Function
 			End If
 
-			Return False
+			Return True
 		Catch ex As Exception
 			Throw New Exception(String.Format("RequiereAceptacion: {0}", ex.Message))
 		End Try
@@ -564,7 +564,7 @@ Public Class CLS_CancelacionCFDI
             Buffer.AppendLine("    <td  width='153'style=""color:white""><b>Razon Social Receptor</b></td>")
             Buffer.AppendLine("    <td  width='192'style=""color:white""><b>Fecha Timbrado</b></td>")
             Buffer.AppendLine("    <td  width='46'style=""color:white""><b>Monto</b></td>")
-            Buffer.AppendLine("    <td  width='192'style=""color:white""><b><p>Fecha Rechazo</b></p></td>")
+            Buffer.AppendLine("    <td  width='192'style=""color:white""><b><p>Fecha Respuesta</b></p></td>")
             Buffer.AppendLine("  </tr>")
             Buffer.AppendLine("  <tr>")
             ' UUID, RFCReceptor and ReceptorRazonSocial must be set. ToString on a Nothing value
@@ -1076,8 +1076,8 @@ Public Class CLS_CancelacionCFDI
             'Consultar el estatus en el SAT
             Select Case gGeneralConfig.PSECFDIconsultas
                 ' The PAC that answers is chosen by PSECFDIconsultas. A value outside these cases
-                ' leaves EstatusCancelacionInfo as Nothing, and the later read of its PAC field
-                ' throws.
+                ' leaves EstatusCancelacionInfo as Nothing, and the PAC fields set from it below
+                ' keep their defaults.
                 Case CLS_GeneralConfigInfo.ePSECFDI.EDICOM, CLS_GeneralConfigInfo.ePSECFDI.EDICOM_TEST
                     credentials = CLS_PAC_BAL.GetPacCredentials(CLS_GeneralConfigInfo.ePSECFDI.EDICOM)
                     EstatusCancelacionInfo = facturador.EdicomConsultaCFDI(gGeneralConfig.CFDIEnProduccion, credentials.Username, credentials.Password, CancelacionInfo.RFCEmisor, CancelacionInfo.RFCReceptor, CancelacionInfo.UUID, CancelacionInfo.Total)
@@ -1120,7 +1120,7 @@ Public Class CLS_CancelacionCFDI
 				ComprobanteInfo.FolioCancelacion = FolioNumber
                 ' Enum.TryParse leaves PSECFDICAN at the enum's default value when the PAC text
                 ' does not name a member.
-                [Enum].TryParse(Of CLS_GeneralConfigInfo.ePSECFDI)(EstatusCancelacionInfo.PAC, ComprobanteInfo.PSECFDICAN)
+                If EstatusCancelacionInfo IsNot Nothing Then [Enum].TryParse(Of CLS_GeneralConfigInfo.ePSECFDI)(EstatusCancelacionInfo.PAC, ComprobanteInfo.PSECFDICAN)
             Else
                 'Obtener el siguiente folio de consulta disponible
                 SerieInfo = m_SerieBAL.GetSerieFolio("CONS", 0, False)
@@ -1142,7 +1142,7 @@ Public Class CLS_CancelacionCFDI
                 .UUID_ = CancelacionInfo.UUID
                 .FolioSerie_ = SerieInfo.Serie
                 .FolioNumber_ = FolioNumber
-                [Enum].TryParse(Of CLS_GeneralConfigInfo.ePSECFDI)(EstatusCancelacionInfo.PAC, .PSECFDI_)
+                If EstatusCancelacionInfo IsNot Nothing Then [Enum].TryParse(Of CLS_GeneralConfigInfo.ePSECFDI)(EstatusCancelacionInfo.PAC, .PSECFDI_)
             End With
             If CancelacionInfo.Details Is Nothing Then CancelacionInfo.Details = New List(Of CLS_FacturasCancelacion_Info.DetailsInfo)
             CancelacionInfo.Details.Add(DetailInfo)
