@@ -112,6 +112,9 @@ Public Class CLS_SoldeniaOperacionBAL
                         Throw New Exception(String.Format("No hay folios disponibles. Favor de verificar", OperacionInfo.FolioSerie))
                     End If
                     companiaInfo = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo()
+                    If companiaInfo Is Nothing Then
+                        Throw New Exception("No existen datos de la compañia. Favor de revisar su configuración.")
+                    End If
                     ' The stamping consumption record is created here, before the certificate,
                     ' detail and company checks below that can still throw.
                     foliosConsumidosBal.CreateNewObject(companiaInfo.Rfc, companiaInfo.RazonSocial, "TIMBRADO", String.Empty)
@@ -154,7 +157,8 @@ Public Class CLS_SoldeniaOperacionBAL
 
                 ' Only the day comes from the invoice date; the time of day is the current clock
                 ' time at generation.
-                cfdEntity.Fecha = New DateTime(OperacionInfo.InvoiceDate.Year, OperacionInfo.InvoiceDate.Month, OperacionInfo.InvoiceDate.Day, Now.Hour, Now.Minute, Now.Second)
+                Dim ahora As DateTime = Now
+                cfdEntity.Fecha = New DateTime(OperacionInfo.InvoiceDate.Year, OperacionInfo.InvoiceDate.Month, OperacionInfo.InvoiceDate.Day, ahora.Hour, ahora.Minute, ahora.Second)
                 cfdEntity.CondicionesDePago = OperacionInfo.CondicionesPago
                 ' Decimal amounts become Double for the library; the voucher turns SubTotal and
                 ' Total back into Decimal further down.
