@@ -77,7 +77,7 @@ Public Class CLS_BitacoraInterfaseAlphaDAL
                 Return returnObject
             End If
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
         Return Nothing
     End Function
@@ -139,7 +139,7 @@ Public Class CLS_BitacoraInterfaseAlphaDAL
 
             End If
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
         Return 0
     End Function
@@ -173,7 +173,7 @@ Public Class CLS_BitacoraInterfaseAlphaDAL
 
             End If
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
         Return 0
     End Function
@@ -193,7 +193,7 @@ Public Class CLS_BitacoraInterfaseAlphaDAL
                 Return CType(SqlHelper.ExecuteScalar(SQLString, Me.ConnectionString, 0), Integer)
             End If
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
         Return 0
     End Function
