@@ -44,11 +44,11 @@ Namespace DataLayer.Interfaces
                             If item.Contains("Addenda") Then
                                 oFileInfo = New System.IO.FileInfo(item)
                                 _xml = ""
-                                ' Reading and deserializing happen outside the per-file Try. A
-                                ' failure here goes to the outer Catch and ends the whole run,
-                                ' leaving later files in the input folder.
-                                oCFDI = EntityObjects.cfdv3_2.Comprobante.Deserialize(CLS_Xml.GetXMLString(item, _xml))
+                                ' Reading and deserializing happen inside the per-file Try. A
+                                ' failure here goes to the per-file Catch and the loop goes on
+                                ' with later files in the input folder.
                                 Try
+                                    oCFDI = EntityObjects.cfdv3_2.Comprobante.Deserialize(CLS_Xml.GetXMLString(item, _xml))
                                     If Not oCFDI Is Nothing Then
                                         Dim _serie_o_folio As String = ""
                                         Dim _folio_a_facturar As String = ""
@@ -122,9 +122,9 @@ Namespace DataLayer.Interfaces
 
 
                                             facturahelper.Subtotal = Val(oCFDI.subTotal)
-                                            ' Withheld VAT is taken off the XML total, e.g. a
-                                            ' total of 1160 with 106.67 withheld gives 1053.33.
-                                            facturahelper.TotalImporte = oCFDI.total - facturahelper.IvaRetenido
+                                            ' The XML total already has withheld VAT taken off,
+                                            ' e.g. 1160 with 106.67 withheld is stored as 1053.33.
+                                            facturahelper.TotalImporte = oCFDI.total
                                             facturahelper.esEditable = False
 
                                             Dim _TC As New CLS_TipoComprobanteBAL
