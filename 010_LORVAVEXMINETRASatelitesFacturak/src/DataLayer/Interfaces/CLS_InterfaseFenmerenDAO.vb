@@ -277,8 +277,8 @@ Namespace DataLayer.Interfaces
                                     .Subdivision = Convert.ToInt32(dstr(9).Trim)
                                   End If
                                   .Observaciones = dstr(10).Trim
-                                  .TipoCambioUSD = IIf(Not String.IsNullOrEmpty(dstr(11).Trim), Convert.ToDecimal(dstr(11).Trim), 0)
-                                  .TotalUSD = IIf(Not String.IsNullOrEmpty(dstr(12).Trim), Convert.ToDecimal(dstr(12).Trim), 0)
+                                  .TipoCambioUSD = If(Not String.IsNullOrEmpty(dstr(11).Trim), Convert.ToDecimal(dstr(11).Trim), 0D)
+                                  .TotalUSD = If(Not String.IsNullOrEmpty(dstr(12).Trim), Convert.ToDecimal(dstr(12).Trim), 0D)
                                   .Emisor = New CCE.CLS_Emisor
                                   .Emisor.Curp = dstr(13).Trim()
                                   .Receptor = New CCE.CLS_Receptor
