@@ -57,9 +57,9 @@ Namespace DataLayer.Interfaces
         ' When several suppliers share an RFC, the receipt appears once per supplier. With no
         ' matching supplier, ClaveProveedor is empty.
         mQuery.Append(String.Format("left join {0} s on a.EmisorRFC = s.RFC ", mTableEmisores))
-        ' The bounds carry no time, so BETWEEN compares against midnight. If FHA_ALTA holds a
-        ' time, entries later on the final day are excluded.
-        mQuery.Append(String.Format("where (a.num_doc>0) and (a.[FHA_ALTA] between '{0}' and '{1}')", FechaInicial.ToString("yyyy-MM-dd"), FechaFinal.ToString("yyyy-MM-dd")))
+        ' The bounds carry no time; the upper bound is midnight of the day after FechaFinal, so
+        ' entries at any time on the final day are included.
+        mQuery.Append(String.Format("where (a.num_doc>0) and (a.[FHA_ALTA] >= '{0}' and a.[FHA_ALTA] < '{1}')", FechaInicial.ToString("yyyy-MM-dd"), FechaFinal.Date.AddDays(1).ToString("yyyy-MM-dd")))
         mCommand = mQuery.ToString
         mResults = Me.ExecuteDatatable(mCommand, Nothing, Nothing)
       Catch ex As Exception
