@@ -69,6 +69,10 @@ Public Class CLS_InterfazMsDynamicsGPDAO
                 PROCNASA.GLOBAL.CONFIG.DbSystem = DbSiste.Trim
             End Try
         Else
+            PROCNASA.GLOBAL.CONFIG.Server = ServerSiste.Trim
+            PROCNASA.GLOBAL.CONFIG.Username = UserSiste.Trim
+            PROCNASA.GLOBAL.CONFIG.PassConnectionString = PasswordSiste.Trim
+            PROCNASA.GLOBAL.CONFIG.DbSystem = DbSiste.Trim
             Throw New Exception("Error al conectar en Servidor Destino.")
         End If
         Return returnValue
@@ -113,6 +117,10 @@ Public Class CLS_InterfazMsDynamicsGPDAO
                 PROCNASA.GLOBAL.CONFIG.DbSystem = DbSiste.Trim
             End Try
         Else
+            PROCNASA.GLOBAL.CONFIG.Server = ServerSiste.Trim
+            PROCNASA.GLOBAL.CONFIG.Username = UserSiste.Trim
+            PROCNASA.GLOBAL.CONFIG.PassConnectionString = PasswordSiste.Trim
+            PROCNASA.GLOBAL.CONFIG.DbSystem = DbSiste.Trim
             Throw New Exception("Error al conectar en Servidor Destino.")
         End If
         Return returnValue
