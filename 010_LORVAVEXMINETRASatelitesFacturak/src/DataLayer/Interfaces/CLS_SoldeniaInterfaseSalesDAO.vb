@@ -184,7 +184,7 @@ Public Class CLS_SoldeniaInterfaseSalesDAO
                                             ' and is not picked up again.
                                             IO.File.Move(DocumentFullFileName, ExportedFileName)
 
-                                            Insert(NewImportedDocument)
+                                            If HeaderFields IsNot Nothing AndAlso HeaderFields.Count > 0 Then Insert(NewImportedDocument)
                                         End If
                                     Else
 
@@ -268,10 +268,10 @@ Public Class CLS_SoldeniaInterfaseSalesDAO
 
         Do Until HeaderFileStream.EndOfStream
             Line = HeaderFileStream.ReadLine()
-            ' A line takes the section branch when its second character is '[' or its last
-            ' character is ']'. A line shorter than two characters makes Substring throw, which
-            ' fails the file.
-            If Line.Substring(1, 1) <> "[" And Line.Substring(Line.Length - 1, 1) <> "]" Then
+            If Line.Length = 0 Then Continue Do
+            ' A line takes the section branch when its first character is '[' or its last
+            ' character is ']'. An empty line is skipped.
+            If Not Line.StartsWith("[") And Not Line.EndsWith("]") Then
                 ' A line without ';' makes CurrentLine(1) throw, and text after a second ';' is
                 ' dropped. A field repeated within one section throws on Add.
                 CurrentLine = Line.Split(";"c)
@@ -291,8 +291,8 @@ Public Class CLS_SoldeniaInterfaseSalesDAO
             End If
         Loop
 
-        Do Until HeaderFileStream.EndOfStream
-            If Line.Substring(1, 1) <> "[" And Line.Substring(Line.Length - 1, 1) <> "]" Then
+        Do While ActualTable = "concepto" AndAlso Line IsNot Nothing
+            If Not Line.StartsWith("[") And Not Line.EndsWith("]") Then
                 CurrentLine = Line.Split(";"c)
                 ' Names are matched ignoring case, and unknown names are skipped.
                 Select Case CurrentLine(0).ToString.ToUpper
@@ -311,15 +311,10 @@ Public Class CLS_SoldeniaInterfaseSalesDAO
                     DetailsList.Add(CurrentDetails)
                 End If
             End If
-            ' The read comes last, so each line is handled on the next pass. The file's last line
-            ' is never handled inside this loop.
+            ' The read comes last, so each line is handled on the next pass. ReadLine returns
+            ' Nothing at the end of the file, which ends this loop.
             Line = HeaderFileStream.ReadLine
         Loop
-
-        ' The file's last line is always taken as the Importe of the last detail, whatever its
-        ' name. If no detail was started, CurrentDetails is Nothing and this throws.
-        CurrentLine = Line.Split(";"c)
-        CurrentDetails.Importe = GetDecimalValue(CurrentLine, 1)
 
     End Function
 
