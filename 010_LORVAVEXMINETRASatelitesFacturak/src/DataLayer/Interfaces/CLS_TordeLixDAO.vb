@@ -371,6 +371,8 @@ Namespace DataLayer.Interfaces
                                         '* Pasar archivos al directorio de Procesados
                                         '*  
 
+                                        If Not File.Exists(DetailFile) Then Continue For
+
                                         DirDestino = String.Format("{0}{1}", LORVAVEX.PROCNASA.Funciones.mod_path_(gSystemConfig.InputDirectory), Format(Now, "_yyyyMM"))
 
                                         If Not Directory.Exists(DirDestino) Then
@@ -442,8 +444,8 @@ Namespace DataLayer.Interfaces
 #Region "METODOS AUXILIARES"
 
         ''' <summary>
-        ''' Returns the company RFC, or an empty string when there is no company record or the
-        ''' lookup throws. It is called once per header row.
+        ''' Returns the company RFC, or an empty string when there is no company record. A failed
+        ''' lookup is thrown to the caller. It is called once per header row.
         ''' </summary>
         Private Function GetCompanyEmisorRfc() As String
 
@@ -461,7 +463,7 @@ Namespace DataLayer.Interfaces
 
                 Return RFC
             Catch ex As Exception
-                Return String.Empty
+                Throw
             End Try
 
         End Function
