@@ -180,9 +180,9 @@ Namespace DataLayer.Interfaces
                                                                     Else
                                                                         ' A line is kept when its code is not in the product
                                                                         ' catalog, when ExcluirDelCFD is null, or when it
-                                                                        ' equals 1. Any other ExcluirDelCFD value drops the
+                                                                        ' is not 1. An ExcluirDelCFD value of 1 drops the
                                                                         ' line.
-                                                                        If mProductRow Is Nothing OrElse IsDBNull(mProductRow("ExcluirDelCFD")) OrElse mProductRow("ExcluirDelCFD") = 1 Then
+                                                                        If mProductRow Is Nothing OrElse IsDBNull(mProductRow("ExcluirDelCFD")) OrElse mProductRow("ExcluirDelCFD") <> 1 Then
                                                                             Dim mDetail As New CLS_OperacionDetalleInfo
                                                                             mDetail.Identificacion = mDetailRow("CODE").ToString.Trim
                                                                             mDetail.Cantidad = Val(mDetailRow("QUANTITY").ToString.Trim)
