@@ -45,6 +45,7 @@ Namespace DataLayer.Interfaces
                     Dim mfiles As String() = IO.Directory.GetFiles(gSystemConfig.InputDirectory)
                     If Not (mfiles Is Nothing) AndAlso (mfiles.Length > 0) Then
                         For Each File As String In mfiles
+                            mNewDirectory = ""
                             Dim fi As System.IO.FileInfo = New System.IO.FileInfo(File)
                             Dim factFile As String = File
                             Dim isError As String = ""
@@ -92,6 +93,7 @@ Namespace DataLayer.Interfaces
                                         'Impuestos
                                         Dim Traslado As EntityObjects.cfdv2_2.ComprobanteImpuestosTraslado
                                         Dim Retencion As EntityObjects.cfdv2_2.ComprobanteImpuestosRetencion
+                                        .Impuestos.Clear()
 
                                         ' Only the first transfer tax is read. Any further ones in
                                         ' the document are ignored.
@@ -133,9 +135,9 @@ Namespace DataLayer.Interfaces
                                         'Importes
                                         .Subtotal = Val(Doc.subTotal)
                                         .DescuentoImporte = Val(Doc.descuento)
-                                        ' The retained tax is taken off the document total, for
-                                        ' example 1160 - 106.67 = 1053.33.
-                                        .TotalImporte = Doc.total - .IvaRetenido
+                                        ' The document total already has the retained tax taken
+                                        ' off, for example 1160 - 106.67 = 1053.33.
+                                        .TotalImporte = Doc.total
                                         ' esEditable is true while the fields are filled and ends
                                         ' false, which is the value that gets stored.
                                         .esEditable = False
