@@ -88,6 +88,7 @@ Namespace DataLayer.Interfaces
                                         Dim Traslado As EntityObjects.cfdv3_2.ComprobanteImpuestosTraslado
                                         Dim Retencion As EntityObjects.cfdv3_2.ComprobanteImpuestosRetencion
 
+                                        .Impuestos.Clear()
                                         ' Only the first transfer tax is read. Any further ones in
                                         ' the document are ignored.
                                         If (Doc.Impuestos Is Nothing) = False AndAlso
@@ -112,7 +113,8 @@ Namespace DataLayer.Interfaces
                                         End If
 
                                         ' Only the first retention is read. With none, IvaRetenido
-                                        ' keeps its current value.
+                                        ' is 0.
+                                        .IvaRetenido = 0
                                         If (Doc.Impuestos Is Nothing) = False AndAlso
                                            (Doc.Impuestos.Retenciones Is Nothing) = False AndAlso
                                            (Doc.Impuestos.Retenciones.Count > 0) Then
@@ -127,9 +129,9 @@ Namespace DataLayer.Interfaces
 
                                         'Importes
                                         .Subtotal = Val(Doc.subTotal)
-                                        ' The retained tax is taken off the document total, for
-                                        ' example 1160 - 106.67 = 1053.33.
-                                        .TotalImporte = Doc.total - .IvaRetenido
+                                        ' The document total already has the retained tax taken
+                                        ' off, so it is stored as it is.
+                                        .TotalImporte = Doc.total
                                         ' esEditable is true while the fields are filled and ends
                                         ' false, which is the value that gets stored.
                                         .esEditable = False
