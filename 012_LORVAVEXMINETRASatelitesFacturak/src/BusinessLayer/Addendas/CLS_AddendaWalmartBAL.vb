@@ -51,7 +51,7 @@ Namespace BusinessLayer.Addendas
                     .Coord_Y = 25
                     .Description = "Id Book Operacion"
                     .Documentation = "En este campo se guarda el id del Book de la prefactura a la cual está ligada esta ."
-                    .FieldName = "OperacionId"
+                    .FieldName = "OperacionBookId"
                     .FieldType = "NUMERO"
                     .isMandatory = False
                     .Hide = True
