@@ -40,9 +40,12 @@ Partial Public Class CLS_FacturasFijasBAL
                     If m_CustomBookID > 0 Then
                         Dim m_DAO As New CLS_OperacionDAO
                         m_DAO.CheckFields(BookName)
+                        VerifyFacturasFijas = True
                     End If
                 End If
             End If
+        Else
+            VerifyFacturasFijas = True
         End If
     End Function
 
