@@ -247,12 +247,12 @@ Public Class CLS_DocumentoRelacionDAO
                 UpdateIsGenerated(_Documento)
 
                 Dim _Anticipos As DataTable = GetDocumentosRelacionTableAnticipos(CInt(_Documento.ComprobanteBookId), CInt(_Documento.ComprobanteId), _Filtro)
-                Dim _TotalAnticipos As Double = 0
+                Dim _TotalAnticipos As Decimal = 0
                 For Each _Anticipo As DataRow In _Anticipos.Rows
-                    _TotalAnticipos += _Anticipo("Monto")
+                    _TotalAnticipos += CDec(_Anticipo("Monto"))
                 Next
                 _HeaderTabla = _BuscarMaestra.GetHeaderTableName(CInt(_Documento.ComprobanteBookId))
-                _Sql = String.Format("Update {0} set {1} = {2} where num_doc = {3}", _HeaderTabla, "EstatusRelacion", If(_Documento.Total = _TotalAnticipos, 1, 0), _Documento.ComprobanteId.ToString)
+                _Sql = String.Format("Update {0} set {1} = {2} where num_doc = {3}", _HeaderTabla, "EstatusRelacion", If(CDec(_Documento.Total) = _TotalAnticipos, 1, 0), _Documento.ComprobanteId.ToString)
                 SqlHelper.ExecuteNonQuery(_Sql, Me.ConnectionString, 99)
             Next
         Catch ex As Exception
