@@ -214,8 +214,8 @@ Namespace DataLayer.Complementos
                     End If
                 End If
 
-            Catch
-
+            Catch ex As Exception
+                Throw ex
             End Try
             Return pago
 
@@ -275,6 +275,7 @@ Namespace DataLayer.Complementos
                     strExecuteScript = strExecuteScript.Replace("CREATE PROCEDURE", "ALTER PROCEDURE")
                     SqlHelper.ExecuteNonQuery(strExecuteScript, Me.ConnectionString)
                 End If
+                strExecScript = strExecuteScript
 
             Catch ex As Exception
                 Throw ex
@@ -304,12 +305,13 @@ Namespace DataLayer.Complementos
                         rowPago = dtbPagos.Rows(0)
                         strSQL2 = String.Format("select cve_bloq from dbconf_bloq where rtrim(des_bloq) = 'eFact_Cfds{0}{1}' and estatus = 'A'", Year(rowPago("fechapago")), Format(Month(rowPago("fechapago")), "0#"))
                         dtbCB = ExecuteDatatable(strSQL2)
-                        rowPago = dtbCB.Rows(0)
+                        rowPago = Nothing
                         If Not (dtbCB Is Nothing) AndAlso dtbCB.Rows.Count > 0 Then
+                            rowPago = dtbCB.Rows(0)
                             strSQL3 = String.Format("SELECT C.NUM_DOC,{0}  AS BOOKID,C.FOLIOSERIES FROM {1} PR LEFT OUTER JOIN {2} PP ON PR.OPERACIONID=PP.NUM_DOC LEFT OUTER JOIN DBENC{3} C ON PR.IdDocumento=C.UUID WHERE PP.NUM_DOC={4} ", rowPago("cve_bloq"), GetHorderTableName, HorderTableName, rowPago("cve_bloq"), ID)
 
                             dtbConcentrado = ExecuteDatatable(strSQL3)
-                            rowPago = dtbConcentrado.Rows(0)
+                            rowPago = If(dtbConcentrado IsNot Nothing AndAlso dtbConcentrado.Rows.Count > 0, dtbConcentrado.Rows(0), Nothing)
                         End If
                     End If
 
@@ -405,9 +407,11 @@ Namespace DataLayer.Complementos
                         dtbConcentrado = ExecuteDatatable(strSQL)
 
 
-                        rowPago = dtbConcentrado.Rows(0)
+                        If dtbConcentrado IsNot Nothing AndAlso dtbConcentrado.Rows.Count > 0 Then
+                            rowPago = dtbConcentrado.Rows(0)
 
-                        EmailPago = rowPago
+                            EmailPago = rowPago
+                        End If
 
                     End If
 
@@ -446,6 +450,7 @@ Namespace DataLayer.Complementos
                             strSQL2 = String.Format("select CFDXML from {0} where UUID = '{1}'", bookId, Replace(UUID, "'", "''"))
 
                             d = ExecuteDatatable(strSQL2)
+                            rowFact = Nothing
 
                             If Not (d Is Nothing) AndAlso d.Rows.Count > 0 Then
                                 If Not IsDBNull(d.Rows(0)("CFDXML")) Then
@@ -693,6 +698,7 @@ Namespace DataLayer.Complementos
                         dtbDatos = ExecuteDatatable(strSQL)
                     Catch
                         dtbDatos = Nothing
+                        Throw
                     End Try
 
                     If (dtbDatos IsNot Nothing) AndAlso dtbDatos.Rows.Count > 0 Then
@@ -872,6 +878,7 @@ Namespace DataLayer.Complementos
                                         End If
                                         i += 1
                                     Next
+                                    If query.EndsWith(" UNION ALL ") Then query = query.Substring(0, query.Length - " UNION ALL ".Length)
                                 End If
                             End If
                         Next
@@ -2114,7 +2121,7 @@ Namespace DataLayer.Complementos
                 strSQL.AppendLine("DROP TABLE #CONCENTRADO")
                 Return strSQL.ToString()
             Catch ex As Exception
-
+                Throw ex
             End Try
         End Function
 
