@@ -215,8 +215,9 @@ Partial Public Class MainForm
 
 
     Private Sub AsistenteBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles AsistenteBarButtonItem.ItemClick
-        Dim _xFEC790010 As New xFEC790010()
-        _xFEC790010.ShowDialog()
+        Using _xFEC790010 As New xFEC790010()
+            _xFEC790010.ShowDialog()
+        End Using
     End Sub
 
     Private Sub ReselloBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
@@ -263,32 +264,37 @@ Partial Public Class MainForm
 
     Private Sub FacturasRecibidas3BButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles FacturasRecibidas3BButtonItm.ItemClick
 
-        Dim _xFEC630010 As New xFEC630010()
-        _xFEC630010.ShowDialog()
+        Using _xFEC630010 As New xFEC630010()
+            _xFEC630010.ShowDialog()
+        End Using
     End Sub
     Private Sub FacturasRecibidas4BButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles FacturasRecibidas4BButtonItm.ItemClick
 
-        Dim _xFEC630012 As New xFEC630012()
-        _xFEC630012.ShowDialog()
+        Using _xFEC630012 As New xFEC630012()
+            _xFEC630012.ShowDialog()
+        End Using
     End Sub
     Private Sub ConectorValidaNetSAPEvnerenBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ConectorValidaNetSAPEvnerenBButtonItm.ItemClick
 
-        Dim _xFEC820010 As New xFEC820010()
-        _xFEC820010.ShowDialog()
+        Using _xFEC820010 As New xFEC820010()
+            _xFEC820010.ShowDialog()
+        End Using
     End Sub
     Private Sub ConectorValidaNetAlbedorBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ConectorValidaNetAlbedorBButtonItm.ItemClick
 
         ' The object initializer sets SourceDataFrom after the constructor and before ShowDialog.
         ' The value is therefore visible from the dialog's Load event onward, but not inside its
         ' constructor.
-        Dim _xFEC820110 As New xFEC820110() With {.SourceDataFrom = xFEC820110.TypeSource.MONI}
-        _xFEC820110.ShowDialog()
+        Using _xFEC820110 As New xFEC820110() With {.SourceDataFrom = xFEC820110.TypeSource.MONI}
+            _xFEC820110.ShowDialog()
+        End Using
     End Sub
     Private Sub ConectorValidaNetDorvovikBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles ConectorValidaNetDorvovikBButtonItm.ItemClick
 
         ' As with the previous connector, SourceDataFrom is set before the dialog is shown.
-        Dim _xFEC820210 As New xFEC820210() With {.SourceDataFrom = xFEC820210.TypeSource.ValidaNET}
-        _xFEC820210.ShowDialog()
+        Using _xFEC820210 As New xFEC820210() With {.SourceDataFrom = xFEC820210.TypeSource.ValidaNET}
+            _xFEC820210.ShowDialog()
+        End Using
     End Sub
     Private Sub CHKValidaNetBButtonItm_ItemClick(ByVal sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles CHKValidaNetBButtonItm.ItemClick
         ExecuteValidaNETChk()
