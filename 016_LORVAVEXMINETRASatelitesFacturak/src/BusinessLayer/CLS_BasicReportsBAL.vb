@@ -89,10 +89,10 @@ Public Class CLS_BasicReportsBAL
         If InvoiceConsecutiveReport Is Nothing Then
             NeedsSaving = True
         Else
-            ' The report's StoredProcedure text is compared with the current script using a
+            ' The report's SQLStatement text is compared with the current script using a
             ' case-sensitive compare. Any difference, even in whitespace, sends the report down
             ' the delete-and-recreate path below.
-            NeedsSaving = String.Compare(InvoiceConsecutiveReport.StoredProcedure, _
+            NeedsSaving = String.Compare(InvoiceConsecutiveReport.SQLStatement, _
                                          InvoiceConsecutiveScript) <> 0
             IdReporte = InvoiceConsecutiveReport.Id
         End If
