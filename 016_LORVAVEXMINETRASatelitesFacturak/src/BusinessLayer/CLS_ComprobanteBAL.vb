@@ -170,6 +170,7 @@ Namespace BusinessLayer
           ConfDoc.Version = "4.3.0.6"
           ConfDoc.Update()
         End If
+        Return True
       Catch ex As Exception
         Dim ExceptionMessage As String = String.Format("CLS_ComprobanteBAL.VerifyComprobanteBook: {0}", ex.Message)
         Console.WriteLine(ExceptionMessage)
@@ -178,7 +179,7 @@ Namespace BusinessLayer
     End Function
 
     Public Function CreateComprobanteBook() As Integer
-      CreateComprobanteBook(Now.Year)
+      Return CreateComprobanteBook(Now.Year)
     End Function
 
     Public Function CreateComprobanteBook(ByVal Year As Integer) As Integer
@@ -235,7 +236,7 @@ Namespace BusinessLayer
     End Function
 
     Public Shared Function CheckFields() As Integer
-      CheckFields(Now.Year)
+      Return CheckFields(Now.Year)
     End Function
 
     Public Shared Function CheckFields(ByVal Year As Integer) As Integer
