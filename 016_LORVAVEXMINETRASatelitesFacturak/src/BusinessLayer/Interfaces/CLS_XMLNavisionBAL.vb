@@ -345,10 +345,9 @@ Public Class CLS_XMLNavisionBAL
                                     dr("Type"),
                                     dr("accountID"))
                             .ValorUnitario = CDec(dr("amountForeignCurrency"))
-                            ' Importe takes amountForeignCurrency as is, without multiplying by
-                            ' Cantidad. For example, quantity 2 with amount 150 gives
-                            ' ValorUnitario 150 and Importe 150.
-                            .Importe = CDec(dr("amountForeignCurrency"))
+                            ' Importe is Cantidad multiplied by ValorUnitario. For example,
+                            ' quantity 2 with amount 150 gives ValorUnitario 150 and Importe 300.
+                            .Importe = .Cantidad * .ValorUnitario
                             .Unidades = "Servicio"
                         End With
                         InfoFactura.Detalle.Add(Detalleinfo)
