@@ -743,7 +743,7 @@ Processing:
                     mAddendaInfo = mAddendaBAL.GetAddenda(New CLS_AddendaInfo With {.Rfc = "SIH9511279T7", .TipoComprobante = 1})
                     If mAddendaInfo IsNot Nothing Then
                         If FileInfo.TypeOperacion = TypeCFD.Ingreso Then
-                            If mFields.Length >= 8 Then FileInfo.NumeroRemision = mFields(11).Trim
+                            If mFields.Length >= 13 Then FileInfo.NumeroRemision = mFields(11).Trim
                             If mFields.Length >= 9 Then FileInfo.Observaciones4 = mFields(8).Trim
                             If mFields.Length >= 11 Then FileInfo.Observaciones6 = mFields(10).Trim
                             ' The header line at index 11 feeds both NumeroRemision and
@@ -772,7 +772,7 @@ Processing:
                 Case "FBE9110215Z3"
                     mAddendaInfo = mAddendaBAL.GetAddenda(New CLS_AddendaInfo With {.Rfc = "FBE9110215Z3", .TipoComprobante = 1})
                     If mAddendaInfo IsNot Nothing Then
-                        If mFields.Length >= 11 Then FileInfo.NumeroRemision = mFields(11).Trim
+                        If mFields.Length >= 13 Then FileInfo.NumeroRemision = mFields(11).Trim
                     End If
             End Select
             Return True
