@@ -243,9 +243,8 @@ Public Class CLS_SoldeniaOperacionBAL
                         ' GeneraFacturaEx writes the generated XML to this file under TempPath.
                         arrayString = IO.Path.Combine(TempPath, "factura.xml")
                         comprobante = CFD.GeneraFacturaEx(certificado, folios, facturaCFD, keyString, arrayString)
-                        comprobante.Fecha = facturaCFD.Fecha
-
                         If comprobante IsNot Nothing Then
+                            comprobante.Fecha = facturaCFD.Fecha
 
                             ComprobanteInfo = New CLS_ComprobanteInfo
                             ComprobanteInfo.CertificateSerialNumber = comprobante.NoCertificado
