@@ -13,21 +13,21 @@ Partial Public Class CLS_ComprobanteDAO
                 Dim deftInfo As New CLS_ComprobanteInfo()
                 Dim where As New System.Text.StringBuilder("(num_doc > 0)")
                 With ComprobanteInfo
-                    If String.Compare(.Email, deftInfo.Email, True) <> 0 Then where.Append(String.Format("{0} = '{1}'", "Email", PROCNASA.Funciones.sqlEscape(.Email)))
-                    If .FolioNumber <> deftInfo.FolioNumber Then where.Append(String.Format("{0} = '{1}'", "FolioNumber", PROCNASA.Funciones.sqlEscape(.FolioNumber)))
-                    If String.Compare(.FolioSeries, deftInfo.FolioSeries, True) <> 0 Then where.Append(String.Format("{0} = '{1}'", "FolioSeries", PROCNASA.Funciones.sqlEscape(.FolioSeries)))
-                    If .OperationBookId <> deftInfo.OperationBookId Then where.Append(String.Format("{0} = {1}", "OperationBookId", .OperationBookId))
-                    If .OperationId <> deftInfo.OperationId Then where.Append(String.Format("{0} = {1}", "OperationId", .OperationId))
-                    If .OperationType <> deftInfo.OperationType Then where.Append(String.Format("{0} = {1}", "OperationType", .OperationType))
-                    If String.Compare(.ReceptorName, deftInfo.ReceptorName, True) <> 0 Then where.Append(String.Format("{0} = '{1}'", "ReceptorName", PROCNASA.Funciones.sqlEscape(.ReceptorName)))
-                    If String.Compare(.ReceptorRfc, deftInfo.ReceptorRfc, True) <> 0 Then where.Append(String.Format("{0} = '{1}'", "ReceptorRFC", PROCNASA.Funciones.sqlEscape(.ReceptorRfc)))
-                    If .SerieId <> deftInfo.SerieId Then where.Append(String.Format("{0} = {1}", "SerieId", .SerieId))
-                    If String.Compare(.UUID, deftInfo.UUID, True) <> 0 Then where.Append(String.Format("{0} = '{1}'", "UUID", PROCNASA.Funciones.sqlEscape(.UUID)))
-                    If String.Compare(.EmisorClave, deftInfo.EmisorClave, True) <> 0 Then where.Append(String.Format("{0} = '{1}'", "EmisorClave", PROCNASA.Funciones.sqlEscape(.EmisorClave)))
-                    If String.Compare(.EmisorRFC, deftInfo.EmisorRFC, True) <> 0 Then where.Append(String.Format("{0} = '{1}'", "EmisorRFC", PROCNASA.Funciones.sqlEscape(.EmisorRFC)))
-                    If String.Compare(.EmisorName, deftInfo.EmisorName, True) <> 0 Then where.Append(String.Format("{0} = '{1}'", "EmisorName", PROCNASA.Funciones.sqlEscape(.EmisorName)))
-                    If String.Compare(.Moneda, deftInfo.Moneda, True) <> 0 Then where.Append(String.Format("{0} = '{1}'", "Moneda", PROCNASA.Funciones.sqlEscape(.Moneda)))
-                    If String.Compare(.Departamento, deftInfo.Departamento, True) <> 0 Then where.Append(String.Format("{0} = '{1}'", "Departamento", PROCNASA.Funciones.sqlEscape(.Departamento)))
+                    If String.Compare(.Email, deftInfo.Email, True) <> 0 Then where.Append(String.Format(" AND {0} = '{1}'", "Email", PROCNASA.Funciones.sqlEscape(.Email)))
+                    If .FolioNumber <> deftInfo.FolioNumber Then where.Append(String.Format(" AND {0} = '{1}'", "FolioNumber", PROCNASA.Funciones.sqlEscape(.FolioNumber)))
+                    If String.Compare(.FolioSeries, deftInfo.FolioSeries, True) <> 0 Then where.Append(String.Format(" AND {0} = '{1}'", "FolioSeries", PROCNASA.Funciones.sqlEscape(.FolioSeries)))
+                    If .OperationBookId <> deftInfo.OperationBookId Then where.Append(String.Format(" AND {0} = {1}", "OperationBookId", .OperationBookId))
+                    If .OperationId <> deftInfo.OperationId Then where.Append(String.Format(" AND {0} = {1}", "OperationId", .OperationId))
+                    If .OperationType <> deftInfo.OperationType Then where.Append(String.Format(" AND {0} = {1}", "OperationType", .OperationType))
+                    If String.Compare(.ReceptorName, deftInfo.ReceptorName, True) <> 0 Then where.Append(String.Format(" AND {0} = '{1}'", "ReceptorName", PROCNASA.Funciones.sqlEscape(.ReceptorName)))
+                    If String.Compare(.ReceptorRfc, deftInfo.ReceptorRfc, True) <> 0 Then where.Append(String.Format(" AND {0} = '{1}'", "ReceptorRFC", PROCNASA.Funciones.sqlEscape(.ReceptorRfc)))
+                    If .SerieId <> deftInfo.SerieId Then where.Append(String.Format(" AND {0} = {1}", "SerieId", .SerieId))
+                    If String.Compare(.UUID, deftInfo.UUID, True) <> 0 Then where.Append(String.Format(" AND {0} = '{1}'", "UUID", PROCNASA.Funciones.sqlEscape(.UUID)))
+                    If String.Compare(.EmisorClave, deftInfo.EmisorClave, True) <> 0 Then where.Append(String.Format(" AND {0} = '{1}'", "EmisorClave", PROCNASA.Funciones.sqlEscape(.EmisorClave)))
+                    If String.Compare(.EmisorRFC, deftInfo.EmisorRFC, True) <> 0 Then where.Append(String.Format(" AND {0} = '{1}'", "EmisorRFC", PROCNASA.Funciones.sqlEscape(.EmisorRFC)))
+                    If String.Compare(.EmisorName, deftInfo.EmisorName, True) <> 0 Then where.Append(String.Format(" AND {0} = '{1}'", "EmisorName", PROCNASA.Funciones.sqlEscape(.EmisorName)))
+                    If String.Compare(.Moneda, deftInfo.Moneda, True) <> 0 Then where.Append(String.Format(" AND {0} = '{1}'", "Moneda", PROCNASA.Funciones.sqlEscape(.Moneda)))
+                    If String.Compare(.Departamento, deftInfo.Departamento, True) <> 0 Then where.Append(String.Format(" AND {0} = '{1}'", "Departamento", PROCNASA.Funciones.sqlEscape(.Departamento)))
 
                     Dim yyyy As String = Format(ComprobanteInfo.InvoiceDate.Year, "0#")
                     Dim mm As String = IIf(ComprobanteInfo.InvoiceDate.Month < 10, String.Format("0{0}", ComprobanteInfo.InvoiceDate.Month), ComprobanteInfo.InvoiceDate.Month.ToString())
@@ -46,6 +46,8 @@ Partial Public Class CLS_ComprobanteDAO
                             Next
                         End If
                         Return oComprobante
+                    Else
+                        Throw New Exception(String.Format("No pude encontrar la tabla de encabezado del book {0}", BookName))
                     End If
                 End With
             Else
@@ -361,5 +363,6 @@ Partial Public Class CLS_ComprobanteDAO
                 End If
             Next
         End If
+        Return True
     End Function
 End Class
