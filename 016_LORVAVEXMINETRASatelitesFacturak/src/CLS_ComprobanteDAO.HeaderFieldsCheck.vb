@@ -156,7 +156,7 @@ Partial Public Class CLS_ComprobanteDAO
                 n = "Total" : f = "[" & n & "] float" : r = "Total de la factura." : If Not tbl.Columns.Contains(n) Then str &= IIf(str.Trim = "", f, ", " & f)
                 CheckFieldinTemplate(fl, FieldType.Numero, n, n, HeaderId, r, 0, 112, True, 0, "5") : fl += 1
                 n = "SatReport" : f = "[" & n & "] nvarchar(250)" : r = "Representa el registro para el archivo mensual SAT" : If Not tbl.Columns.Contains(n) Then str &= IIf(str.Trim = "", f, ", " & f)
-                CheckFieldinTemplate(fl, FieldType.Numero, n, HeaderId, r, 0) : fl += 1
+                CheckFieldinTemplate(fl, FieldType.Texto, n, HeaderId, r, 250) : fl += 1
                 n = "Pedimento" : f = "[" & n & "] nvarchar(4000)" : r = "Informacion de pedimento de Aduana" : If Not tbl.Columns.Contains(n) Then str &= IIf(str.Trim = "", f, ", " & f)
                 CheckFieldinTemplate(fl, FieldType.Texto, n, HeaderId, r, 1000) : fl += 1
                 n = "FhaPedimento" : f = "[" & n & "] nvarchar(1000)" : r = "Fecha del Pendiento aduanal" : If Not tbl.Columns.Contains(n) Then str &= IIf(str.Trim = "", f, ", " & f)
@@ -215,7 +215,8 @@ Partial Public Class CLS_ComprobanteDAO
                 CheckFieldinTemplate(fl, FieldType.Texto, n, HeaderId, r, 50) : fl += 1
                 n = "PDFFile" : f = "[" & n & "] nvarchar(2000)" : r = "Se guarda el pdf Generado al ser enviado por correo la primera vez" : If Not tbl.Columns.Contains(n) Then str &= IIf(str.Trim = "", f, ", " & f)
                 CheckFieldinTemplate(fl, FieldType.Texto, n, HeaderId, r, 2000) : fl += 1
-                n = "AcuseCancelado" : f = "[" & n & "] nvarchar(MAX)" : r = "Guarda el Acuse de Cancelación" : If Not tbl.Columns.Contains(n) Then str &= IIf(str.Trim = "", f, ", " & f)
+                n = "AcuseCancelado" : If isLowerThan2005 Then f = String.Format("[{0}] text", n) Else f = String.Format("[{0}] nvarchar(MAX)", n)
+                r = "Guarda el Acuse de Cancelación" : If Not tbl.Columns.Contains(n) Then str &= IIf(str.Trim = "", f, ", " & f)
                 CheckFieldinTemplate(fl, FieldType.Texto, n, HeaderId, r, 4000) : fl += 1
                 n = "PSECFDI" : f = "[" & n & "] float" : r = "Guarda el PAC con que se timbró" : If Not tbl.Columns.Contains(n) Then str &= IIf(str.Trim = "", f, ", " & f)
                 CheckFieldinTemplate(fl, FieldType.Numero, n, HeaderId, r, 0) : fl += 1
@@ -244,10 +245,10 @@ Partial Public Class CLS_ComprobanteDAO
                 CheckFieldinTemplate(fl, FieldType.Numero, n, HeaderId, r, 50) : fl += 1
                 n = "Sucursal" : If isLowerThan2005 Then f = String.Format("[{0}] text", n) Else f = String.Format("[{0}] nvarchar(200)", n)
                 r = "Indica la sucursal del comprobante" : If Not tbl.Columns.Contains(n) Then str &= IIf(str.Trim = "", f, ", " & f)
-                CheckFieldinTemplate(fl, FieldType.Numero, n, HeaderId, r, 50) : fl += 1
+                CheckFieldinTemplate(fl, FieldType.Texto, n, HeaderId, r, 50) : fl += 1
                 n = "LugarExpedicion" : If isLowerThan2005 Then f = String.Format("[{0}] text", n) Else f = String.Format("[{0}] nvarchar(500)", n)
                 r = "Indica el lugar de expedioción del comprobante" : If Not tbl.Columns.Contains(n) Then str &= IIf(str.Trim = "", f, ", " & f)
-                CheckFieldinTemplate(fl, FieldType.Numero, n, HeaderId, r, 50) : fl += 1
+                CheckFieldinTemplate(fl, FieldType.Texto, n, HeaderId, r, 50) : fl += 1
                 n = "EstadoPagado" : f = "[" & n & "] int" : r = "Estatus del comprobante pagado." : If Not tbl.Columns.Contains(n) Then str &= IIf(str.Trim = "", f, ", " & f)
                 CheckFieldinTemplate(fl, FieldType.Numero, n, HeaderId, r, 0) : fl += 1
                 n = "EstatusCancelacion" : f = "[" & n & "] int" : r = "Estatus de cancelación del comprobante." : If Not tbl.Columns.Contains(n) Then str &= IIf(str.Trim = "", f, ", " & f)
