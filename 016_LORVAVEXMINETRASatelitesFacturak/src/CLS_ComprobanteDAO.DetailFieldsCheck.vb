@@ -703,7 +703,7 @@ Partial Public Class CLS_ComprobanteDAO
                             .Nombre = sFieldNameCP
                             .O_Num = "1"
                             .Oculto = "No"
-                            .OrdenCalculo = 1
+                            .OrdenCalculo = 3
                             .Plantilla = TemplateId
                             .SoloLectura = "Si"
                             .Tab_Bng = 0
