@@ -239,7 +239,7 @@ Partial Public Class CLS_ComprobanteDAO
             Return (0)
 
         Catch ex As System.Exception
-            Return (0)
+            Throw ex
         End Try
 
     End Function
@@ -294,7 +294,7 @@ Partial Public Class CLS_ComprobanteDAO
 
         Catch ex As System.Exception
 
-            Return (strReturnValues)
+            Throw ex
 
         End Try
 
@@ -341,7 +341,7 @@ Partial Public Class CLS_ComprobanteDAO
             End With
 
         Catch ex As System.Exception
-            Return (0)
+            Throw ex
         End Try
 
     End Function
@@ -478,7 +478,7 @@ Partial Public Class CLS_ComprobanteDAO
 
             End With
         Catch ex As System.Exception
-
+            Throw ex
         End Try
 
     End Function
