@@ -248,7 +248,7 @@ Partial Public Class CLS_ComprobanteDAO
             If Not String.IsNullOrEmpty(UUID) Then
                 'Obtengo los libros
                 Dim sql As String = "select b.des_bloq, m.tab_enc from dbconf_bloq b left outer join dbmaestra m on (b.cve_bloq = m.cve_bloq) where b.des_bloq like 'eFact_Cfds%' and b.estatus = 'A' order by b.cve_bloq desc"
-                Dim listaLibros As DataTable = SqlHelper.ExecuteDatatable(sql, ConnectionString)
+                Dim listaLibros As DataTable = Transaction.ExecuteDatable(sql)
                 Dim queryComprobante As New Text.StringBuilder
                 If listaLibros IsNot Nothing AndAlso listaLibros.Rows.Count > 0 Then
                     For Each lRow As DataRow In listaLibros.Rows
@@ -261,7 +261,7 @@ Partial Public Class CLS_ComprobanteDAO
 
                 If Not String.IsNullOrEmpty(queryComprobante.ToString().Trim()) Then
 
-                    Dim ComprobanteData As DataTable = SqlHelper.ExecuteDatatable(queryComprobante.ToString(), ConnectionString, 600)
+                    Dim ComprobanteData As DataTable = Transaction.ExecuteDatable(queryComprobante.ToString())
                     If (ComprobanteData IsNot Nothing) AndAlso (ComprobanteData.Rows.Count > 0) Then
                         lComprobanteInfo = GetComprobante(ComprobanteData.Rows(0))
                     End If
@@ -485,7 +485,7 @@ Partial Public Class CLS_ComprobanteDAO
             For Each lRow As DataRow In listaLibros.Rows
                 If Not String.IsNullOrEmpty(lRow("tab_enc").ToString()) Then
                     If Not String.IsNullOrEmpty(queryComprobante.ToString().Trim()) Then queryComprobante.AppendLine("union all ")
-                    queryComprobante.AppendLine(String.Format("select InvoiceDate as Fecha, FolioSeries as Serie, FolioNumber as Folio, IsCancelled as EstaCancelado, ReceptorRFC as RFC, ReceptorName as RazonSocial, Total, UUID from {0} where dateadd(dd, datediff(dd, 0, invoicedate), 0) <= '{1}' and num_doc > 0", lRow("tab_enc").ToString().Trim(), FechaCorte.ToString("MM/dd/yyyy")))
+                    queryComprobante.AppendLine(String.Format("select InvoiceDate as Fecha, FolioSeries as Serie, FolioNumber as Folio, IsCancelled as EstaCancelado, ReceptorRFC as RFC, ReceptorName as RazonSocial, Total, UUID from {0} where dateadd(dd, datediff(dd, 0, invoicedate), 0) <= '{1}' and num_doc > 0", lRow("tab_enc").ToString().Trim(), FechaCorte.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture)))
                 End If
             Next
         End If
