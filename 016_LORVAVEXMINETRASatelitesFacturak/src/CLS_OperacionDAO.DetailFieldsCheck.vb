@@ -1759,7 +1759,7 @@ Partial Public Class CLS_OperacionDAO
                     .O_Num = "0"
                     ' Follows the bFieldDefHide rule set by the ClaveProducto block.
                     .Oculto = IIf(bFieldDefHide, "No", "Si")
-                    .OrdenCalculo = 0
+                    .OrdenCalculo = 2
                     .Plantilla = TemplateId
                     .SoloLectura = "No"
                     .Tab_Bng = 0
@@ -2177,6 +2177,7 @@ Partial Public Class CLS_OperacionDAO
             If dt.Columns.Contains(sFieldName) = False Then
                 sAddFields &= IIf(sAddFields.Trim = "", sFieldDef, ", " & sFieldDef)
             End If
+            oTFInfo = New CoreFoundation.eBook.EntityObjects.CLS_TemplateFieldInfo
             oTFInfo.FieldName = sFieldName
             oTFInfo.TemplateId = TemplateId
             oTFInfo.SectionType = "D"
@@ -2209,6 +2210,7 @@ Partial Public Class CLS_OperacionDAO
             If dt.Columns.Contains(sFieldName) = False Then
                 sAddFields &= IIf(sAddFields.Trim = "", sFieldDef, ", " & sFieldDef)
             End If
+            oTFInfo = New CoreFoundation.eBook.EntityObjects.CLS_TemplateFieldInfo
             oTFInfo.FieldName = sFieldName
             oTFInfo.TemplateId = TemplateId
             oTFInfo.SectionType = "D"
