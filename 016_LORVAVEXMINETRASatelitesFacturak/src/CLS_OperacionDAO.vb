@@ -82,10 +82,10 @@ Partial Public Class CLS_OperacionDAO
                     If String.IsNullOrEmpty(sql) = False Then sql &= String.Format("{0}UNION ALL{0}", vbCrLf)
                     ' Slots: {0} header table, {1} "1" or "0", {2} closes the IsGenerated
                     ' parenthesis, {3} series literal, {4} extra columns with a leading comma, {5}
-                    ' branch filter. With IsGenerated=True the condition reads "(IsGenerated=1 or
-                    ' IsGenerated is null)", so rows with a null flag appear in both the generated
-                    ' and the pending list.
-                    campos = {TablaEncabezado, IIf(IsGenerated, "1", "0"), "or IsGenerated is null)", "'" & Serie.Serie.Trim().Replace("'", "''") & "' as Serie", IIf(CamposExtra = "", "", String.Format(",{0}", CamposExtra)), CelulaSucursal}
+                    ' branch filter. With IsGenerated=False the condition reads "(IsGenerated=0 or
+                    ' IsGenerated is null)", so rows with a null flag appear only in the pending
+                    ' list.
+                    campos = {TablaEncabezado, IIf(IsGenerated, "1", "0"), IIf(IsGenerated, ")", "or IsGenerated is null)"), "'" & Serie.Serie.Trim().Replace("'", "''") & "' as Serie", IIf(CamposExtra = "", "", String.Format(",{0}", CamposExtra)), CelulaSucursal}
                     sql &= String.Format("select NUM_DOC,FHA_ALTA,USUARIO,ULTIMOUSR,RFC,RazonSocial,Municipio,Estado,ExpedidoEn,TOT_Importe,IVACalculado,TotalaPagar,NoControl,IsGenerated,CVE_BLOQ as BookId, Moneda,Paridad,Departamento,{3},Observaciones2 as Huesped, Observaciones3 as Habitacion, NodeOrden as Referencia, Observaciones9{4} from {0} where(num_doc>0)and(IsGenerated={1} {2}{5}", campos)
                 End If
             Next
@@ -159,7 +159,7 @@ Partial Public Class CLS_OperacionDAO
                     Dim campos As String() = Nothing
                     Dim TablaEncabezado = maestra.GetHeaderTableName(Serie.BookId)
                     If String.IsNullOrEmpty(sql) = False Then sql &= String.Format("{0}UNION ALL{0}", vbCrLf)
-                    campos = {TablaEncabezado, IIf(IsGenerated, "1", "0"), "or IsGenerated is null)", "'" & Serie.Serie.Trim().Replace("'", "''") & "' as Serie", IIf(CamposExtra = "", "", String.Format(",{0}", CamposExtra)), CelulaSucursal}
+                    campos = {TablaEncabezado, IIf(IsGenerated, "1", "0"), IIf(IsGenerated, ")", "or IsGenerated is null)"), "'" & Serie.Serie.Trim().Replace("'", "''") & "' as Serie", IIf(CamposExtra = "", "", String.Format(",{0}", CamposExtra)), CelulaSucursal}
                     ' The Folio column shifts the position of every column after it compared with
                     ' GetOperacionesTable.
                     sql &= String.Format("select NUM_DOC,FHA_ALTA,USUARIO,ULTIMOUSR,RFC,RazonSocial,Municipio,Estado,ExpedidoEn,TOT_Importe,IVACalculado,TotalaPagar,NoControl,IsGenerated,CVE_BLOQ as BookId, Moneda,Paridad,Departamento, FolioNumber as Folio,{3},Observaciones2 as Huesped, Observaciones3 as Habitacion, NodeOrden as Referencia, Observaciones9{4} from {0} where(num_doc>0)and(IsGenerated={1} {2}{5}", campos)
