@@ -100,7 +100,7 @@ Namespace DataLayer
                 ' Doubling single quotes keeps an address containing an apostrophe inside the SQL
                 ' literal.
                 strSql = String.Format("UPDATE {0} SET EMAIL = '{1}' WHERE DISPLAYNAME = 'Facturak'", HeaderTableName, Replace(Email, "'", "''"))
-                Call SqlHelper.ExecuteScalar(strSql, Me.ConnectionString)
+                Return SqlHelper.ExecuteNonQuery(strSql, Me.ConnectionString)
 
             Catch Exc As Exception
                 Throw Exc
