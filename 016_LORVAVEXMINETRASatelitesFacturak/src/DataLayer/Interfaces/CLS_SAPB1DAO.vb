@@ -99,7 +99,7 @@ Namespace DataLayer.Interfaces
                                 .Append($"'{SqlTexto(dr("PYMNTGROUP").ToString.Trim)}','{SqlTexto(dr("PEYMETHOD"))}','{SqlTexto(Mid(dr("COMMENTS").ToString.Trim, 1, 50))}',") '[CondicionesDePago],[MetodoDePago],[MotivoDeDescuento]
                                 ' Only MXP is mapped, to MXN. Any other currency is stored as an
                                 ' empty string.
-                                .Append($"'{IIf(dr("DOCCUR").ToString.Trim = "MXP", "MXN", "")}','{dr("DOCRATE")}','{dr("DOCNUM")}',") 'Moneda,[TipoDeCambio],[NoDeControl]
+                                .Append($"'{IIf(dr("DOCCUR").ToString.Trim = "MXP", "MXN", "")}','{dr("DOCRATE")}','{dr("DOCENTRY")}',") 'Moneda,[TipoDeCambio],[NoDeControl]
                                 .Append($"'{0}','{0}','{SqlTexto(dr("CARDCODE"))}',") '[NoDeOrden],[NoDeRemision],[ReceptorClave]
                                 .Append($"'{SqlTexto(dr("LICTRADNUM"))}','{SqlTexto(dr("CARDNAME").ToString.Trim)}','{SqlTexto(dr("CARDNAME"))}',") '[ReceptorRFC],[ReceptorNombreComercial], [ReceptorRazonSocial]
                                 .Append($"'{SqlTexto(dr("ADDRESS").ToString.Trim)}',") '[ReceptorCalle]
@@ -220,7 +220,7 @@ Namespace DataLayer.Interfaces
                                 .Append($"'{"CR"}','{0}','{SqlTexto(dr("SERIESNAME"))}',") '[TipoDocumento],[NoFacturaFolio],[Serie]
                                 .Append($"'{1}','{Format(dr("DOCDATE"), "MM/dd/yyyy")}','{"PAGO EN UNA SOLA EXHIBICIÓN"}',") '[ClaveSucursal],[Fecha],[FormaDePago]
                                 .Append($"'{SqlTexto(dr("PYMNTGROUP").ToString.Trim)}','{SqlTexto(dr("PEYMETHOD"))}','{SqlTexto(Mid(dr("COMMENTS").ToString.Trim, 1, 50))}',") '[CondicionesDePago],[MetodoDePago],[MotivoDeDescuento]
-                                .Append($"'{IIf(dr("DOCCUR").ToString.Trim = "MXP", "MXN", "")}','{dr("DOCRATE")}','{dr("DOCNUM")}',") 'Moneda,[TipoDeCambio],[NoDeControl]
+                                .Append($"'{IIf(dr("DOCCUR").ToString.Trim = "MXP", "MXN", "")}','{dr("DOCRATE")}','{dr("DOCENTRY")}',") 'Moneda,[TipoDeCambio],[NoDeControl]
                                 .Append($"'{0}','{0}','{SqlTexto(dr("CARDCODE"))}',") '[NoDeOrden],[NoDeRemision],[ReceptorClave]
                                 ' Unlike invoices, CARDNAME and ADDRESS are not trimmed here.
                                 .Append($"'{SqlTexto(dr("LICTRADNUM"))}','{SqlTexto(dr("CARDNAME"))}','{SqlTexto(dr("CARDNAME"))}',") '[ReceptorRFC],[ReceptorNombreComercial], [ReceptorRazonSocial]
