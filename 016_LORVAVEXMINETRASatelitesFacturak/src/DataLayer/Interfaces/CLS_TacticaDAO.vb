@@ -193,10 +193,10 @@ Public Class CLS_TacticaDAO
     Public Function ImportDocuments() As Integer
         Try
             VerifyTacticaConnectionString()
-            ' The watermark is the highest NoDeControl among 'F' rows already in the interface
-            ' database. Every such value must convert to int or the whole import stops here. With
+            ' The watermark is the highest NoDeControl among 'F', 'CR' and 'CA' rows already in the
+            ' interface database. Every such value must convert to int or the whole import stops here. With
             ' none imported yet it is 0, so every invoice is read.
-            Dim sql As String = "Select isnull(max(convert(int, NoDeControl)),0) from FacturaEncabezado where TipoDocumento = 'F';"
+            Dim sql As String = "Select isnull(max(convert(int, NoDeControl)),0) from FacturaEncabezado where TipoDocumento in ('F', 'CR', 'CA');"
             Dim LastFolio = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar(sql, InterfaseConnString)
             sql = QueryEncabezado(LastFolio)
             Dim DTHeader As DataTable = LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteDatatable(sql, Me.TacticaConnectionString)
