@@ -318,7 +318,7 @@ Namespace DataLayer.Soldenia
                     op.Receptor.DomicilioFical.Estado = dr.Item("Estado").ToString
                     op.Receptor.DomicilioFical.Pais = dr.Item("Pais").ToString
                     op.Receptor.DomicilioFical.CodigoPostal = dr.Item("CodigoPostal").ToString
-                    op.Receptor.Email = dr("Email")
+                    op.Receptor.Email = dr("Email").ToString
                     ' Totals fall back to 0 and IsGenerated to False when the column is DBNull.
                     op.Subtotal = IIf(Not IsDBNull(dr.Item("TOT_importe")), dr.Item("TOT_importe"), 0)
                     op.DescuentoImporte = IIf(Not IsDBNull(dr.Item("Descuento")), dr.Item("Descuento"), 0)
