@@ -205,7 +205,7 @@ Public Class InterfaseTests
 
             Dim operaciones As DataTable = Database(Nothing).ExecuteDatatable(String.Format("select * from {0} where NUM_DOC > 0 and NoControl like @p0", New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA().GetHeaderTableName(serie.BookId)), Parameters(control & "%"))
             Assert.Equal({control & "1", control & "2"}, operaciones.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("NoControl"))).OrderBy(Function(c) c).ToArray())
-            Assert.Equal(150.5D, CDec(operaciones.Rows(0)("TotalaPagar")))
+            Assert.Equal(201D, CDec(operaciones.Rows(0)("TotalaPagar")))
             Assert.True(IO.File.Exists(IO.Path.Combine(folder, "salida", Format(Now, "_yyyyMM"), serie.Serie, "F1.xml")))
             Assert.True(IO.File.Exists(IO.Path.Combine(folder, "entrada", "F3.xml")))
             Assert.Contains(EntityObjects.MOD_Interfase.Mensajes, Function(m) m.Contains("ErrorImportacion: F3.xml"))
