@@ -22,8 +22,10 @@ Public Class BasicReportsTests
         Assert.Equal(5, cubos.Count)
         Assert.All(cubos, Sub(c) Assert.Equal(activas.Id, c.ReportSourceId))
         ' Una segunda corrida actualiza los mismos reportes en lugar de agregar otros.
+        Dim consecutivo As Integer = reportes.GetReport("ConsecutivodeFacturas").Id
         CLS_BasicReportsBAL.CreateFacturakReports()
         Assert.Equal(activas.Id, reportes.GetReport("GetTodasFacturasStatusActivas").Id)
+        Assert.Equal(consecutivo, reportes.GetReport("ConsecutivodeFacturas").Id)
     End Sub
 
     <Fact>
