@@ -261,6 +261,9 @@ Public Class CLS_InvoicesPagos
                 Catch ex As Exception
 
                     MessageBox.Show(String.Format("Exportar a PDF {0}", ex.Message))
+                Finally
+                    If reportDoc IsNot Nothing Then reportDoc.Dispose()
+                    reportDoc = Nothing
                 End Try
 
             Next
@@ -397,10 +400,12 @@ Public Class CLS_InvoicesPagos
 
             ' An unknown RFC does nothing and shows no message.
             If Not IsNothing(_ClienteInfo) Then
-                ' InputBox returns an empty string on Cancel, and that value goes to
-                ' UpdateClientEmail unchanged.
+                ' InputBox returns an empty string on Cancel, and then UpdateClientEmail is
+                ' not called.
                 Dim Email As Object = InputBox("Captura Correo a Modificar", "Email", _ClienteInfo.Email)
-                _Cliente_Bal.UpdateClientEmail(_ClienteInfo.Id, Email)
+                If CStr(Email) <> "" Then
+                    _Cliente_Bal.UpdateClientEmail(_ClienteInfo.Id, Email)
+                End If
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -624,14 +629,14 @@ Public Class CLS_InvoicesPagos
                                     Dim _Interface2Guardata As New CLS_Interface2Guardata()
                                     Dim Folio As Integer = 0
 
-                                    ' Errors from the archive cancellation are discarded
-                                    ' without a message. The local and SAT cancellation stays
+                                    ' Errors from the archive cancellation are shown to the
+                                    ' user. The local and SAT cancellation stays
                                     ' in place.
                                     Try
                                         Dim _SplashScreenManager As New SplashScreenManager
                                         Dim _Return = _Interface2Guardata.StartCancelacion(ComprobanteInfo.UUID, _strConnectionString, _SplashScreenManager, "Clientes", Folio)
                                     Catch ex As Exception
-
+                                        MessageBox.Show("No fue posible cancelar el comprobante en Guardata: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                     End Try
                                 End If
                             End If
@@ -985,12 +990,14 @@ Public Class CLS_InvoicesPagos
                         reportDoc.Export()
                         diskOpts = Nothing
                         cont2 = cont2 + 1
-                        ' The report is disposed after each export, before the next iteration
-                        ' loads a new one.
-                        reportDoc.Dispose()
                     Catch ex As Exception
 
                         MessageBox.Show(String.Format("Exportar a PDF {0}", ex.Message))
+                    Finally
+                        ' The report is disposed after each item, before the next iteration
+                        ' loads a new one.
+                        If reportDoc IsNot Nothing Then reportDoc.Dispose()
+                        reportDoc = Nothing
                     End Try
 
                 End If
@@ -1339,13 +1346,12 @@ Public Class CLS_InvoicesPagos
                                 Dim _Interface2Guardata As New CLS_Interface2Guardata()
                                 Dim Folio As Integer = 0
 
-                                ' Errors from the archive cancellation are discarded without a
-                                ' message.
+                                ' Errors from the archive cancellation are shown to the user.
                                 Try
                                     Dim _SplashScreenManager As New SplashScreenManager
                                     Dim _Return = _Interface2Guardata.StartCancelacion(ComprobanteInfo.UUID, _strConnectionString, _SplashScreenManager, "Clientes", Folio)
                                 Catch ex As Exception
-
+                                    MessageBox.Show("No fue posible cancelar el comprobante en Guardata: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 End Try
                             End If
                         End If
@@ -1362,7 +1368,8 @@ Public Class CLS_InvoicesPagos
                             ' when one was stored.
                             If If(IsDBNull(ComprobanteInfo.AcuseCancelado), "", ComprobanteInfo.AcuseCancelado) <> "" Then
                                 Dim _ProcessPagosLorvavex As New MINETRA.Satelites.Facturak.BusinessLayer.Complementos.CLS_RecepcionPagosBAL
-                                _ProcessPagosLorvavex.EnvioCorreoPago(Num_Doc)
+                                Dim ComplPagos As Object = _ProcessPagosLorvavex.GetComplementoByNumDocP(Num_Doc, ComprobanteInfo.ComprobanteBookId)
+                                _ProcessPagosLorvavex.EnvioCorreoPago(ComplPagos)
                             End If
                         End If
                     End If
@@ -1856,6 +1863,7 @@ Public Class CLS_InvoicesPagos
                     Dim ComplPagos As Object = ComprobanteF_BAL.GetComplementoByNumDocP(NumDoc(I), ComprobanteInfo.ComprobanteBookId) 'Recuperar el numdoc del Pago que se muestra
 
                     _CompaniaInfo = _Compania_BAL.GetCompaniaInfo()
+                    Dim SerieOriginal As String = ComprobanteInfo.FolioSeries
 
                     If ComprobanteInfo.ReceptorRfc = _CompaniaInfo.Rfc Then
                         ComprobanteInfo.FolioSeries = "RECPAG"
@@ -1919,9 +1927,12 @@ Public Class CLS_InvoicesPagos
                         Dim file_name As String = ""
 
                         ' Unlike the other exports, Save runs here after the series override
-                        ' above.
+                        ' above, so the stored series is put back for the save.
                         If _comprodante_bal.FaltanValoresEnComprobante(ComprobanteInfo) Then
+                            Dim SerieMostrada As String = ComprobanteInfo.FolioSeries
+                            ComprobanteInfo.FolioSeries = SerieOriginal
                             _Comprobante_BAL.Save(ComprobanteInfo)
+                            ComprobanteInfo.FolioSeries = SerieMostrada
                         End If
 
                         Dim Param As New Hashtable
@@ -1952,6 +1963,9 @@ Public Class CLS_InvoicesPagos
                     Catch ex As Exception
 
                         MessageBox.Show(String.Format("Exportar a PDF {0}", ex.Message))
+                    Finally
+                        If reportDoc IsNot Nothing Then reportDoc.Dispose()
+                        reportDoc = Nothing
                     End Try
 
                 End If
