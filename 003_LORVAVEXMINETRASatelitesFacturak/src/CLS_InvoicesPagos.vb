@@ -251,6 +251,9 @@ Public Class CLS_InvoicesPagos
 
                 Catch ex As Exception
                     MessageBox.Show(String.Format(p.a(-2138047925), ex.Message))
+                Finally
+                    If Completo IsNot Nothing Then Completo.Dispose()
+                    Completo = Nothing
                 End Try
             Next
             ' The final message is shown even when some exports failed.
@@ -428,7 +431,10 @@ Public Class CLS_InvoicesPagos
                 Dim email As Object
                 ' The client's current email is shown as the default answer.
                 email = InputBox(p.a(-2138047803), p.a(-2138060547), _ClienteInfo.Email)
-                _clienteBal.UpdateClientEmail(_ClienteInfo.Id, email)
+                ' InputBox returns an empty string on Cancel, and then the e-mail is kept.
+                If CStr(email) <> String.Empty Then
+                    _clienteBal.UpdateClientEmail(_ClienteInfo.Id, email)
+                End If
 
             End If
 
@@ -717,12 +723,13 @@ Public Class CLS_InvoicesPagos
                         Dim SpSplashScreen As SplashScreenManager
                         Dim rowsAffected As Integer = 0
 
-                        ' A failed archive send is swallowed, so the acknowledgement step
+                        ' A failed archive send is shown, and the acknowledgement step
                         ' below still runs.
                         Try
                             SpSplashScreen = New SplashScreenManager()
                             _Interface2Guardata.StartCancelacion(_ComprobanteInfo.UUID, _ConnectionString, SpSplashScreen, p.a(-2138059454), rowsAffected)
-                        Catch
+                        Catch ex As Exception
+                            MessageBox.Show(ex.Message)
                         End Try
                     End If
 
@@ -1050,12 +1057,13 @@ Public Class CLS_InvoicesPagos
                         ' below is in neither count.
                         facturastimbradas = facturastimbradas + 1
 
-                        ' The loaded report is released before the next document loads its
-                        ' own.
-                        Completo.Dispose()
-
                     Catch ex As Exception
                         MessageBox.Show(String.Format(p.a(-2138047925), ex.Message))
+                    Finally
+                        ' The loaded report is released before the next document loads its
+                        ' own.
+                        If Completo IsNot Nothing Then Completo.Dispose()
+                        Completo = Nothing
                     End Try
                 End If
 
@@ -1499,12 +1507,13 @@ Public Class CLS_InvoicesPagos
                     Dim SpSplashScreen As SplashScreenManager
                     Dim rowsAffected As Integer = 0
 
-                    ' Any failure of the archive send is swallowed, so the completed
+                    ' Any failure of the archive send is shown, and the completed
                     ' cancellation and the acknowledgement step still go ahead.
                     Try
                         SpSplashScreen = New SplashScreenManager()
                         _Interface2Guardata.StartCancelacion(_ComprobanteInfo.UUID, _ConnectionString, SpSplashScreen, p.a(-2138059454), rowsAffected)
-                    Catch
+                    Catch ex As Exception
+                        MessageBox.Show(ex.Message)
                     End Try
                 End If
 
@@ -1522,7 +1531,7 @@ Public Class CLS_InvoicesPagos
                         'enviar Acuse por Email
                         Dim _RecepcionPagos As New Complementos.CLS_RecepcionPagosBAL
 
-                        _RecepcionPagos.EnvioCorreoPago(Num_Doc, String.Empty, False, False, False, String.Empty, String.Empty)
+                        _RecepcionPagos.EnvioCorreoPago(CInt(_RecepcionPagos.GetComplementoByNumDocP(Num_Doc, _ComprobanteInfo.ComprobanteBookId)), String.Empty, False, False, False, String.Empty, String.Empty)
                     End If
                 End If
             End If
@@ -2225,6 +2234,7 @@ Public Class CLS_InvoicesPagos
 
                     'ojo no colocar letra en el RFC
                     _compania = _compBAL.GetCompaniaInfo()
+                    Dim SerieOriginal As String = _ComprobanteInfo.FolioSeries
                     If _ComprobanteInfo.ReceptorRfc = _compania.Rfc Then
                         _ComprobanteInfo.FolioSeries = p.a(-2138048117)
                     End If
@@ -2277,8 +2287,12 @@ Public Class CLS_InvoicesPagos
 
                         Dim lastRptName As String = String.Empty
 
+                        ' The stored series is put back for the save, and the shown one after it.
                         If _ComprobanteReporteBAL.FaltanValoresEnComprobante(_ComprobanteInfo) Then
+                            Dim SerieMostrada As String = _ComprobanteInfo.FolioSeries
+                            _ComprobanteInfo.FolioSeries = SerieOriginal
                             _ComprobanteBAL.Save(_ComprobanteInfo, Date.MinValue)
+                            _ComprobanteInfo.FolioSeries = SerieMostrada
                         End If
 
                         Dim param As Hashtable
