@@ -72,6 +72,8 @@ Public Class ConfigFormTests
             Control(Screen, "XtraTabControl1").SelectedTabPage = Control(Screen, "XtraTabPage2")
             Application.DoEvents()
             AddProject(Screen, "AAA010101AAA", 1)
+            Dim Shown = CType(Control(Screen, "ProjectsGridControl"), Control).Controls.OfType(Of DataGridView)().Single()
+            Assert.Equal(1, Shown.Rows.Cast(Of DataGridViewRow)().Count(Function(x) Not x.IsNewRow))
             AddProject(Screen, "AAA010101AAA", 2)
             Assert.Contains("La empresa [AAA010101AAA] ya está en uso", Answers.Texts)
             AddProject(Screen, "BBB010101BBB", 1)
