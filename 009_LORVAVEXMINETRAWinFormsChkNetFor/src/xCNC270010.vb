@@ -31,6 +31,7 @@ Public Class xCNC270010
     Private CallBack As CLS_BackgroundCallBack
     Private LoadingSplash As CTRL_LoadingSplash
     Private completeEvent As New ManualResetEventSlim(False)
+    Private downloadFailed As Boolean = False
 
 #Region " Verify Methods"
 
@@ -260,7 +261,7 @@ Public Class xCNC270010
 
                 ' Wait for for completion event.
                 completeEvent.Wait()
-                Downloaded()
+                If downloadFailed Then tryReDownload() Else Downloaded()
             End If
 
         Catch ex As WebException
@@ -270,6 +271,7 @@ Public Class xCNC270010
 
 
     Public Sub Download(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
+        downloadFailed = (e.Error IsNot Nothing OrElse e.Cancelled)
         completeEvent.Set()
     End Sub
 
@@ -294,6 +296,9 @@ Public Class xCNC270010
                 CallBack.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "ERROR", .MssgGral = $"El Proceso de descarga no se pudo completar correctamente, por favor vuelva a internarlo más tarde."})
             End If
         Catch ex As Exception
+            InstallWizardPage.AllowCancel = True
+            ProcessClass.InterruptStep(CLS_Process.StepType.DownloadSatellite, $"[Error en la descarga...] {ex.Message}")
+            CallBack.FireEvent(New CLS_BackgroundResponseInfo() With {.StepCustom = "ERROR", .MssgGral = $"El Proceso de descarga no se pudo completar correctamente: {ex.Message}"})
         End Try
     End Sub
 
@@ -750,8 +755,10 @@ Public Class xCNC270010
 
     Sub Downloading(ByVal sender As Object, ByVal e As DownloadProgressChangedEventArgs)
         Try
-            ProcessGridView.SetRowCellValue(1, ProcesoGridColumn, e.ProgressPercentage)
-            System.Windows.Forms.Application.DoEvents()
+            Me.BeginInvoke(Sub()
+                               ProcessGridView.SetRowCellValue(1, ProcesoGridColumn, e.ProgressPercentage)
+                               System.Windows.Forms.Application.DoEvents()
+                           End Sub)
         Catch ex As Exception
         End Try
     End Sub
