@@ -98,6 +98,8 @@ Public Class WizardTests
             CType(Field(Wizard, "ProcessClass"), CLS_Process).FillDefaultStepsUpdate()
             WritePackage("CancelaNET", "nueva")
             Invoke(Wizard, "DownloadVersion")
+            ' The package already on disk is installed once: one backup of the files.
+            Assert.Single(Directory.GetFiles(Path.GetDirectoryName(CLS_Process.PathFiles.BackupFullFileName), "*.zip"))
             Using Backup As ZipFile = ZipFile.Read(CLS_Process.PathFiles.BackupFullFileName)
                 Assert.Equal({"CancelaNET.exe", "Compartida.dll"}, Backup.EntryFileNames.OrderBy(Function(x) x).ToArray())
             End Using
