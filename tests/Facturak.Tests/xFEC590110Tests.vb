@@ -69,20 +69,8 @@ Public Class xFEC590110Tests
     ''' <summary>Without a SINF project chosen: a credit note relates two stamped invoices typed by series and folio (a folio not issued is reported); the list shows their series, folio and UUID, and Generar saves a pre-invoice of the note's series relating both UUIDs for their total.</summary>
     <Fact>
     Public Sub CreditNoteRelatesTwoStampedInvoices()
-        Dim Name As String = "NI" & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper()
-        xFEC500210Tests.WithPreInvoices(Name,
-            Sub(Serie)
-                Dim Clientes As New CLS_ClienteBAL
-                If Clientes.FindBy(New CLS_ClienteInfo With {.Rfc = "XIA190128J61"}).Count = 0 Then
-                    Clientes.Save(New CLS_ClienteInfo With {.Rfc = "XIA190128J61", .RazonSocial = "XENON INDUSTRIAL ARTICLES", .RegimenFiscalReceptor = "601", .CodigoPostal = "76343", .CveCtaContable = "1105-001"})
-                End If
-                If New CLS_SucursalDAO().GetSucursales().Count = 0 Then Functions.InsertinBook("eFact_Sucursales", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Nombre", "Matriz"), New CLS_FieldValues("Rfc", "EKU9003173C9")}, Nothing)
-                Dim Issued As New List(Of CLS_ComprobanteInfo)
-                For Each Folio In {xFEC500210Tests.PreInvoice(Serie, ""), xFEC500210Tests.PreInvoice(Serie, "")}
-                    Functions.UpdateinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XIA190128J61"), New CLS_FieldValues("RazonSocial", "XENON INDUSTRIAL ARTICLES")}, Nothing, Folio, LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
-                    Assert.Contains("CFDs generados correctamente", xFEC500210Tests.Generate(Function() FacturakStart.OpenScreen("xFEC500210"), Name, Folio))
-                    Issued.Add(New CLS_ComprobanteBAL().GetComprobante(New CLS_OperacionBAL().GetOperacion(Serie, Folio).UUID))
-                Next
+        WithTwoStampedInvoices(
+            Sub(Name, Issued)
                 Dim Notas As CLS_SerieInfo = FC210010Tests.OperationsSerie("PFNN", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "NOTAS DE CRÉDITO").Id)
                 Dim Sinf As Integer = gGeneralConfig.IdSINFProject
                 Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC590010")
@@ -90,13 +78,7 @@ Public Class xFEC590110Tests
                     Screen.GetType().GetProperty("SerieInfo").SetValue(Screen, Notas)
                     Screen.Show()
                     Application.DoEvents()
-                    For Each Typed In {New With {.Serie = Name, .Folio = "999999"}}.Concat(Issued.Select(Function(c) New With {.Serie = c.FolioSeries, .Folio = c.FolioNumber}))
-                        Find(Of Control)(Screen, "txtSerieDoc").Text = Typed.Serie
-                        Find(Of Control)(Screen, "txtFolio").Text = Typed.Folio
-                        CType(Find(Of Control)(Screen, "btnAdd"), Button).PerformClick()
-                        ' The first document sets the currency and empties Paridad, which the user types once.
-                        If Find(Of Control)(Screen, "txtParidad").Text = "" Then Find(Of Control)(Screen, "txtParidad").Text = "1"
-                    Next
+                    TypeInvoices(Screen, {Tuple.Create(Name, "999999")}.Concat(Issued.Select(Function(c) Tuple.Create(c.FolioSeries, c.FolioNumber))))
                     Assert.Equal("1", Find(Of Control)(Screen, "txtParidad").Text)
                     Assert.Equal(String.Format("No se encontró el comprobante con serie {0} y folio 999999.", Name), Answers.Texts(0))
                     Answers.Texts.Clear()
@@ -111,6 +93,70 @@ Public Class xFEC590110Tests
                     Assert.Equal(260D, Nota.Subtotal)
                     Assert.Equal(Nota.Subtotal + Nota.TotalIva, Nota.TotalImporte)
                 End Using
+                gGeneralConfig.IdSINFProject = Sinf
+            End Sub)
+    End Sub
+
+    ''' <summary>Two invoices of a new pre-invoice series (its name and the invoices handed to Body), stamped for the customer XIA190128J61, who has an account, with a branch to issue from.</summary>
+    Private Shared Sub WithTwoStampedInvoices(ByVal Body As Action(Of String, List(Of CLS_ComprobanteInfo)))
+        Dim Name As String = "NI" & Guid.NewGuid().ToString("N").Substring(0, 4).ToUpper()
+        xFEC500210Tests.WithPreInvoices(Name,
+            Sub(Serie)
+                Dim Clientes As New CLS_ClienteBAL
+                If Clientes.FindBy(New CLS_ClienteInfo With {.Rfc = "XIA190128J61"}).Count = 0 Then
+                    Clientes.Save(New CLS_ClienteInfo With {.Rfc = "XIA190128J61", .RazonSocial = "XENON INDUSTRIAL ARTICLES", .RegimenFiscalReceptor = "601", .CodigoPostal = "76343", .CveCtaContable = "1105-001"})
+                End If
+                If New CLS_SucursalDAO().GetSucursales().Count = 0 Then Functions.InsertinBook("eFact_Sucursales", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Nombre", "Matriz"), New CLS_FieldValues("Rfc", "EKU9003173C9")}, Nothing)
+                Dim Issued As New List(Of CLS_ComprobanteInfo)
+                For Each Folio In {xFEC500210Tests.PreInvoice(Serie, ""), xFEC500210Tests.PreInvoice(Serie, "")}
+                    Functions.UpdateinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", "XIA190128J61"), New CLS_FieldValues("RazonSocial", "XENON INDUSTRIAL ARTICLES")}, Nothing, Folio, LORVAVEX.PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
+                    Assert.Contains("CFDs generados correctamente", xFEC500210Tests.Generate(Function() FacturakStart.OpenScreen("xFEC500210"), Name, Folio))
+                    Issued.Add(New CLS_ComprobanteBAL().GetComprobante(New CLS_OperacionBAL().GetOperacion(Serie, Folio).UUID))
+                Next
+                Body(Name, Issued)
+            End Sub)
+    End Sub
+
+    ''' <summary>Types each series and folio in xFEC590010 and adds it; the first document sets the currency and empties Paridad, which the user types once.</summary>
+    Private Shared Sub TypeInvoices(ByVal Screen As Form, ByVal Typed As IEnumerable(Of Tuple(Of String, String)))
+        For Each SerieFolio In Typed
+            Find(Of Control)(Screen, "txtSerieDoc").Text = SerieFolio.Item1
+            Find(Of Control)(Screen, "txtFolio").Text = SerieFolio.Item2
+            CType(Find(Of Control)(Screen, "btnAdd"), Button).PerformClick()
+            If Find(Of Control)(Screen, "txtParidad").Text = "" Then Find(Of Control)(Screen, "txtParidad").Text = "1"
+        Next
+    End Sub
+
+    ''' <summary>A transfer's advance relation (07) of two stamped invoices, with an amount typed for each and Sumar Totales, is generated; opened again, it is generated again.</summary>
+    <Fact>
+    Public Sub ReopenedAdvanceRelationIsGeneratedAgain()
+        WithTwoStampedInvoices(
+            Sub(Name, Issued)
+                Dim Tipo As New CLS_TipoComprobanteInfo With {.Descripcion = "Pruebas Traslado", .TipoCfd = TypeCFD.Traslado, .TipoOperacion = TipoOperacion.Traslado, .CFDDirection = CLS_ComprobanteInfo.eCFDDirection.Emitido}
+                Call New DataLayer.CLS_TipoComprobanteDAO().Save(Tipo)
+                Dim Traslados As CLS_SerieInfo = FC210010Tests.OperationsSerie("PFTR", Tipo.Id)
+                Dim Sinf As Integer = gGeneralConfig.IdSINFProject, Id As Double = 0
+                For Each Reopened In {False, True}
+                    Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC590010")
+                        gGeneralConfig.IdSINFProject = 0
+                        Screen.GetType().GetProperty("SerieInfo").SetValue(Screen, Traslados)
+                        Screen.GetType().GetProperty("OperationId").SetValue(Screen, Id)
+                        Screen.Show()
+                        Application.DoEvents()
+                        If Not Reopened Then
+                            TypeInvoices(Screen, Issued.Select(Function(c) Tuple.Create(c.FolioSeries, c.FolioNumber)))
+                            Dim View = CType(Find(Of DevExpress.XtraGrid.GridControl)(Screen, "gridOperations").MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                            For h = 0 To View.DataRowCount - 1
+                                View.SetRowCellValue(h, "AplicarPago", 10D)
+                            Next
+                        End If
+                        Answers.Texts.Clear()
+                        Find(Of DevExpress.XtraEditors.CheckEdit)(Screen, "ckSumar").Checked = True
+                        CType(xFoliosTests.Part(Screen, "btnNewOperation"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Id = CDbl(Screen.GetType().GetProperty("IdPrefactura").GetValue(Screen))
+                        Assert.Equal(String.Format("El proceso ha creado la pre-fatura {0} , para que se genere el C.F.D, debe ser autorizar en el administrador de pre-factura.", Id), String.Join("|", Answers.Texts))
+                    End Using
+                Next
                 gGeneralConfig.IdSINFProject = Sinf
             End Sub)
     End Sub
