@@ -49,8 +49,9 @@ Namespace DataLayer.Interfaces
                             Dim fi As System.IO.FileInfo = New System.IO.FileInfo(File)
                             Dim factFile As String = File
                             Dim isError As String = ""
-                            Dim Doc As EntityObjects.cfdv2_2.Comprobante = EntityObjects.cfdv2_2.Comprobante.Deserialize(LORVAVEX.PROCNASA.BusinessLayer.CLS_Xml.GetXMLString(factFile, isError))
+                            Dim Doc As EntityObjects.cfdv2_2.Comprobante
                             Try
+                                Doc = EntityObjects.cfdv2_2.Comprobante.Deserialize(LORVAVEX.PROCNASA.BusinessLayer.CLS_Xml.GetXMLString(factFile, isError))
                                 ' A file that yields no document is skipped without an error
                                 ' message and stays in the input folder.
                                 If Not Doc Is Nothing Then
@@ -119,7 +120,8 @@ Namespace DataLayer.Interfaces
                                         End If
 
                                         ' Only the first retention is read. With none, IvaRetenido
-                                        ' keeps its current value.
+                                        ' is 0.
+                                        .IvaRetenido = 0
                                         If (Doc.Impuestos Is Nothing) = False AndAlso
                                            (Doc.Impuestos.Retenciones Is Nothing) = False AndAlso
                                            (Doc.Impuestos.Retenciones.Count > 0) Then
