@@ -44,11 +44,13 @@ Namespace DataLayer.Interfaces
                     Dim mfiles As String() = IO.Directory.GetFiles(gSystemConfig.InputDirectory)
                     If Not (mfiles Is Nothing) AndAlso (mfiles.Length > 0) Then
                         For Each File As String In mfiles
+                            mNewDirectory = ""
                             Dim fi As System.IO.FileInfo = New System.IO.FileInfo(File)
                             Dim factFile As String = File
                             Dim isError As String = ""
-                            Dim Doc As EntityObjects.cfdv3_2.Comprobante = EntityObjects.cfdv3_2.Comprobante.Deserialize(LORVAVEX.PROCNASA.BusinessLayer.CLS_Xml.GetXMLString(factFile, isError))
+                            Dim Doc As EntityObjects.cfdv3_2.Comprobante
                             Try
+                                Doc = EntityObjects.cfdv3_2.Comprobante.Deserialize(LORVAVEX.PROCNASA.BusinessLayer.CLS_Xml.GetXMLString(factFile, isError))
                                 ' A file that yields no document is skipped without an error
                                 ' message and stays in the input folder.
                                 If (Doc Is Nothing) = False Then
