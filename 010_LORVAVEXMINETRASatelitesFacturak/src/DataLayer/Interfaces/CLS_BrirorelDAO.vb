@@ -88,6 +88,7 @@ Namespace DataLayer.Interfaces
                                             End If
                                             .NumeroControl = _serie_o_folio
                                             .NumCtaPago = oCFDI.NumCtaPago
+                                            .IvaRetenido = 0
                                             If Not oCFDI.Impuestos Is Nothing Then
                                                 If Not oCFDI.Impuestos.Traslados Is Nothing Then
                                                     If oCFDI.Impuestos.Traslados.Count > 0 Then
