@@ -620,7 +620,7 @@ Public Class CLS_Cancelacion_BAL
             TemplateHtml.AppendLine("    <td  width='153'style=""color:white""><b>Razon Social Receptor</b></td>")
             TemplateHtml.AppendLine("    <td  width='192'style=""color:white""><b>Fecha Timbrado</b></td>")
             TemplateHtml.AppendLine("    <td  width='46'style=""color:white""><b>Monto</b></td>")
-            TemplateHtml.AppendLine("    <td  width='192'style=""color:white""><b><p>Fecha Rechazo</b></p></td>")
+            TemplateHtml.AppendLine("    <td  width='192'style=""color:white""><b><p>Fecha Respuesta</b></p></td>")
             TemplateHtml.AppendLine("  </tr>")
             TemplateHtml.AppendLine("  <tr>")
             TemplateHtml.AppendLine($"    <td style=' font-size:16px;font-family:arial ' width='145'>{CancelacionInfo.UUID.ToString()}</td>")
