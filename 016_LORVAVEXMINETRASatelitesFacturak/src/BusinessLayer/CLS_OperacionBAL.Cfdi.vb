@@ -15,7 +15,8 @@ Namespace BusinessLayer
         Public Shared Function BuildCfdi40(ByVal OperacionInfo As CLS_OperacionInfo, ByVal SerieInfo As CLS_SerieInfo, ByVal EmisorRfc As String,
                                            ByVal EmisorNombre As String, ByVal RegimenFiscal As String, ByVal LugarExpedicion As String) As Comprobante
             If OperacionInfo.Detalle Is Nothing OrElse OperacionInfo.Detalle.Count = 0 Then Throw New Exception("No se han indicado conceptos [DETALLE] para la factura.")
-            Dim fecha As Date = If(OperacionInfo.InvoiceDate = Date.MinValue, Now, OperacionInfo.InvoiceDate)
+            Dim ahora As Date = Now
+            Dim fecha As Date = If(OperacionInfo.InvoiceDate = Date.MinValue, ahora, OperacionInfo.InvoiceDate)
             Dim moneda As String = If(String.IsNullOrEmpty(OperacionInfo.Moneda), "MXN", OperacionInfo.Moneda)
             ' El público en general, sin régimen ni uso dados, lleva el 616 y el S01, como en xFEC500210 y xFEC500213, y sin código postal el del lugar de expedición.
             Dim publico As Boolean = OperacionInfo.Receptor.Rfc = "XAXX010101000"
@@ -33,7 +34,7 @@ Namespace BusinessLayer
             End If
             Dim c As New Comprobante With {
                 .Serie = SerieInfo.Serie, .Folio = CStr(SerieInfo.NextFolio),
-                .Fecha = New Date(fecha.Year, fecha.Month, fecha.Day, Now.Hour, Now.Minute, Now.Second),
+                .Fecha = New Date(fecha.Year, fecha.Month, fecha.Day, ahora.Hour, ahora.Minute, ahora.Second),
                 .FormaPago = NullIfEmpty(OperacionInfo.FormaPago), .MetodoPago = NullIfEmpty(OperacionInfo.MetodoPago),
                 .CondicionesDePago = NullIfEmpty(OperacionInfo.CondicionesPago), .Moneda = moneda,
                 .TipoCambio = If(moneda = "MXN" OrElse moneda = "XXX", CType(Nothing, Decimal?), If(OperacionInfo.Paridad > 0, OperacionInfo.Paridad, 1D)),
