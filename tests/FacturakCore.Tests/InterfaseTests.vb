@@ -15,33 +15,58 @@ Public Class InterfaseTests
 
     <Fact>
     Public Sub UnArchivoDeVentasQuedaComoOperacionConSusPartidas()
-        Dim connection As String = Settings.Value("InterfaseConnectionString")
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "FacturakCoreTests", Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(folder)
         Dim control As String = "VTA-" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        IO.File.WriteAllLines(IO.Path.Combine(folder, "venta.txt"), {
+        ImportaVenta({
             "[cfd]", "serie;A", "tipodecomprobante;FACTURA", "formadepago;01", "condicionesdepago;CONTADO", "metododepago;PUE",
             "mensajepdf;" & control, "numcliente;C001", "subtotal;300", "descuento;0", "total;348", "ruta;R1",
             "[receptor]", "rfc;XAXX010101000", "razonsocial;PUBLICO EN GENERAL", "cp;64000", "email1;cliente@example.com",
             "[impuesto_trasladado]", "tasa;16", "importe;48",
             "[concepto]", "codigo;P1", "cantidad;2", "unidad;PZA", "descripcion;Producto uno", "precio;100", "importe;200",
-            "[concepto]", "codigo;P2", "cantidad;1", "unidad;PZA", "descripcion;Producto dos", "precio;100", "importe;100"})
+            "[concepto]", "codigo;P2", "cantidad;1", "unidad;PZA", "descripcion;Producto dos", "precio;100", "importe;100"},
+            Sub(connection, folder)
+                Dim operacion As DataTable = Database(connection).ExecuteDatatable("select * from InterfaseOperacion where NumeroControl = @p0", Parameters(control))
+                Assert.Equal(1, operacion.Rows.Count)
+                Assert.Equal("A", operacion.Rows(0)("FolioSerie"))
+                Assert.Equal(348D, CDec(operacion.Rows(0)("TotalImporte")))
+                Assert.Equal("XAXX010101000", operacion.Rows(0)("ReceptorRfc"))
+                Dim detalle As DataTable = Database(connection).ExecuteDatatable("select * from InterfaseOperacionDetalle where OperacionId = @p0 order by Id", Parameters(operacion.Rows(0)("Id")))
+                Assert.Equal(2, detalle.Rows.Count)
+                Assert.Equal("Producto dos", detalle.Rows(1)("Descripcion"))
+                Assert.Equal(100D, CDec(detalle.Rows(1)("Importe")))
+                Assert.False(IO.File.Exists(IO.Path.Combine(folder, "venta.txt")))
+                Assert.True(IO.File.Exists(IO.Path.Combine(folder, Format(Now, "_yyyyMM"), "A", "venta.txt")))
+            End Sub)
+    End Sub
+
+    ''' <summary>Un renglón en blanco entre secciones no detiene el archivo, y el último renglón de la partida se lee con su nombre.</summary>
+    <Fact>
+    Public Sub UnArchivoDeVentasConRenglonEnBlancoYLaDescripcionAlFinalQuedaCompleto()
+        Dim control As String = "VTA-" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        ImportaVenta({
+            "[cfd]", "serie;A", "tipodecomprobante;FACTURA", "formadepago;01", "metododepago;PUE", "mensajepdf;" & control, "subtotal;200", "descuento;0", "total;232",
+            "",
+            "[receptor]", "rfc;XAXX010101000", "razonsocial;PUBLICO EN GENERAL",
+            "[impuesto_trasladado]", "tasa;16", "importe;32",
+            "[concepto]", "codigo;P1", "cantidad;2", "precio;100", "importe;200", "descripcion;Producto uno"},
+            Sub(connection, folder)
+                Dim detalle As DataTable = Database(connection).ExecuteDatatable("select d.* from InterfaseOperacionDetalle d join InterfaseOperacion o on o.Id = d.OperacionId where o.NumeroControl = @p0", Parameters(control))
+                Assert.Equal(1, detalle.Rows.Count)
+                Assert.Equal("Producto uno", detalle.Rows(0)("Descripcion"))
+                Assert.Equal(200D, CDec(detalle.Rows(0)("Importe")))
+            End Sub)
+    End Sub
+
+    ''' <summary>Deja el archivo de ventas en una carpeta de entrada nueva, lo importa con la interfaz de ventas y revisa el resultado.</summary>
+    Private Shared Sub ImportaVenta(ByVal Lineas As String(), ByVal Revisa As Action(Of String, String))
+        Dim connection As String = Settings.Value("InterfaseConnectionString")
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "FacturakCoreTests", Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        IO.File.WriteAllLines(IO.Path.Combine(folder, "venta.txt"), Lineas)
         Dim previous As String = gSystemConfig.InputDirectory
         Try
             gSystemConfig.InputDirectory = folder
             Call New DataLayer.Interfaces.CLS_SoldeniaInterfaseSalesDAO(connection).ImportDocuments()
-
-            Dim operacion As DataTable = Database(connection).ExecuteDatatable("select * from InterfaseOperacion where NumeroControl = @p0", Parameters(control))
-            Assert.Equal(1, operacion.Rows.Count)
-            Assert.Equal("A", operacion.Rows(0)("FolioSerie"))
-            Assert.Equal(348D, CDec(operacion.Rows(0)("TotalImporte")))
-            Assert.Equal("XAXX010101000", operacion.Rows(0)("ReceptorRfc"))
-            Dim detalle As DataTable = Database(connection).ExecuteDatatable("select * from InterfaseOperacionDetalle where OperacionId = @p0 order by Id", Parameters(operacion.Rows(0)("Id")))
-            Assert.Equal(2, detalle.Rows.Count)
-            Assert.Equal("Producto dos", detalle.Rows(1)("Descripcion"))
-            Assert.Equal(100D, CDec(detalle.Rows(1)("Importe")))
-            Assert.False(IO.File.Exists(IO.Path.Combine(folder, "venta.txt")))
-            Assert.True(IO.File.Exists(IO.Path.Combine(folder, Format(Now, "_yyyyMM"), "A", "venta.txt")))
+            Revisa(connection, folder)
         Finally
             gSystemConfig.InputDirectory = previous
             IO.Directory.Delete(folder, True)
@@ -171,6 +196,37 @@ Public Class InterfaseTests
             Assert.Equal(116D, CDec(operaciones.Rows.Cast(Of DataRow).Single()("TotalImporte")))
             Assert.True(IO.File.Exists(IO.Path.Combine(folder, Format(Now, "_yyyyMM"), "A", "F1.dig")))
             Assert.Contains(EntityObjects.MOD_Interfase.Mensajes, Function(m) m.Contains("ErrorImportacion:F2.dig:No encontré la tabla de detalle."))
+        Finally
+            gSystemConfig.InputDirectory = previous
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    ''' <summary>CFD 3.2: el XML con IVA retenido queda con el total que trae (ya sin la retención), y un XML mal formado en la carpeta se reporta sin detener a los demás.</summary>
+    <Fact>
+    Public Sub UnXMLDeCFD32ConRetencionQuedaConSuTotalYElMalFormadoSeReporta()
+        Dim connection As String = Settings.Value("InterfaseConnectionString")
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "FacturakCoreTests", Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Dim folio As String = "R" & Now.ToString("HHmmssff")
+        IO.File.WriteAllText(IO.Path.Combine(folder, "F1.xml"),
+            "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" version=""3.2"" serie=""A"" folio=""" & folio & """ fecha=""2026-01-05T10:00:00"" formaDePago=""PAGO EN UNA SOLA EXHIBICION"" " &
+            "metodoDePago=""Efectivo"" subTotal=""1000"" total=""1053.33"" Moneda=""MXN"" tipoDeComprobante=""ingreso""><cfdi:Emisor rfc=""EKU9003173C9""/>" &
+            "<cfdi:Receptor rfc=""XAXX010101000"" nombre=""PUBLICO EN GENERAL""><cfdi:Domicilio calle=""Uno"" pais=""Mexico"" codigoPostal=""64000""/></cfdi:Receptor>" &
+            "<cfdi:Conceptos><cfdi:Concepto cantidad=""1"" unidad=""PZA"" descripcion=""Servicio"" valorUnitario=""1000"" importe=""1000""/></cfdi:Conceptos>" &
+            "<cfdi:Impuestos><cfdi:Retenciones><cfdi:Retencion impuesto=""IVA"" importe=""106.67""/></cfdi:Retenciones>" &
+            "<cfdi:Traslados><cfdi:Traslado impuesto=""IVA"" tasa=""16"" importe=""160""/></cfdi:Traslados></cfdi:Impuestos></cfdi:Comprobante>")
+        IO.File.WriteAllText(IO.Path.Combine(folder, "F2.xml"), "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" version=""3.2""")
+        Dim previous As String = gSystemConfig.InputDirectory
+        Try
+            gSystemConfig.InputDirectory = folder
+            Call New DataLayer.Interfaces.CLS_XmlCfdV32(connection).ImportDocuments()
+
+            Dim operacion As DataRow = Database(connection).ExecuteDatatable("select * from InterfaseOperacion where NumeroControl = @p0 and FolioSerie = @p1", Parameters(folio, "A")).Rows.Cast(Of DataRow).Single()
+            Assert.Equal(1053.33D, CDec(operacion("TotalImporte")))
+            Assert.Equal(106.67D, CDec(operacion("IvaRetenido")))
+            Assert.True(IO.File.Exists(IO.Path.Combine(folder, Format(Now, "_yyyyMM"), "A", "F1.xml")))
+            Assert.Contains(EntityObjects.MOD_Interfase.Mensajes, Function(m) m.Contains("ErrorImportacion:" & IO.Path.Combine(folder, "F2.xml")))
         Finally
             gSystemConfig.InputDirectory = previous
             IO.Directory.Delete(folder, True)
