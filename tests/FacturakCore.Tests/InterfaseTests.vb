@@ -94,6 +94,7 @@ Public Class InterfaseTests
         IO.File.WriteAllLines(IO.Path.Combine(folder, "Detail2.csv"), {partida(CStr(folio + 1), "Producto tres")})
         IO.File.WriteAllLines(IO.Path.Combine(folder, "Header3.csv"), {encabezado(CStr(folio + 2), "doscientos")})
         IO.File.WriteAllLines(IO.Path.Combine(folder, "Detail3.csv"), {partida(CStr(folio + 2), "Producto cuatro")})
+        IO.File.WriteAllLines(IO.Path.Combine(folder, "Header4.csv"), {encabezado(CStr(folio + 3), "200")})
         Dim previous As String = gSystemConfig.InputDirectory
         Try
             gSystemConfig.InputDirectory = folder
@@ -110,6 +111,8 @@ Public Class InterfaseTests
             ' El archivo con un subtotal que no es número no deja operación: se reporta y se queda en la carpeta.
             Assert.Contains(EntityObjects.MOD_Interfase.Mensajes, Function(m) m.Contains("ErrorImportacion:Header3.csv"))
             Assert.True(IO.File.Exists(IO.Path.Combine(folder, "Header3.csv")))
+            ' Un encabezado cuyo detalle aún no llega espera en la carpeta.
+            Assert.True(IO.File.Exists(IO.Path.Combine(folder, "Header4.csv")))
         Finally
             gSystemConfig.InputDirectory = previous
             IO.Directory.Delete(folder, True)
