@@ -41,6 +41,7 @@ Namespace DataLayer.Interfaces
                 If Not mlst Is Nothing Then
                     If mlst.Length > 0 Then
                         For Each item As String In mlst
+                            _path = ""
                             If item.Contains("Addenda") Then
                                 oFileInfo = New System.IO.FileInfo(item)
                                 _xml = ""
@@ -216,8 +217,8 @@ Namespace DataLayer.Interfaces
                                     Dim _msg As String
                                     _msg = "ErrorImportacion:" & item & ":" & ex.Message
                                     ex = New CoreException(ex.Message, _msg)
-                                    ' _path holds the archive folder built for this or an earlier
-                                    ' file, or is empty if none was built yet in this run.
+                                    ' _path holds the archive folder built for this file, or is
+                                    ' empty if none was built yet.
                                     CoreException.CoreException_MoverArchivosImportacion_AError(item, _path)
                                     CoreException.CoreException_EnviarCorreoError("ErrorImportacion:" & item, "")
                                     ' The error is recorded and the loop goes on with the next
