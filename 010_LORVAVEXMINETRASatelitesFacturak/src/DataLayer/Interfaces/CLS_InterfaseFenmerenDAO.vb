@@ -40,6 +40,7 @@ Namespace DataLayer.Interfaces
             Dim files() As String = Directory.GetFiles(gSystemConfig.InputDirectory, "*.dig")
             If Not files Is Nothing AndAlso files.Length > 0 Then
               For Each mFileName As String In files
+                mFilePath = ""
                 Dim mFile As FileInfo = New FileInfo(mFileName)
                 Dim mStreamMaestra As StreamReader = Nothing
                 Dim mStreamDetalle As StreamReader = Nothing
@@ -352,9 +353,8 @@ Namespace DataLayer.Interfaces
                           If Not IsInsideFolder(mArchiveBase, mArchivePath) Then
                             Throw New Exception(String.Format("La serie '{0}' no es válida para la carpeta de archivo.", mStringData(3).Trim))
                           End If
-                          ' mFilePath is declared outside the loop and set only here. The error
-                          ' handler therefore receives whatever it held when a failure occurred,
-                          ' which can be a previous file's folder.
+                          ' mFilePath is emptied for each file and set only here, so the error
+                          ' handler receives this file's folder or an empty one.
                           mFilePath = mArchivePath
                           If Not Directory.Exists(mFilePath) Then Directory.CreateDirectory(mFilePath)
                           Dim mOldDigFile As String = Path.Combine(mFilePath, mFile.Name)
