@@ -25,9 +25,8 @@ Public Class CLS_SoldeniaInterfaseSalesDAO
             If gSystemConfig IsNot Nothing Then
 
                 If Not String.IsNullOrEmpty(gSystemConfig.InputDirectory) Then
-                    ' Declared outside the loop and set only after a file has been read. The error
-                    ' handler therefore gets an earlier file's archive folder, or the starting
-                    ' value for the first file.
+                    ' Emptied for each file and set only after the file has been read, so the error
+                    ' handler gets this file's archive folder or an empty one.
                     Dim _inputDirectory As String = ""                                  ' Directorio de ESTA interface.
 
                     ' Importamos datos de un documento
@@ -36,6 +35,7 @@ Public Class CLS_SoldeniaInterfaseSalesDAO
 
 
                         For Each DocumentFileName In AllDocumentsFiles
+                            _inputDirectory = ""
                             ' The *.txt search pattern also matches longer extensions such as
                             ' .txtx, so the extension is compared again below, ignoring case.
                             Dim CurrentFileInfo As IO.FileInfo = New IO.FileInfo(DocumentFileName)
