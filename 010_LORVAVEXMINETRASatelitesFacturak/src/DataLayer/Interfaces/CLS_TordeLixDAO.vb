@@ -55,6 +55,7 @@ Namespace DataLayer.Interfaces
                             '* Se iteran los archivos de la carpeta
                             '*
                             For Each ArchivoItem As String In ArchivosLst
+                                DirDestino = ""
                                 fInfo = New FileInfo(ArchivoItem)
 
                                 Try
