@@ -52,6 +52,7 @@ Namespace DataLayer.Interfaces
                             ' and reused for every line lookup.
                             mProductTable = GetProductTable()
                             For Each mFileName In mFiles
+                                mMoveToDirectory = ""
                                 Dim mFile As New System.IO.FileInfo(mFileName)
                                 Try
                                     If String.Compare(mFile.Extension, ".xml", True) = 0 Then
@@ -360,6 +361,7 @@ Namespace DataLayer.Interfaces
                         If mFiles IsNot Nothing AndAlso mFiles.Length > 0 Then
 
                             For Each mFileName In mFiles
+                                mMoveToDirectory = ""
                                 Dim mFile As New System.IO.FileInfo(mFileName)
                                 Dim mFileReader As IO.StreamReader = Nothing
                                 Try
