@@ -149,7 +149,8 @@ Public Class CLS_SoldeniaOperacionBAL
                     ' The date part comes from the invoice date and the time part from the current
                     ' clock. An invoice dated at midnight and generated at 14:05:09 carries
                     ' 14:05:09.
-                    facturaCFD.Fecha = New DateTime(OperacionInfo.InvoiceDate.Year, OperacionInfo.InvoiceDate.Month, OperacionInfo.InvoiceDate.Day, Now.Hour, Now.Minute, Now.Second)
+                    Dim ahora As DateTime = Now
+                    facturaCFD.Fecha = New DateTime(OperacionInfo.InvoiceDate.Year, OperacionInfo.InvoiceDate.Month, OperacionInfo.InvoiceDate.Day, ahora.Hour, ahora.Minute, ahora.Second)
 
                     facturaCFD.CondicionesDePago = OperacionInfo.CondicionesPago
                     facturaCFD.Descuento = OperacionInfo.DescuentoImporte
