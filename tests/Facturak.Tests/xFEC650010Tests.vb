@@ -37,7 +37,7 @@ Public Class xFEC650010Tests
             Queued = New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_BaseDataObject().ExecuteDatatable(Query, Values)
             Assert.Equal(Names.Take(2).Select(Function(n) IO.Path.Combine(Folder, n & "_IMP.csv")).OrderBy(Function(f) f).ToArray(),
                          Queued.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("fileNameEnc"))).OrderBy(Function(f) f).ToArray())
-            CType(xFoliosTests.Part(Monitor, "btnIniciarServicio"), DevExpress.XtraBars.BarItem).PerformClick()
+            CType(xFoliosTests.Part(Monitor, "btnDetenerServicio"), DevExpress.XtraBars.BarItem).PerformClick()
             Assert.Contains("Detenido el servicio", Answers.Texts)
         End Using
     End Sub
