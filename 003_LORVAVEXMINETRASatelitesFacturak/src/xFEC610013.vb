@@ -983,6 +983,7 @@ Public Class xFEC610013
                 Throw New System.Exception("El directorio de archivos no pudo ser encontrado o no existe")
 
             End If
+            LoadFilesFromDirectory = True
 
         Catch ex As Exception
             ' Any failure, including the missing-folder exception above, is rethrown as a plain
