@@ -359,6 +359,7 @@ Partial Public Class xFEC610015
                 ' other load error.
                 Throw New Exception("El directorio donde se resguardaron los CFD no fue especificado o no existe.")
             End If
+            LoadFilesFromDirectory = True
         Catch ex As Exception
             Dim ErrMessage As String = $"Error al cargar los CFD a Importar ({ex.Message})"
             Console.WriteLine(ErrMessage)
