@@ -188,7 +188,7 @@ Partial Public Class xFEC610015 : Inherits eBookGeneralRibbonForm
                 MessageBox.Show(String.Format("Error al enviar archivos a Administrador. {0}", ex.Message))
             Else
                 ' In web service mode the error goes to the event log instead of a dialog.
-                CLS_EventLog.WriteToEventLog(String.Format("Error al enviar resultados. {0}", ex.Message), "Enviar archivos a Administrador de Operaciones BEL", EventLogEntryType.Information, "Facturación Electrónica BEL")
+                CLS_EventLog.WriteToEventLog(String.Format("Error al enviar resultados. {0}", ex.Message), "Enviar archivos a Administrador de Operaciones BEL", EventLogEntryType.Error, "Facturación Electrónica BEL")
             End If
         End Try
     End Sub
