@@ -573,7 +573,7 @@ Public Class xCUS010010
                 MessageBox.Show(String.Format("Ocurrió un error al enviar los resultados al Administrador: {0}", ex.Message))
             Else
                 ' In AutoProcess mode the error goes to the Windows event log instead of a dialog.
-                LORVAVEX.PROCNASA.BusinessLayer.CLS_EventLog.WriteToEventLog(String.Format("Se genero el siguiente error al enviar el correo electrónico de Resultados de Relaciones de Entidades a Administrador." & vbCrLf & " Detalle Error: {0}" & vbCrLf, ex.Message), "eFacturasWinForms", EventLogEntryType.Information, "RelationsResult")
+                LORVAVEX.PROCNASA.BusinessLayer.CLS_EventLog.WriteToEventLog(String.Format("Se genero el siguiente error al enviar el correo electrónico de Resultados de Relaciones de Entidades a Administrador." & vbCrLf & " Detalle Error: {0}" & vbCrLf, ex.Message), "eFacturasWinForms", EventLogEntryType.Error, "RelationsResult")
             End If
         End Try
     End Sub
@@ -1131,6 +1131,7 @@ Public Class xCUS010010
                 ' message below, so callers must catch it.
                 Throw New Exception("El directorio de entrada no existe o la ruta es inválida")
             End If
+            LoadFilesFromDirectory = True
         Catch ex As Exception
             Dim vErrorMsg As String = String.Format("Se genero el siguiente error al cargar archivos: {0}", ex.Message)
             Console.WriteLine(vErrorMsg)
