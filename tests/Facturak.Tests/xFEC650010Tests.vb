@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Interfase
 ''' <summary>The interface folder monitor (xFEC650010) as the start opens it.</summary>
 Public Class xFEC650010Tests
 
-    ''' <summary>Once started, each file created in the interface's input folder beside its _IMP.csv and _DET.csv is queued in FacturakFiles; a file without them is not.</summary>
+    ''' <summary>The monitor shows the interface's input folder; once started, each file created there beside its _IMP.csv and _DET.csv is queued in FacturakFiles, a file without them is not; the stop-service button stops it and the start-service button starts it.</summary>
     <Fact>
     Public Sub StartedMonitorQueuesTheFilesCreatedInTheInputFolder()
         Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "xFEC650010Tests", Guid.NewGuid().ToString("N"))
@@ -15,6 +15,7 @@ Public Class xFEC650010Tests
             Settings.InputDirectory = Folder
             Configuration.Save(Settings)
             Monitor.Show()
+            Assert.Equal(Folder, CType(xFoliosTests.Part(Monitor, "txtRutaEntrada"), Control).Text)
             CType(xFoliosTests.Part(Monitor, "btnCargarArchivos"), DevExpress.XtraBars.BarItem).PerformClick()
             For Each Name As String In Names.Take(2)
                 IO.File.WriteAllText(IO.Path.Combine(Folder, Name & "_IMP.csv"), "1")
@@ -39,6 +40,8 @@ Public Class xFEC650010Tests
                          Queued.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("fileNameEnc"))).OrderBy(Function(f) f).ToArray())
             CType(xFoliosTests.Part(Monitor, "btnDetenerServicio"), DevExpress.XtraBars.BarItem).PerformClick()
             Assert.Contains("Detenido el servicio", Answers.Texts)
+            CType(xFoliosTests.Part(Monitor, "btnIniciarServicio"), DevExpress.XtraBars.BarItem).PerformClick()
+            Assert.Equal("Iniciando el servicio", Answers.Texts.Last())
         End Using
     End Sub
 
