@@ -12,6 +12,7 @@ Public Class xFEC610114Tests
             gGeneralConfig.ValidateXMLforWebService = False
             gGeneralConfig.ImportedDirectory = IO.Path.Combine(Folder, "Importados")
             Screen.Show()
+            Assert.False(CType(xFoliosTests.Part(Screen, "FiltersComboBoxEdit"), Control).IsDisposed)
             Screen.LoadFilesFromDirectory(Folder)
             Dim TopPanel As Control = Screen.Controls.Find("LayoutControl1", True)(0), List As Control = Screen.Controls.Find("ImportCFDGrid1", True)(0)
             Assert.True(TopPanel.Parent.RectangleToScreen(TopPanel.Bounds).Bottom <= List.Parent.RectangleToScreen(List.Bounds).Top)
