@@ -15,13 +15,15 @@ Public Class xFEC750010Tests
         Return Parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
     End Function
 
-    ''' <summary>The viewer exports the comprobante's XML to the file chosen.</summary>
-    <Fact>
-    Public Sub ExportWritesTheXmlOfTheComprobante()
+    ''' <summary>The viewer exports the comprobante's XML to the file chosen, stored without its declaration or with a line break before it.</summary>
+    <Theory>
+    <InlineData("")>
+    <InlineData(vbCrLf & "<?xml version=""1.0"" encoding=""utf-8""?>")>
+    Public Sub ExportWritesTheXmlOfTheComprobante(ByVal Declaration As String)
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
         Dim Xml As String = "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/4"" Version=""4.0"" Folio=""17"" Total=""116.00""/>"
         Dim Target As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".xml")
-        Using Screen As New xFEC750010(New CLS_ComprobanteInfo With {.CFDXML = Xml}), Answers As New xFEC840011Tests.ScreenAnswers(SaveAs(Target))
+        Using Screen As New xFEC750010(New CLS_ComprobanteInfo With {.CFDXML = Declaration & Xml}), Answers As New xFEC840011Tests.ScreenAnswers(SaveAs(Target))
             Screen.Show()
             CType(xFoliosTests.Part(Screen, "bbtnExportarXML"), DevExpress.XtraBars.BarItem).PerformClick()
             Assert.Equal("Archivo exportado satisfactoriamente", Answers.Texts.Last())
