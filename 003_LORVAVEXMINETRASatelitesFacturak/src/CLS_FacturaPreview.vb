@@ -154,11 +154,12 @@ Public Class CLS_FacturaPreview
 
                     If Not String.IsNullOrWhiteSpace(_PrintTemplate) Then
                         ' The layout is held as text and turned into a stream. The writer buffers
-                        ' its output, so Flush must run before FromStream reads the underlying
-                        ' MemoryStream.
+                        ' its output, so Flush must run, and the stream be rewound, before FromStream
+                        ' reads the underlying MemoryStream.
                         Using _ms As New IO.StreamWriter(New IO.MemoryStream)
                             _ms.Write(_PrintTemplate)
                             _ms.Flush()
+                            _ms.BaseStream.Position = 0
 
                             Dim _XRBase As DevExpress.XtraReports.UI.XtraReport
                             _XRBase = XtraReport.FromStream(_ms.BaseStream, True)
