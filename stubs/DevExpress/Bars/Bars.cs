@@ -245,8 +245,7 @@ namespace DevExpress.XtraBars
             ed.Width = w; ed.Height = 20; ed.EditValue = editValue;
             ed.EditValueChanged += (s, e) => EditValue = ((BaseEdit)s).EditValue;
             editors.Add(ed); ed.Disposed += (s, e) => editors.Remove((BaseEdit)s);
-            var host2 = new ToolStripControlHost(ed) { AutoSize = false, Width = w };
-            return host2;
+            return new ToolStripControlHost(ed) { AutoSize = false, Width = w };
         }
         protected override void UpdateToolStripItem(ToolStripItem t)
         {
