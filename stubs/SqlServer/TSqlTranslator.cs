@@ -1,5 +1,5 @@
 // Part of the SQL Server stand-in: rewrites one T-SQL statement, parsed by ScriptDom, into MariaDB's dialect.
-// Each rule names the statement of the suite that needs it (tests/SqlServer.Tests runs them).
+// Each rule names the statement of the suite that needs it.
 using System;
 using System.Collections.Generic;
 using System.Linq;
