@@ -1059,10 +1059,10 @@ Module MOD_General
             End If
             Facturak.BusinessLayer.CLS_ReceivedComprobanteBAL.SendReceivedReport(FechaReporte, TipoReporte)
         Catch ex As Exception
-            Dim abc As String() = {Now.ToString & ex.Message}
+            Dim LineasLog As String() = {Now.ToString & ex.Message}
             ' A relative path, so EmailLog.txt is created in the current working directory,
             ' not necessarily next to the executable.
-            File.AppendAllLines("EmailLog.txt", abc)
+            File.AppendAllLines("EmailLog.txt", LineasLog)
         End Try
     End Sub
 
