@@ -753,7 +753,7 @@ Public Class xCNC280010
 
     Public Sub unZipFile()
         Try
-            ProcessClass.ChangeStep(Classes.CLS_Process.StepType.DeleteZip, Classes.CLS_Process.StatusStepType._Completed, CType(7, Classes.CLS_Process.StepType), "Descomprimiendo...")
+            ProcessClass.ChangeStep(Classes.CLS_Process.StepType.DeleteZip, Classes.CLS_Process.StatusStepType._Completed, CType(Classes.CLS_Process.StepTypeUpdate.UnzipSatellite, Classes.CLS_Process.StepType), "Descomprimiendo...")
             Me.CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "REFRESHVIEW", .IntValue = 7, .Obj = Classes.CLS_Process.ProcessTable})
             If Me.isCancelled Then Throw New Exception("Proceso cancelado por el usuario.")
 
@@ -771,13 +771,13 @@ Public Class xCNC280010
                 End Using
             End If
 
-            ProcessClass.SetProgressToStep(CType(7, Classes.CLS_Process.StepType), 100)
+            ProcessClass.SetProgressToStep(CType(Classes.CLS_Process.StepTypeUpdate.UnzipSatellite, Classes.CLS_Process.StepType), 100)
             ProcessGridView.SetRowCellValue(6, ProcesoGridColumn, 100)
-            ProcessClass.SetMessageToStep(CType(7, Classes.CLS_Process.StepType), "Archivos Descomprimidos")
+            ProcessClass.SetMessageToStep(CType(Classes.CLS_Process.StepTypeUpdate.UnzipSatellite, Classes.CLS_Process.StepType), "Archivos Descomprimidos")
             Application.DoEvents()
             Call MoveFiles()
         Catch ex As Exception
-            ProcessClass.InterruptStep(CType(7, Classes.CLS_Process.StepType), $"Proceso interrumpido. Error: {ex.Message}")
+            ProcessClass.InterruptStep(CType(Classes.CLS_Process.StepTypeUpdate.UnzipSatellite, Classes.CLS_Process.StepType), $"Proceso interrumpido. Error: {ex.Message}")
             InstallWizardPage.AllowCancel = True
             Me.CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "REFRESHVIEW", .IntValue = 7, .Obj = Classes.CLS_Process.ProcessTable})
             Application.DoEvents()
@@ -789,7 +789,7 @@ Public Class xCNC280010
     Private Sub ExtractProgress(sender As Object, e As Ionic.Zip.ExtractProgressEventArgs)
         If e.EventType = Ionic.Zip.ZipProgressEventType.Extracting_BeforeExtractEntry Then
             Dim myProcent As Double = (e.EntriesExtracted * 100) / e.EntriesTotal
-            ProcessClass.SetProgressToStep(CType(7, Classes.CLS_Process.StepType), CInt(Math.Round(myProcent)))
+            ProcessClass.SetProgressToStep(CType(Classes.CLS_Process.StepTypeUpdate.UnzipSatellite, Classes.CLS_Process.StepType), CInt(Math.Round(myProcent)))
             ProcessGridView.SetRowCellValue(6, ProcesoGridColumn, Math.Round(myProcent))
             Application.DoEvents()
         End If
@@ -797,7 +797,7 @@ Public Class xCNC280010
 
     Public Sub MoveFiles()
         Try
-            ProcessClass.ChangeStep(CType(7, Classes.CLS_Process.StepType), Classes.CLS_Process.StatusStepType._Completed, CType(8, Classes.CLS_Process.StepType), "Moviendo archivos...")
+            ProcessClass.ChangeStep(CType(Classes.CLS_Process.StepTypeUpdate.UnzipSatellite, Classes.CLS_Process.StepType), Classes.CLS_Process.StatusStepType._Completed, CType(Classes.CLS_Process.StepTypeUpdate.MoveFiles, Classes.CLS_Process.StepType), "Moviendo archivos...")
             Me.CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "REFRESHVIEW", .IntValue = 8, .Obj = Classes.CLS_Process.ProcessTable})
             If Me.isCancelled Then Throw New Exception("Proceso cancelado por el usuario.")
 
@@ -814,8 +814,8 @@ Public Class xCNC280010
                 End If
             Next
 
-            ProcessClass.SetProgressToStep(CType(8, Classes.CLS_Process.StepType), 100)
-            ProcessClass.SetMessageToStep(CType(8, Classes.CLS_Process.StepType), "Movimiento Finalizado")
+            ProcessClass.SetProgressToStep(CType(Classes.CLS_Process.StepTypeUpdate.MoveFiles, Classes.CLS_Process.StepType), 100)
+            ProcessClass.SetMessageToStep(CType(Classes.CLS_Process.StepTypeUpdate.MoveFiles, Classes.CLS_Process.StepType), "Movimiento Finalizado")
             ProcessGridView.SetRowCellValue(7, ProcesoGridColumn, 100)
             Application.DoEvents()
 
@@ -823,7 +823,7 @@ Public Class xCNC280010
 
         Catch ex As Exception
             Me.CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "REFRESHVIEW", .IntValue = 8, .Obj = Classes.CLS_Process.ProcessTable})
-            ProcessClass.InterruptStep(CType(8, Classes.CLS_Process.StepType), $"Proceso interrumpido. Error: {ex.Message}")
+            ProcessClass.InterruptStep(CType(Classes.CLS_Process.StepTypeUpdate.MoveFiles, Classes.CLS_Process.StepType), $"Proceso interrumpido. Error: {ex.Message}")
             ReverseStep(Classes.CLS_Process.StepTypeUpdate.MoveFiles)
         End Try
     End Sub
@@ -831,9 +831,9 @@ Public Class xCNC280010
 
         Try
             If Not IsReversing Then
-                ProcessClass.ChangeStep(CType(8, Classes.CLS_Process.StepType), Classes.CLS_Process.StatusStepType._Completed, CType(9, Classes.CLS_Process.StepType), String.Empty)
+                ProcessClass.ChangeStep(CType(Classes.CLS_Process.StepTypeUpdate.MoveFiles, Classes.CLS_Process.StepType), Classes.CLS_Process.StatusStepType._Completed, CType(Classes.CLS_Process.StepTypeUpdate.CHK, Classes.CLS_Process.StepType), String.Empty)
             Else
-                ProcessClass.SetStepAsCurrent(CType(9, Classes.CLS_Process.StepType))
+                ProcessClass.SetStepAsCurrent(CType(Classes.CLS_Process.StepTypeUpdate.CHK, Classes.CLS_Process.StepType))
             End If
             Me.CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "REFRESHVIEW", .IntValue = 9, .Obj = Classes.CLS_Process.ProcessTable})
             If Me.isCancelled Then Throw New Exception("Proceso cancelado por el usuario.")
@@ -906,16 +906,16 @@ Public Class xCNC280010
                 End If
             Next
 
-            ProcessClass.SetProgressToStep(CType(9, Classes.CLS_Process.StepType), 100)
+            ProcessClass.SetProgressToStep(CType(Classes.CLS_Process.StepTypeUpdate.CHK, Classes.CLS_Process.StepType), 100)
             ProcessGridView.SetRowCellValue(8, ProcesoGridColumn, 100)
-            ProcessClass.SetMessageToStep(CType(9, Classes.CLS_Process.StepType), "Actualización Finalizada")
+            ProcessClass.SetMessageToStep(CType(Classes.CLS_Process.StepTypeUpdate.CHK, Classes.CLS_Process.StepType), "Actualización Finalizada")
             Application.DoEvents()
 
             Call DeleteZip()
 
         Catch ex As Exception
             InstallWizardPage.AllowCancel = True
-            ProcessClass.InterruptStep(CType(9, Classes.CLS_Process.StepType), $"Proceso interrumpido. Error: {ex.Message}")
+            ProcessClass.InterruptStep(CType(Classes.CLS_Process.StepTypeUpdate.CHK, Classes.CLS_Process.StepType), $"Proceso interrumpido. Error: {ex.Message}")
             Me.CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "REFRESHVIEW", .IntValue = 9, .Obj = Classes.CLS_Process.ProcessTable})
             ReverseStep(Classes.CLS_Process.StepTypeUpdate.MoveFiles)
         End Try
@@ -927,7 +927,7 @@ Public Class xCNC280010
                 Dim myProgress = Int32.Parse(Message.Replace("[PROGRESS]", "").Trim())
                 ProcessGridView.SetRowCellValue(8, ProcesoGridColumn, myProgress)
                 If myProgress > 100 Then
-                    ProcessClass.SetMessageToStep(CType(9, Classes.CLS_Process.StepType), "Espere un momento")
+                    ProcessClass.SetMessageToStep(CType(Classes.CLS_Process.StepTypeUpdate.CHK, Classes.CLS_Process.StepType), "Espere un momento")
                 End If
                 Application.DoEvents()
             ElseIf Message.Contains("[ERROR]") Then
@@ -943,7 +943,7 @@ Public Class xCNC280010
 
     Public Sub DeleteZip()
         Try
-            ProcessClass.ChangeStep(CType(9, Classes.CLS_Process.StepType), Classes.CLS_Process.StatusStepType._Completed, CType(10, Classes.CLS_Process.StepType), "Eliminando archivo Zip...")
+            ProcessClass.ChangeStep(CType(Classes.CLS_Process.StepTypeUpdate.CHK, Classes.CLS_Process.StepType), Classes.CLS_Process.StatusStepType._Completed, CType(Classes.CLS_Process.StepTypeUpdate.DeleteZip, Classes.CLS_Process.StepType), "Eliminando archivo Zip...")
             Me.CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "REFRESHVIEW", .IntValue = 10, .Obj = Classes.CLS_Process.ProcessTable})
 
             ' Delete the file if it exists.
@@ -960,24 +960,24 @@ Public Class xCNC280010
                     IO.Directory.Delete(SubFolder.FullName, True)
                 Next
 
-                ProcessClass.SetProgressToStep(CType(10, Classes.CLS_Process.StepType), 1)
+                ProcessClass.SetProgressToStep(CType(Classes.CLS_Process.StepTypeUpdate.DeleteZip, Classes.CLS_Process.StepType), 1)
                 ProcessGridView.SetRowCellValue(9, ProcesoGridColumn, 1)
                 Application.DoEvents()
             End If
 
             Call AddListDLL()
 
-            ProcessClass.SetProgressToStep(CType(10, Classes.CLS_Process.StepType), 100)
+            ProcessClass.SetProgressToStep(CType(Classes.CLS_Process.StepTypeUpdate.DeleteZip, Classes.CLS_Process.StepType), 100)
             ProcessGridView.SetRowCellValue(9, ProcesoGridColumn, 100)
-            ProcessClass.SetMessageToStep(CType(10, Classes.CLS_Process.StepType), "Eliminación Finalizada")
-            ProcessClass.ChangeStatusStep(CType(10, Classes.CLS_Process.StepType), Classes.CLS_Process.StatusStepType._Completed)
+            ProcessClass.SetMessageToStep(CType(Classes.CLS_Process.StepTypeUpdate.DeleteZip, Classes.CLS_Process.StepType), "Eliminación Finalizada")
+            ProcessClass.ChangeStatusStep(CType(Classes.CLS_Process.StepTypeUpdate.DeleteZip, Classes.CLS_Process.StepType), Classes.CLS_Process.StatusStepType._Completed)
             Application.DoEvents()
 
             Me.Result = True
             Me.CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "REFRESHVIEW", .IntValue = 10, .Obj = Classes.CLS_Process.ProcessTable})
 
         Catch ex As Exception
-            ProcessClass.InterruptStep(CType(10, Classes.CLS_Process.StepType), $"Proceso interrumpido. Error: {ex.Message}")
+            ProcessClass.InterruptStep(CType(Classes.CLS_Process.StepTypeUpdate.DeleteZip, Classes.CLS_Process.StepType), $"Proceso interrumpido. Error: {ex.Message}")
             Classes.CLS_Process.WriteOnLog($"[{Date.Now.ToLocalTime}] Proceso interrumpido. Error: {ex.Message}")
         Finally
             CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "FINISHED"})
@@ -1069,7 +1069,7 @@ Public Class xCNC280010
             End If
         Next
 
-        ProcessClass.SetMessageToStep(CType(8, Classes.CLS_Process.StepType), "[Revertido]")
+        ProcessClass.SetMessageToStep(CType(Classes.CLS_Process.StepTypeUpdate.MoveFiles, Classes.CLS_Process.StepType), "[Revertido]")
     End Sub
 
     Sub ReturnBackupDLLtoOrigin(listFiles As List(Of String))
