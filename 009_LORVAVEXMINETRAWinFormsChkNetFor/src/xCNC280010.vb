@@ -271,14 +271,14 @@ Public Class xCNC280010
             Dim R As Boolean = False
             Dim MssgV As String = String.Empty
             If myDriveInfo.IsReady Then
-                Dim availableGigBits As Long
-                availableGigBits = CLng(myDriveInfo.AvailableFreeSpace / 1073741824)
-                If availableGigBits > 1 Then
+                Dim availableGigaBytes As Long
+                availableGigaBytes = CLng(myDriveInfo.AvailableFreeSpace / 1073741824)
+                If availableGigaBytes > 1 Then
                     R = True
                 Else
                     MssgV = "El equipo no cuenta con la memoria necesaria. Se recomienda tener al menos 1Gb disponible para un correcto funcionamiento."
                 End If
-                If availableGigBits < DbSize Then
+                If availableGigaBytes < DbSize Then
                     If Classes.CLS_ProductsProcess.IsLocalDB() Then
                         R = False
                         MssgV = $"El equipo no cuenta con la memoria necesaria para el respaldo de bd. Espacio requerido {DbSize}Gb aprox."
