@@ -583,7 +583,7 @@ Public Class xCNC280010
                 Me.listOldFiles.Add(file.Name)
                 totalBar += PercentBar
                 ProcessClass.SetProgressToStep(Classes.CLS_Process.StepType.MoveFiles, Int32.Parse(Math.Round(totalBar)))
-                ProcessGridView.SetRowCellValue(Int32.Parse("4") - 1, ProcesoGridColumn, Int32.Parse(Math.Round(totalBar)))
+                ProcessGridView.SetRowCellValue(3, ProcesoGridColumn, Int32.Parse(Math.Round(totalBar)))
                 Application.DoEvents()
             Next
 
@@ -592,7 +592,7 @@ Public Class xCNC280010
                 Me.listOldFiles.Add(file.Name)
                 totalBar += PercentBar
                 ProcessClass.SetProgressToStep(Classes.CLS_Process.StepType.MoveFiles, Int32.Parse(Math.Round(totalBar)))
-                ProcessGridView.SetRowCellValue(Int32.Parse("4") - 1, ProcesoGridColumn, Int32.Parse(Math.Round(totalBar)))
+                ProcessGridView.SetRowCellValue(3, ProcesoGridColumn, Int32.Parse(Math.Round(totalBar)))
                 Application.DoEvents()
             Next
 
@@ -697,7 +697,7 @@ Public Class xCNC280010
         If e.EventType = Ionic.Zip.ZipProgressEventType.Saving_AfterWriteEntry Then
             Dim myProcent As Double = (e.EntriesSaved * 100) / e.EntriesTotal
             ProcessClass.SetProgressToStep(Classes.CLS_Process.StepType.CHK, Int32.Parse(Math.Round(myProcent)))
-            ProcessGridView.SetRowCellValue(Int32.Parse("5") - 1, ProcesoGridColumn, Int32.Parse(Math.Round(myProcent)))
+            ProcessGridView.SetRowCellValue(4, ProcesoGridColumn, Int32.Parse(Math.Round(myProcent)))
             Application.DoEvents()
         End If
 
