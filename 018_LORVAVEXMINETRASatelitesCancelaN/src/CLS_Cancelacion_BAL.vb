@@ -962,31 +962,31 @@ Public Class CLS_Cancelacion_BAL
             If oSupplierInfo IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(oSupplierInfo.Email) Then
                 If oSupplierInfo.Email.Replace(" ", "") <> Email.Replace(" ", "") Then
                     ' Commas, semicolons and spaces all separate addresses. Split keeps empty
-                    ' pieces, but Ctrl.IndexOf("") is 0, so an empty piece is never appended.
+                    ' pieces, but correos.IndexOf("") is 0, so an empty piece is never appended.
                     Dim caracteres As Char() = New Char() {","c, ";"c, " "c}
                     Dim str As String() = oSupplierInfo.Email.Split(caracteres)
-                    Dim facturas As String() = Email.Split(caracteres)
-                    Dim Ctrl As String = String.Empty
+                    Dim correosNuevos As String() = Email.Split(caracteres)
+                    Dim correos As String = String.Empty
                     For Each item1 In str
-                        For Each item2 In facturas
+                        For Each item2 In correosNuevos
                             If item1 = item2 Then
-                                If Ctrl.IndexOf(item1) < 0 Then
-                                    If Not String.IsNullOrWhiteSpace(Ctrl) Then
-                                        Ctrl = Ctrl + ";"
+                                If correos.IndexOf(item1) < 0 Then
+                                    If Not String.IsNullOrWhiteSpace(correos) Then
+                                        correos = correos + ";"
                                     End If
-                                    Ctrl = Ctrl + item1
+                                    correos = correos + item1
                                 End If
                             ElseIf item1 <> item2 Then
-                                If Ctrl.IndexOf(item2) < 0 Then
-                                    If Not String.IsNullOrWhiteSpace(Ctrl) Then
-                                        Ctrl = Ctrl + ";"
+                                If correos.IndexOf(item2) < 0 Then
+                                    If Not String.IsNullOrWhiteSpace(correos) Then
+                                        correos = correos + ";"
                                     End If
-                                    Ctrl = Ctrl + item2
+                                    correos = correos + item2
                                 End If
                             End If
                         Next
                     Next
-                    oSupplierInfo.Email = Ctrl
+                    oSupplierInfo.Email = correos
                     oSupplierBAL.Save(oSupplierInfo)
                 End If
             End If
