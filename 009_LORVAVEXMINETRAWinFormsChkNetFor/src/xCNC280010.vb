@@ -222,10 +222,10 @@ Public Class xCNC280010
 
             Me.CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "REFRESHVERIFYVIEW", .IntValue = 1, .Obj = Classes.CLS_Process.VerifyTable})
             Dim MssgV As String = String.Empty
-            Dim R As Boolean = Classes.CLS_ProductsProcess.IsConectedToInternet()
-            MssgV = IIf(R, "OK", "El equipo no esta conectado a internet. Favor de verificar su conexion y que esta tenga acceso a internet.")
-            verifyOK = R
-            Me.ProcessClass.ChangeVerifyStatusStep(Classes.CLS_Process.VerifySteps.Connection, IIf(R, Classes.CLS_Process.StatusStepType._Completed, Classes.CLS_Process.StatusStepType._Error), MssgV)
+            Dim StatusVerify As Boolean = Classes.CLS_ProductsProcess.IsConectedToInternet()
+            MssgV = IIf(StatusVerify, "OK", "El equipo no esta conectado a internet. Favor de verificar su conexion y que esta tenga acceso a internet.")
+            verifyOK = StatusVerify
+            Me.ProcessClass.ChangeVerifyStatusStep(Classes.CLS_Process.VerifySteps.Connection, IIf(StatusVerify, Classes.CLS_Process.StatusStepType._Completed, Classes.CLS_Process.StatusStepType._Error), MssgV)
 
         Catch ex As Exception
             Me.ProcessClass.ChangeVerifyStatusStep(Classes.CLS_Process.VerifySteps.Connection, Classes.CLS_Process.StatusStepType._Error, $"No se pudo validar el requerimiento: [{ex.Message}]")
@@ -240,18 +240,18 @@ Public Class xCNC280010
             Me.ProcessClass.ChangeStepVerify(Classes.CLS_Process.VerifySteps.Connection, Classes.CLS_Process.VerifySteps.PermissionFolder, Classes.CLS_Process.VerifySteps.PermissionFolder, "Revisando permiso a la carpeta.")
             Me.CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "REFRESHVERIFYVIEW", .IntValue = 2, .Obj = Classes.CLS_Process.VerifyTable})
 
-            Dim r As Boolean = False
+            Dim StatusVerify As Boolean = False
             Dim MssgV As String = String.Empty
             Try
                 Dim Check = IO.Directory.GetAccessControl(Classes.CLS_Process.PathFiles.MainPath)
-                r = True
+                StatusVerify = True
             Catch ex As Exception
-                r = False
+                StatusVerify = False
             End Try
 
-            MssgV = IIf(r, "OK", "No se tiene permisos de escritura en la ruta principal de instalación.")
-            verifyOK = IIf(verifyOK, r, verifyOK)
-            Me.ProcessClass.ChangeVerifyStatusStep(Classes.CLS_Process.VerifySteps.PermissionFolder, IIf(r, Classes.CLS_Process.StatusStepType._Completed, Classes.CLS_Process.StatusStepType._Error), MssgV)
+            MssgV = IIf(StatusVerify, "OK", "No se tiene permisos de escritura en la ruta principal de instalación.")
+            verifyOK = IIf(verifyOK, StatusVerify, verifyOK)
+            Me.ProcessClass.ChangeVerifyStatusStep(Classes.CLS_Process.VerifySteps.PermissionFolder, IIf(StatusVerify, Classes.CLS_Process.StatusStepType._Completed, Classes.CLS_Process.StatusStepType._Error), MssgV)
 
         Catch ex As Exception
             Me.ProcessClass.ChangeVerifyStatusStep(Classes.CLS_Process.VerifySteps.PermissionFolder, Classes.CLS_Process.StatusStepType._Error, $"No se pudo validar el requerimiento: [{ex.Message}]")
@@ -268,27 +268,27 @@ Public Class xCNC280010
             Dim DbSize As Integer = Classes.CLS_ProductsProcess.CheckSizeDB()
             Dim letteDrives As String = Classes.CLS_Process.PathFiles.MainPath.Substring(0, 1)
             Dim myDriveInfo As New IO.DriveInfo(letteDrives)
-            Dim R As Boolean = False
+            Dim StatusVerify As Boolean = False
             Dim MssgV As String = String.Empty
             If myDriveInfo.IsReady Then
                 Dim availableGigaBytes As Long
                 availableGigaBytes = CLng(myDriveInfo.AvailableFreeSpace / 1073741824)
                 If availableGigaBytes > 1 Then
-                    R = True
+                    StatusVerify = True
                 Else
                     MssgV = "El equipo no cuenta con la memoria necesaria. Se recomienda tener al menos 1Gb disponible para un correcto funcionamiento."
                 End If
                 If availableGigaBytes < DbSize Then
                     If Classes.CLS_ProductsProcess.IsLocalDB() Then
-                        R = False
+                        StatusVerify = False
                         MssgV = $"El equipo no cuenta con la memoria necesaria para el respaldo de bd. Espacio requerido {DbSize}Gb aprox."
                     Else
                         MssgV = $"Considere tener al menos {DbSize}Gb de espacio diponible en el servidor de BD para los respaldos"
                     End If
                 End If
             End If
-            verifyOK = IIf(verifyOK, R, verifyOK)
-            Me.ProcessClass.ChangeVerifyStatusStep(Classes.CLS_Process.VerifySteps.AvaliableSpace, IIf(R, Classes.CLS_Process.StatusStepType._Completed, Classes.CLS_Process.StatusStepType._Error), IIf(MssgV = String.Empty, "OK", MssgV))
+            verifyOK = IIf(verifyOK, StatusVerify, verifyOK)
+            Me.ProcessClass.ChangeVerifyStatusStep(Classes.CLS_Process.VerifySteps.AvaliableSpace, IIf(StatusVerify, Classes.CLS_Process.StatusStepType._Completed, Classes.CLS_Process.StatusStepType._Error), IIf(MssgV = String.Empty, "OK", MssgV))
         Catch ex As Exception
             Me.ProcessClass.ChangeVerifyStatusStep(Classes.CLS_Process.VerifySteps.AvaliableSpace, Classes.CLS_Process.StatusStepType._Error, $"No se pudo validar el requerimiento: [{ex.Message}]")
         Finally
@@ -302,12 +302,12 @@ Public Class xCNC280010
             Me.ProcessClass.ChangeStepVerify(Classes.CLS_Process.VerifySteps.AvaliableSpace, Classes.CLS_Process.VerifySteps.PermissionFolder, Classes.CLS_Process.VerifySteps.BackupPermission, "Revisando permisivo de respaldo de BD.")
             Me.CallBack.FireEvent(New PROCNASA.BackgroundTask.CLS_BackgroundResponseInfo With {.StepCustom = "REFRESHVERIFYVIEW", .IntValue = 4, .Obj = Classes.CLS_Process.VerifyTable})
 
-            Dim R As Boolean = False
+            Dim StatusVerify As Boolean = False
             Dim MssgV As String = String.Empty
-            R = Classes.CLS_ProductsProcess.HasBackupPermission()
-            MssgV = IIf(R, "OK", "El usuario actual no tiene permisos para respaldar la Base de datos. Poder realizar un respaldo permite la restauracion del sitema en caso de un error.")
-            verifyOK = IIf(verifyOK, R, verifyOK)
-            Me.ProcessClass.ChangeVerifyStatusStep(Classes.CLS_Process.VerifySteps.BackupPermission, IIf(R, Classes.CLS_Process.StatusStepType._Completed, Classes.CLS_Process.StatusStepType._Error), MssgV)
+            StatusVerify = Classes.CLS_ProductsProcess.HasBackupPermission()
+            MssgV = IIf(StatusVerify, "OK", "El usuario actual no tiene permisos para respaldar la Base de datos. Poder realizar un respaldo permite la restauracion del sitema en caso de un error.")
+            verifyOK = IIf(verifyOK, StatusVerify, verifyOK)
+            Me.ProcessClass.ChangeVerifyStatusStep(Classes.CLS_Process.VerifySteps.BackupPermission, IIf(StatusVerify, Classes.CLS_Process.StatusStepType._Completed, Classes.CLS_Process.StatusStepType._Error), MssgV)
 
         Catch ex As Exception
             Me.ProcessClass.ChangeVerifyStatusStep(Classes.CLS_Process.VerifySteps.BackupPermission, Classes.CLS_Process.StatusStepType._Error, $"No se pudo validar el requerimiento: [{ex.Message}]")
