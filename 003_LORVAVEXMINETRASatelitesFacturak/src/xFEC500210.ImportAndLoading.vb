@@ -20,7 +20,7 @@ Partial Public Class xFEC500210
 
 #Region "Attributes"
 
-    Private Ch As GridCheckMarksSelection
+    Private checkMarksOperaciones As GridCheckMarksSelection
     Dim dt As DataTable
     Dim permisos As CLS_PERMISOS
     Dim dt2 As DataTable
@@ -162,14 +162,14 @@ Partial Public Class xFEC500210
         Dim Dir_Entrada__Archivos_Csv As String
         Dim DirectoryInfo_ As FileInfo
 
-        Dim tf As Integer = 0
+        Dim NumeroFacturasImportadas As Integer = 0
 
-        Dim cc As String = Schedule.DirectorioDeEntrada
+        Dim Directorio As String = Schedule.DirectorioDeEntrada
         ' The global input directory is set from the schedule before the path is checked, so
         ' it changes even when the checks below fail.
-        MOD_General.gSystemConfig.InputDirectory = cc
+        MOD_General.gSystemConfig.InputDirectory = Directorio
 
-        Dir_Entrada__Archivos_Csv = mod_path_(cc.Trim)
+        Dir_Entrada__Archivos_Csv = mod_path_(Directorio.Trim)
 
         If String.IsNullOrEmpty(Dir_Entrada__Archivos_Csv.Trim) Then
             MessageBox.Show(" Es necesario configurar el directorio de entrada")
@@ -204,21 +204,21 @@ Partial Public Class xFEC500210
                     Dim r As Boolean = classGalbedex.ImportXML(DirectoryInfo_1, Schedule)
 
                     If r Then
-                        ' tf counts only files for which ImportXML reported success. The
+                        ' NumeroFacturasImportadas counts only files for which ImportXML reported success. The
                         ' message below is skipped when the count is zero.
-                        tf = tf + 1
+                        NumeroFacturasImportadas = NumeroFacturasImportadas + 1
                     End If
                 Next
             End If
-            If tf > 0 Then
-                MessageBox.Show("Archivos validados satisfactoriamente: " & tf)
+            If NumeroFacturasImportadas > 0 Then
+                MessageBox.Show("Archivos validados satisfactoriamente: " & NumeroFacturasImportadas)
 
             End If
 
             ' Checkmarks are cleared before the reload so that no selection is carried over
             ' onto the new rows.
             If XtraProgressControl1.RowCount > 0 Then
-                Me.Ch.ClearSelection()
+                Me.checkMarksOperaciones.ClearSelection()
             End If
 
             LoadData()
@@ -240,8 +240,8 @@ Partial Public Class xFEC500210
     Private Sub ConsultarExcel()
         'Abrimos la conexion
         Dim pathToExcelFile As String = "C:\Reportes\campo.xlsx"
-        Dim cs As String = "provider=Microsoft.ACE.OLEDB.12.0;" & " Data Source='" & pathToExcelFile & "';Extended Properties='Excel 12.0;HDR=YES'"
-        Using conexion = New OleDbConnection(cs)
+        Dim ConnectionString As String = "provider=Microsoft.ACE.OLEDB.12.0;" & " Data Source='" & pathToExcelFile & "';Extended Properties='Excel 12.0;HDR=YES'"
+        Using conexion = New OleDbConnection(ConnectionString)
         conexion.Open()
         'La instruccion sql con el comando
         Dim comando = New OleDbCommand("SELECT * FROM [Hoja1$]", conexion)
@@ -349,7 +349,7 @@ Partial Public Class xFEC500210
         End If
 
         If XtraProgressControl1.RowCount > 0 Then
-            Me.Ch.ClearSelection()
+            Me.checkMarksOperaciones.ClearSelection()
         End If
 
         Me.LoadData()
@@ -365,7 +365,7 @@ Partial Public Class xFEC500210
         End If
 
         If XtraProgressControl1.RowCount > 0 Then
-            Me.Ch.ClearSelection()
+            Me.checkMarksOperaciones.ClearSelection()
         End If
 
         Me.LoadData()
@@ -381,7 +381,7 @@ Partial Public Class xFEC500210
         End If
 
         If XtraProgressControl1.RowCount > 0 Then
-            Me.Ch.ClearSelection()
+            Me.checkMarksOperaciones.ClearSelection()
         End If
 
         Me.LoadData()
@@ -397,7 +397,7 @@ Partial Public Class xFEC500210
         End If
 
         If XtraProgressControl1.RowCount > 0 Then
-            Me.Ch.ClearSelection()
+            Me.checkMarksOperaciones.ClearSelection()
         End If
 
         Me.LoadData()
@@ -432,19 +432,19 @@ Partial Public Class xFEC500210
     ''' </summary>
     Private Sub OnClickButtonIntercambiar(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
         Try
-            If Me.Ch.SelectedCount = 0 Then
+            If Me.checkMarksOperaciones.SelectedCount = 0 Then
                 MessageBox.Show("Debe seleccionar una factura antes de continuar")
                 Return
-            ElseIf Me.Ch.SelectedCount > 1 Then
+            ElseIf Me.checkMarksOperaciones.SelectedCount > 1 Then
                 MessageBox.Show("Solamente puede seleccionar una factura para este proceso.")
                 Return
             End If
 
-            Dim serie As String = DirectCast(Me.Ch.GetSelectedRow(0), DataRowView)("serie")
+            Dim serie As String = DirectCast(Me.checkMarksOperaciones.GetSelectedRow(0), DataRowView)("serie")
 
-            For Indice As Integer = 1 To Me.Ch.SelectedCount - 1
+            For Indice As Integer = 1 To Me.checkMarksOperaciones.SelectedCount - 1
 
-                If Not serie = DirectCast(Me.Ch.GetSelectedRow(Indice), DataRowView)("serie") Then
+                If Not serie = DirectCast(Me.checkMarksOperaciones.GetSelectedRow(Indice), DataRowView)("serie") Then
 
                     MessageBox.Show("Se encontro una factura que no tenia la misma serie, por tal razón, la operación ha sido abortada.")
 
@@ -453,14 +453,14 @@ Partial Public Class xFEC500210
                 End If
             Next
 
-            If String.IsNullOrEmpty(DirectCast(Me.Ch.GetSelectedRow(0), DataRowView)("NumTransaccion").ToString()) = True Then
+            If String.IsNullOrEmpty(DirectCast(Me.checkMarksOperaciones.GetSelectedRow(0), DataRowView)("NumTransaccion").ToString()) = True Then
                 MessageBox.Show("No se puede procesar una factura que no tiene identificador de transacción.")
                 Return
             End If
 
-            For Indice As Integer = 0 To Me.Ch.SelectedCount - 1
+            For Indice As Integer = 0 To Me.checkMarksOperaciones.SelectedCount - 1
 
-                If Mid(DirectCast(Me.Ch.GetSelectedRow(0), DataRowView)("NumTransaccion").ToString(), 1, 5).ToUpper() = "NINGU" Then
+                If Mid(DirectCast(Me.checkMarksOperaciones.GetSelectedRow(0), DataRowView)("NumTransaccion").ToString(), 1, 5).ToUpper() = "NINGU" Then
 
                     MessageBox.Show("No se puede procesar una factura que no tiene identificador de transacción.")
                     Return
@@ -468,7 +468,7 @@ Partial Public Class xFEC500210
                 End If
             Next
 
-            Dim id As String = DirectCast(Me.Ch.GetSelectedRow(0), DataRowView)("Operacion")
+            Dim id As String = DirectCast(Me.checkMarksOperaciones.GetSelectedRow(0), DataRowView)("Operacion")
 
             Dim operacionBAL As CLS_OperacionBAL = New CLS_OperacionBAL()
 
@@ -496,7 +496,7 @@ Partial Public Class xFEC500210
             End If
 
             If XtraProgressControl1.RowCount > 0 Then
-                Me.Ch.ClearSelection()
+                Me.checkMarksOperaciones.ClearSelection()
             End If
 
             Me.LoadData()

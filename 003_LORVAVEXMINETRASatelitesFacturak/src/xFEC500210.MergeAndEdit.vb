@@ -15,7 +15,7 @@ Imports CFDLib
 Partial Public Class xFEC500210
     Inherits XtraForm
 
-    Private Ea As GridCheckMarksSelection
+    Private checkMarksPedidos As GridCheckMarksSelection
 
 #Region " Funciones "
 
@@ -26,27 +26,27 @@ Partial Public Class xFEC500210
     ''' </summary>
     Private Sub MultiplesCfdi(sender As Object, e As ItemClickEventArgs)
         Try
-            If Ea.SelectedCount = 0 Then
+            If checkMarksPedidos.SelectedCount = 0 Then
                 MessageBox.Show("Seleccione los registros que van agrupar.")
                 Exit Sub
             End If
-            If Ea.SelectedCount = 1 Then
+            If checkMarksPedidos.SelectedCount = 1 Then
                 MessageBox.Show("Seleccione más de un registro para generar un CFDI de tipo Global.")
                 Exit Sub
             End If
             ' Every selected row must share this series, because the merged operation is saved
             ' under a single series.
-            Dim vSerieTemp As String = TryCast(Ea.GetSelectedRow(0), DataRowView)(CLS_OperacionFields.Serie)
-            For i As Integer = 1 To Ea.SelectedCount - 1
-                If vSerieTemp <> TryCast(Ea.GetSelectedRow(i), DataRowView)(CLS_OperacionFields.Serie) Then
+            Dim vSerieTemp As String = TryCast(checkMarksPedidos.GetSelectedRow(0), DataRowView)(CLS_OperacionFields.Serie)
+            For i As Integer = 1 To checkMarksPedidos.SelectedCount - 1
+                If vSerieTemp <> TryCast(checkMarksPedidos.GetSelectedRow(i), DataRowView)(CLS_OperacionFields.Serie) Then
                     MessageBox.Show("Todos los registros deben de ser de la misma serie.")
                     Exit Sub
                 End If
             Next
-            For i As Integer = 0 To Ea.SelectedCount - 1
+            For i As Integer = 0 To checkMarksPedidos.SelectedCount - 1
                 ' Compares the first five characters in upper case. Order numbers starting with
                 ' "FACTU" are rejected, so only orders that are not yet invoices are merged.
-                Select Case Mid(TryCast(Ea.GetSelectedRow(i), DataRowView)(CLS_OperacionFields.NumeroOrden).ToString(), 1, 5).ToUpper
+                Select Case Mid(TryCast(checkMarksPedidos.GetSelectedRow(i), DataRowView)(CLS_OperacionFields.NumeroOrden).ToString(), 1, 5).ToUpper
                     Case "FACTU"
                         MessageBox.Show("Los registros deben de ser órdenes de venta.")
                         Exit Sub
@@ -55,7 +55,7 @@ Partial Public Class xFEC500210
             pbProgreso.Visible = True
             pbProgreso.BringToFront()
             pbProgreso.Reset()
-            pbProgreso.MaxValue = Ea.SelectedCount
+            pbProgreso.MaxValue = checkMarksPedidos.SelectedCount
             ' The loop runs on the UI thread, so DoEvents is what lets the progress bar repaint
             ' between orders.
             Application.DoEvents()
@@ -65,11 +65,11 @@ Partial Public Class xFEC500210
             Dim vBook As New LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer.CLS_Book
             Dim vSurcursalInfo As New CLS_SurcursalInfo
             vSurcursalInfo = New CLS_SucursalDAO With {.ConnectionString = SystemConnectionString}.GetSucursal(1)
-            For iCount As Integer = 0 To Ea.SelectedCount - 1
-                Dim vOperationId As Integer = TryCast(Ea.GetSelectedRow(iCount), DataRowView)(CLS_OperacionFields.OperacionId)
+            For iCount As Integer = 0 To checkMarksPedidos.SelectedCount - 1
+                Dim vOperationId As Integer = TryCast(checkMarksPedidos.GetSelectedRow(iCount), DataRowView)(CLS_OperacionFields.OperacionId)
                 ' Every selected row has the same series, so after the loop this still holds the
                 ' series used for the final save.
-                vSerieTemp = TryCast(Ea.GetSelectedRow(iCount), DataRowView)(CLS_OperacionFields.Serie)
+                vSerieTemp = TryCast(checkMarksPedidos.GetSelectedRow(iCount), DataRowView)(CLS_OperacionFields.Serie)
                 Dim vOperacionBAL As New BusinessLayer.CLS_OperacionBAL
                 Dim vOperacionInfo As CLS_OperacionInfo
                 Dim vSerieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(vSerieTemp)
@@ -160,7 +160,7 @@ Partial Public Class xFEC500210
             Next
             ' The selection is cleared only when the grid still has rows.
             If VDGVDatos.RowCount > 0 Then
-                Ea.ClearSelection()
+                checkMarksPedidos.ClearSelection()
             End If
             Call VDGVDatos_FocusedRowChanged()
             pbProgreso.Visible = False
@@ -173,13 +173,13 @@ Partial Public Class xFEC500210
     Private Sub CustomerPayment()
         Try
             ' Exactly one order must be selected before the payment form opens.
-            If Ea.SelectedCount > 0 Then
-                If Ea.SelectedCount > 1 Then
+            If checkMarksPedidos.SelectedCount > 0 Then
+                If checkMarksPedidos.SelectedCount > 1 Then
                     MessageBox.Show("La selección de registros no es valida para esta operación. Solo debe de seleccionar un pedido para facturar a la vez.")
                     Exit Sub
                 End If
-                Dim vOperationId As Integer = TryCast(Ea.GetSelectedRow(0), DataRowView)(CLS_OperacionFields.OperacionId)
-                Dim vSerie As String = TryCast(Ea.GetSelectedRow(0), DataRowView)(CLS_OperacionFields.Serie)
+                Dim vOperationId As Integer = TryCast(checkMarksPedidos.GetSelectedRow(0), DataRowView)(CLS_OperacionFields.OperacionId)
+                Dim vSerie As String = TryCast(checkMarksPedidos.GetSelectedRow(0), DataRowView)(CLS_OperacionFields.Serie)
                 Dim vSerieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(vSerie)
                 Dim vOperacionBAL As New CLS_OperacionBAL
                 Dim vOperacionInfo As CLS_OperacionInfo = vOperacionBAL.GetOperacion(vSerieInfo, vOperationId)
@@ -188,14 +188,14 @@ Partial Public Class xFEC500210
                     ' vFEC is declared as Object, so OperacionInfo and ShowDialog are bound at run
                     ' time against whichever form the CFD version picks.
                     Dim vFEC As Object
-                    If Ka.CFDVersion <> CLS_GeneralConfigInfo.eCFDVersion.v33 Then
+                    If GeneralConfig.CFDVersion <> CLS_GeneralConfigInfo.eCFDVersion.v33 Then
                         vFEC = New xFEC500211
                     Else
                         vFEC = New xFEC500211_33
                     End If
                     vFEC.OperacionInfo = vOperacionInfo
                     vFEC.ShowDialog()
-                    Ea.ClearSelection()
+                    checkMarksPedidos.ClearSelection()
                     Call VDGVDatos_FocusedRowChanged()
                 Else
                     MessageBox.Show("No se detecto ninguna serie y/o talonario para el comprobante seleccionado.")
@@ -211,7 +211,7 @@ Partial Public Class xFEC500210
 
 #End Region
 
-    Private Oa As String
+    Private CamposOperacion As String
     Private Sub LoadFieldOperation()
         Try
             Dim vGeneralConfig As CLS_GeneralConfigInfo = New CLS_GeneralConfigBAL().LoadGeneralConfiguracion
@@ -225,9 +225,9 @@ Partial Public Class xFEC500210
                 Dim vColumn As New GridColumn
                 Dim vDetailField As String() = vArrayFields(vCount).Split(CChar("&"))
                 ' Only part 0 of each entry is appended, because the format has no {1}. For
-                ' example, "X&Importe|Y&Costo" builds Oa = "X|Y". Oa is never reset, so calling
+                ' example, "X&Importe|Y&Costo" builds CamposOperacion = "X|Y". CamposOperacion is never reset, so calling
                 ' this again appends the same entries a second time.
-                Oa &= String.Format("{0}{1}", IIf(Oa = String.Empty, String.Empty, "|"), vDetailField(0), vDetailField(1))
+                CamposOperacion &= String.Format("{0}{1}", IIf(CamposOperacion = String.Empty, String.Empty, "|"), vDetailField(0), vDetailField(1))
                 ' The part after "&" becomes both the bound field name and the caption. An entry
                 ' without "&" throws, the empty catch swallows it, and the remaining entries are
                 ' skipped while columns already added stay.
@@ -247,20 +247,20 @@ Partial Public Class xFEC500210
 #Region " EbookSat "
     Private Sub GeneracionComprobanteTraslado()
         Try
-            If Ea.SelectedCount = 0 Then
+            If checkMarksPedidos.SelectedCount = 0 Then
                 MessageBox.Show("Seleccione el registro que desea facturar.", "Minetra", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
             ' With more than one order selected, the selection is cleared and the user must start
             ' again.
-            If Ea.SelectedCount > 1 Then
+            If checkMarksPedidos.SelectedCount > 1 Then
                 MessageBox.Show(String.Format("La selección de registros no es valida para esta operación.{0}Solo debe de seleccionar un pedido para facturar a la vez.", ControlChars.NewLine), "Minetra", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Ea.ClearSelection()
+                checkMarksPedidos.ClearSelection()
                 Exit Sub
             End If
-            If Ea.SelectedCount > 0 Then
-                Dim vOperationId As Integer = TryCast(Ea.GetSelectedRow(0), DataRowView)(CLS_OperacionFields.OperacionId)
-                Dim vSerie As String = TryCast(Ea.GetSelectedRow(0), DataRowView)(CLS_OperacionFields.Serie)
+            If checkMarksPedidos.SelectedCount > 0 Then
+                Dim vOperationId As Integer = TryCast(checkMarksPedidos.GetSelectedRow(0), DataRowView)(CLS_OperacionFields.OperacionId)
+                Dim vSerie As String = TryCast(checkMarksPedidos.GetSelectedRow(0), DataRowView)(CLS_OperacionFields.Serie)
                 Dim vSerieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(vSerie)
                 Dim vOperacionBAL As New CLS_OperacionBAL
                 Dim vOperacionInfo As CLS_OperacionInfo
@@ -286,7 +286,7 @@ Partial Public Class xFEC500210
                         vEBOOK.OnlyOneDocument = True
                         vEBOOK.ShowDialog()
                     End If
-                    Ea.ClearSelection()
+                    checkMarksPedidos.ClearSelection()
                     Call VDGVDatos_FocusedRowChanged()
                 End If
             End If
@@ -295,24 +295,24 @@ Partial Public Class xFEC500210
         End Try
     End Sub
 
-    Private Ka As CLS_GeneralConfigInfo
+    Private GeneralConfig As CLS_GeneralConfigInfo
 
     Private Sub EventoMenuCxC(ByVal sender As Object, ByVal e As ItemClickEventArgs)
         Try
-            If Ea.SelectedCount = 0 Then
+            If checkMarksPedidos.SelectedCount = 0 Then
                 MessageBox.Show("Necesita seleccionar el comprobante a vincular", "Minetra", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
-            If Ea.SelectedCount > 1 Then
+            If checkMarksPedidos.SelectedCount > 1 Then
                 MessageBox.Show(String.Format("La selección de registros no es válida para esta operación.{0}Solo debe de seleccionar un pedido para realizar la vinculación.", ControlChars.NewLine), "Minetra", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Ea.ClearSelection()
+                checkMarksPedidos.ClearSelection()
                 Exit Sub
             End If
-            If Ea.SelectedCount > 0 Then
+            If checkMarksPedidos.SelectedCount > 0 Then
                 ' The id is read as a Double. It is converted to Integer for GetOperacion, but the
                 ' form receives the Double value.
-                Dim vOperationId As Double = TryCast(Ea.GetSelectedRow(0), DataRowView)(CLS_OperacionFields.OperacionId)
-                Dim vSerie As String = TryCast(Ea.GetSelectedRow(0), DataRowView)(CLS_OperacionFields.Serie)
+                Dim vOperationId As Double = TryCast(checkMarksPedidos.GetSelectedRow(0), DataRowView)(CLS_OperacionFields.OperacionId)
+                Dim vSerie As String = TryCast(checkMarksPedidos.GetSelectedRow(0), DataRowView)(CLS_OperacionFields.Serie)
                 Dim vSerieInfo As CLS_SerieInfo = New CLS_SerieBAL().GetSeriesBySerie(vSerie)
                 Dim vOperacionBAL As New CLS_OperacionBAL
                 Dim vOperacionInfo As CLS_OperacionInfo = vOperacionBAL.GetOperacion(vSerieInfo, CInt(vOperationId))
@@ -331,7 +331,7 @@ Partial Public Class xFEC500210
                     vGestinOperacion.SerieInfo = vSerieInfo
                     vGestinOperacion.OperationId = vOperationId
                     vGestinOperacion.ShowDialog()
-                    Ea.ClearSelection()
+                    checkMarksPedidos.ClearSelection()
                     Call VDGVDatos_FocusedRowChanged()
                 End If
             End If
