@@ -384,14 +384,14 @@ Partial Public Class xFEC500213
     Private Function GetCSVFileData(ByVal FullCSVFileName) As DataTable
         Dim resultDatatable As DataTable = Nothing
         Try
-            Dim tw As StreamReader = Nothing
+            Dim sr As StreamReader = Nothing
             Dim s As String
             Try
             ' The first line is read only to size the table. It is read again as data on the
             ' second pass.
-            tw = File.OpenText(FullCSVFileName)
+            sr = File.OpenText(FullCSVFileName)
             s = ""
-            s = tw.ReadLine
+            s = sr.ReadLine
             Dim VecStr() As String = s.Split(",")
             Dim dt As New DataTable
             Dim c As Integer = 0
@@ -402,13 +402,13 @@ Partial Public Class xFEC500213
                 dc.Caption = "Column" & c
                 dt.Columns.Add(dc)
             Next
-            tw.Close()
+            sr.Close()
 
-            tw = File.OpenText(FullCSVFileName)
+            sr = File.OpenText(FullCSVFileName)
 
-            While Not tw.EndOfStream
+            While Not sr.EndOfStream
                 s = ""
-                s = tw.ReadLine
+                s = sr.ReadLine
                 ' The split is on a plain comma, so a quoted field that contains commas is broken
                 ' across columns.
                 VecStr = s.Split(",")
@@ -418,10 +418,10 @@ Partial Public Class xFEC500213
                 Next
                 dt.Rows.Add(dr)
             End While
-            tw.Close()
+            sr.Close()
             resultDatatable = dt
             Finally
-                If tw IsNot Nothing Then tw.Close()
+                If sr IsNot Nothing Then sr.Close()
             End Try
         Catch ex As Exception
             ' After the message, the function returns Nothing. An empty file also ends here,

@@ -20,34 +20,34 @@ Partial Public Class xFEC500213
 
 #Region "Atributos"
     Private L As DevExpress.XtraGrid.Columns.GridColumn
-    Private xa As GridCheckMarksSelection
-    Private ya As DataTable
-    Private za As CLS_PERMISOS
+    Private TempGridCheckMarksSelection As GridCheckMarksSelection
+    Private dtOperationTable As DataTable
+    Private FacturakPermissions As CLS_PERMISOS
 #End Region
 
 #Region "Metodos"
 
     Private Sub cancelarPrefacturasSeleccionadas(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
         Try
-            Dim bc = New CLS_OperacionBAL
+            Dim OperacionBAL = New CLS_OperacionBAL
             Dim ds = New CLS_OperacionInfo
-            Dim bl = New BAL.CLS_SerieBAL
+            Dim SerieBAL = New BAL.CLS_SerieBAL
 
             If MessageBox.Show(My.Resources.ERR_Datos_FacturakWindows.SI_Eliminar_Prefacturas_Seleccionadas, My.Resources.FRM_Titulos_FacturakWindows.eFacturakWinForms, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                 ' Each selected row is deleted on its own. If an exception stops the loop, the
                 ' rows already handled stay deleted, and the selection and grid are not refreshed,
                 ' because the Catch skips both steps.
-                For h = 0 To xa.SelectedCount - 1
-                    Dim folio = CInt(TryCast(xa.GetSelectedRow(h), DataRowView).Item("Folio"))
-                    Dim serie = CStr(TryCast(xa.GetSelectedRow(h), DataRowView).Item("Serie"))
+                For h = 0 To TempGridCheckMarksSelection.SelectedCount - 1
+                    Dim folio = CInt(TryCast(TempGridCheckMarksSelection.GetSelectedRow(h), DataRowView).Item("Folio"))
+                    Dim serie = CStr(TryCast(TempGridCheckMarksSelection.GetSelectedRow(h), DataRowView).Item("Serie"))
 
-                    Dim serieinfo As CLS_SerieInfo = bl.GetSeriesBySerie(serie)
+                    Dim serieinfo As CLS_SerieInfo = SerieBAL.GetSeriesBySerie(serie)
                     Dim cancinfo As CLS_OperacionInfo = New CLS_OperacionInfo
                     ' The operation must be read before the Delete on the next line, because its
                     ' ExtraNumerico9 is used further down to find the origin book, and that value
                     ' is not available once the record is gone.
-                    cancinfo = bc.GetOperacion(serieinfo, folio)
-                    bc.Delete(serieinfo.BookId, folio)
+                    cancinfo = OperacionBAL.GetOperacion(serieinfo, folio)
+                    OperacionBAL.Delete(serieinfo.BookId, folio)
 
                     Dim book As New CoreFoundation.eBOOK.BusinessLayer.CLS_Book
                     Dim iBook As CLS_BookInfo = New CLS_BookInfo
@@ -107,7 +107,7 @@ Partial Public Class xFEC500213
                 Next
 
                 ' Se limpia el Grid de Selecccion
-                xa.ClearSelection()
+                TempGridCheckMarksSelection.ClearSelection()
 
                 ' Se refresca la información de las pre-facturas
                 InicializarControlPrefactura()
@@ -125,7 +125,7 @@ Partial Public Class xFEC500213
             Dim countP = 0
             Dim DirectorioEntrada As String
 
-            DirectorioEntrada = Ea.DirectorioDeEntrada
+            DirectorioEntrada = HamptomOnQConfigInfo.DirectorioDeEntrada
 
             ' InputDirectory receives the configured value before mod_path_ and Trim are applied,
             ' not the adjusted path that is checked below.
@@ -165,13 +165,13 @@ Partial Public Class xFEC500213
                                 ' TipoInterfaz is the same for every file. Any value other than 0,
                                 ' 1 or 2 therefore stops at the first file, and the count shown
                                 ' afterwards is 0.
-                                If Ea.TipoInterfaz = 0 Then
+                                If HamptomOnQConfigInfo.TipoInterfaz = 0 Then
                                     objBALxls.GetDataXLS(FileObj)
 
-                                ElseIf Ea.TipoInterfaz = 1 Then
+                                ElseIf HamptomOnQConfigInfo.TipoInterfaz = 1 Then
                                     objBALxls.GetDataXLSTampico(FileObj)
 
-                                ElseIf Ea.TipoInterfaz = 2 Then
+                                ElseIf HamptomOnQConfigInfo.TipoInterfaz = 2 Then
                                     objBALxls.GetDataXLSGarberex(FileObj)
 
                                 Else
@@ -198,7 +198,7 @@ Partial Public Class xFEC500213
 
             ' The count is the number of files processed, not the number of pre-invoices created.
             MessageBox.Show("Se cargaron " & CStr(countP))
-            Me.xa.ClearSelection()
+            Me.TempGridCheckMarksSelection.ClearSelection()
 
             'realizamos el cargo de las pre-facturas para que aparezcan en la gridview
             InicializarControlPrefactura()
@@ -216,16 +216,16 @@ Partial Public Class xFEC500213
     Private Sub recibirFacturasInterfases(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
         Try
 
-            If Me.Da IsNot Nothing Then
-                ' With ImportProcessPrefacturas = 2, Ea is replaced by a freshly loaded
-                ' configuration. TipoInterfaz 4 sends the import through ats and skips the
-                ' Navision import below. The reloaded Ea is also the one refreshPrefacturas later
+            If Me.GeneralConfig IsNot Nothing Then
+                ' With ImportProcessPrefacturas = 2, HamptomOnQConfigInfo is replaced by a freshly loaded
+                ' configuration. TipoInterfaz 4 sends the import through ImportXMLOnQ and skips the
+                ' Navision import below. The reloaded HamptomOnQConfigInfo is also the one refreshPrefacturas later
                 ' filters by.
-                If Da.ImportProcessPrefacturas = 2 Then
+                If GeneralConfig.ImportProcessPrefacturas = 2 Then
                     Dim balGalbedex = New BAL_INT.CLS_GalbedexOnQBAL
-                    Ea = balGalbedex.LoadGeneralConfiguracion()
-                    If Ea.TipoInterfaz = 4 Then
-                        ats()
+                    HamptomOnQConfigInfo = balGalbedex.LoadGeneralConfiguracion()
+                    If HamptomOnQConfigInfo.TipoInterfaz = 4 Then
+                        ImportXMLOnQ()
                         Return
                     End If
                 End If
@@ -283,7 +283,7 @@ Partial Public Class xFEC500213
             MessageBox.Show(String.Format(My.Resources.ERR_Datos_FacturakWindows.RECEPcionIMG, countP))
             ' The selection is cleared only when the grid has rows.
             If Me.gvPrefacturas.RowCount > 0 Then
-                Me.xa.ClearSelection()
+                Me.TempGridCheckMarksSelection.ClearSelection()
             End If
             InicializarControlPrefactura()
 
@@ -306,17 +306,17 @@ Partial Public Class xFEC500213
     Private Sub PermisosUsuario()
         Try
             Dim bal = New BAL.CLS_PermissionBAL
-            Me.za = bal.GetUserPermissionsOverFacturak
+            Me.FacturakPermissions = bal.GetUserPermissionsOverFacturak
 
-            If Me.za IsNot Nothing Then
+            If Me.FacturakPermissions IsNot Nothing Then
                 ' The position in the permission list decides which button it controls: 0 cancel,
                 ' 1 Galbedex, 2 interfaces, 3 XML/ZIP, 4 close. If no permissions are returned,
                 ' the buttons keep their design-time state.
-                Me.bbiCancelarPrefacturas.Enabled = Me.za(0)
-                Me.bbiRecibirGalbedex.Enabled = Me.za(1)
-                Me.bbiRecibirInterfaces.Enabled = Me.za(2)
-                Me.bbiLeerXmlZip.Enabled = Me.za(3)
-                Me.bbiCerrar.Enabled = Me.za(4)
+                Me.bbiCancelarPrefacturas.Enabled = Me.FacturakPermissions(0)
+                Me.bbiRecibirGalbedex.Enabled = Me.FacturakPermissions(1)
+                Me.bbiRecibirInterfaces.Enabled = Me.FacturakPermissions(2)
+                Me.bbiLeerXmlZip.Enabled = Me.FacturakPermissions(3)
+                Me.bbiCerrar.Enabled = Me.FacturakPermissions(4)
             End If
         Catch ex As Exception
             MessageBox.Show(String.Format(My.Resources.ERR_Datos_FacturakWindows.ERR_ValidarPermisosCurPF, ex.Message))
@@ -343,30 +343,30 @@ Partial Public Class xFEC500213
             Dim series = New BAL.CLS_SerieBAL().GetSeries()
             For Each serie_loopVariable As CLS_SerieInfo In series
                 Dim s = serie_loopVariable
-                Dim ss As CLS_SerieInfo = New BAL.CLS_SerieBAL().GetSerie(s.Id)
+                Dim SerieInfo As CLS_SerieInfo = New BAL.CLS_SerieBAL().GetSerie(s.Id)
                 ' The warning threshold is the last folio minus 10%, rounded by CInt. With
                 ' LastFolio = 1000 the threshold is 900. The message appears only when NextFolio
                 ' is exactly 901 and reports 100 folios left. Any other NextFolio shows nothing.
-                Dim LastFolio As Integer = CInt(ss.LastFolio - (ss.LastFolio * 0.1))
-                If LastFolio = (ss.NextFolio - 1) Then
-                    MessageBox.Show(String.Format(My.Resources.INFO_Datos_FacturakWindows.Network_low + ss.Serie.ToString.Trim + ". Dispone de {0} Folios para Facturar con esta Serie.", ss.LastFolio - LastFolio), My.Resources.INFO_Datos_FacturakWindows.FolioSerieBajo, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Dim LastFolio As Integer = CInt(SerieInfo.LastFolio - (SerieInfo.LastFolio * 0.1))
+                If LastFolio = (SerieInfo.NextFolio - 1) Then
+                    MessageBox.Show(String.Format(My.Resources.INFO_Datos_FacturakWindows.Network_low + SerieInfo.Serie.ToString.Trim + ". Dispone de {0} Folios para Facturar con esta Serie.", SerieInfo.LastFolio - LastFolio), My.Resources.INFO_Datos_FacturakWindows.FolioSerieBajo, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             Next
 
             Dim bal = New CLS_OperacionBAL
-            If Me.Fa Then
-                ' When Fa is set, only the per-user pending list is loaded. Otherwise Ha is passed
+            If Me.PreFacturasPorUsuario Then
+                ' When PreFacturasPorUsuario is set, only the per-user pending list is loaded. Otherwise Campos is passed
                 ' as the filter.
-                Me.ya = bal.GetOperacionesPendientesTablePorUsuario()
+                Me.dtOperationTable = bal.GetOperacionesPendientesTablePorUsuario()
             Else
-                Me.ya = bal.GetOperacionesPendientesTable(Me.Ha, Nothing)
+                Me.dtOperationTable = bal.GetOperacionesPendientesTable(Me.Campos, Nothing)
             End If
 
             refreshPrefacturas()
 
-            ' Aa is reloaded from the eMAILS header table on every refresh.
+            ' dtEmails is reloaded from the eMAILS header table on every refresh.
             Dim INF00 As New CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("eMAILS")
-            Me.Aa = INF00.HeaderTable
+            Me.dtEmails = INF00.HeaderTable
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -379,9 +379,9 @@ Partial Public Class xFEC500213
             ' repaint in between.
             gcPrefacturas.DataSource = Nothing
             Application.DoEvents()
-            Dim dv As New DataView(Me.ya)
+            Dim dv As New DataView(Me.dtOperationTable)
             'Filtramos la lista de pre facturas para el tipo de FOLIo que se requiere, ES IMPORTANTE que pueda validar que es de MOPVIMIENTO DE CFD
-            dv.RowFilter = String.Format("Serie = '{0}'", Ea.SerieBoletos)
+            dv.RowFilter = String.Format("Serie = '{0}'", HamptomOnQConfigInfo.SerieBoletos)
             gcPrefacturas.DataSource = dv
             Application.DoEvents()
         Catch ex As Exception
@@ -429,12 +429,12 @@ Partial Public Class xFEC500213
     ''' an import attempt, even when no files were found. Exceptions are not caught here, so they
     ''' reach the Catch in recibirFacturasInterfases.
     ''' </summary>
-    Private Function ats() As Boolean
-        ats = False
+    Private Function ImportXMLOnQ() As Boolean
+        ImportXMLOnQ = False
         Dim Dirxml As String
         Dim countP = 0
 
-        Dirxml = Ea.DirectorioDeEntrada
+        Dirxml = HamptomOnQConfigInfo.DirectorioDeEntrada
 
 
         gSystemConfig.InputDirectory = Dirxml
@@ -472,7 +472,7 @@ Partial Public Class xFEC500213
             For Each lsrchx As String In filesInDirectory
                 Dim FileObj As New System.IO.FileInfo(lsrchx)
                 Dim BAL = New BAL_INT.CLS_GalbedexOnQBAL
-                BAL.ImportXML(FileObj, Ea)
+                BAL.ImportXML(FileObj, HamptomOnQConfigInfo)
 
                 countP += 1
 
@@ -482,7 +482,7 @@ Partial Public Class xFEC500213
 
         MessageBox.Show(String.Format(My.Resources.ERR_Datos_FacturakWindows.RECEPcionIMG, countP))
         If Me.gvPrefacturas.RowCount > 0 Then
-            Me.xa.ClearSelection()
+            Me.TempGridCheckMarksSelection.ClearSelection()
         End If
         InicializarControlPrefactura()
 
