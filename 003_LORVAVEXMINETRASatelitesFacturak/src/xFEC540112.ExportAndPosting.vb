@@ -141,7 +141,7 @@ Partial Public Class xFEC540112
                 ' oCheckMarks.GetSelectedRow(i) below; reordering either side sends the grid email to
                 ' the wrong receiver.
                 Dim xListOperaciones As List(Of CLS_OperacionInfo) = Me.GetOperaciones()
-                Dim d As CLS_OperacionInfo = Nothing
+                Dim xOperacionPago As CLS_OperacionInfo = Nothing
                 Dim xClientBAL As New CoreFoundation.eBOOK.BusinessLayer.DefaultBooks.Client
                 ' Every operation is validated before any voucher is generated; the first
                 ' failure throws and nothing is produced for any row.
@@ -185,17 +185,17 @@ Partial Public Class xFEC540112
                     ' Unknown payment types fall back to the same call as eVALRIZA.
                     Select Case gGeneralConfig.TipoPagoClientes
                         Case CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eTipoClientePago.eVALRIZA
-                            xIsOK = xReciboPagoInfo.GenerarPago(xListOperaciones, d, False, Nothing, gGeneralConfig.SeEnviaAlGenerar, String.Empty)
+                            xIsOK = xReciboPagoInfo.GenerarPago(xListOperaciones, xOperacionPago, False, Nothing, gGeneralConfig.SeEnviaAlGenerar, String.Empty)
 
                         Case CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eTipoClientePago.eOASIS
-                            xIsOK = xReciboPagoInfo.GenerarPagoOASIS(xListOperaciones, d, False, Nothing)
+                            xIsOK = xReciboPagoInfo.GenerarPagoOASIS(xListOperaciones, xOperacionPago, False, Nothing)
 
                         Case CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eTipoClientePago.eGENERIC
-                            xIsOK = xReciboPagoInfo.GenerarPagoHotelGenerico(xListOperaciones, d, False, Nothing, False)
+                            xIsOK = xReciboPagoInfo.GenerarPagoHotelGenerico(xListOperaciones, xOperacionPago, False, Nothing, False)
 
                         Case Else
 
-                            xIsOK = xReciboPagoInfo.GenerarPago(xListOperaciones, d, False, Nothing, gGeneralConfig.SeEnviaAlGenerar, String.Empty)
+                            xIsOK = xReciboPagoInfo.GenerarPago(xListOperaciones, xOperacionPago, False, Nothing, gGeneralConfig.SeEnviaAlGenerar, String.Empty)
 
                     End Select
 
@@ -209,14 +209,14 @@ Partial Public Class xFEC540112
                         If Me.MainSplashScreenManager.IsSplashFormVisible Then
                             Me.MainSplashScreenManager.CloseWaitForm()
                         End If
-                        Dim s1 As String = String.Empty
+                        Dim xFolioCxC As String = String.Empty
 
-                        ' The confirmation appears only when d is not Nothing after
+                        ' The confirmation appears only when xOperacionPago is not Nothing after
                         ' generation; it starts as Nothing above.
-                        If d IsNot Nothing Then
+                        If xOperacionPago IsNot Nothing Then
 
-                            s1 = $"{d.FolioSerie}|{d.FolioNumber}"
-                            MessageBox.Show($"La poliza '{d.cxcFolioPoliza}' con folio CxC: " & s1 & " se generó existosamente.", $"Aviso sobre Generación de Pólizas", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            xFolioCxC = $"{xOperacionPago.FolioSerie}|{xOperacionPago.FolioNumber}"
+                            MessageBox.Show($"La poliza '{xOperacionPago.cxcFolioPoliza}' con folio CxC: " & xFolioCxC & " se generó existosamente.", $"Aviso sobre Generación de Pólizas", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                         End If
 

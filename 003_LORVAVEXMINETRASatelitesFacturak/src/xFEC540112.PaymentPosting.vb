@@ -223,7 +223,7 @@ Partial Public Class xFEC540112
             If bEnableEvents Then
 
                 bEnableEvents = False
-                Dim c As Integer = 1
+                Dim Contador As Integer = 1
                 If Me.GridView_Masters.RowCount > 0 Then
                     If MessageBox.Show("¿Desea Continuar con el proceso?",
                         "eFacturas",
@@ -254,17 +254,17 @@ Partial Public Class xFEC540112
                         'Cargar Reglas Contable
                         Dim Rules = (New InternalBooks.CLS_AccountingSystemBAL With {.ConnectionString = systemConnString}).GetEntityObjects("ExecMoneyCash")
 
-                        Dim pe As New CLS_ContabilizaBAL With {.ConnectionString = systemConnString}
+                        Dim ContabilizaBAL As New CLS_ContabilizaBAL With {.ConnectionString = systemConnString}
                         Dim FolioPoliza = 190000000
                         Dim pe_writer As New List(Of CLS_PolizaInfo)
                         ' Entries from every row build up in pe_writer. Posting problems are
                         ' gathered in _BookDataset.HeaderTable, which feeds the Excel report.
                         For Each row As DataRow In dt.Rows
 
-                            Me.SplashScreenManager1.SetWaitFormDescription(String.Format("Contabilizando Facturas: ({0}/{1})...", c, dt.Rows.Count))
-                            pe_writer.AddRange(pe.ContabilizaPFCxC_ALDEVIAPOLIZA_AUX(Me._BookDataset, Now, FolioPoliza, row, ProgramMessage, False, True))
+                            Me.SplashScreenManager1.SetWaitFormDescription(String.Format("Contabilizando Facturas: ({0}/{1})...", Contador, dt.Rows.Count))
+                            pe_writer.AddRange(ContabilizaBAL.ContabilizaPFCxC_ALDEVIAPOLIZA_AUX(Me._BookDataset, Now, FolioPoliza, row, ProgramMessage, False, True))
 
-                            c += 1
+                            Contador += 1
                         Next
 
                         Me.SplashScreenManager1.SetWaitFormDescription("Generando reporte...")
