@@ -41,8 +41,7 @@ Partial Public Class xFEC790010
         xCtlAddCertificados1.LoadCertificates() : xFolios1.InitData()
         ' Primera ejecucion
         If xCtlAddCertificados1.dt.Rows.Count <= 0 Then
-            ' On first run the certificate page is shown. Pa makes SaveSymbolicalCertificates
-            ' store the certificates.
+            ' On first run the certificate page is shown.
             Me.xWizardPage_06_Importar.Visible = False
             Me.WpSymbolics.Visible = True
             Pa = True
@@ -94,8 +93,8 @@ Partial Public Class xFEC790010
         BookHeaderXtraUserControl_01.Save()
         Dim sucAddMaster As New CLS_SucursalBAL
         Dim bookId As Integer = New CLS_Book().GetId(Global.p.a(-2138126577))
-        Dim seq As Integer = sucAddMaster.GetDocumentNumber()
-        Dim dataSet As New CLS_BookDataset(bookId, String.Format(Global.p.a(-2138058389), seq))
+        Dim documentNumber As Integer = sucAddMaster.GetDocumentNumber()
+        Dim dataSet As New CLS_BookDataset(bookId, String.Format(Global.p.a(-2138058389), documentNumber))
         Dim row As DataRow
         ' The header record is created only when this book has none, so finishing the wizard again
         ' does not add a duplicate.

@@ -78,7 +78,7 @@ Partial Public Class xFEC790010
                     ' The configuration is read first, then the issuer's header, the first-run
                     ' checks and the captions.
                     InitConfiguration()
-                    b()
+                    LoadBookHeader()
                     ValidarDatosDeEjecucion()
                     Complete()
                 Catch ex As System.Exception
@@ -283,7 +283,7 @@ Partial Public Class xFEC790010
             Me.Cursor = Cursors.WaitCursor
             Try
                 If e.Direction = DevExpress.XtraWizard.Direction.Forward Then
-                    ' h() runs before the visibility changes. If it throws, page 3 stays
+                    ' SaveCFDIGeneral runs before the visibility changes. If it throws, page 3 stays
                     ' hidden, Pa keeps its value and the page does not validate.
                     SaveCFDIGeneral()
                     Me.WpGeneralConfig.Visible = False
@@ -371,7 +371,7 @@ Partial Public Class xFEC790010
     ''' <summary>
     ''' Método creado para programar los datos de control del CFD o CFDi
     ''' </summary>
-    Private Sub b()
+    Private Sub LoadBookHeader()
         Dim objCompaniaBaL As CLS_CompaniaBAL
 
         Dim intBookId As Integer
