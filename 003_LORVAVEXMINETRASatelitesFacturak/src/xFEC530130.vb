@@ -28,7 +28,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' </summary>
 Public Class xFEC530130
     Inherits eBookGeneralRibbonForm
-    Private u As LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection
+    Private RequestCheckMarks As LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection
 
 
     Public Sub New()
@@ -55,7 +55,7 @@ Public Class xFEC530130
                     Me.LoadEvent()
                     ' The check-mark selection is attached to the grid view once, and every
                     ' selection loop in this form reads from it.
-                    Me.u = New LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection(Me.GridViewRequest)
+                    Me.RequestCheckMarks = New LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection(Me.GridViewRequest)
                 Catch ex As Exception
                     MessageBox.Show(String.Format("Error al cargar el formulario: {0}", ex.Message))
                 Finally
@@ -91,15 +91,15 @@ Public Class xFEC530130
                 ' Each selected row downloads its layout by Id_RequestTemplate and passes
                 ' Date_DSC as the attachment id. Regimen 1 is saved as "CFDI" and 2 as "FE05".
                 ' For any other Regimen the layout is still downloaded but not saved.
-                For x As Integer = 0 To Me.u.SelectedCount - 1
-                    Dim ID_RequestTemplate = Me.u.GetSelectedRow(x)("Id_RequestTemplate")
-                    Layout = DirectCast(svc.GetReportInfo(ID_RequestTemplate), CLS_ReportInfo)
+                For x As Integer = 0 To Me.RequestCheckMarks.SelectedCount - 1
+                    Dim ID_RequestTemplate = Me.RequestCheckMarks.GetSelectedRow(x)("Id_RequestTemplate")
+                    Layout = svc.GetReportInfo(ID_RequestTemplate)
 
-                    Dim ida = Me.u.GetSelectedRow(x)("Date_DSC")
-                    If Me.u.GetSelectedRow(x)("Regimen") = 1 Then
-                        SaveFile(Layout, "CFDI", ida)
-                    ElseIf Me.u.GetSelectedRow(x)("Regimen") = 2 Then
-                        SaveFile(Layout, "FE05", ida)
+                    Dim idAttachment = Me.RequestCheckMarks.GetSelectedRow(x)("Date_DSC")
+                    If Me.RequestCheckMarks.GetSelectedRow(x)("Regimen") = 1 Then
+                        SaveFile(Layout, "CFDI", idAttachment)
+                    ElseIf Me.RequestCheckMarks.GetSelectedRow(x)("Regimen") = 2 Then
+                        SaveFile(Layout, "FE05", idAttachment)
                     End If
 
                 Next
@@ -186,8 +186,8 @@ Public Class xFEC530130
     ''' </summary>
     Private Function isValidSelection() As Boolean
         Try
-            For i As Integer = 0 To Me.u.SelectedCount - 1
-                If Me.u.GetSelectedRow(i)("estatus") = 0 Then
+            For i As Integer = 0 To Me.RequestCheckMarks.SelectedCount - 1
+                If Me.RequestCheckMarks.GetSelectedRow(i)("estatus") = 0 Then
                     MessageBox.Show("No puede Actualizar Información.")
                     Exit Function
                 End If
@@ -229,21 +229,21 @@ Public Class xFEC530130
                         Dim IDSec As Integer = attachInfo.IdSec
                         fileAtttachListBAL.Save(attachInfo)
                         If templateType = "CFDI" Then
-                            Dim tP As New CLS_TipoComprobanteBAL
-                            Dim tc As New CLS_TipoComprobanteInfo
-                            tc = tP.GetTipoComprobante(IDSec)
+                            Dim templateBAL As New CLS_TipoComprobanteBAL
+                            Dim templateInfo As New CLS_TipoComprobanteInfo
+                            templateInfo = templateBAL.GetTipoComprobante(IDSec)
                             ' "CR" is the report type written to the voucher type or print
                             ' template, and the report name is the attached file's name.
-                            tc.ReportType = "CR"
-                            tc.ReportName = attachInfo.FileName
-                            tP.SaveReportLayout(tc, tc.Report)
+                            templateInfo.ReportType = "CR"
+                            templateInfo.ReportName = attachInfo.FileName
+                            templateBAL.SaveReportLayout(templateInfo, templateInfo.Report)
                         ElseIf templateType = "FE05" Then
-                            Dim tP As New CLS_PrintTemplateBAL
-                            Dim tc As New CLS_PrintTemplateInfo
-                            tc = tP.GetPrintTemplate(IDSec)
-                            tc.ReportType = "CR"
-                            tc.ReportName = attachInfo.FileName
-                            tP.SaveReportLayout(tc, tc.Report)
+                            Dim templateBAL As New CLS_PrintTemplateBAL
+                            Dim templateInfo As New CLS_PrintTemplateInfo
+                            templateInfo = templateBAL.GetPrintTemplate(IDSec)
+                            templateInfo.ReportType = "CR"
+                            templateInfo.ReportName = attachInfo.FileName
+                            templateBAL.SaveReportLayout(templateInfo, templateInfo.Report)
                         End If
                         MessageBox.Show("Archivo adjuntado con éxito", "Lorvavex", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         ' After a successful save the form closes with DialogResult OK.

@@ -28,7 +28,7 @@ Public Class xFEC530130Tests
             Screen.Show()
             GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Screen, {EventArgs.Empty})
             Dim Listed = CType(CType(xFoliosTests.Part(Screen, "GridRequest"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
-            Dim Checks = CType(GetType(xFEC530130).GetField("u", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+            Dim Checks = CType(GetType(xFEC530130).GetField("RequestCheckMarks", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
             Dim Tick = Sub(Id As Integer, Ticked As Boolean) Checks.SelectRow(Listed.Rows.IndexOf(Listed.Select("Id_RequestTemplate = " & Id).Single()), Ticked)
             Dim Update = Sub() CType(xFoliosTests.Part(Screen, "ActualizaGrid"), DevExpress.XtraBars.BarItem).PerformClick()
             Tick(Ready(0), True)
