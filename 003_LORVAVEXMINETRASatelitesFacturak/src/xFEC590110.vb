@@ -117,7 +117,7 @@ Partial Public Class xFEC590110
             ' is then validated and written before the selected rows are read.
             checkEditActive.Focus()
 
-            Dim cbvc As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ComprobanteBAL
+            Dim comprobanteBAL As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ComprobanteBAL
 
             Dim documentoRelacionService As New CLS_DocumentoRelacionBAL
             Dim UUIDList As String = String.Empty
@@ -158,7 +158,7 @@ Partial Public Class xFEC590110
                     Dim serieBal As New CLS_SerieBAL
                     Dim serieInfo2 As CLS_SerieInfo = serieBal.GetSeriesBySerie(cboFolio)
                     Dim comprobanteInfo As New CLS_ComprobanteInfo
-                    comprobanteInfo = cbvc.GetComprobanteBySerieFolio(cboFolio, cboookId)
+                    comprobanteInfo = comprobanteBAL.GetComprobanteBySerieFolio(cboFolio, cboookId)
                     Dim documentoRelacionbaL As New CLS_DocumentoRelacionBAL
 
                     Dim drInfo As New CLS_DocumentoRelacionInfo()
@@ -216,36 +216,36 @@ Partial Public Class xFEC590110
             Dim dataRelacion As New CLS_DocumentoRelacionBAL()
 
             'Cargar Documentos Destino Anticipos
-            Dim cbvc As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ComprobanteBAL
+            Dim comprobanteBAL As New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ComprobanteBAL
             Dim cboFilter2 As String = "FolioSeries <> 'EG'"
-            Dim ttt As DataTable = cbvc.GetComprobantesEmitidos33Table(Me.TextEdit1.Text, PROCNASA.GLOBAL.CONFIG.DbSystem, TipoOperacion.Anticipo, cboFilter2)
-            For Each rie As DataRow In ttt.Rows
+            Dim dtAnticipos As DataTable = comprobanteBAL.GetComprobantesEmitidos33Table(Me.TextEdit1.Text, PROCNASA.GLOBAL.CONFIG.DbSystem, TipoOperacion.Anticipo, cboFilter2)
+            For Each row As DataRow In dtAnticipos.Rows
                 ' The status pass runs over this first table. The grid is then built from a
                 ' second, fresh read.
-                Call dataRelacion.CheckEstatusRelacion(rie)
+                Call dataRelacion.CheckEstatusRelacion(row)
             Next
 
 
-            ttt = cbvc.GetComprobantesEmitidos33Table(Me.TextEdit1.Text, PROCNASA.GLOBAL.CONFIG.DbSystem, TipoOperacion.Anticipo, cboFilter2)
+            dtAnticipos = comprobanteBAL.GetComprobantesEmitidos33Table(Me.TextEdit1.Text, PROCNASA.GLOBAL.CONFIG.DbSystem, TipoOperacion.Anticipo, cboFilter2)
 
             ' Columns.Add with only a name creates String columns, so the numbers written
             ' below are stored as text and converted back when summed or compared.
-            ttt.Columns.Add(GridColumn_Cantidadf.FieldName)
-            ttt.Columns.Add(GridColumn_ComprobanteSerieFactura.FieldName)
-            ttt.Columns.Add(GridColumn_OperacionObservaciones4.FieldName)
+            dtAnticipos.Columns.Add(GridColumn_Cantidadf.FieldName)
+            dtAnticipos.Columns.Add(GridColumn_ComprobanteSerieFactura.FieldName)
+            dtAnticipos.Columns.Add(GridColumn_OperacionObservaciones4.FieldName)
 
             Dim sumTotal As Double = 0
 
 
-            For Each rie As DataRow In ttt.Rows
-                Dim dt As DataTable = dataRelacion.GetDocumentoRelacionTableAnticipos(rie.Item("FolioSeries"), rie.Item("OperationId"))
+            For Each row As DataRow In dtAnticipos.Rows
+                Dim dt As DataTable = dataRelacion.GetDocumentoRelacionTableAnticipos(row.Item("FolioSeries"), row.Item("OperationId"))
 
                 If Not dt Is Nothing AndAlso dt.Rows.Count > 0 Then
                     Dim totalCapitalizado As Double = 0
                     For Each dr As DataRow In dt.Rows
                         ' Prefills the amount this operation already applied to the advance.
                         If OperationId = dr.Item("OperationId") Then
-                            rie.Item("A Capitalizar") = dr.Item("A Capitalizar")
+                            row.Item("A Capitalizar") = dr.Item("A Capitalizar")
                         End If
 
 
@@ -256,56 +256,56 @@ Partial Public Class xFEC590110
                                 ' The balance counts only relations with Estatus 1. For
                                 ' example, a Moneda field of 1000 with applied amounts of 300
                                 ' and 200 gives 700, then 500.
-                                rie.Item(GridColumn_Cantidadf.FieldName) = rie.Item(GridColumn_ComprobanteProveedor.FieldName) - totalCapitalizado
+                                row.Item(GridColumn_Cantidadf.FieldName) = row.Item(GridColumn_ComprobanteProveedor.FieldName) - totalCapitalizado
 
                             End If
                         End If
                     Next
                 Else
-                    rie.Item("A Capitalizar") = 0
-                    rie.Item(GridColumn_Cantidadf.FieldName) = rie.Item(GridColumn_ComprobanteProveedor.FieldName)
+                    row.Item("A Capitalizar") = 0
+                    row.Item(GridColumn_Cantidadf.FieldName) = row.Item(GridColumn_ComprobanteProveedor.FieldName)
                 End If
 
-                Dim opInfo As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacionByComprobante(Nothing, rie.Item(CLS_ComprobanteSQL.ComprobanteBookId), rie.Item(CLS_ComprobanteSQL.ComprobanteId))
+                Dim opInfo As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacionByComprobante(Nothing, row.Item(CLS_ComprobanteSQL.ComprobanteBookId), row.Item(CLS_ComprobanteSQL.ComprobanteId))
                 If Not opInfo Is Nothing Then
-                    rie.Item(GridColumn_OperacionObservaciones4.FieldName) = opInfo.Observaciones2
+                    row.Item(GridColumn_OperacionObservaciones4.FieldName) = opInfo.Observaciones2
                 End If
 
 
                 ' No relation with Estatus 1 was found, so the balance is the full amount.
-                If IsDBNull(rie.Item(GridColumn_Cantidadf.FieldName)) Then
-                    rie.Item(GridColumn_Cantidadf.FieldName) = rie.Item(GridColumn_ComprobanteProveedor.FieldName)
+                If IsDBNull(row.Item(GridColumn_Cantidadf.FieldName)) Then
+                    row.Item(GridColumn_Cantidadf.FieldName) = row.Item(GridColumn_ComprobanteProveedor.FieldName)
                 End If
 
                 ' A number is needed here for the sum below and for the CDbl test when rows
                 ' are reselected.
-                If IsDBNull(rie.Item(GridColumn_ComprobanteSerieFactura.FieldName)) Then
-                    rie.Item(GridColumn_ComprobanteSerieFactura.FieldName) = 0
+                If IsDBNull(row.Item(GridColumn_ComprobanteSerieFactura.FieldName)) Then
+                    row.Item(GridColumn_ComprobanteSerieFactura.FieldName) = 0
                 End If
 
 
-                sumTotal += rie.Item(GridColumn_ComprobanteSerieFactura.FieldName)
+                sumTotal += row.Item(GridColumn_ComprobanteSerieFactura.FieldName)
 
             Next
 
 
             ' Bound only after every row is filled, so the grid never shows partial values.
-            Me.GridControl1.DataSource = ttt
+            Me.GridControl1.DataSource = dtAnticipos
 
-            Dim tszz As Integer
+            Dim i As Integer
             Me.gridCheck.SelectAll()
 
             ' Walks backward so that unselecting a row does not shift the positions still to
             ' be visited. Only rows with an amount above zero stay ticked.
-            For tszz = Me.gridCheck.SelectedCount - 1 To 0 Step -1
-                If CDbl(TryCast(Me.gridCheck.GetSelectedRow(tszz), DataRowView).Item(GridColumn_ComprobanteSerieFactura.FieldName)) > 0 Then
-                    Me.gridCheck.SelectRow(tszz, True)
+            For i = Me.gridCheck.SelectedCount - 1 To 0 Step -1
+                If CDbl(TryCast(Me.gridCheck.GetSelectedRow(i), DataRowView).Item(GridColumn_ComprobanteSerieFactura.FieldName)) > 0 Then
+                    Me.gridCheck.SelectRow(i, True)
                 Else
-                    Me.gridCheck.SelectRow(tszz, False)
+                    Me.gridCheck.SelectRow(i, False)
                 End If
 
 
-            Next tszz
+            Next i
 
             ' LabelControl12 is the running total of "A Capitalizar". RowCellClick and
             ' ValidatingEditor adjust it by differences instead of summing again.
