@@ -287,7 +287,6 @@ Public Class xFEC590111
                 If Convert.ToDouble(e.Value) > MontoMaximo Then
                     e.Valid = False
                     e.ErrorText = "No puede asignar una monto mayor a la cantidad a relacionar"
-                    Dim qqq = e.ErrorText
                     Exit Sub
                 Else
                     CheckMarkSelection.SelectRow(GridView1.FocusedRowHandle, True)
