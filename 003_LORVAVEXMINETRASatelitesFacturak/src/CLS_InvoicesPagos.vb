@@ -672,7 +672,7 @@ Public Class CLS_InvoicesPagos
 
                                 Case CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eProcesoDeContabilizar.[Default]
                                     ' A client of 0 and a Nothing table are passed here. The
-                                    ' FechaAlta overload passes the client and br instead.
+                                    ' FechaAlta overload passes the client and dtFacturasAux instead.
                                     FolPol = _PagosBAL.GenerarPolizaPagoMulti(_Pago, True, 0, Nothing, Date.MinValue)
                                 Case CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eProcesoDeContabilizar.ALDEVIA
                                     ' The loop posts one entry per payment, and only the last
@@ -1274,12 +1274,12 @@ Public Class CLS_InvoicesPagos
             Exit Sub
         End If
 
-        ' br is rebuilt here, before the related invoices are added and before the Default
+        ' dtFacturasAux is rebuilt here, before the related invoices are added and before the Default
         ' accounting case passes it to GenerarPolizaPagoMulti. It is a class field, so
         ' creating a new table drops any rows left by an earlier call on the same instance.
         createTableAuxPago()
 
-        ' Unstamped documents stop here. br has already been created at this point, but no
+        ' Unstamped documents stop here. dtFacturasAux has already been created at this point, but no
         ' payment has been loaded yet.
         If String.IsNullOrEmpty(_ComprobanteInfo.UUID) Then
             MessageBox.Show(p.a(-2138049948) & _ComprobanteInfo.FolioSeries & p.a(-2138049932) & _ComprobanteInfo.FolioNumber & p.a(-2138049922), p.a(-2138058607), MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -1290,7 +1290,7 @@ Public Class CLS_InvoicesPagos
         ' in.
         _Pago = _PagosBAL.GetComplementoByNumDocMulti(_ComprobanteInfo.Id, _ComprobanteInfo.ComprobanteBookId)
 
-        ' Only the first payment's related invoices are added to br, in the order that payment
+        ' Only the first payment's related invoices are added to dtFacturasAux, in the order that payment
         ' lists them. Each one is looked up by series and folio before it is added.
         For Each facturas As Complementos.CLS_DoctoRelacionado In _Pago(0).Documentos
             Dim Doc As New CLS_ComprobanteInfo
@@ -1455,9 +1455,9 @@ Public Class CLS_InvoicesPagos
 
                             Case CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eProcesoDeContabilizar.[Default]
                                 ' The Default case posts one entry covering all payments,
-                                ' passing br, the client and the current time. The returned
+                                ' passing dtFacturasAux, the client and the current time. The returned
                                 ' folio is stored as the cancellation folio.
-                                FolPol = _PagosBAL.GenerarPolizaPagoMulti(_Pago, True, ClienteId, br, Date.Now)
+                                FolPol = _PagosBAL.GenerarPolizaPagoMulti(_Pago, True, ClienteId, dtFacturasAux, Date.Now)
                                 _Operacion.cxcFolioPolizaCanc = FolPol
                                 _OpBal.UpdateFolioPolizaCXC(_Operacion, True)
 
@@ -1631,14 +1631,14 @@ Public Class CLS_InvoicesPagos
         Try
 
             ' Each call starts with an empty table with four String columns. If creation
-            ' fails, br keeps its previous value and no message is shown.
-            br = New DataTable(p.a(-2138049894))
+            ' fails, dtFacturasAux keeps its previous value and no message is shown.
+            dtFacturasAux = New DataTable(p.a(-2138049894))
 
             ' The column order here must match the Rows.Add order in AddFactAux.
-            br.Columns.Add(p.a(-2138057588), GetType(String))
-            br.Columns.Add(p.a(-2138057600), GetType(String))
-            br.Columns.Add(p.a(-2138049685), GetType(String))
-            br.Columns.Add(p.a(-2138049670), GetType(String))
+            dtFacturasAux.Columns.Add(p.a(-2138057588), GetType(String))
+            dtFacturasAux.Columns.Add(p.a(-2138057600), GetType(String))
+            dtFacturasAux.Columns.Add(p.a(-2138049685), GetType(String))
+            dtFacturasAux.Columns.Add(p.a(-2138049670), GetType(String))
 
         Catch ex As Exception
             'No hay que dar Feedback
@@ -1656,9 +1656,9 @@ Public Class CLS_InvoicesPagos
             ' Values go in the column order set by createTableAuxPago: folio number, series,
             ' operation book id, operation id. Changing either side alone puts the data in the
             ' wrong columns. All four columns are String, so the ids are stored as text. Any
-            ' failure, including br still being Nothing, leaves the table unchanged and shows
+            ' failure, including dtFacturasAux still being Nothing, leaves the table unchanged and shows
             ' no message.
-            br.Rows.Add(Comp.FolioNumber, Comp.FolioSeries, Comp.OperationBookId, Comp.OperationId)
+            dtFacturasAux.Rows.Add(Comp.FolioNumber, Comp.FolioSeries, Comp.OperationBookId, Comp.OperationId)
         Catch
             'No hay que dar Feedback
         End Try
@@ -1997,7 +1997,7 @@ Public Class CLS_InvoicesPagos
     ''' createTableAuxPago rebuilds it, AddFactAux fills it, and the Default accounting case of
     ''' CancelarPago with FechaAlta reads it.
     ''' </summary>
-    Private br As DataTable
+    Private dtFacturasAux As DataTable
     ''' <summary>
     ''' Export2Guardata, Export2Guardata2 and Export2GuardataRECPAG set this from the project
     ''' data, and Export2Guardata3 reads it. It stays empty until one of them has run on this
@@ -2029,15 +2029,15 @@ Public Class CLS_InvoicesPagos
                 ' lookup below.
                 Dim oBookInfo As CoreFoundation.eBook.EntityObjects.CLS_BookInfo =
                 _BookBAL.GetBook(p.a(-2138055751))
-                Dim _c As New CLS_ComprobanteInfo
+                Dim _ComprobanteInfo As New CLS_ComprobanteInfo
                 Dim sHeaderTable As String = oBookInfo.HeaderTableName
                 Dim BookId As Integer = oBookInfo.Id
 
                 ' The number is looked up within that book only. An empty XML shows nothing.
-                _c = _ComprobanteBAL.GetComprobanteByBookIdNum_Doc(idRec, BookId)
-                If Not _c Is Nothing Then
-                    If Not String.IsNullOrEmpty(_c.CFDXML) Then
-                        Using frm As New xFEC750010(_c)
+                _ComprobanteInfo = _ComprobanteBAL.GetComprobanteByBookIdNum_Doc(idRec, BookId)
+                If Not _ComprobanteInfo Is Nothing Then
+                    If Not String.IsNullOrEmpty(_ComprobanteInfo.CFDXML) Then
+                        Using frm As New xFEC750010(_ComprobanteInfo)
                             frm.ShowDialog()
                         End Using
                     End If

@@ -37,12 +37,12 @@ Public Class CLS_InvoicesPagos
         End If
         ' Integer.Parse throws FormatException on empty or non-numeric text, and nothing in
         ' this method catches it.
-        Dim tmp As Object = Integer.Parse(idRet)
+        Dim idRec As Object = Integer.Parse(idRet)
         ' A zero or negative id ends the method without any message.
-        If tmp > 0 Then
+        If idRec > 0 Then
             Dim Dao As New LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.Complementos.CLS_RecepcionPagosDAO
             Dim ComprobanteInfo As New CLS_ComprobanteInfo
-            Dim row As DataRow = Dao.GetXMLByOperationID(tmp)
+            Dim row As DataRow = Dao.GetXMLByOperationID(idRec)
             ' The column is read before the emptiness check below, so a row must come back for
             ' this line to succeed.
             ComprobanteInfo.CFDXML = row("CFDXML").ToString
@@ -844,8 +844,8 @@ Public Class CLS_InvoicesPagos
             MessageBox.Show(String.Format("Se ha seleccionado más de un Pago para visualizar,{0}Debe seleccionar únicamente una factura a visualizar.{0}No se realizará ninguna acción.", vbCrLf), "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return
         End If
-        Dim tmp As Object = Integer.Parse(idRet)
-        If tmp > 0 Then
+        Dim idRec As Object = Integer.Parse(idRet)
+        If idRec > 0 Then
             Dim Dao As New LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.Complementos.CLS_RecepcionPagosDAO
             Dim ComprobanteInfo As New CLS_ComprobanteInfo
             Dim _Comprobante_BAL As New CLS_ComprobanteBAL()
@@ -1023,7 +1023,7 @@ Public Class CLS_InvoicesPagos
             Dim NumDoc() As Integer
             Dim cont As Integer = 0
             Dim cont1 As Integer = 0
-            Dim xx As String = String.Empty
+            Dim archivoXml As String = String.Empty
 
             Dim Folder As New FolderBrowserDialog
             Folder.ShowDialog()
@@ -1045,8 +1045,8 @@ Public Class CLS_InvoicesPagos
             Dim _Pagos_BAL = New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.Complementos.CLS_RecepcionPagosBAL()
 
             For X As Integer = 0 To NumDoc.Length - 1
-                xx = _Pagos_BAL.ExportToXML2(NumDoc(X), PathXml, FechaAlta)
-                If String.IsNullOrEmpty(xx) Then
+                archivoXml = _Pagos_BAL.ExportToXML2(NumDoc(X), PathXml, FechaAlta)
+                If String.IsNullOrEmpty(archivoXml) Then
                     cont = cont + 1
                 Else
                     cont1 = cont1 + 1
@@ -1689,8 +1689,8 @@ Public Class CLS_InvoicesPagos
             MessageBox.Show(String.Format("Se ha seleccionado más de un Pago para visualizar,{0}Debe seleccionar únicamente una factura a visualizar.{0}No se realizará ninguna acción.", vbCrLf), "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return
         End If
-        Dim tmp As Object = Integer.Parse(idRet)
-        If tmp > 0 Then
+        Dim idRec As Object = Integer.Parse(idRet)
+        If idRec > 0 Then
             Dim Dao As New LORVAVEX.MINETRA.Satelites.Facturak.DataLayer.Complementos.CLS_RecepcionPagosDAO
             Dim _Comprobante_BAL As New CLS_ComprobanteBAL
             Dim _Book As New CoreFoundation.eBook.BusinessLayer.CLS_Book()
@@ -1703,7 +1703,7 @@ Public Class CLS_InvoicesPagos
             Dim BookId As Integer = bookInfo.Id
 
             ' The selected number is resolved inside the received book only.
-            ComprobanteInfo = _Comprobante_BAL.GetComprobanteByBookIdNum_Doc(tmp, BookId)
+            ComprobanteInfo = _Comprobante_BAL.GetComprobanteByBookIdNum_Doc(idRec, BookId)
 
             If Not IsNothing(ComprobanteInfo) AndAlso Not String.IsNullOrEmpty(ComprobanteInfo.CFDXML) Then
                 Using _Form = New xFEC750010(ComprobanteInfo)
