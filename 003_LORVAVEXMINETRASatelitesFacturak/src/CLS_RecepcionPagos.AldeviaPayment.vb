@@ -90,9 +90,9 @@ Partial Public Class CLS_RecepcionPagos
 
                         ' The client must have an accounting account. The ledger balance read
                         ' through it replaces the balance taken from earlier documents.
-                        Dim etr As New LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer.DefaultBooks.Client
+                        Dim oClientBAL As New LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer.DefaultBooks.Client
 
-                        Dim _cliente = etr.GetClient(RFCReceptor)
+                        Dim _cliente = oClientBAL.GetClient(RFCReceptor)
                         If (_cliente Is Nothing OrElse String.IsNullOrEmpty(_cliente.CveCtaContable)) Then
                             Throw New Exception(String.Format("El cliente:{0} no tiene configurado una cuenta contable", RFCReceptor))
                         End If

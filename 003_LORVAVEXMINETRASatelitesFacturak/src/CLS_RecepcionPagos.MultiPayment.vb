@@ -13,7 +13,7 @@ Partial Public Class CLS_RecepcionPagos
   ''' <summary>
   ''' Helper invoice table, created by createTableAuxPago and filled by AddFactAux.
   ''' </summary>
-  Private b As DataTable
+  Private dtFacturasAux As DataTable
 
   ''' <summary>
   ''' Builds one payment for several credit notes of the same receiver. It validates each one,
@@ -383,15 +383,15 @@ Partial Public Class CLS_RecepcionPagos
 
 
   ''' <summary>
-  ''' Must run before AddFactAux. Otherwise b is Nothing and the row add fails without notice.
+  ''' Must run before AddFactAux. Otherwise dtFacturasAux is Nothing and the row add fails without notice.
   ''' </summary>
   Public Sub createTableAuxPago()
     Try
-      b = New DataTable("TblFactAux")
-      b.Columns.Add("Identificador", GetType(String))
-      b.Columns.Add("Serie", GetType(String))
-      b.Columns.Add("BookId", GetType(String))
-      b.Columns.Add("IdComprobante", GetType(String))
+      dtFacturasAux = New DataTable("TblFactAux")
+      dtFacturasAux.Columns.Add("Identificador", GetType(String))
+      dtFacturasAux.Columns.Add("Serie", GetType(String))
+      dtFacturasAux.Columns.Add("BookId", GetType(String))
+      dtFacturasAux.Columns.Add("IdComprobante", GetType(String))
     Catch ex As Exception
 
     End Try
@@ -401,7 +401,7 @@ Partial Public Class CLS_RecepcionPagos
   Public Sub AddFactAux(Oper As CLS_OperacionInfo)
     Try
       ' Values must follow the column order set in createTableAuxPago. Errors here are swallowed.
-      b.Rows.Add(Oper.FolioNumber, Oper.FolioSerie, Oper.BookId, Oper.Id)
+      dtFacturasAux.Rows.Add(Oper.FolioNumber, Oper.FolioSerie, Oper.BookId, Oper.Id)
     Catch ex As Exception
 
     End Try

@@ -9,7 +9,7 @@ Imports DevExpress.XtraSplashScreen
 
 Partial Public Class CLS_RecepcionPagos
 
-   Private bs As New BusinessLayer.Complementos.CLS_RecepcionPagosBAL
+   Private mRecepcionPagosBAL As New BusinessLayer.Complementos.CLS_RecepcionPagosBAL
 
    Private dtMonedas As DataTable
 
@@ -89,7 +89,7 @@ Partial Public Class CLS_RecepcionPagos
                      iNumParcialidad = 0
                      dImpPag = 0
                      ' obtener el total pagos
-                     operaciones = bs.GetDocumentsByUUID(Operacion.UUID)
+                     operaciones = mRecepcionPagosBAL.GetDocumentsByUUID(Operacion.UUID)
                      If operaciones IsNot Nothing Then
                         For Each doc As EntityObjects.Complementos.CLS_DoctoRelacionado In operaciones
                            ' If several stored documents match, the last one supplies the
