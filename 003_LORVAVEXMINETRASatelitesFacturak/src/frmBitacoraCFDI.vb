@@ -12,8 +12,8 @@ Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Public Class frmBitacoraCFDI
     Private objBll = New CLS_Bitacora_CFDI_BAL
     Private base = New CLS_BookDataset("Bitácora CFDI", String.Empty)
-    Private di As Date
-    Private dF As Date
+    Private fechaInicio As Date
+    Private fechaFinal As Date
 
     Private Sub frmBitacoraCFDI_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
@@ -29,15 +29,15 @@ Public Class frmBitacoraCFDI
         Try
             ' Time is dropped so both ends are whole days. These fields keep the range of the last
             ' query, which the export file name uses, even if the pickers change later.
-            di = dtInicio.DateTime.Date
-            dF = dtFinal.DateTime.Date
+            fechaInicio = dtInicio.DateTime.Date
+            fechaFinal = dtFinal.DateTime.Date
 
             ' Equal dates are a valid one-day range. Only a reversed range is rejected.
-            If dF < di Then
+            If fechaFinal < fechaInicio Then
                 MessageBox.Show("El rango de fechas es incorrecto", "MINETRA", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Return
             End If
-            GridControl1.DataSource = objBll.ConsultarBitacora_CFDI(di, dF)
+            GridControl1.DataSource = objBll.ConsultarBitacora_CFDI(fechaInicio, fechaFinal)
             If GridView1.RowCount <= 0 Then
                 MessageBox.Show("No existen datos para la petción", "MINETRA", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
@@ -56,12 +56,12 @@ Public Class frmBitacoraCFDI
                 ' When both ends are the same day, the file name carries one date. Under a
                 ' dd/MM/yyyy culture, 14/02/2018 becomes "14022018_Bitácora_CFDI.xls". Only "/" is
                 ' removed, so other culture separators stay in the name.
-                If di.ToString("dd/MM/yyyy") = dF.ToString("dd/MM/yyyy") Then
-                    ofd.FileName = String.Format("{0}_Bitácora_CFDI.xls", di.ToShortDateString.Replace("/", String.Empty))
+                If fechaInicio.ToString("dd/MM/yyyy") = fechaFinal.ToString("dd/MM/yyyy") Then
+                    ofd.FileName = String.Format("{0}_Bitácora_CFDI.xls", fechaInicio.ToShortDateString.Replace("/", String.Empty))
                 Else
                     ofd.FileName = String.Format("{0}-{1}_Bitácora_CFDI.xls",
-                                                 di.ToShortDateString.Replace("/", String.Empty),
-                                                 dF.ToShortDateString.Replace("/", String.Empty))
+                                                 fechaInicio.ToShortDateString.Replace("/", String.Empty),
+                                                 fechaFinal.ToShortDateString.Replace("/", String.Empty))
                 End If
                 If ofd.ShowDialog = DialogResult.OK Then
                     Dim options As XlsExportOptions = New XlsExportOptions()
