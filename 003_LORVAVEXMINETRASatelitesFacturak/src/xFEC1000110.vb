@@ -96,8 +96,8 @@ Public Class xFEC1000110
                             Dim xmlDoc As New Xml.XmlDocument()
                             Dim myDataSet = New DataSet()
                             xmlDoc.LoadXml(_foliobo.CFDXML)
-                            Dim xnr = New Xml.XmlNodeReader(xmlDoc)
-                            myDataSet.ReadXml(xnr)
+                            Dim xmlReader = New Xml.XmlNodeReader(xmlDoc)
+                            myDataSet.ReadXml(xmlReader)
                             Dim myDataTable = New DataTable()
                             Dim _importe As Decimal
                             ' The amount sent with the status query is Total from the first row of
