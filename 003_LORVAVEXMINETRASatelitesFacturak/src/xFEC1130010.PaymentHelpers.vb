@@ -414,20 +414,19 @@ Partial Public Class xFEC1130010
 
         If (Not Me.DtDocRelacionados.Rows Is Nothing) Then
             Dim drfv As DataRow = Me.DtDocRelacionados.NewRow()
-            Dim c As CLS_DoctoRelacionado = objInsertar
             drfv(0) = ID
             drfv(1) = False
-            drfv(2) = c.IdDocumento
-            drfv(3) = c.Serie
-            drfv(4) = c.Folio
-            drfv(5) = c.MonedaDR
+            drfv(2) = objInsertar.IdDocumento
+            drfv(3) = objInsertar.Serie
+            drfv(4) = objInsertar.Folio
+            drfv(5) = objInsertar.MonedaDR
             ' A blank exchange rate is stored as 1.
-            drfv(6) = If(String.IsNullOrWhiteSpace(c.TipoCambioDR), 1, c.TipoCambioDR)
-            drfv(7) = c.MetodoDePagoDR
-            drfv(8) = c.NumParcialidad
-            drfv(9) = c.ImpSaldoAnt
-            drfv(10) = c.ImpPagado
-            drfv(11) = c.ImpSaldoInsoluto
+            drfv(6) = If(String.IsNullOrWhiteSpace(objInsertar.TipoCambioDR), 1, objInsertar.TipoCambioDR)
+            drfv(7) = objInsertar.MetodoDePagoDR
+            drfv(8) = objInsertar.NumParcialidad
+            drfv(9) = objInsertar.ImpSaldoAnt
+            drfv(10) = objInsertar.ImpPagado
+            drfv(11) = objInsertar.ImpSaldoInsoluto
 
             Me.DtDocRelacionados.Rows.Add(drfv)
         End If
