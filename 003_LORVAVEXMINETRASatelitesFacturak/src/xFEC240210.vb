@@ -150,7 +150,6 @@ Partial Public Class xFEC240210
 
     'Obtiene la información de la serie
     Private Function ObtenerSerieInfo(ByVal pCadena As String) As CLS_SerieInfo
-        Dim exm As XmlNodeList = Nothing
         Dim xml As XmlDocument
         Try
             p_SerieInfo = New CLS_SerieInfo
@@ -163,7 +162,6 @@ Partial Public Class xFEC240210
                 xml = doc
                 xml.Load(pCadena)
                 Dim Folios As XmlNodeList = xml.SelectNodes(p.a(-2138074686))
-                exm = Folios
                 Dim Rfc As String
                 Dim Serie As String
                 Dim NumAprobacion As Double
@@ -175,7 +173,7 @@ Partial Public Class xFEC240210
 
                 ' Every matching node overwrites the same fields, so when several nodes match, the
                 ' last one wins.
-                For Each Nodo As XmlNode In exm
+                For Each Nodo As XmlNode In Folios
                     Rfc = Nodo.ChildNodes(0).InnerText
                     Serie = Nodo.ChildNodes(1).InnerText
                     ' Val reads only the leading number and gives 0 for text that is not numeric.
