@@ -241,7 +241,7 @@ Partial Public Class xFEC500110
                                             ' Missing product accounts are collected across all
                                             ' detail lines, so one message lists every product
                                             ' before the row is skipped.
-                                            Dim a As String = String.Empty
+                                            Dim productosSinCuenta As String = String.Empty
                                             For j As Integer = 0 To OperacionItem.Detalle.Count - 1
 
                                                 Dim prodSinRFC As String = OperacionItem.Detalle(j).Identificacion.ToString.Trim
@@ -250,13 +250,13 @@ Partial Public Class xFEC500110
                                                 ValProds2cuentas = ContabilizaSSM.ValidaProductosSin2cuentas(prodSinRFC)
 
                                                 If Not String.IsNullOrEmpty(ValProds2cuentas) Then
-                                                    a = a & "<> " & prodSinRFC & " (Falta->" & ValProds2cuentas & ")" & " - " & "No está configurada la cuenta contable del producto: " & serie & folio & vbCrLf
+                                                    productosSinCuenta = productosSinCuenta & "<> " & prodSinRFC & " (Falta->" & ValProds2cuentas & ")" & " - " & "No está configurada la cuenta contable del producto: " & serie & folio & vbCrLf
                                                 End If
 
                                             Next
 
-                                            If Not String.IsNullOrEmpty(a) Then
-                                                MessageBox.Show(a, String.Empty, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                            If Not String.IsNullOrEmpty(productosSinCuenta) Then
+                                                MessageBox.Show(productosSinCuenta, String.Empty, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                                 Continue For
                                             End If
                                         End If
