@@ -498,20 +498,20 @@ Public Class xFEC510010
 
                 Dim col As New DevExpress.XtraGrid.Columns.GridColumn()
 
-                Dim a As String()
-                ' An entry with no "&" leaves a(1) out of range. The Catch below reports that
+                Dim strCodigoCampo As String()
+                ' An entry with no "&" leaves strCodigoCampo(1) out of range. The Catch below reports that
                 ' error, and that entry and every entry after it add no column.
-                a = strSplitFields(i).Split("&"c)
+                strCodigoCampo = strSplitFields(i).Split("&"c)
 
                 ' Each entry of FieldOperation has the form "code&field", and entries are joined
                 ' by "|". For "A&Bono|B&Vales" the loop appends
                 ' "FORMAT(SUM(IIF(emp='A',(Bono),0)),'0') AS Bono" and then ",
                 ' FORMAT(SUM(IIF(emp='B',(Vales),0)),'0') AS Vales". The comma separator is added
                 ' only once FieldDisplay is no longer empty.
-                FieldDisplay &= String.Format("{0}FORMAT(SUM(IIF(emp='{1}',({2}),0)),'0') AS {2}", IIf(FieldDisplay = String.Empty, String.Empty, ", "), a(0), a(1))
+                FieldDisplay &= String.Format("{0}FORMAT(SUM(IIF(emp='{1}',({2}),0)),'0') AS {2}", IIf(FieldDisplay = String.Empty, String.Empty, ", "), strCodigoCampo(0), strCodigoCampo(1))
 
-                col.FieldName = a(1)
-                col.Caption = a(1)
+                col.FieldName = strCodigoCampo(1)
+                col.Caption = strCodigoCampo(1)
                 col.SummaryItem.DisplayFormat = "$ ###,###,##0.00"
                 col.DisplayFormat.FormatString = "$ ###,###,##0.00"
                 col.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Custom
