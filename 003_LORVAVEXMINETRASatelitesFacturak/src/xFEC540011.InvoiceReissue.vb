@@ -185,8 +185,8 @@ Partial Public Class xFEC540011
                                 Next
                             End If
 
-                            Dim mcr As CLS_RecepcionPagos
-                            mcr = New CLS_RecepcionPagos With {
+                            Dim recepcionPagos As CLS_RecepcionPagos
+                            recepcionPagos = New CLS_RecepcionPagos With {
                                     .ProgramMessageBarStaticItem = Me.ProgramMessageBarStaticItem,
                                     .SplashScreenManager1 = Me.SplashScreenManager1
                                 }
@@ -353,7 +353,7 @@ Partial Public Class xFEC540011
                                                         gOperation.GenPago = True
                                                         If String.IsNullOrEmpty(gOperation.CveCtaContablePago) Then
                                                             Dim ctaBancoBtn As New DevExpress.XtraEditors.ButtonEdit
-                                                            mcr.AyudaCuentasPago(ctaBancoBtn)
+                                                            recepcionPagos.AyudaCuentasPago(ctaBancoBtn)
                                                             If Not IsNothing(ctaBancoBtn.EditValue) Then
                                                                 gOperation.CveCtaContablePago = ctaBancoBtn.EditValue
                                                             Else
