@@ -143,8 +143,8 @@ Public Class xFEC650010
                 info.ComprobanteID = 0
                 info.Fecha = DateTime.Now
                 oper = "Llenado y mostrar los datos de las rutas de carpetas"
-                Dim c As New CLS_FileInfoBAL()
-                c.Save(info)
+                Dim fileInfoBAL As New CLS_FileInfoBAL()
+                fileInfoBAL.Save(info)
 
                 oper = "Configurando la ruta de monitorio de carpetas"
 
