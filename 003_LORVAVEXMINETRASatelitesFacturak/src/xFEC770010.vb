@@ -110,8 +110,8 @@ Public Class xFEC770010
     End Sub
 
     Private Function FormattingString(ByVal xmlString As String) As String
-        Dim asd As XmlDocument = New XmlDocument()
-        asd.LoadXml(xmlString)
+        Dim xmlDoc As XmlDocument = New XmlDocument()
+        xmlDoc.LoadXml(xmlString)
 
         Dim sb As StringBuilder = New StringBuilder()
         Dim sw As StringWriter = New StringWriter(sb)
@@ -122,7 +122,7 @@ Public Class xFEC770010
         Try
             writer = New XmlTextWriter(sw)
             writer.Formatting = Formatting.None
-            asd.WriteTo(writer)
+            xmlDoc.WriteTo(writer)
         Finally
             ' Close flushes the writer into sb, so it must run before sb is read.
             If writer IsNot Nothing Then writer.Close()
