@@ -124,15 +124,15 @@ Partial Public Class xFEC810010
             LORVAVEX.PROCNASA.BusinessLayer.CLS_Excel.Save2ExcelFile(TBL_Selected, Environment.CurrentDirectory, FILENAME)
 
             ' Abrimos el archivo en Excel...
-            Dim P As System.Diagnostics.Process = New System.Diagnostics.Process
+            Dim proceso As System.Diagnostics.Process = New System.Diagnostics.Process
             ' The file is opened through its associated program, using a relative name, which
             ' depends on the current directory not changing since the save.
-            P.StartInfo.FileName = FILENAME & ".xls"
-            P.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+            proceso.StartInfo.FileName = FILENAME & ".xls"
+            proceso.StartInfo.WindowStyle = ProcessWindowStyle.Normal
             ' This blocks the UI thread until the launched process exits, if one was started, and
             ' then until the user confirms the editing is done; only then is the file read back.
-            If P.Start() Then
-                P.WaitForExit()
+            If proceso.Start() Then
+                proceso.WaitForExit()
             End If
             MessageBox.Show("Guarde y cierre el archivo en Excel y después presione Aceptar.", My.Resources.titulo_Mensaje, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
