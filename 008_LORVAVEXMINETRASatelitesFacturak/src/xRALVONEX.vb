@@ -61,40 +61,40 @@ Partial Class xRALVONEX
                     lErrors.Add(CheckMarkGridSelection.GetSelectedRow(n)("NUM_DOC"))
                     nError += 1
                 Else
-                    Dim fc As New CLS_Book_Document(bookInfo)
-                    fc.SetNumDocto(CheckMarkGridSelection.GetSelectedRow(n)("num_doc"))
+                    Dim docFactura As New CLS_Book_Document(bookInfo)
+                    docFactura.SetNumDocto(CheckMarkGridSelection.GetSelectedRow(n)("num_doc"))
                     ' A field counts as changed only when the catalog value is not blank and
                     ' not "."; once any field differs, all five are copied, blank or "."
                     ' values included.
-                    Dim bToSave = (Not String.IsNullOrWhiteSpace(clientes(0).RFC) AndAlso clientes(0).RFC <> "." AndAlso clientes(0).RFC <> fc.dtEnc.Rows(0)("RFC").ToString) OrElse
-                        (Not String.IsNullOrWhiteSpace(clientes(0).NombreComercial) AndAlso clientes(0).NombreComercial <> "." AndAlso clientes(0).NombreComercial <> fc.dtEnc.Rows(0)("NombreComercial").ToString) OrElse
-                        (Not String.IsNullOrWhiteSpace(clientes(0).RazonSocial) AndAlso clientes(0).RazonSocial <> "." AndAlso clientes(0).RazonSocial <> fc.dtEnc.Rows(0)("RazonSocial").ToString) OrElse
-                        (Not String.IsNullOrWhiteSpace(clientes(0).RegimenFiscalReceptor) AndAlso clientes(0).RegimenFiscalReceptor <> "." AndAlso clientes(0).RegimenFiscalReceptor <> fc.dtEnc.Rows(0)("RegimenFiscalReceptor").ToString) OrElse
-                        (Not String.IsNullOrWhiteSpace(clientes(0).CodigoPostal) AndAlso clientes(0).CodigoPostal <> "." AndAlso clientes(0).CodigoPostal <> fc.dtEnc.Rows(0)("CodigoPostal").ToString)
+                    Dim bToSave = (Not String.IsNullOrWhiteSpace(clientes(0).RFC) AndAlso clientes(0).RFC <> "." AndAlso clientes(0).RFC <> docFactura.dtEnc.Rows(0)("RFC").ToString) OrElse
+                        (Not String.IsNullOrWhiteSpace(clientes(0).NombreComercial) AndAlso clientes(0).NombreComercial <> "." AndAlso clientes(0).NombreComercial <> docFactura.dtEnc.Rows(0)("NombreComercial").ToString) OrElse
+                        (Not String.IsNullOrWhiteSpace(clientes(0).RazonSocial) AndAlso clientes(0).RazonSocial <> "." AndAlso clientes(0).RazonSocial <> docFactura.dtEnc.Rows(0)("RazonSocial").ToString) OrElse
+                        (Not String.IsNullOrWhiteSpace(clientes(0).RegimenFiscalReceptor) AndAlso clientes(0).RegimenFiscalReceptor <> "." AndAlso clientes(0).RegimenFiscalReceptor <> docFactura.dtEnc.Rows(0)("RegimenFiscalReceptor").ToString) OrElse
+                        (Not String.IsNullOrWhiteSpace(clientes(0).CodigoPostal) AndAlso clientes(0).CodigoPostal <> "." AndAlso clientes(0).CodigoPostal <> docFactura.dtEnc.Rows(0)("CodigoPostal").ToString)
                     If bToSave Then
-                        fc.dtEnc.Rows(0)("RFC") = clientes(0).RFC
-                        fc.dtEnc.Rows(0)("NombreComercial") = clientes(0).NombreComercial
-                        fc.dtEnc.Rows(0)("RazonSocial") = clientes(0).RazonSocial
-                        fc.dtEnc.Rows(0)("RegimenFiscalReceptor") = clientes(0).RegimenFiscalReceptor
-                        fc.dtEnc.Rows(0)("CodigoPostal") = clientes(0).CodigoPostal
-                        fc.dtEnc.Rows(0)("ExportacionSAT") = "01"
+                        docFactura.dtEnc.Rows(0)("RFC") = clientes(0).RFC
+                        docFactura.dtEnc.Rows(0)("NombreComercial") = clientes(0).NombreComercial
+                        docFactura.dtEnc.Rows(0)("RazonSocial") = clientes(0).RazonSocial
+                        docFactura.dtEnc.Rows(0)("RegimenFiscalReceptor") = clientes(0).RegimenFiscalReceptor
+                        docFactura.dtEnc.Rows(0)("CodigoPostal") = clientes(0).CodigoPostal
+                        docFactura.dtEnc.Rows(0)("ExportacionSAT") = "01"
 
                         ' Line tax-object codes are refreshed only when the header changed, so
                         ' a template with a current header keeps its line codes as they are.
-                        For m As Integer = 0 To fc.dtDet.Rows.Count - 1
-                            Dim sCproducto As String = fc.dtDet.Rows(m)("ClaveProducto").ToString
+                        For m As Integer = 0 To docFactura.dtDet.Rows.Count - 1
+                            Dim sCproducto As String = docFactura.dtDet.Rows(m)("ClaveProducto").ToString
                             Dim oProduct As CLS_ProductInfo = Nothing
                             If Not String.IsNullOrWhiteSpace(sCproducto) Then
                                 oProduct = New CLS_ProductoBAL().GetProductoByClaveIdentificacion(sCproducto)
                             End If
                             ' An unknown product, or one with a blank tax-object code, leaves
                             ' the line's code unchanged.
-                            If oProduct IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(oProduct.ObjetoImpuesto) AndAlso oProduct.ObjetoImpuesto <> fc.dtDet.Rows(m)("ObjetoImpuesto").ToString Then
-                                fc.dtDet.Rows(m)("ObjetoImpuesto") = oProduct.ObjetoImpuesto
+                            If oProduct IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(oProduct.ObjetoImpuesto) AndAlso oProduct.ObjetoImpuesto <> docFactura.dtDet.Rows(m)("ObjetoImpuesto").ToString Then
+                                docFactura.dtDet.Rows(m)("ObjetoImpuesto") = oProduct.ObjetoImpuesto
                             End If
                         Next
 
-                        fc.Update()
+                        docFactura.Update()
                         nUpdated += 1
                     End If
                     ' Only rows that reach this branch advance the bar, so rows sent to the

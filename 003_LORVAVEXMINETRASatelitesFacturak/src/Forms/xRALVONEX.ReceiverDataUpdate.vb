@@ -50,7 +50,7 @@ Partial Public Class xRALVONEX
                     Dim subI As Integer = 0
 
                     ' Any exception jumps to Catch and stops the run; invoices already saved by
-                    ' BD.Update stay saved, and the summary is not shown.
+                    ' docFactura.Update stay saved, and the summary is not shown.
                     For i As Integer = 0 To GridInvoices.SelectedCount - 1
 
                         ' subI is declared outside the loop, so it must restart at zero for each
@@ -79,35 +79,35 @@ Partial Public Class xRALVONEX
                             InvoicesError += 1
                         Else
                             'No se encontraron clientes repetidos                    
-                            Dim BD As New CLS_Book_Document(SelectedBook)
-                            BD.SetNumDocto(GridInvoices.GetSelectedRow(i)("NumDocto"))
+                            Dim docFactura As New CLS_Book_Document(SelectedBook)
+                            docFactura.SetNumDocto(GridInvoices.GetSelectedRow(i)("NumDocto"))
 
                             ' The invoice is rewritten only if a non-blank catalogue value other
                             ' than "Indistinto" differs from the header. When it is rewritten, all
                             ' five fields are copied, including blank or "Indistinto" ones.
                             If Not String.IsNullOrWhiteSpace(SelectedClient(0).RFC) AndAlso SelectedClient(0).RFC <> "Indistinto" _
-                                AndAlso SelectedClient(0).RFC <> BD.dtEnc.Rows(0)("RFC").ToString() OrElse
+                                AndAlso SelectedClient(0).RFC <> docFactura.dtEnc.Rows(0)("RFC").ToString() OrElse
                             (Not String.IsNullOrWhiteSpace(SelectedClient(0).NombreComercial) AndAlso SelectedClient(0).NombreComercial <> "Indistinto" _
-                            AndAlso SelectedClient(0).NombreComercial <> BD.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.NombreAttributeName).ToString()) OrElse
+                            AndAlso SelectedClient(0).NombreComercial <> docFactura.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.NombreAttributeName).ToString()) OrElse
                             (Not String.IsNullOrWhiteSpace(SelectedClient(0).RazonSocial) AndAlso SelectedClient(0).RazonSocial <> "Indistinto" _
-                             AndAlso SelectedClient(0).RazonSocial <> BD.dtEnc.Rows(0)("RazonSocial").ToString()) OrElse
+                             AndAlso SelectedClient(0).RazonSocial <> docFactura.dtEnc.Rows(0)("RazonSocial").ToString()) OrElse
                              (Not String.IsNullOrWhiteSpace(SelectedClient(0).RegimenFiscalReceptor) AndAlso SelectedClient(0).RegimenFiscalReceptor <> "Indistinto" _
-                              AndAlso SelectedClient(0).RegimenFiscalReceptor <> BD.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.RegimenFiscalReceptorAttributeName).ToString() OrElse
+                              AndAlso SelectedClient(0).RegimenFiscalReceptor <> docFactura.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.RegimenFiscalReceptorAttributeName).ToString() OrElse
                             (Not String.IsNullOrWhiteSpace(SelectedClient(0).CodigoPostal) AndAlso SelectedClient(0).CodigoPostal <> "Indistinto" _
-                             AndAlso SelectedClient(0).CodigoPostal <> BD.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.DomicilioFiscalReceptorAttributeName).ToString())) Then
+                             AndAlso SelectedClient(0).CodigoPostal <> docFactura.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.DomicilioFiscalReceptorAttributeName).ToString())) Then
 
-                                BD.dtEnc.Rows(0)("RFC") = SelectedClient(0).RFC
-                                BD.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.NombreAttributeName) = SelectedClient(0).NombreComercial
-                                BD.dtEnc.Rows(0)("RazonSocial") = SelectedClient(0).RazonSocial
-                                BD.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.RegimenFiscalReceptorAttributeName) = SelectedClient(0).RegimenFiscalReceptor
-                                BD.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.DomicilioFiscalReceptorAttributeName) = SelectedClient(0).CodigoPostal
-                                BD.dtEnc.Rows(0)("Tag") = "Modificado en la herramienta de actualización de RFCs."
+                                docFactura.dtEnc.Rows(0)("RFC") = SelectedClient(0).RFC
+                                docFactura.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.NombreAttributeName) = SelectedClient(0).NombreComercial
+                                docFactura.dtEnc.Rows(0)("RazonSocial") = SelectedClient(0).RazonSocial
+                                docFactura.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.RegimenFiscalReceptorAttributeName) = SelectedClient(0).RegimenFiscalReceptor
+                                docFactura.dtEnc.Rows(0)(CFDLib.v40.CFDI40.Comprobante.Receptor.DomicilioFiscalReceptorAttributeName) = SelectedClient(0).CodigoPostal
+                                docFactura.dtEnc.Rows(0)("Tag") = "Modificado en la herramienta de actualización de RFCs."
 
                                 ' A line's tax-object code changes only when its ClaveProdServ
                                 ' finds a product with a non-blank, different ObjetoImpuesto.
-                                Do While subI <= (BD.dtDet.Rows.Count - 1)
+                                Do While subI <= (docFactura.dtDet.Rows.Count - 1)
 
-                                    Dim ClaveProdServ As String = BD.dtDet.Rows(subI)(CFDLib.v40.CFDI40.Comprobante.Conceptos.Concepto.ClaveProdServAttributeName).ToString()
+                                    Dim ClaveProdServ As String = docFactura.dtDet.Rows(subI)(CFDLib.v40.CFDI40.Comprobante.Conceptos.Concepto.ClaveProdServAttributeName).ToString()
 
                                     Dim Producto As CLS_ProductInfo = Nothing
                                     If Not String.IsNullOrWhiteSpace(ClaveProdServ) Then
@@ -115,8 +115,8 @@ Partial Public Class xRALVONEX
                                     End If
 
                                     If Producto IsNot Nothing Then
-                                        If Not String.IsNullOrWhiteSpace(Producto.ObjetoImpuesto) AndAlso Producto.ObjetoImpuesto <> BD.dtDet.Rows(subI)(CFDLib.v40.CFDI40.Comprobante.Conceptos.Concepto.ObjetoImpuestoAttributeName).ToString() Then
-                                            BD.dtDet.Rows(subI)(CFDLib.v40.CFDI40.Comprobante.Conceptos.Concepto.ObjetoImpuestoAttributeName) = Producto.ObjetoImpuesto
+                                        If Not String.IsNullOrWhiteSpace(Producto.ObjetoImpuesto) AndAlso Producto.ObjetoImpuesto <> docFactura.dtDet.Rows(subI)(CFDLib.v40.CFDI40.Comprobante.Conceptos.Concepto.ObjetoImpuestoAttributeName).ToString() Then
+                                            docFactura.dtDet.Rows(subI)(CFDLib.v40.CFDI40.Comprobante.Conceptos.Concepto.ObjetoImpuestoAttributeName) = Producto.ObjetoImpuesto
                                         End If
                                     End If
 
@@ -124,7 +124,7 @@ Partial Public Class xRALVONEX
                                 Loop
                                 ' The invoice counts as updated only after Update returns without
                                 ' throwing.
-                                BD.Update()
+                                docFactura.Update()
                                 InvoicesOK += 1
                             End If
 

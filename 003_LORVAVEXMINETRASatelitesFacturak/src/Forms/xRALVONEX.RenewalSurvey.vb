@@ -26,53 +26,53 @@ Partial Public Class xRALVONEX
         Try
             Dim PreguntasBAL As New BusinessLayer.CLS_PreguntasRenovacionBAL()
             Dim link As String = PreguntasBAL.LinkResponse
-            Dim c As String = String.Empty
+            Dim html As String = String.Empty
             Dim Preguntas As List(Of CLS_PreguntasRenovacionDAL.CLS_PreguntasRenovacionInfo)
             Preguntas = PreguntasBAL.GetPreguntas(operationId)
             ' A Nothing list throws here, and the Catch below wraps that failure.
             If Preguntas.Count > 0 Then
-                c &= "<BR/><br/><br/>"
-                c &= "<TABLE border=""0"" align=""center"" style=""width:500px"">"
-                c &= "<tr align=""left""><td><b><font size=""3px"">Resultados a la Encuesta de Satisfacción</font></b></tr>"
+                html &= "<BR/><br/><br/>"
+                html &= "<TABLE border=""0"" align=""center"" style=""width:500px"">"
+                html &= "<tr align=""left""><td><b><font size=""3px"">Resultados a la Encuesta de Satisfacción</font></b></tr>"
                 For Each Pregunta As CLS_PreguntasRenovacionDAL.CLS_PreguntasRenovacionInfo In Preguntas
-                    c &= "<td>"
-                    c &= "<font size=""3px"">"
-                    c &= "<tr align=""left""><td><U> "
-                    c &= ReemplazarCaracteresEspeciales(Pregunta.Pregunta)
-                    c &= " </U></tr></tr>"
-                    c &= "<tr><td>&nbsp;</td></tr>"
-                    c &= " </td>"
+                    html &= "<td>"
+                    html &= "<font size=""3px"">"
+                    html &= "<tr align=""left""><td><U> "
+                    html &= ReemplazarCaracteresEspeciales(Pregunta.Pregunta)
+                    html &= " </U></tr></tr>"
+                    html &= "<tr><td>&nbsp;</td></tr>"
+                    html &= " </td>"
                     If Pregunta.Respuestas.Rows.Count > 0 Then
-                        c &= "<td>"
-                        c &= "<tr><th align=""left""> Respuestas "
-                        c &= "</tr></th>"
-                        c &= "<td>"
+                        html &= "<td>"
+                        html &= "<tr><th align=""left""> Respuestas "
+                        html &= "</tr></th>"
+                        html &= "<td>"
                         For Each dtRespuesta As DataRow In Pregunta.Respuestas.Rows
-                            c &= "<tr>"
-                            c &= "<td></td>"
-                            c &= "<td>"
+                            html &= "<tr>"
+                            html &= "<td></td>"
+                            html &= "<td>"
                             ' The radio name is "r" plus RespuestaId, so radios only share a group
                             ' when their RespuestaId matches.
-                            c &= String.Format("<input type=""radio"" id='radio' name='r{0}'  value='' checked>", dtRespuesta.Item("RespuestaId"))
-                            c &= " </td>"
-                            c &= "<td>"
+                            html &= String.Format("<input type=""radio"" id='radio' name='r{0}'  value='' checked>", dtRespuesta.Item("RespuestaId"))
+                            html &= " </td>"
+                            html &= "<td>"
                             ' The href is LinkResponse followed by the encrypted ticket folio,
                             ' then "&Pid=" and the encrypted question folio, then "&Pid=" and the
                             ' encrypted PreguntaRespuestaId. The visible text is that id passed
                             ' through ReemplazarCaracteresEspeciales.
-                            c &= String.Format("<a href='{2}'>{3}</a>", dtRespuesta.Item("LinkUrl"), dtRespuesta.Item("Titulo"), link & EVRERA.BusinessLayer.CLS_Encryption.Encrypt(Pregunta.FolioTicket) & "&Pid=" & EVRERA.BusinessLayer.CLS_Encryption.Encrypt(Pregunta.FolioPregunta) & "&Pid=" & EVRERA.BusinessLayer.CLS_Encryption.Encrypt(dtRespuesta("PreguntaRespuestaId").ToString), ReemplazarCaracteresEspeciales(dtRespuesta("PreguntaRespuestaId").ToString))
-                            c &= " </td>"
-                            c &= "</tr>"
-                            c &= "<tr><td>&nbsp;</td></tr>"
+                            html &= String.Format("<a href='{2}'>{3}</a>", dtRespuesta.Item("LinkUrl"), dtRespuesta.Item("Titulo"), link & EVRERA.BusinessLayer.CLS_Encryption.Encrypt(Pregunta.FolioTicket) & "&Pid=" & EVRERA.BusinessLayer.CLS_Encryption.Encrypt(Pregunta.FolioPregunta) & "&Pid=" & EVRERA.BusinessLayer.CLS_Encryption.Encrypt(dtRespuesta("PreguntaRespuestaId").ToString), ReemplazarCaracteresEspeciales(dtRespuesta("PreguntaRespuestaId").ToString))
+                            html &= " </td>"
+                            html &= "</tr>"
+                            html &= "<tr><td>&nbsp;</td></tr>"
                         Next
-                        c &= " </td>"
-                        c &= "</tr>"
-                        c &= "<tr><td>&nbsp;</td></tr>"
-                        c &= " </td>"
+                        html &= " </td>"
+                        html &= "</tr>"
+                        html &= "<tr><td>&nbsp;</td></tr>"
+                        html &= " </td>"
                     End If
                 Next
             End If
-            Return c
+            Return html
         Catch ex As Exception
             ' The new exception carries only the message, prefixed with the method name, and has
             ' no inner exception, so the original type and stack trace are lost.
