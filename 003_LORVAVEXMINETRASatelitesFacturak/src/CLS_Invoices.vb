@@ -547,7 +547,7 @@ Public Class CLS_Invoices
         Dim comboMotivoCancelacion As String
         Dim comboComprobante As String
 
-        Dim a As Boolean
+        Dim comprobanteCancelado As Boolean
 
         Dim result As DialogResult
 
@@ -639,7 +639,7 @@ Public Class CLS_Invoices
 
                             CType(TempGridCheckMarksSelection.GetSelectedRow(0), DataRowView)("cancelado") = If(ComprobanteInfo.IsCancelled, 1, 0)
                             CType(TempGridCheckMarksSelection.GetSelectedRow(0), DataRowView)("canceladoSAT") = If(ComprobanteInfo.isCancelledSAT, 1, 0)
-                            a = True
+                            comprobanteCancelado = True
                         End If
 
                     End If
@@ -648,9 +648,9 @@ Public Class CLS_Invoices
                         Application.DoEvents()
                         XtraProgressControl1.Visible = False
                     End If
-                    ' Only the CancelaComprobante path sets a. Every already-cancelled path
+                    ' Only the CancelaComprobante path sets comprobanteCancelado. Every already-cancelled path
                     ' reaches the Return False below.
-                    If a Then
+                    If comprobanteCancelado Then
                         Dim info As CLS_GeneralConfigInfo = New CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
                         ' For configured versions 312, 314 or 32 with a positive id the success
                         ' message appears here. Otherwise it appears below, and both cases
