@@ -102,7 +102,7 @@ Public Class CLS_InvoicesPagos
     Public Sub ViewReport(ByVal idPAG As Integer)
 
         Dim bComp As New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL
-        Dim c As New CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo
+        Dim _compania As New CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo
 
         Dim ComprobanteInfo As New CLS_ComprobanteInfo
         Dim _Comprobante_BAL As New CLS_ComprobanteBAL
@@ -122,13 +122,13 @@ Public Class CLS_InvoicesPagos
             _Comprobante_BAL.Save(ComprobanteInfo)
         End If
 
-        c = bComp.GetCompaniaInfo()
+        _compania = bComp.GetCompaniaInfo()
 
 
         ' When the receiver RFC matches the company RFC, the series is switched to "RECPAG"
         ' for the preview. This runs after the Save above, so the override stays in memory and
         ' is not persisted.
-        If ComprobanteInfo.ReceptorRfc = c.Rfc Then
+        If ComprobanteInfo.ReceptorRfc = _compania.Rfc Then
             ComprobanteInfo.FolioSeries = "RECPAG"
         End If
 
@@ -799,7 +799,7 @@ Public Class CLS_InvoicesPagos
     Public Sub ViewReport(ByVal idPAG As Integer, ByVal FechaAlta As Date)
 
         Dim bComp As New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL
-        Dim c As New CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo
+        Dim _compania As New CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo
 
         Dim ComprobanteInfo As New CLS_ComprobanteInfo
         Dim _Comprobante_BAL As New CLS_ComprobanteBAL
@@ -824,11 +824,11 @@ Public Class CLS_InvoicesPagos
         ' The complement number returned here is the one handed to the preview.
         Dim ComplPagos As Object = ComprobanteF_BAL.GetComplementoByNumDocP(idPAG, ComprobanteInfo.ComprobanteBookId) 'Recuperar el numdoc del Pago que se muestra
 
-        c = bComp.GetCompaniaInfo()
+        _compania = bComp.GetCompaniaInfo()
 
         ' Receipts whose receiver is the company are shown under the "RECPAG" series, in
         ' memory only.
-        If ComprobanteInfo.ReceptorRfc = c.Rfc Then
+        If ComprobanteInfo.ReceptorRfc = _compania.Rfc Then
             ComprobanteInfo.FolioSeries = "RECPAG"
         End If
 
@@ -1754,7 +1754,7 @@ Public Class CLS_InvoicesPagos
     Public Sub ViewReportRECPAG(ByVal idPAG As Integer)
 
         Dim bComp As New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL
-        Dim c As New CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo
+        Dim _compania As New CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo
 
         Dim ComprobanteInfo As New CLS_ComprobanteInfo
         Dim _Comprobante_BAL As New CLS_ComprobanteBAL
@@ -1780,9 +1780,9 @@ Public Class CLS_InvoicesPagos
 
         Dim ComplPagos As Object = ComprobanteF_BAL.GetComplementoByNumDocP(idPAG, ComprobanteInfo.ComprobanteBookId) 'Recuperar el numdoc del Pago que se muestra
 
-        c = bComp.GetCompaniaInfo()
+        _compania = bComp.GetCompaniaInfo()
 
-        If ComprobanteInfo.ReceptorRfc = c.Rfc Then
+        If ComprobanteInfo.ReceptorRfc = _compania.Rfc Then
             ComprobanteInfo.FolioSeries = "RECPAG"
         End If
 
