@@ -37,7 +37,7 @@ Partial Public Class CLS_RecepcionPagos
                     ' Checked before any element is read, so a null entry fails with a clear
                     ' message.
                     If OperacionList.Contains(Nothing) Then Throw New Exception("No se especificó la operaciòn. Verifique por favor.")
-                    Dim dats As New List(Of CLS_DoctoRelacionado)
+                    Dim documentos As New List(Of CLS_DoctoRelacionado)
                     ' The first invoice fixes the receiver and client; every other invoice must
                     ' have the same RFC.
                     Dim RfcReceptor As String = OperacionList(0).Receptor.Rfc
@@ -115,7 +115,7 @@ Partial Public Class CLS_RecepcionPagos
                                 doc.GranTotal = Convert.ToDouble(op.ExtraNumerico1) + doc.ImpPagado
                             End If
 
-                            dats.Add(doc)
+                            documentos.Add(doc)
                         Else
                             ' A single non-CFDI operation aborts the whole payment before the
                             ' dialog is shown.
@@ -124,7 +124,7 @@ Partial Public Class CLS_RecepcionPagos
 
                     Next
 
-                    frx.SetDocuments(dats)
+                    frx.SetDocuments(documentos)
                     frx.Pago.Id = 0 ''Nuevo Comprobante
                     frx.Pago.FechaPago = Date.Now.ToString("yyyy-MM-dd'T'HH:mm:ss")
                     frx.Pago.FormaDePagoP = OperacionList(0).FormaPago
