@@ -200,10 +200,10 @@ Namespace Forms
                 Dim Day As String = String.Empty
                 Dim Month As String = String.Empty
                 Dim Year As String = String.Empty
-                Dim _hh As String() = value.Split(New Char() {"/"c})
-                Day = Integer.Parse(_hh(2), Globalization.NumberStyles.None, Globalization.CultureInfo.InvariantCulture).ToString("00", Globalization.CultureInfo.InvariantCulture)
-                Month = Integer.Parse(_hh(1), Globalization.NumberStyles.None, Globalization.CultureInfo.InvariantCulture).ToString("00", Globalization.CultureInfo.InvariantCulture)
-                Year = Integer.Parse(_hh(0), Globalization.NumberStyles.None, Globalization.CultureInfo.InvariantCulture).ToString("0000", Globalization.CultureInfo.InvariantCulture)
+                Dim _partes As String() = value.Split(New Char() {"/"c})
+                Day = Integer.Parse(_partes(2), Globalization.NumberStyles.None, Globalization.CultureInfo.InvariantCulture).ToString("00", Globalization.CultureInfo.InvariantCulture)
+                Month = Integer.Parse(_partes(1), Globalization.NumberStyles.None, Globalization.CultureInfo.InvariantCulture).ToString("00", Globalization.CultureInfo.InvariantCulture)
+                Year = Integer.Parse(_partes(0), Globalization.NumberStyles.None, Globalization.CultureInfo.InvariantCulture).ToString("0000", Globalization.CultureInfo.InvariantCulture)
                 Return String.Format("{0}/{1}/{2}", Day, Month, Year)
             End If
             Return value
