@@ -1103,7 +1103,7 @@ Public Class CLS_InvoicesPagos
             For counter = 0 To ids.Length - 1
                 ' An empty or Nothing result from ExportToXML2 counts as not exported.
                 ' Anything else counts as exported.
-                If String.IsNullOrEmpty(CStr(_RecepcionPagos.ExportToXML2(ids(counter), path, FechaAlta))) Then
+                If String.IsNullOrEmpty(_RecepcionPagos.ExportToXML2(ids(counter), path, FechaAlta)) Then
                     noExportados = noExportados + 1
                 Else
                     exportados = exportados + 1
