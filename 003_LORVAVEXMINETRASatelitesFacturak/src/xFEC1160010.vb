@@ -682,7 +682,7 @@ Public Class xFEC1160010
             For Each rowIndex In ReadingTable.Rows
                 ' DBNull converts to an empty string, so rows with no code go to the message
                 ' branch.
-                currentRfc = CStr(rowIndex(Me._ConfigInputRows.CodeField).ToString)
+                currentRfc = rowIndex(Me._ConfigInputRows.CodeField).ToString
 
                 If Not String.IsNullOrWhiteSpace(currentRfc) Then
                     If Not UniqueRfcCollection.Contains(currentRfc) Then
