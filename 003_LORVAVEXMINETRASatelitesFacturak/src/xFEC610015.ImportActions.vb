@@ -402,7 +402,7 @@ Partial Public Class xFEC610015
                     ' in the whole table, not just the rows shown. The filter compares the
                     ' integer value; if Valid were 1 the expression would be "CFD_IMPORTSTATUS
                     ' = 1".
-                    If CType(CType(Me.ImportCFDGrid.ValidateFilesGridView, BaseView).DataSource, DataView).Table.Select("CFD_IMPORTSTATUS = " & CInt(CInt(eImportStatusCFD.Valid))).Length > 0 Then
+                    If CType(CType(Me.ImportCFDGrid.ValidateFilesGridView, BaseView).DataSource, DataView).Table.Select("CFD_IMPORTSTATUS = " & CInt(eImportStatusCFD.Valid)).Length > 0 Then
                         Me.RelocateProgressControl()
                         Me.xpcProgress.Visible = True
                         Me.SetProgramMessage("Cargando Archivos Seleccionados")
