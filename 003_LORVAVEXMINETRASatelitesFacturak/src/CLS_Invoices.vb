@@ -395,8 +395,7 @@ Public Class CLS_Invoices
 
         Try
             Dim ComprobanteBAL As New CLS_ComprobanteBAL
-            Dim ComprobantIDRefactura As Integer = ComprobanteBAL.CopyAndCreateOperationFromComprobanteRefacturacion(ComprobanteId, ComprobanteBookId, Serie, "T", UUIDRelacionado, FHAFacturaOriginalRefact)
-            Return ComprobantIDRefactura
+            Return ComprobanteBAL.CopyAndCreateOperationFromComprobanteRefacturacion(ComprobanteId, ComprobanteBookId, Serie, "T", UUIDRelacionado, FHAFacturaOriginalRefact)
         Catch ex As Exception
             MessageBox.Show(String.Format("Se ha producido el siguiente error: {0}", ex.Message))
         End Try
@@ -532,8 +531,7 @@ Public Class CLS_Invoices
     ''' Reads CanceloDocumento from a newly created BAL instance.
     ''' </summary>
     Public Function GetSeCancelo() As Boolean
-        Dim CanceloDocumento As Boolean = New CLS_ComprobanteBAL().CanceloDocumento
-        Return CanceloDocumento
+        Return New CLS_ComprobanteBAL().CanceloDocumento
     End Function
     ''' <summary>
     ''' Cancels exactly one selected invoice with the SAT. SeCancelaPago or IsRefact skip the
