@@ -1,7 +1,7 @@
 Imports LORVAVEX.MINETRA.Satelites.Facturak.EntityObjects
 
 ''' <summary>Reglas del núcleo en que descansan las pantallas de Facturak: comprobantes incompletos, cancelaciones pendientes ante el SAT y la empresa de un RFC.</summary>
-Public Class Facturak003Tests
+Public Class PantallasFacturakTests
     Implements IDisposable
 
     Private ReadOnly m_Connection As String = Settings.Value("SystemConnectionString")
