@@ -227,8 +227,7 @@ Public Class CLS_DocumentoRelacionDAO
         Try
             _HeaderTabla = _BuscarMaestra.GetHeaderTableName(CLS_DocumentoRelacionDAO.m_BookNamePrefix)
             _Sql = String.Format("select * from {0} where ComprobanteBookId = {1} and ComprobanteId = {2} and num_doc>0 {3}", _HeaderTabla, ComprobanteBookId, ComprobanteId, Filtro)
-            Dim _Tabla As DataTable = SqlHelper.ExecuteDatatable(_Sql, Me.ConnectionString)
-            Return _Tabla
+            Return SqlHelper.ExecuteDatatable(_Sql, Me.ConnectionString)
         Catch ex As Exception
             Throw ex
         End Try
