@@ -161,8 +161,7 @@ Public Class CLS_AlmacenDAO
 
     Public Function IsFacturaProcesada(filtro As String, ConnString As String) As Integer
         Dim queryCount As String = $"Select count(*) from INV_DocumentoGeneralENC where {filtro} "
-        Dim Count As Integer = DataAccess.SqlHelper.ExecuteScalar(queryCount, ConnString)
-        Return Count
+        Return DataAccess.SqlHelper.ExecuteScalar(queryCount, ConnString)
     End Function
 
     Public Function GetDocumentNumber() As Integer
