@@ -310,7 +310,7 @@ Public Class CLS_XMLNavisionBAL
                 .FormaPago = NavisionConfigInfo.FormaPago
                 .CondicionesPago = NavisionConfigInfo.CondicionesPago
                 .MetodoPago = NavisionConfigInfo.MetodoPago
-                .Moneda = CStr(dtDatos.Rows(0).Item("currencyID".ToString))
+                .Moneda = CStr(dtDatos.Rows(0).Item("currencyID"))
                 .Paridad = 1
                 .NumeroControl = dtDatos.Rows(0).Item("referencenumber").ToString
                 .NumeroOrden = dtDatos.Rows(0).Item("sellToPersonalaccountID").ToString
