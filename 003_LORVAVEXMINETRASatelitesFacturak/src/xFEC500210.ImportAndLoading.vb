@@ -230,7 +230,7 @@ Partial Public Class xFEC500210
     Private Sub ConsultarSQLServerODBC()
 
         Dim DesaroolloDB As String = "eFacturasDB"
-        Dim ConnectionString As String = "Driver={SQL Server};Server=sqlserver.example;Database=" & DesaroolloDB & ";UID=sa;PWD=<password>;"
+        Dim ConnectionString As String = LORVAVEX.PROCNASA.BusinessLayer.CLS_Config99.AppSetting("OdbcConnectionString") & "Database=" & DesaroolloDB & ";"
         Dim objODBCDataConnection As OdbcConnection = New OdbcConnection(ConnectionString)
         Dim objODBCDataAdapter As OdbcDataAdapter = New OdbcDataAdapter("Select * From " & DesaroolloDB & "", objODBCDataConnection)
         Dim Dtotable As DataTable = New DataTable()
@@ -263,7 +263,7 @@ Partial Public Class xFEC500210
     Private Function ImportToDatatableODBC(ByVal dataBase As String, ByVal tableName As String) As DataTable
 
         Try
-            Dim connectionString As String = "Driver={SQL Server};Server=sqlserver.example;Database=" + dataBase + ";UID=sa;PWD=<password>;"
+            Dim connectionString As String = LORVAVEX.PROCNASA.BusinessLayer.CLS_Config99.AppSetting("OdbcConnectionString") & "Database=" & dataBase & ";"
 
             Dim objODBCDataConnection As OdbcConnection = New OdbcConnection(connectionString)
             Dim objODBCDataAdapter As OdbcDataAdapter = New OdbcDataAdapter("Select * From " & tableName & "", objODBCDataConnection)
