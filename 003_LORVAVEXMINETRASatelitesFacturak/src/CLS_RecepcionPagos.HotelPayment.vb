@@ -219,7 +219,7 @@ Partial Public Class CLS_RecepcionPagos
 
                             'debe redondearse el importe de acuerdo a las especificaciones de cada moneda los decimales del paquete
                             doctoRel.ImpPagado = IIf(operation.MetodoPago <> "PPD", "", doctoRel.ImpSaldoAnt)
-                            doctoRel.ImpSaldoInsoluto = Math.Round(Convert.ToDecimal(doctoRel.ImpSaldoAnt) - Convert.ToDecimal(doctoRel.ImpPagado), Decimales)
+                            doctoRel.ImpSaldoInsoluto = Math.Round(Convert.ToDecimal(doctoRel.ImpSaldoAnt) - If(String.IsNullOrEmpty(doctoRel.ImpPagado), 0D, Convert.ToDecimal(doctoRel.ImpPagado)), Decimales)
 
                             ' Earlier payments exist and no tip is left outstanding, so the tip is
                             ' zeroed here and is not collected again.
@@ -235,7 +235,7 @@ Partial Public Class CLS_RecepcionPagos
 
                                 'Es un pago de nota de consumo
                                 doctoRel.PropinaPagada = IIf(operation.MetodoPago <> "PPD", "", doctoRel.PropinaAnt)
-                                doctoRel.PropinaInsoluto = Math.Round(Convert.ToDecimal(doctoRel.PropinaAnt) - Convert.ToDecimal(doctoRel.PropinaPagada), Decimales)
+                                doctoRel.PropinaInsoluto = Math.Round(Convert.ToDecimal(doctoRel.PropinaAnt) - If(String.IsNullOrEmpty(doctoRel.PropinaPagada), 0D, Convert.ToDecimal(doctoRel.PropinaPagada)), Decimales)
                                 doctoRel.GranTotal = 0
                             End If
 

@@ -32,40 +32,54 @@ Public Class CLS_RecepcionPagosTests
     End Sub
 
     ''' <summary>
-    ''' The capture of the payment to stamp (TimbrarPagoOASIS) of an invoice paid in one exhibition (PUE) opens with the payment
-    ''' dated now in the CFDI's date form, and the invoice with nothing paid and its whole balance left.
+    ''' The capture of an invoice paid in one exhibition (PUE) opens with the invoice with nothing paid and its whole balance
+    ''' left, in the payment to stamp (TimbrarPagoOASIS, its payment dated now in the CFDI's date form) and in the hotel
+    ''' flow's payment (GenerarPagoHotelGenerico).
     ''' </summary>
     <Fact>
     Public Sub StampingCaptureOfAnInvoicePaidInOneExhibitionOpensWithItsBalance()
-        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
-        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("RPAG", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
-        Dim Rfc As String = "RPG" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
-        Call New Client().Save(New CLS_ClientInfo With {.RFC = Rfc, .RazonSocial = "Cliente de pagos", .CveCtaContable = "1105-" & Rfc})
-        Dim Id As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {
-            New CLS_FieldValues("RFC", Rfc), New CLS_FieldValues("RazonSocial", "Cliente de pagos"), New CLS_FieldValues("UUID", Guid.NewGuid().ToString().ToUpper()),
-            New CLS_FieldValues("MetododePago", "PUE"), New CLS_FieldValues("FormadePago", "03"), New CLS_FieldValues("Moneda", "MXN"), New CLS_FieldValues("Paridad", "1"),
-            New CLS_FieldValues("TotalaPagar", "116"), New CLS_FieldValues("cxcFolioPoliza", "7")}, Nothing)
-        LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.UpdateinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("FolioNumber", CStr(Id))}, Nothing, Id)
-        Call New CLS_PolizaBAL().Save({New CLS_PolizaInfo With {.CveCtaContable = "1105-" & Rfc, .NumReferencia = CStr(Id), .Cargo = 116D, .CveBusqueda1 = "FAC"}})
-        GetSinfConnectionString()
-
+        Dim Invoice As CLS_OperacionInfo = SavedInvoice("PUE")
         Dim Shown As CLS_Pago = Nothing
-        Dim Documentos As List(Of CLS_DoctoRelacionado) = Nothing
+        Dim Documentos As New List(Of CLS_DoctoRelacionado)
         Dim Answers As xFEC840011Tests.ScreenAnswers = Nothing
         ' The capture is read, then closed without capturing.
         Answers = New xFEC840011Tests.ScreenAnswers(Sub(Dialog)
-                                                        Shown = CType(Dialog, xFEC1120010).Pago
-                                                        Documentos = New List(Of CLS_DoctoRelacionado)(CType(GetType(xFEC1120010).GetField("Documentos", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialog), List(Of CLS_DoctoRelacionado)))
+                                                        If Shown Is Nothing Then Shown = CType(Dialog, xFEC1120010).Pago
+                                                        Documentos.AddRange(CType(GetType(xFEC1120010).GetField("Documentos", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialog), List(Of CLS_DoctoRelacionado)))
                                                         Answers.Known.Add(Dialog)
                                                         Dialog.DialogResult = DialogResult.Cancel
                                                     End Sub)
         Using Answers
-            Assert.False(New CLS_RecepcionPagos().TimbrarPagoOASIS(New List(Of CLS_OperacionInfo) From {New CLS_OperacionBAL().GetOperacion(Serie, Id)}, Nothing, 0))
+            Assert.False(New CLS_RecepcionPagos().TimbrarPagoOASIS(New List(Of CLS_OperacionInfo) From {Invoice}, Nothing, 0))
+            Assert.False(Payments().GenerarPagoHotelGenerico(New List(Of CLS_OperacionInfo) From {Invoice}, Nothing))
             Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
         End Using
         Assert.Equal(Today, Date.ParseExact(Shown.FechaPago, "yyyy-MM-dd'T'HH:mm:ss", Globalization.CultureInfo.InvariantCulture).Date)
-        Dim Documento As CLS_DoctoRelacionado = Documentos.Single()
-        Assert.Equal({"0.00", "116.00"}, {CDec(Documento.ImpPagado).ToString("0.00"), CDec(Documento.ImpSaldoInsoluto).ToString("0.00")})
+        Assert.Equal({"0.00|116.00", "0.00|116.00"}, Documentos.Select(Function(d) Val(d.ImpPagado).ToString("0.00") & "|" & CDec(d.ImpSaldoInsoluto).ToString("0.00")))
     End Sub
+
+    ''' <summary>The payments of a screen, with its wait form.</summary>
+    Private Shared Function Payments() As CLS_RecepcionPagos
+        Return New CLS_RecepcionPagos With {.SplashScreenManager1 = New DevExpress.XtraSplashScreen.SplashScreenManager(CType(Nothing, Form), GetType(WaitForm1), False, False)}
+    End Function
+
+    ''' <summary>
+    ''' An invoice of 116.00 paid by Metodo, saved in series RPAG to a new client with its accounting account, with its CxC
+    ''' policy folio and its charge in the client's account.
+    ''' </summary>
+    Private Shared Function SavedInvoice(ByVal Metodo As String) As CLS_OperacionInfo
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("RPAG", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        Dim Rfc As String = "RPG" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
+        Call New Client().Save(New CLS_ClientInfo With {.RFC = Rfc, .RazonSocial = "Cliente de pagos", .CveCtaContable = "1105-" & Rfc, .RegimenFiscalReceptor = "616"})
+        Dim Id As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {
+            New CLS_FieldValues("RFC", Rfc), New CLS_FieldValues("RazonSocial", "Cliente de pagos"), New CLS_FieldValues("UUID", Guid.NewGuid().ToString().ToUpper()),
+            New CLS_FieldValues("MetododePago", Metodo), New CLS_FieldValues("FormadePago", "03"), New CLS_FieldValues("Moneda", "MXN"), New CLS_FieldValues("Paridad", "1"),
+            New CLS_FieldValues("TotalaPagar", "116"), New CLS_FieldValues("cxcFolioPoliza", "7")}, Nothing)
+        LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.UpdateinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("FolioNumber", CStr(Id))}, Nothing, Id)
+        Call New CLS_PolizaBAL().Save({New CLS_PolizaInfo With {.CveCtaContable = "1105-" & Rfc, .NumReferencia = CStr(Id), .Cargo = 116D, .CveBusqueda1 = "FAC"}})
+        GetSinfConnectionString()
+        Return New CLS_OperacionBAL().GetOperacion(Serie, Id)
+    End Function
 
 End Class
