@@ -58,6 +58,29 @@ Public Class CLS_RecepcionPagosTests
         Assert.Equal({"0.00|116.00", "0.00|116.00"}, Documentos.Select(Function(d) Val(d.ImpPagado).ToString("0.00") & "|" & CDec(d.ImpSaldoInsoluto).ToString("0.00")))
     End Sub
 
+    ''' <summary>
+    ''' Under a configured CFD version for which a payment flow builds no receipt (3.2 in GenerarPago, 4.0 in the hotel
+    ''' flow), the captured payment is refused with its reason and not saved.
+    ''' </summary>
+    <Fact>
+    Public Sub PaymentOfAVersionThatBuildsNoReceiptIsRefusedUnsaved()
+        Dim Invoice As CLS_OperacionInfo = SavedInvoice("PPD")
+        If New CLS_SerieBAL().GetSeriesBySerie("PAG") Is Nothing Then FC210010Tests.OperationsSerie("PAG", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id)
+        Dim Version = gGeneralConfig.CFDVersion
+        Using Answers As New xFEC840011Tests.ScreenAnswers(Sub(Dialog) If TypeOf Dialog Is xFEC1120010 Then CType(xFoliosTests.Part(Dialog, "AceptarSimpleButton"), DevExpress.XtraEditors.SimpleButton).PerformClick())
+            Try
+                gGeneralConfig.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI32
+                Assert.False(Payments().GenerarPago(New List(Of CLS_OperacionInfo) From {Invoice}, Nothing))
+                gGeneralConfig.CFDVersion = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.CFDI40
+                Assert.False(Payments().GenerarPagoHotelGenerico(New List(Of CLS_OperacionInfo) From {Invoice}, Nothing))
+            Finally
+                gGeneralConfig.CFDVersion = Version
+            End Try
+            Assert.True(Answers.Texts.Count = 2 AndAlso Answers.Texts(0).Contains("versión de CFD") AndAlso Answers.Texts(1).Contains("comprobante fiscal de pago"), String.Join("|", Answers.Texts))
+        End Using
+        Assert.Empty(New Complementos.CLS_RecepcionPagosBAL().GetDocumentsByUUID(Invoice.UUID))
+    End Sub
+
     ''' <summary>The payments of a screen, with its wait form.</summary>
     Private Shared Function Payments() As CLS_RecepcionPagos
         Return New CLS_RecepcionPagos With {.SplashScreenManager1 = New DevExpress.XtraSplashScreen.SplashScreenManager(CType(Nothing, Form), GetType(WaitForm1), False, False)}
