@@ -62,7 +62,7 @@ Public Class xRALVONEXTests
         Assert.True(CInt(Renewed.dtEnc.Rows(0)("PedidoFolio")) > 0)
     End Sub
 
-    ''' <summary>Opened for a tax ID, the screen lists its customer's yearly fixed invoices, under the status the renewal matches.</summary>
+    ''' <summary>Opened for a tax ID, the screen lists its customer's yearly fixed invoices, under the status the renewal matches, and closes without building its controls again.</summary>
     <Fact>
     Public Sub ScreenOpenedForATaxIdListsItsYearlyFixedInvoices()
         Dim Rfc As String = "AN" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpper()
@@ -73,6 +73,11 @@ Public Class xRALVONEXTests
             Application.DoEvents()
             Dim View = CType(CType(Screen.Controls.Find("FacturaGridControl", True).Single(), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
             Assert.Equal({Number}, Enumerable.Range(0, View.DataRowCount).Select(Function(h) CInt(View.GetDataRow(h)("NUM_DOC"))).ToArray())
+            ' Closing the screen builds none of its controls again.
+            Dim Grids As Integer
+            AddHandler Screen.FormClosing, Sub() Grids = Screen.Controls.Find("FacturaGridControl", True).Length
+            Screen.Close()
+            Assert.Equal(1, Grids)
         End Using
     End Sub
 
