@@ -640,7 +640,7 @@ Public Class xCUS010010
             ' CFDValidator_Load depends on this before it triggers the automatic process.
             bEnableEvents = True
             Me.Cursor = System.Windows.Forms.Cursors.Default
-            m_ProgressControl.Dispose()
+            m_ProgressControl.Visible = False
         End Try
     End Sub
 

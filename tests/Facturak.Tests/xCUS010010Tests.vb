@@ -23,6 +23,8 @@ Public Class xCUS010010Tests
             CType(xFoliosTests.Part(Screen, "RefreshSimpleButton"), Button).PerformClick()
             CType(xFoliosTests.Part(Screen, "RefreshSimpleButton"), Button).PerformClick()
             Assert.Empty(Answers.Texts)
+            ' The progress control stays on the screen for the validation and the save that follow.
+            Assert.Contains(CType(xFoliosTests.Part(Screen, "m_ProgressControl"), Control), Screen.Controls.Cast(Of Control)())
             ' The direction list shows the received direction (one name a direction).
             Assert.Equal("Recibido", xFoliosTests.Part(Screen, "ImportDirectionComboBoxEdit").Text)
             Dim Files = CType(CType(xFoliosTests.Part(Screen, "ImportCFDGrid"), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
