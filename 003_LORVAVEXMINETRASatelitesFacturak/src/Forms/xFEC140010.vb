@@ -94,7 +94,8 @@ Public Class xFEC140010
                     Exit Sub
                 End If
                 Dim selectedRows() As Integer = GridViewAviso.GetSelectedRows
-                For iRow As Integer = 0 To selectedRows.Length - 1 Step 1
+                ' From the last selected row back, so that a deletion leaves the handles still to visit in place.
+                For iRow As Integer = selectedRows.Length - 1 To 0 Step -1
                     Dim rowsHandle As String = CStr(selectedRows(iRow))
                     ' Group rows have no CONFIGURATION behind them, so they are skipped.
                     If Not GridViewAviso.IsGroupRow(CInt(rowsHandle)) Then
