@@ -249,9 +249,9 @@ Public Class xFEC1000110
             Dim _comprobantebal As New CLS_ComprobanteBAL
 
 
-            ' OperacionList is filled only while it is empty and is never cleared. After the first
-            ' receipt that yields an operation, later receipts reuse those operations, and element
-            ' 0 supplies the issuer data for every new invoice.
+            ' OperacionList is emptied and filled again for each receipt, so element 0, which supplies
+            ' the issuer data of the new invoice, is the operation of this receipt's first document.
+            OperacionList.Clear()
             If OperacionList Is Nothing = True OrElse OperacionList.Count > 0 = False Then
                 For Each _pago In p_importesList
                     For Each _docrelacioado In _pago.Documentos

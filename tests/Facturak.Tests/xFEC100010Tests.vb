@@ -55,7 +55,10 @@ Public Class xFEC100010Tests
         End Using
     End Sub
 
-    ''' <summary>The stamped receipt of an invoice's payment, issued again from the list, is a new payment CFDI that substitutes it (relation 04).</summary>
+    ''' <summary>
+    ''' The stamped receipts of two invoices' payments, issued from two places, issued again together from the list: each is a
+    ''' new payment CFDI that substitutes it (relation 04), issued from the place of its own invoice.
+    ''' </summary>
     <Fact>
     Public Sub ReceiptIssuedAgainSubstitutesTheListedOne()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -64,45 +67,53 @@ Public Class xFEC100010Tests
         Dim Facturas As CLS_SerieInfo = FC210010Tests.OperationsSerie("RDUP", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
         ' The payments series PAG, as the user keeps it: the month lists' payment lookups name its book.
         Dim Pagos As CLS_SerieInfo = If(New CLS_SerieBAL().GetSeriesBySerie("PAG"), FC210010Tests.OperationsSerie("PAG", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id))
-        Dim Folio As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook(Facturas.BookId, New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {
-            New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("RFC", "XAXX010101000"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("RazonSocial", "PUBLICO EN GENERAL"),
-            New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("CodigoPostal", "42501"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("IsGenerated", 0),
-            New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("FormadePago", "01"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("MetododePago", "PPD")},
-            New List(Of List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues)) From {New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {
-                New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Cantidad", 1), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("ValorUnitario", 100),
-                New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Descripcion", "Servicio"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("IVA", 16)}})
+        Dim Lugares As String() = {"42501", "64000"}
         xFEC500010Tests.WithStamping(
             Sub()
-                Dim Operaciones As New CLS_OperacionBAL
-                Dim Operacion As CLS_OperacionInfo = Operaciones.GetOperacion(Facturas, Folio)
-                Dim Factura As CLS_ComprobanteInfo = Operaciones.CreateCfdWithLorvavexLibrary2(Operacion)
-                ' The invoice's payment, stamped as its payment receipt.
+                Dim Receipts As New List(Of CLS_ComprobanteInfo), PaymentIds As New List(Of Integer)
                 Dim Payments As New Complementos.CLS_RecepcionPagosBAL
-                Dim Payment As New EntityObjects.Complementos.CLS_Pago With {.FechaPago = Today.ToString("yyyy-MM-dd") & "T10:00:00", .FormaDePagoP = "03", .MonedaP = "MXN", .Monto = "116.00", .RFC = "XAXX010101000", .Version = "2.0"}
-                Payment.Documentos.Add(New EntityObjects.Complementos.CLS_DoctoRelacionado With {.IdDocumento = Factura.UUID, .Serie = "RDUP", .Folio = Factura.FolioNumber, .MonedaDR = "MXN",
-                                                                                              .NumParcialidad = "1", .ImpSaldoAnt = "116.00", .ImpPagado = "116.00", .ImpSaldoInsoluto = "0.00"})
-                Dim Pago As CLS_OperacionInfo = Payments.CreateOperacionPago("42501", "XAXX010101000", "PUBLICO EN GENERAL", "", "", "", "", Pagos, "", "616", "42501")
-                Dim Receipt As CLS_ComprobanteInfo = Payments.CreateCfdWithLorvavexLibrary2(Pago, Payments.ConvertPagotoCFDPago40(New List(Of EntityObjects.Complementos.CLS_Pago) From {Payment}), Nothing)
-                Dim PaymentId As Integer = Payments.Save(New List(Of EntityObjects.Complementos.CLS_Pago) From {Payment})
-                Payments.UpdatePagoGen(PaymentId, Receipt.Id, Receipt.ComprobanteBookId, Pago.Id)
+                For Each Lugar In Lugares
+                    Dim Folio As Integer = LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.Functions.InsertinBook(Facturas.BookId, New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {
+                        New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("RFC", "XAXX010101000"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("RazonSocial", "PUBLICO EN GENERAL"),
+                        New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("CodigoPostal", "42501"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("ExpCodigoPostal", Lugar), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("IsGenerated", 0),
+                        New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("FormadePago", "01"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("MetododePago", "PPD")},
+                        New List(Of List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues)) From {New List(Of LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues) From {
+                            New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Cantidad", 1), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("ValorUnitario", 100),
+                            New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("Descripcion", "Servicio"), New LORVAVEX.MINETRA.CoreFoundation.Common.DataLayer.CLS_FieldValues("IVA", 16)}})
+                    Dim Operaciones As New CLS_OperacionBAL
+                    Dim Factura As CLS_ComprobanteInfo = Operaciones.CreateCfdWithLorvavexLibrary2(Operaciones.GetOperacion(Facturas, Folio))
+                    ' The invoice's payment, stamped as its payment receipt.
+                    Dim Payment As New EntityObjects.Complementos.CLS_Pago With {.FechaPago = Today.ToString("yyyy-MM-dd") & "T10:00:00", .FormaDePagoP = "03", .MonedaP = "MXN", .Monto = "116.00", .RFC = "XAXX010101000", .Version = "2.0"}
+                    Payment.Documentos.Add(New EntityObjects.Complementos.CLS_DoctoRelacionado With {.IdDocumento = Factura.UUID, .Serie = "RDUP", .Folio = Factura.FolioNumber, .MonedaDR = "MXN",
+                                                                                                  .NumParcialidad = "1", .ImpSaldoAnt = "116.00", .ImpPagado = "116.00", .ImpSaldoInsoluto = "0.00"})
+                    Dim Pago As CLS_OperacionInfo = Payments.CreateOperacionPago(Lugar, "XAXX010101000", "PUBLICO EN GENERAL", "", "", "", "", Pagos, "", "616", "42501")
+                    Receipts.Add(Payments.CreateCfdWithLorvavexLibrary2(Pago, Payments.ConvertPagotoCFDPago40(New List(Of EntityObjects.Complementos.CLS_Pago) From {Payment}), Nothing))
+                    PaymentIds.Add(Payments.Save(New List(Of EntityObjects.Complementos.CLS_Pago) From {Payment}))
+                    Payments.UpdatePagoGen(PaymentIds.Last(), Receipts.Last().Id, Receipts.Last().ComprobanteBookId, Pago.Id)
+                Next
 
                 Using Screen As New xFEC1000110, Answers As New xFoliosTests.Answers
                     Screen.Show()
                     xFoliosTests.Part(Screen, "efecRefrescaBoton").PerformClick()
-                    Dim Receipts = CType(xFoliosTests.Part(Screen, "grdComprobantes").DataSource, DataTable)
-                    Dim Row As DataRow = Receipts.Select(String.Format("UUID = '{0}'", Receipt.UUID)).Single()
-                    Assert.False(CBool(Row("Duplicar")), String.Join("|", Answers.Texts))
+                    Dim Listed = CType(xFoliosTests.Part(Screen, "grdComprobantes").DataSource, DataTable)
+                    Dim Rows As DataRow() = Receipts.Select(Function(r) Listed.Select(String.Format("UUID = '{0}'", r.UUID)).Single()).ToArray()
                     Dim Selection = CType(Screen.GetType().GetField("mGridCheckMarks", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                    Selection.SelectRow(Receipts.Rows.IndexOf(Row), True)
+                    For Each Row In Rows
+                        Assert.False(CBool(Row("Duplicar")), String.Join("|", Answers.Texts))
+                        Selection.SelectRow(Listed.Rows.IndexOf(Row), True)
+                    Next
                     xFoliosTests.Part(Screen, "btnMarcarComprobantes").PerformClick()
-                    Assert.True(CBool(Row("Duplicar")), String.Join("|", Answers.Texts))
-                    Assert.NotEqual(Receipt.UUID, CStr(Row("UUID")))
-                    Dim Xml As String = New CLS_ComprobanteBAL().GetComprobante(CStr(Row("UUID"))).CFDXML
-                    Assert.Contains("TipoRelacion=""04""", Xml)
-                    Assert.Contains(String.Format("<cfdi:CfdiRelacionado UUID=""{0}""", Receipt.UUID), Xml)
+                    For i As Integer = 0 To Rows.Length - 1
+                        Assert.True(CBool(Rows(i)("Duplicar")), String.Join("|", Answers.Texts))
+                        Assert.NotEqual(Receipts(i).UUID, CStr(Rows(i)("UUID")))
+                        Dim Xml As String = New CLS_ComprobanteBAL().GetComprobante(CStr(Rows(i)("UUID"))).CFDXML
+                        Assert.Contains("TipoRelacion=""04""", Xml)
+                        Assert.Contains(String.Format("<cfdi:CfdiRelacionado UUID=""{0}""", Receipts(i).UUID), Xml)
+                        Assert.Contains(String.Format("LugarExpedicion=""{0}""", Lugares(i)), Xml)
+                    Next
                 End Using
-                ' The payment is suppressed afterwards, so that it stays out of the prepayments' payments, which share its operation numbers.
-                Payments.SuprimirPago(PaymentId, False)
+                ' The payments are suppressed afterwards, so that they stay out of the prepayments' payments, which share their operation numbers.
+                PaymentIds.ForEach(Sub(Id) Payments.SuprimirPago(Id, False))
             End Sub)
     End Sub
 
