@@ -300,7 +300,7 @@ Partial Public Class xFEC1130010
             For Each pago As CLS_Pago In Pagos
                 If gridCheckMarksSelection1 IsNot Nothing AndAlso gridCheckMarksSelection1.SelectedCount >= 1 Then
                     For _i = 0 To gridCheckMarksSelection1.SelectedCount - 1
-                        uuidSeleccionado = CType(gridCheckMarksSelection1.GetSelectedRow(_i), DataRowView).Row.Item("").ToString()
+                        uuidSeleccionado = CType(gridCheckMarksSelection1.GetSelectedRow(_i), DataRowView).Row.Item("UUID").ToString()
                         For Each docto As CLS_DoctoRelacionado In pago.Documentos
                             If uuidSeleccionado = docto.IdDocumento Then
                                 If CDbl(docto.ImpSaldoInsoluto) > 0 Then

@@ -79,7 +79,8 @@ Public Class xFEC1130010Tests
 
     ''' <summary>
     ''' A payment row of the complement, a posted credit note of the month checked and "add": the payment captured for it
-    ''' pays its balance in the customer's account (charges less credits) and its document shows under the payment row.
+    ''' pays its balance in the customer's account (charges less credits) and its document shows under the payment row; the
+    ''' note, paid in full, is not added again.
     ''' </summary>
     <Fact>
     Public Sub AddBuildsThePaymentOfTheCheckedCreditNote()
@@ -117,6 +118,11 @@ Public Class xFEC1130010Tests
                                                          Assert.Equal(Uuid, CStr(Documento("UUIDRelacionado")))
                                                          Assert.Equal({100D, 100D, 0D}, {"SaldoAnterior", "Importe", "NuevoSaldo"}.Select(Function(c) CDec(Documento(c))).ToArray())
                                                          Assert.Equal(100D, CDec(CType(Screen, xFEC1130010).DtComplementos.Rows(0)("Monto")))
+                                                         ' The same note, paid in full, checked and added again is refused for its balance.
+                                                         Checks(Screen, 1).SelectRow(Facturas.Rows.IndexOf(Facturas.Select(String.Format("ReceptorRFC = '{0}'", Rfc)).Single()), True)
+                                                         Checks(Screen, 2).SelectRow(0, True)
+                                                         CType(xFoliosTests.Part(Screen, "btnEliminar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                         Assert.Equal({"Existen documento(s) relacionado(s) con importe(s) incorrecto(s). Verifique por favor."}, Answers.Texts)
                                                      End Using
                                                  End Sub)
     End Sub
