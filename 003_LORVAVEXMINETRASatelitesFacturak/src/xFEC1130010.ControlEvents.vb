@@ -340,7 +340,7 @@ Partial Public Class xFEC1130010
                     listaOperaciones(0).ResidenciaFiscal = If(UUID(0) Is Nothing, String.Empty, UUID(0))
                 End If
                 If String.IsNullOrEmpty(listaOperaciones(0).NumRegIdTrib) Then
-                    listaOperaciones(0).NumRegIdTrib = If(UUID(1) Is Nothing, String.Empty, UUID(1))
+                    listaOperaciones(0).NumRegIdTrib = If(UUID.Length > 1, UUID(1), String.Empty)
                 End If
                 OperacionPago = RecepcionPagosBAL.CreateOperacionPago(listaOperaciones(0).ExpedidoEn.CodigoPostal, listaOperaciones(0).Receptor.Rfc, listaOperaciones(0).Receptor.RazonSocial, listaOperaciones(0).ResidenciaFiscal, listaOperaciones(0).NumRegIdTrib, String.Empty, String.Empty, Nothing, String.Empty, String.Empty, String.Empty)
                 SplashScreenManager1.SetWaitFormDescription("Generando comprobante de Pagos...")

@@ -80,7 +80,7 @@ Public Class xFEC1130010Tests
     ''' <summary>
     ''' A payment row of the complement, a posted credit note of the month checked and "add": the payment captured for it
     ''' pays its balance in the customer's account (charges less credits) and its document shows under the payment row; the
-    ''' note, paid in full, is not added again.
+    ''' note, paid in full, is not added again, and the payment is stamped.
     ''' </summary>
     <Fact>
     Public Sub AddBuildsThePaymentOfTheCheckedCreditNote()
@@ -102,7 +102,11 @@ Public Class xFEC1130010Tests
                                        New CLS_PolizaInfo With {.CveCtaContable = "1105-" & Rfc, .NumReferencia = CStr(Operacion), .Credito = 16D, .CveBusqueda1 = "PAG"}})
 
         xFEC501010Tests.WithSerieOfUser("NCPAG", Sub()
-                                                     Using Answers As New xFEC840011Tests.ScreenAnswers(Sub(Dialog) CType(xFoliosTests.Part(Dialog, "AceptarSimpleButton"), DevExpress.XtraEditors.SimpleButton).PerformClick()),
+                                                     ' The payment dialog takes the bank's account of the payment, which its posting charges.
+                                                     Using Answers As New xFEC840011Tests.ScreenAnswers(Sub(Dialog)
+                                                                                                            CType(xFoliosTests.Part(Dialog, "TxtCuentaMasterPago"), Control).Text = "1102-01"
+                                                                                                            CType(xFoliosTests.Part(Dialog, "AceptarSimpleButton"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                                                                        End Sub),
                                                            Screen As Form = FacturakStart.OpenScreen("xFEC1130010")
                                                          Screen.Show()
                                                          Application.DoEvents()
@@ -123,6 +127,9 @@ Public Class xFEC1130010Tests
                                                          Checks(Screen, 2).SelectRow(0, True)
                                                          CType(xFoliosTests.Part(Screen, "btnEliminar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
                                                          Assert.Equal({"Existen documento(s) relacionado(s) con importe(s) incorrecto(s). Verifique por favor."}, Answers.Texts)
+                                                         ' Its payment stamped ("Timbrar complemento") for a national customer, whose payment data name no foreign residence.
+                                                         xFEC500010Tests.WithStamping(Sub() CType(xFoliosTests.Part(Screen, "BarButtonItem1"), DevExpress.XtraBars.BarItem).PerformClick())
+                                                         Assert.StartsWith("El registro de pago a sido contabilizado", Answers.Texts.Last())
                                                      End Using
                                                  End Sub)
     End Sub
