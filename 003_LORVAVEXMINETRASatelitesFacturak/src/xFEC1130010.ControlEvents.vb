@@ -324,66 +324,72 @@ Partial Public Class xFEC1130010
     End Sub
 
     Private Sub BarButtonItem1_ItemClick(sender As Object, e As ItemClickEventArgs)
-        ' Stamping requires at least one complement row and one related document.
-        If DtComplementos.Rows.Count > 0 Then
-            If DtDocRelacionados.Rows.Count > 0 Then
-                If Not SplashScreenManager1.IsSplashFormVisible Then
-                    SplashScreenManager1.ShowWaitForm()
-                End If
-                Dim UUID As String()
-                ' listaEtiquetasPago gains one entry per payment appended to listaPagos, so listaEtiquetasPago(idPagoSeleccionado - 1) belongs to the
-                ' same payment as listaPagos(idPagoSeleccionado - 1). The text is split on commas. The first part
-                ' fills ResidenciaFiscal and the second fills NumRegIdTrib, each only when the
-                ' invoice left it empty.
-                UUID = listaEtiquetasPago(idPagoSeleccionado - 1).Split(","c)
-                If String.IsNullOrEmpty(listaOperaciones(0).ResidenciaFiscal) Then
-                    listaOperaciones(0).ResidenciaFiscal = If(UUID(0) Is Nothing, String.Empty, UUID(0))
-                End If
-                If String.IsNullOrEmpty(listaOperaciones(0).NumRegIdTrib) Then
-                    listaOperaciones(0).NumRegIdTrib = If(UUID.Length > 1, UUID(1), String.Empty)
-                End If
-                OperacionPago = RecepcionPagosBAL.CreateOperacionPago(listaOperaciones(0).ExpedidoEn.CodigoPostal, listaOperaciones(0).Receptor.Rfc, listaOperaciones(0).Receptor.RazonSocial, listaOperaciones(0).ResidenciaFiscal, listaOperaciones(0).NumRegIdTrib, String.Empty, String.Empty, Nothing, String.Empty, String.Empty, String.Empty)
-                SplashScreenManager1.SetWaitFormDescription("Generando comprobante de Pagos...")
-                ' The voucher is built from the operation and all payments in listaPagos before
-                ' anything is saved, so the saved records can take its Ids.
-                Dim pagoComprobanteInfo As CLS_ComprobanteInfo = RecepcionPagosBAL.CreateCfdWithLorvavexLibrary2(OperacionPago, RecepcionPagosBAL.ConvertPagotoCFDPago(listaPagos), Nothing, Nothing)
-                ' The receivables policy is generated here only when no separate posting
-                ' process is configured. Otherwise cxcFolioPoliza keeps the value set at
-                ' creation, and the message below shows it.
-                If (gGeneralConfig.idCxCProcesoDeContabilizacion = 0) Then
-                    SplashScreenManager1.SetWaitFormDescription("Generando póliza de cuentas por cobrar...")
-                    OperacionPago.cxcFolioPoliza = RecepcionPagosBAL.GenerarPolizaPagoMulti(listaPagos, False, 0, Nothing, DateTime.MinValue)
-                End If
-                SplashScreenManager1.SetWaitFormDescription("Actualizando Pagos y Operación...")
+        Try
+            ' Stamping requires at least one complement row and one related document.
+            If DtComplementos.Rows.Count > 0 Then
+                If DtDocRelacionados.Rows.Count > 0 Then
+                    If Not SplashScreenManager1.IsSplashFormVisible Then
+                        SplashScreenManager1.ShowWaitForm()
+                    End If
+                    Dim UUID As String()
+                    ' listaEtiquetasPago gains one entry per payment appended to listaPagos, so listaEtiquetasPago(idPagoSeleccionado - 1) belongs to the
+                    ' same payment as listaPagos(idPagoSeleccionado - 1). The text is split on commas. The first part
+                    ' fills ResidenciaFiscal and the second fills NumRegIdTrib, each only when the
+                    ' invoice left it empty.
+                    UUID = listaEtiquetasPago(idPagoSeleccionado - 1).Split(","c)
+                    If String.IsNullOrEmpty(listaOperaciones(0).ResidenciaFiscal) Then
+                        listaOperaciones(0).ResidenciaFiscal = If(UUID(0) Is Nothing, String.Empty, UUID(0))
+                    End If
+                    If String.IsNullOrEmpty(listaOperaciones(0).NumRegIdTrib) Then
+                        listaOperaciones(0).NumRegIdTrib = If(UUID.Length > 1, UUID(1), String.Empty)
+                    End If
+                    OperacionPago = RecepcionPagosBAL.CreateOperacionPago(listaOperaciones(0).ExpedidoEn.CodigoPostal, listaOperaciones(0).Receptor.Rfc, listaOperaciones(0).Receptor.RazonSocial, listaOperaciones(0).ResidenciaFiscal, listaOperaciones(0).NumRegIdTrib, String.Empty, String.Empty, Nothing, String.Empty, String.Empty, String.Empty)
+                    SplashScreenManager1.SetWaitFormDescription("Generando comprobante de Pagos...")
+                    ' The voucher is built from the operation and all payments in listaPagos before
+                    ' anything is saved, so the saved records can take its Ids.
+                    Dim pagoComprobanteInfo As CLS_ComprobanteInfo = RecepcionPagosBAL.CreateCfdWithLorvavexLibrary2(OperacionPago, RecepcionPagosBAL.ConvertPagotoCFDPago(listaPagos), Nothing, Nothing)
+                    ' The receivables policy is generated here only when no separate posting
+                    ' process is configured. Otherwise cxcFolioPoliza keeps the value set at
+                    ' creation, and the message below shows it.
+                    If (gGeneralConfig.idCxCProcesoDeContabilizacion = 0) Then
+                        SplashScreenManager1.SetWaitFormDescription("Generando póliza de cuentas por cobrar...")
+                        OperacionPago.cxcFolioPoliza = RecepcionPagosBAL.GenerarPolizaPagoMulti(listaPagos, False, 0, Nothing, DateTime.MinValue)
+                    End If
+                    SplashScreenManager1.SetWaitFormDescription("Actualizando Pagos y Operación...")
 
-                listaPagos(0).OperacionId = OperacionPago.Id
-                RecepcionPagosBAL.Save(listaPagos)
-                Dim _operacionBAL = New CLS_OperacionBAL()
-                ' The operation adopts the Id and book of the stamped voucher before it is
-                ' saved, so both records point to the same operation.
-                OperacionPago.Id = pagoComprobanteInfo.OperationId
-                OperacionPago.BookId = pagoComprobanteInfo.OperationBookId
-                _operacionBAL.Save(OperacionPago)
-                If (Not pagoComprobanteInfo Is Nothing) Then
-                    ' Each payment is tied to the stamped voucher, its book and the final
-                    ' operation Id.
-                    For Each pagoModel As CLS_Pago In listaPagos
-                        RecepcionPagosBAL.UpdatePagoGen(pagoModel.Id, pagoComprobanteInfo.Id, pagoComprobanteInfo.ComprobanteBookId, OperacionPago.Id)
-                    Next
-                End If
-                Dim documento As String = IIf(Not OperacionPago Is Nothing, String.Format("{0}{1}", OperacionPago.FolioSerie, OperacionPago.FolioNumber), String.Empty)
-                MessageBox.Show(String.Format("El registro de pago a sido contabilizado con la póliza = {0}, del ingreso = {1}", OperacionPago.cxcFolioPoliza, documento), "Complemento de Pago", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    listaPagos(0).OperacionId = OperacionPago.Id
+                    RecepcionPagosBAL.Save(listaPagos)
+                    Dim _operacionBAL = New CLS_OperacionBAL()
+                    ' The operation adopts the Id and book of the stamped voucher before it is
+                    ' saved, so both records point to the same operation.
+                    OperacionPago.Id = pagoComprobanteInfo.OperationId
+                    OperacionPago.BookId = pagoComprobanteInfo.OperationBookId
+                    _operacionBAL.Save(OperacionPago)
+                    If (Not pagoComprobanteInfo Is Nothing) Then
+                        ' Each payment is tied to the stamped voucher, its book and the final
+                        ' operation Id.
+                        For Each pagoModel As CLS_Pago In listaPagos
+                            RecepcionPagosBAL.UpdatePagoGen(pagoModel.Id, pagoComprobanteInfo.Id, pagoComprobanteInfo.ComprobanteBookId, OperacionPago.Id)
+                        Next
+                    End If
+                    Dim documento As String = IIf(Not OperacionPago Is Nothing, String.Format("{0}{1}", OperacionPago.FolioSerie, OperacionPago.FolioNumber), String.Empty)
+                    MessageBox.Show(String.Format("El registro de pago a sido contabilizado con la póliza = {0}, del ingreso = {1}", OperacionPago.cxcFolioPoliza, documento), "Complemento de Pago", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-                If SplashScreenManager1.IsSplashFormVisible Then SplashScreenManager1.CloseWaitForm()
-                ' The form closes after a successful save, so the same payments cannot be
-                ' stamped twice from it.
-                Close()
+                    If SplashScreenManager1.IsSplashFormVisible Then SplashScreenManager1.CloseWaitForm()
+                    ' The form closes after a successful save, so the same payments cannot be
+                    ' stamped twice from it.
+                    Close()
+                Else
+                    MessageBox.Show("No se ha generado relacíon de documentos pagados.", "Atención", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                End If
             Else
-                MessageBox.Show("No se ha generado relacíon de documentos pagados.", "Atención", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show("No se ha generado el complemento de pagos.", "Atención", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
-        Else
-            MessageBox.Show("No se ha generado el complemento de pagos.", "Atención", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-        End If
+        Catch ex As Exception
+            ' A failure to stamp, post or save is shown, and the capture stays open.
+            If SplashScreenManager1.IsSplashFormVisible Then SplashScreenManager1.CloseWaitForm()
+            MessageBox.Show(ex.Message, "Minetra", MessageBoxButtons.OK)
+        End Try
     End Sub
 
     Private Sub GridView4_Click(sender As Object, e As EventArgs)
