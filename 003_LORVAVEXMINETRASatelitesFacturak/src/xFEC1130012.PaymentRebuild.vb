@@ -361,7 +361,8 @@ Partial Public Class xFEC1130012
                                     If NewD.IdDocumento = Op.UUID Then
                                         ' Returns the dropped document's paid amount to its
                                         ' operation. An operation from OperacionReturnedList that gets a positive
-                                        ' balance joins the automatic list.
+                                        ' balance joins the automatic list, where the loop below does not return
+                                        ' the amount again.
                                         Op.TotalImporte = Op.TotalImporte + NewD.ImpPagado
                                         NewOID.Add(Op)
                                         If Op.TotalImporte > 0 Then
@@ -373,7 +374,7 @@ Partial Public Class xFEC1130012
 
                                 For Each Op As CLS_OperacionInfo In Auto_OperacionList
 
-                                    If NewD.IdDocumento = Op.UUID Then
+                                    If NewD.IdDocumento = Op.UUID AndAlso Not AuxSukOp.Contains(Op) Then
                                         Op.TotalImporte = Op.TotalImporte + NewD.ImpPagado
                                         NewOID.Add(Op)
                                     End If
