@@ -363,9 +363,8 @@ Partial Public Class xFEC540110
     Public Function EsVigenteAnteSAT(ByVal ComprobanteInfo As CLS_ComprobanteInfo) As Boolean
         Dim code As Boolean = False
         Try
-            ' Returns True only when the tax authority answers with a state other than "VIGENTE".
-            ' A valid invoice, an empty answer or any failed call (swallowed below) all give
-            ' False.
+            ' Returns True only when the tax authority answers "VIGENTE". Any other state, an
+            ' empty answer or any failed call (swallowed below) all give False.
             Using SAT As New ConsultaCFDI.ConsultaCFDIServiceClient
                 Dim Query As String = "?re={0}&rr={1}&tt={2}&id={3}"
                 Dim decimalValue As Decimal = Convert.ToDecimal(ComprobanteInfo.Total)
@@ -378,9 +377,9 @@ Partial Public Class xFEC540110
                 If Not Acuse Is Nothing Then
                     ' Trimmed and upper-cased, so " vigente " still counts as valid.
                     If Acuse.Estado.Trim.ToUpper = "VIGENTE" Then
-                        code = False
-                    Else
                         code = True
+                    Else
+                        code = False
                     End If
                 End If
             End Using
