@@ -775,7 +775,7 @@ Public Class xFEC610013
             Me.SetProgramMessage(String.Empty)
             Me.bEnableEvents = True
             Me.Cursor = Cursors.Default
-            Me.ProcessProgressControl.Dispose()
+            Me.ProcessProgressControl.Visible = False
         End Try
     End Sub
 
