@@ -257,7 +257,7 @@ Partial Public Class xFEC610015 : Inherits eBookGeneralRibbonForm
             Me.SetProgramMessage(String.Empty)
             bEnableEvents = True
             Me.Cursor = Cursors.Default
-            Me.ProgressProcessControl.Dispose()
+            Me.ProgressProcessControl.Visible = False
         End Try
     End Sub
 #End Region
