@@ -177,7 +177,7 @@ Partial Public Class xFEC501011
                                     ' trimmed like the other fields.
                                     Me.txtCodigoPostal.Text = nClientes(0).DomicilioFical.CodigoPostal()
 
-                                    Me.txtEmail.Text = If(String.IsNullOrEmpty(nClientes(0).UsoCFDI.ToString().Trim) = True, Me.txtEmail.Text, nClientes(0).UsoCFDI.ToString().Trim)
+                                    Me.txtUsoCFDI.Text = If(String.IsNullOrEmpty(nClientes(0).UsoCFDI.ToString().Trim) = True, Me.txtUsoCFDI.Text, nClientes(0).UsoCFDI.ToString().Trim)
                                     Me.clienteRelacionado = nClientes(0)
                                 End If
                             End If
