@@ -689,6 +689,7 @@ Public Class xFEC610013
         Me.XtraGridImportCFD = New XtraImportCFDGrid With {.Dock = DockStyle.Fill}
         Me.Controls.Add(Me.XtraGridImportCFD)
         Me.XtraGridImportCFD.BringToFront()
+        Me.ProcessProgressControl.BringToFront()
     End Sub
 
 #End Region

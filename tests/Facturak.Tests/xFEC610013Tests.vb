@@ -20,8 +20,8 @@ Public Class xFEC610013Tests
             ' The folder that "Cargar Archivos" loads once its dialog gives it.
             CType(Import, xFEC610013).LoadFilesFromDirectory(Folder)
             Assert.Empty(Answers.Texts)
-            ' The progress control stays on the screen for the validation that follows each load.
-            Assert.Contains(CType(xFoliosTests.Part(Import, "ProcessProgressControl"), Control), Import.Controls.Cast(Of Control)())
+            ' The progress control stays on the screen, over the list, for the validation that follows each load.
+            Assert.Equal(0, Import.Controls.GetChildIndex(CType(xFoliosTests.Part(Import, "ProcessProgressControl"), Control)))
             CType(xFoliosTests.Part(Import, "BarButtonItemImport"), DevExpress.XtraBars.BarItem).PerformClick()
             CType(xFoliosTests.Part(Import, "BarButtonItemAcuse"), DevExpress.XtraBars.BarItem).PerformClick()
             Dim Files = CType(CType(xFoliosTests.Part(Import, "XtraGridImportCFD"), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
