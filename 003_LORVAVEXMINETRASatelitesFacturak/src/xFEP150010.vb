@@ -173,9 +173,9 @@ Public Class xFEP150010
 
     ''' <summary>
     ''' Fixed order: load files, validate locally or through the service, import, mail suppliers,
-    ''' mail the admin, save the session. Each step after validation has its own Try, so one failing
+    ''' mail the admin, save the session. Each step after the import has its own Try, so one failing
     ''' step does not stop the next. Returns False when loading or validation throws (a Function with
-    ''' no Return yields False) or when the session cannot be saved.
+    ''' no Return yields False), when the import fails or when the session cannot be saved.
     ''' </summary>
     Function PerformImportProcess() As Boolean
         Try
@@ -251,12 +251,14 @@ Public Class xFEP150010
 
                 Next
             End If
-            ' An import failure is swallowed, so the e-mails and the session save still run on the
-            ' validated table.
+            ' An import failure is shown and ends the process, so no e-mail or session save reports the
+            ' validated table as imported.
             Try
                 'Process files
                 gImportCFDBAL.ImportCFDs()
-            Catch
+            Catch exImport As Exception
+                MessageBox.Show(String.Format("No se pudieron importar los CFDs debido al siguiente error: {0}", exImport.Message))
+                Return False
             End Try
             '4.-Send emails
             Try
@@ -274,14 +276,13 @@ Public Class xFEP150010
             Catch
             End Try
             Try
-                ' The session is saved last, after the e-mails, whether or not earlier steps
-                ' failed.
+                ' The session is saved last, after the e-mails, whether or not they failed.
                 gImportCFDBAL.SaveAndFinishSesion()
             Catch exSave As Exception
                 MessageBox.Show(String.Format("No se pudo guardar la sesión debido al siguiente error: {0}", exSave.Message))
                 Return False
             End Try
-            ' True means the steps were reached, not that each one succeeded.
+            ' True means the import and the session save succeeded, not that each e-mail went.
             Return True
         Catch ex As Exception
             MessageBox.Show(String.Format("El programa no puede importar CFDs porque la conexión no es correcta. {0}", ex.Message))

@@ -46,6 +46,44 @@ Public Class xFEP150010Tests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' An import that fails (the processed folder typed is a file) is shown; no result is mailed as if the files were imported,
+    ''' and the files stay in the import folder for the next run.
+    ''' </summary>
+    <Fact>
+    Public Sub AFailedImportIsShownAndLeavesTheFiles()
+        Dim Folder As String = Nothing
+        CLS_ImportCFDTests.ImportFolder(Folder)
+        Dim Processed As String = IO.Path.Combine(Folder, "c.xml")
+        Dim Address As String = Guid.NewGuid().ToString("N") & "@example.com"
+        Using Answers As New xFoliosTests.Answers, Tray As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:xFEP150010"})
+            CLS_ImportCFDTests.SupplierWithTemplate()
+            Dim Configuration As New CLS_InterfaseBetaConfigBAL()
+            Dim Saved = Configuration.LoadConfiguration()
+            Dim Changed = Configuration.LoadConfiguration()
+            Changed.ImportPath = Folder : Changed.ProcessedPath = Processed
+            Changed.AutoStart = False : Changed.CloseWhenFinish = False
+            Changed.SendResultEmail = True : Changed.EmailForResults = Address
+            Configuration.Save(Changed)
+            Try
+                Tray.Show()
+                Dim Grid = CType(xFoliosTests.Part(Tray, "XtraImportCFDGrid"), XtraImportCFDGrid)
+                For i As Integer = 1 To 50
+                    If Grid.ValidatedFilesGridControl.DataSource IsNot Nothing Then Exit For
+                    Threading.Thread.Sleep(100)
+                    Application.DoEvents()
+                Next
+                CType(xFoliosTests.Part(Tray, "BarLargeButtonImportFiles"), DevExpress.XtraBars.BarItem).PerformClick()
+                Application.DoEvents()
+                Assert.Contains(Answers.Texts, Function(t) t.StartsWith("No se pudieron importar los CFDs"))
+                Assert.Empty(MailTo(Address))
+                Assert.False(IO.Directory.Exists(IO.Path.Combine(Folder, "Procesados")))
+            Finally
+                Configuration.Save(Saved)
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>The messages that the SMTP stand-in filed for the address.</summary>
     Friend Shared Function MailTo(ByVal Address As String) As List(Of String)
         Dim Root As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
