@@ -145,9 +145,8 @@ Partial Public Class xFEC790010
             Me.WpCFDI40.Visible = isOlderVersion
             Me.WpPAC.Visible = isOlderVersion
 
-            ' The second "=" compares rather than assigns. WpSelectSerie keeps the visibility set
-            ' above, and only WpDownload receives the Boolean result.
-            Me.WpDownload.Visible = Me.xWizardPage_04_Serie.Visible = isOlderVersion
+            ' The download page shows with the version pages, under the captions set below.
+            Me.WpDownload.Visible = isOlderVersion
 
             If oGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.CFDI40 Then
                 WpCFDI40.Text = Global.p.a(-2138250749)

@@ -3,7 +3,7 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The configuration assistant (xFEC790010) on the database stand-in.</summary>
 Public Class xFEC790010Tests
 
-    ''' <summary>Leaving the assistant's general page saves the CFDI version, environment and fiscal regime chosen in it.</summary>
+    ''' <summary>Leaving the assistant's general page saves the CFDI version, environment and fiscal regime chosen in it, and shows the version's download page.</summary>
     <Fact>
     Public Sub GeneralPageSavesTheVersionAndRegimeChosen()
         FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
@@ -21,6 +21,8 @@ Public Class xFEC790010Tests
             Wizard.SetNextPage()
             Application.DoEvents()
             Assert.Same(xFoliosTests.Part(Screen, "xWizardPage_03_Certificado"), Wizard.SelectedPage)
+            ' The version chosen shows its download page among the assistant's next pages.
+            Assert.True(CType(xFoliosTests.Part(Screen, "WpDownload"), DevExpress.XtraWizard.WizardPage).Visible)
         End Using
         Dim Saved = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
         Assert.Equal("612", Saved.RegimenFiscal)
