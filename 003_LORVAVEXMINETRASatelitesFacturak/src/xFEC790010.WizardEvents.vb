@@ -222,6 +222,7 @@ Partial Public Class xFEC790010
         Try
             ActivarFolioSerie()
         Catch ex As System.Exception
+            System.Windows.Forms.MessageBox.Show("Error al activar la serie y folios. " + ex.Message)
         End Try
     End Sub
     ''' <summary>
