@@ -330,7 +330,7 @@ Public Class InvoiceListForm
 
             Id = FacturasGridView.GetRowCellValue(FacturasGridView.FocusedRowHandle, "ComprobanteId")
             ComprobanteBookId = FacturasGridView.GetRowCellValue(FacturasGridView.FocusedRowHandle, "ComprobanteBookId")
-            FolioSeries = FacturasGridView.GetRowCellValue(FacturasGridView.FocusedRowHandle, "ComprobanteBookId")
+            FolioSeries = FacturasGridView.GetRowCellValue(FacturasGridView.FocusedRowHandle, "FolioSeries")
 
             oComprobante.Id = Id
             oComprobante.ComprobanteBookId = ComprobanteBookId
@@ -366,7 +366,7 @@ Public Class InvoiceListForm
                 ' CInt throws on a DBNull cell, and the Catch below turns that into a message box.
                 Dim id As Integer = CInt(FacturasGridView.GetRowCellValue(FacturasGridView.FocusedRowHandle, "ComprobanteId"))
                 Dim cmbId As Integer = CInt(FacturasGridView.GetRowCellValue(FacturasGridView.FocusedRowHandle, "ComprobanteBookId"))
-                Dim fsr As String = CStr(FacturasGridView.GetRowCellValue(FacturasGridView.FocusedRowHandle, "ComprobanteBookId"))
+                Dim fsr As String = CStr(FacturasGridView.GetRowCellValue(FacturasGridView.FocusedRowHandle, "FolioSeries"))
                 Dim oComprobante As New CLS_ComprobanteInfo
                 Dim oComprobanteBAL As New BusinessLayer.CLS_ComprobanteBAL
 
