@@ -176,6 +176,33 @@ Public Class InterfaseTests
         End Try
     End Sub
 
+    ''' <summary>Modo Terra: la factura que la base de la interfaz no recibe, ya movida a la carpeta de su serie, pasa a Error con su .RES, y la siguiente se lee.</summary>
+    <Fact>
+    Public Sub EnModoTerraLaFacturaQueLaBaseNoRecibeSeReportaYSigueLaSiguiente()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "FacturakCoreTests", Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Dim c = Enumerable.Repeat("", 86).ToArray()
+        c(1) = "3.3" : c(2) = "EKU9003173C9" : c(3) = "FACTURA" : c(5) = "A" : c(12) = "MXN" : c(14) = "T" & Now.ToString("HHmmssff") : c(20) = "XAXX010101000"
+        Dim previous = New With {gSystemConfig.InputDirectory, gSystemConfig.OutputDirectory, gSystemConfig.FeedBackProcess}
+        Try
+            gSystemConfig.InputDirectory = folder : gSystemConfig.OutputDirectory = IO.Path.Combine(folder, "salida")
+            gSystemConfig.FeedBackProcess = LORVAVEX.MINETRA.CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_ConfiguracionInfo.eFeedBackProcess.Facturak_To_Terra
+            For Each n In {"1", "2"}
+                IO.File.WriteAllText(IO.Path.Combine(folder, "FAC_" & n & ".dig"), String.Join("|", c))
+                IO.File.WriteAllText(IO.Path.Combine(folder, "FAC_" & n & ".cpo"), "")
+            Next
+            Call New DataLayer.Interfaces.CLS_FilesGenericDAO(Settings.Value("InterfaseConnectionString").Replace("efact_interface", "efact_nohay")).ImportDocuments()
+
+            For Each n In {"1", "2"}
+                Assert.True(IO.File.Exists(IO.Path.Combine(folder, Format(Now, "_yyyyMM"), "A", "Error", "FAC_" & n & ".dig")))
+                Assert.True(IO.File.Exists(IO.Path.Combine(folder, "FAC_" & n & ".RES")))
+            Next
+        Finally
+            gSystemConfig.InputDirectory = previous.InputDirectory : gSystemConfig.OutputDirectory = previous.OutputDirectory : gSystemConfig.FeedBackProcess = previous.FeedBackProcess
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
     ''' <summary>Fenmeren: un .dig con su .cpo de partidas queda como operación en la interfaz y ambos pasan a la carpeta del mes y su serie; un .dig sin .cpo se reporta.</summary>
     <Fact>
     Public Sub LosArchivosDeFenmerenQuedanEnLaInterfazYElQueNoTieneDetalleSeReporta()

@@ -1255,6 +1255,9 @@ Namespace DataLayer.Interfaces
 
                                                     'Move files to new directory
                                                     File.Move(fileNameDigComplete, digPath)
+                                                    ' The Terra branch of the catch rereads the header from
+                                                    ' where it now is.
+                                                    filedig = digPath
                                                     ' Both files are already in the series folder before
                                                     ' Me.Insert runs. If the insert throws, they stay
                                                     ' there and the catch passes this folder to the
