@@ -348,6 +348,46 @@ Public Class InterfaseTests
         End Try
     End Sub
 
+    ''' <summary>OnQ de Tampico: el cargo de una habitación con IVA incluido (IVA configurado 16) se parte en importe neto e IVA, y el total es el cargo más el ISH.</summary>
+    <Fact>
+    Public Sub UnCSVDeTampicoConIVAIncluidoQuedaConSuImporteNetoYSuIVA()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "FacturakCoreTests", Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        Dim control As String = "TQ" & Now.ToString("HHmmssff")
+        Dim serie As CLS_SerieInfo = SerieConLibro("ONQ")
+        Call New CLS_Book().VerifyBookStruct(Interfaces.CLS_GalbedexOnQBAL.GetBookStructure("Facturak"), False)
+        Dim config = New List(Of CLS_FieldValues) From {New CLS_FieldValues("Serie", serie.Serie), New CLS_FieldValues("DirectorioDeEntrada", folder),
+            New CLS_FieldValues("IVAPorcentaje", 16D, FieldType.decimal_data), New CLS_FieldValues("ISHPorcentaje", 3D, FieldType.decimal_data), New CLS_FieldValues("TipoInterfaz", 1D, FieldType.decimal_data)}
+        ' Un concepto que no se factura en la rejilla, como lo captura el usuario.
+        Dim rejilla = New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("ClaveProducto", "REEMB"), New CLS_FieldValues("Descripcion", "Reembolso")}}
+        Dim id As Integer = New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId()
+        If id > 0 Then Functions.UpdateinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, config, rejilla, id) Else Functions.InsertinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, config, rejilla)
+        For Each p In {New With {.Codigo = "HABONQ", .Clave = "HAB", .TipoCuenta = 1D}, New With {.Codigo = "ISHONQ", .Clave = "ISH", .TipoCuenta = 0D}}
+            If New CLS_BookDataset("eProduct").HeaderTable.Select(String.Format("CodigoProducto = '{0}'", p.Codigo)).Length = 0 Then
+                Functions.InsertinBook("eProduct", New List(Of CLS_FieldValues) From {New CLS_FieldValues("CodigoProducto", p.Codigo), New CLS_FieldValues("Clave", p.Clave), New CLS_FieldValues("Descripcion", p.Codigo),
+                                       New CLS_FieldValues("TipoCuenta", p.TipoCuenta, FieldType.decimal_data), New CLS_FieldValues("GeneraISH", 1D, FieldType.decimal_data)}, Nothing)
+            End If
+        Next
+        ' Renglón: huésped (0), llegada (5) y salida (9), concepto e importe del cargo (36, 37), tipo y orden (38, 39).
+        Dim cargo = Function(concepto As String, importe As String)
+                        Dim c = Enumerable.Repeat("", 42).ToArray()
+                        c(0) = control : c(5) = "3/12/2026" : c(9) = "5/12/2026" : c(36) = concepto : c(37) = importe : c(38) = "FACTURA" : c(39) = "R1"
+                        Return String.Join(",", c)
+                    End Function
+        IO.Directory.CreateDirectory(folder)
+        IO.File.WriteAllLines(folder & "T1.csv", {cargo("HABONQ SENCILLA", "1160"), cargo("ISHONQ", "30")})
+        Try
+            Call New Interfaces.CLS_GalbedexOnQBAL().GetDataXLSTampico(New IO.FileInfo(folder & "T1.csv"))
+
+            Dim operacion As DataRow = Database(Nothing).ExecuteDatatable(String.Format("select * from {0} where NUM_DOC > 0 and Observaciones2 = @p0", New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA().GetHeaderTableName(serie.BookId)), Parameters(control)).Rows.Cast(Of DataRow).Single()
+            ' Habitación 1000 + IVA 160, ISH 30.
+            Assert.Equal(1000D, CDec(operacion("TOT_Importe")))
+            Assert.Equal(160D, CDec(operacion("IVACalculado")))
+            Assert.Equal(1190D, CDec(operacion("TotalaPagar")))
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
     ''' <summary>La serie de facturas Nombre, dada de alta con su libro de operaciones eFact_S(Nombre)09 (con la configuración general cargada, como al iniciar el programa).</summary>
     Private Shared Function SerieConLibro(ByVal Nombre As String) As CLS_SerieInfo
         If gGeneralConfig Is Nothing Then gGeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()

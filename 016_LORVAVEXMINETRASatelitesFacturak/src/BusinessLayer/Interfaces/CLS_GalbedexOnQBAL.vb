@@ -1420,11 +1420,16 @@ Namespace BusinessLayer.Interfaces
                                     If TipoCuenta = 0 Then
                                         NewDetalle.Importe = dr(37)
                                     ElseIf TipoCuenta = 1 Then  'El cargo incluye impuestos
-                                        NewDetalle.Importe = dr(37) - (dr(37) * dtPrefactura.TasaIva)
-                                        dtPrefactura.TotalIva += dr(37) * dtPrefactura.TasaIva
+                                        ' The rates are whole percentages: with TasaIva 16, a charge of 116 gives
+                                        ' Importe 100 and 16 of VAT.
+                                        NewDetalle.Importe = dr(37) / (1 + (dtPrefactura.TasaIva / 100))
+                                        NewDetalle.ValorUnitario = NewDetalle.Importe
+                                        dtPrefactura.TotalIva += NewDetalle.Importe * (dtPrefactura.TasaIva / 100)
                                     ElseIf TipoCuenta = 2 Then 'El cargo incluye impuestos y propinas 
-                                        NewDetalle.Importe = dr(37) - (dr(37) * dtPrefactura.TasaIva) - (dr(37) * dtPrefactura.ExtraNumerico2)
-                                        dtPrefactura.ExtraNumerico1 += dr(37) * dtPrefactura.ExtraNumerico2
+                                        NewDetalle.Importe = dr(37) / (1 + (dtPrefactura.TasaIva / 100) + (dtPrefactura.ExtraNumerico2 / 100))
+                                        NewDetalle.ValorUnitario = NewDetalle.Importe
+                                        dtPrefactura.TotalIva += NewDetalle.Importe * (dtPrefactura.TasaIva / 100)
+                                        dtPrefactura.ExtraNumerico1 += NewDetalle.Importe * (dtPrefactura.ExtraNumerico2 / 100)
                                     Else
                                         NewDetalle.Importe = dr(37)
                                     End If
@@ -1440,7 +1445,7 @@ Namespace BusinessLayer.Interfaces
                                             IbDetailExist += 1
                                             If dotDetalle.Table.Rows.Count = IbDetailExist Then
                                                 dtPrefactura.Detalle.Add(NewDetalle)
-                                                dtPrefactura.Subtotal += dr(37)
+                                                dtPrefactura.Subtotal += NewDetalle.Importe
                                             End If
                                         End If
                                     Next
