@@ -190,9 +190,8 @@ Partial Public Class CLS_OperacionDAO
                 Respuesta = True
             End If
         Catch ex As Exception
-            ' Any exception during the lookup reaches the caller as this already-saved message,
-            ' and the original exception is not attached.
-            Throw New Exception("El comprobante ya se ha guardado previamente en la base de datos")
+            ' A failed lookup reaches the caller as its own error, not as an already-saved receipt.
+            Throw ex
         End Try
         Return Respuesta
     End Function
