@@ -348,7 +348,7 @@ Public Class InterfaseTests
         End Try
     End Sub
 
-    ''' <summary>OnQ de Tampico: el cargo de una habitación con IVA incluido (IVA configurado 16) se parte en importe neto e IVA, y el total es el cargo más el ISH.</summary>
+    ''' <summary>OnQ de Tampico, sin conceptos excluidos en la rejilla: el cargo de una habitación con IVA incluido (IVA configurado 16) queda como partida con su importe neto y su IVA, y el total es el cargo más el ISH.</summary>
     <Fact>
     Public Sub UnCSVDeTampicoConIVAIncluidoQuedaConSuImporteNetoYSuIVA()
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "FacturakCoreTests", Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
@@ -357,10 +357,10 @@ Public Class InterfaseTests
         Call New CLS_Book().VerifyBookStruct(Interfaces.CLS_GalbedexOnQBAL.GetBookStructure("Facturak"), False)
         Dim config = New List(Of CLS_FieldValues) From {New CLS_FieldValues("Serie", serie.Serie), New CLS_FieldValues("DirectorioDeEntrada", folder),
             New CLS_FieldValues("IVAPorcentaje", 16D, FieldType.decimal_data), New CLS_FieldValues("ISHPorcentaje", 3D, FieldType.decimal_data), New CLS_FieldValues("TipoInterfaz", 1D, FieldType.decimal_data)}
-        ' Un concepto que no se factura en la rejilla, como lo captura el usuario.
-        Dim rejilla = New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("ClaveProducto", "REEMB"), New CLS_FieldValues("Descripcion", "Reembolso")}}
         Dim id As Integer = New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId()
-        If id > 0 Then Functions.UpdateinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, config, rejilla, id) Else Functions.InsertinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, config, rejilla)
+        If id > 0 Then Functions.UpdateinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, config, Nothing, id) Else Functions.InsertinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, config, Nothing)
+        ' Sin conceptos que no se facturan en la rejilla, como queda la configuración nueva.
+        Database(Nothing).ExecuteNonQuery("delete from " & New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA().GetDetailTableName(Interfaces.CLS_GalbedexOnQBAL.BookName))
         For Each p In {New With {.Codigo = "HABONQ", .Clave = "HAB", .TipoCuenta = 1D}, New With {.Codigo = "ISHONQ", .Clave = "ISH", .TipoCuenta = 0D}}
             If New CLS_BookDataset("eProduct").HeaderTable.Select(String.Format("CodigoProducto = '{0}'", p.Codigo)).Length = 0 Then
                 Functions.InsertinBook("eProduct", New List(Of CLS_FieldValues) From {New CLS_FieldValues("CodigoProducto", p.Codigo), New CLS_FieldValues("Clave", p.Clave), New CLS_FieldValues("Descripcion", p.Codigo),

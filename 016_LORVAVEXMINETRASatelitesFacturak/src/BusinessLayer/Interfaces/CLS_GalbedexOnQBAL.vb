@@ -1436,8 +1436,8 @@ Namespace BusinessLayer.Interfaces
 
                                     ' A line is added only when every row of the detail grid has a
                                     ' key different from its Identificacion, because the counter
-                                    ' must reach the grid's row count. With an empty grid the loop
-                                    ' never runs and the line is not added.
+                                    ' must reach the grid's row count. An empty grid excludes no
+                                    ' key, so the line is added after the loop.
                                     Dim IbDetailExist As Integer = 0
 
                                     For Each dotDetalle As DataRow In cfgOnQ.GetDetailsTable.Rows
@@ -1449,6 +1449,10 @@ Namespace BusinessLayer.Interfaces
                                             End If
                                         End If
                                     Next
+                                    If cfgOnQ.GetDetailsTable.Rows.Count = 0 Then
+                                        dtPrefactura.Detalle.Add(NewDetalle)
+                                        dtPrefactura.Subtotal += NewDetalle.Importe
+                                    End If
                                     IbDetailExist = 0
 
                                 End If
@@ -1464,8 +1468,8 @@ Namespace BusinessLayer.Interfaces
                                 NewDetalle.ExtraNumerico1 = 0.0
                                 NewDetalle.Unidades = "No Aplica"
 
-                                ' Same rule as above: a key that appears in the grid, or an empty
-                                ' grid, keeps the line out.
+                                ' Same rule as above: a key that appears in the grid keeps the
+                                ' line out; an empty grid keeps none out.
                                 Dim IbDetailExist As Integer = 0
 
                                 For Each dotDetalle As DataRow In cfgOnQ.GetDetailsTable.Rows
@@ -1477,6 +1481,10 @@ Namespace BusinessLayer.Interfaces
                                         End If
                                     End If
                                 Next
+                                If cfgOnQ.GetDetailsTable.Rows.Count = 0 Then
+                                    dtPrefactura.Detalle.Add(NewDetalle)
+                                    dtPrefactura.Subtotal += NewDetalle.Importe
+                                End If
                                 IbDetailExist = 0
 
                             End If
