@@ -25,15 +25,7 @@ Public Class xFEP150010Tests
             Changed.EmailForResults = Address
             Configuration.Save(Changed)
             Try
-                Tray.Show()
-                ' The window manager activates the shown window, which sets the tray up.
-                Dim Grid = CType(xFoliosTests.Part(Tray, "XtraImportCFDGrid"), XtraImportCFDGrid)
-                For i As Integer = 1 To 50
-                    If Grid.ValidatedFilesGridControl.DataSource IsNot Nothing Then Exit For
-                    Threading.Thread.Sleep(100)
-                    Application.DoEvents()
-                Next
-                CType(xFoliosTests.Part(Tray, "BarLargeButtonImportFiles"), DevExpress.XtraBars.BarItem).PerformClick()
+                Dim Grid = ImportFiles(Tray)
                 Dim Rows = CType(Grid.ValidatedFilesGridControl.DataSource, DataTable).Rows.Cast(Of DataRow)().OrderBy(Function(r) r("FileName")).ToList()
                 Assert.Equal({"Vigente", "Vigente", ""}, Rows.Select(Function(r) r("Estado").ToString()).ToArray())
                 Assert.Equal(UUIDs, Rows.Take(2).Select(Function(r) r("UUID").ToString()).ToArray())
@@ -66,14 +58,7 @@ Public Class xFEP150010Tests
             Changed.SendResultEmail = True : Changed.EmailForResults = Address
             Configuration.Save(Changed)
             Try
-                Tray.Show()
-                Dim Grid = CType(xFoliosTests.Part(Tray, "XtraImportCFDGrid"), XtraImportCFDGrid)
-                For i As Integer = 1 To 50
-                    If Grid.ValidatedFilesGridControl.DataSource IsNot Nothing Then Exit For
-                    Threading.Thread.Sleep(100)
-                    Application.DoEvents()
-                Next
-                CType(xFoliosTests.Part(Tray, "BarLargeButtonImportFiles"), DevExpress.XtraBars.BarItem).PerformClick()
+                ImportFiles(Tray)
                 Application.DoEvents()
                 Assert.Contains(Answers.Texts, Function(t) t.StartsWith("No se pudieron importar los CFDs"))
                 Assert.Empty(MailTo(Address))
@@ -83,6 +68,20 @@ Public Class xFEP150010Tests
             End Try
         End Using
     End Sub
+
+    ''' <summary>Shows the tray and presses "Importar archivos" once it has set itself up; gives its grid.</summary>
+    Private Shared Function ImportFiles(ByVal Tray As Form) As XtraImportCFDGrid
+        Tray.Show()
+        ' The window manager activates the shown window, which sets the tray up.
+        Dim Grid = CType(xFoliosTests.Part(Tray, "XtraImportCFDGrid"), XtraImportCFDGrid)
+        For i As Integer = 1 To 50
+            If Grid.ValidatedFilesGridControl.DataSource IsNot Nothing Then Exit For
+            Threading.Thread.Sleep(100)
+            Application.DoEvents()
+        Next
+        CType(xFoliosTests.Part(Tray, "BarLargeButtonImportFiles"), DevExpress.XtraBars.BarItem).PerformClick()
+        Return Grid
+    End Function
 
     ''' <summary>The messages that the SMTP stand-in filed for the address.</summary>
     Friend Shared Function MailTo(ByVal Address As String) As List(Of String)
