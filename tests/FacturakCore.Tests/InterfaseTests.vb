@@ -306,20 +306,7 @@ Public Class InterfaseTests
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "FacturakCoreTests", Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
         Dim control As String = "Q" & Now.ToString("HHmmssff")
         Dim serie As CLS_SerieInfo = SerieConLibro("ONQ")
-        Call New CLS_Book().VerifyBookStruct(Interfaces.CLS_GalbedexOnQBAL.GetBookStructure("Facturak"), False)
-        Dim config = New List(Of CLS_FieldValues) From {New CLS_FieldValues("Serie", serie.Serie), New CLS_FieldValues("DirectorioDeEntrada", folder),
-            New CLS_FieldValues("IVAPorcentaje", 16D, FieldType.decimal_data), New CLS_FieldValues("ISHPorcentaje", 3D, FieldType.decimal_data),
-            New CLS_FieldValues("TipoInterfaz", 0D, FieldType.decimal_data), New CLS_FieldValues("FacturaMasDeUnaRazon", 0D, FieldType.decimal_data), New CLS_FieldValues("TipoBusqueda", 0D, FieldType.decimal_data)}
-        Dim id As Integer = New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId()
-        If id > 0 Then Functions.UpdateinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, config, Nothing, id) Else Functions.InsertinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, config, Nothing)
-        ' El catálogo del usuario: la habitación (el cargo incluye IVA) y el impuesto sobre hospedaje.
-        Dim productos As DataTable = New CLS_BookDataset("eProduct").HeaderTable
-        For Each p In {New With {.Codigo = "HABONQ", .Clave = "HAB", .TipoCuenta = 1D}, New With {.Codigo = "ISHONQ", .Clave = "ISH", .TipoCuenta = 0D}}
-            If productos.Select(String.Format("CodigoProducto = '{0}'", p.Codigo)).Length = 0 Then
-                Functions.InsertinBook("eProduct", New List(Of CLS_FieldValues) From {New CLS_FieldValues("CodigoProducto", p.Codigo), New CLS_FieldValues("Clave", p.Clave), New CLS_FieldValues("Descripcion", p.Codigo),
-                                       New CLS_FieldValues("TipoCuenta", p.TipoCuenta, FieldType.decimal_data), New CLS_FieldValues("GeneraISH", 1D, FieldType.decimal_data)}, Nothing)
-            End If
-        Next
+        ConfiguracionOnQ(serie, folder, New CLS_FieldValues("TipoInterfaz", 0D, FieldType.decimal_data), New CLS_FieldValues("FacturaMasDeUnaRazon", 0D, FieldType.decimal_data), New CLS_FieldValues("TipoBusqueda", 0D, FieldType.decimal_data))
         ' Renglón: huésped (5), llegada (7) y salida (11), número de control (33), fecha, concepto e importe del cargo (53, 55, 56), orden (71).
         Dim cargo = Function(n As String, concepto As String, importe As String)
                         Dim c = Enumerable.Repeat("", 72).ToArray()
@@ -354,19 +341,9 @@ Public Class InterfaseTests
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "FacturakCoreTests", Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
         Dim control As String = "TQ" & Now.ToString("HHmmssff")
         Dim serie As CLS_SerieInfo = SerieConLibro("ONQ")
-        Call New CLS_Book().VerifyBookStruct(Interfaces.CLS_GalbedexOnQBAL.GetBookStructure("Facturak"), False)
-        Dim config = New List(Of CLS_FieldValues) From {New CLS_FieldValues("Serie", serie.Serie), New CLS_FieldValues("DirectorioDeEntrada", folder),
-            New CLS_FieldValues("IVAPorcentaje", 16D, FieldType.decimal_data), New CLS_FieldValues("ISHPorcentaje", 3D, FieldType.decimal_data), New CLS_FieldValues("TipoInterfaz", 1D, FieldType.decimal_data)}
-        Dim id As Integer = New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId()
-        If id > 0 Then Functions.UpdateinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, config, Nothing, id) Else Functions.InsertinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, config, Nothing)
+        ConfiguracionOnQ(serie, folder, New CLS_FieldValues("TipoInterfaz", 1D, FieldType.decimal_data))
         ' Sin conceptos que no se facturan en la rejilla, como queda la configuración nueva.
         Database(Nothing).ExecuteNonQuery("delete from " & New LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.CLS_MAESTRA().GetDetailTableName(Interfaces.CLS_GalbedexOnQBAL.BookName))
-        For Each p In {New With {.Codigo = "HABONQ", .Clave = "HAB", .TipoCuenta = 1D}, New With {.Codigo = "ISHONQ", .Clave = "ISH", .TipoCuenta = 0D}}
-            If New CLS_BookDataset("eProduct").HeaderTable.Select(String.Format("CodigoProducto = '{0}'", p.Codigo)).Length = 0 Then
-                Functions.InsertinBook("eProduct", New List(Of CLS_FieldValues) From {New CLS_FieldValues("CodigoProducto", p.Codigo), New CLS_FieldValues("Clave", p.Clave), New CLS_FieldValues("Descripcion", p.Codigo),
-                                       New CLS_FieldValues("TipoCuenta", p.TipoCuenta, FieldType.decimal_data), New CLS_FieldValues("GeneraISH", 1D, FieldType.decimal_data)}, Nothing)
-            End If
-        Next
         ' Renglón: huésped (0), llegada (5) y salida (9), concepto e importe del cargo (36, 37), tipo y orden (38, 39).
         Dim cargo = Function(concepto As String, importe As String)
                         Dim c = Enumerable.Repeat("", 42).ToArray()
@@ -386,6 +363,23 @@ Public Class InterfaseTests
         Finally
             IO.Directory.Delete(folder, True)
         End Try
+    End Sub
+
+    ''' <summary>Guarda la configuración OnQ (libro GalbedexOnQCfg) de la serie y la carpeta de entrada, con IVA 16, ISH 3 y los campos dados, y el catálogo del usuario: la habitación (el cargo incluye IVA) y el impuesto sobre hospedaje.</summary>
+    Private Shared Sub ConfiguracionOnQ(ByVal serie As CLS_SerieInfo, ByVal folder As String, ByVal ParamArray campos() As CLS_FieldValues)
+        Call New CLS_Book().VerifyBookStruct(Interfaces.CLS_GalbedexOnQBAL.GetBookStructure("Facturak"), False)
+        Dim config = New List(Of CLS_FieldValues) From {New CLS_FieldValues("Serie", serie.Serie), New CLS_FieldValues("DirectorioDeEntrada", folder),
+            New CLS_FieldValues("IVAPorcentaje", 16D, FieldType.decimal_data), New CLS_FieldValues("ISHPorcentaje", 3D, FieldType.decimal_data)}
+        config.AddRange(campos)
+        Dim id As Integer = New Interfaces.CLS_GalbedexOnQBAL().GetDocumentId()
+        If id > 0 Then Functions.UpdateinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, config, Nothing, id) Else Functions.InsertinBook(Interfaces.CLS_GalbedexOnQBAL.BookName, config, Nothing)
+        Dim productos As DataTable = New CLS_BookDataset("eProduct").HeaderTable
+        For Each p In {New With {.Codigo = "HABONQ", .Clave = "HAB", .TipoCuenta = 1D}, New With {.Codigo = "ISHONQ", .Clave = "ISH", .TipoCuenta = 0D}}
+            If productos.Select(String.Format("CodigoProducto = '{0}'", p.Codigo)).Length = 0 Then
+                Functions.InsertinBook("eProduct", New List(Of CLS_FieldValues) From {New CLS_FieldValues("CodigoProducto", p.Codigo), New CLS_FieldValues("Clave", p.Clave), New CLS_FieldValues("Descripcion", p.Codigo),
+                                       New CLS_FieldValues("TipoCuenta", p.TipoCuenta, FieldType.decimal_data), New CLS_FieldValues("GeneraISH", 1D, FieldType.decimal_data)}, Nothing)
+            End If
+        Next
     End Sub
 
     ''' <summary>La serie de facturas Nombre, dada de alta con su libro de operaciones eFact_S(Nombre)09 (con la configuración general cargada, como al iniciar el programa).</summary>
