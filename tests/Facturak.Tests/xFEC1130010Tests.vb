@@ -8,10 +8,11 @@ Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 ''' <summary>The payment-complement capture (xFEC1130010) on the database stand-in.</summary>
 Public Class xFEC1130010Tests
 
-    ''' <summary>A payments series, saved with its operations book, that sorts before the others.</summary>
+    ''' <summary>A payments series, saved with its operations book, that sorts before the others, beside the series PAG that the user keeps.</summary>
     Private Shared Function PaymentsSeries() As CLS_SerieInfo
         Dim Tipos As New CLS_TipoComprobanteBAL
         Tipos.VerifyDefaultCFDTypes()
+        xFEC540112Tests.KeepPaymentsSeries()
         Dim Pagos As CLS_TipoComprobanteInfo = Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS")
         Call New CLS_SerieBAL().Save(New CLS_SerieInfo With {.Serie = "AAPAG", .OperationType = Pagos.Id, .Active = True, .FirstFolio = 1, .LastFolio = 500, .NextFolio = 1}, True)
         Return New CLS_SerieBAL().GetSeriesBySerie("AAPAG")
