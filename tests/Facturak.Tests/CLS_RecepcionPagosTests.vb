@@ -65,6 +65,9 @@ Public Class CLS_RecepcionPagosTests
     <Fact>
     Public Sub PaymentOfAVersionThatBuildsNoReceiptIsRefusedUnsaved()
         Dim Invoice As CLS_OperacionInfo = SavedInvoice("PPD")
+        ' The company's data, as the user types them in the company's screen: the hotel flow looks up its addendas by its RFC.
+        Dim Companies As New CLS_CompaniaBAL()
+        Companies.Save(If(Companies.GetCompaniaInfo(), New CLS_CompaniaInfo With {.Rfc = "EKU9003173C9", .RazonSocial = "ESCUELA KEMPER URGATE"}))
         If New CLS_SerieBAL().GetSeriesBySerie("PAG") Is Nothing Then FC210010Tests.OperationsSerie("PAG", New CLS_TipoComprobanteBAL().GetTiposComprobante().Single(Function(t) t.Descripcion = "PAGOS").Id)
         Dim Version = gGeneralConfig.CFDVersion
         Using Answers As New xFEC840011Tests.ScreenAnswers(Sub(Dialog) If TypeOf Dialog Is xFEC1120010 Then CType(xFoliosTests.Part(Dialog, "AceptarSimpleButton"), DevExpress.XtraEditors.SimpleButton).PerformClick())
@@ -75,6 +78,8 @@ Public Class CLS_RecepcionPagosTests
                 Assert.False(Payments().GenerarPagoHotelGenerico(New List(Of CLS_OperacionInfo) From {Invoice}, Nothing))
             Finally
                 gGeneralConfig.CFDVersion = Version
+                ' The refused payments leave their wait forms shown: they are closed, so that they cover no later screen.
+                Application.OpenForms.OfType(Of WaitForm1)().ToList().ForEach(Sub(f) f.Close())
             End Try
             Assert.True(Answers.Texts.Count = 2 AndAlso Answers.Texts(0).Contains("versión de CFD") AndAlso Answers.Texts(1).Contains("comprobante fiscal de pago"), String.Join("|", Answers.Texts))
         End Using
