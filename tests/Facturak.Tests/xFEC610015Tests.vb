@@ -18,6 +18,7 @@ Public Class xFEC610015Tests
             Console.Path = Folder
             Console.CFDDirection = BusinessLayer.CLS_ComprobanteInfo.eCFDDirection.Recibido
             Console.Show()
+            Assert.False(CType(xFoliosTests.Part(Console, "ProgressProcessControl"), Control).IsDisposed)
             Dim Files = CType(CType(Console.Controls.Find("XtraImportCFDGrid1", True)(0), XtraImportCFDGrid).ValidatedFilesGridControl.DataSource, DataTable)
             Assert.Equal(3, Files.Rows.Count)
             Dim TopPanel As Control = Console.Controls.Find("LayoutControl1", True)(0), List As Control = Console.Controls.Find("XtraImportCFDGrid1", True)(0)
