@@ -24,6 +24,17 @@ Public Class xFEC140010Tests
             Assert.Equal({"AAA010101AAA", "BBB010101BB1"}, Saved.Select(Function(c) c.RFC))
             Assert.All(Saved, Sub(c) Assert.Equal(Database, c.FacturakDb))
         End Using
+        ' Reopened, both are removed (the focused row, confirmed), the last one too, and the save leaves none.
+        Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:Forms.xFEC140010"})
+            Screen.Show()
+            For Each Removal In {1, 2}
+                CType(xFoliosTests.Part(Screen, "GridViewAviso"), DevExpress.XtraGrid.Views.Grid.GridView).FocusedRowHandle = 0
+                xFoliosTests.Part(Screen, "SimpleButtonRemoverRubroConcepto").PerformClick()
+            Next
+            CType(xFoliosTests.Part(Screen, "ReporteTemplatesBarButtonItem_EC1400010"), DevExpress.XtraBars.BarItem).PerformClick()
+            Assert.DoesNotContain("No hay registros que eliminar", Answers.Texts)
+            Assert.Empty(New CLS_MultiEConfigInfo_BAL().LoadFromFile().COMPANIES)
+        End Using
     End Sub
 
 End Class

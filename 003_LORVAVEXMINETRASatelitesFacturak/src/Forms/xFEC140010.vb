@@ -89,7 +89,7 @@ Public Class xFEC140010
                 Me.Cursor = Cursors.WaitCursor
                 bEnableEvents = False
 
-                If configJson.COMPANIES Is Nothing OrElse configJson.COMPANIES.Count = 1 Then
+                If configJson.COMPANIES Is Nothing OrElse configJson.COMPANIES.Count = 0 Then
                     MessageBox.Show("No hay registros que eliminar", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If
