@@ -332,11 +332,11 @@ Partial Public Class xFEC1130010
                         SplashScreenManager1.ShowWaitForm()
                     End If
                     Dim UUID As String()
-                    ' listaEtiquetasPago gains one entry per payment appended to listaPagos, so listaEtiquetasPago(idPagoSeleccionado - 1) belongs to the
-                    ' same payment as listaPagos(idPagoSeleccionado - 1). The text is split on commas. The first part
-                    ' fills ResidenciaFiscal and the second fills NumRegIdTrib, each only when the
-                    ' invoice left it empty.
-                    UUID = listaEtiquetasPago(idPagoSeleccionado - 1).Split(","c)
+                    ' listaEtiquetasPago gains one entry per payment appended to listaPagos. The checked receipt's payment
+                    ' sits where the add put it: at idPagoSeleccionado - 1 when the list reached it, else last. The text is
+                    ' split on commas. The first part fills ResidenciaFiscal and the second fills NumRegIdTrib, each only
+                    ' when the invoice left it empty.
+                    UUID = listaEtiquetasPago(Math.Min(idPagoSeleccionado, listaEtiquetasPago.Count) - 1).Split(","c)
                     If String.IsNullOrEmpty(listaOperaciones(0).ResidenciaFiscal) Then
                         listaOperaciones(0).ResidenciaFiscal = If(UUID(0) Is Nothing, String.Empty, UUID(0))
                     End If

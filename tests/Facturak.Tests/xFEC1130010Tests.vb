@@ -79,9 +79,9 @@ Public Class xFEC1130010Tests
     End Sub
 
     ''' <summary>
-    ''' A payment row of the complement, a posted credit note of the month checked and "add": the payment captured for it
-    ''' pays its balance in the customer's account (charges less credits) and its document shows under the payment row; the
-    ''' note, paid in full, is not added again, and the payment is stamped.
+    ''' The second of two payment rows of the complement, a posted credit note of the month checked and "add": the payment
+    ''' captured for it pays its balance in the customer's account (charges less credits) and its document shows under the
+    ''' payment row; the note, paid in full, is not added again, and the payment is stamped.
     ''' </summary>
     <Fact>
     Public Sub AddBuildsThePaymentOfTheCheckedCreditNote()
@@ -113,19 +113,20 @@ Public Class xFEC1130010Tests
                                                          Application.DoEvents()
                                                          CType(xFoliosTests.Part(Screen, "btnMostrar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
                                                          CType(xFoliosTests.Part(Screen, "bcConsultar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                         CType(xFoliosTests.Part(Screen, "bcConsultar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
                                                          Dim Facturas = CType(CType(xFoliosTests.Part(Screen, "GridControl1"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
                                                          Checks(Screen, 1).SelectRow(Facturas.Rows.IndexOf(Facturas.Select(String.Format("ReceptorRFC = '{0}'", Rfc)).Single()), True)
-                                                         Checks(Screen, 2).SelectRow(0, True)
+                                                         Checks(Screen, 2).SelectRow(1, True)
                                                          ' The designer's btnEliminar is its "Añade" button (named btnInsertar).
                                                          CType(xFoliosTests.Part(Screen, "btnEliminar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
                                                          Assert.True(Answers.Texts.Count = 0, String.Join("|", Answers.Texts))
-                                                         Dim Documento As DataRow = CType(Screen, xFEC1130010).DtDocRelacionados.Select("ID = '1'").Single()
+                                                         Dim Documento As DataRow = CType(Screen, xFEC1130010).DtDocRelacionados.Select("ID = '2'").Single()
                                                          Assert.Equal(Uuid, CStr(Documento("UUIDRelacionado")))
                                                          Assert.Equal({100D, 100D, 0D}, {"SaldoAnterior", "Importe", "NuevoSaldo"}.Select(Function(c) CDec(Documento(c))).ToArray())
-                                                         Assert.Equal(100D, CDec(CType(Screen, xFEC1130010).DtComplementos.Rows(0)("Monto")))
+                                                         Assert.Equal(100D, CDec(CType(Screen, xFEC1130010).DtComplementos.Rows(1)("Monto")))
                                                          ' The same note, paid in full, checked and added again is refused for its balance.
                                                          Checks(Screen, 1).SelectRow(Facturas.Rows.IndexOf(Facturas.Select(String.Format("ReceptorRFC = '{0}'", Rfc)).Single()), True)
-                                                         Checks(Screen, 2).SelectRow(0, True)
+                                                         Checks(Screen, 2).SelectRow(1, True)
                                                          CType(xFoliosTests.Part(Screen, "btnEliminar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
                                                          Assert.Equal({"Existen documento(s) relacionado(s) con importe(s) incorrecto(s). Verifique por favor."}, Answers.Texts)
                                                          ' Its payment stamped ("Timbrar complemento") for a national customer, whose payment data name no foreign residence.
