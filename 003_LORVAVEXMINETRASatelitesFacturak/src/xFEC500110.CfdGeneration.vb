@@ -217,8 +217,8 @@ Partial Public Class xFEC500110
                                                 Continue For
                                             Else
                                                 If OperacionItem.Moneda = "Pesos" Then
-                                                    If (String.IsNullOrEmpty(clienteInfo.CveCtaContable) AndAlso ObjInfoGeneral.CFDVersion = 4) Or
-                                                         (gGeneralConfig.CFDVersion = 5 AndAlso bContabiliza) Then
+                                                    If String.IsNullOrEmpty(clienteInfo.CveCtaContable) AndAlso
+                                                         (ObjInfoGeneral.CFDVersion = 4 Or (gGeneralConfig.CFDVersion = 5 AndAlso bContabiliza)) Then
                                                         MessageBox.Show("Emisión Abortada" & vbCrLf &
                                                                         "No está configurada la cuenta contable del cliente:" & clienteInfo.RFC & vbCrLf & "Serie: " & serie & folio,
                                                                          "Comprobante Omitido", MessageBoxButtons.OK)
