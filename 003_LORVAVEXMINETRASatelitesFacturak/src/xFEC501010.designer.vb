@@ -425,7 +425,7 @@ Partial Class xFEC501010
         Me.MontoColumn1.OptionsColumn.AllowEdit = False
         Me.MontoColumn1.OptionsColumn.AllowFocus = False
         Me.MontoColumn1.OptionsColumn.ReadOnly = True
-        Me.MontoColumn1.Summary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridColumnSummaryItem(DevExpress.Data.SummaryItemType.Count, "Monto", "{0:N2}")})
+        Me.MontoColumn1.Summary.AddRange(New DevExpress.XtraGrid.GridSummaryItem() {New DevExpress.XtraGrid.GridColumnSummaryItem(DevExpress.Data.SummaryItemType.Sum, "Monto", "{0:N2}")})
         Me.MontoColumn1.Visible = True
         Me.MontoColumn1.VisibleIndex = 0
         '

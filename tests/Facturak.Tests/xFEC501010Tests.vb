@@ -67,6 +67,27 @@ Public Class xFEC501010Tests
             End Sub)
     End Sub
 
+    ''' <summary>With the operations' total shown as Monto (FieldsOperation), the list's Monto footer is the sum of the amounts listed.</summary>
+    <Fact>
+    Public Sub MontoFooterSumsTheAmountsListed()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        PendingOperation("MON", New CLS_FieldValues("TotalaPagar", 116D, LORVAVEX.MINETRA.CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.decimal_data))
+        WithSerieOfUser("MON",
+            Sub()
+                Dim GeneralConfig = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+                GeneralConfig.FieldsOperation = "TotalaPagar&Monto"
+                Call New CLS_GeneralConfigBAL().Save(GeneralConfig)
+                Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC501010")
+                    Screen.Show()
+                    Application.DoEvents()
+                    Dim View = CType(CType(xFoliosTests.Part(Screen, "GridControl"), DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView)
+                    Dim Listed As Decimal = Enumerable.Range(0, View.RowCount).Sum(Function(h) If(IsNumeric(View.GetRowCellValue(h, "Monto")), CDec(View.GetRowCellValue(h, "Monto")), 0D))
+                    Assert.True(Listed > 0, String.Join("|", Answers.Texts))
+                    Assert.Equal(Listed, CDec(CType(xFoliosTests.Part(Screen, "MontoColumn1"), DevExpress.XtraGrid.Columns.GridColumn).Summary(0).SummaryValue))
+                End Using
+            End Sub)
+    End Sub
+
     ''' <summary>Answers the cancellation dialog (Forms.xFEC830010) as its user does, with reason Motivo (the key its help leaves in the folio editor's Tag) and its button; and each message.</summary>
     Friend Shared Function CancelDialogAnswers(ByVal Motivo As String) As xFEC840011Tests.ScreenAnswers
         Dim Answers As xFEC840011Tests.ScreenAnswers = Nothing
