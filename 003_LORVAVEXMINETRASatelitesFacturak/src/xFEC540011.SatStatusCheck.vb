@@ -261,7 +261,8 @@ Partial Public Class xFEC540011
 
                                 End If
 
-                            ElseIf mEstatusSAT.Estado.Trim.ToUpper.Equals("NOENCONTRADO") Then
+                            ElseIf mEstatusSAT.Estado.Trim.ToUpper.Equals("NO ENCONTRADO") Then
+                                mNoValidoEnSAT = mNoValidoEnSAT + 1
                                 ' The service no longer finds the invoice, so both local
                                 ' cancellation flags are cleared before saving.
                                 If mComprobante.isCancelledSAT OrElse mComprobante.IsCancelled Then
@@ -276,9 +277,6 @@ Partial Public Class xFEC540011
                                 If mComprobante.EstatusCancelacion <> CLS_ComprobanteInfo.eEstatusCancelacion.NE Then
                                     ActualizaEstatusCancelacion(mComprobante)
                                 End If
-                            Else
-                                ' This counts only states other than Cancelado and NoEncontrado.
-                                mNoValidoEnSAT = mNoValidoEnSAT + 1
                             End If
 
                             If mSplashManager.IsSplashFormVisible Then

@@ -154,13 +154,16 @@ Public Class xFEC540011Tests
             End Sub)
     End Sub
 
-    ''' <summary>Verificar estatus SAT asks the SAT for each checked comprobante and counts those it doesn't know.</summary>
+    ''' <summary>Verificar estatus SAT asks the SAT for each checked comprobante and counts those it doesn't know, not those stamped at the PAC (Vigente).</summary>
     <Fact>
     Public Sub SatStatusCountsTheCheckedComprobantesTheSatDoesNotKnow()
-        OnChecked(IssueTwo(), Nothing,
-            Sub(Screen, Answers)
-                Click(Screen, "Verificar estatus SAT")
-                Assert.Contains("No Encontrados en SAT: 2", Answers.Texts.Single())
+        OnStamped(
+            Sub(Stamped)
+                OnChecked(IssueTwo().Concat(Stamped), Nothing,
+                    Sub(Screen, Answers)
+                        Click(Screen, "Verificar estatus SAT")
+                        Assert.Contains("No Encontrados en SAT: 2", Answers.Texts.Single())
+                    End Sub)
             End Sub)
     End Sub
 
