@@ -832,7 +832,7 @@ Partial Class xFEC540011
         Me.numAno.Properties.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Numeric
         Me.numAno.Properties.EditFormat.FormatType = DevExpress.Utils.FormatType.Numeric
         Me.numAno.Properties.IsFloatValue = False
-        Me.numAno.Properties.Mask.EditMask = "00"
+        Me.numAno.Properties.Mask.EditMask = "0000"
         Me.numAno.Properties.MaxLength = 4
         Me.numAno.Properties.MaxValue = New Decimal(New Integer() {2100, 0, 0, 0})
         Me.numAno.Properties.MinValue = New Decimal(New Integer() {2000, 0, 0, 0})
