@@ -867,7 +867,7 @@ Public Class xFEC610013
                         Catch ex As Exception
                             ' When a row matches, an empty result table also ends here, because
                             ' ActualizarDatos reads Rows(0).
-                            DrowOlper(Me.Columns.AnyFailValidation.ToString) = False
+                            DrowOlper(Me.Columns.AnyFailValidation.ToString) = True
                             DrowOlper(Me.Columns.AnyFailMessage.ToString) = ex.Message
                         End Try
 
