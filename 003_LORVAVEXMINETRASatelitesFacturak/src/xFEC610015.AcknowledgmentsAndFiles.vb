@@ -100,7 +100,7 @@ Partial Public Class xFEC610015
                     If ImportCFDBAL.IsValidForImport(ImportCFDBAL.LoadComprobante(_ComprobantePath, _RFC), _DataRow, _Folioinvoice, IsImportacionPorUsuario, False, Nothing) Or IsImportacionPorUsuario Then
                         Try
                             If Not File.Exists(_ComprobantePath) Then
-                                CLS_FileAccess.WriteFile(_ComprobantePath, New System.Text.UTF8Encoding().GetBytes(_ComprobantePath))
+                                CLS_FileAccess.WriteFile(_ComprobantePath, New System.Text.UTF8Encoding().GetBytes(CStr(_DataRow(Campos.Xmlstr))))
                             End If
                             If ImportCFDBAL.ImportCFD(CStr(_DataRow(Campos.cUUID)), _RFC, _DataRow, TipoProcesoCreacion.cSENDACUSE, False, Nothing) Then
                                 ImportCFDBAL.SetVerificationStatus(_DataRow, 7, True, "COMPLETADO")
