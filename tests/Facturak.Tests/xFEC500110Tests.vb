@@ -83,6 +83,48 @@ Public Class xFEC500110Tests
             End Sub)
     End Sub
 
+    ''' <summary>Posting automatically with process 2 in version 5: a peso operation to a client with its accounting account passes the client's check and stops at its products' accounts.</summary>
+    <Fact>
+    Public Sub PostingProcess2AsksForTheClientsAccountOnlyWhenItHasNone()
+        FacturakStart.Start({"-l:admin", "-p:admin", "-opcion:0"}).Dispose()
+        Dim Tipos As New CLS_TipoComprobanteBAL
+        Tipos.VerifyDefaultCFDTypes()
+        Dim Serie As CLS_SerieInfo = FC210010Tests.OperationsSerie("GPD", Tipos.GetTiposComprobante().Single(Function(t) t.Descripcion = "FACTURAS").Id)
+        Dim Rfc As String = "GPD" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
+        Call New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.DefaultBooks.Client().Save(New LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_ClientInfo With {.RFC = Rfc, .RazonSocial = "Cliente contable", .CveCtaContable = "1105-" & Rfc, .RegimenFiscalReceptor = "601"})
+        If New CLS_BookDataset("Seguros", "NUM_DOC = 1").HeaderTable.Rows.Count = 0 Then Functions.InsertinBook("Seguros", New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cve_Movto", "Definitivo")}, Nothing)
+        Dim Folio As Integer = Functions.InsertinBook(Serie.BookId, New List(Of CLS_FieldValues) From {New CLS_FieldValues("RFC", Rfc), New CLS_FieldValues("RazonSocial", "Cliente contable"),
+                                                                                                  New CLS_FieldValues("IsGenerated", 0), New CLS_FieldValues("Moneda", "Pesos"), New CLS_FieldValues("MetododePago", "PUE"),
+                                                                                                  New CLS_FieldValues("Estatus", "Enviando a Facturas Fijas")},
+                                                  New List(Of List(Of CLS_FieldValues)) From {New List(Of CLS_FieldValues) From {New CLS_FieldValues("Cantidad", 1), New CLS_FieldValues("ValorUnitario", 100), New CLS_FieldValues("Descripcion", "Servicio")}})
+        Dim Version = gGeneralConfig.CFDVersion
+        xFEC501010Tests.WithSerieOfUser("GPD",
+            Sub()
+                Dim Config = CLS_GeneralConfigBAL.LoadGeneralConfiguracion()
+                Config.CxCContabilizaAutomatica = True
+                Config.idCxCProcesoDeContabilizacion = 2
+                Config.CFDVersion = 5
+                Call New CLS_GeneralConfigBAL().Save(Config)
+                gGeneralConfig.CFDVersion = 5
+                Try
+                    Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC500110")
+                        Screen.Show()
+                        Application.DoEvents()
+                        Dim Grid = CType(xFoliosTests.Part(Screen, "xtraGridComprasGenerarFiscales"), DevExpress.XtraGrid.GridControl)
+                        CType(xFoliosTests.Part(Screen, "bbtnActualizar"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Dim Selection = CType(Screen.GetType().GetField("Marcador", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+                        Selection.SelectRow(CType(Grid.DataSource, DataView).Cast(Of DataRowView)().ToList().IndexOf(xFEC501010Tests.Listed(Grid, "GPD", Folio).Single()), True)
+                        CType(xFoliosTests.Part(Screen, "bbtnGenerarSAT"), DevExpress.XtraBars.BarItem).PerformClick()
+                        Application.DoEvents()
+                        Assert.DoesNotContain(Answers.Texts, Function(t) t.Contains("cuenta contable del cliente"))
+                        Assert.Contains(Answers.Texts, Function(t) t.Contains("No está configurada la cuenta contable del producto"))
+                    End Using
+                Finally
+                    gGeneralConfig.CFDVersion = Version
+                End Try
+            End Sub)
+    End Sub
+
     ''' <summary>Enviar a Facturas Fijas copies the checked operation, with the date and periodicity answered, into the fixed invoices' book, and xRALVONEX lists it.</summary>
     <Fact>
     Public Sub CheckedOperationIsSentToTheFixedInvoices()
