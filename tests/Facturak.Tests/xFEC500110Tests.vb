@@ -57,18 +57,9 @@ Public Class xFEC500110Tests
             Sub()
                 xFEC500010Tests.WithStamping(
                     Sub()
-                        Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC500110")
-                            Screen.Show()
-                            Application.DoEvents()
-                            Dim Grid = CType(xFoliosTests.Part(Screen, "xtraGridComprasGenerarFiscales"), DevExpress.XtraGrid.GridControl)
-                            CType(xFoliosTests.Part(Screen, "bbtnActualizar"), DevExpress.XtraBars.BarItem).PerformClick()
-                            Dim Selection = CType(Screen.GetType().GetField("Marcador", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                            Selection.SelectRow(CType(Grid.DataSource, DataView).Cast(Of DataRowView)().ToList().IndexOf(xFEC501010Tests.Listed(Grid, "GSA", Folio).Single()), True)
-                            CType(xFoliosTests.Part(Screen, "bbtnGenerarSAT"), DevExpress.XtraBars.BarItem).PerformClick()
-                            Application.DoEvents()
-                            Assert.Contains("Proceso terminado", Answers.Texts.Single())
-                            Assert.Empty(xFEC501010Tests.Listed(Grid, "GSA", Folio))
-                        End Using
+                        Dim Generated = Generate("GSA", Folio)
+                        Assert.Contains("Proceso terminado", Generated.Texts.Single())
+                        Assert.False(Generated.StillListed)
                         Dim Operacion As CLS_OperacionInfo = New CLS_OperacionBAL().GetOperacion(Serie, Folio)
                         Assert.True(Operacion.IsGenerated)
                         Dim Comprobante As CLS_ComprobanteInfo = New CLS_ComprobanteBAL().GetComprobante("GSA", Folio)
@@ -107,23 +98,29 @@ Public Class xFEC500110Tests
                 Call New CLS_GeneralConfigBAL().Save(Config)
                 gGeneralConfig.CFDVersion = 5
                 Try
-                    Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC500110")
-                        Screen.Show()
-                        Application.DoEvents()
-                        Dim Grid = CType(xFoliosTests.Part(Screen, "xtraGridComprasGenerarFiscales"), DevExpress.XtraGrid.GridControl)
-                        CType(xFoliosTests.Part(Screen, "bbtnActualizar"), DevExpress.XtraBars.BarItem).PerformClick()
-                        Dim Selection = CType(Screen.GetType().GetField("Marcador", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
-                        Selection.SelectRow(CType(Grid.DataSource, DataView).Cast(Of DataRowView)().ToList().IndexOf(xFEC501010Tests.Listed(Grid, "GPD", Folio).Single()), True)
-                        CType(xFoliosTests.Part(Screen, "bbtnGenerarSAT"), DevExpress.XtraBars.BarItem).PerformClick()
-                        Application.DoEvents()
-                        Assert.DoesNotContain(Answers.Texts, Function(t) t.Contains("cuenta contable del cliente"))
-                        Assert.Contains(Answers.Texts, Function(t) t.Contains("No está configurada la cuenta contable del producto"))
-                    End Using
+                    Dim Texts = Generate("GPD", Folio).Texts
+                    Assert.DoesNotContain(Texts, Function(t) t.Contains("cuenta contable del cliente"))
+                    Assert.Contains(Texts, Function(t) t.Contains("No está configurada la cuenta contable del producto"))
                 Finally
                     gGeneralConfig.CFDVersion = Version
                 End Try
             End Sub)
     End Sub
+
+    ''' <summary>The screen opened as the start does, its list updated, the operation Folio of series Serie checked and "Generar SAT" clicked: the messages shown, and whether the list still shows the operation.</summary>
+    Private Shared Function Generate(ByVal Serie As String, ByVal Folio As Integer) As (Texts As List(Of String), StillListed As Boolean)
+        Using Answers As New xFoliosTests.Answers, Screen As Form = FacturakStart.OpenScreen("xFEC500110")
+            Screen.Show()
+            Application.DoEvents()
+            Dim Grid = CType(xFoliosTests.Part(Screen, "xtraGridComprasGenerarFiscales"), DevExpress.XtraGrid.GridControl)
+            CType(xFoliosTests.Part(Screen, "bbtnActualizar"), DevExpress.XtraBars.BarItem).PerformClick()
+            Dim Selection = CType(Screen.GetType().GetField("Marcador", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen), LORVAVEX.MINETRA.WinForms.Common.GridCheckMarksSelection)
+            Selection.SelectRow(CType(Grid.DataSource, DataView).Cast(Of DataRowView)().ToList().IndexOf(xFEC501010Tests.Listed(Grid, Serie, Folio).Single()), True)
+            CType(xFoliosTests.Part(Screen, "bbtnGenerarSAT"), DevExpress.XtraBars.BarItem).PerformClick()
+            Application.DoEvents()
+            Return (Answers.Texts, xFEC501010Tests.Listed(Grid, Serie, Folio).Count > 0)
+        End Using
+    End Function
 
     ''' <summary>Enviar a Facturas Fijas copies the checked operation, with the date and periodicity answered, into the fixed invoices' book, and xRALVONEX lists it.</summary>
     <Fact>
